@@ -1,0 +1,14 @@
+Imports Newtonsoft.Json
+
+Public Class CambiarEstadoRequest
+    Inherits F04RequestBase
+    <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
+    Public Property Id As String
+
+    ''' <summary>
+    ''' Nullable, so False is still sent. Only Nothing drops the field.
+    ''' </summary>
+    <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
+    Public Property Activo As Boolean?
+
+End Class

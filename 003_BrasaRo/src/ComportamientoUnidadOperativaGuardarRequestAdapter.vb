@@ -1,0 +1,18 @@
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+Imports TordeVan
+
+Public Class ComportamientoUnidadOperativaGuardarRequestAdapter
+    Inherits ComportamientoUnidadOperativaGuardarRequest
+
+    <JsonExtensionData>
+    Public Property CamposExplicitos As IDictionary(Of String, JToken) = New Dictionary(Of String, JToken)()
+
+    ''' <summary>
+    ''' Writes the named field as an explicit JSON null. Repeated calls overwrite the same key.
+    ''' </summary>
+    Public Sub LimpiarCampo(nombre As String)
+        CamposExplicitos(nombre) = JValue.CreateNull()
+    End Sub
+
+End Class

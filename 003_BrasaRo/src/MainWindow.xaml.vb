@@ -1,0 +1,6 @@
+''' <summary>
+''' Empty window whose XAML holds only an empty Grid.
+''' </summary>
+Class MainWindow
+
+End Class

@@ -1,0 +1,6 @@
+Public Enum TipoDisponibilidad
+    Todos = 0
+    ConSaldoDisponible
+    SinSaldoDisponible
+    ConAsignacion
+End Enum

@@ -1,0 +1,55 @@
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+Imports System.Data.SqlClient
+Imports BelneLio
+Imports System.Math
+Imports GarroRa
+
+Partial Public Class ApiContabilidad
+
+
+	Friend NotInheritable Class en
+		''' <summary>
+		''' Each function below compares one account field with the matching value in ym, so ym must
+		''' be filled before any of them is used as a predicate.
+		''' </summary>
+		Public ym As FiltroPlanCuentas(Of String, String, String, String, Boolean?, Boolean?, Integer, Boolean?, Boolean?, Boolean?, Boolean?, Boolean?)
+
+		Friend Function FiltrarPorDetalla(c As PlanDeCuentas) As Boolean
+			Return c.Detalla = ym.Detalla
+		End Function
+
+		''' <summary>
+		''' If the compared filter value is a nullable set to Nothing, the comparison gives Nothing,
+		''' which returns False, so no account matches.
+		''' </summary>
+		Friend Function FiltrarPorMovimiento(c As PlanDeCuentas) As Boolean
+			Return c.EsdeMovimiento = ym.EsDeMovimiento
+		End Function
+
+		Friend Function FiltrarPorNivel(c As PlanDeCuentas) As Boolean
+			Return c.Nivel = ym.Nivel
+		End Function
+
+		Friend Function FiltrarPorAnticipos(c As PlanDeCuentas) As Boolean
+			Return c.EsdeAnticipos = ym.EsDeAnticipos
+		End Function
+
+		Friend Function FiltrarPorBancos(c As PlanDeCuentas) As Boolean
+			Return c.EsdeBancos = ym.EsDeBancos
+		End Function
+
+		Friend Function FiltrarPorAportes(c As PlanDeCuentas) As Boolean
+			Return c.EsdeAportes = ym.EsDeAportes
+		End Function
+
+		Friend Function FiltrarPorDisponible(c As PlanDeCuentas) As Boolean
+			Return c.Disponible = ym.EsDisponible
+		End Function
+
+		Friend Function FiltrarPorCentroCostos(c As PlanDeCuentas) As Boolean
+			Return c.ManejaCentroCostos = ym.ManejaCC
+		End Function
+
+	End Class
+End Class

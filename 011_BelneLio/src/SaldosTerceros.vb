@@ -1,0 +1,16 @@
+''' <summary>
+''' Account and third-party identity with four Decimal amounts, avoiding binary rounding.
+''' </summary>
+Public Class SaldosTerceros
+    Public Property Cuenta As String
+    Public Property NomCuenta As String
+
+    Public Property Tercero As String
+    Public Property Nombre As String
+
+    Public Property SA As Decimal
+    Public Property DB As Decimal
+    Public Property CR As Decimal
+    Public Property SF As Decimal
+
+End Class

@@ -1,0 +1,167 @@
+Imports VelraRo
+Imports AlbeNor
+Imports ElreNor
+Imports System.Runtime.CompilerServices
+Imports System.Windows
+Imports System.Windows.Controls
+Imports MaterialDesignThemes.Wpf
+
+Partial Public Class frmCuentaCPEstadoCartera
+    Inherits UserControl
+    Implements IObserver
+
+    Friend WithEvents pnlFiltros As Card
+    Friend WithEvents rbnSaldoActual As RadioButton
+    Friend WithEvents rbnAunCorte As RadioButton
+    Friend WithEvents cbxMesCorte As SamitTexto
+    Friend WithEvents rbnCualquierFecha As RadioButton
+    Friend WithEvents txbFecha As SamitTexto
+    Friend WithEvents txbOficina As SamitBusq
+    Friend WithEvents txbNit As SamitBusq
+    Friend WithEvents chbIncluirDescripcion As CheckBox
+    Friend WithEvents chbIncluirDireccion As CheckBox
+    Friend WithEvents chbInformesSeparados As CheckBox
+    Friend WithEvents chbRangosEdades As CheckBox
+    Friend WithEvents chbCalculaMora As CheckBox
+    Friend WithEvents chbMostrarCuotaYEstab As CheckBox
+    Friend WithEvents chbSoloCarteraVencida As CheckBox
+    Friend WithEvents pnlAgrupar As Card
+    Friend WithEvents rbtAgruparCuenta As RadioButton
+    Friend WithEvents rbtAgruparDeudor As RadioButton
+    Friend WithEvents rbtAgruparMunicipio As RadioButton
+    Friend WithEvents rbtAgruparZona As RadioButton
+    Friend WithEvents chbEstadoCuenta As CheckBox
+    Friend WithEvents txbCuentaDesde As SamitBusq
+    Friend WithEvents txbCuentaHasta As SamitBusq
+    Friend WithEvents txbNitDesde As SamitBusq
+    Friend WithEvents txbNitHasta As SamitBusq
+    Friend WithEvents txbVendedorDesde As SamitBusq
+    Friend WithEvents txbVendedorHasta As SamitBusq
+    Friend WithEvents txbMunicipioDeudor As SamitBusq
+    Friend WithEvents txbZonaDeudor As SamitBusq
+    Friend WithEvents pnlTitulo As System.Windows.Controls.Grid
+    Friend WithEvents lbTitulo As TextBlock
+    Friend WithEvents cardEstados As Card
+    Friend WithEvents rbnTodosEstados As RadioButton
+    Friend WithEvents rbnSoloVencidas As RadioButton
+    Friend WithEvents rbnSoloPorVencer As RadioButton
+    Friend WithEvents rbnVencenEntre As RadioButton
+    Friend WithEvents txbFechaDesde As SamitTexto
+    Friend WithEvents txbFechaHasta As SamitTexto
+    Friend WithEvents cardUtilizarVendedor As Card
+    Friend WithEvents rbtVendedorTercero As RadioButton
+    Friend WithEvents rbtVendedorFactura As RadioButton
+    Friend WithEvents gridEstadoCartera As SamitGrilla
+    Friend WithEvents pnlEtiquetas As StackPanel
+    Friend WithEvents chbVencidas As SamitIndicadorSeleccionable
+    Friend WithEvents chbNoVencidas As SamitIndicadorSeleccionable
+    Friend WithEvents lbTituloTotalSaldos As TextBlock
+    Friend WithEvents lbTotalSaldos As TextBlock
+    Friend WithEvents btnGestion As Button
+    Friend WithEvents imgBtnGestion As System.Windows.Controls.Image
+    Friend WithEvents btnLimpiar As Button
+    Friend WithEvents imgBtnLimpiar As System.Windows.Controls.Image
+    Friend WithEvents btnConsultar As Button
+    Friend WithEvents imgBtnConsultar As System.Windows.Controls.Image
+    Friend WithEvents btnInforme As Button
+    Friend WithEvents imgBtnImprimir As System.Windows.Controls.Image
+    Friend WithEvents btnSalir As Button
+    Friend WithEvents imgBtnSalir As System.Windows.Controls.Image
+
+    Private Sub Calcular()
+        Dim lista As List(Of SaldosDetalles) = gridEstadoCartera.Datos
+        ' With no data list the label keeps its previous text. An empty list shows $0.00.
+        If IsNothing(lista) Then Exit Sub
+
+        Dim total As Decimal = 0
+        If lista.Count > 0 Then total = lista.Sum(Function(a) a.Saldo)
+        ' For example, a total of 1234.5 shows as "$1,234.50".
+        lbTotalSaldos.Text = total.ToString("$#,##0.00")
+
+    End Sub
+
+    Private Sub GridEstadoCartera_DisplayText(sender As Object, e As DevExpress.Xpf.Grid.CustomColumnDisplayTextEventArgs)
+    End Sub
+
+    Private Sub GridEstadoCartera_SeleccionaItem(sender As Object, e As EventArgs)
+        Dim mostrar As Boolean = False
+        ' Any TipoCP other than "cobrar" or "pagar" opens nothing.
+        If TipoCP = "cobrar" Then
+            If PermiteVerMovimientosCuentasCobrar Then
+                Dim i As SaldosDetalles = gridEstadoCartera.ItemSeleccionado
+                ' Without a selected row nothing opens.
+                If IsNothing(i) Then Exit Sub
+                Dim cuenta As String = i.Cuenta
+                Dim oficina As String = txbOficina.ValordelControl
+                ' The ledger always starts on January 1 of the working year and ends at the row's
+                ' cut date.
+                Dim fechaCorte As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
+                Dim f As Date = i.FechaCorte
+                ' A cut date with a year before 1960 is treated as unset, so the ledger runs up to
+                ' the working date instead.
+                If f.Year < 1960 Then f = Parametros.FechaTrabajo
+                Dim tercero As Long = i.Tercero
+                ' Only the receivables branch replaces an unset cut date. The payables branch
+                ' below passes the row's date as it is.
+                frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaCorte, f, oficina, tercero,,,,, i.NumDoc, i.Cuota, True, , True)
+            End If
+        ElseIf TipoCP = "pagar" Then
+            If PermiteVerMovimientosCuentasPagar Then
+                Dim i As SaldosDetalles = gridEstadoCartera.ItemSeleccionado
+                If IsNothing(i) Then Exit Sub
+                Dim cuenta As String = i.Cuenta
+                Dim oficina As String = txbOficina.ValordelControl
+                Dim fechaCorte As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
+                Dim f As Date = i.FechaCorte
+                Dim tercero As Long = i.Tercero
+                frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaCorte, f, oficina, tercero,,,,, i.NumDoc, i.Cuota, True, , True)
+            End If
+        End If
+    End Sub
+
+    Private Sub SamitIndicadorSeleccionable_CambiaSeleccion(sender As Object, e As EventArgs)
+        FiltrarLista()
+    End Sub
+
+    Private Sub FiltrarLista()
+        ' Selection changes raised before cargoForm is set do nothing, so no filter is applied
+        ' while the form is still loading.
+        If Not cargoForm Then Exit Sub
+
+        Dim filtro As String = ""
+        If chbVencidas.Seleccionado Then
+            ' Conditions are joined with OR. With both indicators on, rows with DiasMora above
+            ' zero and at or below zero all pass.
+            If Not String.IsNullOrWhiteSpace(filtro) Then filtro += " OR "
+            filtro += "([DiasMora] > 0)"
+        End If
+        If chbNoVencidas.Seleccionado Then
+            If Not String.IsNullOrWhiteSpace(filtro) Then filtro += " OR "
+            filtro += "([DiasMora] <= 0)"
+        End If
+        ' With neither indicator selected, the filter matches no row. An empty filter string would
+        ' show every row instead.
+        If String.IsNullOrWhiteSpace(filtro) Then filtro = "(False)"
+        gridEstadoCartera.grid.FilterString = filtro.Trim
+
+    End Sub
+
+    Private Sub btnGestion_Click(sender As Object, e As RoutedEventArgs)
+        Dim cliente As SaldosDetalles = gridEstadoCartera.ItemSeleccionado
+        ' The follow-up window needs a selected row. It also receives the whole balance list, not
+        ' just that row.
+        If IsNothing(cliente) Then Exit Sub
+
+        Dim f As New frmPopUpGestionCartera With {
+            .ClienteGestion = cliente,
+            .ListadoSaldos = ListaSaldos}
+
+        SamitVentana.Mostrar(f, "GESTIÓN DE CARTERA SAMIT SQL", Me, 550, 650)
+
+    End Sub
+
+    Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
+        SamitVentana.Cerrar(Nothing, Me)
+    End Sub
+
+End Class

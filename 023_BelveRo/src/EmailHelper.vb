@@ -1,0 +1,10 @@
+Public Class EmailHelper
+    Public Shared Function ValidarEmailServer(email As String) As Boolean
+        Dim r = WebQuery.GetQuery(WebQuery.urlServidor + "/GetData.asmx/ValidarEmail?email=" & email)
+        If r.Estado = "OK" Then
+            Return True
+        Else
+            Return False
+        End If
+    End Function
+End Class

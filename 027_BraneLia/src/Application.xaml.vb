@@ -1,0 +1,5 @@
+''' <summary>
+''' The startup window comes from StartupUri in Application.xaml; this class adds no code.
+''' </summary>
+Class Application
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class rptBalanceGeneral
+    Inherits DevExpress.XtraReports.UI.XtraReport
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Layout, bindings and totals all live in InitializeComponent; nothing here.
+''' </summary>
+Public Class rptConteo
+
+End Class

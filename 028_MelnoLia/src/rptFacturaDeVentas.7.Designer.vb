@@ -1,0 +1,7 @@
+Partial Class rptFacturaDeVentas
+    Inherits DevExpress.XtraReports.UI.XtraReport
+
+    Public WithEvents XrLabel10 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrLine3 As DevExpress.XtraReports.UI.XRLine
+    Public WithEvents XrLine2 As DevExpress.XtraReports.UI.XRLine
+End Class

@@ -1,0 +1,57 @@
+Partial Class rptFacturaDeVentas24
+    Inherits DevExpress.XtraReports.UI.XtraReport
+
+    Friend WithEvents DocumentoInventario As DevExpress.DataAccess.ObjectBinding.ObjectDataSource
+    Friend WithEvents XrLabel1 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents XrLabel3 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents ReportFooter As DevExpress.XtraReports.UI.ReportFooterBand
+    Friend WithEvents PageFooter As DevExpress.XtraReports.UI.PageFooterBand
+    Friend WithEvents SubBandaTotalesFormaPagos As DevExpress.XtraReports.UI.SubBand
+    Public WithEvents subFormasPago As DevExpress.XtraReports.UI.XRSubreport
+    Friend WithEvents XrTable1 As DevExpress.XtraReports.UI.XRTable
+    Friend WithEvents rowSubTotal As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents lbCllSubTotal As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents cllTotalSubTotal As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents rowImpuestos As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents lbTotalImpuestos As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents cllTotalImpuestos As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents XrTableRow15 As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents lbCllTotalFactura As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents lbTotalFactura As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents SubBandImpuestos As DevExpress.XtraReports.UI.SubBand
+    Public WithEvents subImpuestos As DevExpress.XtraReports.UI.XRSubreport
+    Public WithEvents lbValorEnLetras As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrLabel52 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrLabel51 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents XrPanel6 As DevExpress.XtraReports.UI.XRPanel
+    Public WithEvents XrLabel34 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrLabel33 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents XrPanel5 As DevExpress.XtraReports.UI.XRPanel
+    Public WithEvents XrLabel32 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents XrPanel4 As DevExpress.XtraReports.UI.XRPanel
+    Public WithEvents XrLabel31 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents idElaboro As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrPageInfo2 As DevExpress.XtraReports.UI.XRPageInfo
+    Public WithEvents XrLabel17 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrPageInfo1 As DevExpress.XtraReports.UI.XRPageInfo
+    Public WithEvents XrLabel22 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents lbNombreProveedor As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents SubBandCUFE As DevExpress.XtraReports.UI.SubBand
+    Public WithEvents lbCufe As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents SubBandaMensaje As DevExpress.XtraReports.UI.SubBand
+    Friend WithEvents lbMensajeLegal As DevExpress.XtraReports.UI.XRRichText
+    Friend WithEvents lbComentarioComprobante As DevExpress.XtraReports.UI.XRRichText
+    Friend WithEvents subDatosOrden As DevExpress.XtraReports.UI.SubBand
+    Public WithEvents XrLabel25 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrLabel23 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents LogoIzquierda As DevExpress.XtraReports.UI.XRPictureBox
+    Public WithEvents lbLineaEmpresa1 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents lbLineaEmpresa2 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrLabel4 As DevExpress.XtraReports.UI.XRLabel
+    Public WithEvents XrLabel5 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents XrTableCell7 As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents XrTableCell9 As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents XrLabel2 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents XrTableCell24 As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents XrTableCell21 As DevExpress.XtraReports.UI.XRTableCell
+End Class

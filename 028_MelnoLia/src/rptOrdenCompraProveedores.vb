@@ -1,0 +1,10 @@
+Imports System.Drawing.Printing
+Imports DevExpress.XtraPrinting
+
+
+''' <summary>
+''' All layout, bindings and per-page running totals live in InitializeComponent.
+''' </summary>
+Public Class rptOrdenCompraProveedores
+
+End Class

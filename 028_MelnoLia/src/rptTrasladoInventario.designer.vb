@@ -1,0 +1,79 @@
+Imports DevExpress.XtraReports.UI
+Imports DevExpress.DataAccess.ObjectBinding
+
+Partial Public Class rptTrasladoInventario
+    Inherits DevExpress.XtraReports.UI.XtraReport
+
+    Friend WithEvents TopMargin As DevExpress.XtraReports.UI.TopMarginBand
+    Friend WithEvents BottomMargin As DevExpress.XtraReports.UI.BottomMarginBand
+    Friend WithEvents Detail As DevExpress.XtraReports.UI.DetailBand
+    Friend WithEvents ReportHeader As DevExpress.XtraReports.UI.ReportHeaderBand
+    Friend WithEvents PageHeader As DevExpress.XtraReports.UI.PageHeaderBand
+    Friend WithEvents PageFooter As DevExpress.XtraReports.UI.PageFooterBand
+    Friend WithEvents ReportFooter As DevExpress.XtraReports.UI.ReportFooterBand
+    Public WithEvents subHeader As XRSubreport
+    Friend WithEvents XrPanel6 As XRPanel
+    Friend WithEvents XrLabel53 As XRLabel
+    Friend WithEvents XrPanel5 As XRPanel
+    Friend WithEvents XrLabel52 As XRLabel
+    Friend WithEvents XrPanel4 As XRPanel
+    Friend WithEvents XrLabel51 As XRLabel
+    Friend WithEvents XrPanel3 As XRPanel
+    Friend WithEvents XrLabel50 As XRLabel
+    Friend WithEvents XrPageInfo2 As XRPageInfo
+    Friend WithEvents XrLabel47 As XRLabel
+    Friend WithEvents XrPageInfo1 As XRPageInfo
+    Friend WithEvents XrLabel46 As XRLabel
+    Friend WithEvents XrLabel45 As XRLabel
+    Public WithEvents lbUsuario As XRLabel
+    Friend WithEvents XrLabel22 As XRLabel
+    Friend WithEvents XrPageInfo3 As XRPageInfo
+    Friend WithEvents XrLabel9 As XRLabel
+    Public WithEvents lbDescripcion As XRLabel
+    Friend WithEvents XrLabel1 As XRLabel
+    Friend WithEvents XrPanel1 As XRPanel
+    Friend WithEvents lbBodegaOrigen As XRLabel
+    Public WithEvents lbOficinaOrigen As XRLabel
+    Friend WithEvents XrLabel6 As XRLabel
+    Friend WithEvents XrLabel4 As XRLabel
+    Friend WithEvents XrLabel2 As XRLabel
+    Friend WithEvents XrPanel2 As XRPanel
+    Friend WithEvents lbBodegaDestino As XRLabel
+    Public WithEvents lbOficinaDestino As XRLabel
+    Friend WithEvents XrLabel25 As XRLabel
+    Friend WithEvents XrLabel3 As XRLabel
+    Friend WithEvents XrLabel59 As XRLabel
+    Friend WithEvents XrLabel58 As XRLabel
+    Friend WithEvents XrLabel57 As XRLabel
+    Friend WithEvents XrLabel42 As XRLabel
+    Friend WithEvents XrLabel43 As XRLabel
+    Friend WithEvents XrLabel44 As XRLabel
+    Friend WithEvents XrLabel48 As XRLabel
+    Friend WithEvents XrLabel54 As XRLabel
+    Friend WithEvents XrLabel55 As XRLabel
+    Friend WithEvents XrLabel56 As XRLabel
+    Friend WithEvents XrLabel66 As XRLabel
+    Friend WithEvents XrLabel65 As XRLabel
+    Friend WithEvents XrLabel64 As XRLabel
+    Friend WithEvents XrLabel63 As XRLabel
+    Public WithEvents XrLine3 As XRLine
+    Friend WithEvents XrLabel60 As XRLabel
+    Friend WithEvents XrLabel61 As XRLabel
+    Friend WithEvents XrLabel62 As XRLabel
+    Friend WithEvents ObjectDataSource1 As ObjectDataSource
+    Friend WithEvents XrLabel16 As XRLabel
+    Friend WithEvents XrPanel7 As XRPanel
+    Friend WithEvents XrLabel32 As XRLabel
+    Friend WithEvents XrLabel34 As XRLabel
+    Friend WithEvents XrLabel33 As XRLabel
+    Friend WithEvents XrLabel35 As XRLabel
+    Friend WithEvents XrLabel31 As XRLabel
+    Friend WithEvents XrLabel30 As XRLabel
+    Friend WithEvents XrLabel29 As XRLabel
+    Friend WithEvents XrLabel36 As XRLabel
+    Friend WithEvents XrLabel38 As XRLabel
+    Friend WithEvents XrLabel37 As XRLabel
+    Friend WithEvents XrLabel39 As XRLabel
+    Friend WithEvents XrLabel40 As XRLabel
+    Friend WithEvents XrLabel41 As XRLabel
+End Class

@@ -1,0 +1,3 @@
+Public Class ImpresoraSistema
+    Property Nombre As String
+End Class

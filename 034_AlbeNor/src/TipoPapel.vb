@@ -1,0 +1,3 @@
+Public Class TipoPapel
+    Property Nombre As String
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmEmpresaParams
+    Inherits System.Windows.Controls.UserControl
+
+End Class
