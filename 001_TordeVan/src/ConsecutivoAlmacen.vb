@@ -102,12 +102,14 @@ Public Class ConsecutivoAlmacen
     ''' <summary>Descripción legible de la periodicidad.</summary>
     Public ReadOnly Property PeriodicidadTexto As String
         Get
-            ' Only the exact codes ANUAL and MENSUAL get their own text.
+            ' Only the exact codes ANUAL, MENSUAL and DIARIO get their own text.
             Select Case Periodicidad
                 Case "ANUAL"
                     Return "Anual"
                 Case "MENSUAL"
                     Return "Mensual"
+                Case "DIARIO"
+                    Return "Diario"
                 ' Every other value gets "Sin reinicio", including SIN_REINICIO, null, empty
                 ' or an unknown code.
                 Case Else
