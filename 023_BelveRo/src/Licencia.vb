@@ -2,7 +2,7 @@ Imports Newtonsoft.Json
 
 Public Class Licencia
     Property Guid As String
-    Property Cliente As Cliente
+    Property Cliente As ClienteContrato
     Property CantEmpresas As Integer
     Property CantUsuarios As Integer
     Property Modulos As List(Of Modulo)

@@ -32,6 +32,7 @@ Public Class MachineInfo
                 sn = mo("SerialNumber").ToString()
                 devID = mo("PNPDeviceID").ToString()
                 modelo = mo("Model").ToString()
+                Exit For
             End If
         Next
         Return sn.Trim()

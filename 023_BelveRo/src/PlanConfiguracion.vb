@@ -9,5 +9,5 @@ Public Class PlanConfiguracion
     Property PlanPeldenix As Integer
     Property Valor As Decimal
     Property Cantidad As Integer
-    Property ObjectCaracteristica As List(Of Caracteristica)
+    Property ObjectCaracteristica As List(Of CaracteristicaModulo)
 End Class
