@@ -389,7 +389,7 @@ Partial Public Class ApiFacturacion
 			strResul = "Forma de Pago eliminada correctamente"
 			' This local deletion has no Try, so an exception here reaches the caller even though
 			' the server already deleted the payment method.
-			DatabaseActual.BorrarDatos("DatosFormaPago", codFormaPago.ToString)
+			DatabaseActual.BorrarDatosTablas("DatosFormaPago", codFormaPago.ToString)
 		Else
 			strResul = oRes.DetalleTexto
 		End If

@@ -140,7 +140,7 @@ Partial Public Class PeldenixModulo
                         ' read back from the "ParametrosGenerales" table with ID 0, not the
                         ' deserialized one. If the save reports zero, the deserialized object is
                         ' returned without being cached.
-                        ResParametros = DatabaseSesion.DatabaseActual.TraerObjetoTablaPrimeroOdefault(Of ParametrosGeneralesInv)(Function(x) x.ID = 0, "ParametrosGenerales")
+                        ResParametros = DatabaseSesion.DatabaseActual.TraerObjetoTablaPorCondicion(Of ParametrosGeneralesInv)(Function(x) x.ID = 0, "ParametrosGenerales")
                     End If
                 End If
             End If

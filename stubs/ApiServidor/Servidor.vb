@@ -1,0 +1,166 @@
+' Stand-in for the ERP API server (the real one is not part of this repository): a plain
+' HttpListener on http://127.0.0.1:PORT/ that answers every request path with the reply set for it.
+'
+' By hand:  mono ApiServidor.exe PORT [replies-folder]
+'   A reply for path /Modulo/GetModulo.asmx/Metodo is read from {replies-folder}/Modulo/GetModulo.asmx/Metodo.json
+'   (the whole reply text, i.e. the envelope). The folder defaults to the folder of ApiServidor.exe.
+'   Point the program's server setting at http://127.0.0.1:PORT. Stop with Ctrl+C.
+' From a test:
+'   Using srv As New ApiServidor.Servidor()            ' free port; srv.Url = "http://127.0.0.1:PORT"
+'       Api.InicializarApi(srv.Url)
+'       srv.FijarRespuestaOk("/Modulo/GetModulo.asmx/Metodo", objeto)   ' OK envelope, ObjetoRes = objeto
+'       srv.FijarRespuesta("/ruta", "{""Estado"":""ERROR"",""Detalle"":[""x""]}")   ' raw reply text
+'       ... call the code ...
+'       srv.UltimaPeticion("/Modulo/GetModulo.asmx/Metodo").Cuerpo / .Autorizacion / .Cabeceras
+'   End Using
+' Envelope (parsed by VelraRo.ApiResponse): {"Resultado":0|1,"Estado":"OK"|"ERROR","Detalle":[...],
+' "ObjetoRes":...,"ObjetoValidacion":...}. A reply set by a test wins over a file. A path with no reply
+' gets Resultado ERROR with a detail. Licence calls (any path containing "Licencia": Seguridad
+' GetLicenciaConsulta, GetCantidadEmpresasPorLicencia, GuardarLicenciaPeldenix; BelveRo
+' /Licencia/SetServidorLicencia.ashx, /GetData.asmx/GetConsultaLicencia) are always refused.
+Imports System.Collections.Concurrent
+Imports System.Collections.Specialized
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Threading
+Imports Newtonsoft.Json
+
+Public Class Servidor
+    Implements IDisposable
+
+    ''' <summary>
+    ''' One request as received: method, body text and headers.
+    ''' </summary>
+    Public Class Peticion
+        Public Property Metodo As String
+        Public Property Cuerpo As String
+        Public Property Cabeceras As NameValueCollection
+
+        Public ReadOnly Property Autorizacion As String
+            Get
+                Return Cabeceras("Authorization")
+            End Get
+        End Property
+    End Class
+
+    Private ReadOnly _escucha As New HttpListener
+    Private ReadOnly _respuestas As New ConcurrentDictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly _ultimas As New ConcurrentDictionary(Of String, Peticion)(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly _carpeta As String
+
+    Public ReadOnly Property Puerto As Integer
+
+    ''' <summary>
+    ''' Base address without the trailing slash, e.g. http://127.0.0.1:5000.
+    ''' </summary>
+    Public ReadOnly Property Url As String
+        Get
+            Return "http://127.0.0.1:" & Puerto
+        End Get
+    End Property
+
+    ''' <param name="puerto">0 takes a free port.</param>
+    ''' <param name="carpetaRespuestas">Folder of reply files; Nothing reads no files.</param>
+    Public Sub New(Optional puerto As Integer = 0, Optional carpetaRespuestas As String = Nothing)
+        Me.Puerto = If(puerto = 0, PuertoLibre(), puerto)
+        _carpeta = carpetaRespuestas
+        _escucha.Prefixes.Add(Url & "/")
+        _escucha.Start()
+        Dim hilo As New Thread(AddressOf Escuchar) With {.IsBackground = True}
+        hilo.Start()
+    End Sub
+
+    Public Shared Function PuertoLibre() As Integer
+        Dim socket As New TcpListener(IPAddress.Loopback, 0)
+        socket.Start()
+        Dim libre = CType(socket.LocalEndpoint, IPEndPoint).Port
+        socket.Stop()
+        Return libre
+    End Function
+
+    ''' <summary>
+    ''' Sets the raw reply text for a path (e.g. "/General/GetGeneral.asmx/GetPaises").
+    ''' </summary>
+    Public Sub FijarRespuesta(ruta As String, respuesta As String)
+        _respuestas(ruta) = respuesta
+    End Sub
+
+    ''' <summary>
+    ''' Sets an OK envelope whose ObjetoRes is objetoRes serialized as JSON (a String stays a JSON string).
+    ''' </summary>
+    Public Sub FijarRespuestaOk(ruta As String, objetoRes As Object)
+        FijarRespuesta(ruta, Sobre("OK", New String() {}, objetoRes))
+    End Sub
+
+    ''' <summary>
+    ''' The last request made to a path, or Nothing when none came.
+    ''' </summary>
+    Public Function UltimaPeticion(ruta As String) As Peticion
+        Dim peticion As Peticion = Nothing
+        _ultimas.TryGetValue(ruta, peticion)
+        Return peticion
+    End Function
+
+    Private Shared Function Sobre(estado As String, detalle As Object, objetoRes As Object) As String
+        Return JsonConvert.SerializeObject(New With {.Resultado = If(estado = "OK", 0, 1), .Estado = estado, .Detalle = detalle,
+                                                     .ObjetoRes = objetoRes, .ObjetoValidacion = CType(Nothing, Object)})
+    End Function
+
+    Private Sub Escuchar()
+        While _escucha.IsListening
+            Try
+                Dim contexto = _escucha.GetContext()
+                ThreadPool.QueueUserWorkItem(Sub(estado) Atender(contexto))
+            Catch ex As Exception
+                ' Close() ends GetContext with an exception; anything else is skipped.
+            End Try
+        End While
+    End Sub
+
+    Private Sub Atender(contexto As HttpListenerContext)
+        Try
+            Dim ruta = Uri.UnescapeDataString(contexto.Request.Url.AbsolutePath)
+            Using lector As New StreamReader(contexto.Request.InputStream, Encoding.UTF8)
+                _ultimas(ruta) = New Peticion With {.Metodo = contexto.Request.HttpMethod, .Cuerpo = lector.ReadToEnd(),
+                                                   .Cabeceras = New NameValueCollection(contexto.Request.Headers)}
+            End Using
+            Dim bytes = Encoding.UTF8.GetBytes(Responder(ruta))
+            contexto.Response.ContentType = "application/json; charset=utf-8"
+            contexto.Response.ContentLength64 = bytes.Length
+            contexto.Response.OutputStream.Write(bytes, 0, bytes.Length)
+            contexto.Response.Close()
+        Catch ex As Exception
+            ' A client that went away; nothing to answer.
+        End Try
+    End Sub
+
+    Private Function Responder(ruta As String) As String
+        ' Detalle as one string here: BelveRo's licence client reads Detalle as a String, VelraRo takes it as one line.
+        If ruta.IndexOf("Licencia", StringComparison.OrdinalIgnoreCase) >= 0 Then Return Sobre("ERROR", "Licencia no válida: el servidor de prueba no concede licencias", Nothing)
+        Dim respuesta As String = Nothing
+        If _respuestas.TryGetValue(ruta, respuesta) Then Return respuesta
+        If _carpeta IsNot Nothing Then
+            Dim archivo = Path.Combine(_carpeta, ruta.TrimStart("/"c) & ".json")
+            If File.Exists(archivo) Then Return File.ReadAllText(archivo, Encoding.UTF8)
+        End If
+        Return Sobre("ERROR", New String() {"Sin respuesta configurada para " & ruta}, Nothing)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _escucha.Close()
+    End Sub
+
+    Public Shared Sub Main(args As String())
+        If args.Length < 1 Then
+            Console.WriteLine("Uso: mono ApiServidor.exe PUERTO [carpeta-de-respuestas]")
+            Return
+        End If
+        Dim carpeta = If(args.Length > 1, Path.GetFullPath(args(1)), AppDomain.CurrentDomain.BaseDirectory)
+        Dim servidor As New Servidor(CInt(args(0)), carpeta)
+        Console.WriteLine($"ApiServidor escuchando en {servidor.Url}/ (respuestas: {carpeta}); Ctrl+C para terminar")
+        Thread.Sleep(Timeout.Infinite)
+    End Sub
+
+End Class
