@@ -499,10 +499,10 @@ Public Class frmActivoFijoRegistra
     ''' </summary>
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.RefrescarCentroCostos
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await Me.CargarCentroCosto
 
-            Case TiposEventosObservables.RefrescarTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await Me.CargarTerceroResponsable()
 
         End Select

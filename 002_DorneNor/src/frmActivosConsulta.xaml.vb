@@ -251,7 +251,7 @@ Public Class frmActivosConsulta
     <DebuggerStepThrough>
     Private Async Function CargarListaTipoActivo() As Task(Of Boolean)
         Dim solicitudApi = Await Task.Run(Function() ApiActivos.GetTiposActivos(0, False))
-        If solicitudApi.Item1.Resultado = ApiEstado.CORRECTO Then
+        If solicitudApi.Item1.Resultado = ApiEstado.OK Then
             If solicitudApi.Item2.Count > 0 Then
                 txbTipoActivo.ListaDatos = solicitudApi.Item2
             Else
@@ -267,7 +267,7 @@ Public Class frmActivosConsulta
     <DebuggerStepThrough>
     Private Async Function CargarListaGruposContable() As Task(Of Boolean)
         Dim solicitudApi = Await Task.Run(Function() ApiActivos.GetActivosGrupos(0))
-        If solicitudApi.Item1.Resultado = ApiEstado.CORRECTO Then
+        If solicitudApi.Item1.Resultado = ApiEstado.OK Then
             If solicitudApi.Item2.Count > 0 Then
                 txbGrupoContable.ListaDatos = solicitudApi.Item2
             Else
@@ -282,7 +282,7 @@ Public Class frmActivosConsulta
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim solicitudApi = Await Task.Run(Function() Seguridad.GetOficinas(0, True, 0L, False))
 
-        If solicitudApi.Item1.Resultado = ApiEstado.CORRECTO Then
+        If solicitudApi.Item1.Resultado = ApiEstado.OK Then
             ' Unlike the other lists, the offices are assigned even when the list is empty, and no
             ' message is shown.
             txbOficina.ListaDatos = solicitudApi.Item2
@@ -294,7 +294,7 @@ Public Class frmActivosConsulta
     <DebuggerStepThrough>
     Private Async Function CargarTerceroResponsable() As Task(Of Boolean)
         Dim solicitudApi = Await Task.Run(Function() ApiGeneral.GetTerceroResponsable())
-        If solicitudApi.Item1.Resultado = ApiEstado.CORRECTO Then
+        If solicitudApi.Item1.Resultado = ApiEstado.OK Then
             ' An empty responsible list is ignored without a message, so a reload after a
             ' notification keeps the previous list.
             If solicitudApi.Item2.Count > 0 Then
@@ -318,7 +318,7 @@ Public Class frmActivosConsulta
         PeldenixCargando.SetCargando(Me, "Cargando Lista de Activos Fijos...")
         Dim solicitudApi = Await Task.Run(Function() ApiActivos.GetInformeActivoFijo(oficina, clase, grupo, tipo, tercero))
         PeldenixCargando.RemoveCargando(Me)
-        If solicitudApi.Item1.Resultado = ApiEstado.CORRECTO Then
+        If solicitudApi.Item1.Resultado = ApiEstado.OK Then
             If solicitudApi.Item2.Count > 0 Then
                 gridListaActivosFijos.Datos = solicitudApi.Item2
                 txbOficina.Enfocar()
@@ -396,16 +396,16 @@ Public Class frmActivosConsulta
     <DebuggerStepThrough>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ACTUALIZO_OFICINAS
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.ACTUALIZO_RESPONSABLES
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceroResponsable()
         End Select
     End Sub
     <DebuggerStepThrough>
     Private Async Function CargarListaActivos() As Task(Of Boolean)
         Dim solicitudApi = Await Task.Run(Function() ApiActivos.GetActivosFijos(0, False))
-        If solicitudApi.Item1.Resultado = ApiEstado.CORRECTO Then
+        If solicitudApi.Item1.Resultado = ApiEstado.OK Then
             If solicitudApi.Item2.Count > 0 Then
                 txbClaseActivo.ListaDatos = solicitudApi.Item2
             Else

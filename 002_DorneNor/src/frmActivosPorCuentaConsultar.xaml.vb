@@ -87,11 +87,11 @@ Public Class frmActivosPorCuentaConsultar
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Clientes
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
-            Case TiposEventosObservables.PlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaPlandeCuentas()
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub
@@ -122,7 +122,7 @@ Public Class frmActivosPorCuentaConsultar
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -132,7 +132,7 @@ Public Class frmActivosPorCuentaConsultar
 
     Private Async Function CargarListaTipoActivo() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiActivos.GetTiposActivos(0, True))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaTipoA = respuesta.Item2
             ' An empty result still replaces ListaTipoA, but the search control keeps its previous
             ' items.
@@ -149,7 +149,7 @@ Public Class frmActivosPorCuentaConsultar
 
     Private Async Function CargarListaActivos() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiActivos.GetActivosFijos(0, True))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaActivos = respuesta.Item2
             If ListaActivos.Count > 0 Then
                 txbClaseActivo.ListaDatos = ListaActivos
@@ -164,7 +164,7 @@ Public Class frmActivosPorCuentaConsultar
 
     Private Async Function CargarListaPlandeCuentas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaCuentas = respuesta.Item2
             If ListaCuentas.Count > 0 Then
                 txbCuentaDesde.ListaDatos = ListaCuentas
@@ -178,7 +178,7 @@ Public Class frmActivosPorCuentaConsultar
 
     Private Async Function CargarClientes() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaClientes = respuesta.Item2
             If ListaClientes.Count > 0 Then
                 txbTerceroDesde.ListaDatos = ListaClientes
@@ -367,7 +367,7 @@ Public Class frmActivosPorCuentaConsultar
                 ' Runs only when the call returns normally; an exception skips it and is caught
                 ' below without a message.
                 PeldenixCargando.RemoveCargando(Me)
-                If respuesta.Item1.Resultado = ApiEstado.Exito Then
+                If respuesta.Item1.Resultado = ApiEstado.OK Then
                     ' On an empty result ListaActivoXCuenta keeps the previous rows. It is read
                     ' only by CalcularColumnasGrilla, which runs only after a non-empty result has
                     ' replaced it.

@@ -833,7 +833,7 @@ Public Class frmCalculaActivoFijo
         SamitCargando.SetCargando(Me, "Guardando...")
         Dim resultadoProc = Await Task.Run(Function() ApiActivos.GuardarProceso(ProcesoGuardar))
         SamitCargando.RemoveCargando(Me)
-        If resultadoProc.Item1.Resultado = ApiEstado.Err Then
+        If resultadoProc.Item1.Resultado = ApiEstado.ERROR Then
             SamitMensaje.Mostrar(resultadoProc.Item1.DetalleTexto(), "Error guardando el proceso.  Verifique el servidor y/o llame a soporte técnico", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         Else
             boolResProceso = True
@@ -848,7 +848,7 @@ Public Class frmCalculaActivoFijo
             Dim resultadoval = Await Task.Run(Function() ApiActivos.GuardarValorProceso(ValoresGuardar))
             SamitCargando.RemoveCargando(Me)
 
-            If resultadoval.Resultado = ApiEstado.Err Then
+            If resultadoval.Resultado = ApiEstado.ERROR Then
                 SamitMensaje.Mostrar(resultadoval.DetalleTexto(), "Error guardando histórico del cálculo", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 boolResProceso = False
             Else
@@ -1116,7 +1116,7 @@ Public Class frmCalculaActivoFijo
                         If response.Item2.Count > 0 Then
                             For Each linea As ActivoProcDevDoc In response.Item2
                                 Dim responseAnularDoc = Await Task.Run(Function() ApiContabilidad.AnularDocumento(linea.Documento))
-                                If responseAnularDoc.Item1.Resultado = ApiEstado.Err Then
+                                If responseAnularDoc.Item1.Resultado = ApiEstado.ERROR Then
                                     NoAnuladoDoc += $"{responseAnularDoc.Item1.DetalleTexto()} Del Proceso {procesoSel.SecProc}"
                                 End If
                             Next

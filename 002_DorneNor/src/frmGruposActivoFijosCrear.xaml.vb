@@ -39,7 +39,7 @@ Public Class frmGruposActivoFijosCrear
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.PlanMayorActualiza
+            Case TiposEventosObservables.ActualizarCuentas
                 'Aqui Se actualiza la lista del Plan de Cuentas
                 Await CargarListaPlandeCuentas()
         End Select
@@ -363,7 +363,7 @@ Public Class frmGruposActivoFijosCrear
     ''' </summary>
     Private Async Function CargarListaGruposActivos() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiActivos.GetActivosGrupos(0))
-        If response.Item1.Resultado = ApiEstado.Correcto Then
+        If response.Item1.Resultado = ApiEstado.OK Then
 
             ListaGruposActivos = response.Item2
             If ListaGruposActivos.Count > 0 Then
@@ -381,7 +381,7 @@ Public Class frmGruposActivoFijosCrear
     'Aqui Cargamos La Lista Del Plan de Cuentas.
     Private Async Function CargarListaPlandeCuentas() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If response.Item1.Resultado = ApiEstado.Correcto Then
+        If response.Item1.Resultado = ApiEstado.OK Then
 
             ListaPlandeCuentas = response.Item2
             If ListaPlandeCuentas.Count > 0 Then
@@ -400,7 +400,7 @@ Public Class frmGruposActivoFijosCrear
     End Function
     Private Async Function CargarListaPlanSucursal() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiContabilidad.GetPlanSucursal(Nothing, 0))
-        If response.Item1.Resultado = ApiEstado.Correcto Then
+        If response.Item1.Resultado = ApiEstado.OK Then
 
             ListaSucursal = response.Item2
 
@@ -542,7 +542,7 @@ Public Class frmGruposActivoFijosCrear
 
             'Aqui termina el hilo pero esto tiene que ejecutar luego de terminar el proceso 
             SamitCargando.RemoveCargando(Me)
-            If response.Item1.Resultado = ApiEstado.Correcto Then
+            If response.Item1.Resultado = ApiEstado.OK Then
                 SamitMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                 Limpiar()
             Else
@@ -557,7 +557,7 @@ Public Class frmGruposActivoFijosCrear
         End If
         If (SamitMensaje.Mostrar($"¿Esta seguro que desea eliminar el Grupo Contable : {GrupoActivo.CodGrupo} {GrupoActivo.Descripcion}?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes) Then
             Dim response = Await Task.Run(Function() ApiActivos.EliminarGrupoActivo(GrupoActivo.CodGrupo))
-            If response.Item1.Resultado = ApiEstado.Correcto Then
+            If response.Item1.Resultado = ApiEstado.OK Then
                 SamitMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                 SamitCargando.RemoveCargando(Me)
             Else

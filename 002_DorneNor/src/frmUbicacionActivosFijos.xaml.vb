@@ -214,7 +214,7 @@ Public Class frmUbicacionActivosFijos
         ' the UI thread, so the grid can be set directly.
         Dim consulta = Await Task.Run(Function() ApiActivos.GetListaUbicacionActivo(0, True))
 
-        If consulta.Item1.Resultado = ApiEstado.Correcto Then
+        If consulta.Item1.Resultado = ApiEstado.OK Then
             ' An empty result leaves the previous list and grid as they were.
             If consulta.Item2.Count > 0 Then
                 listaUbicacionPrincipal = consulta.Item2
@@ -231,7 +231,7 @@ Public Class frmUbicacionActivosFijos
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim ofi = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
 
-        If ofi.Item1.Resultado = ApiEstado.Correcto Then
+        If ofi.Item1.Resultado = ApiEstado.OK Then
             txbOficinaUbiPrincipal.ListaDatos = ofi.Item2
         Else
             PeldenixMensaje.Mostrar(ofi.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -287,7 +287,7 @@ Public Class frmUbicacionActivosFijos
 
         PeldenixCargando.RemoveCargando(Me)
 
-        If guardar.Item1.Resultado = ApiEstado.Correcto Then
+        If guardar.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Await CargarUbicacionPrincipal()
         Else
@@ -321,7 +321,7 @@ Public Class frmUbicacionActivosFijos
 
         Dim guardarEsp = Await Task.Run(Function() ApiActivos.GuardarUbicacionEspecifica(ubEsp))
         PeldenixCargando.RemoveCargando(Me)
-        If guardarEsp.Item1.Resultado = ApiEstado.Correcto Then
+        If guardarEsp.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Await CargarUbicacionPrincipal()
         Else
@@ -342,7 +342,7 @@ Public Class frmUbicacionActivosFijos
             ' the await, so the code is read before the field is reset.
             Dim eliminar = Await Task.Run(Function() ApiActivos.EliminarUbicacionPrincipal(ubiPrincipalActual.CodUbicacion))
 
-            If eliminar.Item1.Resultado = ApiEstado.Correcto Then
+            If eliminar.Item1.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                 Await CargarUbicacionPrincipal()
 
@@ -362,7 +362,7 @@ Public Class frmUbicacionActivosFijos
             ' confirmation.
             Dim eliminar = Await Task.Run(Function() ApiActivos.EliminarUbicacionEspecifica(ubiEspecificaActual.Ubicacion))
 
-            If eliminar.Item1.Resultado = ApiEstado.Correcto Then
+            If eliminar.Item1.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                 Await CargarUbicacionPrincipal()
 

@@ -324,7 +324,7 @@ Public Class frmEditarUnidadOperativa
     Private Async Function CargarOficinasAsync() As Task
         Try
             Dim oficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
-            If oficinas.Item1 IsNot Nothing AndAlso oficinas.Item1.Resultado = ApiEstado.PROCESADO_OK AndAlso oficinas.Item2 IsNot Nothing Then cmbOficina.ListaDatos = oficinas.Item2
+            If oficinas.Item1 IsNot Nothing AndAlso oficinas.Item1.Resultado = ApiEstado.OK AndAlso oficinas.Item2 IsNot Nothing Then cmbOficina.ListaDatos = oficinas.Item2
         Catch
         End Try
     End Function
@@ -333,7 +333,7 @@ Public Class frmEditarUnidadOperativa
     Private Async Function CargarCentrosCostoAsync() As Task
         Try
             Dim centros = Await Task.Run(Function() ApiContabilidad.GetCentroCosto(0, Nothing))
-            If centros.Item1 IsNot Nothing AndAlso centros.Item1.Resultado = ApiEstado.PROCESADO_OK AndAlso centros.Item2 IsNot Nothing Then cmbCentroCosto.ListaDatos = centros.Item2
+            If centros.Item1 IsNot Nothing AndAlso centros.Item1.Resultado = ApiEstado.OK AndAlso centros.Item2 IsNot Nothing Then cmbCentroCosto.ListaDatos = centros.Item2
         Catch
         End Try
     End Function

@@ -16,11 +16,11 @@ Public Class ApiActivos
         Dim Req = New With {Codigo, TraerOpcionTodas}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetActivosFijos", Req, Nothing, False)
         Dim Lista As List(Of ActivoClase) = New List(Of ActivoClase)
-        ' The list starts empty and is replaced only when Resultado is Bien, so it is never
+        ' The list starts empty and is replaced only when Resultado is OK, so it is never
         ' Nothing after a failed call. An empty list by itself does not tell an error apart from
         ' zero rows, so check Response.Resultado as well. On success, ObjetoRes is turned into
         ' text and parsed as a JSON array of ActivoClase.
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoClase))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoClase))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GuardarActivoFijo(ActivoActual As ActivoClase) As (ApiResponse, String)
@@ -28,14 +28,14 @@ Public Class ApiActivos
         Dim Mensaje As String
         ' On failure the message is the service's DetalleTexto as returned. On success it is a
         ' fixed text.
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Activo Fijo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Activo Fijo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     Public Shared Function EliminarActivoFijo(Codigo As Integer) As (ApiResponse, String)
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarActivo", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Activo Fijo correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Activo Fijo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 #End Region
@@ -44,7 +44,7 @@ Public Class ApiActivos
         Dim Req = New With {CodGrupo}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetActivosGrupos", Req, Nothing, False)
         Dim Lista As List(Of ActivoGrupo) = New List(Of ActivoGrupo)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoGrupo))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoGrupo))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     ''' <summary>
@@ -54,14 +54,14 @@ Public Class ApiActivos
     Public Shared Function GuardarGrupoActivo(GrupoActivo As ActivoGrupo) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetGrupoActivo", GrupoActivo, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Grupo Activo Fijo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Grupo Activo Fijo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     Public Shared Function EliminarGrupoActivo(Codigo As Integer) As (ApiResponse, String)
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarGrupoActivo", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Grupo Activo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Grupo Activo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 #End Region
@@ -71,20 +71,20 @@ Public Class ApiActivos
         Dim Req = New With {Codigo, TraerOpcionTodas}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetTiposActivos", Req, Nothing, False)
         Dim Lista As List(Of ActivoTipos) = New List(Of ActivoTipos)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoTipos))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoTipos))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GuardarTipoActivos(TipoActivos As ActivoTipos) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetTipoActivo", TipoActivos, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Grupo Tipo Activo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Grupo Tipo Activo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     Public Shared Function EliminarTipoActivo(Codigo As Integer) As (ApiResponse, String)
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarTipoActivo", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Tipo Activo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Tipo Activo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 #End Region
@@ -98,7 +98,7 @@ Public Class ApiActivos
         Dim Req = New With {Oficina, ClaseA, .GrupoC = GrupoContable, TipoA, .Respons = Responsable}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetInformeActivosFijos", Req, Nothing, False)
         Dim ListaInforme As List(Of InformeActivosFijos) = New List(Of InformeActivosFijos)
-        If Response.Resultado = ApiEstado.Bien Then ListaInforme = JsonConvert.DeserializeObject(Of List(Of InformeActivosFijos))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then ListaInforme = JsonConvert.DeserializeObject(Of List(Of InformeActivosFijos))(Response.ObjetoRes.ToString)
         Return (Response, ListaInforme)
     End Function
 
@@ -111,7 +111,7 @@ Public Class ApiActivos
         Dim Req = New With {TipoMenu, Nivel, Oficina, .MesD = MesDesde, .MesH = MesHasta, CuentaD, CuentaH, TipoA, ClaseA, TerceroD, TerceroH, Consulta, traerActivoXCuenta}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetInformeActXCuenta_Balance", Req, Nothing, False)
         Dim ListaInforme As List(Of ConsultaActivoXCuenta) = New List(Of ConsultaActivoXCuenta)
-        If Response.Resultado = ApiEstado.Bien Then ListaInforme = JsonConvert.DeserializeObject(Of List(Of ConsultaActivoXCuenta))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then ListaInforme = JsonConvert.DeserializeObject(Of List(Of ConsultaActivoXCuenta))(Response.ObjetoRes.ToString)
         Return (Response, ListaInforme)
     End Function
 
@@ -122,7 +122,7 @@ Public Class ApiActivos
         ' GetOficinasConComprobante does the same.
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetMeses", "{}", Nothing, False)
         Dim ListaMeses As List(Of ActivoMeses) = New List(Of ActivoMeses)
-        If Response.Resultado = ApiEstado.Bien Then ListaMeses = JsonConvert.DeserializeObject(Of List(Of ActivoMeses))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then ListaMeses = JsonConvert.DeserializeObject(Of List(Of ActivoMeses))(Response.ObjetoRes.ToString)
         Return (Response, ListaMeses)
     End Function
     ''' <summary>
@@ -132,33 +132,33 @@ Public Class ApiActivos
         Dim Req = New With {Mes, FechaIngresa}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetCargarActivosDev", Req, Nothing, False)
         Dim ListaActivos As List(Of CalculaActivoFijo) = New List(Of CalculaActivoFijo)
-        If Response.Resultado = ApiEstado.Bien Then ListaActivos = JsonConvert.DeserializeObject(Of List(Of CalculaActivoFijo))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then ListaActivos = JsonConvert.DeserializeObject(Of List(Of CalculaActivoFijo))(Response.ObjetoRes.ToString)
         Return (Response, ListaActivos)
     End Function
     Public Shared Function GetProcesosActivos(Mes As Integer) As (ApiResponse, List(Of ActivoProcDev))
         Dim Req = New With {Mes}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetProcesosActivos", Req, Nothing, False)
         Dim Lista As List(Of ActivoProcDev) = New List(Of ActivoProcDev)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoProcDev))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoProcDev))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GetUltProcesoDep(CodProceso As Integer) As (ApiResponse, List(Of ActivoProcVal))
         Dim Req = New With {CodProceso}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetUltProcesoDep", Req, Nothing, False)
         Dim Lista As List(Of ActivoProcVal) = New List(Of ActivoProcVal)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoProcVal))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoProcVal))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GetOficinasConComprobante() As (ApiResponse, List(Of ActivoOficinaComp))
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetOficinasConComprobante", "{}", Nothing, False)
         Dim Lista As List(Of ActivoOficinaComp) = New List(Of ActivoOficinaComp)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoOficinaComp))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoOficinaComp))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GuardarProceso(procesoActual As ActivoProcDev) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetProceso", procesoActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = " Proceso Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = " Proceso Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     Public Shared Function GuardarValorProceso(ListaValorproceso As List(Of ActivoProcVal)) As ApiResponse
@@ -172,18 +172,18 @@ Public Class ApiActivos
     Public Shared Function GuardarDocProceso(Procesot As ActivoProcDevDoc) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetDocProceso", Procesot, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Registros de Documentos de los procesos Agregados Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Registros de Documentos de los procesos Agregados Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     ''' <summary>
-    ''' Posts to GetActivos.asmx even though it voids a process. On Bien it returns the
+    ''' Posts to GetActivos.asmx even though it voids a process. On OK it returns the
     ''' ActivoProcDevDoc records that the service sends back.
     ''' </summary>
     Public Shared Function AnularProceso(CodProceso As Integer) As (ApiResponse, List(Of ActivoProcDevDoc))
         Dim Req = New With {CodProceso}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/AnularProceso", Req, Nothing, False)
         Dim Lista As List(Of ActivoProcDevDoc) = New List(Of ActivoProcDevDoc)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoProcDevDoc))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoProcDevDoc))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
 
@@ -191,7 +191,7 @@ Public Class ApiActivos
         Dim Req = New With {CodProceso}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetUltComprobante", Req, Nothing, False)
         Dim Lista As List(Of ConsultaActivoComprobante) = New List(Of ConsultaActivoComprobante)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ConsultaActivoComprobante))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ConsultaActivoComprobante))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
 #End Region
@@ -201,42 +201,42 @@ Public Class ApiActivos
         Dim Req = New With {Codigo}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetActivosCatalogo", Req, Nothing, False)
         Dim Lista As List(Of ActivoCatalogo) = New List(Of ActivoCatalogo)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoCatalogo))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoCatalogo))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GetListaUbicacionEspecifica(Optional Codigo As Integer = 0) As (ApiResponse, List(Of ActivoUbicacionEspecifica))
         Dim Req = New With {Codigo}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetListaUbicacionEspecifica", Req, Nothing, False)
         Dim Lista As List(Of ActivoUbicacionEspecifica) = New List(Of ActivoUbicacionEspecifica)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoUbicacionEspecifica))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoUbicacionEspecifica))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GetActivoFormaAdq(Optional Codigo As Integer = 0) As (ApiResponse, List(Of ActivoFormaAdquisicion))
         Dim Req = New With {Codigo}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetActivoFormaAdq", Req, Nothing, False)
         Dim Lista As List(Of ActivoFormaAdquisicion) = New List(Of ActivoFormaAdquisicion)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoFormaAdquisicion))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoFormaAdquisicion))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GetListaDocAdq(Optional Codigo As Integer = 0) As (ApiResponse, List(Of ActivoDocumentoAdquisicion))
         Dim Req = New With {Codigo}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetListaDocAdq", Req, Nothing, False)
         Dim Lista As List(Of ActivoDocumentoAdquisicion) = New List(Of ActivoDocumentoAdquisicion)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoDocumentoAdquisicion))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoDocumentoAdquisicion))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GetActCondicionFisica(Optional Codigo As Integer = 0) As (ApiResponse, List(Of ActivoCondicionFisica))
         Dim Req = New With {Codigo}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetActCondicionFisica", Req, Nothing, False)
         Dim Lista As List(Of ActivoCondicionFisica) = New List(Of ActivoCondicionFisica)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoCondicionFisica))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoCondicionFisica))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
 
     Public Shared Function GuardarActivoCatalogo(ActivoActual As ActivoCatalogo) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetActivoCatalogo", ActivoActual, Nothing, False)
         Dim Mensaje As String = ""
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Activo Fijo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Activo Fijo Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 
@@ -244,7 +244,7 @@ Public Class ApiActivos
         Dim Req = New With {Codigo}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetImgActivos", Req, Nothing, False)
         Dim Lista As List(Of ActivoRegFot) = New List(Of ActivoRegFot)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoRegFot))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoRegFot))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     ''' <summary>
@@ -255,7 +255,7 @@ Public Class ApiActivos
 
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarActivoCatalogo", Activo, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Tipo Activo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Activo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     ''' <summary>
@@ -266,7 +266,7 @@ Public Class ApiActivos
         Dim Req = New With {CodCuenta}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetExisteActivoEnCuentas", Req, Nothing, False)
         Dim Lista As List(Of ActivoCatalogo) = New List(Of ActivoCatalogo)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoCatalogo))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoCatalogo))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
 #End Region
@@ -275,14 +275,14 @@ Public Class ApiActivos
     Public Shared Function GuardarCondicionFisica(condicionFisicaActual As ActivoCondicionFisica) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetCondicionFisica", condicionFisicaActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Condicion Fisica Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Condicion Fisica Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     Public Shared Function EliminarCondicionFisica(Codigo As Integer) As (ApiResponse, String)
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarCondicionFisica", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Condicion Fisica Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Condicion Fisica Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 #End Region
@@ -291,7 +291,7 @@ Public Class ApiActivos
     Public Shared Function GuardarFormaAdquisicion(formaAdquisicionActual As ActivoFormaAdquisicion) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetFormaAquisicion", formaAdquisicionActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Forma Adquisicion Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Forma Adquisicion Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     ''' <summary>
@@ -302,7 +302,7 @@ Public Class ApiActivos
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarFormaAdquisicion", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Forma Adquisicion Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Forma Adquisicion Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 #End Region
@@ -316,13 +316,13 @@ Public Class ApiActivos
         Dim Req = New With {Codigo, consultaDetalles}
         Dim Response As ApiResponse = ApiPOST("/Activos/GetActivos.asmx/GetListaUbicacionActivo", Req, Nothing, False)
         Dim Lista As List(Of ActivoUbicaciones) = New List(Of ActivoUbicaciones)
-        If Response.Resultado = ApiEstado.Bien Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoUbicaciones))(Response.ObjetoRes.ToString)
+        If Response.Resultado = ApiEstado.OK Then Lista = JsonConvert.DeserializeObject(Of List(Of ActivoUbicaciones))(Response.ObjetoRes.ToString)
         Return (Response, Lista)
     End Function
     Public Shared Function GuardarUbicacionPrincipal(ubicacionActual As ActivoUbicaciones) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetUbicacionPrincipal", ubicacionActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Ubicacion Principal Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Ubicacion Principal Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     ''' <summary>
@@ -334,20 +334,20 @@ Public Class ApiActivos
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarUbicacionPrincipal", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Ubicacion Principal Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Ubicacion Principal Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     Public Shared Function GuardarUbicacionEspecifica(ubicacionEspActual As ActivoUbicacionEspecifica) As (ApiResponse, String)
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetUbicacionEspecifica", ubicacionEspActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Ubicacion Especifica Agregado Correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Ubicacion Especifica Agregado Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
     Public Shared Function EliminarUbicacionEspecifica(Codigo As Short) As (ApiResponse, String)
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarUbicacionEspecifica", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Bien Then Mensaje = "Ubicacion Especifica Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Ubicacion Especifica Eliminado correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 #End Region
@@ -366,10 +366,10 @@ Public Class ApiActivos
         ' other requests.
         Api.TimeoutSegundos = 0
         Dim ListaResult As List(Of ActivoCatalogo) = New List(Of ActivoCatalogo)
-        ' The import reports success with ApiEstado.Importar, not ApiEstado.Bien as every other
-        ' method here does. Any other state, Bien included, leaves the list empty, so callers must
-        ' test for Importar when judging the outcome.
-        If Response.Resultado = ApiEstado.Importar Then
+        ' Unlike every other method here, the rows come back on a rejected import: ERROR with the
+        ' rows in ObjetoRes, each carrying its ErrorValidacion, for the caller to show. OK, or an
+        ' ERROR without rows (e.g. no connection), leaves the list empty.
+        If Response.Resultado = ApiEstado.ERROR AndAlso Response.ObjetoRes IsNot Nothing Then
             ListaResult = JsonConvert.DeserializeObject(Of List(Of ActivoCatalogo))(Response.ObjetoRes.ToString)
         End If
 

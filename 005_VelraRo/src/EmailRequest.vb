@@ -5,7 +5,7 @@ Public Class EmailRequest
     ''' When unset, this holds DateTime.MinValue, not Nothing.
     ''' </summary>
     Public Property SentDate As DateTime
-    Public Property EmailData As EmailData
+    Public Property EmailData As MailRequest
     Public Property Status As RequestState
     ''' <summary>
     ''' Starts as Nothing, so a list must be assigned before adding entries.

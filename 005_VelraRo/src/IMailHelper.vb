@@ -2,5 +2,5 @@
 ''' Sends one EmailData and reports the outcome through MailResponse.
 ''' </summary>
 Public Interface IMailHelper
-    Function SendMail(ByVal data As EmailData) As MailResponse
+    Function SendMail(ByVal data As MailRequest) As MailResponse
 End Interface

@@ -20,14 +20,16 @@ Public Class RedondearValoresImpl : Implements IRedondear
 
             LocEntero = Fix(Valor / Denominador_a_Redondear)
             ' Sacar número de decimales del valor redondeado El
-            LocDecimales = Fix(((Valor / Denominador_a_Redondear) - LocEntero) * 100)
+            ' Kept whole as a percentage (not cut to two digits), so any remainder above one half
+            ' rounds away from zero, for negative values too.
+            LocDecimales = ((Valor / Denominador_a_Redondear) - LocEntero) * 100
 
             ' A step other than 1 ignores the requested decimals: 1260 with step 100 gives 1300,
             ' and 1250 gives 1200.
             If NumerodeDecimales = 0 OrElse Denominador_a_Redondear <> 1 Then
                 ' Validar decimales contra el centro para que redondee
-                If LocDecimales > 50 Then
-                    LocResultado = (LocEntero * Denominador_a_Redondear) + (1 * Denominador_a_Redondear)
+                If Math.Abs(LocDecimales) > 50 Then
+                    LocResultado = (LocEntero * Denominador_a_Redondear) + (Math.Sign(Valor) * Denominador_a_Redondear)
                 Else
                     LocResultado = LocEntero * Denominador_a_Redondear
                 End If
@@ -38,13 +40,13 @@ Public Class RedondearValoresImpl : Implements IRedondear
             'Redondeo de decimales
             If NumerodeDecimales > 0 Then
                 If Denominador_a_Redondear = 1 Then
-                    LocDecimales = (LocDecimales / 100) * (10 ^ NumerodeDecimales)
+                    LocDecimales = (LocDecimales / 100) * CDec(10 ^ NumerodeDecimales)
                     LocEntero = Fix(LocDecimales / Denominador_a_Redondear)
                     LocDecimales = ((LocDecimales / Denominador_a_Redondear) - LocEntero) * 100
-                    If LocDecimales > 50 Then
-                        LocDecimalesMayo = LocEntero * Denominador_a_Redondear + (1 * Denominador_a_Redondear) / 100
+                    If Math.Abs(LocDecimales) > 50 Then
+                        LocDecimalesMayo = (LocEntero + Math.Sign(Valor)) / CDec(10 ^ NumerodeDecimales)
                     Else
-                        LocDecimalesMayo = (LocEntero * Denominador_a_Redondear) / 100
+                        LocDecimalesMayo = LocEntero / CDec(10 ^ NumerodeDecimales)
                     End If
                 End If
             End If

@@ -24,10 +24,10 @@ Public Class SocketSolicitaTransaccion
 
     Public Shared Function IniciarConexion() As Boolean
         Dim Consulta = ConnectWebSocketAsync($"ws://{Api.UrlServidor}/Seguridad/SocketController.ashx")
-        ' ConnectWebSocketAsync catches every exception, so Wait returns normally and the result
-        ' is True whenever this call returns.
+        ' ConnectWebSocketAsync catches every exception, so Wait returns normally; the result
+        ' tells whether the socket ended up open.
         Consulta.Wait()
-        Return Consulta.IsCompleted
+        Return clientWebSocket.State = WebSocketState.Open
     End Function
 
     Public Shared Sub VerificaConexionWebSocket()

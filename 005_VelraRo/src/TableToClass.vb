@@ -34,6 +34,7 @@ Public Module TableToClass
     ''' <summary>
     ''' A Nothing table yields an empty list; rows keep their table order.
     ''' </summary>
+    <Runtime.CompilerServices.Extension>
     Public Function ToLIst(Of T As New)(dataTable As DataTable) As List(Of T)
         Dim list As New List(Of T)
         If dataTable Is Nothing Then
@@ -184,6 +185,7 @@ Public Module TableToClass
     ''' Nullable property types become their underlying column type, since a DataColumn cannot be
     ''' Nullable(Of T); Nothing values are stored as DBNull.
     ''' </summary>
+    <Runtime.CompilerServices.Extension>
     Function ToDataTable(Of T)(data As IList(Of T)) As DataTable
 
         Dim props As PropertyDescriptorCollection = TypeDescriptor.GetProperties(GetType(T))

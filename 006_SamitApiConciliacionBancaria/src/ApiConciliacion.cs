@@ -2,7 +2,7 @@ using Newtonsoft.Json;
 using VelraRo;
 using System.Collections.Generic;
 
-namespace SamitApiConciliacionBancaria
+namespace PeldenixApiConciliacionBancaria
 {
     public class ApiConciliacion
     {
@@ -33,9 +33,9 @@ namespace SamitApiConciliacionBancaria
 
             var apiResponse = VelraRo.Api.ApiPOST("/Conciliacion/GetConciliacion.asmx/GetListaConciliados", obj);
             List<ConciliacionBancaria> listaConciliacionBancos = new List<ConciliacionBancaria>();
-            // On any result other than Bien the list stays empty and not null, so callers must
+            // On any result other than OK the list stays empty and not null, so callers must
             // check Respuesta before treating an empty list as no data.
-            if (apiResponse.Resultado == ApiEstado.Bien)
+            if (apiResponse.Resultado == ApiEstado.OK)
             {
                 // ObjetoRes is turned back into text and parsed again, so it must serialize as a
                 // JSON array of reconciliations.

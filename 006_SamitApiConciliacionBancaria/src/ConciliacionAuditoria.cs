@@ -1,6 +1,6 @@
 using System;
 
-namespace SamitApiConciliacionBancaria
+namespace PeldenixApiConciliacionBancaria
 {
     /// <summary>
     /// One change record for a reconciliation, with the user, terminal, session and time of the

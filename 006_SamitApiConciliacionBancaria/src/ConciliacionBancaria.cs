@@ -3,7 +3,7 @@ using VelraRo;
 using System;
 using System.Collections.Generic;
 
-namespace SamitApiConciliacionBancaria
+namespace PeldenixApiConciliacionBancaria
 {
     /// <summary>
     /// A reconciliation for one account and month, holding the four lists of matched and unmatched

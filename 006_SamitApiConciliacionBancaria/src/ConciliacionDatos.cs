@@ -1,4 +1,4 @@
-namespace SamitApiConciliacionBancaria
+namespace PeldenixApiConciliacionBancaria
 {
     /// <summary>
     /// Carries the reconciliation and its audit history as JSON strings, keyed by NumConcilia.

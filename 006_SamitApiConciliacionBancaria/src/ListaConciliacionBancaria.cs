@@ -1,6 +1,6 @@
 using System;
 
-namespace SamitApiConciliacionBancaria
+namespace PeldenixApiConciliacionBancaria
 {
     /// <summary>
     /// One ledger or bank statement entry within a reconciliation list, with money in and money out

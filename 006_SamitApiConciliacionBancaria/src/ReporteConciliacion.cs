@@ -1,6 +1,6 @@
 using System;
 
-namespace SamitApiConciliacionBancaria
+namespace PeldenixApiConciliacionBancaria
 {
     /// <summary>
     /// One row of the reconciliation report; NumConcilia is nullable so a row can carry no
@@ -8,6 +8,15 @@ namespace SamitApiConciliacionBancaria
     /// </summary>
     public class ReporteConciliacion
     {
+        /// <summary>
+        /// Values of Clase: the report prints Clase 0 in the ledger subreport and 1 in the bank one.
+        /// </summary>
+        public enum Conciliado
+        {
+            EnLibros = 0,
+            EnBanco = 1
+        }
+
         private int? _NumConcilia;
 
         private int _Clase;

@@ -104,13 +104,13 @@ Partial Public Class ApiContabilidad
             If Not String.IsNullOrWhiteSpace(obj.TipoComprobante) Then
                 ' tipoComp is inserted into a regular expression, not matched as literal text, and
                 ' the \b anchors require a whole-word match ignoring case. For example "FC"
-                ' matches a TipoComp of "fc" or "FC 01" but not "FCX". Characters with regex
+                ' matches a TipoComprobante of "fc" or "FC 01" but not "FCX". Characters with regex
                 ' meaning in tipoComp change the pattern.
-                lista = lista.Where(Function(x) Regex.IsMatch(x.TipoComp, "\b" & obj.TipoComprobante & "\b", RegexOptions.IgnoreCase)).ToList
+                lista = lista.Where(Function(x) Regex.IsMatch(x.TipoComprobante, "\b" & obj.TipoComprobante & "\b", RegexOptions.IgnoreCase)).ToList
             End If
             ' A value of 0 or less means no filter, here and for Oficina and NumFormato.
             If obj.IdComprobante > 0 Then
-                lista = lista.Where(Function(x) x.IdComp = obj.IdComprobante).ToList
+                lista = lista.Where(Function(x) x.IdComprobante = obj.IdComprobante).ToList
             End If
             ' Nothing skips the status filter; True keeps only "V" rows and False keeps only "I"
             ' rows.
@@ -122,10 +122,10 @@ Partial Public Class ApiContabilidad
                 End If
             End If
             If obj.Oficina > 0 Then
-                lista = lista.Where(Function(x) x.Ofi = obj.Oficina).ToList
+                lista = lista.Where(Function(x) x.Oficina = obj.Oficina).ToList
             End If
             If obj.NumFormato > 0 Then
-                lista = lista.Where(Function(x) x.NumForm = obj.NumFormato).ToList
+                lista = lista.Where(Function(x) x.NumeroFormato = obj.NumFormato).ToList
             End If
             ' As with Vigentes, Nothing applies no filter and True or False keeps rows with or
             ' without TieneCaja.
@@ -220,11 +220,11 @@ Partial Public Class ApiContabilidad
         Dim respuesta As ApiResponse = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetExisteComprobanteTipoVigente", obj)
         Dim resp As Boolean = False
         If respuesta.Resultado = ApiEstado.OK Then
-            ' An OK response always means True. Otherwise DetalleTexto must hold text CBool can
-            ' convert, such as "True", "False" or a number, or CBool throws InvalidCastException.
+            ' An OK response always means True. Otherwise DetalleTexto is read as a Boolean
+            ' ("True"/"False"); any other text gives False.
             resp = True
         Else
-            resp = CBool(respuesta.DetalleTexto)
+            Boolean.TryParse(respuesta.DetalleTexto, resp)
         End If
         Return (respuesta, resp)
     End Function

@@ -331,7 +331,7 @@ Partial Public Class ApiContabilidad
                 Lista = Lista.Where(Function(c) c.Codigo Like Param.Codigo & "*").ToList
             End If
             If Not IsNothing(Param.NaturalezaCuenta) Then
-                Lista = Lista.Where(Function(c) c.Naturaleza Like Param.NaturalezaCuenta & "*").ToList
+                Lista = Lista.Where(Function(c) c.NaturalezaTexto Like Param.NaturalezaCuenta & "*").ToList
             End If
             If Not IsNothing(Param.TerCuenta) Then
                 Lista = Lista.Where(Function(c) c.TerCuenta Like Param.TerCuenta & "*").ToList
@@ -354,19 +354,19 @@ Partial Public Class ApiContabilidad
                 Lista = Lista.Where(Function(c) c.Nivel = Param.Nivel).ToList
             End If
             If Not IsNothing(Param.EsDeAnticipos) Then
-                Lista = Lista.Where(Function(c) c.DeAnticipos = Param.EsDeAnticipos).ToList
+                Lista = Lista.Where(Function(c) c.EsdeAnticipos = Param.EsDeAnticipos).ToList
             End If
             If Not IsNothing(Param.EsDeBancos) Then
-                Lista = Lista.Where(Function(c) c.DeBancos = Param.EsDeBancos).ToList
+                Lista = Lista.Where(Function(c) c.EsdeBancos = Param.EsDeBancos).ToList
             End If
             If Not IsNothing(Param.EsDeAportes) Then
-                Lista = Lista.Where(Function(c) c.DeAportes = Param.EsDeAportes).ToList
+                Lista = Lista.Where(Function(c) c.EsdeAportes = Param.EsDeAportes).ToList
             End If
             If Not IsNothing(Param.EsDisponible) Then
                 Lista = Lista.Where(Function(c) c.Disponible = Param.EsDisponible).ToList
             End If
             If Not IsNothing(Param.ManejaCC) Then
-                Lista = Lista.Where(Function(c) c.ManejaCentroCosto = Param.ManejaCC).ToList
+                Lista = Lista.Where(Function(c) c.ManejaCentroCostos = Param.ManejaCC).ToList
             End If
         Else
             ' With an empty cache, this syncs and then calls itself once. The recursion stops
@@ -453,17 +453,17 @@ Partial Public Class ApiContabilidad
     End Function
 
     ''' <summary>
-    ''' An OK result means true. Otherwise DetalleTexto is converted with CBool, which throws
-    ''' InvalidCastException unless the text is a Boolean or numeric value.
+    ''' An OK result means true. Otherwise DetalleTexto is read as a Boolean ("True"/"False"); any
+    ''' other text gives False.
     ''' </summary>
     Public Shared Function GetExisteCentroCostoDelGrupo(codigoCentroCostoGrupo As Integer, codigoCentroCosto As Integer) As (ApiResponse, Boolean)
 
-        Dim Resp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetExisteCentroCostoDelGrupo", New With {.CodCentroCostoGrupo = codigoCentroCostoGrupo}, Nothing, False)
+        Dim Resp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetExisteCentroCostoDelGrupo", New With {.CodCentroCostoGrupo = codigoCentroCostoGrupo, .CodCentroCosto = codigoCentroCosto}, Nothing, False)
         Dim existe As Boolean = False
         If Resp.Resultado = ApiEstado.OK Then
             existe = True
         Else
-            existe = CBool(Resp.DetalleTexto)
+            Boolean.TryParse(Resp.DetalleTexto, existe)
         End If
 
         Return (Resp, existe)

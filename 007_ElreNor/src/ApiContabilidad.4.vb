@@ -463,7 +463,7 @@ Partial Public Class ApiContabilidad
 
     Public Shared Function GetSaldosAuxiliares(feDesde As Date, feHasta As Date, ctaDesde As String, ctaHasta As String, codOficina As Integer,
                                                Optional incluirMovimientos As Boolean = True, Optional centroCostoDesde As Integer = 0, Optional centroCostoHasta As Integer = 0,
-                                               Optional tipoConsulta As CaracteristicasCuentas = CaracteristicasCuentas.TodasLasCuentas, Optional terceroDesde As Long = 0,
+                                               Optional tipoConsulta As CaracteristicasCuentas = CaracteristicasCuentas.TodasLasCaracteristicas, Optional terceroDesde As Long = 0,
                                                Optional terceroHasta As Long = 0, Optional grupoDesde As String = "", Optional grupoHasta As String = "") As (ApiResponse, List(Of SaldosAuxiliares))
 
         Dim objeto = New With {.FechaDesde = feDesde, .FechaHasta = feHasta, .CuentaDesde = ctaDesde, .CuentaHasta = ctaHasta, .Oficina = codOficina, .IncluirMovimientos = incluirMovimientos,

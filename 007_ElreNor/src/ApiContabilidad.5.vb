@@ -423,7 +423,7 @@ Partial Public Class ApiContabilidad
             End If
         Catch ex As Exception
             apiResp.Estado = "ERROR"
-            apiResp.Detalle.Add("CATCH GetSaldosAuxiliares: " & ex.Message)
+            apiResp.Detalle.Add("CATCH GetInformeResumenIva: " & ex.Message)
         End Try
 
 

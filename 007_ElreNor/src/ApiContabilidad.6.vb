@@ -43,7 +43,7 @@ Partial Public Class ApiContabilidad
         Catch ex As Exception
             ' Callers see the failure through Estado and Detalle, not through an exception.
             resp.Estado = "ERROR"
-            resp.Detalle.Add("CATCH GetSaldosAuxiliares: " & ex.Message)
+            resp.Detalle.Add("CATCH GetInformeResumenRetencion: " & ex.Message)
         End Try
 
         Return (resp, lista)

@@ -56,11 +56,11 @@ Partial Public Class ApiContabilidad
         ' The first match is taken, so the result is Nothing when nothing matches or the call
         ' fails.
         Dim resp = ApiContabilidad.GetPlanDeCuentas(codigoCuenta, Nothing, Nothing, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing)
-        If resp.response.Resultado = ApiEstado.OK Then
-            PlanCuenta = resp.PlanDeCuentas.FirstOrDefault()
+        If resp.Item1.Resultado = ApiEstado.OK Then
+            PlanCuenta = resp.Item2.FirstOrDefault()
         End If
 
-        Return (resp.response, PlanCuenta)
+        Return (resp.Item1, PlanCuenta)
     End Function
 
     Public Shared Function GetNotasEstadosFinancieros(Optional Cuentas As String = Nothing, Optional Mes As Integer = 0, Optional Estado As Integer = 0) _

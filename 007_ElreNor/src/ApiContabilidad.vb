@@ -130,9 +130,9 @@ Partial Public Class ApiContabilidad
         If Respuesta.Resultado = ApiEstado.Ok Then
             existe = True
         Else
-            ' An Ok result always yields True. Otherwise the flag is DetalleTexto converted to
-            ' Boolean, and a value that does not convert throws here instead of returning False.
-            existe = Respuesta.DetalleTexto
+            ' An Ok result always yields True. Otherwise the flag is DetalleTexto read as a
+            ' Boolean ("True"/"False"); any other text gives False.
+            Boolean.TryParse(Respuesta.DetalleTexto, existe)
         End If
 
         Return (Respuesta, existe)
@@ -147,7 +147,7 @@ Partial Public Class ApiContabilidad
         Else
             ' Same rule as GetExisteCentroCostoVigente: Ok means True, otherwise DetalleTexto is
             ' converted to Boolean.
-            existe = Respuesta.DetalleTexto
+            Boolean.TryParse(Respuesta.DetalleTexto, existe)
         End If
 
         Return (Respuesta, existe)
@@ -285,7 +285,7 @@ Partial Public Class ApiContabilidad
         Else
             ' Same rule as GetExisteCentroCostoVigente: Ok means True, otherwise DetalleTexto is
             ' converted to Boolean.
-            existe = ResApi.DetalleTexto
+            Boolean.TryParse(ResApi.DetalleTexto, existe)
         End If
 
         Return (ResApi, existe)
@@ -404,7 +404,7 @@ Partial Public Class ApiContabilidad
             ' Zero for Secuencial or Comprobante means that filter is not applied. Filters are
             ' combined, so giving both narrows to rows matching both.
             If req.Secuencial > 0 Then
-                ListaComprobatesResDian = ListaComprobatesResDian.Where(Function(f) f.Secuencial = req.Secuencial).ToList
+                ListaComprobatesResDian = ListaComprobatesResDian.Where(Function(f) f.Secuencia = req.Secuencial).ToList
             End If
 
             If req.Comprobante > 0 Then

@@ -523,6 +523,22 @@ Public Class ApiTesoreria
 
     End Function
 
+    ''' <summary>
+    ''' Searches treasury documents. The body is a ready-made JSON string of filters built by the
+    ''' caller; an OK reply without payload gives an empty list.
+    ''' </summary>
+    Public Shared Function ConsultarDocTesoreria(body As String) As (ApiResponse, List(Of DocumentoTesoreria))
+        Dim documentos As New List(Of DocumentoTesoreria)
+
+        Dim res As ApiResponse = Api.ApiPOST("/Tesoreria/GetTesoreria.asmx/ConsultarDocTesoreria", body)
+
+        If res.Resultado = ApiEstado.OK AndAlso res.ObjetoRes IsNot Nothing Then
+            documentos = JsonConvert.DeserializeObject(Of List(Of DocumentoTesoreria))(res.ObjetoRes.ToString())
+        End If
+
+        Return (res, documentos)
+    End Function
+
     Public Shared Function GetFormasPagoTesoreria() As (ApiResponse, List(Of FormasPagoTesoreria))
 
         Dim res As ApiResponse = New ApiResponse()
@@ -768,7 +784,7 @@ Public Class ApiTesoreria
             ' A single Comprobante is expected here, not a list and not a "Data" wrapper.
             nomina = JsonConvert.DeserializeObject(Of Comprobante)(res.ObjetoRes.ToString())
         Else
-            nomina = res.ObjetoRes
+            nomina = Nothing
         End If
 
         Return (res, nomina)

@@ -7,14 +7,14 @@ Imports PeldenixOffline.DatabaseSesion
 Partial Public Class ApiFacturacion
     ''' <summary>
     ''' Every call in this class returns the raw ApiResponse together with its result, and
-    ''' ApiEstado.Nada is treated as success. The list starts empty, so callers get an empty list
+    ''' ApiEstado.OK is treated as success. The list starts empty, so callers get an empty list
     ''' rather than Nothing on failure, or here when ObjetoRes is Nothing.
     ''' </summary>
     Public Shared Function GetResumenDiarioCompras(fechaDesde As Date, fechaHasta As Date, Optional oficina As Integer = 0) As (ApiResponse, List(Of ResumenDiarioCompras))
         Dim Parametros = New With {.FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .Oficina = oficina}
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetResumenDiarioCompras", Parametros, Nothing, False)
         Dim Lista = New List(Of ResumenDiarioCompras)
-        If Response.Resultado = ApiEstado.Nada AndAlso Not IsNothing(Response.ObjetoRes) Then
+        If Response.Resultado = ApiEstado.OK AndAlso Not IsNothing(Response.ObjetoRes) Then
             Lista = JsonConvert.DeserializeObject(Of List(Of ResumenDiarioCompras))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -24,7 +24,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.Producto = Producto}
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductoUbicacion", Parametros, Nothing, False)
         Dim Lista = New List(Of ProductoUbicacion)
-        If Response.Resultado = ApiEstado.Nada AndAlso Not IsNothing(Response.ObjetoRes) Then
+        If Response.Resultado = ApiEstado.OK AndAlso Not IsNothing(Response.ObjetoRes) Then
             Lista = JsonConvert.DeserializeObject(Of List(Of ProductoUbicacion))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -35,7 +35,7 @@ Partial Public Class ApiFacturacion
         ' message is fixed text; otherwise it is the server's detail from DetalleTexto.
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/SetProductoUbicacion", prodUbicacionActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Ubicacion del Producto Agregado Correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -50,7 +50,7 @@ Partial Public Class ApiFacturacion
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetInformeVentasFactura", Parametros, Nothing, False)
         Dim Lista = New List(Of InformeVentasFactura)
         Dim ListaOtros = New List(Of DocumentoOtros)
-        If Response.Resultado = ApiEstado.Nada AndAlso Not IsNothing(Response.ObjetoRes) Then
+        If Response.Resultado = ApiEstado.OK AndAlso Not IsNothing(Response.ObjetoRes) Then
             ' ObjetoRes is read as a two-element array: element 0 holds the invoice rows and
             ' element 1 the other documents. If the order is swapped, deserialization fails. If
             ' the reply has fewer than two elements, the index throws.
@@ -63,7 +63,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarContratoCliente(ClienteContratoAct As Contratos) As (ApiResponse, String)
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/SetContratoCliente", ClienteContratoAct, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Contrato del Cliente Agregado Correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -75,7 +75,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .IncluirVentas = incluirVentas, .IncluirDevoluciones = incluirDevoluciones, .Oficina = oficina, .TipoImpuesto = tipoImpuesto, .CentroCosto = centrocosto}
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetInformeVentasTipoIva", Parametros, Nothing, False)
         Dim Lista = New List(Of InformeVentasTipoIva)
-        If Response.Resultado = ApiEstado.Nada AndAlso Not IsNothing(Response.ObjetoRes) Then
+        If Response.Resultado = ApiEstado.OK AndAlso Not IsNothing(Response.ObjetoRes) Then
             Lista = JsonConvert.DeserializeObject(Of List(Of InformeVentasTipoIva))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -86,7 +86,7 @@ Partial Public Class ApiFacturacion
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetInformeVentasFormaPago", Parametros, Nothing, False)
         Dim Lista = New List(Of InformeVentasFormaPago)
         Dim ListaOtros = New List(Of DocumentoOtros)
-        If Response.Resultado = ApiEstado.Nada AndAlso Not IsNothing(Response.ObjetoRes) Then
+        If Response.Resultado = ApiEstado.OK AndAlso Not IsNothing(Response.ObjetoRes) Then
             ' Uses the same two-element layout as GetInformeVentasFactura: element 0 holds the
             ' rows by payment method and element 1 the other documents.
             Lista = JsonConvert.DeserializeObject(Of List(Of InformeVentasFormaPago))(Response.ObjetoRes(0).ToString())
@@ -101,7 +101,7 @@ Partial Public Class ApiFacturacion
         Dim Lista = New List(Of Seriales)
         ' On success ObjetoRes is deserialized directly into the list; on any other result the
         ' empty list is returned.
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of Seriales))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -115,7 +115,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.CodOficina = CodOficina, .Producto = Producto, .Bodega = Bodega, .Estado = Estado}
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetInformeSeriales", Parametros, Nothing, False)
         Dim Lista = New List(Of InformeSerialesProducto)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of InformeSerialesProducto))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -125,7 +125,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.Serial = serial}
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetEquipos", Parametros, Nothing, False)
         Dim Lista = New List(Of TallerEquipos)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of TallerEquipos))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -138,7 +138,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.TipoMenu = TipoMenu, .MesDesde = MesDesde, .MesHasta = MesHasta, .Oficina = oficina, .AcumularPorVendedor = AcumularVendedor, .CalcularVendedorCategoria = calcularVendedorCategoria, .ProductoDesde = productoDesde, .ProductoHasta = productoHasta, .CategoriaDesde = categoriaDesde, .CategoriaHasta = categoriaHasta, .Marca = marca, .IncluyeDevoluciones = IncluyeDevolucionesVentas, .IncluyeVentas = IncluyeVentas}
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetVentasProductos", Parametros, Nothing, False)
         Dim Lista = New List(Of VentasProductos)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of VentasProductos))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -148,7 +148,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.NumeroNivel = NumeroNivel}
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetNiveles", Parametros, Nothing, False)
         Dim Lista = New List(Of Nivel)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of Nivel))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -162,7 +162,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.Secuencial = Secuencial, .traerProductos = traerProductos, .traerConceptos = traerConceptos}
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetConversiones", Parametros, Nothing, False)
         Dim Lista = New List(Of Conversion)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of Conversion))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -171,7 +171,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarEnsamble(EnsambleActual As Conversion) As (ApiResponse, String)
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/SetConversion", EnsambleActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Ensamble Agregado Correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -183,7 +183,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.Oficina = oficina, .FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .IncluirVentas = incluirVentas, .IncluirDevoluciones = incluirDevoluciones, .ProductoDesde = productoDesde, .ProductoHasta = productoHasta, .CategoriaDesde = categoriaDesde, .CategoriaHasta = categoriaHasta, .TodoslosMovimientos = TodosLosMovimientos, .Marca = marca}
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetVentasProductosFactura", Parametros, Nothing, False)
         Dim Lista = New List(Of VentasProductosFactura)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of VentasProductosFactura))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -194,7 +194,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.Secuencial = secuecial}
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarConversion", Parametros, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Conversion eliminada correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -208,7 +208,7 @@ Partial Public Class ApiFacturacion
         ' by method name will not find it.
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetConversionesProd", Parametros, Nothing, False)
         Dim Lista = New List(Of ConversionProducto)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of ConversionProducto))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -217,7 +217,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarConversionProducto(ProductoActual As ConversionProducto) As (ApiResponse, String)
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/SetConversionProducto", ProductoActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Emsamble Agregado Correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -229,7 +229,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.CodProducto = CodProducto}
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarConversionProducto", Parametros, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Conversion eliminada correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -241,7 +241,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.CodConversion = CodConversion}
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetOtrosConceptos", Parametros, Nothing, False)
         Dim Lista = New List(Of ConversionOtros)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of ConversionOtros))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -250,7 +250,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarConceptoEnsamble(ConceptoActual As ConversionOtros) As (ApiResponse, String)
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/SetConceptoEnsamble", ConceptoActual, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Concepto Agregado Correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -262,7 +262,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.CodConversion = CodConversion}
         Dim Response = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarConceptoEnsamble", Parametros, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Mensaje = "Conversion eliminada correctamente"
         Else
             Mensaje = Response.DetalleTexto()
@@ -274,7 +274,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .Oficina = Oficina, .AgruparPor = agruparPor, .ProductoDesde = productoDesde, .ProductoHasta = productoHasta, .CategoriaDesde = categoriaDesde, .CategoriaHasta = categoriaHasta, .Marca = marca}
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetVentasImpactosVendedor", Parametros, Nothing, False)
         Dim Lista = New List(Of VentasImpactosVendedor)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of VentasImpactosVendedor))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -284,7 +284,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.Producto = producto, .Bodega = bodega, .Oficina = oficina, .TraerDatosBodega = traerDatosBodega}
         Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductoBodega", Parametros, Nothing, False)
         Dim Lista = New List(Of ProductoBodega)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of ProductoBodega))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -317,7 +317,7 @@ Partial Public Class ApiFacturacion
             ' This call passes True as the last argument, where every other call in this class
             ' passes False.
             Dim Response = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductoBodegaFecha", ParamFecha, Nothing, True)
-            If Response.Resultado = ApiEstado.Nada Then
+            If Response.Resultado = ApiEstado.OK Then
                 ' The payload is a wrapper. DatosJson is itself a JSON string holding the rows, so
                 ' it is deserialized a second time on the next line. FechaActualiza carries the
                 ' time to store as the next starting point.
@@ -351,7 +351,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.CodigoConfiguracion = CodigoConfiguracion}
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetRangoComisionVenta", Parametros, Nothing, False)
         Dim Lista = New List(Of RangoComisionVentas)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of RangoComisionVentas))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -361,7 +361,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.CodigoConfiguracion = CodigoConfiguracion}
         Dim Response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetRangoConfiguracionVenta", Parametros, Nothing, False)
         Dim Lista = New List(Of RangoComisionVentasConfig)
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             Lista = JsonConvert.DeserializeObject(Of List(Of RangoComisionVentasConfig))(Response.ObjetoRes.ToString())
         End If
         Return (Response, Lista)
@@ -375,7 +375,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarRangoComisionVenta(rangoComisionActual As RangoComisionVentas) As (ApiResponse, RangoComisionVentas)
         Dim Response = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetRangoComisionVenta", rangoComisionActual, Nothing, False)
         Dim RangoGuardado = New RangoComisionVentas
-        If Response.Resultado = ApiEstado.Nada Then
+        If Response.Resultado = ApiEstado.OK Then
             RangoGuardado = JsonConvert.DeserializeObject(Of RangoComisionVentas)(Response.ObjetoRes.ToString())
         End If
         Return (Response, RangoGuardado)

@@ -268,14 +268,14 @@ Partial Public Class ApiFacturacion
             filtroPromos = ListaPromociones.Where(Function(x) x.Oficina = 0 Or x.Oficina = Oficina).ToList
 
             If AplicaTerceroIncluye Then
-                ' The customer restriction is checked only on request. Otherwise TercerosIncluye
+                ' The customer restriction is checked only on request. Otherwise TerceroIncluye
                 ' is ignored completely.
-                filtroPromos = filtroPromos.Where(Function(x) ValidaTerceroIncluye(x.TercerosIncluye, Tercero)).ToList
+                filtroPromos = filtroPromos.Where(Function(x) ValidaTerceroIncluye(x.TerceroIncluye, Tercero)).ToList
             End If
 
-            ' Expiry is inclusive, so a promotion whose FechaVence equals the sale date still
+            ' Expiry is inclusive, so a promotion whose FechaFin equals the sale date still
             ' applies.
-            filtroPromos = filtroPromos.Where(Function(x) x.FechaVence >= FechaVenta).ToList
+            filtroPromos = filtroPromos.Where(Function(x) x.FechaFin >= FechaVenta).ToList
 
             ' Candidates are ranked by the promotion's Secuencial first and by the configuration's
             ' Secuencial second, both descending. Example: promo 5 with config 2 beats promo 3

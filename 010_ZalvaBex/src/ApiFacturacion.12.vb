@@ -15,7 +15,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.CodigoDocumento = CodigoDocumentoConversion}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetConversionDocumentoMovimiento", obj)
         Dim Conversiones As New List(Of ConversionDocumentoMovimiento)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             Conversiones = JsonConvert.DeserializeObject(Of List(Of ConversionDocumentoMovimiento))(resp.ObjetoRes.ToString)
         End If
 
@@ -29,7 +29,7 @@ Partial Public Class ApiFacturacion
         ' A blank or whitespace payload on success leaves the bytes as Nothing instead of failing
         ' the decode. Callers get Nothing both on failure and on an empty report, so they must
         ' check for it before using the bytes.
-        If resp.Resultado = ApiEstado.Exito AndAlso
+        If resp.Resultado = ApiEstado.OK AndAlso
             Not String.IsNullOrWhiteSpace(resp.ObjetoRes) Then
             ' The report arrives as Base64 text. Convert.FromBase64String throws FormatException
             ' if the payload is not valid Base64, and that exception is not caught here.
@@ -42,9 +42,9 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarNotaEnsamble(ensambleActual As ConversionDocumento, documentoInventario As DocumentoInventario) As (ApiResponse, ConversionDocumento)
         Dim obj = New With {.EnsambleActual = ensambleActual, .DocumentoInventario = documentoInventario}
         Dim resp = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetNotaEnsamble", obj)
-        ' The blank instance stays the result whenever Resultado is not Exito.
+        ' The blank instance stays the result whenever Resultado is not OK.
         Dim ensambleGuardado As New ConversionDocumento
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             ' A success without a payload keeps the blank ConversionDocumento created above. The
             ' caller gets an empty instance, never Nothing, so only resp tells whether the save
             ' worked.
@@ -61,7 +61,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Codigo = Codigo}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetDescuentos", obj)
         Dim ListaDescuentos As New List(Of Descuentos)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             ListaDescuentos = JsonConvert.DeserializeObject(Of List(Of Descuentos))(resp.ObjetoRes.ToString)
         End If
 
@@ -75,7 +75,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarDescuento(DescuentoActual As Descuentos) As (ApiResponse, String)
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/SetDescuentos", DescuentoActual)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Descuento Agregado Correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -88,7 +88,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Codigo = Codigo}
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarDescuento", obj)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Descuento eliminado correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -112,7 +112,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Codigo = Codigo}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetCajero", obj)
         Dim ListaCajeros As New List(Of Cajero)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             ListaCajeros = JsonConvert.DeserializeObject(Of List(Of Cajero))(resp.ObjetoRes.ToString)
         End If
 
@@ -126,7 +126,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarCajero(CajeroActual As Cajero) As (ApiResponse, String)
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/SetCajeros", CajeroActual)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Cajero Agregado Correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -139,7 +139,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Codigo = Codigo}
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarCajero", obj)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Cajero eliminado correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -158,7 +158,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Secuencial = secuencial, .SoloVigentes = soloVigentes, .TraerConfiguraciones = traerConfiguraciones}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetTipoIvaCondicionado", obj)
         Dim listado As New List(Of TipoIvaCondicionado)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             listado = JsonConvert.DeserializeObject(Of List(Of TipoIvaCondicionado))(resp.ObjetoRes.ToString)
         End If
 
@@ -171,7 +171,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.TipoIvaCondicinado = TipoIvaCondicinado}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetTipoIvaCondicionadoConfiguracion", obj)
         Dim listado As New List(Of TipoIvaCondicionadoConfiguracion)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             listado = JsonConvert.DeserializeObject(Of List(Of TipoIvaCondicionadoConfiguracion))(resp.ObjetoRes.ToString)
         End If
 
@@ -184,7 +184,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarTipoIvaCondicionado(tipoIvaActual As TipoIvaCondicionado) As (ApiResponse, TipoIvaCondicionado)
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/SetTipoIvaCondicionado", tipoIvaActual)
         Dim tipoGuardado As New TipoIvaCondicionado
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             tipoGuardado = JsonConvert.DeserializeObject(Of TipoIvaCondicionado)(resp.ObjetoRes.ToString)
         End If
 
@@ -194,7 +194,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarTipoIvaCondicionadoConfiguracion(configuracionActual As TipoIvaCondicionadoConfiguracion) As (ApiResponse, TipoIvaCondicionadoConfiguracion)
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/SetTipoIvaCondicionadoConfiguracion", configuracionActual)
         Dim configuracionGuardada As New TipoIvaCondicionadoConfiguracion
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             configuracionGuardada = JsonConvert.DeserializeObject(Of TipoIvaCondicionadoConfiguracion)(resp.ObjetoRes.ToString)
         End If
 
@@ -207,7 +207,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.SecuencialTipoIva = secuencial}
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarTipoIvaCondicionado", obj)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Tipo iva condicionado eliminado correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -225,7 +225,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Codigo = codigo, .TipoProducto = tipoProducto, .TipoIva = tipoIva}
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarTipoIvaCondicionadoConfiguracion", obj)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Configuracion eliminada correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -244,7 +244,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductoVentas", obj)
         Dim data As New List(Of ProductoVentas)
 
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim respData = JsonConvert.DeserializeObject(Of List(Of ProductoVentas))(resp.ObjetoRes.ToString)
             ' The deserialized list replaces the local one only when it has items. An empty server
             ' result hands back the list created above.
@@ -259,7 +259,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/ValidarImpuestoCondicionado", obj)
         Dim Data As New List(Of ImpuestoCondicionado)
 
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             Data = JsonConvert.DeserializeObject(Of List(Of ImpuestoCondicionado))(resp.ObjetoRes.ToString)
         End If
 
@@ -274,7 +274,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetServicioIndividualizado", obj)
         Dim Data As New List(Of ServicioIndividualizado)
 
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             Data = JsonConvert.DeserializeObject(Of List(Of ServicioIndividualizado))(resp.ObjetoRes.ToString)
         End If
 
@@ -290,7 +290,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetSupervisionProductosConsulta", obj)
         Dim datosProducto As New List(Of SupervisionProductoConsulta)
 
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim respData = JsonConvert.DeserializeObject(Of List(Of SupervisionProductoConsulta))(resp.ObjetoRes.ToString)
             ' As in GetProductoVentas, the server list is used only when it has at least one row.
             ' Otherwise the empty local list is returned.
@@ -305,7 +305,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetMovimientosTercero", obj)
         Dim data As New List(Of MovimientosTercero)
 
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             data = JsonConvert.DeserializeObject(Of List(Of MovimientosTercero))(resp.ObjetoRes.ToString)
         End If
 
@@ -316,7 +316,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Codigo = codigo}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetTransportador", obj)
         Dim listado As New List(Of Transportador)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             listado = JsonConvert.DeserializeObject(Of List(Of Transportador))(resp.ObjetoRes.ToString)
         End If
 
@@ -328,7 +328,7 @@ Partial Public Class ApiFacturacion
         ' On failure the caller gets this blank Transportador. Its fields hold only default
         ' values.
         Dim transportadorGuardado As New Transportador
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             transportadorGuardado = JsonConvert.DeserializeObject(Of Transportador)(resp.ObjetoRes.ToString)
         End If
 
@@ -339,7 +339,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.CodigoTransportador = codigoTransportador}
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarTransportador", obj)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Transportador eliminado correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -356,7 +356,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Numero = numero, .Oficina = oficina, .SoloVigentes = soloVigentes}
         Dim resp = Api.ApiPOST("/Restaurante/GetRestaurante.asmx/GetMesas", obj)
         Dim listado As New List(Of Mesa)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             listado = JsonConvert.DeserializeObject(Of List(Of Mesa))(resp.ObjetoRes.ToString)
         End If
 
@@ -367,7 +367,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Restaurante/SetRestaurante.asmx/SetMesa", MesaActual)
         ' As with the other save calls, a failed save returns this blank Mesa rather than Nothing.
         Dim mesaGuardada As New Mesa
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mesaGuardada = JsonConvert.DeserializeObject(Of Mesa)(resp.ObjetoRes.ToString)
         End If
 
@@ -382,7 +382,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.OficinaMesa = oficinaMesa, .NumeroMesa = numeroMesa}
         Dim resp = Api.ApiPOST("/Restaurante/SetRestaurante.asmx/EliminarMesa", obj)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Mesa eliminada correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -399,7 +399,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Codigo = codigo, .Oficina = oficina, .SoloVigentes = soloVigentes}
         Dim resp = Api.ApiPOST("/Restaurante/GetRestaurante.asmx/GetMeseros", obj)
         Dim listado As New List(Of Mesero)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             listado = JsonConvert.DeserializeObject(Of List(Of Mesero))(resp.ObjetoRes.ToString)
         End If
 
@@ -410,7 +410,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Restaurante/SetRestaurante.asmx/SetMesero", MeseroActual)
         ' A failed save returns this blank Mesero.
         Dim meseroGuardado As New Mesero
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             meseroGuardado = JsonConvert.DeserializeObject(Of Mesero)(resp.ObjetoRes.ToString)
         End If
 
@@ -421,7 +421,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.CodigoMesero = codigoMesero}
         Dim resp = Api.ApiPOST("/Restaurante/SetRestaurante.asmx/EliminarMesero", obj)
         Dim mensaje As String
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             mensaje = "Mesero eliminado correctamente"
         Else
             mensaje = resp.DetalleTexto
@@ -434,7 +434,7 @@ Partial Public Class ApiFacturacion
         Dim resp = Api.ApiPOST("/Inventario/SetInventario.asmx/SetAforo", aforoActual)
         ' A failed save returns this blank Aforos.
         Dim aforoAlmacenado As New Aforos
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             aforoAlmacenado = JsonConvert.DeserializeObject(Of Aforos)(resp.ObjetoRes.ToString)
         End If
 
@@ -448,7 +448,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Secuencial = Secuencial, .Tercero = Tercero, .Transportadora = Transportadora, .FechaDesde = fechaDesde, .FechaHasta = fechaHasta}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetAforos", obj)
         Dim listado As New List(Of Aforos)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             listado = JsonConvert.DeserializeObject(Of List(Of Aforos))(resp.ObjetoRes.ToString)
         End If
         Return (resp, listado)
@@ -458,7 +458,7 @@ Partial Public Class ApiFacturacion
         Dim obj = New With {.Aforo = Aforo}
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetReporteAforo", obj)
         Dim listado As New List(Of AforoReporte)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             listado = JsonConvert.DeserializeObject(Of List(Of AforoReporte))(resp.ObjetoRes.ToString)
         End If
 
@@ -479,7 +479,7 @@ Partial Public Class ApiFacturacion
         ' The method takes no parameters, so an empty JSON object literal is posted as the body.
         Dim resp = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetProductoInforme", "{}")
         Dim ConsultaProductoInforme As New List(Of ConsultaProductoInforme)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             ConsultaProductoInforme = JsonConvert.DeserializeObject(Of List(Of ConsultaProductoInforme))(resp.ObjetoRes.ToString)
         End If
 
@@ -491,7 +491,7 @@ Partial Public Class ApiFacturacion
         ' which products are listed.
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductosParametrizados", "{}")
         Dim data As New List(Of Producto)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             data = JsonConvert.DeserializeObject(Of List(Of Producto))(resp.ObjetoRes.ToString)
 
         End If
@@ -505,7 +505,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GetProductoDatosWeb(Optional producto As String = Nothing, Optional presentacion As Integer = 0) As (ApiResponse, List(Of ProductoDatosWeb))
         Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductoDatosWeb", New With {.Producto = producto, .Presentacion = presentacion})
         Dim data As New List(Of ProductoDatosWeb)
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             data = JsonConvert.DeserializeObject(Of List(Of ProductoDatosWeb))(resp.ObjetoRes.ToString)
 
         End If
@@ -518,7 +518,7 @@ Partial Public Class ApiFacturacion
         ' A failed save returns this blank ProductoDatosWeb, so callers must read resp to tell
         ' whether it was stored.
         Dim ProductoGuardado As New ProductoDatosWeb
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             ProductoGuardado = JsonConvert.DeserializeObject(Of ProductoDatosWeb)(resp.ObjetoRes.ToString)
         End If
 

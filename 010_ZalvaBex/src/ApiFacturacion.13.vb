@@ -430,9 +430,9 @@ Partial Public Class ApiFacturacion
         Dim objEnvio = New With {.CodigoListaPesentacion = listaPresentacion, .CodigoPresentacion = codigoPresentacion, .CodigoProducto = codigoProducto}
         Dim Api_Resp As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/ActualizarListaPrecioPresentacion", objEnvio)
         Dim mensaje = ""
-        ' Only an Advertencia fills the message. OK and any other result return an empty string,
+        ' Only an ERROR fills the message. OK returns an empty string,
         ' so callers must read Resultado to tell success from error.
-        If Api_Resp.Resultado = ApiEstado.Advertencia Then
+        If Api_Resp.Resultado = ApiEstado.ERROR Then
             mensaje = Api_Resp.DetalleTexto
         End If
         Return (Api_Resp, mensaje)

@@ -170,4 +170,10 @@ Partial Public Class ApiFacturacion
 		Return r
 	End Function
 
+	' Offline sales upload: releases the customer order held by the uploaded sale document.
+	Public Shared Function PedidoLiberarByDocId(idDocumento As Integer) As ApiResponse
+		Dim request = New With {.IdDocumento = idDocumento}
+		Return Api.ApiPOST("/Facturacion/SetFacturacion.asmx/PedidoLiberarByDocId", request, Nothing, False)
+	End Function
+
 End Class

@@ -114,7 +114,7 @@ Partial Public Class ApiFacturacion
             productos = PeldenixOffline.DatabaseSesion.DatabaseActual.TraerListadeTabla(Of Producto)("DatosProducto")
 
             Dim listatBL = PeldenixOffline.DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
-            Dim tBLocal = If(listatBL.Count > 0, listatBL.FirstOrDefault(Function(x) x.id = 1), Nothing)
+            Dim tBLocal = If(listatBL.Count > 0, listatBL.FirstOrDefault(Function(x) x.id = 2), Nothing)
 
             Dim param = New With {.FechaBusca = ""}
             If Not IsNothing(tBLocal) Then
@@ -178,7 +178,7 @@ Partial Public Class ApiFacturacion
 
             'Aplicamos filtros 
             If Not IsNothing(param.Codigo) Then
-                datosDeserial = datosDeserial.Where(Function(p) p.CodProducto.Equals(param.Codigo)).ToList
+                datosDeserial = datosDeserial.Where(Function(p) p.Codigo.Equals(param.Codigo)).ToList
             End If
 
             'Si soloVigente se envia y es true entonces filtramos solo activos
@@ -195,7 +195,7 @@ Partial Public Class ApiFacturacion
 
             ' A Categoria or Marca of 0 means no filter.
             If param.Categoria > 0 Then
-                datosDeserial = datosDeserial.Where(Function(p) p.TipoCategoria = param.Categoria).ToList
+                datosDeserial = datosDeserial.Where(Function(p) p.Categoria = param.Categoria).ToList
             End If
 
             If param.Marca > 0 Then
@@ -206,13 +206,13 @@ Partial Public Class ApiFacturacion
             ' is True. A False or Nothing value never filters, and Nothing here makes the
             ' condition False.
             If If(param.Nivel > 0, param.EsIndividualizado, False) Then
-                datosDeserial = datosDeserial.Where(Function(p) p.EsIndividualizado = param.EsIndividualizado).ToList
+                datosDeserial = datosDeserial.Where(Function(p) p.Individualizado = param.EsIndividualizado).ToList
             End If
 
 
             ' ManejaSerial filters only when True. Nothing or False leaves the list as is.
             If param.ManejaSerial Then
-                datosDeserial = datosDeserial.Where(Function(p) p.ManejaSerial = param.ManejaSerial).ToList
+                datosDeserial = datosDeserial.Where(Function(p) p.ManejaSerie = param.ManejaSerial).ToList
             End If
         Else
             'Revisamos si se debe traer uno solo producto
@@ -430,11 +430,11 @@ Partial Public Class ApiFacturacion
             ' Codigo is a string compared as a number here. A non-numeric code throws into the
             ' Catch, which returns the list as filtered up to that point.
             If param.Codigo > 0 Then
-                datosDeserial = datosDeserial.Where(Function(p) p.Secuencial = param.Codigo).ToList
+                datosDeserial = datosDeserial.Where(Function(p) p.CodigoPresentacion = param.Codigo).ToList
             End If
 
             If Not String.IsNullOrWhiteSpace(param.CodProducto) Then
-                datosDeserial = datosDeserial.Where(Function(p) p.CodigoProducto = param.CodProducto).ToList
+                datosDeserial = datosDeserial.Where(Function(p) p.Producto = param.CodProducto).ToList
             End If
         Catch ex As Exception
             ' The caller still gets respuesta and the list built so far. The error is logged under

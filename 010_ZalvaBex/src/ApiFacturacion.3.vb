@@ -114,16 +114,16 @@ Partial Public Class ApiFacturacion
             ' Zero or blank arguments mean no filter. Set arguments combine with AND. For example,
             ' PerfilImpuesto 3 and Clase "V" keep only rows matching both.
             If parametro.Secuencial > 0 Then
-                listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.Codigo = parametro.Secuencial).ToList
+                listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.Secuencia = parametro.Secuencial).ToList
             End If
             If parametro.PerfilImpuesto > 0 Then
                 listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.PerfilImpuesto = parametro.PerfilImpuesto).ToList
             End If
             If Not String.IsNullOrWhiteSpace(parametro.Clase) Then
-                listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.IndicadorClase = parametro.Clase).ToList
+                listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.Clase = parametro.Clase).ToList
             End If
             If parametro.CodigoImpuesto > 0 Then
-                listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.Impuesto = parametro.CodigoImpuesto).ToList
+                listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.CodigoTipoImpuesto = parametro.CodigoImpuesto).ToList
             End If
             If Not String.IsNullOrWhiteSpace(parametro.TipoProducto) Then
                 listaPerfilImpConfigBusca = listaPerfilImpConfigBusca.Where(Function(x) x.TipoProducto = parametro.TipoProducto).ToList
@@ -352,9 +352,10 @@ Partial Public Class ApiFacturacion
                     listalisp = listalisp.Where(Function(l) l.Estado = "0").ToList
                 End If
             End If
-            ' Zero means every office.
+            ' Zero means every office; otherwise the office must be listed in the comma-separated
+            ' OficinasAsignadas.
             If parametro.OfiAsignada > 0 Then
-                listalisp = listalisp.Where(Function(l) l.OfiAsignada = parametro.OfiAsignada).ToList
+                listalisp = listalisp.Where(Function(l) ("," & l.OficinasAsignadas & ",").Contains("," & parametro.OfiAsignada & ",")).ToList
             End If
             If parametro.TipoLista.HasValue Then
                 If parametro.TipoLista Then

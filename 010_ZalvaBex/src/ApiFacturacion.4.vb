@@ -122,7 +122,7 @@ Partial Public Class ApiFacturacion
             End If
             ' Secuencial 0 or less means no filter.
             If consulta.Secuencial > 0 Then
-                listaPerfiles = listaPerfiles.Where(Function(s) s.Secuencial = consulta.Secuencial).ToList()
+                listaPerfiles = listaPerfiles.Where(Function(s) s.Codigo = consulta.Secuencial).ToList()
             End If
             If consulta.TraerPerfilConConfig Then
                 ' Profiles with TipoProducto "G" are kept only if they have at least one

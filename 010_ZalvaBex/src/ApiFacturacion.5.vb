@@ -180,7 +180,7 @@ Partial Public Class ApiFacturacion
 
 			' A null SoloVentas or SoloCompras skips that check. When both are set, a concept must
 			' match both values.
-			oLista = oLista.Where(Function(c) (Not oCuerpo.SoloVentas.HasValue OrElse c.SoloVenta = oCuerpo.SoloVentas.Value) AndAlso (Not oCuerpo.SoloCompras.HasValue OrElse c.SoloCompra = oCuerpo.SoloCompras.Value)).ToList
+			oLista = oLista.Where(Function(c) (Not oCuerpo.SoloVentas.HasValue OrElse c.Ventas = oCuerpo.SoloVentas.Value) AndAlso (Not oCuerpo.SoloCompras.HasValue OrElse c.Compras = oCuerpo.SoloCompras.Value)).ToList
 		Catch ex As Exception
 
 		End Try

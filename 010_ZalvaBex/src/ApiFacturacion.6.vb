@@ -11,7 +11,7 @@ Partial Public Class ApiFacturacion
 
     ''' <summary>
     ''' Every method here posts to one web method and returns the raw ApiResponse with the parsed
-    ''' payload. The payload is parsed only when Resultado is Exitoso, so callers must check
+    ''' payload. The payload is parsed only when Resultado is OK, so callers must check
     ''' respuesta before trusting the second item.
     ''' </summary>
     Public Shared Function GetInformeVentas(fechaDesde As Date, fechaHasta As Date, Optional oficina As Integer = 0, Optional centrocosto As Integer = 0, Optional vendedor As String = Nothing) As (respuesta As ApiResponse, listado As List(Of InformeDiarioVentas))
@@ -20,7 +20,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetInformeVentas", Parametros, Nothing, False)
 
         Dim ListaResultados As New List(Of InformeDiarioVentas)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' If the call succeeds but ObjetoRes is Nothing, listado comes back as Nothing rather
             ' than empty. On failure it stays an empty list, so callers must handle both cases.
             If Not IsNothing(Res.ObjetoRes) Then
@@ -37,7 +37,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/SetListaPrecios", ListaPrecioActual, Nothing, False)
 
         Dim BodResultado As New ListaPrecios
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' On success ObjetoRes must hold JSON, because ToString is called without a check and
             ' a Nothing value throws here. On failure the caller gets a new, empty ListaPrecios.
             BodResultado = JsonConvert.DeserializeObject(Of ListaPrecios)(Res.ObjetoRes.ToString())
@@ -51,7 +51,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarListaPrecios", param, Nothing, False)
 
         Dim vrMsj As String
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             vrMsj = "Lista de Precios eliminada correctamente"
         Else
             ' Only the success message is fixed here. The failure text is whatever DetalleTexto
@@ -67,7 +67,7 @@ Partial Public Class ApiFacturacion
 
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetPreciosPresentacionCalculados", param, Nothing, False)
         Dim Precios As New List(Of PrecioCalculado)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' Like the save methods, this assumes ObjetoRes is set whenever the call succeeds.
             Precios = JsonConvert.DeserializeObject(Of List(Of PrecioCalculado))(Res.ObjetoRes.ToString)
         End If
@@ -81,7 +81,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetPreciosPresentacionCalculados", listaPreciosPresentacionActual, Nothing, False)
 
         Dim PresResultado As New PrecioCalculado
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             PresResultado = JsonConvert.DeserializeObject(Of PrecioCalculado)(Res.ObjetoRes.ToString())
         End If
 
@@ -94,7 +94,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetPreciosFijosProductosPorListaPrecio", param, Nothing, False)
 
         Dim Listado As New List(Of PreciosFijosProductos)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             If Not IsNothing(Res.ObjetoRes) Then
                 Listado = JsonConvert.DeserializeObject(Of List(Of PreciosFijosProductos))(Res.ObjetoRes.ToString())
             Else
@@ -125,9 +125,9 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/ImportarListaPreciosPorProducto", param, Nothing, False)
         Api.TimeoutSegundos = Nothing
         Dim _listado As New List(Of PreciosFijosProductos)
-        ' Only an Advertencia result is parsed. On Exitoso, or any other result, the returned list
+        ' Only an ERROR result is parsed. On OK the returned list
         ' is empty.
-        If Res.Resultado = ApiEstado.Advertencia Then
+        If Res.Resultado = ApiEstado.ERROR Then
             If Not IsNothing(Res.ObjetoRes) Then
                 _listado = JsonConvert.DeserializeObject(Of List(Of PreciosFijosProductos))(Res.ObjetoRes.ToString())
             End If
@@ -148,7 +148,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetMovimientosVentas", Parametros, Nothing, True)
 
         Dim ListaResultados As New List(Of MovimientosVentas)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ListaResultados = JsonConvert.DeserializeObject(Of List(Of MovimientosVentas))(Res.ObjetoRes.ToString())
         End If
         Return (Res, ListaResultados)
@@ -159,7 +159,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetResumenFormaPago", Parametros, Nothing, False)
 
         Dim ListaResultados As New List(Of ResumenFormaPagoAgrupada)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' Unlike GetInformeVentas, a successful call with a Nothing ObjetoRes keeps the empty
             ' list here instead of returning Nothing.
             If Not IsNothing(Res.ObjetoRes) Then
@@ -173,7 +173,7 @@ Partial Public Class ApiFacturacion
         Dim Parametros = New With {.FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .TipoDocumento = tipoDoc, .Oficina = oficina, .CentroCosto = centroCosto, .Vendedor = CadenaVendedores}
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetResumenVentasPorPC", Parametros, Nothing, False)
         Dim ListaResultados As New List(Of ResumenVentasPorPC)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' A successful call with no payload returns Nothing for listado, not an empty list.
             If Not IsNothing(Res.ObjetoRes) Then
                 ListaResultados = JsonConvert.DeserializeObject(Of List(Of ResumenVentasPorPC))(Res.ObjetoRes.ToString())
@@ -189,7 +189,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetResumenDiarioVentas", Parametros, Nothing, False)
 
         Dim ListaResultados As New List(Of ResumenDiarioVentas)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' A Nothing ObjetoRes on success leaves the empty list in place.
             If Not IsNothing(Res.ObjetoRes) Then
                 ListaResultados = JsonConvert.DeserializeObject(Of List(Of ResumenDiarioVentas))(Res.ObjetoRes.ToString())
@@ -203,7 +203,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetConsecutivosDocumentoPorTipo", Parametros, Nothing, False)
 
         Dim ListaResultados As New List(Of ConsecutivoDocumentoPorTipo)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             If Not IsNothing(Res.ObjetoRes) Then
                 ' As in GetResumenVentasPorPC, success without a payload yields Nothing.
                 ListaResultados = JsonConvert.DeserializeObject(Of List(Of ConsecutivoDocumentoPorTipo))(Res.ObjetoRes.ToString())
@@ -218,7 +218,7 @@ Partial Public Class ApiFacturacion
         Dim Param As String = "{}"
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetMaquinasFacturadorasPorEmpresa", Param, Nothing, False)
         Dim ListaMaquinas As New List(Of MaquinasFacturadoras)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
 
             ' A successful call with no payload returns Nothing for ListaMaquinasFact.
             If Not IsNothing(Res.ObjetoRes) Then
@@ -236,7 +236,7 @@ Partial Public Class ApiFacturacion
         ' This starts as Nothing, so a failed call or an empty payload returns Nothing rather than
         ' an empty document.
         Dim MovDoc As DocumentoInventarioConsulta = Nothing
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             If Not IsNothing(Res.ObjetoRes) Then
                 MovDoc = JsonConvert.DeserializeObject(Of DocumentoInventarioConsulta)(Res.ObjetoRes.ToString())
 
@@ -249,7 +249,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarPresentacion", param, Nothing, False)
 
         Dim vrMsj As String
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             vrMsj = "Presentacion eliminada correctamente"
         Else
             vrMsj = Res.DetalleTexto
@@ -263,7 +263,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarProductoConfiguracionIND", param, Nothing, False)
 
         Dim vrMsj As String
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             vrMsj = "Configuración del Producto Individualizado, eliminado correctamente"
         Else
             vrMsj = Res.DetalleTexto
@@ -276,7 +276,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarProductoCampoIND", param, Nothing, False)
 
         Dim vrMsj As String
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             vrMsj = "Campo del Producto Individualizado, eliminado correctamente"
         Else
             vrMsj = Res.DetalleTexto
@@ -290,7 +290,7 @@ Partial Public Class ApiFacturacion
         ' On failure or an empty payload the caller gets a new default FacturaElectronica. Only
         ' respuesta tells it apart from a real configuration.
         Dim ConfigFactura As New FacturaElectronica
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             If Not IsNothing(Res.ObjetoRes) Then
                 ConfigFactura = JsonConvert.DeserializeObject(Of FacturaElectronica)(Res.ObjetoRes.ToString())
             End If
@@ -301,7 +301,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarConfiguracionFacturaElectronica(ConfiguracionFactura As FacturaElectronica) As (respuesta As ApiResponse, ConfiguracionActual As FacturaElectronica)
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetConfiguracionFacturaElectronica", ConfiguracionFactura, Nothing, False)
         Dim ConfiguracionActualEmpresa As New FacturaElectronica
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' The service answers with a list, and only the first item is kept. An empty list
             ' yields Nothing.
             ConfiguracionActualEmpresa = JsonConvert.DeserializeObject(Of List(Of FacturaElectronica))(Res.ObjetoRes.ToString).FirstOrDefault
@@ -321,7 +321,7 @@ Partial Public Class ApiFacturacion
             Dim params As Object = "{}"
             Dim res As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/GetAuditoriaConfiguracionFacturaElectronica", params, Nothing, False)
 
-            If res.Resultado = ApiEstado.Exitoso Then
+            If res.Resultado = ApiEstado.OK Then
                 Dim htmlResult As String = res.ObjetoRes.ToString
                 ' ObjetoRes is replaced by its string form, so the returned response and html hold
                 ' the same text.
@@ -343,7 +343,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function EnviarFacturaElectronica(secuencial As Integer, usuarioLogin As String, Optional tipoDoc As String = Nothing) As ApiResponse
         ' This call asks the service not to upload attachments. SubirAdjuntosFacturaElectronica
         ' posts them separately for the same secuencial.
-        Dim Param = New With {.SecuencialDocumento = secuencial, .TipoDocumento = tipoDoc, .SubirAdjuntos = False, .InformacionCaja = Helpers.ObtieneInformacionCajaJson(usuarioLogin)}
+        Dim Param = New With {.SecuencialDocumento = secuencial, .TipoDocumento = tipoDoc, .SubirAdjuntos = False, .InformacionCaja = HelpersFacturacion.ObtieneInformacionCajaJson(usuarioLogin)}
         ' This is the same shared-timeout override as the price save, here 10000. The reset two
         ' lines below must follow the post so later calls don't keep it.
         Api.TimeoutSegundos = 10000
@@ -374,7 +374,7 @@ Partial Public Class ApiFacturacion
         ' A failed save returns a new, empty Bodegas, so callers must check respuesta rather than
         ' the object.
         Dim BodResultado As New Bodegas
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' This assumes ObjetoRes is set on success; a Nothing value throws at ToString.
             BodResultado = JsonConvert.DeserializeObject(Of Bodegas)(Res.ObjetoRes.ToString())
         End If
@@ -387,7 +387,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarBodega", param, Nothing, False)
 
         Dim vrMsj As String
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             vrMsj = "Bodega eliminada correctamente"
         Else
             vrMsj = Res.DetalleTexto
@@ -401,7 +401,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetBodegaUbicacion", param, Nothing, False)
 
         Dim ListaResultados As New List(Of BodegaUbicacion)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' Here a Nothing ObjetoRes on success throws instead of yielding Nothing, unlike the
             ' report queries above.
             ListaResultados = JsonConvert.DeserializeObject(Of List(Of BodegaUbicacion))(Res.ObjetoRes.ToString())
@@ -414,7 +414,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetBodegaUbicacionEspecifica", param, Nothing, False)
 
         Dim ListaResultados As New List(Of BodegaUbicacionEspecifica)
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             ' This has the same success-without-payload behavior as GetBodegaUbicaciones.
             ListaResultados = JsonConvert.DeserializeObject(Of List(Of BodegaUbicacionEspecifica))(Res.ObjetoRes.ToString())
         End If
@@ -427,7 +427,7 @@ Partial Public Class ApiFacturacion
 
         ' A failure returns an empty BodegaUbicacion, not Nothing.
         Dim BodUbiResultado As New BodegaUbicacion
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             BodUbiResultado = JsonConvert.DeserializeObject(Of BodegaUbicacion)(Res.ObjetoRes.ToString())
         End If
 
@@ -440,7 +440,7 @@ Partial Public Class ApiFacturacion
 
         ' A failure returns an empty BodegaUbicacionEspecifica, not Nothing.
         Dim BodUbicaEspeResultado As New BodegaUbicacionEspecifica
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             BodUbicaEspeResultado = JsonConvert.DeserializeObject(Of BodegaUbicacionEspecifica)(Res.ObjetoRes.ToString())
         End If
 
@@ -452,7 +452,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarBodegaUbicaciones", param, Nothing, False)
 
         Dim vrMsj As String
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             vrMsj = "Ubicación eliminada correctamente"
         Else
             vrMsj = Res.DetalleTexto
@@ -468,7 +468,7 @@ Partial Public Class ApiFacturacion
         Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarBodegaUbicacionesEspecificas", param, Nothing, False)
 
         Dim vrMsj As String
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             vrMsj = "Ubicación Específica eliminada correctamente"
         Else
             vrMsj = Res.DetalleTexto
@@ -483,7 +483,7 @@ Partial Public Class ApiFacturacion
 
         ' A failure returns an empty ZonaVentas, so check respuesta before using it.
         Dim BodResultado As New ZonaVentas
-        If Res.Resultado = ApiEstado.Exitoso Then
+        If Res.Resultado = ApiEstado.OK Then
             BodResultado = JsonConvert.DeserializeObject(Of ZonaVentas)(Res.ObjetoRes.ToString())
         End If
 

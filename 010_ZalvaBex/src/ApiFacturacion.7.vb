@@ -425,8 +425,8 @@ Partial Public Class ApiFacturacion
             End If
 
             If Not String.IsNullOrWhiteSpace(objEnviar.Producto) Then
-                ' Producto is compared with Codigo by exact, case-sensitive equality.
-                res = res.Where(Function(fa) fa.Codigo = objEnviar.Producto).ToList()
+                ' Producto is compared with the serial's Producto by exact, case-sensitive equality.
+                res = res.Where(Function(fa) fa.Producto = objEnviar.Producto).ToList()
             End If
 
             If Not String.IsNullOrWhiteSpace(objEnviar.Estado) Then

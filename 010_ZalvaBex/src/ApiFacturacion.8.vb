@@ -23,7 +23,7 @@ Partial Public Class ApiFacturacion
             Dim dataseriales As List(Of Seriales) = New List(Of Seriales)
             Dim datasince As New DatosSincroniza
             Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetSerialesFecha", request)
-            If res.Resultado = ApiEstado.Exitoso Then
+            If res.Resultado = ApiEstado.OK Then
                 ' This payload is nested: ObjetoRes is Base64 text of compressed bytes. After
                 ' decompression it is JSON for DatosSincroniza, whose DatosJson field is itself a
                 ' JSON string holding the rows.
@@ -56,13 +56,13 @@ Partial Public Class ApiFacturacion
 
     ''' <summary>
     ''' Like the other queries here, this returns the raw response with the list so callers can tell
-    ''' a failed call (Resultado not Exitoso, empty list) from an empty result.
+    ''' a failed call (Resultado not OK, empty list) from an empty result.
     ''' </summary>
     Public Shared Function GetProductoBodegaLote(Optional Lote As String = Nothing, Optional Producto As String = Nothing) As (res As ApiResponse, listprods As List(Of ProductoBodegaLote))
         Dim preq = New With {.Lote = Lote, .Producto = Producto}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductoBodegaLote", preq)
         Dim lst As New List(Of ProductoBodegaLote)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of ProductoBodegaLote))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -81,7 +81,7 @@ Partial Public Class ApiFacturacion
         Dim preq = New With {.ProductoDesde = ProductoD, .ProductoHasta = ProductoH, .ConsultaPorTalla = ConsultaPorTalla, .ConsultaPorLote = ConsultaPorLote, .BodegaDesde = BodegaDesde, .BodegaHasta = Bodegahasta, .Dia = Dia, .Mes = Mes, .Oficina = Oficina, .Nivel = Nivel, .Categoria = Categoria, .ExcluirProductosenCero = ExcluirProductosEnCero, .Uso = Uso, .Marca = Marca, .EstadoProducto = EstadoProducto, .ProveedorProd = ProveedorProd, .Talla = talla, .JsonCategorias = JsonCategorias, .TraeNumeroMovimiento = TraeNumeroMovimientos}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetSaldosProductos", preq)
         Dim listasaldos As New List(Of InformeSaldoProductos)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             listasaldos = JsonConvert.DeserializeObject(Of List(Of InformeSaldoProductos))(res.ObjetoRes.ToString())
         End If
         Return (res, listasaldos)
@@ -92,7 +92,7 @@ Partial Public Class ApiFacturacion
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/ProductoTieneMovimientos", req)
         Dim TieneMovimientos As Boolean = False
         ' Without this guard, ToString on a null ObjetoRes would throw.
-        If res.Resultado = ApiEstado.Exitoso AndAlso Not IsNothing(res.ObjetoRes) Then
+        If res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
             ' A value that does not parse as a Boolean leaves TieneMovimientos False. A failed
             ' call also gives False, so callers must check res before treating False as "no
             ' movements".
@@ -105,7 +105,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Producto = producto, .agruparTallas = agruparTallas}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductoTalla", req)
         Dim lst As New List(Of ProductoTalla)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of ProductoTalla))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -116,7 +116,7 @@ Partial Public Class ApiFacturacion
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/EliminarProductoTalla", req)
         Dim mensaje As String
         ' The success text is fixed on the client. Only failures carry the server's detail text.
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Talla eliminada correctamente"
         Else
             mensaje = res.DetalleTexto()
@@ -135,7 +135,7 @@ Partial Public Class ApiFacturacion
                             .CategoriaDesde = categoriaDesde, .CategoriaHasta = categoriaHasta, .Aplicacion = Aplicacion, .Marca = Marca, .FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .IncluirMovimientos = incluirMovimientos, .EsConsultaMovimientoTallas = EsConsultaMovimientoTallas, .Talla = talla, .EsConsultaMovimientoLotes = EsConsultaMovimientoLotes, .Lote = lote, .mostrarDetallesMov = mostrarDetallesMov}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetBalanceInventario", req, , True)
         Dim lst As New List(Of BalanceInventario)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of BalanceInventario))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -155,7 +155,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Secuencial = secuencial, .TipoComprobante = tipoComp, .IdComprobante = idComp, .NumeroComprobante = numComp, .FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .FechaSistema = fechaSistema}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetTransaccionesDocumento", req)
         Dim trans As New List(Of DocumentoInventarioTran)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             trans = JsonConvert.DeserializeObject(Of List(Of DocumentoInventarioTran))(res.ObjetoRes.ToString())
         End If
         Return (res, trans)
@@ -190,7 +190,7 @@ Partial Public Class ApiFacturacion
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetDocumentosPorAprobar", req)
         Dim docs As New List(Of DocumentoInventarioConsulta)
         If Not IsNothing(res) Then
-            If res.Resultado = ApiEstado.Exitoso AndAlso Not IsNothing(res.ObjetoRes) Then
+            If res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
                 Dim json As String = res.ObjetoRes.ToString()
                 If Not String.IsNullOrWhiteSpace(json) Then
                     docs = JsonConvert.DeserializeObject(Of List(Of DocumentoInventarioConsulta))(json)
@@ -248,7 +248,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Codigo = codigo}
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetSuscripcionesLiquidaciones", req)
         Dim lst As New List(Of SuscripcionLiquidacion)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of SuscripcionLiquidacion))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -258,7 +258,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Codigo = codigo, .Liquidacion = liquidacion}
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetSuscripcionesPeriodos", req)
         Dim lst As New List(Of SuscripcionPeriodo)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of SuscripcionPeriodo))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -270,7 +270,7 @@ Partial Public Class ApiFacturacion
         Dim preq = New With {.TipoDocumento = tipoDocumento, .FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .FechaHabilitacion = fechaHabilitacion}
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetDocumentosElectronicos", preq)
         Dim listvalores As New List(Of ConsultaDocumentoElectronico)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             listvalores = JsonConvert.DeserializeObject(Of List(Of ConsultaDocumentoElectronico))(res.ObjetoRes.ToString())
         End If
         Return (res, listvalores)
@@ -280,7 +280,7 @@ Partial Public Class ApiFacturacion
         Dim preq = New With {.Codigo = codigo}
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetErrorDocumento", preq)
         Dim lst As New List(Of DocumentoInventarioError)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of DocumentoInventarioError))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -290,7 +290,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .TipoMovimiento = tipoMovimiento, .Estado = estado, .Producto = producto}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetEntradaSalidaProductoIND", req)
         Dim lst As New List(Of ProductoIndividualEntradaSalida)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of ProductoIndividualEntradaSalida))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -304,7 +304,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Secuencial = secuencial, .CodigoInd = codigoInd, .Producto = producto, .Bodega = bodega, .Oficina = oficina, .Estado = estado, .TraerSubobjetos = traerSubObjetos, .Configuracion = configuracion}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductosIndividualizados", req)
         Dim lst As New List(Of ProductoIndividualizado)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of ProductoIndividualizado))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -318,7 +318,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Oficina = Oficina, .FechaDesde = FechaDesde, .FechaHasta = FechaHasta, .Tercero = Tercero, .Vendedor = Vendedor, .OptProducto = OptProducto, .OptDerivado = OptDerivado, .PorProducto = PorProducto, .PorFactura = PorFactura, .PorCategoria = PorCategoria, .IncluirDevVentas = IncluirDevVentas}
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetInformeRentabilidad", req)
         Dim lst As New List(Of InformeRentabilidad)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of InformeRentabilidad))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -329,7 +329,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Tercero = tercero, .CobrarOPagar = CobrarOPagar, .Establecimiento = Establecimiento}
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidarFacturasVencidasTercero", req)
         Dim lst As New List(Of ValidarFacturasVencidas)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of ValidarFacturasVencidas))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -345,7 +345,7 @@ Partial Public Class ApiFacturacion
         Dim lst As New List(Of BusquedaProductosOficina)
         ' Unlike most queries here, this one also checks for a null ObjetoRes, so a successful
         ' response with no payload gives an empty list.
-        If res.Resultado = ApiEstado.Exitoso AndAlso Not IsNothing(res.ObjetoRes) Then
+        If res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
             lst = JsonConvert.DeserializeObject(Of List(Of BusquedaProductosOficina))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)
@@ -355,7 +355,7 @@ Partial Public Class ApiFacturacion
         Dim req = New With {.Producto = producto}
         Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/ConsultaProductosExistenciaBodega", req)
         Dim lst As New List(Of ProductosExistenciaBodega)
-        If res.Resultado = ApiEstado.Exitoso Then
+        If res.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of ProductosExistenciaBodega))(res.ObjetoRes.ToString())
         End If
         Return (res, lst)

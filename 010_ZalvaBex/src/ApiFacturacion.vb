@@ -37,7 +37,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function GuardarDocumento(documento As RequestDocumentoInventario) As (ApiResponse, DocumentoInventario)
         ' The caller's document is stamped with the machine info before posting, so it travels
         ' with the request.
-        documento.Documento.MaquinaFacturadora = Helpers.ObtenerInformacionPC()
+        documento.Documento.MaquinaFacturadora = HelpersFacturacion.ObtenerInformacionPC()
         Dim res = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetDocumentoInventario", documento, Nothing, False)
         Dim objDocumento = New DocumentoInventario
         ' Without an OK result and a body, an empty DocumentoInventario is returned instead of
@@ -96,7 +96,7 @@ Partial Public Class ApiFacturacion
             End If
 
             If req.NumIdentificacion > 0 Then
-                datos = datos.Where(Function(c) c.NumIdentificacion = req.NumIdentificacion).ToList
+                datos = datos.Where(Function(c) c.Identificacion = req.NumIdentificacion).ToList
             End If
             If req.VendedorDesde > 0 And req.VendedorHasta Then
                 datos = datos.Where(Function(c) c.CodVendedor >= req.VendedorDesde And c.CodVendedor <= req.VendedorHasta).ToList
@@ -185,7 +185,7 @@ Partial Public Class ApiFacturacion
                 End If
             End If
             If req.CodigoIva > 0 Then
-                datos = datos.Where(Function(c) c.CodigoIva = req.CodigoIva).ToList
+                datos = datos.Where(Function(c) c.CodIva = req.CodigoIva).ToList
             End If
             If Not IsNothing(req.ClaseImp) Then
                 datos = datos.Where(Function(c) c.ClaseImp = ClaseImp).ToList
@@ -298,9 +298,10 @@ Partial Public Class ApiFacturacion
                 End If
             End If
 
-            ' A default of 0 means any office.
+            ' A default of 0 means any office; otherwise the office must be listed in the comma-separated
+            ' OficinasAsignadas.
             If req.Oficina > 0 Then
-                datos = datos.Where(Function(c) c.Oficina = req.Oficina).ToList
+                datos = datos.Where(Function(c) ("," & c.OficinasAsignadas & ",").Contains("," & req.Oficina & ",")).ToList
             End If
 
         Catch ex As Exception

@@ -13,6 +13,11 @@ Public Class DocumentoInventarioConsulta
     Inherits DocumentoInventario
 
     ''' <summary>
+    ''' Veces que se ha impreso el documento
+    ''' </summary>
+    Public Property NumeroImpresiones As Integer
+
+    ''' <summary>
     ''' Nombre del cliente
     ''' </summary>
     ''' <returns></returns>

@@ -4,7 +4,8 @@ Imports ESCommon.Rtf
 Imports Newtonsoft.Json
 Imports VelraRo
 Imports BelneLio
-Public Module Helpers
+' Not named Helpers: AlbeNor has a Helpers module too, and screens import both namespaces.
+Public Module HelpersFacturacion
 
     ''' <summary>
     ''' Prices one document line in place. It fills PreciosConfig and the quantity, discount, tax

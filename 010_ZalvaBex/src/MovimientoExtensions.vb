@@ -388,7 +388,7 @@ Public Module MovimientoExtensions
             'Actualizar Config Precios
             Dim ProductoObj = ApiFacturacion.ListaProductos.FirstOrDefault(Function(x) x.Codigo = MovimientoActual.Producto)
             ' Replaces any PreciosConfig the line already carried before the calculation reads it.
-            MovimientoActual.PreciosConfig = Helpers.PrecioProductoOffline(ProductoObj.Codigo, MovimientoActual.CodigoPresentacion, ParametrosInventario, MovimientoActual.Bodega)
+            MovimientoActual.PreciosConfig = HelpersFacturacion.PrecioProductoOffline(ProductoObj.Codigo, MovimientoActual.CodigoPresentacion, ParametrosInventario, MovimientoActual.Bodega)
             Dim precioConfig = MovimientoActual.PreciosConfig
 
             'Calcular Precio
@@ -403,7 +403,7 @@ Public Module MovimientoExtensions
             Dim ObjPresentacion = ApiFacturacion.ListaPresentaciones.FirstOrDefault(Function(x) x.CodigoPresentacion = MovimientoActual.CodigoPresentacion And x.Producto = MovimientoActual.Producto)
             Dim ObjBodega = ApiFacturacion.ListaBodegas.FirstOrDefault(Function(x) x.Codigo = MovimientoActual.Bodega)
             Dim ObjCentroCosto = ApiContabilidad.ListaCentrosCosto.FirstOrDefault(Function(x) x.Codigo = MovimientoActual.CC)
-            Dim ImpuestoCondicionado As Boolean = MovimientoActual.ImpuestoCondicionado
+            Dim ImpuestoCondicionado As ImpuestoCondicionado = MovimientoActual.ImpuestoCondicionado
             Dim NumItem As Integer = MovimientoActual.Item
             Dim DetalleItem As String = MovimientoActual.Detalle
 

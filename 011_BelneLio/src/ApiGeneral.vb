@@ -151,9 +151,9 @@ Public Class ApiGeneral
         ' oficinas" row. In that case the server fallback below is never reached, even if no real
         ' office matches.
         If respLocal.Item2 IsNot Nothing AndAlso respLocal.Item2.Count > 0 Then
-            ' Answers from the cache report Resultado_OK, with a detail text saying they came from
+            ' Answers from the cache report OK, with a detail text saying they came from
             ' the local cache.
-            Dim resp2 = New ApiResponse With {.Estado = ApiEstado.Resultado_OK, .Detalle = New List(Of String) From {"Respuesta local desde cache."}, .ObjetoRes = respLocal.Item2}
+            Dim resp2 = New ApiResponse With {.Estado = ApiEstado.OK, .Detalle = New List(Of String) From {"Respuesta local desde cache."}, .ObjetoRes = respLocal.Item2}
             Return (resp2, respLocal.Item2)
         End If
         ' This is the fallback when the cache has no match. The server gets the same filter. Its
@@ -161,7 +161,7 @@ Public Class ApiGeneral
         ' in the cache.
         resp = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetOficinas", oficinaBusca)
         Dim lstOficinas As New List(Of Oficina)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstOficinas = JsonConvert.DeserializeObject(Of List(Of Oficina))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstOficinas)
@@ -183,7 +183,7 @@ Public Class ApiGeneral
         Try
             lstoficinasbase = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of Oficina)("DatosOficina")
             Dim Tablas As IList(Of BdLocalTablas) = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
-            BdTablaFecha = If(Tablas.Count() > 0, Tablas.Where(Function(x) x.id = 4).FirstOrDefault, Nothing)
+            BdTablaFecha = If(Tablas.Count() > 0, Tablas.Where(Function(x) x.id = 27).FirstOrDefault, Nothing)
             If Not IsNothing(BdTablaFecha) Then
                 ' The last stamp is sent as text with the day before the month and a 24-hour
                 ' clock. Format takes the separators for "/" and ":" from the current culture.
@@ -194,7 +194,7 @@ Public Class ApiGeneral
             ' still reach the cache.
             Try
                 resp = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetOficinasFecha", FechaUltima)
-                If resp.Resultado = ApiEstado.Resultado_OK Then
+                If resp.Resultado = ApiEstado.OK Then
                     ' The sync payload is nested. ObjetoRes is Base64 text of a compressed string,
                     ' and that string is the JSON of a DatosSincroniza. Its DatosJson holds the
                     ' changed rows as JSON and its FechaActualiza holds the server's stamp. All
@@ -210,7 +210,7 @@ Public Class ApiGeneral
             ' table as it was.
             If lstoficinas.Count > 0 Then
                 DatabaseSesion.DatabaseActual.GuardarLista_InsertaOactualiza(Of Oficina)(lstoficinas, "DatosOficina")
-                BdTablaFecha = New BdLocalTablas With {.id = 27, .FechaUltIntentoSincronizacion = DatSincronizaDB.FechaActualiza, .NombreTabla = "DatosOficina"}
+                BdTablaFecha = New BdLocalTablas With {.id = 27, .FechaUltSincronizacion = DatSincronizaDB.FechaActualiza, .NombreTabla = "DatosOficina"}
             End If
             ' The table is read again after the upsert so the cache gets the merged table, not
             ' only the downloaded rows.
@@ -310,7 +310,7 @@ Public Class ApiGeneral
             Dim Listado As List(Of Catalogo) = New List(Of Catalogo)
             Dim DatSincronizaDB As DatosSincroniza = New DatosSincroniza
             Dim APIRespond As ApiResponse = Api.ApiPOST("/General/GetGeneral.asmx/GetCatalogoFecha", FechaUltima)
-            If APIRespond.Resultado = ApiEstado.Resultado_OK Then
+            If APIRespond.Resultado = ApiEstado.OK Then
                 DatSincronizaDB = JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(APIRespond.ObjetoRes.ToString)))
                 Listado = JsonConvert.DeserializeObject(Of List(Of Catalogo))(DatSincronizaDB.DatosJson)
             End If
@@ -403,7 +403,7 @@ Public Class ApiGeneral
                 FechaUltima.FechaBusca = Format(BdTablaFecha.FechaUltSincronizacion, "dd/MM/yyyy HH:mm:ss")
             End If
             APIResp = Api.ApiPOST("/General/GetGeneral.asmx/GetTercerosFecha", FechaUltima)
-            If APIResp.Resultado = ApiEstado.Resultado_OK Then
+            If APIResp.Resultado = ApiEstado.OK Then
                 ' Each level is checked for Nothing. An OK answer without a payload, or without
                 ' DatosJson, leaves Listado empty instead of throwing.
                 If Not IsNothing(APIResp.ObjetoRes) Then
@@ -456,7 +456,7 @@ Public Class ApiGeneral
             End If
         Else
             resp = Api.ApiPOST("/General/GetGeneral.asmx/GetTercero", firmaBusca)
-            If resp.Resultado = ApiEstado.Resultado_OK Then
+            If resp.Resultado = ApiEstado.OK Then
                 lstTerceros = JsonConvert.DeserializeObject(Of List(Of Cliente))(resp.ObjetoRes.ToString)
             End If
         End If
@@ -472,7 +472,7 @@ Public Class ApiGeneral
         Dim resp = New ApiResponse
         Dim lstTerceros As New List(Of ClientesEstabConsulta)
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetTercerosConEstablecimiento", "{}")
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstTerceros = JsonConvert.DeserializeObject(Of List(Of ClientesEstabConsulta))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstTerceros)
@@ -495,8 +495,8 @@ Public Class ApiGeneral
             If Not IsNothing(BdTablas) Then
                 FechaUltima.FechaBusca = Format(BdTablas.FechaUltSincronizacion, "dd/MM/yyyy HH:mm:ss")
             End If
-            resp = Api.ApiPOST("/General/GetGeneral.asmx/GetTercerosEstabFecha", "{}")
-            If resp.Resultado = ApiEstado.Resultado_OK Then
+            resp = Api.ApiPOST("/General/GetGeneral.asmx/GetTercerosEstabFecha", FechaUltima)
+            If resp.Resultado = ApiEstado.OK Then
                 DatSincronizaDB = JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(resp.ObjetoRes.ToString)))
                 lstTercerosBase = JsonConvert.DeserializeObject(Of List(Of ClientesEstabConsulta))(DatSincronizaDB.DatosJson)
             End If
@@ -537,7 +537,7 @@ Public Class ApiGeneral
                 Dim CltesConEstablecimiento As IList(Of ClientesEstabConsulta) = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ClientesEstabConsulta)("DatosClienteEstab")
                 If CltesConEstablecimiento.Count <= 0 Then
                     Dim ListadoCltes = GetTercerosConEstabBD()
-                    If ListadoCltes.Item1.Resultado = ApiEstado.Resultado_OK Then
+                    If ListadoCltes.Item1.Resultado = ApiEstado.OK Then
                         lstTerceros = ListadoCltes.Item2
                         ListaTercerosEstab = lstTerceros
                     End If
@@ -597,7 +597,7 @@ Public Class ApiGeneral
             Dim LstPaisesDB As List(Of Pais) = New List(Of Pais)
             Dim DatSincronizaDB As DatosSincroniza = New DatosSincroniza
             Dim APIResp As ApiResponse = Api.ApiPOST("/General/GetGeneral.asmx/GetPaisesFecha", FechaUltima)
-            If APIResp.Resultado = ApiEstado.Resultado_OK Then
+            If APIResp.Resultado = ApiEstado.OK Then
                 DatSincronizaDB = JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(APIResp.ObjetoRes.ToString)))
                 LstPaisesDB = JsonConvert.DeserializeObject(Of List(Of Pais))(DatSincronizaDB.DatosJson)
             End If
@@ -662,7 +662,7 @@ Public Class ApiGeneral
             Dim LstDptosDB As List(Of Departamentos) = New List(Of Departamentos)
             Dim DatSincronizaDB As DatosSincroniza = New DatosSincroniza
             Dim APIResp As ApiResponse = Api.ApiPOST("/General/GetGeneral.asmx/GetDepartamentosFecha", FechaUltima)
-            If APIResp.Resultado = ApiEstado.Resultado_OK Then
+            If APIResp.Resultado = ApiEstado.OK Then
                 DatSincronizaDB = JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(APIResp.ObjetoRes.ToString)))
                 LstDptosDB = JsonConvert.DeserializeObject(Of List(Of Departamentos))(DatSincronizaDB.DatosJson)
             End If
@@ -726,7 +726,7 @@ Public Class ApiGeneral
             Dim LstMunicipiosDB As List(Of Municipios) = New List(Of Municipios)
             Dim DatSincronizaDB As DatosSincroniza = New DatosSincroniza
             Dim APIResp As ApiResponse = Api.ApiPOST("/General/GetGeneral.asmx/GetMunicipiosFecha", FechaUltima)
-            If APIResp.Resultado = ApiEstado.Resultado_OK Then
+            If APIResp.Resultado = ApiEstado.OK Then
                 DatSincronizaDB = JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(APIResp.ObjetoRes.ToString)))
                 LstMunicipiosDB = JsonConvert.DeserializeObject(Of List(Of Municipios))(DatSincronizaDB.DatosJson)
             End If
@@ -755,7 +755,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetRelacionTerceros", firmaBusca)
         Dim lstTerceroRela As New ClienteRelacion
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim ConsRelacion As List(Of ClienteRelacion) = JsonConvert.DeserializeObject(Of List(Of ClienteRelacion))(resp.ObjetoRes.ToString)
             If ConsRelacion.Count > 0 Then
                 lstTerceroRela = ConsRelacion(0)
@@ -770,7 +770,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetEstablecimientosTercero", firmaBusca)
         Dim lstTerceroEstab As New List(Of ClienteEstab)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstTerceroEstab = JsonConvert.DeserializeObject(Of List(Of ClienteEstab))(resp.ObjetoRes.ToString)
             If incluirItemTodos Then lstTerceroEstab.Insert(0, New ClienteEstab With {.CodigoEstablecimiento = 0, .Nombre = "TODOS LOS ESTABLECIMIENTOS", .Cliente = identificacionTercero})
         End If
@@ -781,7 +781,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetContactosTercero", firmaBusca)
         Dim lstTerceroContacto As New List(Of ClienteContacto)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstTerceroContacto = JsonConvert.DeserializeObject(Of List(Of ClienteContacto))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstTerceroContacto)
@@ -792,7 +792,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetRelacionTerceros", firmaBusca)
         Dim lstTerceroRela As New List(Of ClienteRelacion)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstTerceroRela = JsonConvert.DeserializeObject(Of List(Of ClienteRelacion))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstTerceroRela)
@@ -855,7 +855,7 @@ Public Class ApiGeneral
             Dim Listado As List(Of Tablas) = New List(Of Tablas)
             Dim DatSincronizaDB As DatosSincroniza = Nothing
             Dim APIRespond As ApiResponse = Api.ApiPOST("/General/GetGeneral.asmx/GetTablasFecha", FechaUltima)
-            If APIRespond.Resultado = ApiEstado.Resultado_OK Then
+            If APIRespond.Resultado = ApiEstado.OK Then
                 DatSincronizaDB = JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(APIRespond.ObjetoRes.ToString)))
                 Listado = JsonConvert.DeserializeObject(Of List(Of Tablas))(DatSincronizaDB.DatosJson)
             End If
@@ -879,7 +879,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         Dim ContadorTemp As Integer
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetNumeroMaximo", FirmaBusca)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim Contador = JsonConvert.DeserializeObject(Of Integer)(resp.ObjetoRes.ToString)
             If Not IsNothing(Contador) Then
                 ContadorTemp = Contador
@@ -898,7 +898,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarTabla(Tabla As Tablas) As (ApiResponse, Tablas)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetTabla", Tabla)
         Dim TablaDatosActualizados = New Tablas
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim lstTablas As List(Of Tablas) = JsonConvert.DeserializeObject(Of List(Of Tablas))(resp.ObjetoRes.ToString)
             If lstTablas.Count > 0 Then
                 TablaDatosActualizados = lstTablas(0)
@@ -919,7 +919,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.CodActividad = codigo}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetActividades", FirmaBusca)
         Dim lstActividades As New List(Of Actividades)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim Actividades = JsonConvert.DeserializeObject(Of List(Of Actividades))(resp.ObjetoRes.ToString)
             If Not IsNothing(Actividades) Then
                 lstActividades = Actividades
@@ -938,7 +938,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Ap = codigoAp, .CodProceso = codigoProceso, .CodOficina = codigoOficina, .CodTipoComprobante = codigoTipoComprobante, .IdComprobante = codigoComprobante}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetComprobanteProceso", FirmaBusca)
         Dim lstComprobantes As New List(Of ComprobanteProceso)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim Comprobantes As List(Of ComprobanteProceso) = JsonConvert.DeserializeObject(Of List(Of ComprobanteProceso))(resp.ObjetoRes.ToString)
             If Not IsNothing(Comprobantes) Then
                 lstComprobantes = Comprobantes
@@ -957,7 +957,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.NombreTabla = tablaNombre}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetSecuenciales", FirmaBusca)
         Dim lstSecuenciales As New List(Of Secuenciales)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim Secuenciales As List(Of Secuenciales) = JsonConvert.DeserializeObject(Of List(Of Secuenciales))(resp.ObjetoRes.ToString)
             If Not IsNothing(Secuenciales) Then
                 lstSecuenciales = Secuenciales
@@ -975,7 +975,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarCatalogo(tablaCatalogo As Catalogo) As (ApiResponse, Catalogo)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetCatalogo", tablaCatalogo)
         Dim CatalogoDatosActualizados = New Catalogo
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim lstCatalogo As List(Of Catalogo) = JsonConvert.DeserializeObject(Of List(Of Catalogo))(resp.ObjetoRes.ToString)
             If lstCatalogo.Count > 0 Then
                 CatalogoDatosActualizados = lstCatalogo(0)
@@ -993,7 +993,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Catalogos = tablaCatalogo}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetCatalogoLista", FirmaBusca)
         Dim lstCatalogo = New List(Of Catalogo)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstCatalogo = JsonConvert.DeserializeObject(Of List(Of Catalogo))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstCatalogo)
@@ -1006,7 +1006,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarContactoTercero(terceroContacto As ClienteContacto) As (ApiResponse, ClienteContacto)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetContactoTercero", terceroContacto)
         Dim terceroContactoModif = New ClienteContacto
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim lstTerceroCont As List(Of ClienteContacto) = JsonConvert.DeserializeObject(Of List(Of ClienteContacto))(resp.ObjetoRes.ToString)
             If lstTerceroCont.Count > 0 Then
                 terceroContactoModif = lstTerceroCont(0)
@@ -1024,7 +1024,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarEstablecimientoTercero(terceroEstablecimiento As ClienteEstab) As (ApiResponse, ClienteEstab)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetEstablecimientoTercero", terceroEstablecimiento)
         Dim establecimientoModificado = New ClienteEstab
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim lstEstabModificado As List(Of ClienteEstab) = JsonConvert.DeserializeObject(Of List(Of ClienteEstab))(resp.ObjetoRes.ToString)
             If lstEstabModificado.Count > 0 Then
                 establecimientoModificado = lstEstabModificado(0)
@@ -1042,7 +1042,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarRelacionTercero(terceroRelacion As ClienteRelacion) As (ApiResponse, ClienteRelacion)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetRelacionTercero", terceroRelacion)
         Dim terceroRelaModif = New ClienteRelacion
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim lstTerceroCont As List(Of ClienteRelacion) = JsonConvert.DeserializeObject(Of List(Of ClienteRelacion))(resp.ObjetoRes.ToString)
             If lstTerceroCont.Count > 0 Then
                 terceroRelaModif = lstTerceroCont(0)
@@ -1060,7 +1060,7 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.CodigoTabla = codTabla, .CodigoCatalogo = codCatalogo}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarCatalogo", firmaBusca)
         Dim msjCatalogo As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msjCatalogo = "Catalogo eliminado correctamente"
         Else
             msjCatalogo = resp.DetalleTexto
@@ -1120,7 +1120,7 @@ Public Class ApiGeneral
             Dim LstDivisaDB As List(Of Divisa) = New List(Of Divisa)
             Dim DatSincronizaDB As DatosSincroniza = New DatosSincroniza
             Dim APIResp As ApiResponse = Api.ApiPOST("/General/GetGeneral.asmx/GetDivisasFecha", FechaUltima)
-            If APIResp.Resultado = ApiEstado.Resultado_OK Then
+            If APIResp.Resultado = ApiEstado.OK Then
                 DatSincronizaDB = JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(APIResp.ObjetoRes.ToString)))
                 LstDivisaDB = JsonConvert.DeserializeObject(Of List(Of Divisa))(DatSincronizaDB.DatosJson)
             End If
@@ -1145,7 +1145,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetDivisaPorCodigo", divisaBusca)
         Dim JDivisa As New Divisa
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             If Not IsNothing(resp.ObjetoRes) Then
                 JDivisa = JsonConvert.DeserializeObject(Of Divisa)(resp.ObjetoRes.ToString)
             Else
@@ -1159,7 +1159,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/SetDivisa", divisaActual)
         Dim JDivisa As New Divisa
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             JDivisa = JsonConvert.DeserializeObject(Of Divisa)(resp.ObjetoRes.ToString)
         End If
         Return (resp, JDivisa)
@@ -1174,7 +1174,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetSaldoTerceroPorCuenta", filtroConsulta)
         Dim lstResp As New List(Of SaldosTerceros)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim ListaResp As List(Of SaldosTerceros) = JsonConvert.DeserializeObject(Of List(Of SaldosTerceros))(resp.ObjetoRes.ToString)
             If ListaResp.Count > 0 Then
                 lstResp = ListaResp
@@ -1245,7 +1245,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetProcesoCierreDetalle", firmaBusca)
         Dim lstProcesos As New List(Of ProcesoCierreDetalles)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Dim ConsProcesos As List(Of ProcesoCierreDetalles) = JsonConvert.DeserializeObject(Of List(Of ProcesoCierreDetalles))(resp.ObjetoRes.ToString)
             lstProcesos = ConsProcesos
         End If
@@ -1260,7 +1260,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/ValidaFechaCierre", "{}")
         Dim Msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Msg = resp.DetalleTexto
         Else
             Msg = resp.DetalleTexto
@@ -1277,7 +1277,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarEstablecimientoTercero", TerceroEstab)
         Dim msgModificado As String
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msgModificado = "Establecimiento del tercero eliminado correctamente."
         Else
             msgModificado = resp.DetalleTexto
@@ -1288,7 +1288,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarContactoTercero", ContactoTercero)
         Dim msgModificado As String
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msgModificado = "Contacto del tercero eliminado correctamente."
         Else
             msgModificado = resp.DetalleTexto
@@ -1304,7 +1304,7 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.Identificacion = Identificacion, .IdentificacionRelaciona = IdentificacionRelaciona}
         resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarRelacionTercero", firmaBusca)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = resp.DetalleTexto
         Else
             msg = resp.DetalleTexto
@@ -1317,7 +1317,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetAñosEmpresa", firmaBusca)
         Dim lstAños As New List(Of EmpresaAñoDatabase)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstAños = JsonConvert.DeserializeObject(Of List(Of EmpresaAñoDatabase))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstAños)
@@ -1327,7 +1327,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/SetDepartamento", DepartamentoActual)
         Dim JDepartamento As New Departamentos
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             JDepartamento = JsonConvert.DeserializeObject(Of Departamentos)(resp.ObjetoRes.ToString)
         End If
         Return (resp, JDepartamento)
@@ -1337,7 +1337,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/SetMunicipio", MunicipioActual)
         Dim JMunicipio As New Municipios
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             JMunicipio = JsonConvert.DeserializeObject(Of Municipios)(resp.ObjetoRes.ToString)
         End If
         Return (resp, JMunicipio)
@@ -1347,7 +1347,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Secuencial = secuencial, .Tipo = tipo, .Vigente = esVigente}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetPlantillas", FirmaBusca)
         Dim lstPlantilla As New List(Of Plantilla)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstPlantilla = JsonConvert.DeserializeObject(Of List(Of Plantilla))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstPlantilla)
@@ -1370,7 +1370,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Codigo = codConcepto}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetConceptosExogena", FirmaBusca)
         Dim lstConcepto As New List(Of ExogenaConcepto)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstConcepto = JsonConvert.DeserializeObject(Of List(Of ExogenaConcepto))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstConcepto)
@@ -1380,7 +1380,7 @@ Public Class ApiGeneral
     Public Shared Function GetOficinasCierre(Optional codConcepto As Integer = 0) As (ApiResponse, List(Of CierreOficina))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetOficinasCierre", "{}")
         Dim lstOficinas As New List(Of CierreOficina)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstOficinas = JsonConvert.DeserializeObject(Of List(Of CierreOficina))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstOficinas)
@@ -1394,7 +1394,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Año = Año}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaVersionFormatos", FirmaBusca)
         Dim lstVersiones As New List(Of ExogenaVersionFormato)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstVersiones = JsonConvert.DeserializeObject(Of List(Of ExogenaVersionFormato))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstVersiones)
@@ -1404,7 +1404,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.VersionActual = VersionActual, .SiImportDatos = SiImportDtos, .AñoImport = AñoImport, .ConFormato = ConFormato, .ConColumnas = ConColumnas, .ConParametros = ConParametros}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetExogenaVersionFormato", FirmaBusca)
         Dim Version = New ExogenaVersionFormato
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Version = JsonConvert.DeserializeObject(Of ExogenaVersionFormato)(resp.ObjetoRes.ToString)
         End If
         Return (resp, Version)
@@ -1413,7 +1413,7 @@ Public Class ApiGeneral
     Public Shared Function EliminarExogenaVersionFormato(VersionActual As ExogenaVersionFormato) As (ApiResponse, String)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarVersionFormato", VersionActual)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Version eliminada correctamente."
         Else
             msg = resp.DetalleTexto
@@ -1427,7 +1427,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Concepto = Concepto}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaConcepto", FirmaBusca)
         Dim lstFormatos As New List(Of ExogenaConcepto)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstFormatos = JsonConvert.DeserializeObject(Of List(Of ExogenaConcepto))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstFormatos)
@@ -1435,7 +1435,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarExogenaConcepto(ConceptoActual As ExogenaConcepto) As (ApiResponse, ExogenaConcepto)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetExogenaConcepto", ConceptoActual)
         Dim NuevoConcepto = New ExogenaConcepto
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             NuevoConcepto = JsonConvert.DeserializeObject(Of ExogenaConcepto)(resp.ObjetoRes.ToString)
         End If
         Return (resp, NuevoConcepto)
@@ -1443,7 +1443,7 @@ Public Class ApiGeneral
     Public Shared Function EliminarExogenaConcepto(ConceptoActual As ExogenaConcepto) As (ApiResponse, String)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarExogenaConcepto", ConceptoActual)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Concepto eliminado correctamente."
         Else
             msg = resp.DetalleTexto
@@ -1457,7 +1457,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Secuencial = SecuencialVersion}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaFormatoPorVersion", FirmaBusca)
         Dim lstFormatos As New List(Of ExogenaFormatoPorVersionConsulta)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstFormatos = JsonConvert.DeserializeObject(Of List(Of ExogenaFormatoPorVersionConsulta))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstFormatos)
@@ -1465,7 +1465,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarExogenaFormato(FormatoActual As ExogenaFormato) As (ApiResponse, ExogenaFormato)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetExogenaFormato", FormatoActual)
         Dim NuevoFormato = New ExogenaFormato
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             NuevoFormato = JsonConvert.DeserializeObject(Of ExogenaFormato)(resp.ObjetoRes.ToString)
         End If
         Return (resp, NuevoFormato)
@@ -1473,7 +1473,7 @@ Public Class ApiGeneral
     Public Shared Function EliminarExogenaFormato(FormatoActual As ExogenaFormato) As (ApiResponse, String)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarExogenaFormato", FormatoActual)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Formato eliminado correctamente."
         Else
             msg = resp.DetalleTexto
@@ -1491,7 +1491,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.CodigoFomarto = CodigoFormato, .NumeroColumna = NumeroColumna}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaColumnas", FirmaBusca)
         Dim lstColumnas As New List(Of ExogenaColumnas)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstColumnas = JsonConvert.DeserializeObject(Of List(Of ExogenaColumnas))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstColumnas)
@@ -1500,7 +1500,7 @@ Public Class ApiGeneral
     Public Shared Function GetExogenaInfoColumnas(Optional CodigoFormato As Integer = 0, Optional NumeroColumna As Integer = 0) As (ApiResponse, List(Of InfoColumnaMostrar))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaInfoColumnas", "{}")
         Dim lstInfoColumnas As New List(Of InfoColumnaMostrar)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstInfoColumnas = JsonConvert.DeserializeObject(Of List(Of InfoColumnaMostrar))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstInfoColumnas)
@@ -1509,7 +1509,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarExogenaColumna(ColumnaActual As ExogenaColumnas) As (ApiResponse, ExogenaColumnas)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetExogenaColumna", ColumnaActual)
         Dim NuevaColumna = New ExogenaColumnas
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             NuevaColumna = JsonConvert.DeserializeObject(Of ExogenaColumnas)(resp.ObjetoRes.ToString)
         End If
         Return (resp, NuevaColumna)
@@ -1517,7 +1517,7 @@ Public Class ApiGeneral
     Public Shared Function EliminarExogenaColumna(ColumnaActual As ExogenaColumnas) As (ApiResponse, String)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarExogenaColumna", ColumnaActual)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Columna eliminada correctamente."
         Else
             msg = resp.DetalleTexto
@@ -1531,7 +1531,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarComprobanteProceso(ComprobanteProcesoActual As ComprobanteProceso) As (ApiResponse, ComprobanteProceso)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetComprobanteProceso", ComprobanteProcesoActual)
         Dim NuevoProceso = New ComprobanteProceso
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             NuevoProceso = JsonConvert.DeserializeObject(Of ComprobanteProceso)(resp.ObjetoRes.ToString)
         End If
         Return (resp, NuevoProceso)
@@ -1541,7 +1541,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.SecuencialFormato = SecuencialFormato}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaConfiguracionPorFormato", FirmaBusca)
         Dim lstConfigurcion As New List(Of ExogenaConfiguracionConsulta)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstConfigurcion = JsonConvert.DeserializeObject(Of List(Of ExogenaConfiguracionConsulta))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstConfigurcion)
@@ -1550,7 +1550,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Ap = ap, .Proceso = proceso, .Oficina = oficina}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarComprobanteProceso", FirmaBusca)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Proceso eliminado correctamente"
         Else
             msg = resp.DetalleTexto
@@ -1560,7 +1560,7 @@ Public Class ApiGeneral
     Public Shared Function GuardarExogenaConfiguracion(ConfiguracionActual As ExogenaConfiguracion) As (ApiResponse, ExogenaConfiguracion)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetExogenaConfiguracion", ConfiguracionActual)
         Dim NuevaConfiguracion = New ExogenaConfiguracion
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             NuevaConfiguracion = JsonConvert.DeserializeObject(Of ExogenaConfiguracion)(resp.ObjetoRes.ToString)
         End If
         Return (resp, NuevaConfiguracion)
@@ -1569,7 +1569,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.configuracionActual = ConfiguracionActual, .formatoActual = FormatoActual}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarExogenaConfiguracion", FirmaBusca)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Configuracion eliminada correctamente"
         Else
             msg = resp.DetalleTexto
@@ -1582,7 +1582,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Columnas = Columnas, .EsDatosFinales = EsDatosFinales, .ListaConfiguracion = ListaConfiguracion, .ManejaMenoresCuantias = ManejaMenoresCuantias}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetColumnasSegunExogenaColumnas", FirmaBusca)
         Dim lstColumnas As New List(Of ListaNombreColumnas)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstColumnas = JsonConvert.DeserializeObject(Of List(Of ListaNombreColumnas))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstColumnas)
@@ -1594,7 +1594,7 @@ Public Class ApiGeneral
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaProcesaInformacion", FirmaBusca)
         Api.TimeoutSegundos = 0
         Dim Tabla As New DataTable
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Tabla = JsonConvert.DeserializeObject(Of DataTable)(resp.ObjetoRes.ToString)
         End If
         Return (resp, Tabla)
@@ -1606,7 +1606,7 @@ Public Class ApiGeneral
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaInformacionFinal", FirmaBusca)
         Api.TimeoutSegundos = 0
         Dim Tabla As New DataTable
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             Tabla = JsonConvert.DeserializeObject(Of DataTable)(resp.ObjetoRes.ToString)
         End If
         Return (resp, Tabla)
@@ -1615,7 +1615,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.CodFormato = CodigoFormato}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetResumenInformacionCuentaPorFormato", FirmaBusca)
         Dim lstInformacion As New List(Of ExogenaResultadoInformacionConsulta)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstInformacion = JsonConvert.DeserializeObject(Of List(Of ExogenaResultadoInformacionConsulta))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstInformacion)
@@ -1645,7 +1645,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.ListadoClientes = listadoClientes}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizarDatosCliente", FirmaBusca)
         Dim msg As String
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Terceros actualizados correctamente."
         Else
             msg = resp.DetalleTexto
@@ -1660,7 +1660,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/CambiarCompatibilidadSQL", "{}")
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "OK"
         End If
         Return (resp, msg)
@@ -1671,7 +1671,7 @@ Public Class ApiGeneral
         Dim lstTerceros As New List(Of Cliente)
 
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetTerceroResponsable", "{}")
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstTerceros = JsonConvert.DeserializeObject(Of List(Of Cliente))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstTerceros)
@@ -1684,7 +1684,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Oficina = Oficina, .Formulario = Formulario}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetValoresPredeterminados", FirmaBusca)
         Dim lstValores As New List(Of ValoresPredeterminados)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstValores = JsonConvert.DeserializeObject(Of List(Of ValoresPredeterminados))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstValores)
@@ -1693,7 +1693,7 @@ Public Class ApiGeneral
     Public Shared Function GetConsultorPreciosImagenes() As (ApiResponse, List(Of ConsultorPreciosImagenes))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetConsultorPreciosImagenes", "{}")
         Dim lstValores As New List(Of ConsultorPreciosImagenes)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstValores = JsonConvert.DeserializeObject(Of List(Of ConsultorPreciosImagenes))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstValores)
@@ -1715,7 +1715,7 @@ Public Class ApiGeneral
     Public Shared Function GetParametrosConsultorPrecios() As (ApiResponse, ConsultorPreciosParametros)
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetParametrosConsultorPrecios", "{}")
         Dim consultorParametros As New ConsultorPreciosParametros
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             consultorParametros = JsonConvert.DeserializeObject(Of ConsultorPreciosParametros)(resp.ObjetoRes.ToString)
         End If
         Return (resp, consultorParametros)
@@ -1744,7 +1744,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Tercero = Tercero}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetTercerosSinMovimiento", FirmaBusca)
         Dim lstTerceros = New List(Of Cliente)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             lstTerceros = JsonConvert.DeserializeObject(Of List(Of Cliente))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstTerceros)
@@ -1755,7 +1755,7 @@ Public Class ApiGeneral
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarTerceroSinMovimiento", FirmaBusca)
         Dim msgTerceros As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msgTerceros = "Terceros eliminados correctamente"
         Else
             msgTerceros = resp.DetalleTexto
@@ -1777,7 +1777,7 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.DatosSolicitud = datosSolicitud}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetSolicitudPermisoTransaccion", firmaBusca)
         Dim modifico As New SolicitaPermisoTransaccion
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso resp.ObjetoRes IsNot Nothing Then
+        If resp.Resultado = ApiEstado.OK AndAlso resp.ObjetoRes IsNot Nothing Then
             modifico = JsonConvert.DeserializeObject(Of SolicitaPermisoTransaccion)(resp.ObjetoRes.ToString)
         End If
         Return (resp, modifico)
@@ -1787,7 +1787,7 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.Secuencial = secuencial}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetSolicitudesTransaccion", firmaBusca)
         Dim lstSoliTrans = New List(Of SolicitaPermisoTransaccion)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso resp.ObjetoRes IsNot Nothing Then
+        If resp.Resultado = ApiEstado.OK AndAlso resp.ObjetoRes IsNot Nothing Then
             lstSoliTrans = JsonConvert.DeserializeObject(Of List(Of SolicitaPermisoTransaccion))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstSoliTrans)
@@ -1803,7 +1803,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Tercero = Tercero, .TipoImpuesto = TipoRetencion}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetRetencionTercero", FirmaBusca)
         Dim lstRetenCLiente = New List(Of ClientesRetencion)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstRetenCLiente = JsonConvert.DeserializeObject(Of List(Of ClientesRetencion))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstRetenCLiente)
@@ -1812,7 +1812,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Tercero = Tercero, .TipoRetencion = TipoRetencion, .Aplica = Aplica}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarRetencionCliente", FirmaBusca)
         Dim msg As String = ""
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             msg = "Retencion eliminada correctamente del tercero."
         Else
             msg = resp.DetalleTexto
@@ -1828,7 +1828,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.NumeroEmpresa = NumeroEmpresa}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetBaseDatosEmpresa", FirmaBusca)
         Dim lstBaseDatos As New List(Of GestionBaseDatos)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstBaseDatos = JsonConvert.DeserializeObject(Of List(Of GestionBaseDatos))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstBaseDatos)
@@ -1869,7 +1869,7 @@ Public Class ApiGeneral
     Public Shared Function GetVersionTablasEmpresa() As (ApiResponse, List(Of DatabaseVersion))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetVersionTablasEmpresa", "{}")
         Dim ListaVersiones As New List(Of DatabaseVersion)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             ListaVersiones = JsonConvert.DeserializeObject(Of List(Of DatabaseVersion))(resp.ObjetoRes.ToString)
         End If
         Return (resp, ListaVersiones)
@@ -1878,7 +1878,7 @@ Public Class ApiGeneral
     Public Shared Function GetInformacionBD() As (ApiResponse, List(Of InformacionBD))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetInformacionBD", "{}")
         Dim ListaBD As New List(Of InformacionBD)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             ListaBD = JsonConvert.DeserializeObject(Of List(Of InformacionBD))(resp.ObjetoRes.ToString)
         End If
         Return (resp, ListaBD)
@@ -1888,7 +1888,7 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.BaseDatos = baseDatos}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetInformacionTablasBD", firmaBusca)
         Dim ListaTablas As New List(Of InformacionTablasBD)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             ListaTablas = JsonConvert.DeserializeObject(Of List(Of InformacionTablasBD))(resp.ObjetoRes.ToString)
         End If
         Return (resp, ListaTablas)
@@ -1911,7 +1911,7 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.Tabla = TablaActual, .BaseDatos = baseDatos}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetInformacionColumnasTabla", firmaBusca)
         Dim ListaCol As New List(Of InformacionColumnas)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             ListaCol = JsonConvert.DeserializeObject(Of List(Of InformacionColumnas))(resp.ObjetoRes.ToString)
         End If
         Return (resp, ListaCol)
@@ -1925,7 +1925,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Nit = nit}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetEntidadPublicaPorNit", FirmaBusca)
         Dim EntidadPublica As EntidadPublica = Nothing
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             EntidadPublica = JsonConvert.DeserializeObject(Of EntidadPublica)(resp.ObjetoRes.ToString)
         End If
         Return (resp, EntidadPublica)
@@ -1934,7 +1934,7 @@ Public Class ApiGeneral
     Public Shared Function GetEntidadPublica() As (ApiResponse, List(Of EntidadPublica))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetEntidadPublica", "{}")
         Dim EntidadPublica As New List(Of EntidadPublica)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             EntidadPublica = JsonConvert.DeserializeObject(Of List(Of EntidadPublica))(resp.ObjetoRes.ToString)
         End If
         Return (resp, EntidadPublica)
@@ -1947,7 +1947,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Id = id, .CentroCosto = centroCosto, .Dependencia = dependencia, .Vigencia = vigente}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetCargos", FirmaBusca)
         Dim EntidadPublica As New List(Of Cargo)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             EntidadPublica = JsonConvert.DeserializeObject(Of List(Of Cargo))(resp.ObjetoRes.ToString)
         End If
         Return (resp, EntidadPublica)
@@ -1959,7 +1959,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Id = id}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetCargoPorId", FirmaBusca)
         Dim Modelo As Cargo = Nothing
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             Modelo = JsonConvert.DeserializeObject(Of Cargo)(resp.ObjetoRes.ToString)
         End If
         Return (resp, Modelo)
@@ -1982,7 +1982,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Id = id, .CentroCosto = centroCosto, .Vigente = vigente, .TraerSoloArea = traerSoloArea}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetAreas", FirmaBusca)
         Dim lstAreas As New List(Of Area)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso resp.ObjetoRes IsNot Nothing Then
+        If resp.Resultado = ApiEstado.OK AndAlso resp.ObjetoRes IsNot Nothing Then
             lstAreas = JsonConvert.DeserializeObject(Of List(Of Area))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstAreas)
@@ -1994,7 +1994,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Id = id}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetAreaPorId", FirmaBusca)
         Dim Modelo As Area = Nothing
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso resp.ObjetoRes IsNot Nothing Then
+        If resp.Resultado = ApiEstado.OK AndAlso resp.ObjetoRes IsNot Nothing Then
             Modelo = JsonConvert.DeserializeObject(Of Area)(resp.ObjetoRes.ToString)
         End If
         Return (resp, Modelo)
@@ -2023,7 +2023,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Vigente = esVigente}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetReportes", FirmaBusca)
         Dim lstVersiones As New List(Of ReporteDiseños)
-        If resp.Resultado = ApiEstado.Resultado_OK Then
+        If resp.Resultado = ApiEstado.OK Then
             lstVersiones = JsonConvert.DeserializeObject(Of List(Of ReporteDiseños))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstVersiones)
@@ -2036,7 +2036,7 @@ Public Class ApiGeneral
     Public Shared Function GetSeccionPresupuestalEmpresa() As (ApiResponse, List(Of SeccionPresupuestal))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetSeccionPresupuestalEmpresa", "{}")
         Dim lst As New List(Of SeccionPresupuestal)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             lst = JsonConvert.DeserializeObject(Of List(Of SeccionPresupuestal))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lst)
@@ -2049,7 +2049,7 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.TipoObjeto = TipoObjeto, .CodigoModifica = CodigoModifica, .IncluirObjeto = IncluirObjeto}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetHistorioObjetos", FirmaBusca)
         Dim lstDatos = New List(Of AuditoriaObjeto)
-        If resp.Resultado = ApiEstado.Resultado_OK AndAlso Not IsNothing(resp.ObjetoRes) Then
+        If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
             lstDatos = JsonConvert.DeserializeObject(Of List(Of AuditoriaObjeto))(resp.ObjetoRes.ToString)
         End If
         Return (resp, lstDatos)

@@ -18,7 +18,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetEntidadesBancarias", "{}", Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' The list is taken only if it has rows. An empty reply keeps the fresh list, so
             ' the caller never gets Nothing on a completed call with an empty array.
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of EntidadBancaria))(res.ObjetoRes.ToString)
@@ -47,7 +47,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetEmpleados", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaEmpleado))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 empleados = jdatos
@@ -71,7 +71,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPeriodo", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaPeriodo))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 periodos = jdatos
@@ -94,7 +94,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPeriodoConEmpleados", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of NominaPeriodo)(res.ObjetoRes.ToString)
             ' A JSON null reply deserializes to Nothing and is skipped, keeping the empty
             ' period.
@@ -113,7 +113,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetParametros", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of NominaParametros)(res.ObjetoRes.ToString)
             If Not IsNothing(jdatos) Then
                 parametros = jdatos
@@ -138,7 +138,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLiquidacion", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLiquidacion))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 liquidaciones = jdatos
@@ -156,7 +156,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetHoraExtra", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaHoraExtra))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 liquidaciones = jdatos
@@ -173,7 +173,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetVacacion", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaVacacion))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 liquidaciones = jdatos
@@ -190,7 +190,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLicencia", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLicencia))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 liquidaciones = jdatos
@@ -207,7 +207,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetIncapacidad", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaIncapacidad))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 liquidaciones = jdatos
@@ -224,7 +224,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPrima", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaPrima))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 liquidaciones = jdatos
@@ -250,7 +250,7 @@ Public Class ApiNomina
         Dim mensaje As String = ""
         Dim devolver = New With {.Id = idLiquidacion}
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarLiquidacion", devolver, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' On success the message is this fixed text, not text from the service. On failure
             ' it is the service's DetalleTexto.
             mensaje = "Tramo eliminado correctamente"
@@ -275,7 +275,7 @@ Public Class ApiNomina
         Dim res As ApiResponse
         Dim mensaje As String = ""
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarHoraExtra", HoraExtra, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Hora Extra eliminada correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -303,7 +303,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCesantia", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaCesantias))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 cesantias = jdatos
@@ -322,7 +322,7 @@ Public Class ApiNomina
         Dim lista As New List(Of NominaCertificado220)
         ' This guards against a Nothing response and a Nothing object, which most getters here
         ' do not. Both cases return an empty list.
-        If Not IsNothing(res) AndAlso res.Resultado = ApiEstado.Completado AndAlso Not IsNothing(res.ObjetoRes) Then
+        If Not IsNothing(res) AndAlso res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
             Dim data = JsonConvert.DeserializeObject(Of List(Of NominaCertificado220))(res.ObjetoRes.ToString())
             ' An empty array from the service replaces the list, which changes nothing. Only a
             ' null result is skipped.
@@ -377,7 +377,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNomina", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaNomina))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 prestaciones = jdatos
@@ -397,7 +397,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCuentaConcepto", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaCuenta))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 prestaciones = jdatos
@@ -415,7 +415,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLiquidacionesPorEmpleado", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLiquidacion))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 prestaciones = jdatos
@@ -439,7 +439,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPrimaPorLiquidacion", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' The result has three shapes. If the call did not complete, you get a new, empty
             ' NominaPrima. If it completed with no object, you get Nothing. Otherwise you get
             ' the deserialized prima. Callers must test for Nothing as well as checking res.
@@ -461,7 +461,7 @@ Public Class ApiNomina
         Dim res As ApiResponse
         Dim mensaje As String = ""
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaPrima", primaActual, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Prima eliminada correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -475,7 +475,7 @@ Public Class ApiNomina
         Dim res As ApiResponse
         Dim mensaje As String = ""
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaIncapacidad", incapacidadActual, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Incapacidad eliminada correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -486,7 +486,7 @@ Public Class ApiNomina
         Dim res As ApiResponse
         Dim mensaje As String = ""
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaVacacion", vacacionActual, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Vacacion eliminada correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -497,7 +497,7 @@ Public Class ApiNomina
         Dim res As ApiResponse
         Dim mensaje As String = ""
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaLicencia", vacacionActual, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Vacacion eliminada correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -515,7 +515,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetAnticipos", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' Unlike most list getters, this assigns the deserialized value directly. An empty
             ' array replaces the list, and a JSON null gives Nothing instead of an empty list.
             anticipos = JsonConvert.DeserializeObject(Of List(Of NominaAnticipo))(res.ObjetoRes.ToString)
@@ -531,7 +531,7 @@ Public Class ApiNomina
         Dim mensaje As String = ""
         Dim devolver = New With {.Id = IdAnticipo}
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarAnticipo", devolver, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Anticipo eliminado correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -547,7 +547,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLibranzas", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' As in GetAnticipos, a JSON null here returns Nothing rather than an empty list.
             libranzas = JsonConvert.DeserializeObject(Of List(Of NominaLibranza))(res.ObjetoRes.ToString)
         End If
@@ -562,7 +562,7 @@ Public Class ApiNomina
         Dim mensaje As String = ""
         Dim devolver = New With {.Id = IdLibranza}
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarLibranza", devolver, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Libranza eliminado correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -600,7 +600,7 @@ Public Class ApiNomina
         If IsNothing(res) Then Return (Nothing, Nothing)
         ' Numeración is filled only on a completed call with an object. Otherwise it stays
         ' Nothing.
-        If res.Resultado = ApiEstado.Completado AndAlso Not IsNothing(res.ObjetoRes) Then
+        If res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
             numeracion = Newtonsoft.Json.JsonConvert.DeserializeObject(Of NumeracionDian)(res.ObjetoRes.ToString())
         End If
         Return (res, numeracion)
@@ -633,7 +633,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaBasicoConsulta", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' A JSON null here returns Nothing rather than an empty list.
             respuesta = JsonConvert.DeserializeObject(Of List(Of NominaBasicoConsulta))(res.ObjetoRes.ToString)
         End If
@@ -650,7 +650,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetBonificacionPorLiquidacion", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' This has the same three outcomes as GetPrimaPorLiquidacion. A failed call gives
             ' a new NominaBonificacion, a completed call with no object gives Nothing, and
             ' otherwise the deserialized bonificación is returned.
@@ -669,7 +669,7 @@ Public Class ApiNomina
         Dim mensaje As String = ""
         Dim devolver = New With {.IdBonificacion = IdBonificacion}
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaBonificacion", devolver, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Bonificacion eliminada correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -683,7 +683,7 @@ Public Class ApiNomina
         Dim res As ApiResponse
         Dim mensaje As String = ""
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaCesantia", cesantia, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = "Cesantia eliminada correctamente"
         Else
             mensaje = res.DetalleTexto
@@ -700,7 +700,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoPersonalizado", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaConceptoPersonalizado))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 prestaciones = jdatos
@@ -719,7 +719,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoLiquidacion", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaConceptoLiquidacion))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 prestaciones = jdatos
@@ -743,7 +743,7 @@ Public Class ApiNomina
         Dim devolver = New With {.CodigoDian = codigoDian, .IncluirDefaults = incluirDefaults}
         Dim res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoBases", devolver, Nothing, False)
         Dim conceptos As New List(Of ConceptoBasesVista)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim data = JsonConvert.DeserializeObject(Of List(Of ConceptoBasesVista))(res.ObjetoRes.ToString())
             ' Both a null result and an empty array keep the new empty list.
             If Not IsNothing(data) AndAlso data.Count > 0 Then conceptos = data
@@ -780,7 +780,7 @@ Public Class ApiNomina
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoPersonalizado", devolver, Nothing, False)
         ' Both branches return the service's DetalleTexto, so the message alone does not show
         ' success. Check res.Resultado.
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = res.DetalleTexto
         Else
             mensaje = res.DetalleTexto
@@ -792,7 +792,7 @@ Public Class ApiNomina
         Dim mensaje As String = ""
         Dim devolver = New With {.IdConceptoLiquidacion = idConcepto}
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoLiquidacion", devolver, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = res.DetalleTexto
         Else
             mensaje = res.DetalleTexto
@@ -809,7 +809,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptosNomina", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of Nominaconceptos))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
                 prestaciones = jdatos
@@ -827,7 +827,7 @@ Public Class ApiNomina
         Dim mensaje As String = ""
         Dim devolver = New With {.IdConcepto = idConcepto}
         res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConcepto", devolver, Nothing, False)
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             mensaje = res.DetalleTexto
         Else
             mensaje = res.DetalleTexto
@@ -854,7 +854,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetContabilizacionNomina", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado AndAlso Not IsNothing(res.ObjetoRes) Then
+        If res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
             ' ObjetoRes is checked for Nothing first, but a JSON null still deserializes to
             ' Nothing and replaces the empty list.
             documentos = JsonConvert.DeserializeObject(Of List(Of MovimientoImportacionNomina))(res.ObjetoRes.ToString)
@@ -873,7 +873,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaBasicoPersonalizado", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' Any deserialization error is swallowed and leaves the empty list. A completed
             ' call with unreadable data looks the same as one with no rows.
             Try
@@ -907,7 +907,7 @@ Public Class ApiNomina
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaDetallado", devolver, Nothing, False)
         'Se consuman los datos
-        If res.Resultado = ApiEstado.Completado Then
+        If res.Resultado = ApiEstado.OK Then
             ' Deserialization errors are swallowed here too. The caller gets an empty list
             ' with a completed res.
             Try

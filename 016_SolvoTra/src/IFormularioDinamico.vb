@@ -1,4 +1,4 @@
-Imports VelraRoManager
+Imports VelraRo
 
 Public Interface IFormularioDinamico
     Sub Inicializar(contexto As Object, NombrePaso As String)

@@ -1,4 +1,4 @@
-Imports VelraRoManager
+Imports VelraRo
 ''' <summary>
 ''' Interfaz que define el contrato para los validadores especializados de flujos.
 ''' Cada validador implementa reglas específicas de negocio.

@@ -471,12 +471,12 @@ Public Class ApiTramites
         Return (req, respuesta)
     End Function
 
-    Public Shared Function GetVistas() As (ApiResponse, List(Of RecursosSamit))
+    Public Shared Function GetVistas() As (ApiResponse, List(Of RecursosPeldenix))
         Dim req As ApiResponse = New ApiResponse()
-        Dim respuesta As List(Of RecursosSamit) = New List(Of RecursosSamit)
+        Dim respuesta As List(Of RecursosPeldenix) = New List(Of RecursosPeldenix)
         req = Api.ApiPOST("/Flujos/GetFlujos.asmx/GetVistas", "{}", Nothing, False)
         If req.Resultado = ApiEstado.Ok Then
-            respuesta = JsonConvert.DeserializeObject(Of List(Of RecursosSamit))(req.ObjetoRes.ToString())
+            respuesta = JsonConvert.DeserializeObject(Of List(Of RecursosPeldenix))(req.ObjetoRes.ToString())
         End If
 
         Return (req, respuesta)
@@ -608,10 +608,9 @@ Public Class ApiTramites
 
         req = Api.ApiPOST("/Flujos/SetFlujos.asmx/BloquearTramite", js, Nothing, False)
 
-        respuesta = JObject.Parse(req.ObjetoRes.ToString())("Data").ToObject(Of Tramite)()
-
         If req.Resultado = ApiEstado.Ok Then
             req.Estado = "OK"
+            respuesta = JObject.Parse(req.ObjetoRes.ToString())("Data").ToObject(Of Tramite)()
         Else
             req.Estado = "ERROR"
             req.DetalleTexto()

@@ -1,4 +1,4 @@
-Imports VelraRoManager
+Imports VelraRo
 ''' <summary>
 ''' Modelo de datos que representa un trámite en el sistema.
 ''' Almacena información de configuración del trámite y su flujo de pasos.

@@ -221,9 +221,9 @@ Public Class frmBalancePruebaEstandar
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ParametrosCambio
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaCuentas()
-            Case TiposEventosObservables.CierreCambio
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

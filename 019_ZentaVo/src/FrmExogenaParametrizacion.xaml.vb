@@ -204,7 +204,7 @@ Public Class frmExogenaParametrizacion
         Dim columnas = Await Task.Run(Function() ApiGeneral.GetExogenaColumnas(FormatoActual.Secuencial, 0))
 
 
-        If columnas.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If columnas.Item1.Resultado = ApiEstado.OK Then
             txbColumna.ListaDatos = columnas.Item2.Where(Function(c) c.Tipo = 13).ToList
         Else
             SamitMensaje.Mostrar(columnas.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -213,7 +213,7 @@ Public Class frmExogenaParametrizacion
     End Function
     Private Async Function CargarConceptos() As Task(Of Boolean)
         Dim conceptos = Await Task.Run(Function() ApiGeneral.GetExogenaConceptos(0))
-        If conceptos.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If conceptos.Item1.Resultado = ApiEstado.OK Then
             txbConcepto.ListaDatos = conceptos.Item2
         Else
             SamitMensaje.Mostrar(conceptos.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -222,7 +222,7 @@ Public Class frmExogenaParametrizacion
     End Function
     Public Async Function CargarCuentas() As Task(Of Boolean)
         Dim cuentas = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If cuentas.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If cuentas.Item1.Resultado = ApiEstado.OK Then
             txbCuentaDesde.ListaDatos = cuentas.Item2
             txbCuentaHasta.ListaDatos = cuentas.Item2
         Else
@@ -232,7 +232,7 @@ Public Class frmExogenaParametrizacion
     End Function
     Public Async Function CargarComprobantes() As Task(Of Boolean)
         Dim comprobantes = Await Task.Run(Function() ApiContabilidad.GetComprobanteTipos(Nothing, Nothing, 0, True))
-        If comprobantes.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If comprobantes.Item1.Resultado = ApiEstado.OK Then
             cbxComprobantes.ItemsSource = comprobantes.Item2
         Else
             SamitMensaje.Mostrar(comprobantes.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -241,7 +241,7 @@ Public Class frmExogenaParametrizacion
     End Function
     Public Async Function CargarTerceros() As Task(Of Boolean)
         Dim terceros = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
-        If terceros.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If terceros.Item1.Resultado = ApiEstado.OK Then
             txbTercero.ListaDatos = terceros.Item2
         Else
             SamitMensaje.Mostrar(terceros.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -251,7 +251,7 @@ Public Class frmExogenaParametrizacion
     Public Async Function CargarConfiguracionFormato() As Task(Of Boolean)
         ' Also keyed on FormatoActual. The grid shows the rules of the current format only.
         Dim configuraciones = Await Task.Run(Function() ApiGeneral.GetExogenaConfiguracionPorFormato(FormatoActual.Secuencial))
-        If configuraciones.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If configuraciones.Item1.Resultado = ApiEstado.OK Then
             listaConfiguracion = configuraciones.Item2
             gridParametros.Datos = listaConfiguracion
         Else
@@ -288,7 +288,7 @@ Public Class frmExogenaParametrizacion
         SamitCargando.SetCargando(Me, "Guardando Datos...")
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GuardarExogenaConfiguracion(nueva))
         SamitCargando.RemoveCargando(Me)
-        If respuesta.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             LimpiarFormulario()
         Else
             SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -314,7 +314,7 @@ Public Class frmExogenaParametrizacion
                     ' The format is sent along with the rule.
                     Dim res = Await Task.Run(Function() ApiGeneral.EliminarExogenaConfiguracion(FormatoActual, configuracion))
                     SamitCargando.RemoveCargando(Me)
-                    If res.Item1.Resultado = ApiEstado.Satisfactorio Then
+                    If res.Item1.Resultado = ApiEstado.OK Then
                         LimpiarFormulario()
                     Else
                         SamitMensaje.Mostrar(res.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -533,11 +533,11 @@ Public Class frmBalanceComparativo
 
             ' A company change reloads the chart of accounts. An office change reloads the office
             ' list.
-            Case TiposEventosObservables.EmpresaCambio
+            Case TiposEventosObservables.ActualizarCuentas
 
                 Await CargarCuentas()
 
-            Case TiposEventosObservables.OficinaCambio
+            Case TiposEventosObservables.ActualizarOficinas
 
                 Await CargarOficinas()
 

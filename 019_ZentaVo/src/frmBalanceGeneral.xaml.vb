@@ -275,7 +275,7 @@ Public Class frmBalanceGeneral
                 PeldenixCargando.SetCargando(Me, "Cargando Notas a los Estados Financieros...")
                 Dim t = Await Task.Run(Function() GetNotasEstadosFinancieros(codigosCtas, bal.Mes, 1))
                 PeldenixCargando.RemoveCargando(Me)
-                If t.Item1.Resultado = ApiEstado.Procesado Then
+                If t.Item1.Resultado = ApiEstado.OK Then
                     listaNotas = t.Item2
                 Else
                     PeldenixMensaje.Mostrar(t.Item1.DetalleTexto, "Error cargando Notas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -289,7 +289,7 @@ Public Class frmBalanceGeneral
                 ' The report uses its own per-level query, not the rows shown in the grid.
                 Dim baln = Await Task.Run(Function() GetBalanceGeneralNiveles(bal.Mes, bal.Oficina, bal.Nivel))
                 PeldenixCargando.RemoveCargando(Me)
-                If baln.Item1.Resultado = ApiEstado.Procesado Then
+                If baln.Item1.Resultado = ApiEstado.OK Then
                     PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
                     Dim rptBalanceGeneral = Await Task.Run(Function() ReportControllerContabilidad.GetRptBalanceGeneral(bal.Mes, bal.Oficina, bal.Nivel, incluyeFirmasFinanciero, baln.Item2, Parametros.GetReportSesion(), listaNotas))
                     PeldenixCargando.RemoveCargando(Me)
@@ -338,10 +338,10 @@ Public Class frmBalanceGeneral
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Cuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaPlanDeCuentas()
 
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
 
         End Select

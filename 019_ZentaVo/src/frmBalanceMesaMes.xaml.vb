@@ -352,9 +352,9 @@ Public Class frmBalanceMesaMes
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.PlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaCuentas()
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

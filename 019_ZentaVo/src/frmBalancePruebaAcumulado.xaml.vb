@@ -339,9 +339,9 @@ Public Class frmBalancePruebaAcumulado
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.PlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaCuentas()
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

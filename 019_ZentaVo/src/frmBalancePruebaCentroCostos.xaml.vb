@@ -244,11 +244,11 @@ Public Class frmBalancePruebaCentroCostos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CuentasCambio
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case TiposEventosObservables.CentrosCostoCambio
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentrosdeCosto()
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

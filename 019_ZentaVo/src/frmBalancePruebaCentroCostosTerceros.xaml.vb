@@ -377,11 +377,11 @@ Public Class frmBalancePruebaCentroCostosTerceros
     ''' </summary>
     Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.PlanCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case TiposEventosObservables.CentrosCosto
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentrosdeCosto()
         End Select
     End Sub

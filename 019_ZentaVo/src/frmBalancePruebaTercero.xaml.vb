@@ -607,11 +607,11 @@ Public Class frmBalancePruebaTercero : Implements IObserver
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
-            Case TiposEventosObservables.Cuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
             Case Else
         End Select

@@ -149,7 +149,7 @@ Public Class frmCentroCostoCreacion
 
                 ' This form reacts only to Cliente events, so its own list is reloaded by
                 ' LimpiarFormulario, not by this notification.
-                Observable.Notify(TiposEventosObservables.CentroCosto)
+                Observable.Notify(TiposEventosObservables.ActualizarCentrosCosto)
             Else
                 PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto(), "Error")
             End If
@@ -280,7 +280,7 @@ Public Class frmCentroCostoCreacion
                 If x.Item1.Resultado = ApiEstado.OK Then
 
                     LimpiarFormulario()
-                    Observable.Notify(TiposEventosObservables.CentroCosto)
+                    Observable.Notify(TiposEventosObservables.ActualizarCentrosCosto)
 
                 Else
                     PeldenixMensaje.Mostrar(x.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -385,7 +385,7 @@ Public Class frmCentroCostoCreacion
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Cliente
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarResponsables()
         End Select
     End Sub

@@ -168,7 +168,7 @@ Public Class frmComprobanteBuscar
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim oficinas = Await Task.Run(Function() ApiClient.Seguridad.Seguridad.GetOficinas(0, True, 0L, True))
 
-        If oficinas.Item1.Resultado = ApiEstado.Validacion Then
+        If oficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = oficinas.Item2
         Else
             PeldenixMensaje.Mostrar(oficinas.Item1.DetalleTexto(), "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -182,7 +182,7 @@ Public Class frmComprobanteBuscar
     Public Async Function CargarListaTerceros() As Task(Of Boolean)
         Dim terceros = Await Task.Run(Function() ApiGeneral.GetTercero(0L, Nothing, Nothing))
 
-        If terceros.Item1.Resultado = ApiEstado.Validacion Then
+        If terceros.Item1.Resultado = ApiEstado.OK Then
             txbTercero.ListaDatos = terceros.Item2
         Else
             PeldenixMensaje.Mostrar(terceros.Item1.DetalleTexto(), "Error consultando terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -192,7 +192,7 @@ Public Class frmComprobanteBuscar
     Public Async Function CargarCentrodeCosto() As Task(Of Boolean)
         Dim centrosdecosto = Await Task.Run(Function() ApiContabilidad.GetCentroCosto(0, True))
 
-        If centrosdecosto.Item1.Resultado = ApiEstado.Validacion Then
+        If centrosdecosto.Item1.Resultado = ApiEstado.OK Then
             txbCentrodeCosto.ListaDatos = centrosdecosto.Item2
         Else
             PeldenixMensaje.Mostrar(centrosdecosto.Item1.DetalleTexto(), "Error consultando centros de costos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -203,7 +203,7 @@ Public Class frmComprobanteBuscar
     Public Async Function CargarCuentas() As Task(Of Boolean)
         Dim cuentas = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
 
-        If cuentas.Item1.Resultado = ApiEstado.Validacion Then
+        If cuentas.Item1.Resultado = ApiEstado.OK Then
             txbCuenta.ListaDatos = cuentas.Item2
         Else
             PeldenixMensaje.Mostrar(cuentas.Item1.DetalleTexto(), "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -214,7 +214,7 @@ Public Class frmComprobanteBuscar
     Public Async Function UsuariosMod() As Task(Of Boolean)
         Dim UserMod = Await Task.Run(Function() ApiContabilidad.DocumentosUsuarioANT())
 
-        If UserMod.Item1.Resultado = ApiEstado.Validacion Then
+        If UserMod.Item1.Resultado = ApiEstado.OK Then
             CbxUsuariosAud.ItemsSource = UserMod.Item2
         Else
             PeldenixMensaje.Mostrar(UserMod.Item1.DetalleTexto(), "Error consultando usuarios que Modificaron Documentos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -245,7 +245,7 @@ Public Class frmComprobanteBuscar
         PeldenixCargando.SetText("Cargando Documentos...", Me)
         If Not ModoAuditoria Then
             ListaDocumentosResponse = Await Task.Run(Function() ApiContabilidad.GetDocumentosBusqueda(oficina, fechaI, fechaF, Nothing, Nothing, Nothing, 0, codPlanCta, codigoCC, codTercero, detalle, False))
-            If ListaDocumentosResponse.Item1.Resultado = ApiEstado.Validacion Then
+            If ListaDocumentosResponse.Item1.Resultado = ApiEstado.OK Then
                 ListaDocumentos = ListaDocumentosResponse.Item2
             Else
                 mensajeError = ListaDocumentosResponse.Item1.DetalleTexto()
@@ -257,7 +257,7 @@ Public Class frmComprobanteBuscar
             Usuarioss = CbxUsuariosAud.SelectedItem
             Dim lista = Await Task.Run(Function() ApiContabilidad.GetDocumentosANT(Usuarioss.UsuarioMod, oficina, fechaI, fechaF, codPlanCta, codigoCC, codTercero, detalle))
 
-            If lista.Item1.Resultado = ApiEstado.Validacion Then
+            If lista.Item1.Resultado = ApiEstado.OK Then
                 ListaDocumentos = lista.Item2
             Else
                 mensajeError = lista.Item1.DetalleTexto()
@@ -336,7 +336,7 @@ Public Class frmComprobanteBuscar
     Private Async Function GetDocumentoCompeto(doc As Documento) As Task(Of Documento)
         Dim docCompleto As ElreNor.DocumentoContabilidadConsulta
         Dim Documentos As (ApiResponse, List(Of DocumentoContabilidadConsulta)) = Await Task.Run(Function() ApiContabilidad.GetDocumento(doc.Secuencial, True, 0, Nothing, 0, Nothing))
-        If Documentos.Item1.Resultado = ApiEstado.Validacion Then
+        If Documentos.Item1.Resultado = ApiEstado.OK Then
             If Documentos.Item2.Count > 0 Then
                 docCompleto = Documentos.Item2(0)
                 Return docCompleto

@@ -597,17 +597,17 @@ Public Class frmComprobanteDefinicion
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.TERMINO_GUARDAR_FORMULARIO
+            Case TiposEventosObservables.ActualizarComprobantes
                 ' Volvemos a cargar la info porque cambio algo
                 Await CargarComprobantes()
 
-            Case TiposEventosObservables.CONFIG_HABILITADO_EXTERIOR_CAMBIO
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentasContables()
 
-            Case TiposEventosObservables.PARAMETROS_CONTABILIDAD
+            Case TiposEventosObservables.ActualizarTiposComprobante
                 Await CargarCompobantesTipo()
 
-            Case TiposEventosObservables.BD_OFICINAS_CAMBIO
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
         End Select
     End Sub
@@ -852,7 +852,7 @@ Public Class frmComprobanteDefinicion
                 End If
 
                 ' Limpiar runs before Notify. This form is attached to Observable too, so it gets
-                ' TERMINO_GUARDAR_FORMULARIO itself and reloads listaComprobantes from the server.
+                ' ActualizarComprobantes itself and reloads listaComprobantes from the server.
                 Limpiar()
 
                 ' limpiar todas las listas asociadas al comprobante que se guardo
@@ -861,7 +861,7 @@ Public Class frmComprobanteDefinicion
                 ' this save.
                 ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
 
-                Observable.Notify(TiposEventosObservables.TERMINO_GUARDAR_FORMULARIO)
+                Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
             Else
                 PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto(), "Error")
             End If

@@ -484,7 +484,7 @@ Public Class frmComprobanteDefinicionDian
 
         ' The call runs on a worker thread to keep the screen responsive while offices load.
         Dim _ApiResponse = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
-        If _ApiResponse.Item1.Resultado = VelraRo.ApiEstado.Exito Then
+        If _ApiResponse.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaOficinas = _ApiResponse.Item2
         Else
             PeldenixMensaje.Mostrar(_ApiResponse.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -123,7 +123,7 @@ Partial Public Class frmComprobanteDefinicionFacturacion
         ' The API call runs off the UI thread; the control is updated after Await returns.
         Dim dtData = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetFormaPago(0, Nothing, Nothing, Nothing, 0))
 
-        If dtData.Item1.Resultado = VelraRo.ApiEstado.CORRECTO Then
+        If dtData.Item1.Resultado = VelraRo.ApiEstado.OK Then
             Me.txbFormaPagoPredefinida.ListaDatos = dtData.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(dtData.Item1.DetalleTexto(), "Error consultando las formas de pago", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -139,7 +139,7 @@ Partial Public Class frmComprobanteDefinicionFacturacion
         Dim dtData = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero(0L, Nothing, Nothing))
 
         Dim dtClientes As List(Of BelneLio.Cliente)
-        If dtData.Item1.Resultado = VelraRo.ApiEstado.CORRECTO Then
+        If dtData.Item1.Resultado = VelraRo.ApiEstado.OK Then
             dtClientes = dtData.Item2
             Me.txbClientePredefinido.ListaDatos = dtClientes
         Else

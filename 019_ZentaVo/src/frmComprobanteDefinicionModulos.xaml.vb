@@ -275,10 +275,10 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
         ' filtered for the current office stay as they are until reloaded elsewhere.
         Select Case tipoEvento
 
-            Case TiposEventosObservables.CambioComprobante
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarComprobantes()
 
-            Case TiposEventosObservables.CambioOficina
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
 
         End Select

@@ -154,7 +154,7 @@ Public Class frmComprobanteDiario
         ' The office request runs on a worker thread so the UI stays responsive while it waits.
         ' Item1 carries the status and Item2 the list.
         Dim responseOfc = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
-        If responseOfc.Item1.Resultado = ApiEstado.OperacionExitosa Then
+        If responseOfc.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = responseOfc.Item2
         Else
             PeldenixMensaje.Mostrar(responseOfc.Item1.DetalleTexto(), "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)

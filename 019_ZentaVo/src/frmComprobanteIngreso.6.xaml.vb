@@ -121,15 +121,15 @@ Partial Public Class frmComprobanteIngreso
         'Metodo para dirigir el evento 
 
         Select Case tipoEvento
-            Case TiposEventosObservables.ListaCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case TiposEventosObservables.ListaTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarListaTerceros()
-            Case TiposEventosObservables.ListaCentroCosto
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentrodeCosto()
-            Case TiposEventosObservables.ListaOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.ListaDocumentosContables
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarComprobantes()
         End Select
     End Sub

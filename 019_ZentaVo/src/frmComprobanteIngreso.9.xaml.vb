@@ -58,7 +58,7 @@ Partial Public Class frmComprobanteIngreso
 				Call PeldenixVentana.Mostrar(xformPrint, "Imprimir Documento Contable", Me)
 				LimpiarFormulario()
 				ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
-				Observable.Notify(TiposEventosObservables.ActualizarListadoComprobantes)
+				Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
 			Else
 				PeldenixMensaje.Mostrar(respuesta.Resultado.DetalleTexto(), "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
 			End If

@@ -135,7 +135,7 @@ Public Class frmComprobanteMovimientos
         ' can be set directly.
         Dim oficinasReponse = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
 
-        If oficinasReponse.Item1.Resultado = ApiEstado.Exito Then
+        If oficinasReponse.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = oficinasReponse.Item2
         Else
             PeldenixMensaje.Mostrar(oficinasReponse.Item1.DetalleTexto, "Error cargando Oficinas", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
@@ -149,7 +149,7 @@ Public Class frmComprobanteMovimientos
     Public Async Function CargarComprobantes() As Task(Of Boolean)
         Dim comprobanteResponse = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, 0, True, 0, False, False))
 
-        If comprobanteResponse.Item1.Resultado = ApiEstado.Exito Then
+        If comprobanteResponse.Item1.Resultado = ApiEstado.OK Then
             txbTipo.ListaDatos = comprobanteResponse.Item2
         Else
             PeldenixMensaje.Mostrar(comprobanteResponse.Item1.DetalleTexto, "Error consultando comprobantes", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
@@ -212,7 +212,7 @@ Public Class frmComprobanteMovimientos
 
         ' On failure, the message is shown and an empty list is returned, so callers always get a
         ' list to bind.
-        If respuestaApi.Item1.Resultado = ApiEstado.Exito Then
+        If respuestaApi.Item1.Resultado = ApiEstado.OK Then
             documentos = respuestaApi.Item2
         Else
             PeldenixMensaje.Mostrar(respuestaApi.Item1.DetalleTexto, "Error Consultando Comprobantes", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
@@ -233,7 +233,7 @@ Public Class frmComprobanteMovimientos
             Dim respuestaApi = Await Task.Run(Function() ApiContabilidad.GetDocumento(idDoc, True, 0, Nothing, 0, Nothing))
             PeldenixCargando.RemoveCargando(Me)
 
-            If respuestaApi.Item1.Resultado = ApiEstado.Exito Then
+            If respuestaApi.Item1.Resultado = ApiEstado.OK Then
                 If respuestaApi.Item2.Count > 0 Then
                     Dim documentoConsulta = respuestaApi.Item2(0)
                     grillaMovimientos.Datos = documentoConsulta.Movimientos
@@ -338,9 +338,9 @@ Public Class frmComprobanteMovimientos
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioOficina
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.CambioComprobante
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarComprobantes()
         End Select
     End Sub

@@ -189,11 +189,11 @@ Public Class frmComprobanteTipos
             PeldenixCargando.RemoveCargando(Me)
 
             ' On success, clear the form and reload first, then notify other views through
-            ' ObsCambioCNC.
+            ' ActualizarTiposComprobante.
             If Respuesta.Item1.Resultado = ApiEstado.OK Then
                 LimpiarFormulario()
                 Await CargarTiposComprobantes()
-                Observable.Notify(TiposEventosObservables.ObsCambioCNC)
+                Observable.Notify(TiposEventosObservables.ActualizarTiposComprobante)
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
                 PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -227,7 +227,7 @@ Public Class frmComprobanteTipos
             If Respuesta.Item1.Resultado = ApiEstado.OK Then
                 LimpiarFormulario()
                 Await CargarTiposComprobantes()
-                Observable.Notify(TiposEventosObservables.ObsCambioCNC)
+                Observable.Notify(TiposEventosObservables.ActualizarTiposComprobante)
                 PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
                 PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error al Eliminar Tipo Comprobante", MessageBoxButton.OK, MessageBoxImage.Error)

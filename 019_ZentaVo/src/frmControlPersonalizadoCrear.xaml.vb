@@ -216,7 +216,7 @@ Public Class frmControlPersonalizadoCrear
             ' Unlike the loads, this save call is not wrapped in Task.Run.
             Dim resultcp = ApiContabilidad.GuardarControlPersonalizado(ControlPersonalizado)
             PeldenixCargando.RemoveCargando(Me)
-            If resultcp.response.Resultado = ApiEstado.Exitoso Then
+            If resultcp.response.Resultado = ApiEstado.OK Then
                 LimpiarFormulario()
             Else
                 PeldenixMensaje.Mostrar(resultcp.response.DetalleTexto, "Error")
@@ -230,7 +230,7 @@ Public Class frmControlPersonalizadoCrear
         PeldenixCargando.RemoveCargando(Me)
         ' Both outcomes reload through LimpiarFormulario, so after a failed delete the grids still
         ' match the server.
-        If result.response.Resultado = ApiEstado.Exitoso Then
+        If result.response.Resultado = ApiEstado.OK Then
             LimpiarFormulario()
         Else
             PeldenixMensaje.Mostrar(result.response.DetalleTexto, "Error")
@@ -242,7 +242,7 @@ Public Class frmControlPersonalizadoCrear
         PeldenixCargando.SetCargando(Me, "Eliminado Control Personalizado...")
         Dim result = ApiContabilidad.EliminarControlPersonalizado(codCp)
         PeldenixCargando.RemoveCargando(Me)
-        If result.response.Resultado = ApiEstado.Exitoso Then
+        If result.response.Resultado = ApiEstado.OK Then
             LimpiarFormulario()
         Else
             PeldenixMensaje.Mostrar(result.response.DetalleTexto, "Error")
@@ -395,7 +395,7 @@ Public Class frmControlPersonalizadoCrear
 
     Private Async Function CargarTercerosControl() As Task(Of Boolean)
         Dim resultcliente = Await Task.Run(Function() ApiGeneral.GetTercero)
-        If resultcliente.response.Resultado = ApiEstado.Exitoso Then
+        If resultcliente.response.Resultado = ApiEstado.OK Then
             If Not IsNothing(resultcliente.response2) Then txbTercero.ListaDatos = resultcliente.response2
         End If
         Return True
@@ -416,7 +416,7 @@ Public Class frmControlPersonalizadoCrear
             PeldenixCargando.SetCargando(Me, "Guardando Datos...")
             Dim result = ApiContabilidad.GuardarControlPersonalizadoTipo(ControlPersonalizadoTipo)
             PeldenixCargando.RemoveCargando(Me)
-            If result.response.Resultado = ApiEstado.Exitoso Then
+            If result.response.Resultado = ApiEstado.OK Then
                 LimpiarFormulario()
             Else
                 PeldenixMensaje.Mostrar(result.response.DetalleTexto, "Error")
@@ -475,7 +475,7 @@ Public Class frmControlPersonalizadoCrear
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTercerosControl()
         End Select
     End Sub

@@ -719,11 +719,11 @@ Partial Public Class frmCuentaCPAcumulada
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Tercero
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.Cuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case TiposEventosObservables.Oficina
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
         End Select
     End Sub

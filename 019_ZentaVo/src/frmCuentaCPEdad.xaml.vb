@@ -686,11 +686,11 @@ Public Class frmCuentaCPEdad : Implements IObserver
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
-            Case TiposEventosObservables.PlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
         End Select
     End Sub

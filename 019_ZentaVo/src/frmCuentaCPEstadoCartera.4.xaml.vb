@@ -226,29 +226,29 @@ Partial Public Class frmCuentaCPEstadoCartera
         ' Parties, accounts and offices reload in every mode, including preset mode, where they
         ' were not loaded at startup.
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
 
-            Case TiposEventosObservables.CambiosCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
 
-            Case TiposEventosObservables.CambioOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
 
-            Case TiposEventosObservables.CambioVendedores
+            Case TiposEventosObservables.ActualizarVendedores
                 ' Salespeople are loaded only for the salesperson report, so other modes ignore
                 ' this event.
                 If TipoForm = "vendedor" Then
                     Await CargarVendedores()
                 End If
 
-            Case TiposEventosObservables.CambioZonas
+            Case TiposEventosObservables.ActualizarZonasVenta
                 ' Zones and municipalities are loaded only for the municipality report.
                 If TipoForm = "municipio" Then
                     Await CargarZonas()
                 End If
 
-            Case TiposEventosObservables.CambioMunicipios
+            Case TiposEventosObservables.ActualizarMunicipios
                 If TipoForm = "municipio" Then
                     Await CargarMunicipios()
                 End If

@@ -17,9 +17,9 @@ Partial Public Class frmCuentaCPEstadoCartera
         Dim salida As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
         mensaje = salida.Item1
 
-        ' Any result other than ConDatos shows the message, and the picker keeps whatever list it
+        ' Any result other than OK shows the message, and the picker keeps whatever list it
         ' already had.
-        If mensaje.Resultado = ApiEstado.ConDatos Then
+        If mensaje.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = salida.Item2
         Else
             PeldenixMensaje.Mostrar(mensaje.DetalleTexto(), "Error consultando las oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -48,7 +48,7 @@ Partial Public Class frmCuentaCPEstadoCartera
 
         mensaje = salidalca.Item1
 
-        If mensaje.Resultado = ApiEstado.ConDatos Then
+        If mensaje.Resultado = ApiEstado.OK Then
             ' ListaCuentas is replaced even when empty, but the pickers below keep their previous
             ' lists in that case.
             ListaCuentas = salidalca.Item2
@@ -69,7 +69,7 @@ Partial Public Class frmCuentaCPEstadoCartera
         Dim salida As (ApiResponse, List(Of BelneLio.Cliente)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero(0, Nothing, Nothing))
         Dim mensaje = salida.Item1
 
-        If mensaje.Resultado = ApiEstado.ConDatos Then
+        If mensaje.Resultado = ApiEstado.OK Then
             Dim lista = salida.Item2
 
             ' Unlike the other loaders, there is no count check, so an empty result clears all
@@ -91,7 +91,7 @@ Partial Public Class frmCuentaCPEstadoCartera
         Dim salida As (ApiResponse, List(Of Vendedor)) = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, Nothing, 0, 0, 0, False))
         Dim mensaje = salida.Item1
 
-        If mensaje.Resultado = ApiEstado.ConDatos Then
+        If mensaje.Resultado = ApiEstado.OK Then
             Dim lista = salida.Item2
             If lista.Count > 0 Then
                 txbVendedorDesde.ListaDatos = lista
@@ -109,7 +109,7 @@ Partial Public Class frmCuentaCPEstadoCartera
         Dim salida As (ApiResponse, List(Of BelneLio.Municipios)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetMunicipios("", "", ""))
         Dim mensaje = salida.Item1
 
-        If mensaje.Resultado = ApiEstado.ConDatos Then
+        If mensaje.Resultado = ApiEstado.OK Then
             Dim lista = salida.Item2
             If lista.Count > 0 Then
                 txbMunicipioDeudor.ListaDatos = lista
@@ -127,7 +127,7 @@ Partial Public Class frmCuentaCPEstadoCartera
         Dim salida As (ApiResponse, List(Of ZonaVentas)) = Await Task.Run(Function() ApiFacturacion.GetZonaVentas(0, Nothing))
         Dim mensaje = salida.Item1
 
-        If mensaje.Resultado = ApiEstado.ConDatos Then
+        If mensaje.Resultado = ApiEstado.OK Then
             Dim lista = salida.Item2
             If lista.Count > 0 Then
                 txbZonaDeudor.ListaDatos = lista

@@ -57,7 +57,7 @@ Public Class frmCuentaCPLista
         txbTercero.ValordelControl = Tercero
 
         ' Any other result leaves the grid, count and total empty.
-        If response.Item1.Resultado = ApiEstado.ConDatos Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             ListaCuentasCP = response.Item2
             gridCuentasCP.Datos = ListaCuentasCP
             lbInfo.Text = ListaCuentasCP.Count & " Facturas: "

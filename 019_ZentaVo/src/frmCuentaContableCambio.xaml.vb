@@ -61,11 +61,11 @@ Partial Public Class frmCuentaContableCambio
         chbConfirmacion.Visibility = Visibility.Collapsed
 
         ' The checkbox has two meanings. In most cases it is a required confirmation. For
-        ' MarcarTerceros, Asignar_Pagar and Asignar_Cobrar it is an option that BtnAceptar_Click
+        ' SeMarcaParaManejoDeTerceros, SeMarcaParaManejodeDetallesCxP and SeMarcaParaManejodeDetallesCxC it is an option that BtnAceptar_Click
         ' copies into UsaTerceroDeDoc or UsaDatosDeDoc.
         Select Case TipoCambio
 
-            Case TipoCambioCuenta.MarcarTerceros
+            Case TipoCambioCuenta.SeMarcaParaManejoDeTerceros
 
                 lbTitulo.Text = "Asignar Terceros a Cuenta"
                 lbTexto.Text = "
@@ -77,7 +77,7 @@ Partial Public Class frmCuentaContableCambio
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Utilizar Tercero del Documento para el movimiento de la Cuenta"
 
-            Case TipoCambioCuenta.QuitarTerceros
+            Case TipoCambioCuenta.SeDesmarcaTerceros
                 lbTitulo.Text = "Quitar Terceros a Cuenta"
                 lbTexto.Text = "
                                 Esta Seguro que desea desmarcar la cuenta,para que no controle saldos de terceros. 
@@ -87,7 +87,7 @@ Partial Public Class frmCuentaContableCambio
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar los terceros a la Cuenta."
 
-            Case TipoCambioCuenta.MarcarRetencionenLaFuente
+            Case TipoCambioCuenta.SeMarcaSoloLaRetencion
 
                 lbTitulo.Text = "Asignar Terceros a Cuenta (Retencion)"
                 lbTexto.Text = "
@@ -100,7 +100,7 @@ Partial Public Class frmCuentaContableCambio
                 txbTipoRetencion.Visibility = Visibility.Visible
                 txbConceptoRetencion.Visibility = Visibility.Visible
 
-            Case TipoCambioCuenta.QuitarRetencionenLaFuente
+            Case TipoCambioCuenta.SeDesmarcaRetencion
 
                 lbTitulo.Text = "Quitar Control de Retención en la Fuente"
                 lbTexto.Text = "Esta seguro que deasea desmarcar la cuenta, para que no controle Retención en la Fuente.
@@ -109,7 +109,7 @@ Marque el siguiente cuadro si esta seguro que desea quitar la retención en la F
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar el Control de Retención en la Fuente."
 
-            Case TipoCambioCuenta.AgregarAuxiliar
+            Case TipoCambioCuenta.SeAgreganAuxiliares
 
                 lbTitulo.Text = "Agregar Auxiliares o SubAuxiliares"
                 lbTexto.Text = "Esta seguro que desea agregar Auxiliares a la Cuenta Señalada.
@@ -125,7 +125,7 @@ Marque el siguiente cuadro si esta seguro que desea Agregar nuevos auxiliares a 
                 txbNombreCuentaNueva.ValordelControl = CuentaNuevaNombre
                 lbCheck.Text = "Estoy Seguro. Deseo Agregar Auxiliares a esta Cuenta."
 
-            Case TipoCambioCuenta.QuitarAuxiliar
+            Case TipoCambioCuenta.SeQuitanAuxiliares
 
                 lbTitulo.Text = "Quitar Auxiliares a Cuenta"
                 lbTexto.Text = "Esta seguro que desea quitarle los auxiliares o SubAuxiliares a esta cuenta.
@@ -135,7 +135,7 @@ Para que lo pueda hacer, todas la propiedades de la cuenta deben ser iguales.
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar los Auxiliares a esta Cuenta."
 
-            Case TipoCambioCuenta.Marcar_Cuenta_Iva
+            Case TipoCambioCuenta.SeMarcaParaManejoDeIVA
 
                 lbTitulo.Text = "Marcar cuenta de Iva"
                 lbTexto.Text = "Ha decidido marcar la cuenta para que controle saldos por Tipo de Iva.
@@ -144,7 +144,7 @@ Debe indicar un tipo de Iva,al cual se asignaran los saldos y movimientos actual
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar los Auxiliares a esta Cuenta."
 
-            Case TipoCambioCuenta.Quitar_Cuenta_Iva
+            Case TipoCambioCuenta.SeDesmarcaManejoDeIVA
 
                 lbTitulo.Text = "Quitar Control de Tipos de Iva"
                 lbTexto.Text = "Esta seguro que desea desmarcar la cuenta, para que no controle Iva en la Cuenta.
@@ -153,7 +153,7 @@ Marque el siguiente cuadro si esta seguro que desea quitar el tipo de iva a esta
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar el Control tipos de Iva."
 
-            Case TipoCambioCuenta.Asignar_CCosto
+            Case TipoCambioCuenta.SeMarcaParaManejoDeCentroCostos
 
                 lbTitulo.Text = "Asignar Centros de Costos a la Cuenta"
                 lbTexto.Text = "Ha decidido marcar la cuenta para que controle saldos por Centro de Costos.
@@ -161,7 +161,7 @@ Debe indicar un centro de Costos, al cual se asignaran los saldos y movimientos 
                 ' No checkbox in this case either. The only requirement is a non-zero cost centre.
                 txbCentroCosto.Visibility = Visibility.Visible
 
-            Case TipoCambioCuenta.Quitar_CCosto
+            Case TipoCambioCuenta.SeDesmarcaCentrodeCosto
 
                 lbTitulo.Text = "Quitar Centro de Costos a la Cuenta"
                 lbTexto.Text = "Esta seguro que desea desmarcar la cuenta, para que no controle saldos por Centro de Costos.
@@ -170,7 +170,7 @@ Marque el siguiente cuadro si esta seguro que desea quitar los centro de costos 
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar los centro de Costos a la Cuenta."
 
-            Case TipoCambioCuenta.Asignar_Pagar
+            Case TipoCambioCuenta.SeMarcaParaManejodeDetallesCxP
 
                 lbTitulo.Text = "Asignar Detalles Por Pagar a Cuenta"
                 lbTexto.Text = "Ha decidido marcar la cuenta para que controle saldos por documento.
@@ -180,7 +180,7 @@ Debe indicar un numero de Documento, al cual se asignaran los saldos y movimient
                 lbCheck.Text = "Utilizar Datos del documento para el movimiento de la cuenta"
 
 
-            Case TipoCambioCuenta.Asignar_Cobrar
+            Case TipoCambioCuenta.SeMarcaParaManejodeDetallesCxC
 
                 lbTitulo.Text = "Asignar Detalles Por Cobrar a Cuenta"
                 lbTexto.Text = "Ha decidido marcar la cuenta para que controle saldos por documento.
@@ -189,7 +189,7 @@ Debe indicar un numero de Documento, al cual se asignaran los saldos y movimient
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Utilizar Datos del documento para el movimiento de la cuenta"
 
-            Case TipoCambioCuenta.Cambiar_Pagar_Cobrar
+            Case TipoCambioCuenta.SePasaDetallesCxPACxC
 
                 lbTitulo.Text = "Pasar detalles por Pagar a por Cobrar"
                 lbTexto.Text = "Esta seguro que desea pasar los detalles de esta cuenta a por COBRAR
@@ -198,7 +198,7 @@ Marque el siguiente cuadro si esta seguro que desea Cambiar el tipo de detalles 
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo Pasar detalles por PAGAR a por COBRAR."
 
-            Case TipoCambioCuenta.Cambiar_Cobrar_Pagar
+            Case TipoCambioCuenta.SePasaDetallesCxCACxP
 
                 lbTitulo.Text = "Pasar detalles por Cobrar a por Pagar"
                 lbTexto.Text = "Esta seguro que desea pasar los detalles de esta cuenta a por PAGAR
@@ -207,7 +207,7 @@ Marque el siguiente cuadro si esta seguro que desea Cambiar el tipo de detalles 
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo Pasar detalles por COBRAR a por PAGAR."
 
-            Case TipoCambioCuenta.Quitar_Pagar
+            Case TipoCambioCuenta.SeDesmarcaDetallesCxP
 
                 lbTitulo.Text = "Quitar Detalles por Pagar a Cuenta"
                 lbTexto.Text = "Esta seguro que desea desmarcar la cuenta, para que no controle saldos de documento por Pagar.
@@ -216,7 +216,7 @@ Marque el siguiente cuadro si esta seguro que desea quitar los Detalles a la cue
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar los Detalles a la Cuenta."
 
-            Case TipoCambioCuenta.Quitar_Cobrar
+            Case TipoCambioCuenta.SeDesmarcaDetallesCxC
 
                 lbTitulo.Text = "Quitar Detalles por Cobrar a Cuenta"
                 lbTexto.Text = "Esta seguro que desea desmarcar la cuenta, para que no controle saldos de documento por Cobrar.
@@ -225,7 +225,7 @@ Marque el siguiente cuadro si esta seguro que desea quitar los Detalles a la cue
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo quitar los Detalles a la Cuenta."
 
-            Case TipoCambioCuenta.Cambiar_Naturaleza_Debito
+            Case TipoCambioCuenta.SeCambiaNaturalezaC
 
                 lbTitulo.Text = "Cambiar Naturaleza a la Cuenta"
                 lbTexto.Text = "Esta seguro que desea Cambiar la Naturaleza de la Cuenta Actualmente la Naturaleza es 'Crédito'.
@@ -233,7 +233,7 @@ Pasara la Cuenta a ser de Naturaleza 'Debito'"
                 chbConfirmacion.Visibility = Visibility.Visible
                 lbCheck.Text = "Estoy Seguro. Deseo Cambiar la Naturaleza de la Cuenta."
 
-            Case TipoCambioCuenta.Cambiar_Naturaleza_Credito
+            Case TipoCambioCuenta.SeCambiaNaturalezaD
 
                 lbTitulo.Text = "Cambiar Naturaleza a la Cuenta"
                 lbTexto.Text = "Esta seguro que desea Cambiar la Naturaleza de la Cuenta Actualmente la Naturaleza es 'Debito'.
@@ -297,7 +297,7 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
 
         DatosCambio.Cuenta = CuentaActual
         DatosCambio.TipoCambio = TipoCambio
-        ' A tercero of 0 is treated as "not given" by the MarcarTerceros check.
+        ' A tercero of 0 is treated as "not given" by the SeMarcaParaManejoDeTerceros check.
         DatosCambio.Tercero = CLng(txbTercero.ValordelControl)
         DatosCambio.CuentaNuevaCodigo = CInt(CuentaNuevaCodigo)
         DatosCambio.CuentaNuevaNombre = CuentaNuevaNombre
@@ -324,7 +324,7 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
 
         Select Case TipoCambio
 
-            Case TipoCambioCuenta.MarcarTerceros
+            Case TipoCambioCuenta.SeMarcaParaManejoDeTerceros
 
                 If DatosCambio.Tercero = 0 Then
                     ' Each required-field message ends with a line break, so several missing
@@ -346,7 +346,7 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
                     End If
                 End If
 
-            Case TipoCambioCuenta.QuitarTerceros
+            Case TipoCambioCuenta.SeDesmarcaTerceros
 
                 If DatosCambio.Confirma = False Then
                     ' Confirmation cases add at most one message, so this text needs no trailing
@@ -354,7 +354,7 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            Case TipoCambioCuenta.MarcarRetencionenLaFuente
+            Case TipoCambioCuenta.SeMarcaSoloLaRetencion
 
                 If DatosCambio.TipoRetencion = 0 Then
                     mensaje &= "-El Tipo retencion es Obligatorio
@@ -374,13 +374,13 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
                 End If
 
 
-            Case TipoCambioCuenta.QuitarRetencionenLaFuente
+            Case TipoCambioCuenta.SeDesmarcaRetencion
 
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            Case TipoCambioCuenta.AgregarAuxiliar
+            Case TipoCambioCuenta.SeAgreganAuxiliares
 
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
@@ -388,23 +388,23 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
 
             ' No check runs for this case on the client. Confirma is sent as it stands, checked or
             ' not.
-            Case TipoCambioCuenta.QuitarAuxiliar
+            Case TipoCambioCuenta.SeQuitanAuxiliares
 
-            Case TipoCambioCuenta.Marcar_Cuenta_Iva
+            Case TipoCambioCuenta.SeMarcaParaManejoDeIVA
 
                 If DatosCambio.TipoIva = 0 Then
                     mensaje &= "-El Tipo de iva es Obligatorio
 "
                 End If
 
-            Case TipoCambioCuenta.Quitar_Cuenta_Iva
+            Case TipoCambioCuenta.SeDesmarcaManejoDeIVA
 
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
 
-            Case TipoCambioCuenta.Asignar_CCosto
+            Case TipoCambioCuenta.SeMarcaParaManejoDeCentroCostos
 
                 If DatosCambio.CentroCosto = 0 Then
                     mensaje &= "-El Centro de costos es obligatorio
@@ -412,15 +412,15 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
                 End If
 
 
-            Case TipoCambioCuenta.Quitar_CCosto
+            Case TipoCambioCuenta.SeDesmarcaCentrodeCosto
 
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            Case TipoCambioCuenta.Asignar_Pagar
+            Case TipoCambioCuenta.SeMarcaParaManejodeDetallesCxP
 
-                ' As with MarcarTerceros, the checkbox chooses whether the document's data is
+                ' As with SeMarcaParaManejoDeTerceros, the checkbox chooses whether the document's data is
                 ' used. It does not block the change.
                 DatosCambio.UsaDatosDeDoc = DatosCambio.Confirma
 
@@ -430,7 +430,7 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
 "
                 End If
 
-            Case TipoCambioCuenta.Asignar_Cobrar
+            Case TipoCambioCuenta.SeMarcaParaManejodeDetallesCxC
 
                 DatosCambio.UsaDatosDeDoc = DatosCambio.Confirma
 
@@ -439,34 +439,34 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
 "
                 End If
 
-            Case TipoCambioCuenta.Cambiar_Pagar_Cobrar
+            Case TipoCambioCuenta.SePasaDetallesCxPACxC
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            Case TipoCambioCuenta.Cambiar_Cobrar_Pagar
-
-                If DatosCambio.Confirma = False Then
-                    mensaje &= "Debe confirmar el cambio antes de continuar"
-                End If
-
-            Case TipoCambioCuenta.Quitar_Pagar
+            Case TipoCambioCuenta.SePasaDetallesCxCACxP
 
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            Case TipoCambioCuenta.Quitar_Cobrar
+            Case TipoCambioCuenta.SeDesmarcaDetallesCxP
+
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            Case TipoCambioCuenta.Cambiar_Naturaleza_Debito
+            Case TipoCambioCuenta.SeDesmarcaDetallesCxC
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            Case TipoCambioCuenta.Cambiar_Naturaleza_Credito
+            Case TipoCambioCuenta.SeCambiaNaturalezaC
+                If DatosCambio.Confirma = False Then
+                    mensaje &= "Debe confirmar el cambio antes de continuar"
+                End If
+
+            Case TipoCambioCuenta.SeCambiaNaturalezaD
                 If DatosCambio.Confirma = False Then
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If

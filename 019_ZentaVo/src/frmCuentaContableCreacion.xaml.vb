@@ -895,7 +895,7 @@ Public Class frmCuentaContableCreacion
                         ' The saved account is returned to the caller.
                         If respuesta.Resultado = ApiEstado.OK Then
                             ApiContabilidad.ListaCuentas = New List(Of PlanDeCuentas)
-                            Observable.Notify(TiposEventosObservables.RefrescarPlanCuentas)
+                            Observable.Notify(TiposEventosObservables.ActualizarCuentas)
                             SamitMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                             SamitVentana.Cerrar(CuentaActual, Me)
                         Else
@@ -962,47 +962,47 @@ Public Class frmCuentaContableCreacion
 
             If TercoActual <> TercoOriginal Then
                 If CuentaOriginal.Detalla <> "N" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                    nuevoTipoCambio = TipoCambioCuenta.Invalido
                     mensaje = "No se puede modificar la propiedad de Terceros. Mientras la cuenta detalle por cobrar o pagar."
                 ElseIf TercoOriginal = "N" AndAlso TercoActual = "S" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerCuentaNAsignaS
+                    nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejoDeTerceros
                 ElseIf TercoOriginal = "S" AndAlso TercoActual = "N" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerCuentaSAsignaN
+                    nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaTerceros
                 ElseIf TercoOriginal = "N" AndAlso TercoActual = "R" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo 'No se puede Pasar a Retencion si no marca antes primero la cuenta manejar terceros
+                    nuevoTipoCambio = TipoCambioCuenta.Invalido 'No se puede Pasar a Retencion si no marca antes primero la cuenta manejar terceros
                     mensaje = "No se puede modificar la propiedad de terceros. Para que la cuenta pase a ser de retenciones, Primero debe marcar que si maneja terceros."
                 ElseIf TercoOriginal = "S" AndAlso TercoActual = "R" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerCuentaSaR
+                    nuevoTipoCambio = TipoCambioCuenta.SeMarcaSoloLaRetencion
                 ElseIf TercoOriginal = "R" AndAlso TercoActual = "S" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerCuentaRaS
+                    nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaRetencion
                 ElseIf TercoOriginal = "R" AndAlso TercoActual = "N" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerCuentaRaS
+                    nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaRetencion
                 ElseIf TercoOriginal = "R" AndAlso TercoActual = "I" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                    nuevoTipoCambio = TipoCambioCuenta.Invalido
                     mensaje = "Para desmarcar una cuenta de Retencion y pasarla a Iva primero debe quitar el control de retencion y despues marcarla como de Iva."
                 ElseIf TercoOriginal = "R" AndAlso TercoActual = "C" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                    nuevoTipoCambio = TipoCambioCuenta.Invalido
                     mensaje = "Para desmarcar una cuenta de Retencion y pasarla a Consumo primero debe quitar el control de Retencion y despues marcarla como de Impuesto de Consumo."
 
                 ElseIf TercoOriginal = "S" AndAlso TercoActual = "I" Then 'pasa de si a iva
-                    nuevoTipoCambio = TipoCambioCuenta.S_IvaC_Activa
+                    nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejoDeIVA
                 ElseIf TercoOriginal = "S" AndAlso TercoActual = "C" Then
-                    nuevoTipoCambio = TipoCambioCuenta.S_IvaC_Activa
+                    nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejoDeIVA
                 ElseIf (TercoOriginal = "N" AndAlso TercoActual = "I") OrElse (TercoOriginal = "N" AndAlso TercoActual = "C") Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                    nuevoTipoCambio = TipoCambioCuenta.Invalido
                     mensaje = "No se puede modificar la propiedad de terceros. Para que la cuenta pase a ser de Iva o Impuesto al Consumo, Primero debe marcar que Si maneja terceros."
                 ElseIf (TercoOriginal = "I" AndAlso TercoActual = "N") OrElse (TercoOriginal = "I" AndAlso TercoActual = "S") Then 'Pasa de Iva a No o a Si
                     If CuentaOriginal.TieneMovimientos Or CuentaOriginal.SaldoCuenta > 0 Then
-                        nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                        nuevoTipoCambio = TipoCambioCuenta.Invalido
                         mensaje = "No se puede modificar la propiedad de terceros. Para que la cuenta pase a ser de retenciones, Primero debe marcar que si maneja terceros."
                     Else
-                        nuevoTipoCambio = TipoCambioCuenta.S_IvaC_Desactiva
+                        nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaManejoDeIVA
                     End If
                 ElseIf TercoOriginal = "I" AndAlso TercoActual = "R" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                    nuevoTipoCambio = TipoCambioCuenta.Invalido
                     mensaje = "Para desmarcar una cuenta de Iva y pasarla a Retencion primero debe quitar el control de Iva y despues marcarla como de Retencion."
                 ElseIf TercoOriginal = "I" AndAlso TercoActual = "C" Then
-                    nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                    nuevoTipoCambio = TipoCambioCuenta.Invalido
                     mensaje = "Para desmarcar una cuenta de Iva y pasarla a Consumo primero debe quitar el control de Iva y despues marcarla como de Impuesto de Consumo."
                 End If
 
@@ -1013,7 +1013,7 @@ Public Class frmCuentaContableCreacion
                 If String.IsNullOrWhiteSpace(CuentaOriginal.Codigo) Then
                     Dim nuevoDetallaCopm As String = txbDetalla.ValordelControl.ToString
                     If nuevoDetallaCopm <> "N" AndAlso TercoActual <> "S" Then
-                        nuevoTipoCambio = TipoCambioCuenta.TerRetSiTerNo
+                        nuevoTipoCambio = TipoCambioCuenta.Invalido
                         mensaje = "No se puede modificar la propiedad de Terceros. Mientras la cuenta detalle por cobrar o pagar."
                         TercoOriginal = "S"
                     End If
@@ -1022,7 +1022,7 @@ Public Class frmCuentaContableCreacion
         End If
 
         If nuevoTipoCambio <> TipoCambioCuenta.Ninguno Then
-            If nuevoTipoCambio <> TipoCambioCuenta.TerRetSiTerNo Then
+            If nuevoTipoCambio <> TipoCambioCuenta.Invalido Then
                 Dim aceptoCambio = Await ConfirmarCambio(nuevoTipoCambio)
 
                 If Not aceptoCambio Then
@@ -1066,7 +1066,7 @@ Public Class frmCuentaContableCreacion
     End Sub
 
     ''' <summary>
-    ''' False→True asks DberemosDebito and True→False asks DberemosCredito. A refused confirmation
+    ''' False→True asks SeCambiaNaturalezaC and True→False asks SeCambiaNaturalezaD. A refused confirmation
     ''' restores the original nature.
     ''' </summary>
     Private Async Sub TxbNaturaleza_ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
@@ -1082,14 +1082,14 @@ Public Class frmCuentaContableCreacion
 
             If NatActual <> NatOriginal Then
                 If NatOriginal = False AndAlso NatActual = True Then
-                    nuevoTipoCambio = TipoCambioCuenta.DberemosDebito
+                    nuevoTipoCambio = TipoCambioCuenta.SeCambiaNaturalezaC
                 ElseIf NatOriginal = True AndAlso NatActual = False Then
-                    nuevoTipoCambio = TipoCambioCuenta.DberemosCredito
+                    nuevoTipoCambio = TipoCambioCuenta.SeCambiaNaturalezaD
                 End If
             End If
 
             If nuevoTipoCambio <> TipoCambioCuenta.Ninguno Then
-                If nuevoTipoCambio <> TipoCambioCuenta.TerRetSiTerNo Then
+                If nuevoTipoCambio <> TipoCambioCuenta.Invalido Then
                     Dim aceptoCambio = Await ConfirmarCambio(nuevoTipoCambio)
 
                     If Not aceptoCambio Then
@@ -1124,25 +1124,25 @@ Public Class frmCuentaContableCreacion
                     mensaje = "No se puede modificar la propiedad detalla. Mientras la propiedad de terceros sea diferente de SI."
                 Else
                     If DetallaOriginal = "N" AndAlso DetallaActual = "C" Then
-                        nuevoTipoCambio = TipoCambioCuenta.DetCuentaNAsignaC
+                        nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejodeDetallesCxC
                     ElseIf DetallaOriginal = "N" AndAlso DetallaActual = "P" Then
-                        nuevoTipoCambio = TipoCambioCuenta.DetCuentaNAsignaP
+                        nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejodeDetallesCxP
                     ElseIf DetallaOriginal = "C" AndAlso DetallaActual = "P" Then
-                        nuevoTipoCambio = TipoCambioCuenta.DetCuentaCcambiaP
+                        nuevoTipoCambio = TipoCambioCuenta.SePasaDetallesCxCACxP
                     ElseIf DetallaOriginal = "P" AndAlso DetallaActual = "C" Then
-                        nuevoTipoCambio = TipoCambioCuenta.DetCuentaPcambiaC
+                        nuevoTipoCambio = TipoCambioCuenta.SePasaDetallesCxPACxC
                     ElseIf DetallaOriginal = "C" AndAlso DetallaActual = "N" Then
-                        nuevoTipoCambio = TipoCambioCuenta.DetCuentaCcambiaN
+                        nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaDetallesCxC
                     ElseIf DetallaOriginal = "P" AndAlso DetallaActual = "N" Then
-                        nuevoTipoCambio = TipoCambioCuenta.DetCuentaPcambiaN
+                        nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaDetallesCxP
                     End If
 
-                    If nuevoTipoCambio = TipoCambioCuenta.DetCuentaNAsignaP Or nuevoTipoCambio = TipoCambioCuenta.DetCuentaNAsignaC Then
+                    If nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejodeDetallesCxP Or nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejodeDetallesCxC Then
                         If ActivarCxPyCxC = False Then
                             mensaje = "Su usuario no tiene habilitada la transaccion para Activar Manejo de CxP y CxC  (2017) "
                         End If
                     End If
-                    If nuevoTipoCambio = TipoCambioCuenta.DetCuentaPcambiaN Or nuevoTipoCambio = TipoCambioCuenta.DetCuentaCcambiaN Then
+                    If nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaDetallesCxP Or nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaDetallesCxC Then
                         If QuitarCxPyCxC = False Then
                             mensaje = "Su usuario no tiene habilitada la transaccion para Quitar Manejo de CxP y CxC (2018) "
                         End If
@@ -1179,7 +1179,7 @@ Public Class frmCuentaContableCreacion
     End Sub
 
     ''' <summary>
-    ''' Turning cost centres on asks CrcCuadoNo and turning them off asks CrcCuadoSi. A refused
+    ''' Turning cost centres on asks SeMarcaParaManejoDeCentroCostos and turning them off asks SeDesmarcaCentrodeCosto. A refused
     ''' confirmation restores the original value.
     ''' </summary>
     Private Async Sub TxbCentrodeCostos_ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
@@ -1195,14 +1195,14 @@ Public Class frmCuentaContableCreacion
 
             If CentroCosAct <> CentroCosOri Then
                 If CentroCosOri = False AndAlso CentroCosAct = True Then
-                    nuevoTipoCambio = TipoCambioCuenta.CrcCuadoNo
+                    nuevoTipoCambio = TipoCambioCuenta.SeMarcaParaManejoDeCentroCostos
                 ElseIf CentroCosOri = True AndAlso CentroCosAct = False Then
-                    nuevoTipoCambio = TipoCambioCuenta.CrcCuadoSi
+                    nuevoTipoCambio = TipoCambioCuenta.SeDesmarcaCentrodeCosto
                 End If
             End If
 
             If nuevoTipoCambio <> TipoCambioCuenta.Ninguno Then
-                If nuevoTipoCambio <> TipoCambioCuenta.TerRetSiTerNo Then
+                If nuevoTipoCambio <> TipoCambioCuenta.Invalido Then
                     Dim aceptoCambio = Await ConfirmarCambio(nuevoTipoCambio)
 
                     If Not aceptoCambio Then
@@ -1259,7 +1259,7 @@ Public Class frmCuentaContableCreacion
 
 #Region "VALIDACIONES CAMBIAR NOMBRE"
     ''' <summary>
-    ''' Runs when the name field loses focus. Refusing the CodigoAnterior confirmation locks the
+    ''' Runs when the name field loses focus. Refusing the SeAgreganAuxiliares confirmation locks the
     ''' general panel and saving and sends focus to the suffix. Accepting re-enables both and asks
     ''' open plan views to refresh.
     ''' </summary>
@@ -1276,10 +1276,10 @@ Public Class frmCuentaContableCreacion
 
                 Dim EstadoCambio As TipoCambioCuenta = TipoCambioCuenta.Ninguno
                 If ValidaCtaActualAnterior(unCodigo) Then
-                    EstadoCambio = TipoCambioCuenta.CodigoAnterior
+                    EstadoCambio = TipoCambioCuenta.SeAgreganAuxiliares
 
                     If EstadoCambio <> TipoCambioCuenta.Ninguno Then
-                        If EstadoCambio <> TipoCambioCuenta.TerRetSiTerNo Then
+                        If EstadoCambio <> TipoCambioCuenta.Invalido Then
                             Dim yaPudo = Await ConfirmarCambio(EstadoCambio)
                             If Not yaPudo Then
                                 txbCodigo2.Enfocar()
@@ -1288,7 +1288,7 @@ Public Class frmCuentaContableCreacion
                             Else 'el codigo anterior se edito ok, eso deja al campo nombre Habilitado
                                 pnlGeneral.IsEnabled = True
                                 btnGuardar.IsEnabled = True
-                                Observable.Notify(TiposEventosObservables.RefrescarPlanCuentas)
+                                Observable.Notify(TiposEventosObservables.ActualizarCuentas)
                             End If
                         End If
                     End If

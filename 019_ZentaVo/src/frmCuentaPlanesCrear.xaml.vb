@@ -69,7 +69,7 @@ Public Class frmCuentaPlanesCrear : Inherits UserControl
     Private Async Function CargarPlanesCuentas() As Task(Of Boolean)
 
         Dim ResultadoApi = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetPlanesCantCuentas())
-        If ResultadoApi.Item1.Resultado = VelraRo.ApiEstado.Exito Then
+        If ResultadoApi.Item1.Resultado = VelraRo.ApiEstado.OK Then
             gridPlanes.Datos = ResultadoApi.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(ResultadoApi.Item1.DetalleTexto())
@@ -106,7 +106,7 @@ Public Class frmCuentaPlanesCrear : Inherits UserControl
         AlbeNor.PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim Resultado = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GuardarPlan(Plan))
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
-        If Resultado.Item1.Resultado = VelraRo.ApiEstado.Exito Then
+        If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
             Limpiar()
             Await CargarPlanesCuentas()
             AlbeNor.PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
@@ -125,13 +125,13 @@ Public Class frmCuentaPlanesCrear : Inherits UserControl
                 AlbeNor.PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                 Dim Resultado = VelraRo.Seguridad.Seguridad.EliminarPlan(PlanActual.CodPlan)
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
-                If Resultado.Item1.Resultado = VelraRo.ApiEstado.Exito Then
+                If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
                     Limpiar()
                     btnEliminar.IsEnabled = False
                     Await CargarPlanesCuentas()
                     ' Sent after the list is reloaded, so other views subscribed to
-                    ' EliminarPlanCuentas react once the deletion is already reflected here.
-                    VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.EliminarPlanCuentas)
+                    ' ActualizarPlanes react once the deletion is already reflected here.
+                    VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarPlanes)
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto(), "Error")
                     Limpiar()

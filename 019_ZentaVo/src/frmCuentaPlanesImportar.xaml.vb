@@ -92,7 +92,7 @@ Partial Public Class frmCuentaPlanesImportar
     ''' </summary>
     Private Async Function CargarPlanesCuentas() As Task(Of Boolean)
         Dim Planes = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetPlanesCantCuentas)
-        If Planes.Item1.Resultado = ApiEstado.Exito Then
+        If Planes.Item1.Resultado = ApiEstado.OK Then
             grillaPlanesExistentes.Datos = Planes.Item2
         Else
             PeldenixMensaje.Mostrar(Planes.Item1.DetalleTexto)
@@ -112,7 +112,7 @@ Partial Public Class frmCuentaPlanesImportar
         If IsNothing(CuentasImportadas) Then
             Exit Sub
         End If
-        If CuentasImportadas.Item1.Resultado = ApiEstado.Exito Then
+        If CuentasImportadas.Item1.Resultado = ApiEstado.OK Then
             ' The wizard is closed before saving, so the saving overlay is placed on this form.
             PeldenixVentana.Cerrar(Nothing, Importar)
             Await GuardarCuentas(CuentasImportadas.Item2, PlanSelect.CodPlan)
@@ -138,17 +138,17 @@ Partial Public Class frmCuentaPlanesImportar
         If ListaRevisado.Count > 0 Then
             ListaCuentaInsert = ConvertirCuenta(ListaRevisado, PlanContable)
             PeldenixCargando.SetCargando(Me, "Guardando Cuentas al Plan Contable...")
-            ' Accounts are saved one at a time, awaiting each call. Only Advertencia results are
+            ' Accounts are saved one at a time, awaiting each call. Only ERROR results are
             ' added to the error text.
             For i = 0 To ListaCuentaInsert.Count - 1
                 Dim IngresoGuardar = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GuardarCuenta(ListaCuentaInsert(i)))
-                If IngresoGuardar.Item1.Resultado = ApiEstado.Advertencia Then
+                If IngresoGuardar.Item1.Resultado = ApiEstado.ERROR Then
                     MensajeErrores &= "-" & IngresoGuardar.Item1.DetalleTexto & vbCrLf
                 End If
             Next
             PeldenixCargando.RemoveCargando(Me)
         End If
-        ' The grid is reloaded and the report printed only when no account reported a warning. An
+        ' The grid is reloaded and the report printed only when no account reported an error. An
         ' empty list also lands here, and then no report is shown.
         If String.IsNullOrWhiteSpace(MensajeErrores) Then
             PeldenixMensaje.Mostrar("Cuentas Insertadas al plan Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)

@@ -593,19 +593,19 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.PlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaCuentas()
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 If MenuActual.Parametro = "Tercero" Then
                     Await CargarTerceros()
                 End If
-            Case TiposEventosObservables.CentroCosto
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 If MenuActual.Parametro = "CCosto" Then
                     Await CargarCentrosdeCosto()
                 End If
-            Case TiposEventosObservables.CentroCostoGrupo
+            Case TiposEventosObservables.ActualizarGruposCentroCosto
                 If MenuActual.Parametro = "GrupoCCosto" Then
                     Await CargarGruposCentrosdeCosto()
                 End If

@@ -22,7 +22,7 @@ Partial Public Class frmCuentaCPEstadoCartera
 
         ' If the request fails, neither the last document date nor the title or subtitle is
         ' updated.
-        If Respuesta.Item1.Resultado <> ApiEstado.Proceso_OK Then
+        If Respuesta.Item1.Resultado <> ApiEstado.OK Then
             Exit Sub
         End If
 

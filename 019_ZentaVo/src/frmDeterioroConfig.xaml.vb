@@ -303,7 +303,7 @@ Public Class frmDeterioroConfig
         Dim respuesta As ApiResponse = Await Task.Run(Function() ApiContabilidad.GuardarDeterioroParametros(DeterioroActual))
         PeldenixCargando.RemoveCargando(Me)
 
-        If respuesta.Resultado = ApiEstado.Exito Then
+        If respuesta.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardardos correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
             ' The form is cleared before the reload, so the new list is not bound to a setup still
             ' shown in the form.
@@ -331,7 +331,7 @@ Public Class frmDeterioroConfig
         Dim respuesta As ApiResponse = Await Task.Run(Function() ApiContabilidad.GuardarDeterioroRango(RangoActual))
         PeldenixCargando.RemoveCargando(Me)
 
-        If respuesta.Resultado = ApiEstado.Exito Then
+        If respuesta.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardardos correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
             LimpiarFormularioRango()
 
@@ -351,7 +351,7 @@ Public Class frmDeterioroConfig
         Try
             Dim resultado = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
 
-            If resultado.Item1.Resultado = ApiEstado.Exito Then
+            If resultado.Item1.Resultado = ApiEstado.OK Then
                 ' One account list feeds all three account search controls.
                 txbCuentaCartera.ListaDatos = resultado.Item2
                 txbCuentaDeterioro.ListaDatos = resultado.Item2
@@ -367,7 +367,7 @@ Public Class frmDeterioroConfig
         Try
             Dim resultado = Await Task.Run(Function() ApiContabilidad.GetConfiguracionDeterioro())
 
-            If resultado.Item1.Resultado = ApiEstado.Exito Then
+            If resultado.Item1.Resultado = ApiEstado.OK Then
                 gridDeterioro.Datos = resultado.Item2
                 ' Setups also fill txbDeterioroConfig's list, so the code set by SetDeterioro
                 ' resolves against a loaded setup.
@@ -383,7 +383,7 @@ Public Class frmDeterioroConfig
         Try
             Dim resultado = Await Task.Run(Function() ApiContabilidad.GetDeterioroRangos())
 
-            If resultado.Item1.Resultado = ApiEstado.Exito Then
+            If resultado.Item1.Resultado = ApiEstado.OK Then
                 ListaRangos = resultado.Item2
             Else
                 PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error Cargando Rangos Deterioro", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -422,7 +422,7 @@ Public Class frmDeterioroConfig
     ''' setups or ranges.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        If tipoEvento = TiposEventosObservables.PlanDeCuentas Then
+        If tipoEvento = TiposEventosObservables.ActualizarCuentas Then
             Await CargarCuentas()
         End If
     End Sub

@@ -428,7 +428,7 @@ Public Class frmEstadoDeResultado
         Select Case tipoEvento
             ' A change of working date reloads only the office list. The selected office and the
             ' months are kept.
-            Case TiposEventosObservables.ACTUALIZAR_FECHA_TRABAJO
+            Case TiposEventosObservables.ActualizarTodos
                 Await CargarListaOficinas()
         End Select
     End Sub

@@ -227,7 +227,7 @@ Public Class frmEstadoResultadoComparativo
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
         Dim respuestaOficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
-        If respuestaOficinas.Item1.Resultado = ApiEstado.Listo Then
+        If respuestaOficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = respuestaOficinas.Item2
         Else
             PeldenixMensaje.Mostrar(respuestaOficinas.Item1.DetalleTexto, "Error consultando las oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -271,7 +271,7 @@ Public Class frmEstadoResultadoComparativo
             Dim ResultadoApi = Await Task.Run(Function() ApiContabilidad.GetEstadoResultadoComparativo(FechaDesde, FechaHasta, CodOficina, Nivel, FechaComparaDesde, FechaComparaHasta, Ano))
             PeldenixCargando.RemoveCargando(Me)
 
-            If ResultadoApi.Item1.Resultado = ApiEstado.Listo Then
+            If ResultadoApi.Item1.Resultado = ApiEstado.OK Then
 
                 ' The grid is rebuilt on every query because the column titles carry the months
                 ' picked for this query.
@@ -346,7 +346,7 @@ Public Class frmEstadoResultadoComparativo
             Resultado = Await Task.Run(Function() ApiContabilidad.GetEstadoResultadoNiveles(0, 0, 0, 0, lista))
             PeldenixCargando.RemoveCargando(Me)
 
-            If Resultado.Item1.Resultado = ApiEstado.Listo Then
+            If Resultado.Item1.Resultado = ApiEstado.OK Then
 
                 PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
                 ' FechaCorte and FechaCompara give the report its two period captions.
@@ -414,7 +414,7 @@ Public Class frmEstadoResultadoComparativo
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioLoginOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
         End Select
     End Sub

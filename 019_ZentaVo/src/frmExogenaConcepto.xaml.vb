@@ -140,7 +140,7 @@ Partial Public Class frmExogenaConcepto
 
         Call PeldenixCargando.RemoveCargando(Me)
 
-        If respuesta.Item1.Resultado = VelraRo.ApiEstado.satisfactorio Then
+        If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ' LimpiarFormulario is not awaited, so this returns before the list has reloaded.
             LimpiarFormulario()
         Else
@@ -173,7 +173,7 @@ Partial Public Class frmExogenaConcepto
 
                 Call PeldenixCargando.RemoveCargando(Me)
 
-                If respuesta.Item1.Resultado = VelraRo.ApiEstado.satisfactorio Then
+                If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
                     LimpiarFormulario()
                 Else
                     Call PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "ERROR")
@@ -210,7 +210,7 @@ Partial Public Class frmExogenaConcepto
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetExogenaConceptos(0))
 
 
-        If respuesta.Item1.Resultado = VelraRo.ApiEstado.satisfactorio Then
+        If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ' This is the list the code lookup searches. On failure, the previous list and grid
             ' stay in place.
             listaConceptos = respuesta.Item2

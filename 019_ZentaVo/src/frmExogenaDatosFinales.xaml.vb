@@ -101,7 +101,7 @@ Public Class frmExogenaDatosFinales
     ''' </summary>
     Private Async Function CargarColumnas() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of ExogenaColumnas)) = Await Task.Run(Function() ApiGeneral.GetExogenaColumnas(FormatoActual.Secuencial, 0))
-        If respuesta.Item1.Resultado = ApiEstado.Realizado Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             listaColumnas = respuesta.Item2
         Else
             SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -113,7 +113,7 @@ Public Class frmExogenaDatosFinales
         ' before.
         If listaColumnas.Count > 0 And listaConfiguracion.Count > 0 Then
             Dim respuesta As (ApiResponse, List(Of ListaNombreColumnas)) = Await Task.Run(Function() ApiGeneral.GetColumnasSegunExogenaColumnas(listaColumnas, True, listaConfiguracion, FormatoActual.InformaCuantiasMenores))
-            If respuesta.Item1.Resultado = ApiEstado.Realizado Then
+            If respuesta.Item1.Resultado = ApiEstado.OK Then
                 listaColumnasDinamicas = respuesta.Item2
                 CrearColumnasDinamicas(listaColumnasDinamicas)
             Else
@@ -129,7 +129,7 @@ Public Class frmExogenaDatosFinales
     ''' </summary>
     Public Async Function CargarConfiguracionFormato() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of ExogenaConfiguracionConsulta)) = Await Task.Run(Function() ApiGeneral.GetExogenaConfiguracionPorFormato(FormatoActual.Secuencial))
-        If respuesta.Item1.Resultado = ApiEstado.Realizado Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             listaConfiguracion = respuesta.Item2
         Else
             SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error cargando configuraciones", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -152,7 +152,7 @@ Public Class frmExogenaDatosFinales
         ' Uses the lists loaded by CargoElementos for the current format, so it reflects the last
         ' completed load.
         Dim respuesta As (ApiResponse, DataTable) = Await Task.Run(Function() ApiGeneral.GetExogenaInformacionFinal(FormatoActual, listaConfiguracion, listaColumnas, listaColumnasDinamicas))
-        If respuesta.Item1.Resultado = ApiEstado.Realizado Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             gridDatosFinales.Datos = respuesta.Item2
         Else
             SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error generandoInformacion", MessageBoxButton.OK, MessageBoxImage.Hand)

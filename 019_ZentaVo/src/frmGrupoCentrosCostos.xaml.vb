@@ -310,13 +310,13 @@ Public Class frmGrupoCentrosCostos
     End Sub
 
     ''' <summary>
-    ''' Only RefrescarObservables is handled, and it reloads just the cost-centre search list; the
+    ''' Only ActualizarCentrosCosto is handled, and it reloads just the cost-centre search list; the
     ''' group grid keeps its data.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
         Dim evento = tipoEvento
         Select Case evento
-            Case VelraRo.TiposEventosObservables.RefrescarObservables
+            Case VelraRo.TiposEventosObservables.ActualizarCentrosCosto
                 Await Me.CargarCentrosCostos()
         End Select
     End Sub

@@ -221,7 +221,7 @@ Public Class frmImportarCuentasBase
                 PeldenixCargando.SetCargando(Me, "Actualizando Cuentas...")
                 ' Tells other open screens that the chart of accounts changed, before this screen
                 ' closes.
-                Observable.Notify(TiposEventosObservables.PlanCuentas)
+                Observable.Notify(TiposEventosObservables.ActualizarCuentas)
                 PeldenixCargando.RemoveCargando(Me)
                 ' When this control is hosted inside FormPadre, the host is closed instead of the
                 ' control.

@@ -102,7 +102,7 @@ Class frmImpuestoMunicipio
                 ' message.
                 AlbeNor.PeldenixCargando.RemoveCargando(frmImport)
                 If Not IsNothing(resp) Then
-                    If resp.ApiResponse.Resultado = VelraRo.ApiEstado.Correcto Then
+                    If resp.ApiResponse.Resultado = VelraRo.ApiEstado.OK Then
                         AlbeNor.PeldenixMensaje.Mostrar("Impuestos importados correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
                         ' The wizard is closed first so the loading overlay and the reload happen
                         ' on this screen.
@@ -111,10 +111,10 @@ Class frmImpuestoMunicipio
                         AlbeNor.PeldenixCargando.SetCargando(Me, "Cargardo Impuestos Municipio")
                         Await CargarImpuestoMunicipio()
                         AlbeNor.PeldenixCargando.RemoveCargando(Me)
-                        ' This screen does not handle ActualizaImpuestosMunicipio in
+                        ' This screen does not handle ActualizarImpuestoMunicipio in
                         ' UpdateFromObservable. Notifying here refreshes other screens without
                         ' reloading this grid a second time.
-                        VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizaImpuestosMunicipio)
+                        VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarImpuestoMunicipio)
 
                     Else
                         ' The hint is added to Detalle before DetalleTexto() is built, so it
@@ -294,7 +294,7 @@ Class frmImpuestoMunicipio
     End Sub
     Private Async Function CargarImpuestoMunicipio() As Task
         Dim resp As (ApiResponse As VelraRo.ApiResponse, listImpuestoMunicipio As List(Of ElreNor.ImpuestoMunicipio)) = Await Task.Run(Function() ElreNor.ApiContabilidad.GetImpuestosMunicipio(Nothing))
-        If resp.ApiResponse.Resultado = VelraRo.ApiEstado.Correcto Then
+        If resp.ApiResponse.Resultado = VelraRo.ApiEstado.OK Then
             GridImpuestoMunicipio.Datos = resp.listImpuestoMunicipio
             GridImpuestoMunicipio.RefrescarDatos()
         Else
@@ -314,7 +314,7 @@ Class frmImpuestoMunicipio
 
     ''' <summary>
     ''' Order: validate, copy the form into ImpuestoMunicipioActual, save, then clear, reload and
-    ''' notify only if the result is Correcto.
+    ''' notify only if the result is OK.
     ''' </summary>
     Private Async Function GuardarImpuestoMunicipio() As Task
 
@@ -328,7 +328,7 @@ Class frmImpuestoMunicipio
         Dim resp As VelraRo.ApiResponse = Await Task.Run(Function() ElreNor.ApiContabilidad.GuardarImpuestoMunicipio(ImpuestoMunicipioActual))
 
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
-        If resp.Resultado = VelraRo.ApiEstado.Correcto Then
+        If resp.Resultado = VelraRo.ApiEstado.OK Then
             AlbeNor.PeldenixNotificacion.Mostrar(resp.DetalleTexto(), "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Informacion, Nothing, False)
             ' The form is cleared before reloading, so the saved object is no longer the current
             ' one. The next save starts from a new instance.
@@ -338,7 +338,7 @@ Class frmImpuestoMunicipio
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
             ' This is sent only after a successful save and reload, so other screens refresh from
             ' data that already holds the change.
-            VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizaImpuestosMunicipio)
+            VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarImpuestoMunicipio)
         Else
             AlbeNor.PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error Guandando Información", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -376,9 +376,9 @@ Class frmImpuestoMunicipio
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case VelraRo.TiposEventosObservables.ActualizaMunicipio
+            Case VelraRo.TiposEventosObservables.ActualizarMunicipios
                 Await CargarMunicipios()
-            Case VelraRo.TiposEventosObservables.ActualizaCiiu
+            Case VelraRo.TiposEventosObservables.ActualizarDatosCatalogo
                 Await CargarActividadesEconomicas()
         End Select
     End Sub

@@ -430,7 +430,7 @@ Public Class frmImpuestoOtros
 
                 If IsNothing(resultado) = False Then
 
-                    If resultado.Item1.Resultado = ApiEstado.Exito Then
+                    If resultado.Item1.Resultado = ApiEstado.OK Then
                         PeldenixMensaje.Mostrar("Otras retenciones importadas correctamente", "", MessageBoxButton.OK, MessageBoxImage.Asterisk)
 
                         ' The wizard is closed only when the import succeeds.
@@ -444,7 +444,7 @@ Public Class frmImpuestoOtros
 
                         ' Other observers are notified only after this form's grid has been
                         ' reloaded.
-                        Observable.Notify(TiposEventosObservables.EventoImpuesto)
+                        Observable.Notify(TiposEventosObservables.ActualizarImpuestoOtros)
                     Else
 
                         ' The hint is added to Detalle before DetalleTexto is read, so it appears
@@ -493,7 +493,7 @@ Public Class frmImpuestoOtros
             ' success and the error path.
             PeldenixCargando.RemoveCargando(Me)
 
-            If resultadoTask.Resultado = ApiEstado.Exito Then
+            If resultadoTask.Resultado = ApiEstado.OK Then
 
                 PeldenixNotificacion.Mostrar(resultadoTask.DetalleTexto, "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
 
@@ -507,7 +507,7 @@ Public Class frmImpuestoOtros
                 ' next save start from empty values.
                 LimpiarFormulario()
 
-                Observable.Notify(TiposEventosObservables.EventoImpuesto)
+                Observable.Notify(TiposEventosObservables.ActualizarImpuestoOtros)
             Else
                 PeldenixMensaje.Mostrar(resultadoTask.DetalleTexto, "Error Guardando Información", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
@@ -530,7 +530,7 @@ Public Class frmImpuestoOtros
                                            End Function)
 
         ' On failure the grid keeps its previous data, and only the message is shown.
-        If resultadoTask.Item1.Resultado = ApiEstado.Exito Then
+        If resultadoTask.Item1.Resultado = ApiEstado.OK Then
 
             GridImpuestoOtros.Datos = resultadoTask.Item2
             GridImpuestoOtros.RefrescarDatos()
@@ -590,7 +590,7 @@ Public Class frmImpuestoOtros
 
             PeldenixCargando.RemoveCargando(Me)
 
-            ' Attach runs only after both loads finish, so an EventoTablasImpuestos notification
+            ' Attach runs only after both loads finish, so an ActualizarDatosCatalogo notification
             ' cannot reload the catalog before the first load has filled the combo.
             Observable.Attach(Me)
 
@@ -603,14 +603,14 @@ Public Class frmImpuestoOtros
     End Sub
 
     ''' <summary>
-    ''' Only catalog changes are handled here. EventoImpuesto, which this form raises itself after
+    ''' Only catalog changes are handled here. ActualizarImpuestoOtros, which this form raises itself after
     ''' saving or importing, is ignored, so it does not trigger a reload of its own grid.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.EventoTablasImpuestos
+            Case TiposEventosObservables.ActualizarDatosCatalogo
 
                 Await CargarTablasImpuestos()
 

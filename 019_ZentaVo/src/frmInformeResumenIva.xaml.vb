@@ -241,9 +241,9 @@ Public Class frmInformeResumenIva
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarListaCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaCuentas()
-            Case TiposEventosObservables.CargarListaOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

@@ -260,9 +260,9 @@ Partial Public Class frmInformeResumenRetenciones
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.DatosCambiados
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaCuentas()
-            Case TiposEventosObservables.ListaOficinasCambiada
+            Case TiposEventosObservables.ActualizarOficinas
                 Await Me.CargarOficinas()
         End Select
     End Sub

@@ -162,7 +162,7 @@ Public Class frmLibroDiario
     ' The loading overlay is removed before any message box is shown.
     PeldenixCargando.RemoveCargando(Me)
 
-    If Respuesta.Respuesta.Resultado = ApiEstado.Success Then
+    If Respuesta.Respuesta.Resultado = ApiEstado.OK Then
       If Not IsNothing(Respuesta.Libro) Then
         ' The grid gets a sorted, deferred sequence. ListaLibroDiario keeps the service order, and
         ' that is the list the totals and the report use.

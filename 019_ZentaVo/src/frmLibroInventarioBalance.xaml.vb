@@ -137,9 +137,9 @@ Public Class frmLibroInventarioBalance
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.PlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
         End Select
     End Sub
@@ -150,7 +150,7 @@ Public Class frmLibroInventarioBalance
         ' UI thread, so the control can be assigned directly.
         Dim oficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
 
-        If oficinas.Item1.Resultado = ApiEstado.Correcto Then
+        If oficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = oficinas.Item2
         Else
             PeldenixMensaje.Mostrar(oficinas.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -165,7 +165,7 @@ Public Class frmLibroInventarioBalance
 
         Dim cuentas = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
 
-        If cuentas.Item1.Resultado = ApiEstado.Correcto Then
+        If cuentas.Item1.Resultado = ApiEstado.OK Then
             ' The same account list feeds both the profit and the loss pickers.
             txbCuentaUtilidad.ListaDatos = cuentas.Item2
             txbCuentaPerdida.ListaDatos = cuentas.Item2

@@ -272,10 +272,10 @@ Public Class frmListarDocumentos
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
 
-            Case TiposEventosObservables.CadaComprobanteContab
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarComprobantes()
 
-            Case TiposEventosObservables.CadaSucursal
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
 
         End Select

@@ -177,9 +177,9 @@ Public Class frmModificacionesEspeciales
     ''' </summary>
     Private Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.PermisosSistemaActualizado
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarListaTerceros()
-            Case TiposEventosObservables.PeriodoActualizado
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
         End Select
     End Sub
@@ -189,7 +189,7 @@ Public Class frmModificacionesEspeciales
     ''' </summary>
     Private Async Function CargarCompobantesTipo() As Task(Of Boolean)
         Dim QltipoComprobante = Await Task.Run(Function() ApiContabilidad.GetComprobanteTipos(Nothing, Nothing, 0, True))
-        If QltipoComprobante.Item1.Resultado = ApiEstado.Success Then
+        If QltipoComprobante.Item1.Resultado = ApiEstado.OK Then
             txbTipoComprobante.ListaDatos = QltipoComprobante.Item2
         Else
             PeldenixMensaje.Mostrar(QltipoComprobante.Item1.DetalleTexto, "Error consultando los tipos de comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -199,7 +199,7 @@ Public Class frmModificacionesEspeciales
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
         Dim QlOficinas = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
-        If QlOficinas.Item1.Resultado = ApiEstado.Success Then
+        If QlOficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = QlOficinas.Item2
             txbOficinaNueva.ListaDatos = QlOficinas.Item2
         Else
@@ -257,7 +257,7 @@ Public Class frmModificacionesEspeciales
             PeldenixCargando.SetCargando(Me, "Cargando Documento")
             QlDocumento = Await Task.Run(Function() ApiContabilidad.GetDocumento(0, Nothing, NumeroDocumento, TipoComprobante, NumComprobante, Nothing))
             PeldenixCargando.RemoveCargando(Me)
-            If QlDocumento.ApiResponse.Resultado = ApiEstado.Success Then
+            If QlDocumento.ApiResponse.Resultado = ApiEstado.OK Then
                 If QlDocumento.Lista.Count > 0 Then
                     DocumentoCargado = QlDocumento.Lista.First
                     SetDocumento()
@@ -278,7 +278,7 @@ Public Class frmModificacionesEspeciales
         Dim tipoComprob As String = txbTipoComprobante.ValordelControl
         If Not String.IsNullOrWhiteSpace(tipoComprob) Then
             QlComprobantes = Await Task.Run(Function() ApiContabilidad.GetComprobante(tipoComprob, 0, Parametros.OficinaIngreso.Codigo, Nothing, 0, False, False))
-            If QlComprobantes.ApiResponse.Resultado = ApiEstado.Success Then
+            If QlComprobantes.ApiResponse.Resultado = ApiEstado.OK Then
                 txbComprobante.ListaDatos = QlComprobantes.Lista
             Else
                 PeldenixMensaje.Mostrar(QlComprobantes.ApiResponse.DetalleTexto, "Error consultando los comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)

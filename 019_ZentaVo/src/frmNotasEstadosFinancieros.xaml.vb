@@ -265,7 +265,7 @@ Public Class frmNotasEstadosFinancieros
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.PlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 ' Only chart-of-accounts changes matter here; other event types are ignored.
                 Await CargarCuentas()
             Case Else
@@ -274,7 +274,7 @@ Public Class frmNotasEstadosFinancieros
     Public Async Function CargarCuentas() As Task(Of Boolean)
         Dim res = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
 
-        If res.Item1.Resultado = ApiEstado.Correcto Then
+        If res.Item1.Resultado = ApiEstado.OK Then
             txbCuentaAsociada.ListaDatos = res.Item2
         Else
             PeldenixMensaje.Mostrar(res.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -292,7 +292,7 @@ Public Class frmNotasEstadosFinancieros
         ' combo or account values, so the list stays scoped to the parameters passed in.
         Dim res = Await Task.Run(Function() ApiContabilidad.ConsultaNotasEstados(MesNota, EstadoFinanciero, CuentaSeleccionada))
 
-        If res.Item1.Resultado = ApiEstado.Correcto Then
+        If res.Item1.Resultado = ApiEstado.OK Then
             ListadoNotas = res.Item2
 
             ' An empty result clears the grid and disables printing so an empty report cannot be
@@ -324,9 +324,9 @@ Public Class frmNotasEstadosFinancieros
                     ' Account and month are copied to locals first, because WPF controls can only
                     ' be read on the UI thread and the lambda runs on a worker thread.
                     Dim res = Await Task.Run(Function() ApiContabilidad.GetSaldoPorCuenta(Cta, mes, 0))
-                    ' On a non-Correcto result the shown value is left as it was; only an
+                    ' On a non-OK result the shown value is left as it was; only an
                     ' exception clears it.
-                    If res.Item1.Resultado = ApiEstado.Correcto Then
+                    If res.Item1.Resultado = ApiEstado.OK Then
                         txbValorTotal.ValordelControl = res.Item2
                     End If
                 End If
@@ -368,7 +368,7 @@ Public Class frmNotasEstadosFinancieros
             PeldenixCargando.SetCargando(Me, "Guardando...")
             Dim res = Await Task.Run(Function() ApiContabilidad.GuardarNotaEstadoFinanciero(Nota))
             PeldenixCargando.RemoveCargando(Me)
-            If res.Resultado = ApiEstado.Correcto Then
+            If res.Resultado = ApiEstado.OK Then
 
                 PeldenixCargando.SetCargando(Me, "Cargardo Notas...")
                 ' The list is reloaded before Limpiar so the grid shows the saved note.
@@ -403,7 +403,7 @@ Public Class frmNotasEstadosFinancieros
                 PeldenixCargando.SetCargando(Me, "Eliminando Datos de la Nota...")
                 Dim res = ApiContabilidad.EliminarNotaEstadoFinanciero(NotaActual.Codigo, NotaActual.Mes, NotaActual.Estado)
                 PeldenixCargando.RemoveCargando(Me)
-                If res.Item1.Resultado = ApiEstado.Correcto Then
+                If res.Item1.Resultado = ApiEstado.OK Then
                     PeldenixCargando.SetCargando(Me, "Cargardo Notas...")
                     Await CargarNotasEstadosFinancieros()
                     PeldenixCargando.RemoveCargando(Me)

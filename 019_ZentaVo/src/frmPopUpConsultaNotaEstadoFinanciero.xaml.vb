@@ -54,7 +54,7 @@ Public Class frmPopUpConsultaNotaEstadoFinanciero
         ' execution back to the UI thread before the grid is touched.
         Dim DatosApi = Await Task.Run(Function() ApiContabilidad.ConsultaNotasEstados(TipoEstadoFinanciero.NIF, Estado, Cuenta))
         PeldenixCargando.RemoveCargando(Me)
-        If DatosApi.Item1.Resultado = VelraRo.ApiEstado.Exitoso Then
+        If DatosApi.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaNotas = DatosApi.Item2
             ' An empty result leaves whatever the grid already shows in place.
             If ListaNotas.Count > 0 Then

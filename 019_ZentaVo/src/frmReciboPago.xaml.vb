@@ -902,15 +902,15 @@ Public Class frmReciboPago : Implements IObserver
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioOficinaIngreso
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case TiposEventosObservables.CambioTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.CambioOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
-            Case TiposEventosObservables.CambioCentrosCosto
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentrodeCosto()
-            Case TiposEventosObservables.CambioDocumentoContable
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarComprobantes()
         End Select
     End Sub
@@ -1417,7 +1417,7 @@ Public Class frmReciboPago : Implements IObserver
                         LimpiarFormulario()
                         ' Tells other screens, and this one, that vouchers changed, so the voucher
                         ' list and next number reload.
-                        Observable.Notify(TiposEventosObservables.CambioDocumentoContable)
+                        Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
                     Else
                         PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
 

@@ -251,14 +251,14 @@ Public Class frmRetencionCertificados
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Dim _eventoActual As TiposEventosObservables = tipoEvento
         Select Case _eventoActual
-            Case TiposEventosObservables.Ninguno
-            Case TiposEventosObservables.ActualizaModuloGeneral
+            Case TiposEventosObservables.ActualizarTodos
+            Case TiposEventosObservables.ActualizarTerceros
                 ' Only general-module updates are handled, by reloading the supplier list. Other
                 ' events are ignored.
                 Await CargarTerceros()
-            Case TiposEventosObservables.ActualizaModuloActivos
-            Case TiposEventosObservables.ActualizaModuloContabilidad
-            Case TiposEventosObservables.ActualizaModuloFacturacion
+            Case TiposEventosObservables.ActualizarCondicionFisicaActivo
+            Case TiposEventosObservables.ActualizarCuentas
+            Case TiposEventosObservables.ActualizarProductos
         End Select
     End Sub
 End Class

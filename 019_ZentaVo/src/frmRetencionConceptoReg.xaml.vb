@@ -278,7 +278,7 @@ Public Class frmRetencionConceptoReg
             Await CargarConceptosRetencion()
 
             ' Tells other screens that parameters changed, only after the grid has been reloaded.
-            Observable.Notify(TiposEventosObservables.CambioEnParametros)
+            Observable.Notify(TiposEventosObservables.ActualizarRetencionConcepto)
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -297,7 +297,7 @@ Public Class frmRetencionConceptoReg
                     LimpiarTapConceptos()
                     btnEliminarConcepto.IsEnabled = False
                     Await CargarConceptosRetencion()
-                    Observable.Notify(TiposEventosObservables.CambioEnParametros)
+                    Observable.Notify(TiposEventosObservables.ActualizarRetencionConcepto)
                 Else
                     PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
                     ' The form is cleared on failure too, so the concept has to be selected again

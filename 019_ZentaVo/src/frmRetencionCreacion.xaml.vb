@@ -67,7 +67,7 @@ Public Class frmRetencionCreacion
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ObservableImportacionNuevosDatos
+            Case TiposEventosObservables.ActualizarRetencionTipo
                 Await Me.formConceptoRetencion.CargarTiposRetencion()
         End Select
     End Sub

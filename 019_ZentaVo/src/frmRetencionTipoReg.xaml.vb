@@ -177,7 +177,7 @@ Public Class frmRetencionTipoReg
                     LimpiarTapTipos()
                     btnEliminarTipo.IsEnabled = False
                     Await CargarTiposRetencion()
-                    Observable.Notify(TiposEventosObservables.actparametros)
+                    Observable.Notify(TiposEventosObservables.ActualizarRetencionTipo)
                 Else
                     PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error")
                     LimpiarTapTipos()
@@ -210,7 +210,7 @@ Public Class frmRetencionTipoReg
             ' Other screens are notified only after the grid has the new list.
             LimpiarTapTipos()
             Await CargarTiposRetencion()
-            Observable.Notify(TiposEventosObservables.actparametros)
+            Observable.Notify(TiposEventosObservables.ActualizarRetencionTipo)
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -274,9 +274,9 @@ Public Class frmSincronizarInformacionSiec
         ' Task.Run keeps the API call off the UI thread. After the Await, execution resumes on the
         ' dispatcher, so txbComprobante can be set directly.
         Dim resultadoComprobantes = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True))
-        ' Item2 is used only when the status is BienHecho; on failure the current voucher list is
+        ' Item2 is used only when the status is OK; on failure the current voucher list is
         ' left as it is.
-        If resultadoComprobantes.Item1.Resultado = ApiEstado.BienHecho Then
+        If resultadoComprobantes.Item1.Resultado = ApiEstado.OK Then
             txbComprobante.ListaDatos = resultadoComprobantes.Item2
         Else
             PeldenixMensaje.Mostrar(resultadoComprobantes.Item1.DetalleTexto, "Error consultando comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -303,7 +303,7 @@ Public Class frmSincronizarInformacionSiec
                     ' The overlay is removed before the status is checked, so it is gone both when
                     ' rows are shown and when the error dialog opens.
                     PeldenixCargando.RemoveCargando(Me)
-                    If copiaResultado.Item1.Resultado = ApiEstado.BienHecho Then
+                    If copiaResultado.Item1.Resultado = ApiEstado.OK Then
                         gridMovimientos.Datos = copiaResultado.Item2
                         gridMovimientos.RefrescarDatos()
                     Else
@@ -314,7 +314,7 @@ Public Class frmSincronizarInformacionSiec
                     Dim resultado = Await Task.Run(Function() ApiContabilidad.GetInterfazVentasSiec())
                     Dim copiaResultado = (resultado.Item1, CType(resultado.Item2, Object))
                     PeldenixCargando.RemoveCargando(Me)
-                    If copiaResultado.Item1.Resultado = ApiEstado.BienHecho Then
+                    If copiaResultado.Item1.Resultado = ApiEstado.OK Then
                         gridMovimientos.Datos = copiaResultado.Item2
                         gridMovimientos.RefrescarDatos()
                     Else
@@ -351,13 +351,13 @@ Public Class frmSincronizarInformacionSiec
     End Sub
 
     ''' <summary>
-    ''' On RefrescarMovimientos only the voucher list is reloaded; the grid keeps its rows until
+    ''' On ActualizarComprobantes only the voucher list is reloaded; the grid keeps its rows until
     ''' Consultar is pressed again.
     ''' </summary>
     Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case TiposEventosObservables.RefrescarMovimientos
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarCompobantes()
         End Select
 

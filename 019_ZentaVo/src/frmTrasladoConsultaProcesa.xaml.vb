@@ -166,7 +166,7 @@ Public Class frmTrasladoConsultaProcesa
         ' runs on the thread pool.
         respuesta = Await Task.Run(Function() GetTrasladosBusqueda(CodTipoTraslado, CodOficinaOrigen, CodOfiDestino, FechaDesde, FechaHasta, Nothing, False))
 
-        If respuesta.Item1.Resultado = VelraRo.ApiEstado.Completado Then
+        If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
             listaTraslados = respuesta.Item2
             gridTraslados.Datos = listaTraslados
 
@@ -179,7 +179,7 @@ Public Class frmTrasladoConsultaProcesa
 
     Private Async Function CargarTrasladosTipo() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of TrasladosTipo)) = Await Task.Run(Function() GetTrasladoTipo(0, "V"))
-        If respuesta.Item1.Resultado = VelraRo.ApiEstado.Completado Then
+        If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ' Types with Clase 2 are never offered in the filter. If the call fails, the previous
             ' list stays.
             listaTiposTraslados = respuesta.Item2.Where(Function(a) a.Clase <> 2).ToList
@@ -244,7 +244,7 @@ Public Class frmTrasladoConsultaProcesa
                     respuesta = Await Task.Run(Function() AnulaTraslado(trasladoParametro))
                     SamitCargando.RemoveCargando(Me)
 
-                    If respuesta.Item1.Resultado = VelraRo.ApiEstado.Completado Then
+                    If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
                         Dim Hecho As Boolean = Await ConsultarTraslados()
                     Else
                         SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
@@ -311,7 +311,7 @@ Public Class frmTrasladoConsultaProcesa
                             respuesta = Await Task.Run(Function() RecibeTraslado(trasladoRecibir))
                             SamitCargando.RemoveCargando(Me)
 
-                            If respuesta.Item1.Resultado = VelraRo.ApiEstado.Completado Then
+                            If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
                                 Dim Hecho As Boolean = Await ConsultarTraslados()
                                 SamitMensaje.Mostrar("El traslado fue Recibido y Actualizado", "OK")
                             Else
@@ -332,7 +332,7 @@ Public Class frmTrasladoConsultaProcesa
                             respuesta = Await Task.Run(Function() GuardarTraslado(trasladoRecibir))
                             SamitCargando.RemoveCargando(Me)
 
-                            If respuesta.Item1.Resultado = VelraRo.ApiEstado.Completado Then
+                            If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
                                 Dim Hecho As Boolean = Await ConsultarTraslados()
 
                             Else
@@ -361,7 +361,7 @@ Public Class frmTrasladoConsultaProcesa
         respuesta = Await Task.Run(Function() GuardarTraslado(trasladoActual))
         SamitCargando.RemoveCargando(Me)
 
-        If respuesta.Item1.Resultado = VelraRo.ApiEstado.Completado Then
+        If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
             Dim Hecho As Boolean = Await ConsultarTraslados()
 
         Else
@@ -455,9 +455,9 @@ Public Class frmTrasladoConsultaProcesa
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case VelraRo.TiposEventosObservables.SINCRONIZACION_TIPOCOMPROBANTE
+            Case VelraRo.TiposEventosObservables.ActualizarTrasladoTipo
                 Dim Hecho As Boolean = Await CargarTrasladosTipo()
-            Case VelraRo.TiposEventosObservables.SINCRONIZACION_OFICINA
+            Case VelraRo.TiposEventosObservables.ActualizarOficinas
                 Dim Hecho As Boolean = Await CargarOficinas()
         End Select
 

@@ -88,17 +88,17 @@ Implements IObserver
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CONSULTA_TERCEROS
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.CONSULTA_OFICINAS
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.CONSULTA_PLANDECUENTAS
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case TiposEventosObservables.CONSULTA_CENTROSDECOSTOS
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentrodeCosto()
-            Case TiposEventosObservables.CONSULTA_COMPROBANTES
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarComprobantes()
-            Case TiposEventosObservables.CONSULTA_TRASLADOSTIPOS
+            Case TiposEventosObservables.ActualizarTrasladoTipo
                 Await CargarTrasladosTipo()
         End Select
     End Sub

@@ -45,7 +45,7 @@ Partial Public Class frmTrasladoGenera
         ' Task.Run keeps the service call off the UI thread. The await returns to the WPF context
         ' before the control is assigned.
         Dim result = Await Task.Run(Function() ApiContabilidad.GetCentroCosto(0, True))
-        If result.Item1.Resultado = ApiEstado.EXITO Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             txbCentrodeCostoMovimiento.ListaDatos = result.Item2
         Else
             PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error consultando centros de costos", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -57,7 +57,7 @@ Partial Public Class frmTrasladoGenera
 
     Private Async Function CargarTrasladosTipo() As Task(Of Boolean)
         Dim result = Await Task.Run(Function() ApiContabilidad.GetTrasladoTipo(0, "V"))
-        If result.Item1.Resultado = ApiEstado.EXITO Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             listaTiposTraslados = result.Item2
             txbTipoTraslado.ListaDatos = listaTiposTraslados
         Else
@@ -68,7 +68,7 @@ Partial Public Class frmTrasladoGenera
 
     Private Async Function CargarCuentas() As Task(Of Boolean)
         Dim result = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If result.Item1.Resultado = ApiEstado.EXITO Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             txbCuenta.ListaDatos = result.Item2
             ' Both account controls share the same loaded list.
             txbCuentaMov.ListaDatos = result.Item2
@@ -80,7 +80,7 @@ Partial Public Class frmTrasladoGenera
 
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim result = Await Task.Run(Function() ApiGeneral.GetTercero(0L, Nothing, Nothing))
-        If result.Item1.Resultado = ApiEstado.EXITO Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             txbTerceroMovimiento.ListaDatos = result.Item2
         Else
             PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Hand)

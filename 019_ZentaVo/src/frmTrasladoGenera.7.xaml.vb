@@ -120,7 +120,7 @@ Partial Public Class frmTrasladoGenera
                     Dim responseGuardarTraslado = Await Task.Run(Function() ApiContabilidad.GuardarTrasladoConDocumentos(trasladoTemp, requestMultiDocumento, TrasladoTipoActual))
                     SamitCargando.RemoveCargando(Me)
 
-                    If responseGuardarTraslado.Item1.Resultado = ApiEstado.Procesado Then
+                    If responseGuardarTraslado.Item1.Resultado = ApiEstado.OK Then
 
                         ' These are read before LimpiarFormulario clears the form, because the
                         ' report needs both offices.

@@ -62,7 +62,7 @@ Public Class frmTrasladosTipo
                     LimpiarFormulario()
                     ' Other open screens learn of the change here. This screen ignores the event
                     ' in UpdateFromObservable and relies on the reload above.
-                    Observable.Notify(TiposEventosObservables.TrasladoTipoModificado)
+                    Observable.Notify(TiposEventosObservables.ActualizarTrasladoTipo)
                 Else
                     PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
                 End If
@@ -242,7 +242,7 @@ Public Class frmTrasladosTipo
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CuentaContable
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
             Case Else : Return
         End Select

@@ -160,7 +160,7 @@ Public Class frmPerfilRetencion
             ' an object from the old list.
             LimpiarPerfil()
             Await CargarPerfiles()
-            Observable.Notify(TiposEventosObservables.ActualizarVista)
+            Observable.Notify(TiposEventosObservables.ActualizarPerfilRetencion)
         Else
             PeldenixMensaje.Mostrar(result.DetalleTexto(), "Error")
         End If
@@ -187,7 +187,7 @@ Public Class frmPerfilRetencion
             ' This reloads the profile captured at the start of the method, not whatever is
             ' selected when the save returns.
             Await CargarConfig(perfil.Codigo)
-            Observable.Notify(TiposEventosObservables.ActualizarVista)
+            Observable.Notify(TiposEventosObservables.ActualizarPerfilRetencion)
         Else
             PeldenixMensaje.Mostrar(result.DetalleTexto(), "Error")
         End If
@@ -274,7 +274,7 @@ Public Class frmPerfilRetencion
             If Not IsNothing(perfil) Then
                 Await CargarConfig(perfil.Codigo, True)
             End If
-            Observable.Notify(TiposEventosObservables.ActualizarVista)
+            Observable.Notify(TiposEventosObservables.ActualizarPerfilRetencion)
             Return
         Else
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error")
@@ -306,7 +306,7 @@ Public Class frmPerfilRetencion
             ' profile is selected afterwards.
             gridPerfilConfig.Datos = New List(Of PerfilRetencionConfiguracion)
             Await CargarPerfiles()
-            Observable.Notify(TiposEventosObservables.ActualizarVista)
+            Observable.Notify(TiposEventosObservables.ActualizarPerfilRetencion)
             Return
         Else
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error")
@@ -349,7 +349,7 @@ Public Class frmPerfilRetencion
         Select Case tipoEvento
             ' After a change to the retention catalog, the types list reloads first, then the
             ' concepts of the selected profile, without clearing the concept being typed.
-            Case TiposEventosObservables.CatalogoRetEspecifico
+            Case TiposEventosObservables.ActualizarRetencionTipo
                 Await CargarTipos()
                 Await CargarConfiguraciones(False)
 

@@ -127,7 +127,7 @@ Public Class PopupItemEditor
                                  End Function)
 
         ' On failure the code lookup gets no product list, but the editor stays open and usable.
-        If res.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If res.Item1.Resultado = VelraRo.ApiEstado.OK Then
 
             txtCodigoInterno.ListaDatos = res.Item2
         Else

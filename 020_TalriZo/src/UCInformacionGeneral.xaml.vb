@@ -203,7 +203,7 @@ Public Class UCInformacionGeneral
                                                            Return ApiContratacion.GetTiposContratacion("", "", True)
 
                                                        End Function)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             cmbTipoContratacion.ListaDatos = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Tipos de Contratacion", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -216,7 +216,7 @@ Public Class UCInformacionGeneral
                                                            Return ApiContratacion.GetClaseSolicitudContratacion("", "", "", True)
 
                                                        End Function)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             cmbClaseSolicitud.ListaDatos = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Clases de Solicitud", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -229,7 +229,7 @@ Public Class UCInformacionGeneral
                                                            Return ApiContratacion.GetModalidadProcesoContratacion("", "", "", True)
 
                                                        End Function)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             cmbModalidadProceso.ListaDatos = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Modalidades", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -242,7 +242,7 @@ Public Class UCInformacionGeneral
                                                            Return ApiGeneral.GetTercero(0, Nothing, True, Nothing)
 
                                                        End Function)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             txtFuncionario.ListaDatos = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -255,7 +255,7 @@ Public Class UCInformacionGeneral
                                                            Return ApiGeneral.GetAreas(0, 0, True, False)
 
                                                        End Function)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ' Both area selectors share the same list instance.
             txtAreaPresupuesto.ListaDatos = resultado.Item2
 
@@ -272,7 +272,7 @@ Public Class UCInformacionGeneral
                                                            Return ApiGeneral.GetCargos(0, 0, 0, True)
 
                                                        End Function)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ' If this load fails, ListaCargos stays empty and no position is ever filled in
             ' automatically.
             ListaCargos = resultado.Item2

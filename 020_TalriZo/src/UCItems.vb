@@ -448,7 +448,7 @@ Public Class UCItems
         ' afterwards is done there.
         Dim apiResp = Await Task.Run(Function() PeldeFen.ApiContratacion.GetTiposItemSolicitud("", "", "", True))
 
-        If apiResp.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If apiResp.Item1.Resultado = VelraRo.ApiEstado.OK Then
             Me.cmbTipoItem.ListaDatos = apiResp.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(apiResp.Item1.DetalleTexto(),
@@ -463,7 +463,7 @@ Public Class UCItems
 
         Dim apiResp = Await Task.Run(Function() GarroRa.ApiPresupuesto.GetCuentasPto(True, False))
 
-        If apiResp.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If apiResp.Item1.Resultado = VelraRo.ApiEstado.OK Then
             Me.cmbRubro.ListaDatos = apiResp.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(apiResp.Item1.DetalleTexto(),

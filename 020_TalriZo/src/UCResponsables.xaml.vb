@@ -138,7 +138,7 @@ Partial Public Class UCResponsables
         ' Task.Run keeps the call off the UI thread. Await resumes on the dispatcher, so assigning
         ' ListaDatos afterwards is allowed.
         Dim ResT = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, True, Nothing))
-        If ResT.Item1.Resultado = ApiEstado.Proceso_Exitoso Then
+        If ResT.Item1.Resultado = ApiEstado.OK Then
             ' All three pickers share the same list instance.
             txtLiderSolicitante.ListaDatos = ResT.Item2
             txtInterventor.ListaDatos = ResT.Item2

@@ -102,7 +102,7 @@ Partial Public Class frmListaSolicitudes
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.SolicitudContratacionCambiada
+            Case TiposEventosObservables.ActualizarSolicitudesContratacion
                 Await CargarSolicitudes()
         End Select
     End Sub

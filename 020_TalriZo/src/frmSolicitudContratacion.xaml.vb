@@ -153,7 +153,7 @@ Partial Public Class frmSolicitudContratacion
             ' Clearing, then notifying, happens only after the service returns OK, so listening
             ' screens reload saved data.
             Me.LimpiarFormulario()
-            Observable.Notify(TiposEventosObservables.Contratacion)
+            Observable.Notify(TiposEventosObservables.ActualizarSolicitudesContratacion)
             PeldenixVentana.Cerrar(Nothing, Me)
         Catch ex As Exception
             PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -32,7 +32,7 @@ Public Class UCPresupuesto
     Private Async Function CargarRubros() As Task
         ' The API call is synchronous, so it runs on a worker thread to keep the UI responsive.
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetCuentasPto(True, False))
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             cmbRubro.ListaDatos = resultado.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error cargando rubros", MessageBoxButton.OK, MessageBoxImage.Hand)

@@ -113,7 +113,7 @@ Public Class frmDespachoVerDetalles
         ' Removed before any branch, so the indicator is cleared for success, empty and error
         ' results alike.
         PeldenixCargando.RemoveCargando(Me)
-        If result.Item1.Resultado = ApiEstado.CORRECTO Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             ' With no rows the window closes and listaDetalles stays unassigned, so calcular only
             ' ever runs after the list is set.
             If result.Item2.Count > 0 Then

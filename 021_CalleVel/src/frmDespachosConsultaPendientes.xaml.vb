@@ -183,7 +183,7 @@ Public Class frmDespachosConsultaPendientes
 
         ' On failure ListaFacturas keeps its previous value, which is Nothing on first load. The
         ' function always returns True, so the message box is the only sign of failure.
-        If rta.Item1.Resultado = ApiEstado.Exitoso Then
+        If rta.Item1.Resultado = ApiEstado.OK Then
             ListaFacturas = rta.Item2
         Else
             PeldenixMensaje.Mostrar(rta.Item1.DetalleTexto(), "Error Consultando Facturas ", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -201,7 +201,7 @@ Public Class frmDespachosConsultaPendientes
                                         Return Seguridad.Seguridad.GetOficinas(0, True, 0, PermiteConsultarTodasOficina)
                                     End Function)
 
-        If rtanew.Item1.Resultado = ApiEstado.Exitoso Then
+        If rtanew.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = rtanew.Item2
         Else
             PeldenixMensaje.Mostrar(rtanew.Item1.DetalleTexto(), "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -231,7 +231,7 @@ Public Class frmDespachosConsultaPendientes
 
         PeldenixCargando.RemoveCargando(Me)
 
-        If trsp.Item1.Resultado = ApiEstado.Exitoso Then
+        If trsp.Item1.Resultado = ApiEstado.OK Then
             ' listaPendites is replaced only when rows come back. An empty result clears the grid
             ' and totals but leaves the old list in place.
             If trsp.Item2.Count > 0 Then

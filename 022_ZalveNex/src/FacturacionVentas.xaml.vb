@@ -40,7 +40,7 @@ Partial Public Class frmFacturacionVentas
         ' error is only shown, the old list is kept, and True is still returned.
         If ComprobanteActual.Codigo > 0 Then
             Dim ComprobantesResDian = Await Task.Run(Function() ApiContabilidad.GetComprobantesResDian(Codigo))
-            If ComprobantesResDian.Item1.Resultado = ApiEstado.Satisfactorio Then
+            If ComprobantesResDian.Item1.Resultado = ApiEstado.OK Then
                 ComprobanteActual.ListaComprobanteResDian = ComprobantesResDian.Item2
             Else
                 SamitMensaje.Mostrar(ComprobantesResDian.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)

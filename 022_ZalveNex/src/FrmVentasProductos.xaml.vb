@@ -329,7 +329,7 @@ Public Class frmVentasProductos
 
         ' Item1 carries the call status and Item2 the list. An empty list leaves the previous
         ' lookup data in place.
-        If tplResultadoConsultaCategorias.Item1.Resultado = ApiEstado.Exitoso Then
+        If tplResultadoConsultaCategorias.Item1.Resultado = ApiEstado.OK Then
             If ListaCategorias.Count > 0 Then
                 txbCategoriaDesde.ListaDatos = ListaCategorias
                 txbCategoriaHasta.ListaDatos = ListaCategorias
@@ -348,7 +348,7 @@ Public Class frmVentasProductos
         Dim tplResultadoConsultaMarcas = Await Task.Run(Function() ApiFacturacion.GetMarcas(Nothing, Nothing))
         Dim ListaMarcas = tplResultadoConsultaMarcas.Item2
 
-        If tplResultadoConsultaMarcas.Item1.Resultado = ApiEstado.Exitoso Then
+        If tplResultadoConsultaMarcas.Item1.Resultado = ApiEstado.OK Then
             If ListaMarcas.Count > 0 Then
                 txbMarca.ListaDatos = ListaMarcas
             End If
@@ -408,7 +408,7 @@ Public Class frmVentasProductos
         Dim tplReslVentasCargar = Await Task.Run(Function() ApiFacturacion.GetVentasProductos(TipoMenu, mesDesde, mesHasta, oficina, Acumuladas, VentasVendedor, TipoOrdenacion, TipoOrdenacionH, categoriaDesde, categoriaHasta, Marca, IncluyeDevolucion, IncluyeVentasFacturas))
         PeldenixCargando.RemoveCargando(Me)
 
-        If tplReslVentasCargar.Item1.Resultado = ApiEstado.Exitoso Then
+        If tplReslVentasCargar.Item1.Resultado = ApiEstado.OK Then
             ListaVentasProductos = tplReslVentasCargar.Item2
             If ListaVentasProductos.Count > 0 Then
                 ' The categoria grid is built once in Loaded. Other modes rebuild it on every
@@ -547,22 +547,22 @@ Public Class frmVentasProductos
         ' Products, categories and brands are never loaded in categoria mode, so their refreshes
         ' are skipped there.
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizadoProducto
+            Case TiposEventosObservables.ActualizarProductos
                 If Not TipoMenu = "categoria" Then
                     Await CargarProductos()
                 End If
 
-            Case TiposEventosObservables.NuevaCategoria
+            Case TiposEventosObservables.ActualizarCategorias
                 If Not TipoMenu = "categoria" Then
                     Await CargarCategorias()
                 End If
 
-            Case TiposEventosObservables.NuevaMarca
+            Case TiposEventosObservables.ActualizarMarcas
                 If Not TipoMenu = "categoria" Then
                     Await CargarMarcas()
                 End If
 
-            Case TiposEventosObservables.NuevaOficina
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
 
         End Select
@@ -573,9 +573,9 @@ Public Class frmVentasProductos
     Public Async Function CargarOficinas() As Task(Of Boolean)
         Dim tplResultadoConsultaOficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
 
-        If tplResultadoConsultaOficinas.Item1.Resultado = ApiEstado.Exitoso Then
+        If tplResultadoConsultaOficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = tplResultadoConsultaOficinas.Item2
-            ' This also runs on NuevaOficina, which puts the selected office back to 0.
+            ' This also runs on ActualizarOficinas, which puts the selected office back to 0.
             txbOficina.ValordelControl = 0
         Else
             PeldenixMensaje.Mostrar(tplResultadoConsultaOficinas.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -589,7 +589,7 @@ Public Class frmVentasProductos
         Dim tplResultadoConsultaProductos = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
         Dim ListaProductos = tplResultadoConsultaProductos.Item2
 
-        If tplResultadoConsultaProductos.Item1.Resultado = ApiEstado.Exitoso Then
+        If tplResultadoConsultaProductos.Item1.Resultado = ApiEstado.OK Then
             If ListaProductos.Count > 0 Then
                 txbProductoDesde.ListaDatos = ListaProductos
                 txbProductoHasta.ListaDatos = ListaProductos

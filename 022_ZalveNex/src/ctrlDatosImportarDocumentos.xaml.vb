@@ -87,7 +87,7 @@ Public Class ctrlDatosImportarDocumentos
 
     Private Async Function CargarCompobantes() As Task(Of Boolean)
         Dim rec = Await Task.Run(Function() ElreNor.ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True, 0, False, False))
-        If rec.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If rec.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaComprobantes = rec.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(rec.Item1.DetalleTexto, "Error consultando comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -126,7 +126,7 @@ Public Class ctrlDatosImportarDocumentos
     End Sub
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim rec = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
-        If rec.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If rec.Item1.Resultado = VelraRo.ApiEstado.OK Then
             txbOficina.ListaDatos = rec.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(rec.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -136,7 +136,7 @@ Public Class ctrlDatosImportarDocumentos
     End Function
     Private Async Function CargarFormasPago() As Task(Of Boolean)
         Dim rec = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetFormaPago(0, True, Nothing, Nothing, Parametros.OficinaIngreso.Codigo))
-        If rec.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If rec.Item1.Resultado = VelraRo.ApiEstado.OK Then
             Me.ListaFormasPago = rec.Item2
 
         Else

@@ -32,7 +32,7 @@ Partial Public Class ctrlMovimientoItem
 
         ' If the cost query does not come back SATISFACTORIO, no check is made and the function
         ' returns True.
-        If resp.Item1.Resultado = ApiEstado.SATISFACTORIO Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             Dim inventarioProductos As InformeSaldoProductos = resp.Item2.First()
             If productoActualCostoTotal > inventarioProductos.Valor Then
                 PeldenixMensaje.Mostrar($"El costo de salida no puede ser superior al costo total: {inventarioProductos.Valor:$#,##0.####}", "Advertencia", MessageBoxButton.OK, MessageBoxImage.Information)

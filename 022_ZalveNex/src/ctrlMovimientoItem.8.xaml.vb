@@ -92,7 +92,7 @@ Partial Public Class ctrlMovimientoItem
                             ' does not cover the picker.
                             PeldenixCargando.RemoveCargando(Me)
 
-                            If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+                            If respuesta.Item1.Resultado = ApiEstado.OK Then
                                 Dim productos As List(Of Producto) = respuesta.Item2
                                 If productos.Count = 0 Then
                                     TxbProducto.Enfocar()
@@ -169,7 +169,7 @@ Partial Public Class ctrlMovimientoItem
                                                Return (apiResp, existenciaProducto)
                                            End Function)
 
-            If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+            If respuesta.Item1.Resultado = ApiEstado.OK Then
                 If respuesta.Item2.Count > 0 Then
                     ' Only the first row is used. An empty result leaves stock and remisionado at
                     ' zero, so any positive quantity fails.

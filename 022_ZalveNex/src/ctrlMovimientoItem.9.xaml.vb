@@ -20,7 +20,7 @@ Partial Public Class ctrlMovimientoItem
             Dim resRespuesta = Await Task.Run(Function() ServicioProducto.ObtenerProducto(itExistencia.CodigoProducto))
 
             ' A failed lookup adds no error for this component.
-            If resRespuesta.Item1.Resultado = ApiEstado.Correcto Then
+            If resRespuesta.Item1.Resultado = ApiEstado.OK Then
                 Dim productoTmp As Producto = resRespuesta.Item2
 
                 Dim listpresentacionesPorDefecto = productoTmp.Presentaciones.Where(Function(p) p.Predeterminado = True).ToList

@@ -35,7 +35,7 @@ Partial Public Class ctrlMovimientoItem
             Dim resultadoPromo = Await Task.Run(Function() ApiFacturacion.GetPrecioProductoEnPromocion(prod.Codigo, CInt(Presen.CodigoPresentacion), Presen.factor, Cant, fechaValidacion, Parametros.OficinaIngreso.Codigo, IIf(CodPromo > 0, CodPromo, 0)))
             Dim resp = resultadoPromo.Item1
             Dim NewPromo = resultadoPromo.Item2
-            If resp.Resultado = ApiEstado.Exito Then
+            If resp.Resultado = ApiEstado.OK Then
                 If Not IsNothing(NewPromo) Then
                     iconPromocion.Visibility = Visibility.Visible
                     ProductoEnPromocion = NewPromo
@@ -67,7 +67,7 @@ Partial Public Class ctrlMovimientoItem
         Dim resultadoProductos = await Task.Run(Function() ApiFacturacion.GetProductosConExistencia(bodega, OficinaMovimiento.Codigo, Parametros.FechaTrabajo))
         Dim resp = resultadoProductos.Item1
         Dim ListProduc = resultadoProductos.Item2
-        If resp.Resultado = ApiEstado.Exito Then
+        If resp.Resultado = ApiEstado.OK Then
             ' Warehouse 0 fills the all-warehouse list; any other code fills the per-warehouse
             ' list.
             If bodega = 0 Then
@@ -121,16 +121,16 @@ Partial Public Class ctrlMovimientoItem
 #Region "---CONTROL DE CARGA DE DATOS EN CONTROLES---"
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.BodegasClienteCargadas
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegasExistentes()
-            Case TiposEventosObservables.ProductosClienteCargados
+            Case TiposEventosObservables.ActualizarProductos
                 If Parametros.ParametrosInventario.MostrarSaldoBodega Then
                     Dim Carga = Await CargarProductosyExistencias()
                     Await Task.Delay(2000)
                     ' If BodegaAnterior is 0, this reloads the all-warehouse list a second time.
                     Dim Carga2 = Await CargarProductosyExistencias(BodegaAnterior)
                 End If
-            Case TiposEventosObservables.CentroCosto
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentrosdeCosto()
         End Select
     End Sub

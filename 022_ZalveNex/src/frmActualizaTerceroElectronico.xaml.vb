@@ -79,7 +79,7 @@ Partial Public Class frmActualizaTerceroElectronico
 
                 ' Notify only after ListaTerceros holds the reloaded list, so listeners read the
                 ' new data.
-                Observable.Notify(TiposEventosObservables.ListadoTerceros)
+                Observable.Notify(TiposEventosObservables.ActualizarTerceros)
                 PeldenixCargando.RemoveCargando(Me)
                 PeldenixMensaje.Mostrar("Tercero Actualizado correctamente", "OK")
                 ' True here, unlike False on Salir, tells the caller the customer was saved.

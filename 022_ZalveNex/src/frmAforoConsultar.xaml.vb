@@ -279,10 +279,10 @@ Partial Public Class frmAforoConsultar
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.Temporada
+            Case TiposEventosObservables.ActualizarTerceros
                 Await Me.CargarClientes()
 
-            Case TiposEventosObservables.CambioOficinaIngreso
+            Case TiposEventosObservables.ActualizarTransportadoras
                 Await Me.CargarTransportadoras()
 
         End Select

@@ -500,9 +500,9 @@ Public Class frmAforoGenerar
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.NuevaTransportadora
+            Case TiposEventosObservables.ActualizarTransportadoras
                 Await CargarTransportadoras()
-            Case TiposEventosObservables.NuevoTercero
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
         End Select
     End Sub

@@ -229,7 +229,7 @@ Public Class frmAsignarListaClientes : Implements IObserver
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
         Select Case tipoEvento
             ' Only the price lists are reloaded here; memberships and customers stay as loaded.
-            Case TiposEventosObservables.CambioUsuariosListaPrecios
+            Case TiposEventosObservables.ActualizarListasPrecios
                 Await CargarListaPrecios()
         End Select
     End Sub

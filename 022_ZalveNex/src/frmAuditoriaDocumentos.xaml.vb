@@ -118,7 +118,7 @@ Partial Public Class frmAuditoriaDocumentos
         Dim lista As New List(Of CodigoNombreTipo) From {
             New CodigoNombreTipo With {.Codigo = "", .Nombre = "TODOS"}}
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetUsuariosModificaDocumentos())
-        If Not IsNothing(respuesta.Item1) AndAlso respuesta.Item1.Resultado = ApiEstado.Exito AndAlso Not IsNothing(respuesta.Item2) Then
+        If Not IsNothing(respuesta.Item1) AndAlso respuesta.Item1.Resultado = ApiEstado.OK AndAlso Not IsNothing(respuesta.Item2) Then
             For Each usuario In respuesta.Item2
                 lista.Add(New CodigoNombreTipo With {.Codigo = usuario.Nombre, .Nombre = usuario.Nombre})
             Next
@@ -355,7 +355,7 @@ Partial Public Class frmAuditoriaDocumentos
                 PeldenixMensaje.Mostrar("No fue posible consultar los documentos, revise la conexion con el servidor.", "Error de Conexion", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return
             End If
-            If respuesta.Item1.Resultado <> ApiEstado.Exito Then
+            If respuesta.Item1.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error consultando Documentos", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return
             End If
@@ -529,17 +529,17 @@ Partial Public Class frmAuditoriaDocumentos
             ' their accounting log, so Contenido stays empty for them.
             If Not documento.EsContable Then
                 Dim respuestaMovimientos = Await Task.Run(Function() ApiFacturacion.GetMovimientosInventarioPorDocumento(documento.Documento))
-                If Not IsNothing(respuestaMovimientos.Item1) AndAlso respuestaMovimientos.Item1.Resultado = ApiEstado.Exito Then
+                If Not IsNothing(respuestaMovimientos.Item1) AndAlso respuestaMovimientos.Item1.Resultado = ApiEstado.OK Then
                     gridContenido.Datos = respuestaMovimientos.Item2.OrderBy(Function(m) m.Item).ToList
                 End If
 
                 Dim respuestaBitacora = Await Task.Run(Function() ApiFacturacion.GetTransaccionesDocumento(documento.Documento, Nothing, 0, 0, Nothing, Nothing, Nothing))
-                If Not IsNothing(respuestaBitacora.Item1) AndAlso respuestaBitacora.Item1.Resultado = ApiEstado.Exito Then
+                If Not IsNothing(respuestaBitacora.Item1) AndAlso respuestaBitacora.Item1.Resultado = ApiEstado.OK Then
                     gridBitacora.Datos = respuestaBitacora.Item2
                 End If
             Else
                 Dim respuestaBitacora = Await Task.Run(Function() ApiContabilidad.GetTransaccionesDocumentoContable(documento.Documento, Nothing, 0, 0, Nothing, Nothing, Nothing))
-                If Not IsNothing(respuestaBitacora.Item1) AndAlso respuestaBitacora.Item1.Resultado = ApiEstado.Exito Then
+                If Not IsNothing(respuestaBitacora.Item1) AndAlso respuestaBitacora.Item1.Resultado = ApiEstado.OK Then
                     gridBitacora.Datos = respuestaBitacora.Item2
                 End If
             End If
@@ -549,7 +549,7 @@ Partial Public Class frmAuditoriaDocumentos
             If documento.DocumentoContable > 0 Then
                 Dim respuestaAsiento = Await Task.Run(Function() ApiContabilidad.GetDocumento(documento.DocumentoContable, True, 0, Nothing, 0, 0, False))
                 ' Only the first returned document is shown.
-                If Not IsNothing(respuestaAsiento.Item1) AndAlso respuestaAsiento.Item1.Resultado = ApiEstado.Exito AndAlso respuestaAsiento.Item2.Count > 0 Then
+                If Not IsNothing(respuestaAsiento.Item1) AndAlso respuestaAsiento.Item1.Resultado = ApiEstado.OK AndAlso respuestaAsiento.Item2.Count > 0 Then
                     gridAsiento.Datos = CType(respuestaAsiento.Item2.First, ElreNor.Documento).Movimientos
                 End If
             End If
@@ -568,7 +568,7 @@ Partial Public Class frmAuditoriaDocumentos
     Private Async Function CargarObservaciones(ByVal documento As DocumentoAuditoria) As Task
         Dim respuesta = Await Task.Run(Function() ApiAuditoria.GetRevisionDocumento(documento.Origen, documento.Documento))
         ' On any failure the tab is left empty and no message is shown.
-        If IsNothing(respuesta.Item1) OrElse respuesta.Item1.Resultado <> ApiEstado.Exito OrElse IsNothing(respuesta.Item2) Then
+        If IsNothing(respuesta.Item1) OrElse respuesta.Item1.Resultado <> ApiEstado.OK OrElse IsNothing(respuesta.Item2) Then
             gridObservaciones.Datos = Nothing
         Else
             gridObservaciones.Datos = respuesta.Item2.Comentarios
@@ -691,7 +691,7 @@ Partial Public Class frmAuditoriaDocumentos
                 PeldenixMensaje.Mostrar("No fue posible guardar la revision, revise la conexion con el servidor.", "Error de Conexion", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return
             End If
-            If respuesta.Resultado <> ApiEstado.Exito Then
+            If respuesta.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "No se pudo guardar la revision", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return
             End If

@@ -91,7 +91,7 @@ Partial Public Class frmBalanceInventario
         ' Nothing and zeros for every filter request the whole product list for both product
         ' pickers.
         Dim ProductosResponse = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If ProductosResponse.Item1.Resultado = ApiEstado.SinError Then
+        If ProductosResponse.Item1.Resultado = ApiEstado.OK Then
             If ProductosResponse.Item2.Count > 0 Then
                 txbProductoDesde.ListaDatos = ProductosResponse.Item2
                 txbProductoHasta.ListaDatos = ProductosResponse.Item2
@@ -109,7 +109,7 @@ Partial Public Class frmBalanceInventario
     Private Async Function CargarCategorias() As Task(Of Boolean)
         ' An empty category list is not reported and leaves the pickers unchanged.
         Dim CategoriasResponse = Await Task.Run(Function() ApiFacturacion.GetCategorias(Nothing, Nothing))
-        If CategoriasResponse.Item1.Resultado = ApiEstado.SinError Then
+        If CategoriasResponse.Item1.Resultado = ApiEstado.OK Then
             If CategoriasResponse.Item2.Count > 0 Then
                 txbCategoriaDesde.ListaDatos = CategoriasResponse.Item2
                 txbCategoriaHasta.ListaDatos = CategoriasResponse.Item2
@@ -123,7 +123,7 @@ Partial Public Class frmBalanceInventario
 
     Private Async Function CargarMarcas() As Task(Of Boolean)
         Dim MarcasResponse = Await Task.Run(Function() ApiFacturacion.GetMarcas(Nothing, Nothing))
-        If MarcasResponse.Item1.Resultado = ApiEstado.SinError Then
+        If MarcasResponse.Item1.Resultado = ApiEstado.OK Then
             If MarcasResponse.Item2.Count > 0 Then
                 txbMarca.ListaDatos = MarcasResponse.Item2
             End If
@@ -210,7 +210,7 @@ Partial Public Class frmBalanceInventario
 
             SamitCargando.RemoveCargando(Me)
 
-            If BalanceResponse.Item1.Resultado = ApiEstado.SinError Then
+            If BalanceResponse.Item1.Resultado = ApiEstado.OK Then
                 ' An empty result leaves the previous grid rows, totals and button states as they
                 ' were.
                 If BalanceResponse.Item2.Count > 0 Then
@@ -389,16 +389,16 @@ Partial Public Class frmBalanceInventario
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.FacturacionBodegasChange
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
                 FiltrarBodegas(Parametros.OficinaIngreso.Codigo)
-            Case TiposEventosObservables.CategoriasChange
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.MarcasChange
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
-            Case TiposEventosObservables.ProductosChange
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case TiposEventosObservables.OficinasChange
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub
@@ -407,7 +407,7 @@ Partial Public Class frmBalanceInventario
         ' On error the office picker keeps its previous list.
         Dim OficinasResponse = Await Task.Run(Function() GetOficinas(0, True, 0, False))
 
-        If OficinasResponse.Item1.Resultado = ApiEstado.SinError Then
+        If OficinasResponse.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos() = OficinasResponse.Item2
         Else
             SamitMensaje.Mostrar(OficinasResponse.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -417,7 +417,7 @@ Partial Public Class frmBalanceInventario
 
     Private Async Function CargarBodegas() As Task(Of Boolean)
         Dim BodegasResponse = Await Task.Run(Function() ApiFacturacion.GetBodegas(0, 0, Nothing, Nothing))
-        If BodegasResponse.Item1.Resultado = ApiEstado.SinError Then
+        If BodegasResponse.Item1.Resultado = ApiEstado.OK Then
             If BodegasResponse.Item2.Count > 0 Then
                 ' An empty response keeps the previous warehouse cache.
                 ListadoBodegas = BodegasResponse.Item2

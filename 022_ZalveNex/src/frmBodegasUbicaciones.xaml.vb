@@ -553,9 +553,9 @@ Public Class frmBodegasUbicaciones
             LimpiarFormulario()
             ApiFacturacion.ListaBodegas = New List(Of Bodegas)
             Await CargarBodegas()
-            ' This form attaches itself as an observer but has no case for BodegasActualizar, so
+            ' This form attaches itself as an observer but has no case for ActualizarBodegas, so
             ' its own notification does not make it reload twice.
-            VelraRo.Observable.Notify(TiposEventosObservables.BodegasActualizar)
+            VelraRo.Observable.Notify(TiposEventosObservables.ActualizarBodegas)
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             txbNombre.Enfocar()
         Else
@@ -577,7 +577,7 @@ Public Class frmBodegasUbicaciones
                     LimpiarFormulario()
                     btnEliminar.IsEnabled = False
                     Await CargarBodegas()
-                    VelraRo.Observable.Notify(TiposEventosObservables.BodegasActualizar)
+                    VelraRo.Observable.Notify(TiposEventosObservables.ActualizarBodegas)
                 Else
                     ' The form is cleared on failure as well, so no half-deleted selection stays
                     ' in the edit fields.
@@ -666,9 +666,9 @@ Public Class frmBodegasUbicaciones
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.SeguridadCentrosCostosActualizar
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentroCosto()
-            Case TiposEventosObservables.SeguridadOficinasActualizar
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
             Case Else
         End Select

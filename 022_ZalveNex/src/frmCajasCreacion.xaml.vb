@@ -236,7 +236,7 @@ Public Class frmCajasCreacion
                 LimpiarCaja()
                 ' Other observers are told to reload their registers. This form ignores that event
                 ' and reloads through LimpiarCaja.
-                Observable.Notify(TiposEventosObservables.Cajas)
+                Observable.Notify(TiposEventosObservables.ActualizarCajas)
             Else
                 PeldenixMensaje.Mostrar(Resp.DetalleTexto, "No se Pudo Guardar la Caja", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
@@ -313,13 +313,13 @@ Public Class frmCajasCreacion
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
             Select Case tipoEvento
-                Case TiposEventosObservables.Oficina
+                Case TiposEventosObservables.ActualizarOficinas
                     Await CargarOficinas()
-                Case TiposEventosObservables.Comprobante
+                Case TiposEventosObservables.ActualizarComprobantes
                     Await CargarComprobantes()
-                Case TiposEventosObservables.Clientes
+                Case TiposEventosObservables.ActualizarTerceros
                     Await CargarListaTerceros()
-                Case TiposEventosObservables.Bodegas
+                Case TiposEventosObservables.ActualizarBodegas
                     Await CargarBodegas()
                 Case Else
             End Select

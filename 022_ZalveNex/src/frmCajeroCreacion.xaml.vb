@@ -359,13 +359,13 @@ Partial Public Class frmCajerosCreacion
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CajerosRecargarTodo
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarListaVendedores()
                 Exit Select
-            Case TiposEventosObservables.UsuariosRecargarTodo
+            Case TiposEventosObservables.ActualizarUsuarios
                 Await CargarListaUsuario()
                 Exit Select
-            Case TiposEventosObservables.OficinasRecargarTodo
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
                 Exit Select
             Case Else

@@ -351,15 +351,15 @@ Public Class frmCalculoMaxMinPedidos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ProductoAgregado
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case TiposEventosObservables.CategoriaAgregada
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.MarcaAgregada
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
-            Case TiposEventosObservables.OficinaAgregada
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.BodegaAgregada
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
                 FiltrarBodegas(AlbeNor.Parametros.OficinaIngreso.Codigo)
         End Select

@@ -280,11 +280,11 @@ Public Class frmCambioPreciosFijos
     ''' </summary>
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CategoriasActualizadas
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.MarcasActualizadas
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
-            Case TiposEventosObservables.ListasPrecioFijaActualizada
+            Case TiposEventosObservables.ActualizarListasPrecios
                 Await CargarListaPreciosFijas()
         End Select
     End Sub

@@ -561,7 +561,7 @@ Public Class frmCargosDeducciones
                 ' Limpiar is Async Sub and returns at its first Await. Notify therefore runs
                 ' before the form finishes resetting and before the grid is refiltered.
                 Limpiar()
-                Observable.Notify(TiposEventosObservables.NuevaTablaDeducciones)
+                Observable.Notify(TiposEventosObservables.ActualizarCargosDeducciones)
 
             Else
 
@@ -592,7 +592,7 @@ Public Class frmCargosDeducciones
                     Await CargarCargoDeduccionConcepto()
 
                     Limpiar()
-                    Observable.Notify(TiposEventosObservables.NuevaTablaDeducciones)
+                    Observable.Notify(TiposEventosObservables.ActualizarCargosDeducciones)
 
                 Else
 
@@ -683,14 +683,14 @@ Public Class frmCargosDeducciones
     End Sub
 
     ''' <summary>
-    ''' Only NuevoPlanDeCuentas is handled. The NuevaTablaDeducciones event this form sends is
+    ''' Only ActualizarCuentas is handled. The ActualizarCargosDeducciones event this form sends is
     ''' ignored here.
     ''' </summary>
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.NuevoPlanDeCuentas
+            Case TiposEventosObservables.ActualizarCuentas
 
                 Await CargarCuentas()
 

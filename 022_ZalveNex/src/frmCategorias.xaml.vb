@@ -510,11 +510,11 @@ Public Class frmCategorias
             Dim ResultadoCategoria = Await Task.Run(Function() ApiFacturacion.GuardarCategoria(CategSave))
             PeldenixCargando.RemoveCargando(Me)
             If ResultadoCategoria.Item1.Resultado = 0 Then
-                ' On success the form is cleared, the list reloaded and ActualizaTotales raised
+                ' On success the form is cleared, the list reloaded and ActualizarCategorias raised
                 ' for other observers before the message is shown.
                 Limpiar()
                 Await CargarCategorias()
-                Observable.Notify(TiposEventosObservables.ActualizaTotales)
+                Observable.Notify(TiposEventosObservables.ActualizarCategorias)
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
                 PeldenixMensaje.Mostrar(ResultadoCategoria.Item1.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -535,7 +535,7 @@ Public Class frmCategorias
                     Limpiar()
                     btnEliminar.IsEnabled = False
                     Await CargarCategorias()
-                    Observable.Notify(TiposEventosObservables.ActualizaTotales)
+                    Observable.Notify(TiposEventosObservables.ActualizarCategorias)
                     ' On success the text returned by the API is shown as the message.
                     PeldenixMensaje.Mostrar(Resultado.Item2, "Eliminado Correctamente")
                 Else
@@ -599,7 +599,7 @@ Public Class frmCategorias
     End Sub
 
     ''' <summary>
-    ''' Only ActualizaCuentas is handled; other events, including the ActualizaTotales this screen
+    ''' Only ActualizarCuentas is handled; other events, including the ActualizarCategorias this screen
     ''' sends, are ignored.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
@@ -608,7 +608,7 @@ Public Class frmCategorias
         Evento = tipoEvento
 
         Select Case Evento
-            Case TiposEventosObservables.ActualizaCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarListaCuentas()
         End Select
     End Sub

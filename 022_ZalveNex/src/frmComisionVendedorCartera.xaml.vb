@@ -487,11 +487,11 @@ Public Class frmComisionVendedorCartera
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.eSucursalModificado
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.eVendedorModificado
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarVendedores()
-            Case TiposEventosObservables.eRangosComisionModificado
+            Case TiposEventosObservables.ActualizarRangoComision
                 Await CargarRangosComision()
         End Select
 

@@ -185,13 +185,13 @@ Public Class frmComisionVendedorVentas
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
 
-            Case TiposEventosObservables.CargarVendedores
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarVendedores()
 
-            Case TiposEventosObservables.CargarConfiguraciones
+            Case TiposEventosObservables.ActualizarRangoComision
                 Await CargarConfiguraciones()
 
         End Select

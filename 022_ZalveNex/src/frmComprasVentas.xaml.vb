@@ -306,7 +306,7 @@ Public Class frmComprasVentas
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim oficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
-        If oficinas.Item1.Resultado = ApiEstado.Exitoso Then
+        If oficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficinaDesde.ListaDatos = oficinas.Item2
             txbOficinaHasta.ListaDatos = oficinas.Item2
         Else
@@ -317,7 +317,7 @@ Public Class frmComprasVentas
 
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim terceros = Await Task.Run(Function() ApiGeneral.GetTercero(0L, Nothing, Nothing))
-        If terceros.Item1.Resultado = ApiEstado.Exitoso Then
+        If terceros.Item1.Resultado = ApiEstado.OK Then
             txbTerceroDesde.ListaDatos = terceros.Item2
             txbTerceroHasta.ListaDatos = terceros.Item2
         Else
@@ -331,7 +331,7 @@ Public Class frmComprasVentas
     ''' </summary>
     Private Async Function CargarProductos() As Task(Of Boolean)
         Dim productos = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If productos.Item1.Resultado = ApiEstado.Exitoso Then
+        If productos.Item1.Resultado = ApiEstado.OK Then
             If productos.Item2.Count > 0 Then
                 txbProductoDesde.ListaDatos = productos.Item2
                 txbProductoHasta.ListaDatos = productos.Item2
@@ -344,7 +344,7 @@ Public Class frmComprasVentas
 
     Private Async Function CargarCategorias() As Task(Of Boolean)
         Dim categorias = Await Task.Run(Function() ApiFacturacion.GetCategorias(Nothing, True))
-        If categorias.Item1.Resultado = ApiEstado.Exitoso Then
+        If categorias.Item1.Resultado = ApiEstado.OK Then
             If categorias.Item2.Count > 0 Then
                 txbCategoria.ListaDatos = categorias.Item2
             End If
@@ -356,7 +356,7 @@ Public Class frmComprasVentas
 
     Private Async Function CargarMarcas() As Task(Of Boolean)
         Dim marcas = Await Task.Run(Function() ApiFacturacion.GetMarcas(Nothing, True))
-        If marcas.Item1.Resultado = ApiEstado.Exitoso Then
+        If marcas.Item1.Resultado = ApiEstado.OK Then
             If marcas.Item2.Count > 0 Then
                 txbMarca.ListaDatos = marcas.Item2
             End If
@@ -401,7 +401,7 @@ Public Class frmComprasVentas
         PeldenixCargando.SetCargando(Me, "Consultando...")
         Dim consultaCV = Await Task.Run(Function() ApiFacturacion.GetComprasVentas(fchDesde, fchHasta, ventas, compras, ajustes, oficinaDesde, oficinaHasta, terceroDesde, terceroHasta, productoDesde, productoHasta, categoria, marca))
         PeldenixCargando.RemoveCargando(Me)
-        If consultaCV.Item1.Resultado = ApiEstado.Exitoso Then
+        If consultaCV.Item1.Resultado = ApiEstado.OK Then
             ' An empty result clears the grids but leaves ListaComprasVentas holding the previous
             ' data. Disabling both buttons keeps it from being viewed or printed.
             If consultaCV.Item2.Count > 0 Then
@@ -432,7 +432,7 @@ Public Class frmComprasVentas
             PeldenixCargando.RemoveCargando(Me)
 
             ' The second overlay covers report generation, which also runs off the UI thread.
-            If document.Item1.Resultado = ApiEstado.Exitoso Then
+            If document.Item1.Resultado = ApiEstado.OK Then
                 PeldenixCargando.SetCargando(Me, "Generando Reporte...")
                 Dim reporte = Await Task.Run(Function() ReportControllerFacturacion.GetRptFacturaDeVentas(document.Item2, Parametros.GetReportSesion(), False))
                 PeldenixCargando.RemoveCargando(Me)
@@ -575,15 +575,15 @@ Public Class frmComprasVentas
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ClientesCambio
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.ProductosCambios
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case TiposEventosObservables.OficinasCambios
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.CategoriasCambios
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.MarcasCambios
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
         End Select
     End Sub

@@ -126,7 +126,7 @@ Public Class frmConfigFacturacionElectronicaPos
     ''' </summary>
     Async Function CargarComprobantes() As Task(Of Boolean)
         Dim dataComp = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, 0, True, 6, False, False))
-        If dataComp.Item1.Resultado = ApiEstado.Exitoso Then
+        If dataComp.Item1.Resultado = ApiEstado.OK Then
             ListaComprobantes = dataComp.Item2
             'Cargue demas informacion de la resolucion de facturacion
             For Each comp In ListaComprobantes
@@ -144,7 +144,7 @@ Public Class frmConfigFacturacionElectronicaPos
     End Function
     Private Async Function CargarComprobanteResDian(Codigo As Short) As Task(Of List(Of ComprobantesResDian))
         Dim dataComp = Await Task.Run(Function() ApiContabilidad.GetComprobanteResDian(Codigo, False, 0))
-        If dataComp.Item1.Resultado = ApiEstado.Exitoso Then
+        If dataComp.Item1.Resultado = ApiEstado.OK Then
             Return dataComp.Item2
         Else
             Return Nothing
@@ -152,7 +152,7 @@ Public Class frmConfigFacturacionElectronicaPos
     End Function
     Async Function CargarOficinas() As Task(Of Boolean)
         Dim dataOfic = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
-        If dataOfic.Item1.Resultado = ApiEstado.Exitoso Then
+        If dataOfic.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = dataOfic.Item2
         Else
             PeldenixMensaje.Mostrar(dataOfic.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -172,7 +172,7 @@ Public Class frmConfigFacturacionElectronicaPos
         ' The loading overlay is removed before the result is shown, so the message is not hidden
         ' behind it.
         PeldenixCargando.RemoveCargando(Me)
-        If data.Resultado = ApiEstado.Exitoso Then
+        If data.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Configuracion pos electronica guardada correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Await CargarPosElectronico()
         Else
@@ -190,7 +190,7 @@ Public Class frmConfigFacturacionElectronicaPos
             PeldenixCargando.SetCargando(Me, "Eliminando...")
             Dim data = ApiPos.EliminarPosFacturaElectronica(PosFacturaElectronicaActual.Oficina)
             PeldenixCargando.RemoveCargando(Me)
-            If data.Resultado = ApiEstado.Exitoso Then
+            If data.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(data.DetalleTexto, "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                 LimpiarPosFacturaElectronica()
                 ' Reloading replaces both the lookup list and the grid data, so edits left on old
@@ -226,16 +226,16 @@ Public Class frmConfigFacturacionElectronicaPos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarComprobantes
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await CargarComprobantes()
                 CargarComprobantesOficina()
-            Case TiposEventosObservables.CargarOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub
     Async Function CargarPosElectronico() As Task(Of Boolean)
         Dim dataPos = Await Task.Run(Function() ApiPos.GetPosFacturaElecontrica(0, False))
-        If dataPos.Item1.Resultado = ApiEstado.Exitoso Then
+        If dataPos.Item1.Resultado = ApiEstado.OK Then
             ListaPosElectronicos = dataPos.Item2
             gridConfigFacElectronica.Datos = dataPos.Item2
         Else

@@ -105,7 +105,7 @@ Public Class frmConsultaDocumentosElectronicos
             ' collide.
             Dim NombreFile As String = String.Format("{0}_{1:dd-MM-yyyy_hh-mm-ss}", documento.Doc, DateTime.Now)
             Dim RespFiles = Helper.StringToFileTxt(JsonConvert.SerializeObject(objeto), NombreFile, RutaLogsJson)
-            If RespFiles.Resultado = ApiEstado.Correcto Then
+            If RespFiles.Resultado = ApiEstado.OK Then
                 ' The path is rebuilt here, so it has to match the name StringToFileTxt gives the
                 ' file. Process.Start opens it with the default handler for .txt.
                 If AbrirJson Then Process.Start(String.Format("{0}\{1}.txt", RutaLogsJson, NombreFile))
@@ -240,7 +240,7 @@ Public Class frmConsultaDocumentosElectronicos
             ' company as enabled.
             Dim Resp = Await Task.Run(Function() ApiFacturacion.GetDocumentosElectronicos(TipoDoc, FechaDesde, FechaHasta, FechaHabilitacion))
             PeldenixCargando.RemoveCargando(Me)
-            If Resp.Item1.Resultado = ApiEstado.Correcto Then
+            If Resp.Item1.Resultado = ApiEstado.OK Then
                 ' An empty result clears the grid and disables export. ListaDocumento keeps the
                 ' previous list.
                 If Resp.Item2.Count > 0 Then
@@ -311,8 +311,8 @@ Public Class frmConsultaDocumentosElectronicos
                             Resp = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(Seleccionado.NumDoc, Parametros.UsuarioIngreso.Login, Seleccionado.TipoDoc))
                         End If
                         PeldenixCargando.RemoveCargando(Me)
-                        If Resp.Resultado = ApiEstado.Correcto Then
-                            ' A Correcto response that still carries details is shown as a
+                        If Resp.Resultado = ApiEstado.OK Then
+                            ' An OK response that still carries details is shown as a
                             ' warning. The list is reloaded either way.
                             If Resp.Detalle.Count = 0 Then
                                 PeldenixMensaje.Mostrar("Documento Electronico enviado correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
@@ -334,7 +334,7 @@ Public Class frmConsultaDocumentosElectronicos
                     PeldenixCargando.SetCargando(Me, "Cargando Errores Documento Electronico...")
                     Dim RespErrores = Await Task.Run(Function() ApiFacturacion.GetErrorDocumento(CStr(Seleccionado.NumDoc)))
                     PeldenixCargando.RemoveCargando(Me)
-                    If RespErrores.Item1.Resultado = ApiEstado.Correcto Then
+                    If RespErrores.Item1.Resultado = ApiEstado.OK Then
                         If RespErrores.Item2.Count > 0 Then
                             Dim ColumnasErrores As New ListaColumnaGrilla
                             ColumnasErrores.Add(New ColumnaGrilla() With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
@@ -355,7 +355,7 @@ Public Class frmConsultaDocumentosElectronicos
                     PeldenixCargando.SetCargando(Me, "Subiendo Adjuntos Documento Electronico...")
                     Dim RespAdjuntos As ApiResponse = Await Task.Run(Function() ApiFacturacion.SubirAdjuntosFacturaElectronica(Seleccionado.NumDoc))
                     PeldenixCargando.RemoveCargando(Me)
-                    If RespAdjuntos.Resultado = ApiEstado.Correcto Then
+                    If RespAdjuntos.Resultado = ApiEstado.OK Then
                         If RespAdjuntos.Detalle.Count = 0 Then
                             PeldenixMensaje.Mostrar("Adjuntos subidos correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                         Else
@@ -480,7 +480,7 @@ Public Class frmConsultaDocumentosElectronicos
         ' When the company is not enabled, the form closes and returns False. cargoForm then stays
         ' False and no query runs.
         If Configuracion.Habilitada Then
-            If Resp.Item1.Resultado = ApiEstado.Correcto Then
+            If Resp.Item1.Resultado = ApiEstado.OK Then
                 FechaHabilitacion = Resp.Item2.FechaHabilitacion.ToString("dd/MM/yyyy")
                 lbFechaHabilitacion.Text = FechaHabilitacion
             Else

@@ -90,7 +90,7 @@ Public Class frmConsultaDocumentosOffline
       docSeleccionado.Terminado = False
 
       Await SamitModulo.GuardarDocumentoEnTabla(docSeleccionado)
-      Observable.Notify(TiposEventosObservables.ActualizarListasDocumentos)
+      Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
 
       Dim FormVentas = New frmFacturacionVentas() With {
         .DocumentoActual = docSeleccionado
@@ -113,7 +113,7 @@ Public Class frmConsultaDocumentosOffline
     If Not IsNothing(documento) Then
       SamitModulo.BorrasDatosDocumentoPorId(documento.Id)
       ' Every attached screen reloads its list, including this one through UpdateFromObservable.
-      Observable.Notify(TiposEventosObservables.ActualizarListasDocumentos)
+      Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
 
     End If
   End Sub
@@ -123,7 +123,7 @@ Public Class frmConsultaDocumentosOffline
   ''' </summary>
   Private Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
     Select Case tipoEvento
-      Case TiposEventosObservables.ActualizarListasDocumentos
+      Case TiposEventosObservables.ActualizarDocumentosOffline
         BuscarDocumentos()
     End Select
   End Sub

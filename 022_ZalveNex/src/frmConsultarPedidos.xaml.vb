@@ -108,7 +108,7 @@ Public Class frmConsultarPedidos
         Dim result = Await Task.Run(Function() ApiFacturacion.GetConsultarPedidos(fechaDesde, fechaHasta, terceroCodigo, serie, estado))
         ' The overlay is removed before either the grid update or the error message.
         PeldenixCargando.RemoveCargando(Me)
-        If result.Item1.Resultado = ApiEstado.exitoso Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             Me.gridPedidos.Datos = result.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(result.Item1.DetalleTexto(), "Error Consultando Pedidos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -162,7 +162,7 @@ Public Class frmConsultarPedidos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.TercerosActualizados
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
 
         End Select
@@ -175,7 +175,7 @@ Public Class frmConsultarPedidos
     ''' </summary>
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim resultTerc = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
-        If resultTerc.Item1.Resultado = ApiEstado.exitoso Then
+        If resultTerc.Item1.Resultado = ApiEstado.OK Then
             Me.txbTercero.ListaDatos = resultTerc.Item2
         Else
             PeldenixMensaje.Mostrar(resultTerc.Item1.DetalleTexto(), "Error Consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -185,7 +185,7 @@ Public Class frmConsultarPedidos
 
     Private Async Function CargarEquipos() As Task(Of Boolean)
         Dim result = Await Task.Run(Function() ApiFacturacion.GetEquipos(Nothing))
-        If result.Item1.Resultado = ApiEstado.exitoso Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             Me.txbSerie.ListaDatos = result.Item2
         Else
             PeldenixMensaje.Mostrar(result.Item1.DetalleTexto(), "Error Consultando Equipos", MessageBoxButton.OK, MessageBoxImage.Error)

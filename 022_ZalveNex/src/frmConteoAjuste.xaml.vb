@@ -280,7 +280,7 @@ Public Class frmConteoAjuste
 
         Select Case tipoEvento
             '_______________________________________________________Conteos
-            Case TiposEventosObservables.Conteos
+            Case TiposEventosObservables.ActualizarConteos
                 Await CargarConteos()
             Case Else
 

@@ -187,7 +187,7 @@ Public Class frmConteoCrear
             Limpiar()
             Await CargarListaConteos()
             ' Other screens attached to Observable refresh their count lists.
-            Observable.Notify(TiposEventosObservables.ActualizaListaConteos)
+            Observable.Notify(TiposEventosObservables.ActualizarConteos)
             AlbeNor.PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             AlbeNor.PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -205,7 +205,7 @@ Public Class frmConteoCrear
                 If respuesta.Item1.Resultado = ApiEstado.Ok Then
                     Limpiar()
                     Await CargarListaConteos()
-                    Observable.Notify(TiposEventosObservables.ActualizaListaConteos)
+                    Observable.Notify(TiposEventosObservables.ActualizarConteos)
 
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
@@ -280,11 +280,11 @@ Public Class frmConteoCrear
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizaCategorias
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.ActualizaOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.ActualizaBodegas
+            Case TiposEventosObservables.ActualizarBodegas
                 ' After a reload the current office is filtered again. FiltrarBodegas also clears
                 ' the selected bodega.
                 Await CargarBodegas()

@@ -164,14 +164,14 @@ Public Class frmConteoEntrada
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Dim tipo As TiposEventosObservables = tipoEvento
         Select Case tipo
-            Case TiposEventosObservables.ConteoEscrito
+            Case TiposEventosObservables.ActualizarConteos
                 Await CargarConteos()
         End Select
     End Sub
 
     Private Async Function CargarConteos() As Task(Of Boolean)
         Dim ResultadoAccion = Await Task.Run(Function() ApiFacturacion.GetConteos(0))
-        If ResultadoAccion.Item1.Resultado = ApiEstado.EXITO Then
+        If ResultadoAccion.Item1.Resultado = ApiEstado.OK Then
             txbConteo.ListaDatos = ResultadoAccion.Item2
         Else
             PeldenixMensaje.Mostrar(ResultadoAccion.Item1.DetalleTexto, "Error Cargando Conteos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -186,7 +186,7 @@ Public Class frmConteoEntrada
         ' The loading overlay is removed before any message box, so errors are not hidden behind
         ' it.
         PeldenixCargando.RemoveCargando(Me)
-        If ResultadoAccion.Item1.Resultado = ApiEstado.EXITO Then
+        If ResultadoAccion.Item1.Resultado = ApiEstado.OK Then
             ListaConteoDatos = ResultadoAccion.Item2
             If ListaConteoDatos.Count > 0 Then
                 btnExportar.IsEnabled = True

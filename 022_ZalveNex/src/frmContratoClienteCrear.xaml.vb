@@ -289,9 +289,9 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
-            Case TiposEventosObservables.CargarVendedores
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarVendedores()
         End Select
     End Sub

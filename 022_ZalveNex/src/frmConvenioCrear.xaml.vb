@@ -269,7 +269,7 @@ Public Class frmConvenioCrear
             PeldenixCargando.SetCargando(Me, "Guardando Convenio...")
             Dim ResultadoGuardar = Await Task.Run(Function() ApiFacturacion.GuardarDescuento(ConvenioG))
             PeldenixCargando.RemoveCargando(Me)
-            If ResultadoGuardar.Item1.Resultado = ApiEstado.Exitoso Then
+            If ResultadoGuardar.Item1.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Convenio guardado Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                 ' The list is reloaded before clearing so that LimpiarConvenio proposes its new
                 ' code from a list that already holds the code just saved.
@@ -289,7 +289,7 @@ Public Class frmConvenioCrear
         If Not IsNothing(Convenio) Then
             If PeldenixMensaje.Mostrar($"¿Esta seguro que desea eliminar el Convenio {Convenio.Codigo} {Convenio.Nombre}?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                 Dim ResultadoEliminado = Await Task.Run(Function() ApiFacturacion.EliminarDescuento(Convenio.Codigo))
-                If ResultadoEliminado.Item1.Resultado = ApiEstado.Exitoso Then
+                If ResultadoEliminado.Item1.Resultado = ApiEstado.OK Then
                     PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                     PeldenixCargando.RemoveCargando(Me)
                     PeldenixCargando.SetCargando(Me, "Cargando Lista de Convenios...")
@@ -344,11 +344,11 @@ Public Class frmConvenioCrear
 
     End Sub
     ''' <summary>
-    ''' Only RecargarListaPromociones is handled, and every other event is ignored.
+    ''' Only ActualizarPromociones is handled, and every other event is ignored.
     ''' </summary>
     Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.RecargarListaPromociones
+            Case TiposEventosObservables.ActualizarPromociones
                 Await CargarListaPromocion()
 
         End Select
@@ -362,7 +362,7 @@ Public Class frmConvenioCrear
     ''' </summary>
     Public Async Function CargarListaConvenio() As Task(Of Boolean)
         Dim ResultadoConvenio = Await Task.Run(Function() ApiFacturacion.GetDescuentos(0))
-        If ResultadoConvenio.Item1.Resultado = ApiEstado.Exitoso Then
+        If ResultadoConvenio.Item1.Resultado = ApiEstado.OK Then
             ListaConvenios = ResultadoConvenio.Item2
             If ListaConvenios.Count > 0 Then
                 gridListaDescuentos.Datos = ListaConvenios
@@ -378,7 +378,7 @@ Public Class frmConvenioCrear
 
     Public Async Function CargarListaPromocion() As Task(Of Boolean)
         Dim ResultadoPromociones = Await Task.Run(Function() ApiFacturacion.GetListaPromociones(0, False))
-        If ResultadoPromociones.Item1.Resultado = ApiEstado.Exitoso Then
+        If ResultadoPromociones.Item1.Resultado = ApiEstado.OK Then
             If ResultadoPromociones.Item2.Count > 0 Then
                 txbPromocion.ListaDatos = ResultadoPromociones.Item2
                 ' Every reload selects the first promotion, replacing any promotion chosen

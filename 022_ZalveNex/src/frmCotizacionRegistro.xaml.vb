@@ -523,13 +523,13 @@ Public Class frmCotizacionRegistro
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.LISTA_VENDEDORES
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarListaVendedores()
-            Case TiposEventosObservables.LISTA_TERCEROS
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarListaTerceros()
 
                 'Recargar lista de productos
-            Case TiposEventosObservables.LISTA_PRODUCTOS
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
 
         End Select
@@ -813,7 +813,7 @@ Public Class frmCotizacionRegistro
                             ' screens also refresh their voucher lists.
                             ElreNor.ApiContabilidad.ListaComprobantes = New List(Of ElreNor.Comprobante)
                             Await MostrarDatosComp(True)
-                            VelraRo.Observable.Notify(TiposEventosObservables.LISTA_COMPROBANTES)
+                            VelraRo.Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
                             If mostrarAlertas Then
                                 PeldenixCargando.RemoveCargando(Me)
                             End If

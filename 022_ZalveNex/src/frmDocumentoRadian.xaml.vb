@@ -18,11 +18,11 @@ Public Class frmDocumentoRadian
     Private cargoForm As Boolean
 
     ''' <summary>
-    ''' Other windows raise RefrescaDocumentosRadian through Observable to make this grid reload.
+    ''' Other windows raise ActualizarTodos through Observable to make this grid reload.
     ''' </summary>
     Public Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.RefrescaDocumentosRadian
+            Case TiposEventosObservables.ActualizarTodos
                 CargarDocumentosEnGrid()
         End Select
     End Sub
@@ -234,7 +234,7 @@ Public Class frmDocumentoRadian
     ''' </summary>
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero)
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             txbEmisor.ListaDatos = resultado.Item2
         Else
             SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -249,7 +249,7 @@ Public Class frmDocumentoRadian
     Private Async Function CargarDocumentosRadian(Optional idDocumento As Integer = 0, Optional emisor As Long = 0, Optional fechaDesde As Date? = Nothing, Optional fechaHasta As Date? = Nothing) As Task(Of List(Of DocumentoRadian))
         Dim listaRadian As New List(Of DocumentoRadian)
         Dim resultado = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetDocumentoRadian(idDocumento, emisor, fechaDesde, fechaHasta))
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             listaRadian = resultado.Item2
         Else
             SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Documentos Radian", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -263,7 +263,7 @@ Public Class frmDocumentoRadian
     Private Async Function ConsultarEventosDocumento(idDocumento As Integer) As Task(Of List(Of EventoRadian))
         Dim listaEventos As New List(Of EventoRadian)
         Dim resultado = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetEventosRadian(idDocumento))
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             listaEventos = resultado.Item2
         Else
             SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando eventos del Documento", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -316,7 +316,7 @@ Public Class frmDocumentoRadian
                 SamitCargando.SetCargando(Me, "Eliminando Documento...")
                 Dim respuestaApi = Await Task.Run(Function() ApiFacturacion.EliminarDocumentoRadian(documento.Id))
                 SamitCargando.RemoveCargando(Me)
-                If respuestaApi.Resultado = ApiEstado.Exito Then
+                If respuestaApi.Resultado = ApiEstado.OK Then
                     CargarDocumentosEnGrid()
                 Else
                     SamitMensaje.Mostrar(respuestaApi.DetalleTexto, "Error")

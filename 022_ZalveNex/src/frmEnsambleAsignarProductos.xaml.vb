@@ -201,7 +201,7 @@ Public Class frmEnsambleAsignarProductos
     ''' </summary>
     Private Async Function CargarListaProductos() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiFacturacion.BusquedaProductos(Parametros.OficinaIngreso.Codigo, Parametros.FechaTrabajo, 0))
-        If resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             If resp.Item2.Count > 0 Then
                 txbProducto.ListaDatos = resp.Item2
             End If
@@ -216,7 +216,7 @@ Public Class frmEnsambleAsignarProductos
 
     Private Async Function CargarConceptosInterviene() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiFacturacion.GetCargosDeduccionesConcepto(0, Nothing, Nothing, Nothing, Nothing, "P"))
-        If resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             If resp.Item2.Count > 0 Then
                 txbConcepto.ListaDatos = resp.Item2
             End If
@@ -231,7 +231,7 @@ Public Class frmEnsambleAsignarProductos
 
     Private Async Function CargarConversiones() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiFacturacion.GetConversiones(Nothing, False, False))
-        If resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             ListaEnsamble = resp.Item2
             If ListaEnsamble.Count > 0 Then
                 txbEnsamble.ListaDatos = ListaEnsamble
@@ -251,7 +251,7 @@ Public Class frmEnsambleAsignarProductos
     ''' </summary>
     Private Async Function CargarProductosConversion(CodConversion As Integer) As Task(Of Boolean)
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GetConversionesProducto(CodConversion, False))
-        If Resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             If Resp.Item2.Count > 0 Then
                 gridListaProductosEnsamble.Datos = Resp.Item2
                 btnImprimir.IsEnabled = True
@@ -270,7 +270,7 @@ Public Class frmEnsambleAsignarProductos
 
     Private Async Function CargarOtrosConceptos(CodConversion As Integer) As Task(Of Boolean)
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GetOtrosConceptos(CodConversion))
-        If Resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             If Resp.Item2.Count > 0 Then
                 gridListaConceptos.Datos = Resp.Item2
             Else
@@ -331,7 +331,7 @@ Public Class frmEnsambleAsignarProductos
         Dim RespProducto = Await Task.Run(Function() ApiFacturacion.GetProductoBodega(codProducto, codBodega, 0, False))
         Dim Producto As ProductoBodega
         Dim Costo As Decimal = 0
-        If RespProducto.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If RespProducto.Item1.Resultado = ApiEstado.OK Then
             If RespProducto.Item2.Count > 0 Then
                 Producto = RespProducto.Item2.First
                 ' Both values must be positive. This keeps the division off zero, and a zero or
@@ -394,7 +394,7 @@ Public Class frmEnsambleAsignarProductos
         SamitCargando.SetCargando(Me, "Guardando...")
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GuardarConversionProducto(ProductoEnsamble))
         SamitCargando.RemoveCargando(Me)
-        If Resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
 
             ' The list is reloaded by the conversion code taken from the saved object, and the
             ' entry row is cleared only after the grid shows the saved data.
@@ -415,7 +415,7 @@ Public Class frmEnsambleAsignarProductos
                 SamitCargando.SetCargando(Me, "Guardando Datos...")
                 Dim Resp = Await Task.Run(Function() ApiFacturacion.EliminarConversionProducto(ProductoEnsamble.CodProducto))
                 SamitCargando.RemoveCargando(Me)
-                If Resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+                If Resp.Item1.Resultado = ApiEstado.OK Then
                     Await CargarProductosConversion(ProductoEnsamble.CodigoConversion)
                     LimpiarProductoEnsamble()
                     txbProducto.Enfocar()
@@ -449,7 +449,7 @@ Public Class frmEnsambleAsignarProductos
         SamitCargando.SetCargando(Me, "Guardando...")
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GuardarConceptoEnsamble(ConceptoEnsamble))
         SamitCargando.RemoveCargando(Me)
-        If Resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             Await CargarOtrosConceptos(ConceptoEnsamble.CodigoConversion)
             LimpiarConcepto()
             txbConcepto.Enfocar()
@@ -463,7 +463,7 @@ Public Class frmEnsambleAsignarProductos
                 SamitCargando.SetCargando(Me, "Guardando Datos...")
                 Dim Resp = ApiFacturacion.EliminarConceptoEnsamble(ConceptoEnsamble.CodigoConcepto)
                 SamitCargando.RemoveCargando(Me)
-                If Resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+                If Resp.Item1.Resultado = ApiEstado.OK Then
                     Await CargarOtrosConceptos(ConceptoEnsamble.CodigoConversion)
                     LimpiarConcepto()
                     txbConcepto.Enfocar()
@@ -482,7 +482,7 @@ Public Class frmEnsambleAsignarProductos
         Dim Ensamble As Conversion = txbEnsamble.ItemSeleccionado
         If Not IsNothing(Ensamble) Then
             Dim resp = Await Task.Run(Function() ApiFacturacion.GetConversiones(Ensamble.Secuencial, True, True))
-            If resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+            If resp.Item1.Resultado = ApiEstado.OK Then
                 Dim ListaEnsamble = resp.Item2
                 If ListaEnsamble.Count > 0 Then
                     SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
@@ -528,13 +528,13 @@ Public Class frmEnsambleAsignarProductos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioOficinaDefecto
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.CambioBodegaDefecto
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarListaBodegas()
-            Case TiposEventosObservables.NuevoPeriodo
+            Case TiposEventosObservables.ActualizarConversiones
                 Await CargarConversiones()
-            Case TiposEventosObservables.ActualizaConfigFacturacion
+            Case TiposEventosObservables.ActualizarCargosDeducciones
                 Await CargarConceptosInterviene()
         End Select
     End Sub
@@ -545,7 +545,7 @@ Public Class frmEnsambleAsignarProductos
     ''' </summary>
     Private Async Function CargarListaBodegas() As Task(Of Boolean)
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GetBodegas(Nothing, Parametros.OficinaIngreso.Codigo, True, Nothing))
-        If Resp.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             If Resp.Item2.Count > 0 Then
                 txbBodega.ListaDatos = Resp.Item2
             End If

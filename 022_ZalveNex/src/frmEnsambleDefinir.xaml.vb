@@ -121,7 +121,7 @@ Partial Public Class frmEnsambleDefinir
 				' only after a successful save.
 				Await CargarConversiones()
 				LimpiarFormulario()
-				Observable.Notify(TiposEventosObservables.F_Ensambles)
+				Observable.Notify(TiposEventosObservables.ActualizarConversiones)
 
 			End If
 		End If
@@ -140,7 +140,7 @@ Partial Public Class frmEnsambleDefinir
 			If result.estadoApi.Resultado = ApiEstado.Ok Then
 				Await CargarConversiones()
 				LimpiarFormulario()
-				Observable.Notify(TiposEventosObservables.F_Ensambles)
+				Observable.Notify(TiposEventosObservables.ActualizarConversiones)
 			Else
 				PeldenixMensaje.Mostrar(result.estadoApi.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
 			End If

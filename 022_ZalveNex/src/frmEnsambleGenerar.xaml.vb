@@ -746,9 +746,9 @@ Public Class frmEnsambleGenerar
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.DocumentoTipoConversionActualizado
+            Case TiposEventosObservables.ActualizarConversiones
                 Await CargarTiposEnsambles()
-            Case TiposEventosObservables.BodegaActualizada
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
         End Select
     End Sub

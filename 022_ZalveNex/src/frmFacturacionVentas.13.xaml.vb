@@ -65,19 +65,19 @@ Partial Public Class frmFacturacionVentas
 
       Select Case tipoEvento
 
-        Case TiposEventosObservables.NuevoTercero
+        Case TiposEventosObservables.ActualizarTerceros
           Await CargarListaTerceros()
-        Case TiposEventosObservables.CambioVendedor
+        Case TiposEventosObservables.ActualizarVendedores
           Await CargarListaVendedores()
-        Case TiposEventosObservables.NuevoProducto
+        Case TiposEventosObservables.ActualizarProductos
           Await CargarListaProductos()
-        Case TiposEventosObservables.DivisasProducto
+        Case TiposEventosObservables.ActualizarDivisas
           ' Currencies reload only when both the license and the inventory settings allow other
           ' currencies.
           If ConfiguracionLicencia.ManejaDivisas And ParametrosInventario.ManejaOtrasMonedas Then
             Await CargarListaDivisas()
           End If
-        Case TiposEventosObservables.CantidadTotalMovimientos
+        Case TiposEventosObservables.ActualizarDocumentosOffline
           CantidadMovimientosLocal()
       End Select
     End Sub

@@ -33,7 +33,7 @@ Partial Public Class frmFacturacionVentas
             'LISTA TODAS LAS FACTURAS VCENIDAS PARA SUMAR EL TOTAL
             Dim countCarteraVencida As New List(Of ValidarFacturasVencidas)()
 
-            If vencidasCliente.Item1.Resultado = ApiEstado.EXITO Then
+            If vencidasCliente.Item1.Resultado = ApiEstado.OK Then
 
                 If vencidasCliente.Item2.Count > 0 Then
                     'actualiza el saldo de cartera y el numero de cuentaas x cobrar siempre

@@ -148,7 +148,7 @@ Partial Public Class frmFacturacionVentas
                             ApiFacturacion.ListaSeriales = New List(Of Seriales)
                             ApiFacturacion.ListaProductos = New List(Of Producto)
 
-                            Observable.Notify(TiposEventosObservables.DocumentoCreado)
+                            Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
                             Dim respuestaCotizacion As ApiResponse
 
                             If Me.CotizacionFacturar.Secuencial > 0 Then
@@ -263,7 +263,7 @@ Partial Public Class frmFacturacionVentas
                     End If
                     ' Product refresh is announced whenever the popup was accepted, both offline
                     ' and online, even when the server rejected the save.
-                    Observable.Notify(TiposEventosObservables.RefrescarProductos)
+                    Observable.Notify(TiposEventosObservables.ActualizarProductos)
                 Else
                     PeldenixMensaje.Mostrar("El documento no fue guardado", "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
                     pnlMovimiento.EnfocarControlProducto()

@@ -34,7 +34,7 @@ Partial Public Class frmFacturacionVentas
             Dim resp As ApiResponse = Await Task.Run(Function() lCliente.ValidarNumeroDocumento(TipoDoc,
                                                                                             New DatosNumeroComprobante(secComp, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion)))
 
-            If resp.Resultado = ApiEstado.Completado Then
+            If resp.Resultado = ApiEstado.OK Then
                 removerError = True
             Else
                 PeldenixMensaje.Mostrar(resp.DetalleTexto, "Datos Invalidos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -52,7 +52,7 @@ Partial Public Class frmFacturacionVentas
 
             Dim resSecuencial = Await Task.Run(Function() lCliente.GetSecuencial(TipoDoc, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion))
 
-            If resSecuencial.Item1.Resultado = ApiEstado.Completado Then
+            If resSecuencial.Item1.Resultado = ApiEstado.OK Then
                 txbNumero.ValordelControl = resSecuencial.Item2
                 txbNumero.SeleccionarTodoTexto()
                 editoSecDocumento = False
@@ -67,7 +67,7 @@ Partial Public Class frmFacturacionVentas
 
         Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaNumeroUnicoTercero(tercero, numComprobante, TipoDoc, sfd.Sesion))
 
-        If resValidacion.Resultado = ApiEstado.Advertencia Then
+        If resValidacion.Resultado = ApiEstado.ERROR Then
 
             PeldenixMensaje.Mostrar(resValidacion.DetalleTexto, "Advertencia", MessageBoxButton.OK, MessageBoxImage.Error)
 
@@ -87,7 +87,7 @@ Partial Public Class frmFacturacionVentas
         If String.IsNullOrEmpty(prefijo) Or String.IsNullOrEmpty(numComprobante) Then Return False
 
         Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaPrefijoNumeroUnicoTercero(prefijo, numComprobante, TipoDoc, sfd.Sesion.cKeyEmpresa))
-        If resValidacion.Resultado = ApiEstado.Completado Then
+        If resValidacion.Resultado = ApiEstado.OK Then
             Return True
         Else
             PeldenixMensaje.Mostrar(resValidacion.DetalleTexto, "", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -157,7 +157,7 @@ Partial Public Class frmFacturacionVentas
             ' both success and failure.
             PeldenixCargando.RemoveCargando(Me)
 
-            If respuesta.Item1.Resultado = ApiEstado.Completado Then
+            If respuesta.Item1.Resultado = ApiEstado.OK Then
 
                 MostrarEnGridMovimientosImportados(respuesta.Item2.ListaMovimientosCalculados)
 

@@ -648,7 +648,7 @@ Public Class frmFormasPago
 
         Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             ListadoOficinas = Respuesta.Item2
             txbOficinaAsignar.ListaDatos = ListadoOficinas
             txbOficinaDistinta.ListaDatos = ListadoOficinas
@@ -664,7 +664,7 @@ Public Class frmFormasPago
 
         Dim Respuesta = Await Task.Run(Function() ElreNor.ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True))
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             txbCuentaPredeterminada.ListaDatos = Respuesta.Item2
             txbCuentaDistinta.ListaDatos = Respuesta.Item2
         Else
@@ -679,7 +679,7 @@ Public Class frmFormasPago
 
         Dim Respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero())
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             txbTerceroNombre.ListaDatos = Respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error consultando Terceros", , MessageBoxImage.Error)
@@ -693,7 +693,7 @@ Public Class frmFormasPago
 
         Dim Respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetCatalogo("cl_FormasdePagoDian"))
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             ' The stored catalog list is only replaced when the reply has rows; an empty reply
             ' only clears the lookup's data.
             If Respuesta.Item2.Count > 0 Then
@@ -714,7 +714,7 @@ Public Class frmFormasPago
 
         Dim Respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetCatalogo("cl_MediosdePagoDian"))
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             If Respuesta.Item2.Count > 0 Then
                 ListaMediosPago = Respuesta.Item2
                 txbMedioPagoCatalogo.ListaDatos = ListaMediosPago
@@ -733,7 +733,7 @@ Public Class frmFormasPago
 
         Dim Respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetFormaPago())
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaMediosPagos = Respuesta.Item2
             gridMediosPago.Datos = ListaMediosPagos
         Else
@@ -748,7 +748,7 @@ Public Class frmFormasPago
 
         Dim Respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetFormaPagoOficina(MedioPagoActual.Codigo))
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             ' A null result becomes an empty list so later Exists and Add calls always have a list
             ' to work on.
             If IsNothing(Respuesta.Item2) Then
@@ -842,7 +842,7 @@ Public Class frmFormasPago
         Dim Respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GuardarFormaPago(medioPago))
         PeldenixCargando.RemoveCargando(Me)
 
-        If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             ' On success the form is cleared and the list reloaded, so the grid shows what was
             ' stored.
             LimpiarFormulario()
@@ -859,11 +859,11 @@ Public Class frmFormasPago
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case TiposEventosObservables.RecargarTerceros : Await CargarTerceros()
-            Case TiposEventosObservables.RecargarPlanCuentas : Await CargarListaCuentas()
-            Case TiposEventosObservables.RecargarOficina : Await CargarOficinas()
+            Case TiposEventosObservables.ActualizarTerceros : Await CargarTerceros()
+            Case TiposEventosObservables.ActualizarCuentas : Await CargarListaCuentas()
+            Case TiposEventosObservables.ActualizarOficinas : Await CargarOficinas()
             ' A payment-means catalog event reloads both catalog lookups.
-            Case TiposEventosObservables.RecargarMetododePago
+            Case TiposEventosObservables.ActualizarFormasPago
                 Await CargarMediosdePago()
                 Await CargarClasesdePago()
         End Select
@@ -893,7 +893,7 @@ Public Class frmFormasPago
                 Dim Respuesta = ZalvaBex.ApiFacturacion.EliminarFormadePago(MedioPagoActual.Codigo)
                 PeldenixCargando.RemoveCargando(Me)
 
-                If Respuesta.Item1.Resultado = ApiEstado.Correcto Then
+                If Respuesta.Item1.Resultado = ApiEstado.OK Then
                     Await CargarMediosPago()
                     ' Both outcomes clear the form and disable delete, so a failed delete also
                     ' drops the loaded method.

@@ -406,11 +406,11 @@ Public Class frmInformeCarteraCobrador : Implements VelraRo.IObserver
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case VelraRo.TiposEventosObservables.ListaTercerosModificada
+            Case VelraRo.TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case VelraRo.TiposEventosObservables.ListaPlanCuentasModificada
+            Case VelraRo.TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentas()
-            Case VelraRo.TiposEventosObservables.ListaSucursalesModificada
+            Case VelraRo.TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
 

@@ -324,9 +324,9 @@ Public Class frmInformeDiarioVentas
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CentrosCostoActualizado
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentrosdeCosto()
-            Case TiposEventosObservables.OficinasActualizadas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

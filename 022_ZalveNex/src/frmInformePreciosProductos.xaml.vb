@@ -118,7 +118,7 @@ Public Class frmInformePreciosProductos
     ''' </summary>
     Private Async Function CargarListasCliente(tercero As Long) As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetListaPreciosClientes(0, tercero))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If respuesta.Item2.Count > 0 Then
                 Dim listasprecio As New List(Of ListaPrecios)
                 ' This iterates the master list, so CargarListasPrecios must have run first or the
@@ -143,7 +143,7 @@ Public Class frmInformePreciosProductos
 
     Private Async Function CargarMarcas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetMarcas(, True))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.CbxMarcas.ItemsSource = respuesta.Item2.OrderBy(Function(m) m.NombreMarca)
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error cargando Marcas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -153,7 +153,7 @@ Public Class frmInformePreciosProductos
 
     Private Async Function CargarCategorias() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetCategorias(, True))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.CbxCategorias.ItemsSource = respuesta.Item2.OrderBy(Function(c) c.NombreCategoria)
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error cargando Categorias", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -198,7 +198,7 @@ Public Class frmInformePreciosProductos
             PeldenixCargando.SetCargando(Me, "Cargando Informe de Precios de Productos...")
             Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetInformePreciosProductos(tercero, fecha, incluirminmax, excluirsinexistencia, lista, strmarcas, strcategorias))
             PeldenixCargando.RemoveCargando(Me)
-            If respuesta.Item1.Resultado = ApiEstado.Exito Then
+            If respuesta.Item1.Resultado = ApiEstado.OK Then
                 ' The unfiltered result is kept so FiltrarLista can reapply the zero-stock toggle
                 ' later without another query.
                 Me.ListaInformePreciosProductos = respuesta.Item2
@@ -301,20 +301,20 @@ Public Class frmInformePreciosProductos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.RecargaTodos
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.RecargaCategorias
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.RecargaMarcas
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
-            Case TiposEventosObservables.RecargaListasprecios
+            Case TiposEventosObservables.ActualizarListasPrecios
                 Await CargarListasPrecios()
         End Select
     End Sub
 
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetTercero())
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.txbTercero.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -324,7 +324,7 @@ Public Class frmInformePreciosProductos
 
     Private Async Function CargarListasPrecios() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetListaPrecios(, True))
-        If respuesta.Item1.Resultado = ApiEstado.Exito Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.ListasdePrecios = respuesta.Item2
             Me.txbListaPrecios.ListaDatos = Me.ListasdePrecios
         Else

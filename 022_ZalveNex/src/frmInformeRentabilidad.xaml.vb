@@ -346,11 +346,11 @@ Public Class frmInformeRentabilidad
     ''' </summary>
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizoOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.ActualizoVendedores
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarVendedores()
-            Case TiposEventosObservables.ActualizoTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
         End Select
     End Sub

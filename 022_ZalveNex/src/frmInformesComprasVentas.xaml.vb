@@ -296,7 +296,7 @@ Public Class frmInformesComprasVentas
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim responseOficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
-        If responseOficinas.Item1.Resultado = ApiEstado.Good Then
+        If responseOficinas.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = responseOficinas.Item2
             Me.txbOficina.ValordelControl = 0
         Else
@@ -309,7 +309,7 @@ Public Class frmInformesComprasVentas
     ''' </summary>
     Private Async Function CargarVendedores() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, True, 0, 0, 0, False))
-        If response.Item1.Resultado = ApiEstado.Good Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             Me.txbVendedor.ListaDatos = response.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando vendedores", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -318,7 +318,7 @@ Public Class frmInformesComprasVentas
     End Function
     Private Async Function CargarCentrosCosto() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiContabilidad.GetCentroCosto(0, True))
-        If response.Item1.Resultado = ApiEstado.Good Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             Me.txbCentroCosto.ListaDatos = response.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando centros de costo", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -327,7 +327,7 @@ Public Class frmInformesComprasVentas
     End Function
     Private Async Function CargarTiposImpuestos() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, Nothing, Nothing))
-        If response.Item1.Resultado = ApiEstado.Good Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             Me.txbTipoImpuesto.ListaDatos = response.Item2
         Else
             AlbeNor.PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando tipos de impuesto", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -342,7 +342,7 @@ Public Class frmInformesComprasVentas
         PeldenixCargando.SetCargando(Me, "Cargando Informe de Compras por Factura...")
         Dim responseDocumentos = Await Task.Run(Function() ApiFacturacion.GetInformeCompraFactura(fechaDesde, fechaHasta, compras, devoluciones, oficina))
         PeldenixCargando.RemoveCargando(Me)
-        If responseDocumentos.Item1.Resultado = ApiEstado.Good Then
+        If responseDocumentos.Item1.Resultado = ApiEstado.OK Then
             ' The purchases rows stay only in the grid. The purchases print reads them from there.
             gridFormasPago.Datos = responseDocumentos.Item3
             gridInforme.Datos = responseDocumentos.Item2
@@ -355,7 +355,7 @@ Public Class frmInformesComprasVentas
         PeldenixCargando.SetCargando(Me, "Cargando Informe de Ventas por Factura...")
         Dim responseInformeVentasFactura = Await Task.Run(Function() ApiFacturacion.GetInformeVentasFactura(fechaDesde, fechaHasta, ventas, devoluciones, oficina, vendedor))
         PeldenixCargando.RemoveCargando(Me)
-        If responseInformeVentasFactura.Item1.Resultado = ApiEstado.Good Then
+        If responseInformeVentasFactura.Item1.Resultado = ApiEstado.OK Then
             InformeVentasFactura = responseInformeVentasFactura.Item2
             gridInforme.Datos = InformeVentasFactura
             gridFormasPago.Datos = responseInformeVentasFactura.Item3
@@ -368,7 +368,7 @@ Public Class frmInformesComprasVentas
         PeldenixCargando.SetCargando(Me, "Cargando Informe de Ventas por Forma de Pago...")
         Dim responseInformeVentasFormaPago = Await Task.Run(Function() ApiFacturacion.GetInformeVentasFormaPago(fechaDesde, fechaHasta, ventas, devoluciones, oficina, vendedor, formapago))
         PeldenixCargando.RemoveCargando(Me)
-        If responseInformeVentasFormaPago.Item1.Resultado = ApiEstado.Good Then
+        If responseInformeVentasFormaPago.Item1.Resultado = ApiEstado.OK Then
             InformeVentasFormaPago = responseInformeVentasFormaPago.Item2
             gridInforme.Datos = InformeVentasFormaPago
             gridFormasPago.Datos = responseInformeVentasFormaPago.Item3
@@ -382,7 +382,7 @@ Public Class frmInformesComprasVentas
         ' when the field is blank.
         Dim responseinformeVentasTipoIva = Await Task.Run(Function() ApiFacturacion.GetInformeVentasTipoIva(fechaDesde, fechaHasta, ventas, devoluciones, oficina, impuesto, CInt(centrocosto)))
         PeldenixCargando.RemoveCargando(Me)
-        If responseinformeVentasTipoIva.Item1.Resultado = ApiEstado.Good Then
+        If responseinformeVentasTipoIva.Item1.Resultado = ApiEstado.OK Then
             InformeVentasTipoIva = responseinformeVentasTipoIva.Item2
             gridInforme.Datos = InformeVentasTipoIva
         Else
@@ -476,7 +476,7 @@ Public Class frmInformesComprasVentas
         PeldenixCargando.SetCargando(Me, "Consultando Documento...")
         response = Await Task.Run(Function() ApiFacturacion.GetDocumentoPorSecuencial(CInt(itemSeleccionado.Secuencial), "", 0, Nothing))
         PeldenixCargando.RemoveCargando(Me)
-        If response.Item1.Resultado = VelraRo.ApiEstado.Good Then
+        If response.Item1.Resultado = VelraRo.ApiEstado.OK Then
             PeldenixCargando.SetCargando(Me, "Generando Reporte...")
             Dim reporte = Await Task.Run(Function() ReportControllerFacturacion.GetRptFacturaDeVentas(response.Item2, Parametros.GetReportSesion, False))
             PeldenixCargando.RemoveCargando(Me)
@@ -597,13 +597,13 @@ Public Class frmInformesComprasVentas
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case VelraRo.TiposEventosObservables.OficinaSeleccionada
+            Case VelraRo.TiposEventosObservables.ActualizarOficinas
                 Await Me.CargarOficinas
-            Case VelraRo.TiposEventosObservables.CentroCostoSeleccionado
+            Case VelraRo.TiposEventosObservables.ActualizarCentrosCosto
                 If menuActual.Parametro.Contains("tipoiva") Then Await Me.CargarCentrosCosto
-            Case VelraRo.TiposEventosObservables.VendedorSeleccionado
+            Case VelraRo.TiposEventosObservables.ActualizarVendedores
                 If menuActual.Parametro.Contains("factura") Or menuActual.Parametro.Contains("formapago") Then Await Me.CargarVendedores
-            Case VelraRo.TiposEventosObservables.TipoIvaSeleccionado
+            Case VelraRo.TiposEventosObservables.ActualizarTiposIva
                 If menuActual.Parametro.Contains("tipoiva") Then Await Me.CargarTiposImpuestos()
         End Select
     End Sub

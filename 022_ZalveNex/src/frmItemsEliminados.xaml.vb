@@ -149,9 +149,9 @@ Public Class frmItemsEliminados
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizacionCaja
+            Case TiposEventosObservables.ActualizarCajas
                 Await CargarListaCajas()
-            Case TiposEventosObservables.ActualizacionCajero
+            Case TiposEventosObservables.ActualizarCajeros
                 Await CargarListaCajeros()
         End Select
     End Sub

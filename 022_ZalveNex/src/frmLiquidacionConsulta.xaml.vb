@@ -62,7 +62,7 @@ Public Class frmLiquidacionConsulta
         ' resumes on the UI thread, where the grid can be updated.
         Dim res = Await Task.Run(Function() ApiFacturacion.GetSuscripcionesLiquidaciones(0))
 
-        If res.Item1.Resultado = ApiEstado.Realizado Then
+        If res.Item1.Resultado = ApiEstado.OK Then
             gridLiquidaciones.Datos = res.Item2
         Else
             PeldenixMensaje.Mostrar(res.Item1.DetalleTexto(), "Error consultando Liquidaciones", MessageBoxButton.OK, MessageBoxImage.Error)

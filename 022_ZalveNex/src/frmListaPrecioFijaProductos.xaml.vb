@@ -385,9 +385,9 @@ Public Class frmListaPrecioFijaProductos
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.EventoCategorias
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.EventoMarcas
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
         End Select
     End Sub

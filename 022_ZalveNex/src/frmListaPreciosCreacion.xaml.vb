@@ -455,7 +455,7 @@ Public Class frmListaPreciosCreacion
         respRespuesta = carga.Item1
         listaDatos = carga.Item2
 
-        If respRespuesta.Resultado = ApiEstado.Correcto Then
+        If respRespuesta.Resultado = ApiEstado.OK Then
             gridListaPreciosExistentes.Datos = listaDatos
         Else
             PeldenixMensaje.Mostrar(respRespuesta.DetalleTexto, "Error consultando listas de Precios", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -475,7 +475,7 @@ Public Class frmListaPreciosCreacion
         respRespuesta = carga.Item1
         listaOficinasRemoto = carga.Item2
 
-        If respRespuesta.Resultado = ApiEstado.Correcto Then
+        If respRespuesta.Resultado = ApiEstado.OK Then
             listaOficinas = listaOficinasRemoto
             txbCodigoOficina.ListaDatos = listaOficinas
         Else
@@ -501,14 +501,14 @@ Public Class frmListaPreciosCreacion
 
             PeldenixCargando.RemoveCargando(Me)
 
-            If resp.Item1.Resultado = ApiEstado.Correcto Then
+            If resp.Item1.Resultado = ApiEstado.OK Then
 
                 Limpiar()
                 ApiFacturacion.ListaListaPrecios = New List(Of ListaPrecios)
 
                 Await CargarlistaPrecios()
 
-                Observable.Notify(TiposEventosObservables.ListaDePreciosModificada)
+                Observable.Notify(TiposEventosObservables.ActualizarListasPrecios)
 
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
 
@@ -570,10 +570,10 @@ Public Class frmListaPreciosCreacion
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ListaDePreciosModificada
+            Case TiposEventosObservables.ActualizarListasPrecios
                 Await CargarlistaPrecios()
 
-            Case TiposEventosObservables.OficinaCreada
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarlistaOficinas()
         End Select
     End Sub

@@ -603,9 +603,9 @@ Public Class frmMantenimientoDocumentos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.Productos
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
         End Select
     End Sub

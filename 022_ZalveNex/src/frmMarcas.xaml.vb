@@ -119,7 +119,7 @@ Partial Public Class frmMarcas
             LimpiarFormulario()
             Await CargarMarcas()
             ' Other screens are notified only after the list is reloaded, and only on success.
-            Observable.Notify(TiposEventosObservables.ActualizoMarca)
+            Observable.Notify(TiposEventosObservables.ActualizarMarcas)
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -138,7 +138,7 @@ Partial Public Class frmMarcas
                     LimpiarFormulario()
                     Me.btnEliminar.IsEnabled = False
                     Await CargarMarcas()
-                    Observable.Notify(TiposEventosObservables.ActualizoMarca)
+                    Observable.Notify(TiposEventosObservables.ActualizarMarcas)
                 Else
                     PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
                     ' On failure the form is still cleared, so the brand must be selected again

@@ -509,15 +509,15 @@ Public Class frmMovimientosDocumentos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.BD
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.Producto
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case TiposEventosObservables.Bodega
+            Case TiposEventosObservables.ActualizarBodegas
                 If Parametros.ConfiguracionLicencia.ManejaInventario Then
                     Await CargarBodegas()
                 End If
-            Case TiposEventosObservables.Usuario
+            Case TiposEventosObservables.ActualizarUsuarios
                 Await CargarUsuarios()
         End Select
     End Sub

@@ -716,11 +716,11 @@ Partial Public Class frmNotaProduccion
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ProductoModificado
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.BodegaModificada
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
-            Case TiposEventosObservables.CargoDeduccionModificado
+            Case TiposEventosObservables.ActualizarCargosDeducciones
                 Await CargarConceptos()
         End Select
     End Sub

@@ -712,15 +712,15 @@ Public Class frmOrdenCompra
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.RecargarTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
-            Case TiposEventosObservables.RecargarProductos
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.RecargarComboVendedores
+            Case TiposEventosObservables.ActualizarVendedores
                 If TipoOrden = "Cliente" Then
                     Await CargarVendedores()
                 End If
-            Case TiposEventosObservables.RecargarComboBodegas
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
         End Select
     End Sub
@@ -731,7 +731,7 @@ Public Class frmOrdenCompra
     ''' </summary>
     Private Async Function CargarClientes() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero(0, Nothing, Nothing))
-        If resp.Item1.Resultado = ApiEstado.Resultados_Obtenidos Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             txbTercero.ListaDatos = resp.Item2
         Else
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto, "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -743,7 +743,7 @@ Public Class frmOrdenCompra
     Private Async Function CargarVendedores() As Task(Of Boolean)
 
         Dim resp = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, Nothing, 0, 0, 0, False))
-        If resp.Item1.Resultado = ApiEstado.Resultados_Obtenidos Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             ListaVendedores = resp.Item2
             txbVendedor.ListaDatos = ListaVendedores
         Else
@@ -755,7 +755,7 @@ Public Class frmOrdenCompra
 
     Private Async Function CargarBodegas() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiFacturacion.GetBodegas(0, 0, Nothing, Nothing))
-        If resp.Item1.Resultado = ApiEstado.Resultados_Obtenidos Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             pnlMovimiento.txbBodega.ListaDatos = resp.Item2
         Else
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto, "Error consultando Bodegas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -766,7 +766,7 @@ Public Class frmOrdenCompra
 
     Private Async Function CargarListaProductos() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If resp.Item1.Resultado = ApiEstado.Resultados_Obtenidos Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             ListaProductos = resp.Item2
             pnlMovimiento.ListaProductos = ListaProductos
         Else
@@ -865,7 +865,7 @@ Public Class frmOrdenCompra
                 Dim res = Await Task.Run(Function() ApiFacturacion.GuardarOrden(OrdenCompraActual))
                 PeldenixCargando.RemoveCargando(Me)
 
-                If res.Item1.Resultado = ApiEstado.Resultados_Obtenidos Then
+                If res.Item1.Resultado = ApiEstado.OK Then
                     ' The server's copy replaces the local order before printing, so the new
                     ' Secuencial is used.
                     OrdenCompraActual = res.Item2
@@ -882,7 +882,7 @@ Public Class frmOrdenCompra
                 ' and number fields.
                 ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
                 Await MostrarDatosComp(True)
-                Observable.Notify(TiposEventosObservables.ContabilidadSolicitaGuardar)
+                Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
             Else
                 PeldenixMensaje.Mostrar("La orden no tiene items, agregue alguno para continuar", "Datos Invalidos", MessageBoxButton.OK, MessageBoxImage.Error)
                 pnlMovimiento.EnfocarControlProducto()
@@ -920,7 +920,7 @@ Public Class frmOrdenCompra
                 Dim dlgRes = PeldenixMensaje.Mostrar("¿Esta seguro que desea Anular la orden?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question)
                 If dlgRes = MessageBoxResult.Yes Then
                     Dim res = Await Task.Run(Function() ApiFacturacion.AnularOrdenCompra(OrdenCompraActual))
-                    If res.Resultado = ApiEstado.Resultados_Obtenidos Then
+                    If res.Resultado = ApiEstado.OK Then
                         PeldenixMensaje.Mostrar("Orden Anulada Correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                         LimpiarFormulario()
                     Else
@@ -995,7 +995,7 @@ Public Class frmOrdenCompra
 
                 ' A null result shows nothing and leaves the import window open.
                 If Not IsNothing(resImp) Then
-                    If resImp.Item1.Resultado = ApiEstado.Resultados_Obtenidos Then
+                    If resImp.Item1.Resultado = ApiEstado.OK Then
                         PeldenixMensaje.Mostrar("Datos de Movimientos importados correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                         MostrarEnGridMovimientosImportados(resImp.Item2.MovimientosGenerados)
                         PeldenixVentana.Cerrar(Nothing, frmImp)

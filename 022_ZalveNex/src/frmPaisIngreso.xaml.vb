@@ -136,7 +136,7 @@ Public Class frmPaisIngreso
                                              Return ApiGeneral.GetPaises("")
                                          End Function)
         PeldenixCargando.RemoveCargando(Me)
-        If datosPaises.Item1.Resultado = ApiEstado.Exitoso Then
+        If datosPaises.Item1.Resultado = ApiEstado.OK Then
             If datosPaises.Item2.Count > 0 Then
                 gridPaises.Datos = datosPaises.Item2
                 ' Department saving is only possible when at least one country was returned. On an
@@ -159,7 +159,7 @@ Public Class frmPaisIngreso
                                                     Return ApiGeneral.GetDepartamentos("", PaisActual.Codigo)
                                                 End Function)
         PeldenixCargando.RemoveCargando(Me)
-        If datosDepartamentos.Item1.Resultado = ApiEstado.Exitoso Then
+        If datosDepartamentos.Item1.Resultado = ApiEstado.OK Then
             ListaDepartamentos = datosDepartamentos.Item2
             If ListaDepartamentos.Count > 0 Then
                 gridDepartamentos.Datos = ListaDepartamentos
@@ -185,7 +185,7 @@ Public Class frmPaisIngreso
         Dim datosMunicipios = Await Task.Run(Function()
                                                  Return ApiGeneral.GetMunicipios("", "", DepartamentoActual.CodigoDepartamento)
                                              End Function)
-        If datosMunicipios.Item1.Resultado = ApiEstado.Exitoso Then
+        If datosMunicipios.Item1.Resultado = ApiEstado.OK Then
             ListaMunicipios = datosMunicipios.Item2
             If ListaMunicipios.Count > 0 Then
                 gridMunicipios.Datos = datosMunicipios.Item2
@@ -238,13 +238,13 @@ Public Class frmPaisIngreso
                                                       Return ApiGeneral.GuardarDepartamento(departamento)
                                                   End Function)
             PeldenixCargando.RemoveCargando(Me)
-            If resultadoGuardar.Item1.Resultado = ApiEstado.Exitoso Then
+            If resultadoGuardar.Item1.Resultado = ApiEstado.OK Then
                 LimpiarDepartamento()
                 ApiGeneral.ListaDepartamentos = New List(Of Departamentos)
                 ' The list is reloaded before other screens are notified, so this screen already
                 ' shows the saved department when they react.
                 Await CargarDepartamentos()
-                Observable.Notify(TiposEventosObservables.ActualizarListaDepartamento)
+                Observable.Notify(TiposEventosObservables.ActualizarDepartamentos)
             Else
                 PeldenixMensaje.Mostrar(resultadoGuardar.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
@@ -270,13 +270,13 @@ Public Class frmPaisIngreso
                                                       Return ApiGeneral.GuardarMunicipio(municipio)
                                                   End Function)
             PeldenixCargando.RemoveCargando(Me)
-            If resultadoGuardar.Item1.Resultado = ApiEstado.Exitoso Then
+            If resultadoGuardar.Item1.Resultado = ApiEstado.OK Then
                 LimpiarMunicipio()
                 ApiGeneral.ListaMunicipios = New List(Of Municipios)
                 ' Reloads the municipalities of DepartamentoActual, which is the department the
                 ' municipality was saved under.
                 Await CargarMunicipios()
-                Observable.Notify(TiposEventosObservables.ActualizarListaMunicipio)
+                Observable.Notify(TiposEventosObservables.ActualizarMunicipios)
             Else
                 PeldenixMensaje.Mostrar(resultadoGuardar.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
             End If

@@ -224,7 +224,7 @@ Public Class frmPerfilImpuesto
          ApiFacturacion.ListaPerfilImpuesto = New List(Of PerfilImpuesto)
          Await CargarPerfilesImpuestos()
          ' Notify runs only after a successful save and reload.
-         Observable.Notify(VelraRo.TiposEventosObservables.PERFIL_IMPUESTO_ACTUALIZADO)
+         Observable.Notify(VelraRo.TiposEventosObservables.ActualizarPerfilImpuesto)
       Else
          PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error")
       End If
@@ -341,7 +341,7 @@ Public Class frmPerfilImpuesto
                ApiFacturacion.ListaPerfilImpuesto = New List(Of PerfilImpuesto)
                LimpiarPerfilImp()
                Await CargarPerfilesImpuestos()
-               Observable.Notify(VelraRo.TiposEventosObservables.PERFIL_IMPUESTO_ACTUALIZADO)
+               Observable.Notify(VelraRo.TiposEventosObservables.ActualizarPerfilImpuesto)
             Else
                AlbeNor.PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
                ' On failure the form is cleared as well, so the user must reselect the profile to
@@ -387,7 +387,7 @@ Public Class frmPerfilImpuesto
    End Sub
 
    ''' <summary>
-   ''' Only the IVA type and retention concept events are handled. PERFIL_IMPUESTO_ACTUALIZADO,
+   ''' Only the IVA type and retention concept events are handled. ActualizarPerfilImpuesto,
    ''' which this screen raises itself, is ignored here, so its own notifications cause no reload. A
    ''' reloaded list reaches txbTipoImpuesto only when a class is chosen again, because ListaDatos
    ''' keeps the list it was given.
@@ -395,9 +395,9 @@ Public Class frmPerfilImpuesto
    Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
       Select Case tipoEvento
-         Case TiposEventosObservables.IVA_TIPO_ACTUALIZADO
+         Case TiposEventosObservables.ActualizarTiposIva
             Await CargarTipoIva()
-         Case TiposEventosObservables.RETENCION_CONCEPTO_ACTUALIZADO
+         Case TiposEventosObservables.ActualizarRetencionConcepto
             Await CargarRetencionesConcepto()
 
       End Select

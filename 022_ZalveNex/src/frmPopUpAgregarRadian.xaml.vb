@@ -213,7 +213,7 @@ Class frmPopUpAgregarRadian
             ' The loading overlay is removed before the result is checked, so it is cleared on
             ' both branches.
             PeldenixCargando.RemoveCargando(Me)
-            If ApiResponse.Resultado = ApiEstado.Correcto Then
+            If ApiResponse.Resultado = ApiEstado.OK Then
                 Dim objetoJson As JObject = XmlToJObject(ApiResponse.ObjetoRes)
                 SetDatosJson(objetoJson, False)
             Else
@@ -247,7 +247,7 @@ Class frmPopUpAgregarRadian
 
     Private Async Function CargarTipoIdentificacion() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiGeneral.GetCatalogo("cl_tipos_Documentos", True, Nothing, 0))
-        If resp.Item1.Resultado = ApiEstado.Correcto Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             txbTipoDocumento.ListaDatos = resp.Item2
         Else
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto(), "Error cargando tipos de documento", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -281,10 +281,10 @@ Class frmPopUpAgregarRadian
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim resp = Await Task.Run(Function() ApiFacturacion.GuardarDocumentoRadian(Radian))
         PeldenixCargando.RemoveCargando(Me)
-        If resp.Item1.Resultado = ApiEstado.Correcto Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             ' Lists are notified before the popup closes, so they can refresh with the saved
             ' record.
-            Observable.Notify(TiposEventosObservables.ActualizarListaEventRadian)
+            Observable.Notify(TiposEventosObservables.ActualizarTodos)
             PeldenixVentana.Cerrar(Nothing, Me)
         Else
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)

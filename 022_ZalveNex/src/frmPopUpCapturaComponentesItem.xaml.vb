@@ -182,7 +182,7 @@ Public Class frmPopUpCapturaComponentesItem
         If Not IsNothing(ProductoSel) Then
             Dim Resultado = Await Task.Run(Function() ApiFacturacion.GetDatosProducto(ProductoSel.Codigo))
             ' On failure ProductoAgregar keeps its previous product.
-            If Resultado.Item1.Resultado = ApiEstado.Ejecutado Then
+            If Resultado.Item1.Resultado = ApiEstado.OK Then
                 ProductoAgregar = Resultado.Item2
             End If
 

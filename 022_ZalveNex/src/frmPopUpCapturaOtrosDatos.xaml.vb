@@ -201,7 +201,7 @@ Public Class frmPopUpCapturaOtrosDatos
             Dim RespuestaSeriales = Await Task.Run(Function() ApiFacturacion.GetSeriales(Nothing, Producto.Codigo, 0, Nothing))
             ' If the request fails, the list stays empty and typed serials are not checked against
             ' recorded ones.
-            If RespuestaSeriales.Item1.Resultado = ApiEstado.Exitoso Then ListaSerialesExistentes = RespuestaSeriales.Item2
+            If RespuestaSeriales.Item1.Resultado = ApiEstado.OK Then ListaSerialesExistentes = RespuestaSeriales.Item2
             If Not String.IsNullOrWhiteSpace(Movimiento.TextoSeriales) Then
                 Dim SerialesPosibles As New List(Of String)
                 ' The comma-separated text from an earlier capture is restored as is. Pieces are

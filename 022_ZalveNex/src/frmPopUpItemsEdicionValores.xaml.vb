@@ -101,7 +101,7 @@ Public Class frmPopUpItemsEdicionValores
         Dim DatosPresentacion As New Presentacion
 
         Dim datosProducto = Await Task.Run(Function() ApiFacturacion.GetDatosProducto(movimiento.Producto))
-        If datosProducto.Item1.Resultado = ApiEstado.Exitoso Then
+        If datosProducto.Item1.Resultado = ApiEstado.OK Then
             movimiento.DatosProducto = datosProducto.Item2
             Dim listaPresentaciones As List(Of Presentacion) = movimiento.DatosProducto.Presentaciones.Where(Function(p) p.CodigoPresentacion = movimiento.CodigoPresentacion).ToList
             If listaPresentaciones.Count > 0 Then
@@ -114,7 +114,7 @@ Public Class frmPopUpItemsEdicionValores
 
         Dim preciosProducto = Await Task.Run(Function() ApiFacturacion.GetPrecioProducto(movimiento.Producto, movimiento.CodigoPresentacion, Parametros.FechaTrabajo, Parametros.OficinaIngreso.Codigo, Me.Tercero, 0, Nothing))
         ' On failure PreciosConfig is not assigned here, and the tax is still calculated.
-        If preciosProducto.Item1.Resultado = ApiEstado.Exitoso Then
+        If preciosProducto.Item1.Resultado = ApiEstado.OK Then
             movimiento.PreciosConfig = preciosProducto.Item2
         End If
         Dim mensaje As String = ""

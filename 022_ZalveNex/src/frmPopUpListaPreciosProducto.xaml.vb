@@ -127,7 +127,7 @@ Partial Public Class frmPopUpListaPreciosProducto
         Dim listado = Await Task.Run(Function() As (res As ApiResponse, listado As List(Of ListaPrecios))
                                          Return ApiFacturacion.GetListaPrecios(0, True, Nothing, 0, Nothing)
                                      End Function)
-        If listado.res.Resultado = ApiEstado.Exito Then
+        If listado.res.Resultado = ApiEstado.OK Then
             listadoListasPrecios = listado.listado
             txbListaPrecioPredeterminada.ListaDatos = listadoListasPrecios
             AsignarValorGrilla()
@@ -150,7 +150,7 @@ Partial Public Class frmPopUpListaPreciosProducto
                                                Dim respuesta = ApiFacturacion.EliminarPrecioProducto(precioEliminar)
                                                Return respuesta
                                            End Function)
-            If (Resultado.Item1.Resultado = ApiEstado.Exito) Then
+            If (Resultado.Item1.Resultado = ApiEstado.OK) Then
 
                 Dim listaSeleccionada As ListaPrecios = Me.gridListaPrecios.ItemSeleccionado
 
@@ -178,7 +178,7 @@ Partial Public Class frmPopUpListaPreciosProducto
                                                          Return ApiFacturacion.GetListasPreciosProductos(listaCargado.NumeroLista, codigoProducto, 0, Nothing)
                                                      End Function)
         PeldenixCargando.RemoveCargando(Me)
-        If listadoHistoricoPrecios.Item1.Resultado = ApiEstado.Exito Then
+        If listadoHistoricoPrecios.Item1.Resultado = ApiEstado.OK Then
             Dim listaOrdenada = listadoHistoricoPrecios.Item2
             ' Shown newest first by FechaInicio. On a failed response the grid keeps its previous
             ' rows.
@@ -236,7 +236,7 @@ Partial Public Class frmPopUpListaPreciosProducto
                                                       End Function)
             PeldenixCargando.RemoveCargando(Me)
 
-            If resultadoNuevoPrecio.Resultado = ApiEstado.Exito Then
+            If resultadoNuevoPrecio.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
                 ' This reloads the selected list's history so the new prices appear. The typed
                 ' values are not reset, so saving again sends them again.

@@ -355,7 +355,7 @@ Public Class frmPopUpRecalcularIvaVentas
     End Sub
 
     ''' <summary>
-    ''' Documents are saved one at a time, each awaited before the next. Only ErrorCapturado
+    ''' Documents are saved one at a time, each awaited before the next. Only ERROR
     ''' responses add text to the final message.
     ''' </summary>
     Private Async Sub GuardarDocumentos()
@@ -374,7 +374,7 @@ Public Class frmPopUpRecalcularIvaVentas
 
                 PeldenixCargando.RemoveCargando(Me)
 
-                If RespuestaNeg.Item1.Resultado = ApiEstado.ErrorCapturado Then
+                If RespuestaNeg.Item1.Resultado = ApiEstado.ERROR Then
                     Mensaje &= RespuestaNeg.Item1.DetalleTexto
                 End If
             Next

@@ -60,7 +60,7 @@ Public Class frmPopUpRecuperaOrdenes
             ' Item2 the rows.
             Dim Resp = Await Task.Run(Function() ApiDespacho.GetDespachosCantidades)
             PeldenixCargando.RemoveCargando(Me)
-            If Resp.Item1.Resultado = ApiEstado.Realizado Then
+            If Resp.Item1.Resultado = ApiEstado.OK Then
                 If Resp.Item2.Count > 0 Then
                     For Each registro In Resp.Item2
                         ' A line is listed only when the two quantities differ, for example
@@ -81,7 +81,7 @@ Public Class frmPopUpRecuperaOrdenes
             PeldenixCargando.SetCargando(Me, "Consultando Remisiones en Negativo...")
             Dim Resp = Await Task.Run(Function() ApiFacturacion.GetRemisionEnNegativo)
             PeldenixCargando.RemoveCargando(Me)
-            If Resp.Item1.Resultado = ApiEstado.Realizado Then
+            If Resp.Item1.Resultado = ApiEstado.OK Then
                 If Resp.Item2.Count > 0 Then
                     gridOrdenes.Datos = Resp.Item2
                     btnRecuperaDespachos.IsEnabled = False
@@ -103,14 +103,14 @@ Public Class frmPopUpRecuperaOrdenes
             PeldenixCargando.RemoveCargando(Me)
             ' Only the server-error status counts as a failure; every other result is reported as
             ' success.
-            If Resp.Resultado = ApiEstado.Ocurrio_un_Error_En_El_Servidor Then
+            If Resp.Resultado = ApiEstado.ERROR Then
                 huboError = True
             End If
         Else
             PeldenixCargando.SetCargando(Me, "Recuperando Remisiones...")
             Dim Resp = Await Task.Run(Function() ApiFacturacion.RecuperaRemisiones)
             PeldenixCargando.RemoveCargando(Me)
-            If Resp.Resultado = ApiEstado.Ocurrio_un_Error_En_El_Servidor Then
+            If Resp.Resultado = ApiEstado.ERROR Then
                 huboError = True
             End If
         End If

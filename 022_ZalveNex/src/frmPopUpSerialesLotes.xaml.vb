@@ -449,7 +449,7 @@ Public Class frmPopUpSerialesLotes
         Dim estadoConsulta As (respuesta As ApiResponse, ListaSeriales As List(Of Seriales))
         ' EstadoSerial filters the query by serial state for this document type.
         estadoConsulta = Await Task.Run(Function() ApiFacturacion.GetConsultaSerialesPorProducto(0, Movimiento.DatosProducto.Codigo, Movimiento.Bodega, Nothing, EstadoSerial))
-        If estadoConsulta.respuesta.Resultado = ApiEstado.Correcto Then
+        If estadoConsulta.respuesta.Resultado = ApiEstado.OK Then
             ' On failure ListaSerialesRegistrados stays unset, so later Where calls on it throw.
             ListaSerialesRegistrados = estadoConsulta.ListaSeriales
             gridListaNumeros.Datos = ListaSerialesRegistrados
@@ -463,7 +463,7 @@ Public Class frmPopUpSerialesLotes
     Private Async Function CargarLotes() As Task(Of Boolean)
         Dim estadoConsulta As (respuesta As ApiResponse, ListaLotes As List(Of ProductoBodegaLote))
         estadoConsulta = Await Task.Run(Function() ApiFacturacion.GetProductoBodegaLote(, Movimiento.DatosProducto.Codigo))
-        If estadoConsulta.respuesta.Resultado = ApiEstado.Correcto Then
+        If estadoConsulta.respuesta.Resultado = ApiEstado.OK Then
             ' Sales, purchases and "DC" hide lots with zero stock, while other types include them.
             ' This matches the texts in CargoInfoLabelDev.
             If TipoDoc = "VE" Or TipoDoc = "CO" Or TipoDoc = "DC" Then
@@ -553,7 +553,7 @@ Public Class frmPopUpSerialesLotes
                                         Return ApiFacturacion.ActualizaSerialesMovDocGuardado(aux)
                                     End Function)
 
-            If estado.Resultado = ApiEstado.Correcto Then
+            If estado.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Seriales Actualizados correctamente", "Mensaje", MessageBoxButton.OK)
                 PeldenixVentana.Cerrar(Nothing, Me)
             Else
@@ -615,7 +615,7 @@ Public Class frmPopUpSerialesLotes
                                             Return ApiFacturacion.ActualizaLoteMovDocGuardado(ListaSerialesEntraSale)
                                         End Function)
 
-                If estado.Resultado = ApiEstado.Correcto Then
+                If estado.Resultado = ApiEstado.OK Then
                     PeldenixMensaje.Mostrar("Lotes Actualizados correctamente", "Mensaje", MessageBoxButton.OK)
                     ' A lot update closes with True, while ModificaSeriales closes with Nothing on
                     ' success.

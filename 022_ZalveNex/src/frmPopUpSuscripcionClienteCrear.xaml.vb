@@ -224,7 +224,7 @@ Public Class frmPopUpSuscripcionClienteCrear : Implements IObserver
     Private Async Function CargarPlantillas() As Task(Of Boolean)
         ' The API call runs off the UI thread. Item1 carries the status and Item2 the data.
         Dim consultaPlantillas = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetListaPlantilla())
-        If consultaPlantillas.Item1.Resultado = ApiEstado.Exitoso Then
+        If consultaPlantillas.Item1.Resultado = ApiEstado.OK Then
             If consultaPlantillas.Item2.Count > 0 Then
                 txbPlantilla.ListaDatos = consultaPlantillas.Item2
             Else
@@ -238,7 +238,7 @@ Public Class frmPopUpSuscripcionClienteCrear : Implements IObserver
     End Function
     Private Async Function CargarClientes() As Task(Of Boolean)
         Dim consulta = Await Task.Run(Function() ApiGeneral.GetTercerosConEstabBD())
-        If consulta.Item1.Resultado = ApiEstado.Exitoso Then
+        If consulta.Item1.Resultado = ApiEstado.OK Then
             txbCliente.ListaDatos = consulta.Item2
         Else
             PeldenixMensaje.Mostrar(consulta.Item1.DetalleTexto, "Error Consultando Clientes", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -247,7 +247,7 @@ Public Class frmPopUpSuscripcionClienteCrear : Implements IObserver
     End Function
     Private Async Function CargarListaProductos() As Task(Of Boolean)
         Dim consulta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetProductos(Nothing, True))
-        If consulta.Item1.Resultado = ApiEstado.Exitoso Then
+        If consulta.Item1.Resultado = ApiEstado.OK Then
             If consulta.Item2.Count > 0 Then
                 pnlMovimiento.txbProducto.ListaDatos = consulta.Item2
             Else
@@ -271,7 +271,7 @@ Public Class frmPopUpSuscripcionClienteCrear : Implements IObserver
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim consulta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GuardarSuscripcion(suscripcion))
         PeldenixCargando.RemoveCargando(Me)
-        If consulta.Item1.Resultado = ApiEstado.Exitoso Then
+        If consulta.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Dim exitoso = True
             ' Closing with True tells the caller the subscription was saved; Salir closes with
@@ -327,9 +327,9 @@ Public Class frmPopUpSuscripcionClienteCrear : Implements IObserver
     ''' </summary>
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As VelraRo.TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioProductos
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.CambioTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
         End Select
     End Sub

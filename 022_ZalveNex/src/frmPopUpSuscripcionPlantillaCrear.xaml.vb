@@ -449,9 +449,9 @@ Public Class frmPopUpSuscripcionPlantillaCrear
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         ' Only these two events trigger a reload, and any other event type is ignored.
         Select Case tipoEvento
-            Case TiposEventosObservables.ClientesCayeron
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.OficinasCambiaron
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

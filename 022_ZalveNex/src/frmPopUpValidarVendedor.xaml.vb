@@ -28,7 +28,7 @@ Public Class frmPopUpValidarVendedor
 
     Private Async Sub btnIngresoHuella_Click(sender As Object, e As RoutedEventArgs)
         Dim Huellas = Seguridad.Seguridad.GetHuellasVendedor()
-        If Huellas.Item1.Resultado = ApiEstado.Exitoso Then
+        If Huellas.Item1.Resultado = ApiEstado.OK Then
             Dim huahlleVendedor = Huellas.Item2
 
             If huahlleVendedor.Count > 0 Then

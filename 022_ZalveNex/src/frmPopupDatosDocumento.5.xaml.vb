@@ -67,7 +67,7 @@ Partial Public Class frmPopupDatosDocumento
 
                     ' If the lookup fails, an empty PlanDeCuentas is passed instead of Nothing.
                     Dim cuentaEncontrada As New PlanDeCuentas
-                    If cuentaContable.Item1.Resultado = ApiEstado.Correcto Then
+                    If cuentaContable.Item1.Resultado = ApiEstado.OK Then
                         cuentaEncontrada = cuentaContable.Item2
                     End If
                     HabilitarControlesTabOtrosCargos(cuentaEncontrada)

@@ -31,7 +31,7 @@ Partial Public Class frmPopupDatosDocumento
 
                 Dim cta As New PlanDeCuentas
 
-                If CuentaResp.Item1.Resultado = ApiEstado.Exitoso Then
+                If CuentaResp.Item1.Resultado = ApiEstado.OK Then
                     cta = CuentaResp.Item2
                 Else
 
@@ -49,7 +49,7 @@ Partial Public Class frmPopupDatosDocumento
                     txbBaseRetencion.ValordelControl = DocumentoActual.Valor
                     HabilitarControlesTabDescuentos(cta)
 
-                    If CuentaRespRetencion.Item1.Resultado = ApiEstado.Exitoso Then
+                    If CuentaRespRetencion.Item1.Resultado = ApiEstado.OK Then
 
                         ' The first returned concept is the suggestion; an empty result clears it.
                         If CuentaRespRetencion.Item2.Count > 0 Then txbConceptoRetencion.ValordelControl = CStr(CuentaRespRetencion.Item2(0).Concepto) Else txbConceptoRetencion.ValordelControl = Nothing

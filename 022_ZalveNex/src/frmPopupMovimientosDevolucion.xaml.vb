@@ -120,7 +120,7 @@ Public Class frmPopupMovimientosDevolucion
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetAñosEmpresa(Parametros.EmpresaIngreso.Codigo))
         PeldenixCargando.RemoveCargando(Me)
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             Dim ListaAños As List(Of EmpresaAñoDatabase) = resultado.Item2
             ' Relies on the year list being non-empty and in ascending order, because First and
             ' Last become the lower and upper bounds.
@@ -183,7 +183,7 @@ Public Class frmPopupMovimientosDevolucion
                                                                                      OpcionesConsulta.Bodega,
                                                                                      OpcionesConsulta.Oficina,
                                                                                      0, 0, Nothing, Nothing, Nothing, False, Nothing, Nothing))
-        If Resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If Resultado.Item1.Resultado = ApiEstado.OK Then
             ListaMovimientosVentas = Resultado.Item2
             ' When SecDocumento is zero or less, nothing is pre-selected. Otherwise every line of
             ' that document is ticked, on every refresh.

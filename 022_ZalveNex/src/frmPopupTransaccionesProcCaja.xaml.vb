@@ -71,7 +71,7 @@ Public Class frmPopupTransaccionesCaja
         PeldenixCargando.SetCargando(Me, "Guardando Cajero...")
         Dim apiRes = Await Task.Run(Function() ApiPos.GuardarTransaccionCaja(datosCierre.Item1, datosCierre.Item2))
         PeldenixCargando.RemoveCargando(Me)
-        If (apiRes.Resultado = ApiEstado.Exitoso) Then
+        If (apiRes.Resultado = ApiEstado.OK) Then
             msgNotificacion = $"Caja Cerrada Correctamente"
             PeldenixMensaje.Mostrar(msgNotificacion, "Mensaje", MessageBoxButton.OK, MessageBoxImage.Information)
 
@@ -80,7 +80,7 @@ Public Class frmPopupTransaccionesCaja
             Await GetProcesoPorCodigo(proceso.CodProceso)
             Await CargarTransacciones()
             ' Tells other subscribed views that the session changed, so they can query it again.
-            Observable.Notify(TiposEventosObservables.ConsultarProcesoCaja)
+            Observable.Notify(TiposEventosObservables.ActualizarConsultaProcesosCaja)
         Else
             PeldenixMensaje.Mostrar(apiRes.DetalleTexto, "No se pudo hacer el cierre de la caja", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -93,7 +93,7 @@ Public Class frmPopupTransaccionesCaja
 
         Dim apiRes = Await Task.Run(Function() ApiPos.GetProcesoConsultaPorCodigo(CodProceso, False))
         PeldenixCargando.RemoveCargando(Me)
-        If (apiRes.Item1.Resultado = ApiEstado.Exitoso) Then
+        If (apiRes.Item1.Resultado = ApiEstado.OK) Then
             ProcesoCajaActual = apiRes.Item2
             Await SetProceso()
         Else
@@ -112,7 +112,7 @@ Public Class frmPopupTransaccionesCaja
         ' ProcesoCajaActual must be set before this button is used.
         Dim apiRes = Await Task.Run(Function() ApiPos.GetProcesoConsultaPorCodigo(ProcesoCajaActual.CodProceso, True))
         PeldenixCargando.RemoveCargando(Me)
-        If (apiRes.Item1.Resultado = ApiEstado.Exitoso) Then
+        If (apiRes.Item1.Resultado = ApiEstado.OK) Then
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión de las transacciones...")
             ' The report is built off the UI thread, and the preview is opened back on it after
             ' the await.
@@ -168,7 +168,7 @@ Public Class frmPopupTransaccionesCaja
 
         ' On failure the grid keeps its previous list.
         Dim apiRes = Await Task.Run(Function() ApiPos.GetTransaccionesCaja(0, ProcesoCajaActual.CodProceso))
-        If apiRes.Item1.Resultado = ApiEstado.Exitoso Then
+        If apiRes.Item1.Resultado = ApiEstado.OK Then
             ListaTransacciones = apiRes.Item2
             gridTransacciones.Datos = ListaTransacciones
         Else

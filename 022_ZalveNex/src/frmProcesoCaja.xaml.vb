@@ -260,7 +260,7 @@ Public Class frmProcesoCaja
         Integer.TryParse(txbCajero.ValordelControl, cajero)
 
         Dim infoResultado = Await Task.Run(Function() ApiPos.GetProcesosCaja(fechaDesde, fechaHasta, oficina, numCaja, cajero))
-        If infoResultado.Item1.Resultado = ApiEstado.Correcto Then
+        If infoResultado.Item1.Resultado = ApiEstado.OK Then
 
             ListaProcesosCaja = infoResultado.Item2
             ' Clearing first makes the grid drop its current rows before the new list is bound.
@@ -320,21 +320,21 @@ Public Class frmProcesoCaja
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.EventoOficina_Guardada
+            Case TiposEventosObservables.ActualizarOficinas
 
                 Await CargarListaOficinas()
 
-            Case TiposEventosObservables.EventoCaja_Guardada
+            Case TiposEventosObservables.ActualizarCajas
 
                 ' Called without an office, so the register list is reloaded for office 0,
                 ' whatever office is typed.
                 Await CargarListaCajas()
 
-            Case TiposEventosObservables.EventoCajero_Guardado
+            Case TiposEventosObservables.ActualizarCajeros
 
                 Await CargarListaCajeros()
 
-            Case TiposEventosObservables.EventoProcesoCaja_Guardado
+            Case TiposEventosObservables.ActualizarConsultaProcesosCaja
 
                 ' Saving a session elsewhere reruns the search with the current filters.
                 Await Buscar()
@@ -347,7 +347,7 @@ Public Class frmProcesoCaja
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
 
         Dim infoResultado = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
-        If infoResultado.Item1.Resultado = ApiEstado.Correcto Then
+        If infoResultado.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = infoResultado.Item2
         Else
             PeldenixMensaje.Mostrar(infoResultado.Item1.DetalleTexto, "Error consultando las oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -363,7 +363,7 @@ Public Class frmProcesoCaja
     Private Async Function CargarListaCajas(Optional oficina As Integer = Nothing) As Task(Of Boolean)
 
         Dim infoResultado = Await Task.Run(Function() ApiPos.GetCajas(0, oficina, Nothing, 0))
-        If infoResultado.Item1.Resultado = ApiEstado.Correcto Then
+        If infoResultado.Item1.Resultado = ApiEstado.OK Then
             Me.txbCaja.ListaDatos = infoResultado.Item2
         Else
             PeldenixMensaje.Mostrar(infoResultado.Item1.DetalleTexto, "Error consultando las cajas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -376,7 +376,7 @@ Public Class frmProcesoCaja
     Private Async Function CargarListaCajeros() As Task(Of Boolean)
 
         Dim infoResultado = Await Task.Run(Function() ApiPos.GetCajero(0))
-        If infoResultado.Item1.Resultado = ApiEstado.Correcto Then
+        If infoResultado.Item1.Resultado = ApiEstado.OK Then
             Me.txbCajero.ListaDatos = infoResultado.Item2
         Else
             PeldenixMensaje.Mostrar(infoResultado.Item1.DetalleTexto, "Error consultando los cajeros", MessageBoxButton.OK, MessageBoxImage.Error)

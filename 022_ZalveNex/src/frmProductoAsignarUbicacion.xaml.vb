@@ -94,7 +94,7 @@ Public Class frmProductoAsignarUbicacion
         Dim WDatos = Await Task.Run(Function() ApiFacturacion.GetBodegaUbicacionesEspecificas(secUbicacion))
         Dim ResApi As ApiResponse = WDatos.Item1
         Dim Datos As List(Of BodegaUbicacionEspecifica) = WDatos.Item2
-        If ResApi.Resultado = ApiEstado.EXITO Then
+        If ResApi.Resultado = ApiEstado.OK Then
             If Datos.Count > 0 Then
                 cbxUbicacionEspBodega.ItemsSource = Datos
                 ' The first specific location is preselected, so a save is possible without
@@ -119,7 +119,7 @@ Public Class frmProductoAsignarUbicacion
         Dim WDatos = Await Task.Run(Function() ApiFacturacion.GetListaProductosUbicacion(False, False))
         Dim ResApi As ApiResponse = WDatos.Item1
         Dim Datos As List(Of ListaProductoUbicacion) = WDatos.Item2
-        If ResApi.Resultado = ApiEstado.EXITO Then
+        If ResApi.Resultado = ApiEstado.OK Then
             ListaProductos = Datos
             If ListaProductos.Count > 0 Then
                 gridListaProducto.Datos = ListaProductos
@@ -153,7 +153,7 @@ Public Class frmProductoAsignarUbicacion
             PeldenixCargando.RemoveCargando(Me)
             Dim ResApi As ApiResponse = WDatos.Item1
             Dim Datos As List(Of ListaProductoUbicacion) = WDatos.Item2
-            If ResApi.Resultado = ApiEstado.EXITO Then
+            If ResApi.Resultado = ApiEstado.OK Then
                 ProdsFilt = Datos
             Else
                 PeldenixMensaje.Mostrar(ResApi.DetalleTexto, "Error filtrando", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -164,7 +164,7 @@ Public Class frmProductoAsignarUbicacion
             PeldenixCargando.RemoveCargando(Me)
             Dim ResApi As ApiResponse = WDatos.Item1
             Dim Datos As List(Of ListaProductoUbicacion) = WDatos.Item2
-            If ResApi.Resultado = ApiEstado.EXITO Then
+            If ResApi.Resultado = ApiEstado.OK Then
                 ProdsFilt = Datos
                 ' The listed products have no location, so the previous product's locations are
                 ' cleared from view.
@@ -184,7 +184,7 @@ Public Class frmProductoAsignarUbicacion
         Dim WDatos = Await Task.Run(Function() ApiFacturacion.GetProductoUbicacion(producto.Codigo))
         Dim ResApi As ApiResponse = WDatos.Item1
         Dim Datos As List(Of ProductoUbicacion) = WDatos.Item2
-        If ResApi.Resultado = ApiEstado.EXITO Then
+        If ResApi.Resultado = ApiEstado.OK Then
             If Datos.Count > 0 Then
                 gridProductoInventario.Datos = Datos
             Else
@@ -228,7 +228,7 @@ Public Class frmProductoAsignarUbicacion
         Dim ResApi As ApiResponse = WDatos.Item1
         Dim DetApi As String = WDatos.Item2
         PeldenixCargando.RemoveCargando(Me)
-        If ResApi.Resultado = ApiEstado.EXITO Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Await CargarUbicacionProductoSeleccionado(ProductoSel)
             gridProductoInventario.RefrescarDatos()
         End If
@@ -282,12 +282,12 @@ Public Class frmProductoAsignarUbicacion
     End Sub
 
     ''' <summary>
-    ''' Only RefrescarListaCondominios is handled. Reloading offices resets the selection to the
+    ''' Only ActualizarOficinas is handled. Reloading offices resets the selection to the
     ''' login office, replacing whatever office the user had picked.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.RefrescarListaCondominios
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
             Case Else
                 Return
@@ -298,7 +298,7 @@ Public Class frmProductoAsignarUbicacion
         Dim WDatos = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
         Dim ResApi = WDatos.Item1
         Dim Datos = WDatos.Item2
-        If ResApi.Resultado = ApiEstado.EXITO Then
+        If ResApi.Resultado = ApiEstado.OK Then
             ' An empty result leaves the earlier office list and selection unchanged.
             If Datos.Count > 0 Then
                 txbOficina.ListaDatos = Datos
@@ -315,7 +315,7 @@ Public Class frmProductoAsignarUbicacion
         Dim ResApi = WDatos.Item1
         Dim Datos = WDatos.Item2
 
-        If ResApi.Resultado = ApiEstado.EXITO Then
+        If ResApi.Resultado = ApiEstado.OK Then
             If Datos.Count > 0 Then
                 txbBodega.ListaDatos = Datos
                 ' The first warehouse is preselected so the caller can immediately load its
@@ -333,7 +333,7 @@ Public Class frmProductoAsignarUbicacion
         Dim ResApi = WDatos.Item1
         Dim Datos = WDatos.Item2
 
-        If ResApi.Resultado = ApiEstado.EXITO Then
+        If ResApi.Resultado = ApiEstado.OK Then
             If Datos.Count > 0 Then
                 cbxUbicacionBodega.ItemsSource = Datos
                 ' General locations are keyed by Secuencial, and that value is what

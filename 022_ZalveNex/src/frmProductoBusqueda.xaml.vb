@@ -251,7 +251,7 @@ Public Class frmProductoBusqueda
         PeldenixCargando.RemoveCargando(Me)
         ' On failure ListadoProductos keeps its previous contents, so the grid shows no rows on a
         ' first load.
-        If Resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If Resultado.Item1.Resultado = ApiEstado.OK Then
             ListadoProductos = Resultado.Item2
 
         Else
@@ -267,7 +267,7 @@ Public Class frmProductoBusqueda
         Dim Resultado = Await Task.Run(Function() ZalvaBex.ApiFacturacion.ConsultaProductosExistenciaBodega(codProducto))
 
         ' On API failure the warehouse grid keeps the rows it showed before.
-        If Resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If Resultado.Item1.Resultado = ApiEstado.OK Then
             If Resultado.Item2.Count > 0 Then
                 gridBodegas.Datos = Resultado.Item2
             Else

@@ -172,7 +172,7 @@ Public Class frmProductoConsultarSeriales
         Dim ListaSeriales = Await Task.Run(Function() ApiFacturacion.GetConsultaSerialesPorProducto(oficina, producto, Bodega, serial, estado))
         ' On failure the grid and the print button keep their previous state. An empty result
         ' clears the grid and disables printing.
-        If ListaSeriales.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If ListaSeriales.Item1.Resultado = ApiEstado.OK Then
             If ListaSeriales.Item2.Count > 0 Then
                 Me.gridListaSeriales.Datos = ListaSeriales.Item2
                 Me.BtnImprimir.IsEnabled = True
@@ -209,7 +209,7 @@ Public Class frmProductoConsultarSeriales
         'Llamar Api
         Dim ListaSeriales = Await Task.Run(Function() ApiFacturacion.GetInformeSeriales(oficina.Codigo, producto, Bodega, estado))
 
-        If ListaSeriales.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If ListaSeriales.Item1.Resultado = ApiEstado.OK Then
             If ListaSeriales.Item2.Count > 0 Then
 
                 If chkVerDiferencia Then
@@ -292,11 +292,11 @@ Public Class frmProductoConsultarSeriales
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.BodegasCreada
+            Case TiposEventosObservables.ActualizarBodegas
                 Await Me.CargarBodegas()
-            Case TiposEventosObservables.OficinaCreada
+            Case TiposEventosObservables.ActualizarOficinas
                 Await Me.CargarOficinas()
-            Case TiposEventosObservables.ProductoCreado
+            Case TiposEventosObservables.ActualizarProductos
                 Await Me.CargarListaProductos()
             Case Else
 
@@ -306,7 +306,7 @@ Public Class frmProductoConsultarSeriales
     Private Async Function CargarOficinas() As Task(Of Boolean)
         'Llamar Api
         Dim listaOficinas = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
-        If listaOficinas.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If listaOficinas.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = listaOficinas.Item2
 
         Else
@@ -321,7 +321,7 @@ Public Class frmProductoConsultarSeriales
     Private Async Function CargarListaProductos() As Task(Of Boolean)
         'Llamar Api
         Dim listaProductos = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, Nothing, Nothing, 0, 0, 0, 1, Nothing, True, Nothing))
-        If listaProductos.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If listaProductos.Item1.Resultado = ApiEstado.OK Then
             ' An empty product result leaves the previous product list in place.
             If listaProductos.Item2.Count > 0 Then
                 Me.txbProducto.ListaDatos = listaProductos.Item2
@@ -336,7 +336,7 @@ Public Class frmProductoConsultarSeriales
     Private Async Function CargarBodegas() As Task(Of Boolean)
         'Llamar Api
         Dim Bodegas = Await Task.Run(Function() ApiFacturacion.GetBodegas(0, 0, True, Nothing))
-        If Bodegas.Item1.Resultado = ApiEstado.Satisfactorio Then
+        If Bodegas.Item1.Resultado = ApiEstado.OK Then
             ' ListaBodegas is replaced only on success, so a failed reload keeps the previous
             ' warehouses.
             Me.ListaBodegas = Bodegas.Item2

@@ -106,7 +106,7 @@ Partial Public Class frmProductoCrear
             Dim getProductImp = Await Task.Run(Function()
                                                    Return ProductoImpuestosConfig.GetProductByPerfil(codigoPerfil, codProduct)
                                                End Function)
-            If getProductImp.Item1.Resultado = ApiEstado.Correcto Then
+            If getProductImp.Item1.Resultado = ApiEstado.OK Then
                 Dim productImp = getProductImp.Item2
                 If (productImp.Count > 0) Then
                     gridImpuestoNoBase.Datos = productImp
@@ -149,7 +149,7 @@ Partial Public Class frmProductoCrear
 
         PeldenixCargando.RemoveCargando(Me)
 
-        If responseGuardar.Item1.Resultado = ApiEstado.Correcto Then
+        If responseGuardar.Item1.Resultado = ApiEstado.OK Then
 
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK,
                                  MessageBoxImage.Information)
@@ -161,7 +161,7 @@ Partial Public Class frmProductoCrear
             LimpiaImpuestosNoBase()
             Await CargarListaProductos()
 
-            Observable.Notify(TiposEventosObservables.ActualizoProductos)
+            Observable.Notify(TiposEventosObservables.ActualizarProductos)
 
             txbProducto.Enfocar()
 
@@ -196,7 +196,7 @@ Partial Public Class frmProductoCrear
                                              End Function)
 
         ' Only the success flag reaches the caller. The error detail is dropped.
-        Return responseGuardar.Item1.Resultado = ApiEstado.Correcto
+        Return responseGuardar.Item1.Resultado = ApiEstado.OK
 
     End Function
 #End Region

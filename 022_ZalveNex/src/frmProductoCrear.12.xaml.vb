@@ -50,12 +50,12 @@ ProcesarDatos:
             PeldenixCargando.SetCargando(Me, "Guardando Datos...")
             Dim rst = Await Task.Run(Function() ApiFacturacion.EliminarProducto(ProductoActual.Codigo))
             PeldenixCargando.RemoveCargando(Me)
-            If rst.Item1.Resultado = ApiEstado.Valido Then
+            If rst.Item1.Resultado = ApiEstado.OK Then
                 LimpiarProducto(True)
                 LimpiarPresentacion(True)
                 LimpiaCodigosBarra()
                 Await CargarListaProductos()
-                Observable.Notify(TiposEventosObservables.EliminarProducto)
+                Observable.Notify(TiposEventosObservables.ActualizarProductos)
                 PeldenixMensaje.Mostrar("Producto Eliminado Correctamente", "OK")
                 txbProducto.Enfocar()
                 txbProducto.ListaDatos = ListaProductos
@@ -72,7 +72,7 @@ ProcesarDatos:
         Dim codigoProductoinicial As String = txbProducto.ValordelControl()
         If String.IsNullOrWhiteSpace(codigoProductoinicial) Or recalcularCodigo Then
             Dim rst = Await Task.Run(Function() ApiFacturacion.GetCodigoSiguienteProducto())
-            If rst.Item1.Resultado = ApiEstado.Valido Then
+            If rst.Item1.Resultado = ApiEstado.OK Then
                 txbProducto.ValordelControl = rst.Item2
             Else
                 PeldenixMensaje.Mostrar("No fue posible calcular el numero siguiente, por favor intente colocarlo manualmente", "Error", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -150,7 +150,7 @@ Partial Public Class frmProductoCrear
 
                     PeldenixCargando.RemoveCargando(frmImportar)
                     If Not IsNothing(resultado) Then
-                        If resultado.Respuesta.Resultado = ApiEstado.Exitoso Then
+                        If resultado.Respuesta.Resultado = ApiEstado.OK Then
                             PeldenixMensaje.Mostrar("Presentaciones importadas correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Asterisk)
                             PeldenixVentana.Cerrar(Nothing, frmImportar)
                         Else
@@ -185,14 +185,14 @@ Public Class ProductosFinales
     Public Property Producto As Producto
 
     ''' <summary>
-    ''' Tries every row and does not stop at the first failure. The overall result is Fallido if any
+    ''' Tries every row and does not stop at the first failure. The overall result is ERROR if any
     ''' save fails, and each failure adds a line naming the code followed by that save's own
-    ''' details. An empty list returns Exitoso with nothing saved.
+    ''' details. An empty list returns OK with nothing saved.
     ''' </summary>
     Public Function IntentarGuardarLista() As (Respuesta As ApiResponse, productosImportados As List(Of Presentacion))
         Dim Respuesta As New ApiResponse
         Dim Correctos As New List(Of Presentacion)
-        Respuesta.Resultado = ApiEstado.Exitoso
+        Respuesta.Resultado = ApiEstado.OK
         Respuesta.Detalle.Clear()
 
         For Each ImportProducto In Importaciones
@@ -201,8 +201,8 @@ Public Class ProductosFinales
             ImportProducto.EmpresaID = Actual.Sesion.Empresa.ID
             ImportProducto.ProductoID = Me.Producto.ID
             Dim result As ApiResponse = ImportProducto.Guardar
-            If result.Resultado <> ApiEstado.Exitoso Then
-                Respuesta.Resultado = ApiEstado.Fallido
+            If result.Resultado <> ApiEstado.OK Then
+                Respuesta.Resultado = ApiEstado.ERROR
                 Respuesta.Detalle.Add(String.Format("Error al guardar la presentacion Codigo: {0}", ImportProducto.Codigo))
                 Dim detallesProducto As ApiResponse = result
                 For Each _Error In detallesProducto.Detalle

@@ -21,25 +21,25 @@ Partial Public Class frmProductoCrear
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case TiposEventosObservables.InventarioModificado
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
 
-            Case TiposEventosObservables.CambioParametro
+            Case TiposEventosObservables.ActualizarDatosCatalogo
                 Await CargarTallas()
 
-            Case TiposEventosObservables.CategoriasModificadas
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarListaCategorias()
 
-            Case TiposEventosObservables.MarcasModificadas
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarListaMarcas()
 
-            Case TiposEventosObservables.UnidadesMedidaModificadas
+            Case TiposEventosObservables.ActualizarUnidadesMedida
                 Await CargarListaUnidadMedidas()
 
-            Case TiposEventosObservables.PerfilImpuestosModificado
+            Case TiposEventosObservables.ActualizarPerfilImpuesto
                 Await CargarPerfilImpuestos()
 
-            Case TiposEventosObservables.ProductosIndividualizadosModificados
+            Case TiposEventosObservables.ActualizarProductosIndividualConfig
                 Await CargarProductosIndividualizados()
         End Select
 
@@ -59,7 +59,7 @@ Partial Public Class frmProductoCrear
             PeldenixCargando.RemoveCargando(Me)
             ' Notify only after the local list is reloaded. This control also implements
             ' IObserver, so if it is subscribed it reloads once more.
-            Observable.Notify(TiposEventosObservables.InventarioModificado)
+            Observable.Notify(TiposEventosObservables.ActualizarProductos)
         End If
 
         ' Shown on both success and failure.

@@ -183,7 +183,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
 #Region "Funciones del Hilo"
     Private Async Function CargarListaProductos() As Task(Of Boolean)
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, Nothing, Nothing, 0, 0, 0, 1, Nothing, Nothing, Nothing))
-        If Resp.Item1.Resultado = ApiEstado.Exitoso Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             gridProductos.Datos = Resp.Item2
             ' The first product returned drives the example shown in txbEjemploCodProducto.
             ProductoEjemplo = Resp.Item2(0)
@@ -311,7 +311,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
         Dim RtpActualizar = Await Task.Run(Function() ApiFacturacion.ActualizarCodigoBarras(ProductosActualizar, CodigoActualizar))
         PeldenixCargando.RemoveCargando(Me)
 
-        If RtpActualizar.Resultado = ApiEstado.Exitoso Then
+        If RtpActualizar.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Se Actualizaron los Registros", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Asterisk)
         Else
             PeldenixMensaje.Mostrar(RtpActualizar.DetalleTexto, "Error al Actualizar", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -684,9 +684,9 @@ Err_ImprimirZebra:
     ''' </summary>
     Public Overloads Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
-            Case TiposEventosObservables.CargarProductos
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
         End Select
     End Sub

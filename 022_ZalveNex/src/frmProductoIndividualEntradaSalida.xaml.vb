@@ -190,7 +190,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
             PeldenixCargando.SetCargando(Me, "Cargando Productos...")
             Await Me.CargarProductos()
             PeldenixCargando.RemoveCargando(Me)
-            ' Attach runs only after the first product load, so ListaPreciosProductosCambiada is
+            ' Attach runs only after the first product load, so ActualizarProductos is
             ' not handled before the lookup list exists.
             Observable.Attach(Me)
             Me.rbtTodos.IsChecked = True
@@ -213,7 +213,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.ListaPreciosProductosCambiada
+            Case TiposEventosObservables.ActualizarProductos
                 Await Me.CargarProductos()
 
         End Select

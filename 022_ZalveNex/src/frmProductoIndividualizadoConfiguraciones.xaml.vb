@@ -342,7 +342,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
   Private Async Function CargarCatalogos() As Task(Of Boolean)
 
     Dim apiCatalogos = Await Task.Run(Function() GetTablas(0, "", True))
-    If apiCatalogos.Item1.Resultado = ApiEstado.Exitoso Then
+    If apiCatalogos.Item1.Resultado = ApiEstado.OK Then
       txbCatalogo.ListaDatos = apiCatalogos.Item2
     Else
       PeldenixMensaje.Mostrar(apiCatalogos.Item1.DetalleTexto, "Error Consultando Catalogos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -355,7 +355,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
   ''' </summary>
   Private Async Function CargarConfiguraciones() As Task(Of Boolean)
     Dim apiConfig = Await Task.Run(Function() GetProductoConfiguracionIND(0, Nothing))
-    If apiConfig.Item1.Resultado = ApiEstado.Exitoso Then
+    If apiConfig.Item1.Resultado = ApiEstado.OK Then
       ListaConfiguraciones = apiConfig.Item2
       If ListaConfiguraciones.Count > 0 Then
         gridConfiguraciones.Datos = ListaConfiguraciones
@@ -375,7 +375,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
   ''' </summary>
   Private Async Function CargarCampos() As Task(Of Boolean)
     Dim ApiCampos = Await Task.Run(Function() GetProductoCampoIND(0, 0))
-    If ApiCampos.Item1.Resultado = ApiEstado.Exitoso Then
+    If ApiCampos.Item1.Resultado = ApiEstado.OK Then
       ListaCamposIND = ApiCampos.Item2
     Else
       PeldenixMensaje.Mostrar(ApiCampos.Item1.DetalleTexto, "Error Consultando Campos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -401,7 +401,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
       Dim apiTupla = Await Task.Run(Function() GuardarProductoConfiguracionIND(ConfiguracionActual))
 
       PeldenixCargando.RemoveCargando(Me)
-      If apiTupla.Item1.Resultado = ApiEstado.Exitoso Then
+      If apiTupla.Item1.Resultado = ApiEstado.OK Then
         'SE CONSULTA SI EL TIPO DE CONFIGURACION CREADO TIENE CAMPOS PREDETERMINADOS
         If {3, 4}.Contains(ConfiguracionActual.TipoConfiguracion) Then
           PeldenixCargando.SetCargando(Me, "Creando Campos Predeterminados...")
@@ -438,7 +438,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
                   For Each camposive As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
                     Try
                       Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(camposive))
-                      ResultadoCampos = ApiTuplaCampo.Item1.Resultado = ApiEstado.Exitoso
+                      ResultadoCampos = ApiTuplaCampo.Item1.Resultado = ApiEstado.OK
                     Catch ex As Exception
                       PeldenixMensaje.Mostrar(ex.Message, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
                       ResultadoCampos = False
@@ -458,7 +458,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
                 For Each camposive As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
                   Try
                     Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(camposive))
-                    If ApiTuplaCampo.Item1.Resultado = ApiEstado.Exitoso Then
+                    If ApiTuplaCampo.Item1.Resultado = ApiEstado.OK Then
                       ResultadoCampos = True
                     Else
                       ResultadoCampos = False
@@ -486,7 +486,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
         Await CargarCampos()
         Await CargarConfigurACIONES()
         ' Tells other open screens that configurations changed.
-        Observable.Notify(TiposEventosObservables.ProductoConfiguracioINDActualizada)
+        Observable.Notify(TiposEventosObservables.ActualizarProductosIndividualConfig)
       Else
         PeldenixMensaje.Mostrar(apiTupla.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
 
@@ -511,7 +511,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
       Else
         Dim apiTupla = Await Task.Run(Function() GuardarProductoCampoIND(CampoActual))
 
-        If apiTupla.Item1.Resultado = ApiEstado.Exitoso Then
+        If apiTupla.Item1.Resultado = ApiEstado.OK Then
           LimpiarCampo()
 
           ' Reload and then filter again, since the grid's deferred query still points at the
@@ -519,7 +519,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
           Await CargarCampos()
           Dim configuracion As ProductoConfiguracionIND = gridConfiguraciones.ItemSeleccionado
           CargarProductoCamposIND(configuracion.CodigoConfiguracion)
-          Observable.Notify(TiposEventosObservables.ProductoConfiguracioINDCampoActualizado)
+          Observable.Notify(TiposEventosObservables.ActualizarProductosIndividualCampos)
         Else
           PeldenixMensaje.Mostrar(apiTupla.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -544,10 +544,10 @@ Public Class frmProductoIndividualizadoConfiguraciones
         PeldenixMensaje.Mostrar("Esta campo esta Asociado a un tipo de configuracion Predefinida, por tanto no puede: (Eliminarse, Editar o Agregar Nuevos campos)", "Acción Inválida", MessageBoxButton.OK, MessageBoxImage.Error)
       Else
         Dim apiTupla = Await Task.Run(Function() EliminarProductoCampoIND(CInt(Campoeliminar.CodigoCampo), CInt(Campoeliminar.Configuracion)))
-        If apiTupla.Item1.Resultado = ApiEstado.Exitoso Then
+        If apiTupla.Item1.Resultado = ApiEstado.OK Then
           Await CargarCampos()
           CargarProductoCamposIND(Campoeliminar.Configuracion)
-          Observable.Notify(TiposEventosObservables.ProductoConfiguracioINDCampoActualizado)
+          Observable.Notify(TiposEventosObservables.ActualizarProductosIndividualCampos)
         Else
           PeldenixMensaje.Mostrar(apiTupla.Item1.DetalleTexto, "Acción Inválida", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -562,14 +562,14 @@ Public Class frmProductoIndividualizadoConfiguraciones
     Dim Configuraciondeliminar As ProductoConfiguracionIND = gridConfiguraciones.ItemSeleccionado
     If Not IsNothing(Configuraciondeliminar) Then
       Dim apiTupla = Await Task.Run(Function() EliminarProductoConfiguracionIND(CInt(Configuraciondeliminar.CodigoConfiguracion)))
-      If apiTupla.Item1.Resultado = ApiEstado.Exitoso Then
+      If apiTupla.Item1.Resultado = ApiEstado.OK Then
         ' Removal is by reference. It works because the selected row is an element of
         ' ListaConfiguraciones. A List(Of T) raises no change events, so the grid source is
         ' cleared and set again.
         ListaConfiguraciones.Remove(Configuraciondeliminar)
         gridConfiguraciones.Datos = Nothing
         gridConfiguraciones.Datos = ListaConfiguraciones
-        Observable.Notify(TiposEventosObservables.ProductoConfiguracioINDActualizada)
+        Observable.Notify(TiposEventosObservables.ActualizarProductosIndividualConfig)
       Else
         PeldenixMensaje.Mostrar(apiTupla.Item1.DetalleTexto, "Acción Inválida", MessageBoxButton.OK, MessageBoxImage.Error)
       End If
@@ -619,7 +619,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
 
     Dim tipoEventoenviado = tipoEvento
     Select Case tipoEventoenviado
-      Case TiposEventosObservables.CatalogosActualizada
+      Case TiposEventosObservables.ActualizarTablasCatalogo
         Await CargarCatalogos()
 
       Case Else

@@ -265,11 +265,11 @@ Public Class frmProductoIndividualizadoInforme
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.Parametros
+            Case TiposEventosObservables.ActualizarOficinas
 
                 Await CargarOficinas()
 
-            Case TiposEventosObservables.Productos
+            Case TiposEventosObservables.ActualizarProductos
 
                 Await CargarProductos()
 

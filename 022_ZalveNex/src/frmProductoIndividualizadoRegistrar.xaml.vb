@@ -197,9 +197,9 @@ Public Class frmProductoIndividualizadoRegistrar
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.FechaCierreMensualModificada
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.SucursalIngresoCambiada
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
         End Select
     End Sub

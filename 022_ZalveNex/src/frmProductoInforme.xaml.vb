@@ -5,7 +5,7 @@ Imports ZalvaBex
 Imports AlbeNor
 
 ''' <summary>
-''' Product inquiry screen. It registers as an observer on first load, so any ProductosEditado
+''' Product inquiry screen. It registers as an observer on first load, so any ActualizarProductos
 ''' notification, including those it raises itself, reloads the grid.
 ''' </summary>
 Public Class frmProductoInforme
@@ -198,7 +198,7 @@ Public Class frmProductoInforme
         Dim resultado = PeldenixVentana.Mostrar(new frmPopUpProductoActualizaDatos(), "Actualizar Datos Producto", Me , 550,900)
 
         If resultado IsNot Nothing Then
-            Observable.Notify(TiposEventosObservables.ProductosEditado)
+            Observable.Notify(TiposEventosObservables.ActualizarProductos)
         End If
     End Sub
 
@@ -276,10 +276,10 @@ Public Class frmProductoInforme
                     If Not IsNothing(respuesta) Then
                         If respuesta.Item1.Resultado = ApiEstado.OK Then
                             PeldenixMensaje.Mostrar("Productos importados correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
-                            ' Notifying ProductosEditado also reaches this screen through
+                            ' Notifying ActualizarProductos also reaches this screen through
                             ' UpdateFromObservable, so other observers refresh before the wizard
                             ' closes.
-                            Observable.Notify(TiposEventosObservables.ProductosEditado)
+                            Observable.Notify(TiposEventosObservables.ActualizarProductos)
                             PeldenixVentana.Cerrar(Nothing, frm)
                             PeldenixCargando.SetCargando(frm, "Actualizando listado de productos")
                             ' The shared presentation list is replaced with an empty one after a
@@ -308,7 +308,7 @@ Public Class frmProductoInforme
     ''' <summary>
     ''' Tax import flow. The table is converted and sent as is; row errors come back from the
     ''' service in Item2 and are shown in the wizard grid. A successful import closes the wizard but
-    ''' raises no ProductosEditado and does not reload this grid.
+    ''' raises no ActualizarProductos and does not reload this grid.
     ''' </summary>
     Private Async Sub FrmImportarImpuestos_ConfirmaImportacion(sender As Object, e As ImportacionEventArgs)
         Dim tabla As DataTable = e.ListaDatos
@@ -361,7 +361,7 @@ Public Class frmProductoInforme
             AddHandler itemVerImpuestos.ItemClick, AddressOf MenuVerConfgImpuestos_ItemClick
             gridProductos.AccionesMenu.Add(itemVerImpuestos)
 
-            ' Attaching only after the first load means a ProductosEditado raised during that load
+            ' Attaching only after the first load means a ActualizarProductos raised during that load
             ' does not start a second, overlapping load.
             Observable.Attach(Me)
             cargoForm = True
@@ -369,12 +369,12 @@ Public Class frmProductoInforme
     End Sub
 
     ''' <summary>
-    ''' Only ProductosEditado is handled; every other event type is ignored. This is an Async Sub,
+    ''' Only ActualizarProductos is handled; every other event type is ignored. This is an Async Sub,
     ''' so the caller does not wait for the reload to finish.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ProductosEditado
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
         End Select
     End Sub

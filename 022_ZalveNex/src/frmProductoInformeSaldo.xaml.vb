@@ -265,7 +265,7 @@ Public Class frmProductoInformeSaldo
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, True))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -275,7 +275,7 @@ Public Class frmProductoInformeSaldo
 
     Private Async Function CargarBodegas() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of Bodegas)) = Await Task.Run(Function() ApiFacturacion.GetBodegas(0, 0, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListadoBodegas = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error cargando Bodegas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -285,7 +285,7 @@ Public Class frmProductoInformeSaldo
 
     Private Async Function CargarCategorias() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of Categorias)) = Await Task.Run(Function() ApiFacturacion.GetCategorias(Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbCategoria.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error consultando Categorias", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -295,7 +295,7 @@ Public Class frmProductoInformeSaldo
 
     Private Async Function CargarMarcas() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of Marcas)) = Await Task.Run(Function() ApiFacturacion.GetMarcas(Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbMarca.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error consultando Marcas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -305,7 +305,7 @@ Public Class frmProductoInformeSaldo
 
     Private Async Function CargarProductos() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of Producto)) = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaProductos = respuesta.Item2
             If ListaProductos.Count > 0 Then
                 txbProductoDesde.ListaDatos = ListaProductos
@@ -321,7 +321,7 @@ Public Class frmProductoInformeSaldo
 
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim respuesta As (ApiResponse, List(Of Cliente)) = Await Task.Run(Function() ApiGeneral.GetTercero(0L, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbProveedor.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error consultando terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -403,7 +403,7 @@ Public Class frmProductoInformeSaldo
             Dim respuesta As (ApiResponse, List(Of InformeSaldoProductos)) = Await Task.Run(Function() ApiFacturacion.GetSaldosProductos(productoDesde, productoHasta, porTalla, porLote, bodega, bodega, CByte(fechaHasta.Day), CByte(mes), oficina, 0, categoria, opcionSaldo, Nothing, marca, estado, proveedor, Nothing, Nothing, False))
             PeldenixCargando.RemoveCargando(Me)
 
-            If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+            If respuesta.Item1.Resultado = ApiEstado.OK Then
                 ' ListaSaldos is replaced only when rows come back.
                 If respuesta.Item2.Count > 0 Then
                     ListaSaldos = respuesta.Item2
@@ -515,20 +515,20 @@ Public Class frmProductoInformeSaldo
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioTerceros
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case TiposEventosObservables.CambioOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
             ' ListadoBodegas is replaced, so the bodega list of the current office is rebuilt from
             ' it.
-            Case TiposEventosObservables.CargarBodegas
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
                 If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
                     FiltrarBodegas(txbOficina.ValordelControl)
                 End If
-            Case TiposEventosObservables.CargarCategorias
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.CargarEmpresa
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
         End Select
     End Sub

@@ -733,16 +733,16 @@ Public Class frmProductoMovimiento
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Productos_Update
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case TiposEventosObservables.Bodegas_Update
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
                 If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
                     FiltrarBodegas(txbOficina.ValordelControl)
                 End If
-            Case TiposEventosObservables.Oficinas_Update
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.Categorias_Update
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
         End Select
     End Sub

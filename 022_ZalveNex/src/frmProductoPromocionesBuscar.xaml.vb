@@ -255,9 +255,9 @@ Public Class frmProductoPromocionesBuscar
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.PromocionesPreciosActualizado
+            Case TiposEventosObservables.ActualizarPromociones
                 Await Me.CargarListaPromociones()
-            Case TiposEventosObservables.ListaPreciosActualizado
+            Case TiposEventosObservables.ActualizarListasPrecios
                 Await CargarListaPrecios()
         End Select
     End Sub

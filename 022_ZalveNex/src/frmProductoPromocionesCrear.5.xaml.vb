@@ -16,15 +16,15 @@ Partial Public Class frmProductoPromocionesCrear
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.CargarProductos
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.CargarCategorias
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarListaCategorias()
-            Case TiposEventosObservables.CargarMarcas
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarListaMarcas()
-            Case TiposEventosObservables.CargarProductosRelacionados
+            Case TiposEventosObservables.ActualizarTiposIva
                 ' Related products trigger a VAT-type reload only on the "impuesto" menu.
                 If TipoMenu = "impuesto" Then
                     Await CargarTiposIva()

@@ -24,14 +24,14 @@ Partial Public Class frmProductoPromocionesCrear
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GrabarProductoPromocionesItem(ProductoItem))
         PeldenixCargando.RemoveCargando(Me)
-        If respuesta.Item1.Resultado = ApiEstado.Correcto Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Producto guardado Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Asterisk)
             ' Uses the CodPromocion captured before the save, so clearing the inputs afterwards
             ' does not affect the reload.
             Await CargarProductosPorPromocion(ProductoItem.CodPromocion)
             LimpiarProductoPromo()
         End If
-        ' Returns True whether or not the save succeeded. On a non-Correcto response no message is
+        ' Returns True whether or not the save succeeded. On a non-OK response no message is
         ' shown and the inputs keep their values.
         Return True
     End Function
@@ -124,11 +124,11 @@ Partial Public Class frmProductoPromocionesCrear
                     ' Runs on the UI thread directly, not through Task.Run as the saves do.
                     respuesta = ApiFacturacion.EliminarTipoIvaCondicionado(TipoIvaActual.Secuencial)
                     PeldenixCargando.RemoveCargando(Me)
-                    If respuesta.Item1.Resultado = ApiEstado.Correcto Then
+                    If respuesta.Item1.Resultado = ApiEstado.OK Then
                         Await CargarTipoIvaCondicionado()
                         LimpiarTipoIva()
-                        ' Observers of TipoIva are informed only after a successful delete.
-                        Observable.Notify(TiposEventosObservables.TipoIva)
+                        ' Observers of ActualizarTiposIva are informed only after a successful delete.
+                        Observable.Notify(TiposEventosObservables.ActualizarTiposIva)
                     Else
                         PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Stop)
                     End If
@@ -142,7 +142,7 @@ Partial Public Class frmProductoPromocionesCrear
                     PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                     respuesta = ApiFacturacion.EliminarPromocion(PromocionActual.Secuencial)
                     PeldenixCargando.RemoveCargando(Me)
-                    If respuesta.Item1.Resultado = ApiEstado.Correcto Then
+                    If respuesta.Item1.Resultado = ApiEstado.OK Then
                         Await CargarListaPromociones()
                         LimpiarPromocion()
                     Else

@@ -30,7 +30,7 @@ Partial Public Class frmProductoPromocionesCrear
                     PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                     Dim resp = ApiFacturacion.EliminarTipoIvaCondicionadoConfiguracion(TipoIvaConfiguracionActual.Codigo, TipoIvaConfiguracionActual.TipoProd, TipoIvaConfiguracionActual.TipoIvaCond)
                     PeldenixCargando.RemoveCargando(Me)
-                    If resp.Item1.Resultado = ApiEstado.Todo_Correcto Then
+                    If resp.Item1.Resultado = ApiEstado.OK Then
                         Await CargarTipoIvaConfiguraciones()
                         ' The filter reads TipoIvaCond from the current configuration, so it runs
                         ' before LimpiarConfiguracionTipoIva.
@@ -50,7 +50,7 @@ Partial Public Class frmProductoPromocionesCrear
                     PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                     Dim resp = ApiFacturacion.EliminarProductoPromocion(CInt(ProductoPorPromoActual.CodPromocion), ProductoPorPromoActual.TipoPromo, ProductoPorPromoActual.Codigo)
                     PeldenixCargando.RemoveCargando(Me)
-                    If resp.Item1.Resultado = ApiEstado.Todo_Correcto Then
+                    If resp.Item1.Resultado = ApiEstado.OK Then
                         ' The promotion code is read from the current row before
                         ' LimpiarProductoPromo runs.
                         Await CargarProductosPorPromocion(CInt(ProductoPorPromoActual.CodPromocion))
@@ -125,7 +125,7 @@ Partial Public Class frmProductoPromocionesCrear
         If IsNothing(resp) Then
             Return
         End If
-        If resp.Item1.Resultado = ApiEstado.Todo_Correcto Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             PeldenixVentana.Cerrar(Nothing, FromImportar)
 
             PeldenixCargando.SetCargando(Me, "Guardando...")
@@ -133,9 +133,9 @@ Partial Public Class frmProductoPromocionesCrear
                 For i As Integer = 0 To resp.Item2.Count - 1
                     Dim item = resp.Item2(i)
                     Dim resultado = Await Task.Run(Function() ApiFacturacion.GuardarPrecioPromoConfig(item))
-                    ' Only Error_Comunicacion is recorded. Each one overwrites the last, so only
+                    ' Only ERROR is recorded. Each one overwrites the last, so only
                     ' the final message is shown.
-                    If resultado.Item1.Resultado = ApiEstado.Error_Comunicacion Then
+                    If resultado.Item1.Resultado = ApiEstado.ERROR Then
                         mensajeError = resultado.Item1.DetalleTexto
                     End If
 

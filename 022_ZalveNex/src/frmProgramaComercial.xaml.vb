@@ -160,7 +160,7 @@ Public Class frmProgramaComercial
             Dim programa = GetPrograma()
             Dim ResultadoProm = Await Task.Run(Function() ApiFacturacion.GuardarProgramaComercial(programa))
             PeldenixCargando.RemoveCargando(Me)
-            If ResultadoProm.Item1.Resultado = ApiEstado.Todo_Correcto Then
+            If ResultadoProm.Item1.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Programa guardado Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                 ' The list is reloaded before clearing, so the number proposed by
                 ' LimpiarPrograma accounts for the program just saved.
@@ -202,7 +202,7 @@ Public Class frmProgramaComercial
         If Not IsNothing(Prod) Then
             If PeldenixMensaje.Mostrar($"¿Esta seguro que desea eliminar el Programa {Prod.Secuencial} {Prod.DescPrograma} ?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                 Dim RespDetal = Await Task.Run(Function() ApiFacturacion.EliminarPrograma(Prod.Secuencial))
-                If RespDetal.Item1.Resultado = ApiEstado.Todo_Correcto Then
+                If RespDetal.Item1.Resultado = ApiEstado.OK Then
                     PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                     PeldenixCargando.SetCargando(Me, "Cargando Lista de Programas...")
                     ' Reloaded before LimpiarPrograma for the same reason as after saving: the
@@ -258,7 +258,7 @@ Public Class frmProgramaComercial
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CambioHost
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
             Case Else
         End Select
@@ -270,7 +270,7 @@ Public Class frmProgramaComercial
     ''' </summary>
     Public Async Function CargarOficinas() As Task(Of Boolean)
         Dim RespOfi = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
-        If RespOfi.Item1.Resultado = ApiEstado.Todo_Correcto Then
+        If RespOfi.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = RespOfi.Item2
         Else
             PeldenixMensaje.Mostrar(RespOfi.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -285,7 +285,7 @@ Public Class frmProgramaComercial
     ''' </summary>
     Public Async Function CargarListaProgramas() As Task(Of Boolean)
         Dim ResultadoProm = Await Task.Run(Function() ApiFacturacion.GetProgramasComercial(0))
-        If ResultadoProm.Item1.Resultado = ApiEstado.Todo_Correcto Then
+        If ResultadoProm.Item1.Resultado = ApiEstado.OK Then
             ListProgramas = ResultadoProm.Item2
             gridProgramasComerciales.Datos = Nothing
             gridProgramasComerciales.Datos = ListProgramas

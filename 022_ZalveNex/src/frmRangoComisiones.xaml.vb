@@ -222,7 +222,7 @@ Public Class frmRangoComisiones
             End If
             ' AgregarTipoComisionVenta and AgregarTipoComision are Async Sub, so this notification
             ' goes out when they reach their first Await, before the save has finished.
-            Observable.Notify(VelraRo.TiposEventosObservables.TipoRangoComisiones)
+            Observable.Notify(VelraRo.TiposEventosObservables.ActualizarRangoComision)
         Else
             txbNombreConfiguracion.TieneErrorControl = True
         End If
@@ -299,7 +299,7 @@ Public Class frmRangoComisiones
         End If
         ' Also sent when the user answers No in the confirmation. It goes out before an accepted
         ' delete finishes, because the Eliminar routines are Async Sub.
-        Observable.Notify(VelraRo.TiposEventosObservables.TipoRangoComisiones)
+        Observable.Notify(VelraRo.TiposEventosObservables.ActualizarRangoComision)
     End Sub
 
     Private Sub ButtonEliminarDefinicion_Click(sender As Object, e As RoutedEventArgs)
@@ -368,7 +368,7 @@ Public Class frmRangoComisiones
     Private Async Function CargarProductos() As Task(Of Boolean)
         Dim resultasync = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
 
-        If resultasync.Item1.Resultado = ApiEstado.Correcto Then
+        If resultasync.Item1.Resultado = ApiEstado.OK Then
             If resultasync.Item2.Count > 0 Then
                 ListaProductos = resultasync.Item2.Where(Function(p) p.TipoProducto = "P").ToList
                 ListaServicios = resultasync.Item2.Where(Function(p) p.TipoProducto = "S").ToList
@@ -387,7 +387,7 @@ Public Class frmRangoComisiones
     Private Async Function CargarCategorias() As Task(Of Boolean)
         Dim resultasync = Await Task.Run(Function() ApiFacturacion.GetCategorias(Nothing, Nothing))
 
-        If resultasync.Item1.Resultado = ApiEstado.Correcto Then
+        If resultasync.Item1.Resultado = ApiEstado.OK Then
             txbCategoria.ListaDatos = resultasync.Item2
         Else
             PeldenixMensaje.Mostrar(resultasync.Item1.DetalleTexto, "Error Consultando Categorias", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -399,7 +399,7 @@ Public Class frmRangoComisiones
     Private Async Function CargarMarcas() As Task(Of Boolean)
         Dim resultasync = Await Task.Run(Function() ApiFacturacion.GetMarcas(Nothing, Nothing))
 
-        If resultasync.Item1.Resultado = ApiEstado.Correcto Then
+        If resultasync.Item1.Resultado = ApiEstado.OK Then
             txbMarca.ListaDatos = resultasync.Item2
         Else
             PeldenixMensaje.Mostrar(resultasync.Item1.DetalleTexto, "Error Consultando Marcas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -415,14 +415,14 @@ Public Class frmRangoComisiones
     Private Async Function CargarRangosComision() As Task(Of Boolean)
         If menuActual.Parametro = "venta" Then
             Dim result = Await Task.Run(Function() ApiFacturacion.GetRangoComisionVenta(0))
-            If result.Item1.Resultado = ApiEstado.Correcto Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 gridTipos.Datos = result.Item2
             Else
                 PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error consultando Rangos de Comisiones", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Else
             Dim result = Await Task.Run(Function() ApiFacturacion.GetRangoComision(0))
-            If result.Item1.Resultado = ApiEstado.Correcto Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 gridTipos.Datos = result.Item2
             Else
                 PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error consultando Rangos de Comisiones", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -439,14 +439,14 @@ Public Class frmRangoComisiones
     Private Async Function CargarRangosConfiguracion() As Task(Of Boolean)
         If menuActual.Parametro = "venta" Then
             Dim result = Await Task.Run(Function() ApiFacturacion.GetRangoConfiguracionVenta(0))
-            If result.Item1.Resultado = ApiEstado.Correcto Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 ListaRangosConfiguracionesVentas = result.Item2
             Else
                 PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error Consultando Configuraciones de Rangos", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Else
             Dim result = Await Task.Run(Function() ApiFacturacion.GetRangoConfiguracion(0, 0))
-            If result.Item1.Resultado = ApiEstado.Correcto Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 ListaRangosConfiguraciones = result.Item2
             Else
                 PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error Consultando Configuraciones de Rangos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -462,7 +462,7 @@ Public Class frmRangoComisiones
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim resp = Await Task.Run(Function() ApiFacturacion.GuardarRangoComisionVenta(RangoComisionVentasActual))
         PeldenixCargando.RemoveCargando(Me)
-        If resp.Item1.Resultado = ApiEstado.Correcto Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             ' The form is cleared before the reload, so the next save starts from a fresh object
             ' and not from the one just saved.
             LimpiarTipo()
@@ -478,7 +478,7 @@ Public Class frmRangoComisiones
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim resp = Await Task.Run(Function() ApiFacturacion.GuardarRangoComision(RangoComisionActual))
         PeldenixCargando.RemoveCargando(Me)
-        If resp.Item1.Resultado = ApiEstado.Correcto Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             LimpiarTipo()
             Await CargarRangosComision()
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
@@ -528,7 +528,7 @@ Public Class frmRangoComisiones
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim resp = Await Task.Run(Function() ApiFacturacion.GuardarRangoConfiguracionVenta(ConfiguracionComisionVentasActual))
         PeldenixCargando.RemoveCargando(Me)
-        If resp.Item1.Resultado = ApiEstado.Correcto Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             LimpiarDefinicion()
             ' Reload, then filter again, so the grid shows the saved row under the range that is
             ' still selected.
@@ -589,7 +589,7 @@ Public Class frmRangoComisiones
             PeldenixCargando.SetCargando(Me, "Guardando...")
             Dim resp = Await Task.Run(Function() ApiFacturacion.GuardarRangoConfiguracion(ConfiguracionComisionActual))
             PeldenixCargando.RemoveCargando(Me)
-            If resp.Item1.Resultado = ApiEstado.Correcto Then
+            If resp.Item1.Resultado = ApiEstado.OK Then
                 LimpiarDefinicion()
                 Await CargarRangosConfiguracion()
                 FiltrarConfiguraciones()
@@ -609,7 +609,7 @@ Public Class frmRangoComisiones
                 PeldenixCargando.SetCargando(Me, "Eliminando...")
                 Dim resp = Await Task.Run(Function() ApiFacturacion.EliminarRangoComisionVenta(CInt(RangoComisionVentasActual.CodigoConfiguracion)))
                 PeldenixCargando.RemoveCargando(Me)
-                If resp.Item1.Resultado = ApiEstado.Correcto Then
+                If resp.Item1.Resultado = ApiEstado.OK Then
                     LimpiarTipo()
                     Await CargarRangosComision()
                     btnEliminarTipo.IsEnabled = False
@@ -631,7 +631,7 @@ Public Class frmRangoComisiones
                 PeldenixCargando.SetCargando(Me, "Eliminando...")
                 Dim resp = Await Task.Run(Function() ApiFacturacion.EliminarRangoComision(CInt(RangoComisionActual.CodigoConfiguracion)))
                 PeldenixCargando.RemoveCargando(Me)
-                If resp.Item1.Resultado = ApiEstado.Correcto Then
+                If resp.Item1.Resultado = ApiEstado.OK Then
                     LimpiarTipo()
                     Await CargarRangosComision()
                     btnEliminarTipo.IsEnabled = False
@@ -653,7 +653,7 @@ Public Class frmRangoComisiones
                 PeldenixCargando.SetCargando(Me, "Eliminando...")
                 Dim resp = Await Task.Run(Function() ApiFacturacion.EliminarRangoConfiguracionVenta(ConfiguracionComisionVentasActual))
                 PeldenixCargando.RemoveCargando(Me)
-                If resp.Item1.Resultado = ApiEstado.Correcto Then
+                If resp.Item1.Resultado = ApiEstado.OK Then
                     LimpiarDefinicion()
                     Await CargarRangosConfiguracion()
                     FiltrarConfiguraciones()
@@ -676,7 +676,7 @@ Public Class frmRangoComisiones
                 PeldenixCargando.SetCargando(Me, "Eliminando...")
                 Dim resp = Await Task.Run(Function() ApiFacturacion.EliminarRangoConfiguracion(ConfiguracionComisionActual))
                 PeldenixCargando.RemoveCargando(Me)
-                If resp.Item1.Resultado = ApiEstado.Correcto Then
+                If resp.Item1.Resultado = ApiEstado.OK Then
                     LimpiarDefinicion()
                     Await CargarRangosConfiguracion()
                     FiltrarConfiguraciones()
@@ -705,7 +705,7 @@ Public Class frmRangoComisiones
         ' generation.
         Dim rangoventas = Await Task.Run(Function() ApiFacturacion.GetInformeRangosComisionesVentas())
 
-        If rangoventas.Item1.Resultado = ApiEstado.Correcto Then
+        If rangoventas.Item1.Resultado = ApiEstado.OK Then
             PeldenixCargando.SetCargando(Me, "Generando Informe...")
             ' Both modes use the same report builder. Sales data goes in the second argument and
             ' portfolio data in the third, with Nothing in the other one.
@@ -720,7 +720,7 @@ Public Class frmRangoComisiones
     Private Async Sub ImprimirComisiones()
         Dim rangos = Await Task.Run(Function() ApiFacturacion.GetInformeRangosComisiones())
 
-        If rangos.Item1.Resultado = ApiEstado.Correcto Then
+        If rangos.Item1.Resultado = ApiEstado.OK Then
             PeldenixCargando.SetCargando(Me, "Generando Informe...")
             Dim rpt = Await Task.Run(Function() ReportControllerFacturacion.GetRptInformeRangosComisiones(Parametros.GetReportSesion, Nothing, rangos.Item2))
             PeldenixCargando.RemoveCargando(Me)

@@ -92,7 +92,7 @@ Public Class frmRecalcularCostos
     ''' </summary>
     Private Async Function CargarProductosyExistencias(Optional bodega As Integer = 0) As Task(Of Boolean)
         Dim Resultado = Await Task.Run(Function() ApiFacturacion.BusquedaProductos(Parametros.OficinaIngreso.Codigo, Parametros.FechaTrabajo, bodega))
-        If Resultado.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaProductosExistencias = Resultado.Item2
         Else
             PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto(), "Error cargando Productos y Existencias", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -101,7 +101,7 @@ Public Class frmRecalcularCostos
     End Function
     Private Async Function CargarProductos() As Task(Of Boolean)
         Dim Resultado = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If Resultado.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ' An empty result leaves the search control's previous list in place.
             If Resultado.Item2.Count > 0 Then
                 txbProducto.ListaDatos = Resultado.Item2
@@ -120,7 +120,7 @@ Public Class frmRecalcularCostos
         PeldenixCargando.SetCargando(Me, "Recalculando Costos...")
         Dim Resultado = Await Task.Run(Function() ApiFacturacion.RecalcularCostoMes(CInt(mes), Parametros.OficinaIngreso.Codigo, True, producto))
         PeldenixCargando.RemoveCargando(Me)
-        If Resultado.Item1.Resultado = VelraRo.ApiEstado.Correcto Then
+        If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaCostos = Resultado.Item2
             gridCostos.Datos = Nothing
             gridCostos.Datos = ListaCostos

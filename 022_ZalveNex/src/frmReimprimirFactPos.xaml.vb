@@ -168,9 +168,9 @@ Partial Public Class frmReimprimirFactPos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Cajeros
+            Case TiposEventosObservables.ActualizarCajeros
                 Await CargarListaCajeros()
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
         End Select
     End Sub

@@ -363,9 +363,9 @@ Partial Public Class frmRemisionConsultar
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case VelraRo.TiposEventosObservables.ProductosCambio
+            Case VelraRo.TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case VelraRo.TiposEventosObservables.ClientesCambio
+            Case VelraRo.TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
 
         End Select

@@ -530,13 +530,13 @@ Public Class frmRemisionCrear
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ClientesGuardado
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarClientes()
-            Case TiposEventosObservables.ListaProductoActualizado
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.VendedoresActualizado
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarVendedores()
-            Case TiposEventosObservables.BodegasActualizado
+            Case TiposEventosObservables.ActualizarBodegas
                 Await CargarBodegas()
         End Select
     End Sub
@@ -763,7 +763,7 @@ Public Class frmRemisionCrear
                     ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
                     Await MostrarDatosComp(True)
 
-                    Observable.Notify(TiposEventosObservables.RemisionActualizado)
+                    Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
                     txbTercero.Enfocar()
                     PeldenixMensaje.Mostrar("Remision Guardada Correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                 Else

@@ -138,10 +138,10 @@ Public Class frmServicioIndividualizadoBuscar
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case (tipoEvento)
 
-            Case TiposEventosObservables.ActualizacionTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
 
-            Case TiposEventosObservables.ActualizacionProductos
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListadoProductos()
 
         End Select

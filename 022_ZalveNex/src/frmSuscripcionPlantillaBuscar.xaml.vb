@@ -72,7 +72,7 @@ Public Class frmSuscripcionPlantillaBuscar
         ' status, and Item2 carries the template list.
         Dim _retorno = Await Task.Run(Function() ApiFacturacion.GetListaPlantilla)
 
-        If _retorno.Item1.Resultado = ApiEstado.Exito Then
+        If _retorno.Item1.Resultado = ApiEstado.OK Then
 
             gridPlantillas.Datos = _retorno.Item2
 
@@ -150,7 +150,7 @@ Public Class frmSuscripcionPlantillaBuscar
 
             Dim _retorno = Await Task.Run(Function() ApiFacturacion.EliminarPlantilla(_planillaSeleccionada))
 
-            If _retorno.Item1.Resultado = ApiEstado.Exito Then
+            If _retorno.Item1.Resultado = ApiEstado.OK Then
 
                 PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
 

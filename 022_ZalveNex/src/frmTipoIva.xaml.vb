@@ -376,7 +376,7 @@ Public Class frmTipoIva
                     ' steps.
                     Await CargarTiposIva()
                     Limpiar()
-                    Observable.Notify(TiposEventosObservables.CRUDTipoIva)
+                    Observable.Notify(TiposEventosObservables.ActualizarTiposIva)
                 Else
                     PeldenixMensaje.Mostrar(tuple.Item1.DetalleTexto, "Error")
                 End If
@@ -412,7 +412,7 @@ Public Class frmTipoIva
             ApiFacturacion.ListaPerfilImpuestoConfiguracion = New List(Of PerfilImpuestoConfiguracion)
             Await CargarTiposIva()
             Limpiar()
-            Observable.Notify(TiposEventosObservables.CRUDTipoIva)
+            Observable.Notify(TiposEventosObservables.ActualizarTiposIva)
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
         End If
@@ -420,7 +420,7 @@ Public Class frmTipoIva
     End Sub
 
     ''' <summary>
-    ''' Order matters here. Both lists load before Observable.Attach, so a CRUDPlanCuentas event
+    ''' Order matters here. Both lists load before Observable.Attach, so a ActualizarCuentas event
     ''' cannot overlap the first account load.
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
@@ -449,12 +449,12 @@ Public Class frmTipoIva
     End Sub
 
     ''' <summary>
-    ''' Only chart-of-accounts changes reload data here. CRUDTipoIva, which this form raises itself,
+    ''' Only chart-of-accounts changes reload data here. ActualizarTiposIva, which this form raises itself,
     ''' is ignored.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CRUDPlanCuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentasVentas()
         End Select
     End Sub

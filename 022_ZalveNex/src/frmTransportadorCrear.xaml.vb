@@ -66,11 +66,11 @@ Public Class frmTransportadorCrear
                 Dim response = ApiFacturacion.EliminarTransportador(Me.TransportadorActual.CodTrans)
                 PeldenixCargando.RemoveCargando(Me)
 
-                If response.Item1.Resultado = ApiEstado.Exitoso Then
+                If response.Item1.Resultado = ApiEstado.OK Then
                     Me.Limpiar()
                     Me.btnEliminar.IsEnabled = False
                     Await CargarTransportadoras()
-                    Observable.Notify(TiposEventosObservables.TransportadorCreado)
+                    Observable.Notify(TiposEventosObservables.ActualizarTransportadoras)
                 Else
                     PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error")
                     Me.Limpiar()
@@ -89,7 +89,7 @@ Public Class frmTransportadorCrear
         Await CargarTerceros()
 
         PeldenixCargando.RemoveCargando(Me)
-        ' Attached after the first partner load, so a TerceroCreado event reloads the partner
+        ' Attached after the first partner load, so a ActualizarTerceros event reloads the partner
         ' list.
         Observable.Attach(Me)
 
@@ -98,10 +98,10 @@ Public Class frmTransportadorCrear
 
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        ' Only TerceroCreado is handled; the TransportadorCreado event this form raises itself is
+        ' Only ActualizarTerceros is handled; the ActualizarTransportadoras event this form raises itself is
         ' ignored here.
         Select Case tipoEvento
-            Case TiposEventosObservables.TerceroCreado
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
         End Select
     End Sub
@@ -110,7 +110,7 @@ Public Class frmTransportadorCrear
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
 
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             Me.txbTercero.ListaDatos = response.Item2
         Else
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -128,7 +128,7 @@ Public Class frmTransportadorCrear
 
         Dim response = Await Task.Run(Function() ApiFacturacion.GetTransportador(0))
 
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             If response.Item2.Count > 0 Then
                 Me.ListaTransportadoras = response.Item2
                 Me.gridTransportadoras.Datos = Me.ListaTransportadoras
@@ -153,12 +153,12 @@ Public Class frmTransportadorCrear
             Dim response = Await Task.Run(Function() ApiFacturacion.GuardarTransportador(objTransp))
             PeldenixCargando.RemoveCargando(Me)
 
-            If response.Item1.Resultado = ApiEstado.Exitoso Then
+            If response.Item1.Resultado = ApiEstado.OK Then
                 Limpiar()
                 Await CargarTransportadoras()
                 ' Back to the add icon, since Limpiar removed the selected carrier.
                 iconAgregar.Kind = MaterialDesignThemes.Wpf.PackIconKind.PlusBox
-                Observable.Notify(TiposEventosObservables.TransportadorCreado)
+                Observable.Notify(TiposEventosObservables.ActualizarTransportadoras)
                 txbTercero.Enfocar()
             Else
                 PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error al guardar Transportadora", MessageBoxButton.OK, MessageBoxImage.Error)

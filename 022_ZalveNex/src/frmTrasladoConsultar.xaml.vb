@@ -182,7 +182,7 @@ Public Class frmTrasladoConsultar
 
     Private Async Function CargarTrasladosTipo() As Task(Of Boolean)
         Dim Resp = Await Task.Run(Function() ApiContabilidad.GetTrasladoTipo(0, "V"))
-        If Resp.Item1.Resultado = ApiEstado.Correcto Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             ' Only transfer types with Clase 2 are offered. If the call fails, the previous list
             ' and search-box data stay.
             ListaTiposTraslados = Resp.Item2.Where(Function(a) a.Clase = 2).ToList
@@ -215,7 +215,7 @@ Public Class frmTrasladoConsultar
         PeldenixCargando.SetCargando(Me, "Consultando Traslados")
         Dim Res = Await Task.Run(Function() ApiContabilidad.GetTrasladosBusqueda(Tipo, Origen, Destino, FechaIni, FechaFin, Estado, True))
         PeldenixCargando.RemoveCargando(Me)
-        If Res.Item1.Resultado = ApiEstado.Correcto Then
+        If Res.Item1.Resultado = ApiEstado.OK Then
             Me.ListaTraslados = Res.Item2
             ' An empty result clears the grid and disables printing. A failed call keeps the
             ' previous rows and shows the error instead.
@@ -286,7 +286,7 @@ Public Class frmTrasladoConsultar
                                 PeldenixCargando.SetCargando(Me, "Recibiendo Traslado")
                                 Dim resGuardar = Await Task.Run(Function() ApiContabilidad.RecibeTraslado(Tras))
                                 PeldenixCargando.RemoveCargando(Me)
-                                If resGuardar.Item1.Resultado = ApiEstado.Correcto Then
+                                If resGuardar.Item1.Resultado = ApiEstado.OK Then
                                     ' The query re-runs with the current filters so the grid and
                                     ' button states show the new status.
                                     Await Consultar()
@@ -301,7 +301,7 @@ Public Class frmTrasladoConsultar
                                 PeldenixCargando.SetCargando(Me, "Recibiendo Traslado")
                                 Dim resGuardar = Await Task.Run(Function() ApiContabilidad.GuardarTraslado(Tras))
                                 PeldenixCargando.RemoveCargando(Me)
-                                If resGuardar.Item1.Resultado = ApiEstado.Correcto Then
+                                If resGuardar.Item1.Resultado = ApiEstado.OK Then
                                     Await Consultar()
                                 Else
                                     PeldenixMensaje.Mostrar(resGuardar.Item1.DetalleTexto, "Error")
@@ -358,7 +358,7 @@ Public Class frmTrasladoConsultar
             ' This uses the origin document from the grid row, with no server reload. A failed
             ' reply or an empty movement list ends silently.
             Dim Res = Await Task.Run(Function() ApiFacturacion.GetMovimientosTrasladoInventario(ItemSelect.DocOrigen))
-            If Res.Item1.Resultado = ApiEstado.Correcto Then
+            If Res.Item1.Resultado = ApiEstado.OK Then
                 If Res.Item2.Count > 0 Then
                     PeldenixCargando.SetCargando(Me, "Preparando Impresion...")
                     Dim Rep = Await Task.Run(Function() ReportControllerFacturacion.GetRptTrasladoInventario(Res.Item2, Parametros.GetReportSesion))
@@ -375,7 +375,7 @@ Public Class frmTrasladoConsultar
             Exit Sub
         End If
         Dim Resp = Await Task.Run(Function() ApiContabilidad.GetTrasladoPorCodigo(ItemSelect.CodTraslado, 0, 0))
-        If Resp.Item1.Resultado = ApiEstado.Correcto Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             Dim Actual As Traslados = Resp.Item2
             If Not IsNothing(Actual) Then
                 If Actual.CodigoTraslado > 0 Then
@@ -404,7 +404,7 @@ Public Class frmTrasladoConsultar
                         ' bare status, not a tuple.
                         Dim ResGuardar = Await Task.Run(Function() ApiFacturacion.AnularTrasladoInventario(Actual))
                         PeldenixCargando.RemoveCargando(Me)
-                        If ResGuardar.Resultado = ApiEstado.Correcto Then
+                        If ResGuardar.Resultado = ApiEstado.OK Then
                             PeldenixMensaje.Mostrar("Traslado Anulado Correctamente", "Datos Guardados")
                             Await Consultar()
                         Else
@@ -451,9 +451,9 @@ Public Class frmTrasladoConsultar
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Dim TipoEventoA = tipoEvento
         Select Case TipoEventoA
-            Case TiposEventosObservables.FrmTrasladosEspera
+            Case TiposEventosObservables.ActualizarTrasladoTipo
                 Await CargarTrasladosTipo()
-            Case TiposEventosObservables.CargarOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub

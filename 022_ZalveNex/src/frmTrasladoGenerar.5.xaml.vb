@@ -77,15 +77,15 @@ Partial Public Class frmTrasladoGenerar
 #Region "Metodos Observador"
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Producto
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.Cuentas
+            Case TiposEventosObservables.ActualizarCuentas
                 Await Me.CargarCuentas()
-            Case TiposEventosObservables.Oficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await Me.CargarOficinas()
-            Case TiposEventosObservables.Bodegas
+            Case TiposEventosObservables.ActualizarBodegas
                 Await Me.CargarBodegas()
-            Case TiposEventosObservables.TipoTraslado
+            Case TiposEventosObservables.ActualizarComprobantes
                 Await Me.CargarComprobantes()
         End Select
     End Sub
@@ -119,7 +119,7 @@ Partial Public Class frmTrasladoGenerar
     Private Async Function CargarTrasladosTipo() As Task(Of Boolean)
         'octubre 6 2021
         Dim apiRestp = Await Task.Run(Function() ApiContabilidad.GetTrasladoTipo(0, "V"))
-        If apiRestp.Item1.Resultado = ApiEstado.SIN_ERROR Then
+        If apiRestp.Item1.Resultado = ApiEstado.OK Then
             Me.ListaTiposTraslados = apiRestp.Item2
             ' An empty result still replaces the stored list, but the control keeps whatever data
             ' it showed before.

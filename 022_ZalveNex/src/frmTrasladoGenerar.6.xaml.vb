@@ -13,7 +13,7 @@ Partial Public Class frmTrasladoGenerar
         ' Task.Run keeps the service call off the UI thread, and the code after Await resumes on
         ' it to set the controls.
         Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ' An empty result keeps the previous list in the control.
             If respuesta.Item2.Count > 0 Then
                 txbCuenta.ListaDatos = respuesta.Item2
@@ -27,7 +27,7 @@ Partial Public Class frmTrasladoGenerar
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If respuesta.Item2.Count > 0 Then
                 ' Both office pickers get the same list instance.
                 txbOficinaOrigen.ListaDatos = respuesta.Item2
@@ -41,7 +41,7 @@ Partial Public Class frmTrasladoGenerar
 
     Private Async Function CargarBodegas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetBodegas(0, 0, True, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ' Unlike the other lists, the warehouses are assigned even when empty. They are kept
             ' in the field as well as the panel.
             ListaBodegas = respuesta.Item2
@@ -54,7 +54,7 @@ Partial Public Class frmTrasladoGenerar
 
     Private Async Function CargarComprobantes() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, 0, True, 8, False, False))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaComprobantes = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -64,7 +64,7 @@ Partial Public Class frmTrasladoGenerar
 
     Private Async Function CargarListaProductos() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If respuesta.Item2.Count > 0 Then
                 pnlMovimiento.ListaProductos = respuesta.Item2
             End If

@@ -56,7 +56,7 @@ Public Class frmUltimaCompraProducto
         Select Case tipoEvento
             ' Reloads ProductoActual only; the purchase list and the displayed values are not
             ' refreshed here.
-            Case TiposEventosObservables.ProductoActualizado
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProducto()
         End Select
     End Sub
@@ -87,7 +87,7 @@ Public Class frmUltimaCompraProducto
         ' Empties the shared product list before querying the purchases of the current product.
         ApiFacturacion.ListaProductos = New List(Of Producto)
         Dim respuestaValores = Await Task.Run(Function() ApiFacturacion.GetUltimosValoresComprarProducto(ProductoActual.Codigo))
-        If respuestaValores.Item1.Resultado = ApiEstado.Exito Then
+        If respuestaValores.Item1.Resultado = ApiEstado.OK Then
             listaUltimasCompras = respuestaValores.Item2
             gridValores.Datos = listaUltimasCompras
         Else
@@ -99,9 +99,9 @@ Public Class frmUltimaCompraProducto
     Private Async Function cargarActualizarProducto(Optional actualizar As Boolean = False) As Task(Of Boolean)
         If actualizar Then
             Dim respuestaProducto = Await Task.Run(Function() ApiFacturacion.GuardarProducto(ProductoActual))
-            If respuestaProducto.Item1.Resultado = ApiEstado.Exito Then
+            If respuestaProducto.Item1.Resultado = ApiEstado.OK Then
                 ApiFacturacion.ListaProductos = New List(Of Producto)
-                Observable.Notify(TiposEventosObservables.ProductoActualizado)
+                Observable.Notify(TiposEventosObservables.ActualizarProductos)
                 ' Copies the date and value returned by the save, so the text boxes show what was
                 ' stored.
                 ProductoActual.UltimaCompra = respuestaProducto.Item2.UltimaCompra

@@ -115,12 +115,12 @@ Public Class frmUnidadesMedida
         ' be touched after it.
         Dim salida = Await Task.Run(Function() ApiFacturacion.GuardarUnidadMedida(_unidadMedida))
         PeldenixCargando.RemoveCargando(Me)
-        If salida.Item1.Resultado = ApiEstado.Correcto Then
+        If salida.Item1.Resultado = ApiEstado.OK Then
             LimpiarFormulario()
             Await CargarUnidadesMedida()
             ' Other screens are notified only after the grid has been reloaded with the saved
             ' data.
-            Observable.Notify(TiposEventosObservables.UnidadMedidaPrincipal)
+            Observable.Notify(TiposEventosObservables.ActualizarUnidadesMedida)
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(salida.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -159,7 +159,7 @@ Public Class frmUnidadesMedida
     Private Async Function CargarUnidadesMedida() As Task(Of Boolean)
         '-------obtener las unidades de medida-----
         Dim salida = Await Task.Run(Function() ApiFacturacion.GetUnidadMedida(Nothing, Nothing))
-        If salida.Item1.Resultado = ApiEstado.Correcto Then
+        If salida.Item1.Resultado = ApiEstado.OK Then
             ' On failure the grid keeps its previous rows and only the error message is shown.
             gridUnidadesMedida.Datos = salida.Item2
         Else

@@ -408,9 +408,9 @@ Public Class frmVendedorCreacion
 
             Await CargarVendedores()
 
-            ' This screen's UpdateFromObservable does not handle SincLista_Vendedor, so the
+            ' This screen's UpdateFromObservable does not handle ActualizarVendedores, so the
             ' notification does not reload the list a second time here.
-            VelraRo.Observable.Notify(TiposEventosObservables.SincLista_Vendedor)
+            VelraRo.Observable.Notify(TiposEventosObservables.ActualizarVendedores)
             PeldenixMensaje.Mostrar(Exito, "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
 
         Else
@@ -486,15 +486,15 @@ Public Class frmVendedorCreacion
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.SincLista_Tercero
+            Case TiposEventosObservables.ActualizarTerceros
 
                 Await CargarTerceros()
 
-            Case TiposEventosObservables.SincLista_Oficina
+            Case TiposEventosObservables.ActualizarOficinas
 
                 Await CargarOficinas()
 
-            Case TiposEventosObservables.SincLista_ZonaVentas
+            Case TiposEventosObservables.ActualizarZonasVenta
 
                 Await CargarZonas()
 

@@ -184,7 +184,7 @@ Public Class frmVentasImpactosVendedor
         ' A successful but empty reply keeps the previous list. Errors are shown, and the function
         ' still returns True, so callers await it only for ordering.
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetCategorias(Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Bien Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If respuesta.Item2.Count > 0 Then
                 txbCategoriaDesde.ListaDatos = respuesta.Item2
                 txbCategoriaHasta.ListaDatos = respuesta.Item2
@@ -197,7 +197,7 @@ Public Class frmVentasImpactosVendedor
 
     Private Async Function CargarMarcas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetMarcas(Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Bien Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If respuesta.Item2.Count > 0 Then
                 txbMarca.ListaDatos = respuesta.Item2
             End If
@@ -243,7 +243,7 @@ Public Class frmVentasImpactosVendedor
             ' controls must not be read from inside Task.Run.
             Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetVentasImpactosVendedor(fechaInicial, fechaFinal, oficina, tipoImpacto, productoDesde, productoHasta, categoriaDesde, categoriaHasta, marca))
             PeldenixCargando.RemoveCargando(Me)
-            If respuesta.Item1.Resultado = ApiEstado.Bien Then
+            If respuesta.Item1.Resultado = ApiEstado.OK Then
                 ' An empty result clears the grid so earlier rows are not shown as current.
                 ' Grouping is applied only when there are rows.
                 If respuesta.Item2.Count > 0 Then
@@ -296,20 +296,20 @@ Public Class frmVentasImpactosVendedor
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ProductosModificados
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()
-            Case TiposEventosObservables.CategoriasModificadas
+            Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.MarcasModificadas
+            Case TiposEventosObservables.ActualizarMarcas
                 Await CargarMarcas()
-            Case TiposEventosObservables.OficinasModificadas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Bien Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ' Unlike the other lists, this one is assigned even when the reply is empty.
             txbOficina.ListaDatos = respuesta.Item2
         Else
@@ -320,7 +320,7 @@ Public Class frmVentasImpactosVendedor
 
     Private Async Function CargarProductos() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.Bien Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If respuesta.Item2.Count > 0 Then
                 txbProductoDesde.ListaDatos = respuesta.Item2
                 txbProductoHasta.ListaDatos = respuesta.Item2

@@ -559,13 +559,13 @@ Public Class frmVentasProductosFactura
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarOficinas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await Me.CargarOficinas
-            Case TiposEventosObservables.CargarProductos
+            Case TiposEventosObservables.ActualizarProductos
                 Await Me.CargarProductos
-            Case TiposEventosObservables.CargarCategorias
+            Case TiposEventosObservables.ActualizarCategorias
                 Await Me.CargarCategorias
-            Case TiposEventosObservables.CargarMarcas
+            Case TiposEventosObservables.ActualizarMarcas
                 Await Me.CargarMarcas
         End Select
 

@@ -238,7 +238,7 @@ Public Class frmZonasVentas
             'Refrescamos la lista de las zonas
             Await CargarZonas()
             ' Other observers are told the zones changed so they can refresh their own copies.
-            Observable.Notify(TiposEventosObservables.ConsultaZonas)
+            Observable.Notify(TiposEventosObservables.ActualizarZonasVenta)
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(rta.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -293,9 +293,9 @@ Public Class frmZonasVentas
         ' Only the cached lists are reloaded here. The combos' filtered ListaDatos are refreshed
         ' on the next country or department change.
         Select Case tipoEvento
-            Case TiposEventosObservables.DepartamentosCambiados
+            Case TiposEventosObservables.ActualizarDepartamentos
                 Await CargarDepartamentos()
-            Case TiposEventosObservables.MunicipiosCambiados
+            Case TiposEventosObservables.ActualizarMunicipios
                 Await CargarMunicipios()
         End Select
     End Sub

@@ -18,7 +18,7 @@ Partial Public Class frmProductoPromocionesCrear
         Dim ResultadoConfiguracion As (Resultado As VelraRo.ApiResponse, ListaTipoIva As List(Of TipoIvaCondicionadoConfiguracion)) = Await Task.Run(Function()
                                                                                                                                                                  Return ApiFacturacion.GetTipoIvaCondicionadoConfiguracion(0)
                                                                                                                                                              End Function)
-        If ResultadoConfiguracion.Resultado.Resultado = VelraRo.ApiEstado.SUCCESS Then
+        If ResultadoConfiguracion.Resultado.Resultado = VelraRo.ApiEstado.OK Then
             Me.ListaConfiguracionesTipoIva = ResultadoConfiguracion.ListaTipoIva
         Else
             PeldenixMensaje.Mostrar(ResultadoConfiguracion.Resultado.DetalleTexto(), "Error consultando Configuraciones de Tipos de Impuesto", Windows.MessageBoxButton.OK, MessageBoxImage.Error)
@@ -104,7 +104,7 @@ Partial Public Class frmProductoPromocionesCrear
         ' failure.
         PeldenixCargando.RemoveCargando(Me)
 
-        If resultado.Resultado.Resultado = VelraRo.ApiEstado.SUCCESS Then
+        If resultado.Resultado.Resultado = VelraRo.ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", Windows.MessageBoxButton.OK, MessageBoxImage.Information)
             PeldenixCargando.SetCargando(Me, "Cargando Lista de Promociones...")
             Await Me.CargarListaPromociones()
@@ -112,7 +112,7 @@ Partial Public Class frmProductoPromocionesCrear
             ' The list is reloaded before the form is cleared, then other observers are told to
             ' refilter promotions.
             Me.LimpiarPromocion()
-            VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.PromocionesFiltrar)
+            VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarPromociones)
 
         End If
 
@@ -132,7 +132,7 @@ Partial Public Class frmProductoPromocionesCrear
         resultado = Await Task.Run(bloqueAccion)
         PeldenixCargando.RemoveCargando(Me)
 
-        If resultado.Resultado.Resultado = VelraRo.ApiEstado.SUCCESS Then
+        If resultado.Resultado.Resultado = VelraRo.ApiEstado.OK Then
             PeldenixCargando.SetCargando(Me, "Cargando...")
             Await Me.CargarTipoIvaCondicionado()
             PeldenixCargando.RemoveCargando(Me)

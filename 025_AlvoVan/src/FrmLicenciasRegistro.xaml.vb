@@ -246,7 +246,7 @@ Public Class frmLicenciasRegistro
 
     Public Async Function CargarLicencias() As Task(Of Boolean)
         Dim resultado As (response As ApiResponse, licencias As List(Of NominaLicencia)) = Await Task.Run(Function() ApiNomina.GetLicencia(EmpleadoActual.LiquidacionActual.Id))
-        If resultado.response.Resultado = ApiEstado.Exitoso Then
+        If resultado.response.Resultado = ApiEstado.OK Then
             ' On failure, the previous list is kept and the summary is redrawn from it.
             ListaLicencias = resultado.licencias
             ' The grid is cleared first, so an empty result leaves no stale rows.
@@ -278,13 +278,13 @@ Public Class frmLicenciasRegistro
         SamitCargando.SetCargando(Me, "Guardando...")
         resultado = Await Task.Run(Function() ApiNomina.GuardarLicencia(LicenciaActual))
         SamitCargando.RemoveCargando(Me)
-        If resultado.Resultado = ApiEstado.Exitoso Then
+        If resultado.Resultado = ApiEstado.OK Then
             SamitNotificacion.Mostrar("Licencia guardada correctamente", "Notificacion de SAMIT")
             ' The payroll is recalculated only after the save succeeds, and listeners are notified
             ' after that recalculation finishes. The list is then reloaded so the summary includes
             ' the new leave.
             Await CalcularNomina(EmpleadoActual.LiquidacionActual)
-            Observable.Notify(TiposEventosObservables.Licencia_Registro)
+            Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
             Await CargarLicencias()
             LimpiarFormulario()
         Else
@@ -298,7 +298,7 @@ Public Class frmLicenciasRegistro
         SamitCargando.SetCargando(Me, "Calculando Liquidacion Empleado...")
         resultado = Await Task.Run(Function() ApiNomina.CalcularNomina(liquidacionActual))
         SamitCargando.RemoveCargando(Me)
-        If resultado.Resultado = ApiEstado.Exitoso Then
+        If resultado.Resultado = ApiEstado.OK Then
         Else
             SamitMensaje.Mostrar(resultado.DetalleTexto, "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -320,13 +320,13 @@ Public Class frmLicenciasRegistro
         SamitCargando.SetCargando(Me, "Eliminando...")
         resultado = Await Task.Run(Function() ApiNomina.EliminarNominaLicencia(licencia))
         SamitCargando.RemoveCargando(Me)
-        If resultado.response.Resultado <> ApiEstado.Exitoso Then
+        If resultado.response.Resultado <> ApiEstado.OK Then
             SamitMensaje.Mostrar(resultado.errorTexto, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
             Return
         End If
 
         SamitNotificacion.Mostrar("Licencia eliminada correctamente", "Notificacion de SAMIT")
-        Observable.Notify(TiposEventosObservables.Licencia_Registro)
+        Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         Await CargarLicencias()
         LimpiarFormulario()
     End Sub

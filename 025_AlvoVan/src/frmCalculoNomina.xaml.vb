@@ -209,7 +209,7 @@ Public Class frmCalculoNomina
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizaParametros
+            Case TiposEventosObservables.ActualizarParametrosNomina
                 Await CargarParametros(Parametros.FechaTrabajo.Year)
         End Select
     End Sub

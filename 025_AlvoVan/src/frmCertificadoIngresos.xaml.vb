@@ -483,9 +483,9 @@ Public Class frmCertificadoIngresos
                     }
             correo.Adjuntos.Add(New EmailAdjunto With {.Nombre = certificado.NombreArchivo, .Archivo = pdf})
             Dim resp = BelneLio.ApiGeneral.EnviarCorreo(correo)
-            ' Anything other than Aprobado counts as not sent, with the server's detail as the
+            ' Anything other than OK counts as not sent, with the server's detail as the
             ' reason.
-            If resp.Resultado = ApiEstado.Aprobado Then Return (True, "")
+            If resp.Resultado = ApiEstado.OK Then Return (True, "")
             Return (False, resp.DetalleTexto)
         Catch ex As Exception
             Return (False, ex.Message)
@@ -502,7 +502,7 @@ Public Class frmCertificadoIngresos
 
     Public Async Function CargarOficinas() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiGeneral.GetOficinas(0, True, 0, True))
-        If resp.Item1.Resultado = ApiEstado.Aprobado Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = resp.Item2
         Else
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto(), "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -513,7 +513,7 @@ Public Class frmCertificadoIngresos
 
     Public Async Function CargarEmpleados() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiNomina.GetEmpleados(0, Nothing))
-        If resp.Item1.Resultado = ApiEstado.Aprobado Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             listaEmpleados = resp.Item2
             Me.txbEmpleado.ListaDatos = resp.Item2
         Else
@@ -527,7 +527,7 @@ Public Class frmCertificadoIngresos
     Public Async Function CargarAños() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiGeneral.GetAñosEmpresa(Parametros.EmpresaIngreso.Codigo))
 
-        If resp.Item1.Resultado <> ApiEstado.Aprobado Then
+        If resp.Item1.Resultado <> ApiEstado.OK Then
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto, "Error Consultando Años Disponibles", MessageBoxButton.OK, MessageBoxImage.Error)
             Return True
         End If
@@ -587,7 +587,7 @@ Public Class frmCertificadoIngresos
         Dim respNomina = Await Task.Run(Function() ApiNomina.GetNominaDetallado(0, 0, empleado, año.ToString(), "", oficinaFiltro, True))
         PeldenixCargando.RemoveCargando(Me)
 
-        If respNomina.Item1.Resultado <> ApiEstado.Aprobado Then
+        If respNomina.Item1.Resultado <> ApiEstado.OK Then
             PeldenixMensaje.Mostrar(respNomina.Item1.DetalleTexto(), "Error consultando la Nómina", MessageBoxButton.OK, MessageBoxImage.Error)
             Return False
         End If
@@ -629,7 +629,7 @@ Public Class frmCertificadoIngresos
             PeldenixCargando.RemoveCargando(Me)
         End Try
 
-        If respGuardados.Resp Is Nothing OrElse respGuardados.Resp.Resultado <> ApiEstado.Aprobado Then
+        If respGuardados.Resp Is Nothing OrElse respGuardados.Resp.Resultado <> ApiEstado.OK Then
             Dim detalle As String = If(respGuardados.Resp Is Nothing, "No hubo respuesta del servidor.", respGuardados.Resp.DetalleTexto)
             PeldenixMensaje.Mostrar("No se pudieron leer los certificados ajustados que estaban guardados." & vbCrLf &
                                  "Lo que ve en pantalla está calculado desde la nómina y puede no coincidir con lo que se entregó." & vbCrLf & vbCrLf & detalle,
@@ -722,7 +722,7 @@ Public Class frmCertificadoIngresos
         RefrescarGrilla()
         MostrarResumen(año)
 
-        If resp.Resp.Resultado <> ApiEstado.Aprobado Then
+        If resp.Resp.Resultado <> ApiEstado.OK Then
             PeldenixMensaje.Mostrar(resp.Resp.DetalleTexto & vbCrLf & vbCrLf &
                                  $"Quedaron guardados {cantGuardados} de {ajustados.Count}. Los demás siguen marcados como SIN GUARDAR: corrija el problema y vuelva a darle Guardar Ajustes.",
                                  "Error guardando los ajustes", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -774,7 +774,7 @@ Public Class frmCertificadoIngresos
             PeldenixMensaje.Mostrar("No hubo respuesta del servidor. No se borró nada.", "Error recalculando", MessageBoxButton.OK, MessageBoxImage.Error)
             Return
         End If
-        If resp.Resultado <> ApiEstado.Aprobado Then
+        If resp.Resultado <> ApiEstado.OK Then
             PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error recalculando", MessageBoxButton.OK, MessageBoxImage.Error)
             Return
         End If

@@ -82,10 +82,10 @@ Public Class frmConceptoBasesEditar
         Dim respuesta = Await Task.Run(Function() ApiNomina.GuardarConceptoBases(solicitud))
         PeldenixCargando.RemoveCargando(Me)
 
-        If respuesta.Resultado = ApiEstado.Correcto Then
+        If respuesta.Resultado = ApiEstado.OK Then
             ' Listening screens are notified before this one closes, so they reload the saved
             ' bases.
-            Observable.Notify(TiposEventosObservables.ListoConceptosBases)
+            Observable.Notify(TiposEventosObservables.ActualizarNominaConceptoBases)
 
             PeldenixNotificacion.Mostrar("Configuracion guardada", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Exito, Nothing, False)
             PeldenixVentana.Cerrar(Nothing, Me)

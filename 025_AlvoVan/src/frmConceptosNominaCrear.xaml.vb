@@ -90,9 +90,9 @@ Public Class frmConceptosNominaCrear
 
 
         RemoveCargando(Me)
-        If resp.Resultado = ApiEstado.Exitoso Then
+        If resp.Resultado = ApiEstado.OK Then
 
-            Observable.Notify(TiposEventosObservables.ConceptoNominaRegistrado)
+            Observable.Notify(TiposEventosObservables.ActualizarNominaConceptos)
             PeldenixMensaje.Mostrar("Concepto Registrado Correctamente", "Mensaje", MessageBoxButton.OK)
             PeldenixVentana.Cerrar(Nothing, Me)
         Else
@@ -136,7 +136,7 @@ Public Class frmConceptosNominaCrear
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CuentasContablesModificado
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentasContables()
         End Select
     End Sub
@@ -147,7 +147,7 @@ Public Class frmConceptosNominaCrear
         resultadoOperacion = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
 
         respuesta = resultadoOperacion.Item1
-        If respuesta.Resultado = ApiEstado.Exitoso Then
+        If respuesta.Resultado = ApiEstado.OK Then
             ' Both pickers share the same account list.
             txbCuentaDebito.ListaDatos = resultadoOperacion.listaPlanesdeCuentas
             txbCuentaCredito.ListaDatos = resultadoOperacion.listaPlanesdeCuentas

@@ -291,8 +291,8 @@ Public Class frmContabilizaNomina
             ' The shared comprobante list is replaced with an empty one before observers are
             ' notified of the new voucher.
             ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
-            Observable.Notify(TiposEventosObservables.AgregoComprobante)
-            Observable.Notify(TiposEventosObservables.ConsultoLiquidacionesNomina)
+            Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
+            Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
             ' Linking runs after the observers are notified and is awaited before the window
             ' closes.
             If Not IsNothing(DocumentoContable) Then
@@ -455,7 +455,7 @@ Public Class frmContabilizaNomina
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case TiposEventosObservables.AgregoCuentasContables
+            Case TiposEventosObservables.ActualizarCuentas
                 Await CargarCuentasContables()
         End Select
     End Sub

@@ -422,7 +422,7 @@ Public Class frmEmpleadoRegistro
     Public Async Function CargarCuentasContables() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing,
                                                                                    True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.PeticionCorrecta Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbCuentaAuxilio.ListaDatos= respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Consultando Plan de Cuentas", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
@@ -451,7 +451,7 @@ Public Class frmEmpleadoRegistro
 
     Private Async Function CargarTercerosControl() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing, Nothing))
-        If respuesta.Item1.Resultado = ApiEstado.PeticionCorrecta Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If Not IsNothing(respuesta.Item2) Then
                 ' Only terceros flagged as employees can be chosen as the employee. The fund boxes
                 ' accept any tercero.
@@ -469,7 +469,7 @@ Public Class frmEmpleadoRegistro
     End Function
     Private Async Function CargarConceptos() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() ApiNomina.GetConceptosNomina(Nothing, Nothing, Nothing))
-        If resp.Item1.Resultado = ApiEstado.PeticionCorrecta Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             Me.ListaConceptos = resp.Item2
             ' The fund boxes are shown only after the concepts load successfully.
             ControlesConceptos()
@@ -484,7 +484,7 @@ Public Class frmEmpleadoRegistro
 
     Public Async Function CargarNominas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiNomina.GetNomina(0, 0, False))
-        If respuesta.Item1.Resultado = ApiEstado.PeticionCorrecta Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbNomina.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando Nominas", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
@@ -514,7 +514,7 @@ Public Class frmEmpleadoRegistro
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim TareaEmpleado = Await Task.Run(Function() ApiNomina.SetEmpleado(EmpleadoActual))
         PeldenixCargando.RemoveCargando(Me)
-        If TareaEmpleado.Resultado = ApiEstado.PeticionCorrecta Then
+        If TareaEmpleado.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
             ' Funds are written only after the employee save succeeds, because each fund row
             ' references the employee's identification.

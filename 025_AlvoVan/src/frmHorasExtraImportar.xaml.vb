@@ -420,9 +420,9 @@ Public Class frmHorasExtraImportar : Inherits UserControl
 
 		Try
 			Dim response As ApiResponse = Await Task.Run(Function() ApiNomina.GuardarHorasExtraLote(listaHorasExtra))
-			If response.Resultado = ApiEstado.Correcto Then
+			If response.Resultado = ApiEstado.OK Then
 				PeldenixMensaje.Mostrar($"Se importaron {listaHorasExtra.Count} horas extra correctamente.", "Importar", MessageBoxButton.OK, MessageBoxImage.Information)
-				Observable.Notify(TiposEventosObservables.ActualizarHorasExtra)
+				Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
 				' Rows are cleared only after a successful save. After a failure they stay in
 				' place so the user can retry.
 				LimpiarLista()

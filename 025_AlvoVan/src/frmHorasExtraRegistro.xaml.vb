@@ -115,7 +115,7 @@ Public Class frmHorasExtraRegistro
         Dim rta = Await Task.Run(Function() ApiNomina.GetHoraExtra(EmpleadoActual.LiquidacionActual.Id, Nothing))
         resultado = rta.Item1
         lista = rta.Item2
-        If resultado.Resultado = ApiEstado.Correcto Then
+        If resultado.Resultado = ApiEstado.OK Then
             ' An empty result clears the grid rather than binding an empty list.
             If lista.Count > 0 Then
                 gridHorasExtra.Datos = lista
@@ -136,7 +136,7 @@ Public Class frmHorasExtraRegistro
         resultado = Await Task.Run(Function() ApiNomina.GuardarHoraExtra(HoraExtraActual))
         PeldenixCargando.RemoveCargando(Me)
 
-        If resultado.Resultado = ApiEstado.Correcto Then
+        If resultado.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             ' The form is cleared before reloading so the reloaded list is not tied to the saved
             ' object.

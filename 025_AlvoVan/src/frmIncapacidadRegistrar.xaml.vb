@@ -124,7 +124,7 @@ Public Class frmIncapacidadRegistrar
         ' The service call runs off the UI thread. Code after the Await resumes on the UI thread,
         ' where the grid is updated.
         Dim resultado = Await Task.Run(Function() ApiNomina.GetIncapacidad(EmpleadoActual.LiquidacionActual.Id))
-        If resultado.Item1.Resultado = VelraRo.ApiEstado.SUCCESS Then
+        If resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
             If resultado.Item2.Count > 0 Then
                 gridIncapacidades.Datos = resultado.Item2
             Else
@@ -151,7 +151,7 @@ Public Class frmIncapacidadRegistrar
                 PeldenixCargando.SetCargando(Me, "Eliminando...")
                 Dim resultado = Await Task.Run(Function() ApiNomina.EliminarNominaIncapacidad(incapacidad))
                 PeldenixCargando.RemoveCargando(Me)
-                If resultado.Item1.Resultado = VelraRo.ApiEstado.SUCCESS Then
+                If resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
                     PeldenixNotificacion.Mostrar("Incapacidad Eliminada Correctamente")
 
                     Await CargarIncapacidades()
@@ -177,7 +177,7 @@ Public Class frmIncapacidadRegistrar
         resultado = Await Task.Run(Function() ApiNomina.GuardarNominaIncapacidad(IncapacidadActual))
         PeldenixCargando.RemoveCargando(Me)
 
-        If resultado.Resultado = VelraRo.ApiEstado.SUCCESS Then
+        If resultado.Resultado = VelraRo.ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
 
             Limpiar()

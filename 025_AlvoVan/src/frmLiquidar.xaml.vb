@@ -945,7 +945,7 @@ Public Class frmLiquidar
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.liquidaciones
+            Case TiposEventosObservables.ActualizarNominaNovedades
                 If Not IsNothing(PeriodoActual) Then
                     Await CargarPeriodosEmpleados(PeriodoActual.Id)
                 End If

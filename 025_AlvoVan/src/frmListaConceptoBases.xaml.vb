@@ -122,7 +122,7 @@ Public Class frmListaConceptoBases
         ' The loading overlay is removed before the result is checked, so it is cleared on both
         ' success and error.
         PeldenixCargando.RemoveCargando(Me)
-        If resultado.Item1.Resultado <> ApiEstado.Exito Then
+        If resultado.Item1.Resultado <> ApiEstado.OK Then
             PeldenixMensaje.Mostrar(resultado.Item2, "Error al restaurar", MessageBoxButton.OK, MessageBoxImage.Error)
             Return
         End If
@@ -143,7 +143,7 @@ Public Class frmListaConceptoBases
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.EventoConfigNomina_Actualizada
+            Case TiposEventosObservables.ActualizarNominaConceptoBases
                 Await CargarConceptoBases()
         End Select
     End Sub
@@ -184,7 +184,7 @@ Public Class frmListaConceptoBases
 
     Public Async Function CargarConceptoBases() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiNomina.GetConceptoBases(True, Nothing))
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             listaConceptoBases = resultado.Item2
             ' The data source is cleared before the new list is assigned, so the grid always
             ' receives a changed value. On failure neither the list nor the grid is touched and

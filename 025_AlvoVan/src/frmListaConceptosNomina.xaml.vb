@@ -6,7 +6,7 @@ Imports RalteDex
 Imports AlbeNor
 
 ''' <summary>
-''' Lists payroll concepts, merges in missing standard ones, and reloads on ListaConceptosNomina
+''' Lists payroll concepts, merges in missing standard ones, and reloads on ActualizarNominaConceptos
 ''' notifications.
 ''' </summary>
 Public Class frmListaConceptosNomina
@@ -82,7 +82,7 @@ Public Class frmListaConceptosNomina
     ''' </summary>
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ListaConceptosNomina
+            Case TiposEventosObservables.ActualizarNominaConceptos
                 Await CargarConceptosNomina()
         End Select
     End Sub

@@ -308,7 +308,7 @@ Partial Public Class frmNominaInformacion
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Dim eventoAccion = tipoEvento
         Select Case eventoAccion
-            Case TiposEventosObservables.CambioAños
+            Case TiposEventosObservables.ActualizarTodos
                 Await CargarParametros(Parametros.FechaTrabajo.Year)
         End Select
     End Sub

@@ -74,7 +74,7 @@ Public Class frmNominaLista
         ' ╔════════════════════════════════════════════════════════════════════╗
         ' ║                     FLUJO DE CONTROL                               ║
         ' ║                                                                     ║
-        ' ║  0 = APROBADA (Exito)        → Llena la grilla                     ║
+        ' ║  0 = OK (Exito)              → Llena la grilla                     ║
         ' ║  Otro valor (Error/Warn)     → Muestra mensaje al usuario          ║
         ' ╚════════════════════════════════════════════════════════════════════╝
 
@@ -85,7 +85,7 @@ Public Class frmNominaLista
             ' ║                                                                     ║
             ' ║ Acción: Cargar los datos en la grilla                              ║
             ' ╚════════════════════════════════════════════════════════════════════╝
-            Case ApiEstado.Aprobada
+            Case ApiEstado.OK
 
                 gridListaNominas.Datos = resultadoConsulta.Item2
 

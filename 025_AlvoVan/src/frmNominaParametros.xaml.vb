@@ -105,7 +105,7 @@ Public Class frmNominaParametros
         If res.Resultado = ApiEstado.Ok Then
             Call PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             ' Other screens subscribed to this event are told only after a successful save.
-            Observable.Notify(TiposEventosObservables.NominaParametrosGuardado)
+            Observable.Notify(TiposEventosObservables.ActualizarParametrosNomina)
         Else
             Call PeldenixMensaje.Mostrar(res.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If

@@ -270,7 +270,7 @@ Public Class frmTramoRegistro
             If resultP.Resultado Then
                 PeldenixCargando.RemoveCargando(Me)
                 PeldenixMensaje.Mostrar("El tramo se creo, pero no se pudo ajustar los dias del contrato principal: " & resultP.DetalleTexto(), "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
-                Observable.Notify(TiposEventosObservables.LIQUIDACION_Creada)
+                Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
                 PeldenixVentana.Cerrar(Nothing, Me)
                 Exit Sub
             End If
@@ -293,7 +293,7 @@ Public Class frmTramoRegistro
 
         PeldenixCargando.RemoveCargando(Me)
         PeldenixNotificacion.Mostrar($"Tramo agregado. El contrato principal quedo en {diasRestantes} dias.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
-        Observable.Notify(TiposEventosObservables.LIQUIDACION_Creada)
+        Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
@@ -364,7 +364,7 @@ Public Class frmTramoRegistro
             If resultP.Resultado Then
                 PeldenixCargando.RemoveCargando(Me)
                 PeldenixMensaje.Mostrar("El tramo se actualizo, pero no se pudo ajustar los dias del principal: " & resultP.DetalleTexto(), "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
-                Observable.Notify(TiposEventosObservables.LIQUIDACION_Creada)
+                Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
                 PeldenixVentana.Cerrar(Nothing, Me)
                 Exit Function
             End If
@@ -384,7 +384,7 @@ Public Class frmTramoRegistro
 
         PeldenixCargando.RemoveCargando(Me)
         PeldenixNotificacion.Mostrar("Tramo actualizado correctamente.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
-        Observable.Notify(TiposEventosObservables.LIQUIDACION_Creada)
+        Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         PeldenixVentana.Cerrar(Nothing, Me)
     End Function
 

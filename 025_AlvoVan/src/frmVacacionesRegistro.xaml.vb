@@ -260,7 +260,7 @@ Public Class frmVacacionesRegistro
 
     Public Async Function CargarVacaciones() As Task(Of Boolean)
         Dim vacaciones = Await Task.Run(Function() ApiNomina.GetVacacion(EmpleadoActual.LiquidacionActual.Id))
-        If vacaciones.Item1.Resultado = ApiEstado.Correcto Then
+        If vacaciones.Item1.Resultado = ApiEstado.OK Then
             ListaVacaciones = vacaciones.Item2
             ' Clearing first means an empty result leaves the grid blank instead of still showing
             ' the previous employee's or previous load's rows.
@@ -345,7 +345,7 @@ Public Class frmVacacionesRegistro
             PeldenixNotificacion.Mostrar("Vacaciones guardadas correctamente", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Green, TipoNotificacion.Normal, Nothing, False)
             ' This publishes the vacation-registry event so other subscribers can refresh their
             ' data.
-            VelraRo.Observable.Notify(TiposEventosObservables.NominaVacacionesRegistro)
+            VelraRo.Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
             ' The list is reloaded before clearing the form, so the grid and summary include the
             ' saved row and the next save starts a new entry.
             Await CargarVacaciones()
@@ -372,12 +372,12 @@ Public Class frmVacacionesRegistro
         PeldenixCargando.SetCargando(Me, "Eliminando...")
         Dim respuesta = Await Task.Run(Function() ApiNomina.EliminarNominaVacacion(vacacion))
         PeldenixCargando.RemoveCargando(Me)
-        If respuesta.Item1.Resultado <> ApiEstado.Correcto Then
+        If respuesta.Item1.Resultado <> ApiEstado.OK Then
             PeldenixMensaje.Mostrar(respuesta.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Sub
         End If
         PeldenixNotificacion.Mostrar("Vacaciones eliminadas correctamente", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Green, TipoNotificacion.Normal, Nothing, False)
-        VelraRo.Observable.Notify(TiposEventosObservables.NominaVacacionesRegistro)
+        VelraRo.Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         ' The list is reloaded and the form cleared, so a deleted row that was loaded in the form
         ' cannot be saved again by mistake.
         Await CargarVacaciones()

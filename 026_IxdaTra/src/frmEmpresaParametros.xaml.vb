@@ -174,7 +174,7 @@ Public Class frmEmpresaParametros
 		' API calls run on a worker thread. Results are assigned to controls after the Await, back
 		' on the UI thread.
 		Dim ld = Await Task.Run(Function() ApiFacturacion.GetListaPrecios(0, True, Nothing, 0, Nothing))
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			' An empty result clears the list rather than keeping stale entries.
 			If ld.Item2.Count > 0 Then
 				txbListaPrecio.ListaDatos = ld.Item2
@@ -190,7 +190,7 @@ Public Class frmEmpresaParametros
 
 	Private Async Function CargarFormasPago() As Task(Of Boolean)
 		Dim ld = Await Task.Run(Function() ApiFacturacion.GetFormaPago(0, True, True, Nothing, 0))
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				txbFormaPagoEfectivo.ListaDatos = ld.Item2
 				txbFormaPagoDatafono.ListaDatos = ld.Item2
@@ -208,7 +208,7 @@ Public Class frmEmpresaParametros
 
 	Private Async Function CargarProductos() As Task(Of Boolean)
 		Dim ld = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, "S", Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				txbServicioDomicilio.ListaDatos = ld.Item2
 			End If
@@ -222,7 +222,7 @@ Public Class frmEmpresaParametros
 	Private Async Function CargarTiposComprobante(numFormato As Integer) As Task(Of Boolean)
 		Dim arg As Integer = numFormato
 		Dim ld = Await Task.Run(Function() ApiContabilidad.GetComprobanteTipos(Nothing, True, arg, True))
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				txbTipoComprobante.ListaDatos = ld.Item2
 				txbTipoComprobante.IsEnabled = True
@@ -258,7 +258,7 @@ Public Class frmEmpresaParametros
 		Dim tip = tipo
 		Dim ld = Await Task.Run(Function() ApiContabilidad.GetComprobante(tip, 0, 0, True, 0, True, True))
 
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				txbComprobante.ListaDatos = ld.Item2
 				txbComprobante.IsEnabled = True
@@ -351,7 +351,7 @@ Public Class frmEmpresaParametros
 		PeldenixCargando.SetCargando(Me, "Guardando...")
 		Dim resp = Await Task.Run(Function() ApiPedidos.GuardarEmpresaParametros(obj))
 		PeldenixCargando.RemoveCargando(Me)
-		If resp.Item1.Resultado = ApiEstado.Exito Then
+		If resp.Item1.Resultado = ApiEstado.OK Then
 			PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
 		Else
 			PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -410,7 +410,7 @@ Public Class frmEmpresaParametros
 
 		Dim id As Integer = idEmpresa
 		Dim ld = Await Task.Run(Function() ApiPedidos.GetEmpresaParametros(id))
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				' Only the first returned record is used. On an empty result, EmpresaActual keeps
 				' its new instance with Id 0.
@@ -425,7 +425,7 @@ Public Class frmEmpresaParametros
 
 	Private Async Function CargarVendedores() As Task(Of Boolean)
 		Dim ld = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, True, 0, 0, 0, False))
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				txbVendedor.ListaDatos = ld.Item2
 			End If
@@ -437,7 +437,7 @@ Public Class frmEmpresaParametros
 
 	Private Async Function CargarBodegas() As Task(Of Boolean)
 		Dim ld = Await Task.Run(Function() ApiFacturacion.GetBodegas(0, Parametros.OficinaIngreso.Codigo, True, Nothing))
-		If ld.Item1.Resultado = ApiEstado.Exito Then
+		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				txbBodega.ListaDatos = ld.Item2
 			End If

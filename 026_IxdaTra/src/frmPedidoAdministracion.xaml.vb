@@ -3,7 +3,7 @@ Imports RenraVik
 Imports AlbeNor
 
 ''' <summary>
-''' Orders screen. As an IObserver it also reloads when the observable reports Pedidos_Cambios.
+''' Orders screen. As an IObserver it also reloads when the observable reports ActualizarPedidos.
 ''' </summary>
 Public Class frmPedidoAdministracion
     Implements IObserver
@@ -335,7 +335,7 @@ Public Class frmPedidoAdministracion
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.Pedidos_Cambios
+            Case TiposEventosObservables.ActualizarPedidos
                 ' Always reloads with no date range, whatever the real-time toggle's state.
                 Await CargarPedidos()
         End Select

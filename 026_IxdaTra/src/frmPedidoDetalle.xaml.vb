@@ -628,7 +628,7 @@ Public Class frmPedidoDetalle
                             If PedidoAceptado Then
                                 ' Tells other open views that an order changed so they can
                                 ' refresh.
-                                Observable.Notify(TiposEventosObservables.CrearActualizarPedido)
+                                Observable.Notify(TiposEventosObservables.ActualizarPedidos)
                             Else
                                 PeldenixMensaje.Mostrar("Pedido No Fue Aceptado", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                             End If
@@ -665,7 +665,7 @@ Public Class frmPedidoDetalle
                 Dim PedidoRechazado As Boolean = Await Me.GuardarEstadoPedido(Me.PedidoActual.Id, "RECHAZADO")
 
                 If PedidoRechazado Then
-                    Observable.Notify(TiposEventosObservables.CrearActualizarPedido)
+                    Observable.Notify(TiposEventosObservables.ActualizarPedidos)
                     PeldenixMensaje.Mostrar("Pedido Rechazado", "OK")
                 Else
                     PeldenixMensaje.Mostrar("Pedido No Fue Rechazado", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -690,7 +690,7 @@ Public Class frmPedidoDetalle
                 Dim PedidoFinalizado As Boolean = Await Me.GuardarEstadoPedido(Me.PedidoActual.Id, "FINALIZADO")
 
                 If PedidoFinalizado Then
-                    Observable.Notify(TiposEventosObservables.CrearActualizarPedido)
+                    Observable.Notify(TiposEventosObservables.ActualizarPedidos)
                     PeldenixMensaje.Mostrar("Pedido Finalizado", "OK")
                 Else
                     PeldenixMensaje.Mostrar("Pedido No Fue Finalizado", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -712,7 +712,7 @@ Public Class frmPedidoDetalle
             Dim PedidoDespachado As Boolean = Await Me.GuardarEstadoPedido(Me.PedidoActual.Id, "DESPACHADO")
 
             If PedidoDespachado Then
-                Observable.Notify(TiposEventosObservables.CrearActualizarPedido)
+                Observable.Notify(TiposEventosObservables.ActualizarPedidos)
                 PeldenixMensaje.Mostrar("Pedido Despachado", "OK")
             Else
                 PeldenixMensaje.Mostrar("Pedido No Fue Despachado", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -177,7 +177,7 @@ Public Class frmProductoListado
         Dim TipoEventoTemp = tipoEvento
         Select Case TipoEventoTemp
             ' Only product updates trigger a reload. Other event types are ignored.
-            Case TiposEventosObservables.ActualizoProducto
+            Case TiposEventosObservables.ActualizarProductoParametrizados
                 Await ConsultarProductosParametrizados()
         End Select
     End Sub

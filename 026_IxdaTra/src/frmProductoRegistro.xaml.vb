@@ -244,7 +244,7 @@ Public Class frmProductoRegistro
                 ' The grid is reloaded from the server so it shows the stored state. Notify then
                 ' lets other product views refresh.
                 Await CargarProductoDatosWeb(registro.Producto)
-                VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizavistaProductos)
+                VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarProductoParametrizados)
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
                 PeldenixMensaje.Mostrar(guardo.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -272,7 +272,7 @@ Public Class frmProductoRegistro
                         LimpiarPresentacion()
                     End If
                     Await CargarProductoDatosWeb(presenta.Producto)
-                    VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizavistaProductos)
+                    VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarProductoParametrizados)
                 Else
                     PeldenixMensaje.Mostrar(drop.Item1.DetalleTexto, "Error")
                 End If

@@ -465,7 +465,7 @@ Public Class frmCatalogoPresupuesto
     Private Async Function CargarCuentasPlanAnual() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetCuentasPto(False, False))
         Dim listaCuentas As New List(Of ResPtoCtas)
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             If resultado.Item2.Count > 0 Then
                 For Each cuenta In resultado.Item2
                     Dim nuevaCuenta As New ResPtoCtas With {
@@ -503,7 +503,7 @@ Public Class frmCatalogoPresupuesto
     ''' </summary>
     Private Async Function CargarCuentasResPto(tipoPresupuesto As Byte) As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetCuentasResPto(tipoPresupuesto))
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             If resultado.Item2.CuentasPresupuestales.Count > 0 Then
                 ListaCatalogo = New List(Of ResPtoCtas)(resultado.Item2.CuentasPresupuestales)
                 gridPlanCuentas.Datos = ListaCatalogo
@@ -578,7 +578,7 @@ Public Class frmCatalogoPresupuesto
         PeldenixCargando.SetCargando(Me, "Asignando Cuentas...")
         Dim respuesta = Await Task.Run(Function() ApiPresupuesto.SetGuardarCuentasPto(listaCuentasPto))
         PeldenixCargando.RemoveCargando(Me)
-        If respuesta.Resultado = ApiEstado.Exito Then
+        If respuesta.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Asignación", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar("Error al asignar cuentas: " & respuesta.DetalleTexto() & " | " & respuesta.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -616,7 +616,7 @@ Public Class frmCatalogoPresupuesto
         PeldenixCargando.RemoveCargando(Me)
         ' After a successful call the catalogue is reloaded, so Guardado reflects the service
         ' instead of the local flags.
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Cuentas Desasignadas correctamente.", "Desasignación", MessageBoxButton.OK, MessageBoxImage.Information)
             ListaCatalogo = Nothing
             gridPlanCuentas.Datos = Nothing
@@ -744,7 +744,7 @@ Public Class frmCatalogoPresupuesto
     ''' </summary>
     Private Async Function CargarCuentas() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetCuentas())
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ListaResPtoCtas = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error consultando todas las cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -757,7 +757,7 @@ Public Class frmCatalogoPresupuesto
     ''' </summary>
     Private Async Function CargarTiposPresupuesto() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetTiposPresupuesto())
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             cbxTipoPresupuesto.ItemsSource = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error consultando los tipos de presupuesto", MessageBoxButton.OK, MessageBoxImage.Error)

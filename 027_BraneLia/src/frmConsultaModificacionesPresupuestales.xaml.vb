@@ -161,7 +161,7 @@ Public Class frmConsultaModificacionesPresupuestales
 
     Private Async Function CargarTipoDocumentos() As Task
         Dim response = Await Task.Run(Function() ApiPresupuesto.CargarTipoDocumentos(False))
-        If response.Item1.Resultado <> ApiEstado.Exitoso Then
+        If response.Item1.Resultado <> ApiEstado.OK Then
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error Cargando Tipos de Documento", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Function
         End If
@@ -216,7 +216,7 @@ Public Class frmConsultaModificacionesPresupuestales
             ' midnight of the working date.
             Dim response = Await Task.Run(Function() ApiPresupuesto.GetDocumentosPresupuesto(fechaDesde.Value.Date, fechaHasta.Value.Date, IDSysTipo, 0, 0))
             PeldenixCargando.RemoveCargando(Me)
-            If response.Item1.Resultado <> ApiEstado.Exitoso Then
+            If response.Item1.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error Consultando Documentos", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Function
             End If

@@ -176,7 +176,7 @@ Public Class frmCuentaAsignaAuxiliar
 
             PeldenixCargando.RemoveCargando(Me)
             ' On a non-success result the dialog stays open and nothing is closed.
-            If Response.Resultado <> ApiEstado.SIN_ERROR Then
+            If Response.Resultado <> ApiEstado.OK Then
                 Return
             End If
             PeldenixMensaje.Mostrar("Cuenta guardada correctamente.", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
@@ -211,7 +211,7 @@ Public Class frmCuentaAsignaAuxiliar
             OctaPto = Catalogo.Item2
 
             PeldenixCargando.RemoveCargando(Me)
-            If Response.Resultado <> ApiEstado.SIN_ERROR Then
+            If Response.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar($"Error: {Response.DetalleTexto()}", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             Else
 

@@ -262,7 +262,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarDatosEmpresa() As Task
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetParametrosPresupuestoEmpresa)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.ParametrosEmpresa = .Item2
                 ' SetParametrosEmpresa is Async Sub and is not awaited. This function completes
                 ' once that method reaches its first Await, before the company sections have
@@ -312,7 +312,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarTipoCatalogo() As Task
         Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetTipoCatalogoPresupuesto)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.txbTipoCatalogo.ListaDatos = .Item2
             Else
                 PeldenixMensaje.Mostrar(.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -323,7 +323,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarEntidadesPublicas() As Task
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetEntidadPublica)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.txbCodigoEntidad.ListaDatos = .Item2
             Else
                 PeldenixMensaje.Mostrar(.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -334,7 +334,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarAmbitoAplicacion() As Task
         Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetTipoFuentesPresupuesto)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.txbAmbitoAplicacion.ListaDatos = .Item2
             Else
                 PeldenixMensaje.Mostrar(.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -345,7 +345,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarSectorPresupuestal() As Task
         Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetSectorPresupuestal)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.txbSectorPresupuestal.ListaDatos = .Item2
 
             Else
@@ -357,7 +357,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarSeccionPresupuestal() As Task
         Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetSeccionPresupuestal)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.SeccionesPresupuestales = .Item2
             Else
                 PeldenixMensaje.Mostrar(.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -369,7 +369,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarFuentePresupuestal() As Task
         Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetCatalogoFuentesPresupuesto)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.FuentesPresupuestales = .Item2
             Else
                 PeldenixMensaje.Mostrar(.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -384,7 +384,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarFuentePresupuestalEmpresa() As Task
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetCatalogoFuentesEmpresa)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.FuentePresupuestalEmpresa = .Item2
                 Me.GridFuentePresupuestal.Datos = Nothing
                 Me.GridFuentePresupuestal.Datos = Me.FuentePresupuestalEmpresa
@@ -397,7 +397,7 @@ Public Class frmEmpresaParametros
     Private Async Function CargarSeccionPresupuestalEmpresa() As Task
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetSeccionPresupuestalEmpresa)
         With resultado
-            If .Item1.Resultado = ApiEstado.Exito Then
+            If .Item1.Resultado = ApiEstado.OK Then
                 Me.SeccionPresupuestalEmpresa = .Item2
                 Me.GridSeccionPresupuestal.Datos = Nothing
                 Me.GridSeccionPresupuestal.Datos = Me.SeccionPresupuestalEmpresa

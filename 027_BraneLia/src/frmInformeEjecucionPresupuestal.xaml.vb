@@ -299,10 +299,10 @@ Public Class frmInformeEjecucionPresupuestal
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
 
-            Case TiposEventosObservables.TiposPresupuestoActualizado
+            Case TiposEventosObservables.ActualizarCuentasPresupuestales
                 Await CargarCuentasPresupuestales()
 
-            Case TiposEventosObservables.AreasActualizada
+            Case TiposEventosObservables.ActualizarAreaTercero
                 Await CargarAreas()
 
         End Select

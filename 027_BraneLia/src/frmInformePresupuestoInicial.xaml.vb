@@ -348,10 +348,10 @@ Public Class frmInformePresupuestoInicial
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargarCuentasPresupuestales
+            Case TiposEventosObservables.ActualizarCuentasPresupuestales
                 Await CargarCuentasPresupuestales()
 
-            Case TiposEventosObservables.CargarAreas
+            Case TiposEventosObservables.ActualizarAreaTercero
                 Await CargarAreas()
         End Select
     End Sub

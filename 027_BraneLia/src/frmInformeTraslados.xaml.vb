@@ -342,9 +342,9 @@ Public Class frmInformeTraslados
     Public Async Sub UpdateFromObservable(ByVal tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case TiposEventosObservables.RefrescarCuentasPto
+            Case TiposEventosObservables.ActualizarCuentasPresupuestales
                 Await CargarCuentasPresupuestales()
-            Case TiposEventosObservables.RefrescarAreas
+            Case TiposEventosObservables.ActualizarAreaTercero
                 Await CargarAreas()
         End Select
 

@@ -453,17 +453,17 @@ Partial Public Class frmPresupuestoInicial
     ''' popups opened later receive the new lists.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        If tipoEvento = TiposEventosObservables.Areas Then
+        If tipoEvento = TiposEventosObservables.ActualizarAreaTercero Then
             Await CargarAreas()
             Exit Sub
         End If
 
-        If tipoEvento = TiposEventosObservables.FuentesPresupuestales Then
+        If tipoEvento = TiposEventosObservables.ActualizarFuentesPresupuestales Then
             Await CargarFuentesPresupuestales()
             Exit Sub
         End If
 
-        If tipoEvento = TiposEventosObservables.CuentasPresupuestales Then
+        If tipoEvento = TiposEventosObservables.ActualizarCuentasPresupuestales Then
             Await CargarCuentasPresupuestales()
             Exit Sub
         End If

@@ -188,10 +188,10 @@ Public Class frmUnidadEjecutora
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
         Select Case tipoEvento
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
 
-            Case TiposEventosObservables.UnidadesEjecutoras
+            Case TiposEventosObservables.ActualizarUnidadEjecutora
                 Await CargarUnidadesEjecutoras()
         End Select
 

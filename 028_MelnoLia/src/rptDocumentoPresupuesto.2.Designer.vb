@@ -1,17 +1,6 @@
 Partial Class rptDocumentoPresupuesto
     Inherits DevExpress.XtraReports.UI.XtraReport
 
-    'XtraReport overrides dispose to clean up the component list.
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso (components IsNot Nothing) Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
-
     'NOTE: The following procedure is required by the DevExpress XtraReports Designer
     'It can be modified using the DevExpress XtraReports Designer.
 
@@ -27,7 +16,6 @@ Partial Class rptDocumentoPresupuesto
     Friend WithEvents cellTitleVence As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents filaDatos As DevExpress.XtraReports.UI.XRTableRow
     Friend WithEvents filaDatos2 As DevExpress.XtraReports.UI.XRTableRow
-    Friend WithEvents Watermark As DevExpress.XtraPrinting.Drawing.PageWatermark
     Friend WithEvents celltitleDocAfecta As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents celltitleContrato As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents GroupHeader2 As DevExpress.XtraReports.UI.GroupHeaderBand

@@ -1,4 +1,3 @@
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class rptFacturaDeVentas
     Inherits DevExpress.XtraReports.UI.XtraReport
 

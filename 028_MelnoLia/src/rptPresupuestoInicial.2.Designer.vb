@@ -1,17 +1,6 @@
 Partial Class rptPresupuestoInicial
     Inherits DevExpress.XtraReports.UI.XtraReport
 
-    'XtraReport overrides dispose to clean up the component list.
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso (components IsNot Nothing) Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
-
     'NOTE: The following procedure is required by the DevExpress XtraReports Designer
     'It can be modified using the DevExpress XtraReports Designer.
 

@@ -201,11 +201,11 @@ Public Class frmMeseroCrear
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.FacturacionVendedor
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarVendedores()
-            Case TiposEventosObservables.FacturacionMesero
+            Case TiposEventosObservables.ActualizarMeseros
                 Await CargarMeseros()
-            Case TiposEventosObservables.GeneralOficina
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
         End Select
     End Sub
@@ -213,7 +213,7 @@ Public Class frmMeseroCrear
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetOficinas(0, True, 0, False))
 
-        If resultado.Item1.Resultado = ApiEstado.Resultado Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ListaOficinas = resultado.Item2
             ' Repaints with the current marks so a refresh from another screen keeps what the user
             ' has checked. Offices that were removed drop out.
@@ -227,7 +227,7 @@ Public Class frmMeseroCrear
 
     Private Async Function CargarVendedores() As Task(Of Boolean)
         Dim resultadoVendedores = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, True, 0, 0, 0, False))
-        If resultadoVendedores.Item1.Resultado = ApiEstado.Resultado Then
+        If resultadoVendedores.Item1.Resultado = ApiEstado.OK Then
             txbVendedor.ListaDatos = resultadoVendedores.Item2
         Else
             PeldenixMensaje.Mostrar(resultadoVendedores.Item1.DetalleTexto, "Error consultando Vendedores", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -239,7 +239,7 @@ Public Class frmMeseroCrear
     Private Async Function CargarMeseros() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiFacturacion.GetMeseros(0, 0, Nothing))
 
-        If resultado.Item1.Resultado = ApiEstado.Resultado Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ListaMeseros = resultado.Item2
 
             ' Llena el texto de las oficinas usando la lista descargada
@@ -277,13 +277,13 @@ Public Class frmMeseroCrear
             Dim resultadoGuardar = Await Task.Run(Function() ApiFacturacion.GuardarMesero(MeseroActual))
             PeldenixCargando.RemoveCargando(Me)
 
-            If resultadoGuardar.Item1.Resultado = ApiEstado.Resultado Then
+            If resultadoGuardar.Item1.Resultado = ApiEstado.OK Then
                 ' The form is cleared before reloading, so the grid and the form no longer refer
                 ' to the waiter that was just saved.
                 Limpiar()
                 Await CargarMeseros()
                 ' Other screens are told the waiter list changed only after a successful save.
-                Observable.Notify(TiposEventosObservables.FacturacionMesero)
+                Observable.Notify(TiposEventosObservables.ActualizarMeseros)
                 txbNombre.Enfocar()
             Else
                 PeldenixMensaje.Mostrar(resultadoGuardar.Item1.DetalleTexto, "Error al guardar el Mesero", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -300,10 +300,10 @@ Public Class frmMeseroCrear
                 Dim resultadoEliminar = Await Task.Run(Function() ApiFacturacion.EliminarMesero(MeseroActual.Codigo))
                 PeldenixCargando.RemoveCargando(Me)
 
-                If resultadoEliminar.Item1.Resultado = ApiEstado.Resultado Then
+                If resultadoEliminar.Item1.Resultado = ApiEstado.OK Then
                     Limpiar()
                     Await CargarMeseros()
-                    Observable.Notify(TiposEventosObservables.FacturacionMesero)
+                    Observable.Notify(TiposEventosObservables.ActualizarMeseros)
                 Else
                     PeldenixMensaje.Mostrar(resultadoEliminar.Item1.DetalleTexto, "Error")
                 End If

@@ -340,7 +340,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Dim evento = tipoEvento
         Select Case evento
-            Case TiposEventosObservables.btActualizarListas
+            Case TiposEventosObservables.ActualizarRoles
                 Await CargarRolesControl()
         End Select
     End Sub

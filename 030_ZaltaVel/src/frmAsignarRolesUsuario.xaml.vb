@@ -312,11 +312,11 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CARGARDATOSEMPRESAS
+            Case TiposEventosObservables.ActualizarEmpresas
                 Await CargarEmpresasControl()
-            Case TiposEventosObservables.CARGARDATOSUSUARIOS
+            Case TiposEventosObservables.ActualizarUsuarios
                 Await CargarUsuariosControl()
-            Case TiposEventosObservables.CARGARDATOSROLES
+            Case TiposEventosObservables.ActualizarRoles
                 Await CargarRolesControl()
             Case Else
 

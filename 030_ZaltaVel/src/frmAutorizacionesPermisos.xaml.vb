@@ -88,7 +88,7 @@ Public Class frmAutorizacionesPermisos
         ' the grid can be updated there.
         Dim resultadoWeb = Await Task.Run(Function() ApiGeneral.GetSolicitudesTransaccion(0))
         ' If the call fails, the previous list stays in place.
-        If resultadoWeb.Item1.Resultado = ApiEstado.procesoCorrecto Then
+        If resultadoWeb.Item1.Resultado = ApiEstado.OK Then
             Me.listadoSolicitudes = resultadoWeb.Item2
             gridSolicitudesTransacciones.Datos = listadoSolicitudes
         End If

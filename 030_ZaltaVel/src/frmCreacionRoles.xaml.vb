@@ -109,7 +109,7 @@ Public Class frmCreacionRoles
             Await CargarRoles()
             ' Other observers are told the role list changed; this form has already reloaded its
             ' own grid.
-            Observable.Notify(TiposEventosObservables.ActualizaRoles)
+            Observable.Notify(TiposEventosObservables.ActualizarRoles)
             PeldenixMensaje.Mostrar("Rol guardado correctamente", "Ok")
         Else
             PeldenixMensaje.Mostrar(requesting.Item1.DetalleTexto, "Error")
@@ -126,7 +126,7 @@ Public Class frmCreacionRoles
                 If requesting.Item1.Resultado = ApiEstado.Ok Then
                     LimpiarFormulario()
                     Await CargarRoles()
-                    Observable.Notify(TiposEventosObservables.ActualizaRoles)
+                    Observable.Notify(TiposEventosObservables.ActualizarRoles)
                     PeldenixMensaje.Mostrar("Rol Eliminado correctamente", "Ok")
                 Else
                     PeldenixMensaje.Mostrar(requesting.Item1.DetalleTexto, "Error")
@@ -187,7 +187,7 @@ Public Class frmCreacionRoles
 
 
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizaRoles
+            Case TiposEventosObservables.ActualizarRoles
                 Await CargarRoles()
         End Select
 

@@ -185,7 +185,7 @@ Public Class frmInvitacionUsuario
         PeldenixCargando.RemoveCargando(Me)
 
         ' On failure ListaSolicitudes and the grid keep the rows from the previous load.
-        If Tupla.Item1.Resultado = ApiEstado.Exitoso Then
+        If Tupla.Item1.Resultado = ApiEstado.OK Then
             ListaSolicitudes = Tupla.Item2
             ' Newest requests come first.
             GridSolicitudes.Datos = ListaSolicitudes.OrderByDescending(Function(l) l.FechaSolicita).ToList

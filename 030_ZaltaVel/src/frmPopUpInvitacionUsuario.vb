@@ -75,7 +75,7 @@ Public Class frmPopUpInvitacionUsuario
         Dim t As Task(Of (ApiResponse, List(Of Rol))) = Task.Run(Function() GetRoles(0, "", False, False))
         Await t
         Dim datos As (ApiResponse, List(Of Rol)) = t.Result
-        If datos.Item1.Resultado = ApiEstado.CORRECTO Then
+        If datos.Item1.Resultado = ApiEstado.OK Then
             txbRolUsuario.ListaDatos = datos.Item2
         Else
             PeldenixMensaje.Mostrar(datos.Item1.DetalleTexto, "Error al Cargar Roles", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -89,7 +89,7 @@ Public Class frmPopUpInvitacionUsuario
         Dim t As Task(Of (ApiResponse, List(Of Oficina))) = Task.Run(Function() GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo))
         Await t
         Dim datos As (ApiResponse, List(Of Oficina)) = t.Result
-        If datos.Item1.Resultado = ApiEstado.CORRECTO Then
+        If datos.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = datos.Item2
         Else
             PeldenixMensaje.Mostrar(datos.Item1.DetalleTexto, "Error al Cargar Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -104,7 +104,7 @@ Public Class frmPopUpInvitacionUsuario
                 PeldenixCargando.SetCargando(Me, "Enviando Solicitud")
                 Dim respuesta As ApiResponse = Await Task.Run(Function() EnviarSolicitudInvitacionUsuario(InvitacionActual))
                 PeldenixCargando.RemoveCargando(Me)
-                If respuesta.Resultado = ApiEstado.CORRECTO Then
+                If respuesta.Resultado = ApiEstado.OK Then
                     PeldenixMensaje.Mostrar("Solicitud enviada correctamente")
                     ' This passes True so the caller can tell a sent invitation from a cancel,
                     ' which passes Nothing.

@@ -174,7 +174,7 @@ Public Class frmPopUpParametrizaTransaccion
         ' The service call runs off the UI thread. After the Await, the message boxes and closing
         ' run on the UI thread again.
         Dim r = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GuardarTransaccionesAutorizacion(trans))
-        If r.Resultado = ApiEstado.Operacion_Exitosa Then
+        If r.Resultado = ApiEstado.OK Then
             Call PeldenixMensaje.Mostrar("Transaccion Guardada Correctamente", "Información", MessageBoxButton.OK)
             ' True tells the caller the transaction was saved. Cancelling closes with Nothing.
             Call PeldenixVentana.Cerrar(True, Me)
@@ -186,7 +186,7 @@ Public Class frmPopUpParametrizaTransaccion
     Private Async Function CargarRoles() As Task
         ' If this call fails, ListaRoles stays empty and no saved code can be matched to a role.
         Dim res = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetRolesAsignadosATransaccion(Me.Transaccion.NumeroTransaccion))
-        If res.Item1.Resultado = ApiEstado.Operacion_Exitosa Then
+        If res.Item1.Resultado = ApiEstado.OK Then
             ListaRoles = res.Item2
             txbUsuarios.ListaDatos = ListaRoles
         Else

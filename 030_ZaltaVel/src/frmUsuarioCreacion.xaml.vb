@@ -173,7 +173,7 @@ Public Class frmUsuarioCreacion
                     If respuesta.Resultado = 0 Then
                         LimpiarFormulario()
                         Await CargarUsuarios()
-                        Observable.Notify(TiposEventosObservables.UsuariosModificados)
+                        Observable.Notify(TiposEventosObservables.ActualizarUsuarios)
                         PeldenixMensaje.Mostrar("Usuario guardado correctamente", "Ok")
                     Else
                         PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error")
@@ -201,7 +201,7 @@ Public Class frmUsuarioCreacion
                             If respuesta.Item1.Resultado = 0 Then
                                 LimpiarFormulario()
                                 Await CargarUsuarios()
-                                Observable.Notify(TiposEventosObservables.UsuariosModificados)
+                                Observable.Notify(TiposEventosObservables.ActualizarUsuarios)
                                 PeldenixMensaje.Mostrar("Usuario Eliminado correctamente", "Ok")
                             Else
                                 PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error")
@@ -256,7 +256,7 @@ Public Class frmUsuarioCreacion
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ClientesModificados
+            Case TiposEventosObservables.ActualizarTerceros
                 Await Me.CargarTercerosControl()
             Case Else
 

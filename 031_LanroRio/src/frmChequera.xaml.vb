@@ -394,11 +394,11 @@ Public Class frmChequera
 
 #Region "Observable"
     ''' <summary>
-    ''' Only CerrarCentroCostoCreado is handled, and it only reloads the account search list.
+    ''' Only ActualizarCuentaBancaria is handled, and it only reloads the account search list.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select tipoEvento
-            Case TiposEventosObservables.CerrarCentroCostoCreado
+            Case TiposEventosObservables.ActualizarCuentaBancaria
 
                 Await CargarCuentasBancarias()
 
@@ -519,7 +519,7 @@ Public Class frmChequera
             Else
                 Await CargarChequeras()
             End If
-            Observable.Notify(TiposEventosObservables.CerrarChequeraCreado)
+            Observable.Notify(TiposEventosObservables.ActualizarChequera)
             PeldenixMensaje.Mostrar("Chequera guardada correctamente", "Exito")
         Else
             PeldenixMensaje.Mostrar(response.DetalleTexto(), "Error")
@@ -548,7 +548,7 @@ Public Class frmChequera
                         Await CargarChequeras()
                     End If
                     ' Delete sends the same event as save, so listeners refresh either way.
-                    Observable.Notify(TiposEventosObservables.CerrarChequeraCreado)
+                    Observable.Notify(TiposEventosObservables.ActualizarChequera)
                 Else
                     PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error")
                 End If

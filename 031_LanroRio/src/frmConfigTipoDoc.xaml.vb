@@ -344,7 +344,7 @@ Public Class frmConfigTipoDoc
         ' resumes on the WPF dispatcher, so setting ItemsSource here is allowed.
         Dim resultado = Await Task.Run(Function() ApiTesoreria.CargarTiposDocumento())
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
 
             cbxTipoDocumento.ItemsSource = resultado.Item2
 
@@ -362,7 +362,7 @@ Public Class frmConfigTipoDoc
 
         Dim resultado = Await Task.Run(Function() GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo, Parametros.EmpresaIngreso.Guid))
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
 
             Dim ListaResultado = resultado.Item2
 
@@ -394,7 +394,7 @@ Public Class frmConfigTipoDoc
 
         Dim resultado = Await Task.Run(Function() ApiTesoreria.CargarTiposComprobante())
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
 
             Dim ListaTiposComprobante = resultado.Item2
 
@@ -415,7 +415,7 @@ Public Class frmConfigTipoDoc
 
         Dim resultado = Await Task.Run(Function() ApiTesoreria.CargarTiposComprobantePresupuestales())
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
 
             Dim ListaTiposComprobante = resultado.Item2
 
@@ -751,7 +751,7 @@ Public Class frmConfigTipoDoc
 
         Dim resultado = Await Task.Run(Function() ApiTesoreria.GetConfigsTipoDoc())
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
 
             gridListaConfigTipoDoc.Datos = Nothing
 

@@ -227,12 +227,12 @@ Public Class frmCrearBanco
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim resultado = Await Task.Run(Function() ApiTesoreria.GuardarBanco(BancoActual))
         PeldenixCargando.RemoveCargando(Me)
-        If resultado.Item1.Resultado = ApiEstado.Bien Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             ' Clear first, then notify other observers, then reload the grid so it shows the saved
             ' bank.
             Limpiar()
-            Observable.Notify(TiposEventosObservables.CambioContabilidadCuentasBancariasDatosBasicos)
+            Observable.Notify(TiposEventosObservables.ActualizarBanco)
             Await CargarBancos()
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -240,7 +240,7 @@ Public Class frmCrearBanco
     End Sub
     Private Async Function CargarBancos() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiTesoreria.GetBancos)
-        If resultado.Item1.Resultado = ApiEstado.Bien Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
 
             ' With an empty result the grid keeps whatever rows it already showed.
             If resultado.Item2.Count > 0 Then
@@ -257,7 +257,7 @@ Public Class frmCrearBanco
     'Cargar los clientes Especificos
     Private Async Function GetClientesEspecificos() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.ClienteBanco))
-        If resultado.Item1.Resultado = ApiEstado.Bien Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             Dim Lista = resultado.Item2
             If Lista IsNot Nothing AndAlso Lista.Count > 0 Then
                 txbNitBanco.ListaDatos = Lista
@@ -295,11 +295,11 @@ Public Class frmCrearBanco
                 Dim resultado = ApiTesoreria.EliminarBanco(BancoActual.NumBanco) ' Les Enviamos el Id del Banco
 
                 PeldenixCargando.RemoveCargando(Me)
-                If resultado.Item1.Resultado = ApiEstado.Bien Then
+                If resultado.Item1.Resultado = ApiEstado.OK Then
 
                     Limpiar()
                     Await CargarBancos()
-                    Observable.Notify(TiposEventosObservables.CambioContabilidadCuentasBancariasDatosBasicos)
+                    Observable.Notify(TiposEventosObservables.ActualizarBanco)
 
                 Else ' Error al eliminar
                     PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error")
@@ -316,7 +316,7 @@ Public Class frmCrearBanco
     Public Async Function CargarCuentasBancarias() As Task(Of Boolean)
         Try
             Dim resultado = Await Task.Run(Function() ApiTesoreria.GetCuentaBancariaVista)
-            If resultado.Item1.Resultado = ApiEstado.Bien AndAlso Not IsNothing(resultado.Item2) Then
+            If resultado.Item1.Resultado = ApiEstado.OK AndAlso Not IsNothing(resultado.Item2) Then
                 ' On failure or a null list the previous list is kept. It is loaded once, when the
                 ' form loads, and printing uses that list.
                 listaCuentasBancarias = resultado.Item2
@@ -363,6 +363,6 @@ Public Class frmCrearBanco
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         ' Only changes to the client lists are handled; every other event type is ignored.
-        If tipoEvento = TiposEventosObservables.CambioClientesListas Then Await GetClientesEspecificos()
+        If tipoEvento = TiposEventosObservables.ActualizarTerceros Then Await GetClientesEspecificos()
     End Sub
 End Class

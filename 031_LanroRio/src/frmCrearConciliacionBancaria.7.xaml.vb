@@ -16,7 +16,7 @@ Partial Public Class frmCrearConciliacionBancaria
         RemoveCargando()
         ' Any other result leaves the screen unchanged and shows no message; the loading indicator
         ' was already removed.
-        If consulta.Item1.Resultado = ApiEstado.Consultado Then
+        If consulta.Item1.Resultado = ApiEstado.OK Then
             Dim datos As List(Of ConciliacionBancaria) = consulta.Item2
 
             If datos.Count > 0 Then
@@ -114,7 +114,7 @@ Partial Public Class frmCrearConciliacionBancaria
 
                 Dim res = Await Task.Run(Function() ApiConciliacion.GetConciliados(1, codigoCuenta, codigoMesAnterior))
 
-                If res.Item1.Resultado = ApiEstado.Consultado Then
+                If res.Item1.Resultado = ApiEstado.OK Then
                     Dim conciliaciones = res.Item2
                     Dim conciliacion = conciliaciones.FirstOrDefault()
                     If Not conciliacion Is Nothing AndAlso Not conciliacion.DatosConciliacion Is Nothing Then

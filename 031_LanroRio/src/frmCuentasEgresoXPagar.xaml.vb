@@ -389,7 +389,7 @@ Public Class frmCuentasEgresoXPagar
     ''' </summary>
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim rs = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.Todos))
-        If rs.Item1.Resultado = ApiEstado.Exitoso Then
+        If rs.Item1.Resultado = ApiEstado.OK Then
             Me.txbTercero.ListaDatos = rs.Item2
             Me.txbTercero.ValordelControl = Me.Tercero
         Else
@@ -403,7 +403,7 @@ Public Class frmCuentasEgresoXPagar
     Private Async Function CargarConceptos() As Task(Of Boolean)
         Dim rs = Await Task.Run(Function() ElreNor.ApiTesoreria.GetConceptos)
 
-        If rs.Item1.Resultado = ApiEstado.Exitoso Then
+        If rs.Item1.Resultado = ApiEstado.OK Then
             If rs.Item2.Count = 0 Then
                 SamitNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Brushes.Red, TipoNotificacion.Informacion, Nothing, False)
             Else
@@ -421,7 +421,7 @@ Public Class frmCuentasEgresoXPagar
     Private Async Function CargarFormasPagoTesoreria() As Task(Of Boolean)
         Dim rs = Await Task.Run(Function() ElreNor.ApiTesoreria.GetFormasPagoTesoreria)
 
-        If rs.Item1.Resultado = ApiEstado.Exitoso Then
+        If rs.Item1.Resultado = ApiEstado.OK Then
             ' Only payment methods of type "E" are kept. This replaces the shared list that
             ' EventoTeclaEnter uses to find the last row.
             Me.ListaFormaPagoTesoreria = rs.Item2.Where(Function(x) x.TipoAplicacion = "E").ToList()
@@ -439,7 +439,7 @@ Public Class frmCuentasEgresoXPagar
         Dim rs = Await Task.Run(Function() ElreNor.ApiContabilidad.GetCuentasCPBasico(Me.Tercero, CInt(Me.Oficina), "P", 0, cuentaConcepto, True))
 
         ' On failure the previous list and labels stay as they were.
-        If rs.Item1.Resultado = ApiEstado.Exitoso Then
+        If rs.Item1.Resultado = ApiEstado.OK Then
             Me.ListaCuentasCP = rs.Item2
 
             gridDeudas.Datos = Me.ListaCuentasCP

@@ -376,7 +376,7 @@ Public Class frmCuentasPorPagar
     Private Async Function CargarTerceros() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero(0, Nothing, Nothing, BelneLio.TipoPersona.Todos))
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             txbTercero.ListaDatos = resultado.Item2
             ' The supplier comes from the caller through Tercero and is only displayed.
             txbTercero.ValordelControl = Tercero
@@ -390,7 +390,7 @@ Public Class frmCuentasPorPagar
     Private Async Function CargarFormasPagoTesoreria() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ElreNor.ApiTesoreria.GetFormasPagoTesoreria())
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ' Only payment methods with TipoAplicacion "I" are offered.
             ListaFormaPagoTesoreria = resultado.Item2.Where(Function(x) x.TipoAplicacion = "I").ToList()
             gridFormasPago.Datos = ListaFormaPagoTesoreria
@@ -404,7 +404,7 @@ Public Class frmCuentasPorPagar
 
         Dim resultado = Await Task.Run(Function() ElreNor.ApiTesoreria.GetConceptos())
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ' With no concepts at all, a notification is shown and the selector stays empty.
             If (resultado.Item2.Count = 0) Then
                 AlbeNor.PeldenixNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Media.Brushes.Red, TipoNotificacion.Normal, Nothing, False)
@@ -470,7 +470,7 @@ Public Class frmCuentasPorPagar
     Private Async Function CargarDocumentos(cuentaConcepto As String) As Task(Of Boolean)
         CargardoDocumentos = True
         Dim resultado = Await Task.Run(Function() ElreNor.ApiContabilidad.GetCuentasCPBasico(Tercero, Oficina, "C", 0, cuentaConcepto, True))
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ListaCuentasCP = resultado.Item2
             gridDeudas.Datos = ListaCuentasCP
 

@@ -286,7 +286,7 @@ Partial Public Class frmFormasPagoTesoreria
     ''' </summary>
     Private Async Function CargarFormasPagoTesoreria() As Task(Of Boolean)
         Dim data As (Resp As ApiResponse, lista As List(Of FormasPagoTesoreria)) = Await Task.Run(Function() ApiTesoreria.GetFormasPagoTesoreria())
-        If data.Resp.Resultado = ApiEstado.Satisfactorio Then
+        If data.Resp.Resultado = ApiEstado.OK Then
             ' The grid is given the same list instance the form keeps.
             ListaFormaPagoTesoreria = data.lista
             gridListaFormasPago.Datos = ListaFormaPagoTesoreria
@@ -298,7 +298,7 @@ Partial Public Class frmFormasPagoTesoreria
 
     Private Async Function CargarMediosdePago() As Task(Of Boolean)
         Dim data As (Resp As ApiResponse, ListaMediosDePago As List(Of Catalogo)) = Await Task.Run(Function() ApiGeneral.GetCatalogo("cl_MediosdePagoDian", Nothing, Nothing, 0))
-        If data.Resp.Resultado = ApiEstado.Satisfactorio Then
+        If data.Resp.Resultado = ApiEstado.OK Then
             If data.ListaMediosDePago.Count > 0 Then
                 ListaMediosPago = data.ListaMediosDePago
                 txbMedioPagoCatalogo.ListaDatos = ListaMediosPago
@@ -316,7 +316,7 @@ Partial Public Class frmFormasPagoTesoreria
         Try
             Dim data As (Resp As ApiResponse, lista As List(Of CuentaBancariaVista)) = Await Task.Run(Function() ApiTesoreria.GetCuentaBancariaVista())
             ' A Nothing list is ignored, so the search keeps whatever list it had before.
-            If data.Resp.Resultado = ApiEstado.Satisfactorio AndAlso Not IsNothing(data.lista) Then
+            If data.Resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(data.lista) Then
                 listaCuentasBancarias = data.lista
                 txbCuentaBancaria.ListaDatos = listaCuentasBancarias
             End If
@@ -342,7 +342,7 @@ Partial Public Class frmFormasPagoTesoreria
                 Return
             End If
             Dim estado As ApiResponse = ApiTesoreria.SetActualizarFormaPago(DatosJson)
-            If estado.Resultado = ApiEstado.Satisfactorio Then
+            If estado.Resultado = ApiEstado.OK Then
                 ' Clearing before the reload puts the form back in insert mode, so the next save
                 ' creates a new method.
                 Me.LimpiarCampos()
@@ -360,7 +360,7 @@ Partial Public Class frmFormasPagoTesoreria
                 Return
             End If
             Dim estado As ApiResponse = ApiTesoreria.SetInsertarFormaPago(DatosJson)
-            If estado.Resultado = ApiEstado.Satisfactorio Then
+            If estado.Resultado = ApiEstado.OK Then
                 Me.LimpiarCampos()
                 PeldenixNotificacion.Mostrar("Forma de pago guardada correctamente", "Tesoreria", 3, Nothing, Brushes.Green, TipoNotificacion.Success)
                 PeldenixCargando.SetCargando(Me, "Cargando...")
@@ -395,7 +395,7 @@ Partial Public Class frmFormasPagoTesoreria
         End If
 
         Dim Resp = ApiTesoreria.SetEliminarFormaPago(DatosJson)
-        If Resp.Resultado = ApiEstado.Satisfactorio Then
+        If Resp.Resultado = ApiEstado.OK Then
             ' Clears the form before reloading so FormaPagoActual does not keep pointing at the
             ' deleted method.
             Me.LimpiarCampos()

@@ -770,7 +770,7 @@ Public Class frmNotasCredito
     Public Async Function CargarCentrodeCosto() As Task(Of Boolean)
 
         Dim response = Await Task.Run(Function() ApiContabilidad.GetCentroCosto(0, True))
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             txbCentrodeCostoDocumento.ListaDatos = response.Item2
 
         Else
@@ -782,7 +782,7 @@ Public Class frmNotasCredito
 
     Private Async Function CargarListadoOficinas() As Task(Of Boolean)
         Dim Response = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo, Parametros.EmpresaIngreso.Guid))
-        If Response.Item1.Resultado = ApiEstado.Exitoso Then
+        If Response.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = Response.Item2
             ' With a single office it is preselected.
             If Response.Item2.Count = 1 Then
@@ -812,7 +812,7 @@ Public Class frmNotasCredito
         Dim dataJson = JsonConvert.SerializeObject(obj)
         Dim response = Await Task.Run(Function() ApiTesoreria.GetConfigTipoDocOficina(dataJson))
 
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             If response.Item2.Count > 0 Then
                 listaConfigOficina = response.Item2
                 cbxTipoConfigDoc.ItemsSource = listaConfigOficina
@@ -833,7 +833,7 @@ Public Class frmNotasCredito
 
     Public Async Function CargarComprobanteContable(SecContable As Integer) As Task(Of Boolean)
         Dim Response = Await Task.Run(Function() ApiTesoreria.GetComprobanteSec(SecContable))
-        If Response.Item1.Resultado = ApiEstado.Exitoso Then
+        If Response.Item1.Resultado = ApiEstado.OK Then
             ' On failure ComprobanteActual keeps its previous value, at first an empty
             ' Comprobante.
             ComprobanteActual = Response.Item2
@@ -845,7 +845,7 @@ Public Class frmNotasCredito
         Try
             Dim response = Await Task.Run(Function() ApiTesoreria.GetCuentaBancariaVista())
 
-            If response.Item1.Resultado = ApiEstado.Exitoso AndAlso Not IsNothing(response.Item2) Then
+            If response.Item1.Resultado = ApiEstado.OK AndAlso Not IsNothing(response.Item2) Then
                 listaCuentasBancarias = response.Item2
                 txbCuentaBancaria.ListaDatos = listaCuentasBancarias
             End If
@@ -858,7 +858,7 @@ Public Class frmNotasCredito
     Private Async Function CargarConceptos() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiTesoreria.GetConceptos())
 
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             ListaConceptos = response.Item2
             txbConceptoTesoreria.ListaDatos = ListaConceptos
             ' Only concepts of type "NC" are offered for this screen.
@@ -877,7 +877,7 @@ Public Class frmNotasCredito
 
     Private Async Function CargarCuentasContables() As Task(Of Boolean)
         Dim response = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True))
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             ListaPlanCuentas = response.Item2
         Else
             SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando el plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -913,7 +913,7 @@ Public Class frmNotasCredito
                 For Each Presupestal In ListaPresup
                     Dim Response = Await Task.Run(Function() ApiPresupuesto.SetDocumentoPresupuesto(Presupestal, False))
 
-                    If Response.Resultado <> ApiEstado.Exitoso Then
+                    If Response.Resultado <> ApiEstado.OK Then
                         SamitMensaje.Mostrar(Response.DetalleTexto)
                     Else
                         SamitNotificacion.Mostrar("Comprobante Presupuestal generado correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
@@ -933,7 +933,7 @@ Public Class frmNotasCredito
                 SamitCargando.SetCargando(Me, "guardando documento Contable...")
                 Dim Resp = Await Task.Run(Function() ApiContabilidad.GuardarDocumento(request))
                 SamitCargando.RemoveCargando(Me)
-                If Resp.Item1.Resultado = ApiEstado.Exitoso Then
+                If Resp.Item1.Resultado = ApiEstado.OK Then
                     ' Links the treasury record to its accounting document; it stays unset when
                     ' that save failed.
                     DocTes.SecDocContable = Resp.Item2.Secuencial
@@ -946,7 +946,7 @@ Public Class frmNotasCredito
             Next
 
             Dim ResponseTesorero = ApiTesoreria.SetInsertarDocumentoTesoreria(listaDocumentosTesoreria)
-            If ResponseTesorero.Resultado = ApiEstado.Exitoso Then
+            If ResponseTesorero.Resultado = ApiEstado.OK Then
                 SamitNotificacion.Mostrar("documentos guardados correctamente", "tesoreria", 3, Nothing, Brushes.Green)
                 ' The form is cleared only when the treasury save succeeds; otherwise the lines
                 ' stay on screen for another attempt.

@@ -656,7 +656,7 @@ Public Class frmObligacionExtrajudicial
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim consultaOficinas = Await Task.Run(Function() GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo, Parametros.EmpresaIngreso.Guid))
-        If consultaOficinas.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaOficinas.Item1.Resultado = ApiEstado.OK Then
             Dim ListaOfi = consultaOficinas.Item2
             If ListaOfi IsNot Nothing AndAlso ListaOfi.Count > 0 Then
                 listaOficinas = ListaOfi
@@ -675,7 +675,7 @@ Public Class frmObligacionExtrajudicial
 
     Private Async Function CargarTiposObligaciones() As Task(Of Boolean)
         Dim consultaTiposObligaciones = Await Task.Run(Function() ApiTesoreria.CargarTiposObligacion)
-        If consultaTiposObligaciones.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaTiposObligaciones.Item1.Resultado = ApiEstado.OK Then
             txbTipoObligacion.ListaDatos = consultaTiposObligaciones.Item2
             Me.ListaTipoObligacion = consultaTiposObligaciones.Item2
 
@@ -689,7 +689,7 @@ Public Class frmObligacionExtrajudicial
     End Function
     Private Async Function CargarObligacionesExt() As Task(Of Boolean)
         Dim consultaObligacionesExt = Await Task.Run(Function() ApiTesoreria.CargarObligacionesExtrajudiciales)
-        If consultaObligacionesExt.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaObligacionesExt.Item1.Resultado = ApiEstado.OK Then
             Dim ListaObl = consultaObligacionesExt.Item2
             If ListaObl IsNot Nothing Then
                 ' Replaces the in-memory list with the server copy, which discards unsaved rows.
@@ -735,7 +735,7 @@ Public Class frmObligacionExtrajudicial
 
     Private Async Function CargarEstados() As Task(Of Boolean)
         Dim consultaEstados = Await Task.Run(Function() ApiTesoreria.CargarEstadosObligacion)
-        If consultaEstados.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaEstados.Item1.Resultado = ApiEstado.OK Then
             cbxEstadoObligacion.ItemsSource = consultaEstados.Item2
 
             Me.ListaEstadosObl = consultaEstados.Item2
@@ -747,7 +747,7 @@ Public Class frmObligacionExtrajudicial
 
     Private Async Function CargarConceptos() As Task(Of Boolean)
         Dim consultaConceptos = Await Task.Run(Function() ApiTesoreria.GetConceptos)
-        If consultaConceptos.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaConceptos.Item1.Resultado = ApiEstado.OK Then
             ListaConceptos = consultaConceptos.Item2
             txbConceptoTesoreria.ListaDatos = ListaConceptos
 
@@ -808,7 +808,7 @@ Public Class frmObligacionExtrajudicial
 
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
 
-                If ResApi.Resultado = ApiEstado.Resultado Then
+                If ResApi.Resultado = ApiEstado.OK Then
                     obligacionesNuevas.Clear()
                     Limpiar()
                     ' After a successful save the grid is reloaded from the server.
@@ -863,7 +863,7 @@ Public Class frmObligacionExtrajudicial
         ' is passed to the report.
         Dim consultaPago = Await Task.Run(Function() ApiTesoreria.CargarHistorialPagosObligacion(ObligacionExtActual.IdObligacionExtrajudicial))
 
-        If consultaPago.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaPago.Item1.Resultado = ApiEstado.OK Then
             Dim ListaHist = consultaPago.Item2
             If ListaHist IsNot Nothing AndAlso ListaHist.Count > 0 Then
                 Dim ObligacionConPagos = ListaHist.First()
@@ -887,7 +887,7 @@ Public Class frmObligacionExtrajudicial
         ' Queries by the tercero of ObligacionExtActual, not by the grid selection.
         Dim consultaPagosPorTercero = Await Task.Run(Function() ApiTesoreria.CargarPagosPorTercero(ObligacionExtActual.Tercero))
 
-        If consultaPagosPorTercero.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaPagosPorTercero.Item1.Resultado = ApiEstado.OK Then
             Dim Listapagosterc = consultaPagosPorTercero.Item2
             If Listapagosterc IsNot Nothing AndAlso Listapagosterc.Count > 0 Then
                 Dim terceroDeObligacion = ListaTerceros.FirstOrDefault(Function(t) t.Identificacion = ObligacionExtActual.Tercero)
@@ -912,7 +912,7 @@ Public Class frmObligacionExtrajudicial
     Private Async Sub btnObligacionesAVencer_Click(sender As Object, e As RoutedEventArgs)
         Dim consultaObligacionesVencer = Await Task.Run(Function() ApiTesoreria.CargarObligacionesAVencer())
 
-        If consultaObligacionesVencer.Item1.Resultado = ApiEstado.Resultado Then
+        If consultaObligacionesVencer.Item1.Resultado = ApiEstado.OK Then
             Dim ListaOblVen = consultaObligacionesVencer.Item2
             If ListaOblVen IsNot Nothing AndAlso ListaOblVen.Count > 0 Then
                 Dim terceroDeObligacion = ListaTerceros.FirstOrDefault(Function(t) t.Identificacion = ObligacionExtActual.Tercero)
@@ -948,7 +948,7 @@ Public Class frmObligacionExtrajudicial
 
             RemoveCargando(Me)
 
-            If respuesta.Resultado = ApiEstado.Resultado Then
+            If respuesta.Resultado = ApiEstado.OK Then
                 Limpiar()
                 CargarObligacionesTramite(listaObligacionesExt)
                 obligacionesNuevas.Clear()

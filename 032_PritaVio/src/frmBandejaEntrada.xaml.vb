@@ -184,7 +184,7 @@ Partial Public Class frmBandejaEntrada
 
         RemoveCargando(Me)
 
-        If tramitesCargados.Item1.Resultado = ApiEstado.AccionCorrecta Then
+        If tramitesCargados.Item1.Resultado = ApiEstado.OK Then
             ' No list at all means the user has no pending cases, which is reported as information
             ' rather than as an error.
             If tramitesCargados.Item2 IsNot Nothing Then
@@ -221,7 +221,7 @@ Partial Public Class frmBandejaEntrada
         Dim usuarioFlujo = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetUsuarioFlujo())
         ' On failure Usuario keeps its previous value, which is the empty Usuario created with the
         ' form on first load.
-        If usuarioFlujo.Item1.Resultado = ApiEstado.AccionCorrecta AndAlso Not IsNothing(usuarioFlujo) Then
+        If usuarioFlujo.Item1.Resultado = ApiEstado.OK AndAlso Not IsNothing(usuarioFlujo) Then
             Me.Usuario = usuarioFlujo.Item2
         End If
 
@@ -230,7 +230,7 @@ Partial Public Class frmBandejaEntrada
 
     Private Async Function CargarTercero() As Task(Of Boolean)
         Dim respuestaTerceros = Await Task.Run(Function() GetTercero(Usuario.Tercero, Nothing, Nothing, TipoPersona.Todos))
-        If respuestaTerceros.Item1.Resultado = ApiEstado.AccionCorrecta Then
+        If respuestaTerceros.Item1.Resultado = ApiEstado.OK Then
             Me.listaClientes = respuestaTerceros.Item2
             If Me.listaClientes.Count > 0 Then
                 ' When several clients come back, the first one is used. If none come back,
@@ -249,7 +249,7 @@ Partial Public Class frmBandejaEntrada
         Dim NumPaso As String = json
         Dim Acciones = Await Task.Run(Function() GetAccionesPorPasos(NumPaso))
 
-        If Acciones.Item1.Resultado = ApiEstado.AccionCorrecta AndAlso Not IsNothing(Acciones) Then
+        If Acciones.Item1.Resultado = ApiEstado.OK AndAlso Not IsNothing(Acciones) Then
             If Acciones.Item2 Is Nothing OrElse Not (Acciones.Item2).Any() Then
                 Me.gridBandejaEntrada.Datos = Nothing
                 PeldenixNotificacion.Mostrar("No hay Acciones disponibles.",

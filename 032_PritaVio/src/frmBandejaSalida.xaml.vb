@@ -97,7 +97,7 @@ Public Class frmBandejaSalida
                                        End Function)
 
         ' On failure, Usuario keeps the empty instance it was created with.
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             If Not IsNothing(resultado) Then
                 Usuario = resultado.Item2
             End If
@@ -110,7 +110,7 @@ Public Class frmBandejaSalida
                                            Return ApiGeneral.GetTercero(Parametros.UsuarioIngreso.Tercero)
                                        End Function)
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             listaClientes = resultado.Item2
             ' Only the first contact returned is kept. On an empty list the empty default stays.
             If listaClientes.Count > 0 Then
@@ -137,7 +137,7 @@ Public Class frmBandejaSalida
         ' success and error.
         PeldenixCargando.RemoveCargando(Me)
 
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             If Not IsNothing(resultado.Item2) Then
                 listaTramites = resultado.Item2
                 gridBandejaSalida.Datos = listaTramites

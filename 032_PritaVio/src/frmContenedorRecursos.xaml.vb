@@ -848,11 +848,11 @@ Public Class frmContenedorRecursos
         End If
 
 
-        If result.Resultado = ApiEstado.Exitoso Then
+        If result.Resultado = ApiEstado.OK Then
 
             Return True
 
-        ElseIf result.Resultado = ApiEstado.Alerta Then
+        ElseIf result.Resultado = ApiEstado.ERROR Then
             AlbeNor.PeldenixMensaje.Mostrar($"El trámite ya está siendo gestionado por {tramiteBloqueado.LockedBy}. Intenta abrirlo nuevamente cuando esté disponible.", "Trámite en uso", MessageBoxButton.OK, MessageBoxImage.Warning)
 
             AlbeNor.PeldenixVentana.Cerrar(Nothing, Me)

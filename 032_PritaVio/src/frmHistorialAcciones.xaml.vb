@@ -101,7 +101,7 @@ Partial Public Class frmHistorialAcciones
             Dim resultado = ApiTramites.GetinformacionTramite(json)
             ' Clears the overlay set by CargarPantalla before any error message is shown.
             PeldenixCargando.RemoveCargando(Me)
-            If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+            If resultado.Item1.Resultado = ApiEstado.OK Then
                 InfoTramite = resultado.Item2
                 If InfoTramite IsNot Nothing AndAlso InfoTramite.Informacion IsNot Nothing Then
                     formularioActual.Inicializar(InfoTramite.Informacion, nombrePaso)
@@ -124,7 +124,7 @@ Partial Public Class frmHistorialAcciones
 
         Dim resultado = Await Task.Run(Function() ApiTramites.CargarHistorialAcciones(TramiteActual.Id, Parametros.UsuarioIngreso.Login))
         PeldenixCargando.RemoveCargando(Me)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             If resultado.Item2 IsNot Nothing Then
                 TramiteActual = resultado.Item2
 
@@ -157,7 +157,7 @@ Partial Public Class frmHistorialAcciones
         Dim resultado = Await Task.Run(Function()
                                            Return Seguridad.Seguridad.GetUsuarioFlujo()
                                        End Function)
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
 
             If IsNothing(resultado) <> True Then
                 Usuario = resultado.Item2

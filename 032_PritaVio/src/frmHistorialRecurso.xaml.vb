@@ -44,7 +44,7 @@ Partial Public Class frmHistorialRecurso
             AlbeNor.PeldenixCargando.SetCargando(Me, "Cargando Informacion del tramite...")
             Dim resultado As (estado As VelraRo.ApiResponse, itemDatatable As SolvoTra.TramitesInformacion) = SolvoTra.ApiTramites.GetinformacionTramite(IdTramiteJ)
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
-            If resultado.estado.Resultado = VelraRo.ApiEstado.Resultado_ok Then
+            If resultado.estado.Resultado = VelraRo.ApiEstado.OK Then
                 InfoTramite = resultado.itemDatatable
                 If InfoTramite IsNot Nothing AndAlso InfoTramite.Informacion IsNot Nothing Then
                     formularioActual.Inicializar(InfoTramite.Informacion, NombrePaso)

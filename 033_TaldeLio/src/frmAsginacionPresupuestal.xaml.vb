@@ -303,9 +303,9 @@ Public Class frmAsginacionPresupuestal
     ''' Change notices reload a single list each. Event types other than these two are ignored.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        If tipoEvento = TiposEventosObservables.ZonaEvento Then
+        If tipoEvento = TiposEventosObservables.ActualizarCuentasPresupuestales Then
             Await CargarRubroPresupuestal()
-        ElseIf tipoEvento = TiposEventosObservables.MovimientoCuentaBancariaZonaEvento Then
+        ElseIf tipoEvento = TiposEventosObservables.ActualizarAreaTercero Then
             Await CargarAreasPresupuestales()
         End If
     End Sub

@@ -386,7 +386,7 @@ Public Class frmCompromisoPresupuestal
         ' Unlike the other loaders, this one reports the service's error status rather than
         ' catching exceptions.
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetCatalogo("cl_tipos_Documentos", True, Nothing, 0))
-        If resultado.Item1.Resultado = ApiEstado.Exito Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             txbTipoIdentificacion.ListaDatos = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -420,7 +420,7 @@ Public Class frmCompromisoPresupuestal
         PeldenixCargando.SetCargando(Me, "guardando compromiso...")
         Dim respuesta = Await Task.Run(Function() ApiVigencia.SetCompromisoPresupuestal(ListaDocCompromisos))
         PeldenixCargando.RemoveCargando(Me)
-        If respuesta.Resultado = ApiEstado.Exito Then
+        If respuesta.Resultado = ApiEstado.OK Then
             PeldenixNotificacion.Mostrar("Compromiso guardado correctamente.", "Vigencias", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
             Limpiar()
         Else

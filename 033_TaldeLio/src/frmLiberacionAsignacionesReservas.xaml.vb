@@ -211,7 +211,7 @@ Public Class frmLiberacionAsignacionesReservas
                     ' only guard against a second click.
                     Dim Respuesta = Await Task.Run(Function() ApiVigencia.LiberarAsignacion(liberacion))
 
-                    If Respuesta.Resultado = ApiEstado.ExitoTransaccion Then
+                    If Respuesta.Resultado = ApiEstado.OK Then
                         PeldenixNotificacion.Mostrar("Asignacion Liberada correctamente.", "Liberacion de Reservas y Asignaciones", 3, Nothing, Brushes.Green, TipoNotificacion.Exito, Nothing, False)
                         ' Re-querying reuses the current Request, so the grids reflect balances
                         ' after the release.
@@ -257,7 +257,7 @@ Public Class frmLiberacionAsignacionesReservas
         Dim Respuesta = Await Task.Run(Function() ApiVigencia.SetLiberarReservaPresupuestalFutura(liberacion))
         PeldenixCargando.RemoveCargando(Me)
 
-        If Respuesta.Resultado = ApiEstado.ExitoTransaccion Then
+        If Respuesta.Resultado = ApiEstado.OK Then
             PeldenixNotificacion.Mostrar("Reserva Liberada correctamente.", "Liberacion de Reservas y Asignaciones", 3, Nothing, Brushes.Green, TipoNotificacion.Exito, Nothing, False)
             ' Grids are emptied first so the allocations and details of the released reservation
             ' are not left on screen while the new query runs.
@@ -291,7 +291,7 @@ Public Class frmLiberacionAsignacionesReservas
             Dim OCons = Await Task.Run(Function() ApiVigencia.GetConsultarReservasParaLiberacion(Request))
             PeldenixCargando.RemoveCargando(Me)
 
-            If OCons.Item1.Resultado = ApiEstado.ExitoTransaccion Then
+            If OCons.Item1.Resultado = ApiEstado.OK Then
                 If OCons.Item2.Count <= 0 Then
                     GridDetallesReserva.Datos = Nothing
                     Exit Function
@@ -343,7 +343,7 @@ Public Class frmLiberacionAsignacionesReservas
         ' The call runs off the UI thread. After the Await, execution resumes on the UI thread, so
         ' the search control can be filled directly.
         Dim ORubro = Await Task.Run(Function() ApiVigencia.GetRubrosConSaldoParaAsignar(True, Nothing))
-        If ORubro.Item1.Resultado = ApiEstado.ExitoTransaccion Then
+        If ORubro.Item1.Resultado = ApiEstado.OK Then
             txbARubroCodigo.ListaDatos = ORubro.Item2
         Else
             ' On failure the rubro search list stays empty and loading carries on. Every later

@@ -171,7 +171,7 @@ Public Class frmLiberacionCompromiso
                 ' Item1 carries the call status and Item2 the allocation list.
                 Dim resultado = Await Task.Run(Function() ApiVigencia.GetAsignacionesConCompromisos(Request))
                 PeldenixCargando.RemoveCargando(Me)
-                If resultado.Item1.Resultado = ApiEstado.Correcto Then
+                If resultado.Item1.Resultado = ApiEstado.OK Then
                     GridAsignaciones.Datos = resultado.Item2
                     GridAsignaciones.RefrescarDatos()
                     ' An empty result is set to Nothing so the grid shows no rows.
@@ -219,7 +219,7 @@ Public Class frmLiberacionCompromiso
         Dim resultado = Await Task.Run(Function() ApiVigencia.SetLiberarCompromiso(RequestLiberacion))
         PeldenixCargando.RemoveCargando(Me)
 
-        If resultado.Resultado = ApiEstado.Correcto Then
+        If resultado.Resultado = ApiEstado.OK Then
             AlbeNor.PeldenixNotificacion.Mostrar("Compromiso anulado correctamente", "Vigencias futuras", 3, Nothing, Brushes.Green)
             ' Re-running the query reloads the balances after a release. The request is rebuilt
             ' from whatever the filter controls hold at that moment.
@@ -244,7 +244,7 @@ Public Class frmLiberacionCompromiso
     End Sub
     Private Async Function CargarRubroPresupuestal() As Task
         Dim resultado = Await Task.Run(Function() ApiPresupuesto.GetRubrosConAsignacionesDisponibles())
-        If resultado.Item1.Resultado = ApiEstado.Correcto Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ' When exactly one rubro has available allocations, it is filled in so the user can
             ' query straight away.
             If resultado.Item2.Count = 1 Then

@@ -395,9 +395,9 @@ Public Class frmReservaPresupuestal
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CargoVigenciaFuturaRubro
+            Case TiposEventosObservables.ActualizarCuentasPresupuestales
                 Await CargarRubroPresupuestal()
-            Case TiposEventosObservables.CargoArea
+            Case TiposEventosObservables.ActualizarAreaTercero
                 Await CargarAreasPresupuestales()
         End Select
     End Sub

@@ -132,7 +132,7 @@ Public Class frmSaldosFuturos
             Dim oRespuesta = Await Task.Run(Function() ApiVigencia.GetAñosVigenciasFuturasRubro(Guid.Parse(Rubro.Id)))
             Dim oRespuestaApi As ApiResponse = oRespuesta.Item1
 
-            If oRespuestaApi.Resultado = ApiEstado.OKTrans Then
+            If oRespuestaApi.Resultado = ApiEstado.OK Then
 
                 Dim oVigencias As List(Of AñoVigenciaFutura) = oRespuesta.Item2
                 ' The list is replaced even when it comes back empty, which clears the years from
@@ -179,7 +179,7 @@ Public Class frmSaldosFuturos
             ' success and an error response.
             RemoveCargando(Me)
 
-            If oRespuestaApi.Resultado = ApiEstado.OKTrans Then
+            If oRespuestaApi.Resultado = ApiEstado.OK Then
                 Dim oVigencias As List(Of SaldoPresupuestalFuturo) = oRespuesta.Item2
                 Me.GridVigencia.Datos = oVigencias
             Else
@@ -237,7 +237,7 @@ Public Class frmSaldosFuturos
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.CreacionCuentasPresupuestales
+            Case TiposEventosObservables.ActualizarCuentasPresupuestales
                 Await CargarRubroPresupuestal()
 
         End Select
@@ -249,7 +249,7 @@ Public Class frmSaldosFuturos
         Dim oRespuesta = Await Task.Run(Function() ApiPresupuesto.GetCuentasPto(True, True))
         Dim oRespuestaApi As ApiResponse = oRespuesta.Item1
 
-        If oRespuestaApi.Resultado = ApiEstado.OKTrans Then
+        If oRespuestaApi.Resultado = ApiEstado.OK Then
             Me.txbRubroPresupuestalMov.ListaDatos = oRespuesta.Item2
         Else
             PeldenixMensaje.Mostrar(oRespuestaApi.DetalleTexto, "Error Cargando Cuentas Presupuestales")

@@ -318,9 +318,9 @@ Partial Public Class PeldenixBusqComprobante
 	Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 		' A type update reloads only the types. A voucher update also revalidates the current
 		' selection against the new list.
-		If tipoEvento = TiposEventosObservables.ComprobanteTipoUpdate Then
+		If tipoEvento = TiposEventosObservables.ActualizarTiposComprobante Then
 			Await CargarTipoComprobantes()
-		ElseIf tipoEvento = TiposEventosObservables.ComprobanteUpdate Then
+		ElseIf tipoEvento = TiposEventosObservables.ActualizarComprobantes Then
 			Await CargarListaComprobantes()
 			VerificarDatosComprobantes()
 		End If

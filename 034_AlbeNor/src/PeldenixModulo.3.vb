@@ -93,7 +93,7 @@ Partial Public Class PeldenixModulo
 
                 ' The table check runs on the thread pool. It skips the tick entirely while
                 ' offline.
-                Await Task.Run(Function() PeldenixModulo.ConsultarTablas(Nothing, False, False, TiposEventosObservables.Ninguno))
+                Await Task.Run(Function() PeldenixModulo.ConsultarTablas(Nothing, False, False, TiposEventosObservables.ActualizarTodos))
                 PeldenixModulo.EjecutandoTimer = False
             End If
         Catch ex As Exception

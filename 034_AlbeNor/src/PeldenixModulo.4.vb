@@ -21,7 +21,7 @@ Partial Public Class PeldenixModulo
                 Dim tabla = New Tablas() With {.NombreTabla = "cl_unidad_medidafl", .Descripcion = "la unidad utilizada cuando su tipo de facturacion es factura latam", .Estado = "V"}
 
                 Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GuardarEditarTabla(tabla, 0))
-                If respuesta.Item1.Resultado = ApiEstado.Exito Then
+                If respuesta.Item1.Resultado = ApiEstado.OK Then
 
                     ' The unit code is the Codigo of the last entry in ListaTablas plus one; for
                     ' example, a last Codigo of 41 gives 42.
@@ -101,7 +101,7 @@ Partial Public Class PeldenixModulo
 
             Dim apiRes = Await Task.Run(Function() VelraRo.ApiClient.GET(apiConsulta, parametros))
 
-            If apiRes.Resultado = ApiEstado.Exito Then
+            If apiRes.Resultado = ApiEstado.OK Then
                 Dim respuestaDatos = DeserializarDatos(Of DatosSincroniza)(apiRes.ObjetoRes.ToString)
 
                 If respuestaDatos.DatosJson IsNot Nothing Then

@@ -88,11 +88,11 @@ Public Class frmAdutoriaBaseDatosLocal
     End Sub
 
     ''' <summary>
-    ''' Only ActualizarDatosBase reloads the list. Other event types are ignored.
+    ''' Only ActualizarListaDatosLocales reloads the list. Other event types are ignored.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarDatosBase
+            Case TiposEventosObservables.ActualizarListaDatosLocales
                 Await CargarTablasLocales()
         End Select
     End Sub

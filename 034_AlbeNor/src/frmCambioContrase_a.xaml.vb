@@ -61,7 +61,7 @@ Public Class frmCambioContraseña
         ' thread, so the lines after it may touch controls. Only Item1 of the result is read.
         Dim datos As (ApiResponse, String) = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.CambiarContraseñaUsuario(ContraseñaAnterior, CInt(Usuario), ContraseñaNueva, ContraseñaConfirmacion))
         PeldenixCargando.RemoveCargando(Me)
-        If datos.Item1.Resultado = ApiEstado.Exitoso Then
+        If datos.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             PeldenixVentana.Cerrar(Nothing, Me)
         Else

@@ -279,12 +279,12 @@ Public Class frmCargoAreaCrear
     End Function
 
     ''' <summary>
-    ''' Only new cost centers trigger a reload here. The CrearCargo and CrearArea events this screen
+    ''' Only new cost centers trigger a reload here. The ActualizarCargosTercero and ActualizarAreaTercero events this screen
     ''' raises are ignored.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CrearCentroCosto
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentroCosto()
         End Select
     End Sub
@@ -306,7 +306,7 @@ Public Class frmCargoAreaCrear
                 ' shows the saved row.
                 Await CargarCargos()
                 PeldenixCargando.RemoveCargando(Me)
-                VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.CrearCargo)
+                VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarCargosTercero)
             Else
                 PeldenixMensaje.Mostrar(resultado.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
@@ -322,7 +322,7 @@ Public Class frmCargoAreaCrear
                 PeldenixCargando.SetCargando(Me, "Cargando Areas...")
                 Await CargarAreas()
                 PeldenixCargando.RemoveCargando(Me)
-                VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.CrearArea)
+                VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarAreaTercero)
             Else
                 PeldenixMensaje.Mostrar(resultado.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End If

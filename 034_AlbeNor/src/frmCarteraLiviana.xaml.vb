@@ -228,7 +228,7 @@ Public Class frmCarteraLiviana
         Dim result = Await Task.Run(Function() ApiContabilidad.GetEstadoCuentasCP(tipo, tercero, tercero, "0", "9999999999", 0, True, False, False, False, False, True, False, 0, "", "", False, 0, 0, False, False, True, False, False, "", ""))
 
 
-        If result.Item1.Resultado = ApiEstado.Exito Then
+        If result.Item1.Resultado = ApiEstado.OK Then
 
             Dim data = result.Item2
 

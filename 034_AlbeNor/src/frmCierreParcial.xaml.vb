@@ -350,9 +350,9 @@ Public Class frmCierreParcial
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.RecargarTerceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.RecargarCentroCosto
+            Case TiposEventosObservables.ActualizarCentrosCosto
                 Await CargarCentroCosto()
         End Select
     End Sub
@@ -360,7 +360,7 @@ Public Class frmCierreParcial
     Async Function CargarCuentas() As Task(Of Boolean)
         Dim ResultadoApi = Await Task.Run(Function() ElreNor.ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True))
 
-        If ResultadoApi.Item1.Resultado = ApiEstado.Exitoso Then
+        If ResultadoApi.Item1.Resultado = ApiEstado.OK Then
 
             listaCuentas = ResultadoApi.Item2
             txbCuentaGananciaPerdida.ListaDatos = ResultadoApi.Item2
@@ -377,7 +377,7 @@ Public Class frmCierreParcial
     Async Function CargarTerceros() As Task(Of Boolean)
         Dim ResultadoApi = Await Task.Run(Function() ApiGeneral.GetTercero())
 
-        If ResultadoApi.Item1.Resultado = ApiEstado.Exitoso Then
+        If ResultadoApi.Item1.Resultado = ApiEstado.OK Then
 
             listaTerceros = ResultadoApi.Item2
             txbNitCierre.ListaDatos = ResultadoApi.Item2
@@ -391,7 +391,7 @@ Public Class frmCierreParcial
 
     Async Function CargarCentroCosto() As Task(Of Boolean)
         Dim ResultadoApi = Await Task.Run(Function() ApiContabilidad.GetCentroCosto())
-        If ResultadoApi.Item1.Resultado = ApiEstado.Exitoso Then
+        If ResultadoApi.Item1.Resultado = ApiEstado.OK Then
             txbCentroCosto.ListaDatos = ResultadoApi.Item2
         Else
             PeldenixMensaje.Mostrar(ResultadoApi.Item1.DetalleTexto, "Error cargando centros de costo", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -403,7 +403,7 @@ Public Class frmCierreParcial
     Private Async Function ConsultarResultadoPeriodo() As Task(Of Boolean)
         Dim ResultadoApi = Await Task.Run(Function() ElreNor.ApiContabilidad.GetEstadoResultadoEstandar(1, 12, , 2))
 
-        If ResultadoApi.Item1.Resultado = ApiEstado.Exitoso Then
+        If ResultadoApi.Item1.Resultado = ApiEstado.OK Then
             Dim listaEstado = ResultadoApi.Item2
             Dim Tot = listaEstado.Where(Function(a) a.Nivel = 1 And a.CodCta = "Result").ToList
             ' Only level-1 rows with CodCta "Result" are summed. A result of exactly 0 is treated
@@ -431,7 +431,7 @@ Public Class frmCierreParcial
 
     Public Async Function CargarOficinasCierre() As Task(Of Boolean)
         Dim resultadoAPi = Await Task.Run(Function() ApiGeneral.GetOficinasCierre())
-        If resultadoAPi.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultadoAPi.Item1.Resultado = ApiEstado.OK Then
             OficinasCierre = resultadoAPi.Item2
             gridOficinasCierre.Datos = OficinasCierre
         Else
@@ -540,7 +540,7 @@ Public Class frmCierreParcial
         pnlBotones.IsEnabled = True
         ChbSacarTercerosRelevantes.IsEnabled = True
         'Actualizar los estados
-        If resultadoApi.Resultado = ApiEstado.Exitoso AndAlso resultadoApi.Detalle.Count = 0 AndAlso Not HayError AndAlso PrevalidoCierreDefinitivo Then
+        If resultadoApi.Resultado = ApiEstado.OK AndAlso resultadoApi.Detalle.Count = 0 AndAlso Not HayError AndAlso PrevalidoCierreDefinitivo Then
 
             ' The timer has already stopped and its last tick may predate the end of the run. This
             ' final fetch shows the complete set of details.
@@ -580,7 +580,7 @@ Public Class frmCierreParcial
         Dim PropiedadesValidadas As Boolean = False
         Dim ResultadoApi = Await Task.Run(Function() ApiContabilidad.RevisarPlandeCuentas())
 
-        If ResultadoApi.Item1.Resultado = ApiEstado.Exitoso AndAlso ResultadoApi.Item2.Rows.Count > 0 Then
+        If ResultadoApi.Item1.Resultado = ApiEstado.OK AndAlso ResultadoApi.Item2.Rows.Count > 0 Then
             Dim TablaCuentas As DataTable = ResultadoApi.Item2
             Dim CuentasConProblema = TablaCuentas.Select("AdvertenciaEnCierre = True")
             If CuentasConProblema.Length > 0 Then
@@ -607,7 +607,7 @@ Public Class frmCierreParcial
         ' returns False only when the API succeeds with no rows.
         Dim PropiedadesValidadas As Boolean = True
         Dim ResultadoApi = Await Task.Run(Function() ApiContabilidad.RevisarPropiedadesCuentasAñoSiguiente())
-        If ResultadoApi.Item1.Resultado = ApiEstado.Exitoso Then
+        If ResultadoApi.Item1.Resultado = ApiEstado.OK Then
             If ResultadoApi.Item2.Rows.Count > 0 Then
                 Dim TablaCuentas As DataTable = ResultadoApi.Item2
                 Dim PopUpCuentasRevision = New frmPopUpCierreRevisaCuentas With {.ListadoCuentas = TablaCuentas, .ValidaPropiedades = True}
@@ -640,7 +640,7 @@ Public Class frmCierreParcial
     End Sub
     Private Async Function BuscarEstados() As Task(Of Boolean)
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetProcesoCierreDetalle(RegistroCierreActual.Id))
-        If resultado.Item1.Resultado = ApiEstado.Exitoso Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             ListaDetalles = resultado.Item2
         End If
         Return True

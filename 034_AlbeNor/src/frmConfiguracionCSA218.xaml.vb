@@ -137,7 +137,7 @@ Public Class frmConfiguracionCSA218
         Dim res = VelraRo.Seguridad.Seguridad.GuardarEmpresa(Parametros.EmpresaIngreso)
         PeldenixCargando.RemoveCargando(Me)
 
-        If res.Item1.Resultado = ApiEstado.TODO_OK Then
+        If res.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Configuración guardada correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
 
             If Not IsNothing(res.Item2) Then

@@ -164,7 +164,7 @@ Partial Public Class frmEmpresaParams
                 ' The main menu header and any observers are refreshed only when the server
                 ' returned the saved company.
                 frmPrincipal.MenuPrincipalActual.MostrarDatosIngreso(True)
-                Observable.Notify(TiposEventosObservables.EmpresaModificada)
+                Observable.Notify(TiposEventosObservables.ActualizarEmpresas)
             End If
         Else
             'Se devuelve el estado actual del objeto

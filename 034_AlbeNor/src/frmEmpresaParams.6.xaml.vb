@@ -10,9 +10,9 @@ Partial Public Class frmEmpresaParams
         Select Case tipoEvento
             Case VelraRo.TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case VelraRo.TiposEventosObservables.ActualizarPlanDeCuentas
+            Case VelraRo.TiposEventosObservables.ActualizarCuentas
                 Await CargarPlanDeCuentas()
-            Case VelraRo.TiposEventosObservables.ActualizarActividades
+            Case VelraRo.TiposEventosObservables.ActualizarDatosCatalogo
                 Await CargarActividades()
             Case VelraRo.TiposEventosObservables.ActualizarPlanes
                 Await CargarPlanesContablesControl()

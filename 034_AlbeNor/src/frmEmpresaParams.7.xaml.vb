@@ -96,7 +96,7 @@ Partial Public Class frmEmpresaParams
                 Await CargarOficinasEmpresa()
                 PeldenixCargando.RemoveCargando(Me)
                 ' Other screens are notified only after the office list has been reloaded.
-                Observable.Notify(TiposEventosObservables.OFICINAS)
+                Observable.Notify(TiposEventosObservables.ActualizarOficinas)
             Else
                 PeldenixMensaje.Mostrar(Resultado.DetalleTexto, "Error")
             End If
@@ -124,7 +124,7 @@ Partial Public Class frmEmpresaParams
                 Await CargarDivisas()
 
                 ' Observers are notified before the loading indicator is removed.
-                Observable.Notify(TiposEventosObservables.DIVISAS)
+                Observable.Notify(TiposEventosObservables.ActualizarDivisas)
                 PeldenixCargando.RemoveCargando(Me)
             Else
                 PeldenixMensaje.Mostrar(ResponseDivisas.Item1.DetalleTexto, "Error")

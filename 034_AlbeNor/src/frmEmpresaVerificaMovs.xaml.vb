@@ -117,7 +117,7 @@ Public Class frmEmpresaVerificaMovs
         ' Runs off the UI thread; Item1 carries the status and Item2 the list.
         Dim ResulMovInconsist = Await Task.Run(Function() ApiContabilidad.GetMovimientoInconsistente())
         RemoveCargando(Me)
-        If ResulMovInconsist.Item1.Resultado = ApiEstado.Correcto Then
+        If ResulMovInconsist.Item1.Resultado = ApiEstado.OK Then
             ListaMovimientos = ResulMovInconsist.Item2
             ' The empty case still falls through to HaceListadoCuentasMovs so both grids are
             ' cleared.
@@ -141,7 +141,7 @@ Public Class frmEmpresaVerificaMovs
         Dim ResulCuentasClientes = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
         RemoveCargando(Me)
 
-        If ResulCuentasClientes.Item1.Resultado = ApiEstado.Correcto Then
+        If ResulCuentasClientes.Item1.Resultado = ApiEstado.OK Then
             txbCuentaNueva.ListaDatos = ResulCuentasClientes.Item2
         Else
             Mostrar(ResulCuentasClientes.Item1.DetalleTexto, "Error consultando Listado de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -165,7 +165,7 @@ Public Class frmEmpresaVerificaMovs
                 Dim ResultMovAct = Await Task.Run(Function() ApiContabilidad.ActualizaMovInconsistentes(FilaMovSelect.IdCuenta, CuentaNueva))
                 RemoveCargando(Me)
 
-                If ResultMovAct.Resultado = ApiEstado.Correcto Then
+                If ResultMovAct.Resultado = ApiEstado.OK Then
                     Mostrar("Se Actualizaron los Movimientos", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                     ' Cleared so the next update needs a fresh target account.
                     txbCuentaNueva.ValordelControl = Nothing

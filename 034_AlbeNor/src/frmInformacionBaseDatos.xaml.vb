@@ -94,7 +94,7 @@ Public Class frmInformacionBaseDatos
                 Dim _resultadoEnvio As ApiResponse = Await Helpers.EnviarCorreoCodigo(_codigoVerificacion, $"Liberar espacio de la Base de Datos de la Empresa: '{Parametros.EmpresaIngreso.Codigo}'")
                 PeldenixCargando.RemoveCargando(Me)
 
-                If _resultadoEnvio.Resultado = ApiEstado.Nulo Then
+                If _resultadoEnvio.Resultado = ApiEstado.OK Then
 
                     Dim _resultadoIngreso As Object = PeldenixVentana.Mostrar(New frmCodigoVerificacion With {.CodigoVerificacionValida = _codigoVerificacion}, "Codigo Verficiacion", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
 
@@ -121,7 +121,7 @@ Public Class frmInformacionBaseDatos
         Dim _resultado As ApiResponse = Await Task.Run(Function() ApiGeneral.LiberarEspacioBaseDatos(baseDatos.NombreBD))
         PeldenixCargando.RemoveCargando(Me)
 
-        If _resultado.Resultado = ApiEstado.Nulo Then
+        If _resultado.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Espacio liberado Correctamente", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Information)
             Await Me.CargarBasesDeDatos()
         Else
@@ -151,7 +151,7 @@ Public Class frmInformacionBaseDatos
 
         Dim _resultado As (ApiResponse, List(Of InformacionBD)) = Await Task.Run(Function() ApiGeneral.GetInformacionBD())
 
-        If _resultado.Item1.Resultado = ApiEstado.Nulo Then
+        If _resultado.Item1.Resultado = ApiEstado.OK Then
             Me.GridBaseDatos.Datos = Nothing
             Me.GridBaseDatos.Datos = _resultado.Item2
             Me.GridBaseDatos.RefrescarDatos()

@@ -89,7 +89,7 @@ Public Class frmMantenimiento
                                                                                                      Return BelneLio.ApiGeneral.ValidarProcedimientosAlmacenados()
                                                                                                  End Function)
             PeldenixCargando.RemoveCargando(Me)
-            If result.Item1.Resultado = ApiEstado.Exitoso Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Proceso Finalizado", "Revalidacion Procedimientos", MessageBoxButton.OK)
             Else
                 PeldenixErrores.Mostrar(TableToClass.ToDataTable(Of ReporteError)(result.Item2), "Error Validando Procedimientos", "Errores", 0, 0, 0, Nothing)
@@ -110,7 +110,7 @@ Public Class frmMantenimiento
             Dim result As ApiResponse = Await Task.Run(Function() ElreNor.ApiContabilidad.RecalcularContabilidad)
             frmPrincipal.MenuPrincipalActual.IsEnabled = True
             PeldenixCargando.RemoveCargando(Me)
-            If result.Resultado = ApiEstado.Exitoso Then
+            If result.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Proceso finalizado", "Contabilidad")
             Else
                 PeldenixMensaje.Mostrar(result.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -131,7 +131,7 @@ Public Class frmMantenimiento
             PeldenixCargando.SetCargando(Me, "Enviando codigo de verificacion...")
             response = Await Helpers.EnviarCorreoCodigo(miCodigoValidacion, $"Actualizar Productos Año Anterior: Empresa {VelraRo.Parametros.EmpresaIngreso.Codigo}")
             PeldenixCargando.RemoveCargando(Me)
-            If response.Resultado = ApiEstado.Exitoso Then
+            If response.Resultado = ApiEstado.OK Then
                 ventanahija = PeldenixVentana.Mostrar(New frmCodigoVerificacion With {.CodigoVerificacionValida = miCodigoValidacion}, "Codigo Verficiacion", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0, 0, 0)
                 ' A result of Nothing means the dialog did not validate a code, for example when
                 ' it was closed.
@@ -159,7 +159,7 @@ Public Class frmMantenimiento
         PeldenixCargando.SetCargando(Me, "Actualizando Productos...")
         respuestaActualizacion = Await Task.Run(Function() BelneLio.ApiGeneral.ProductoActualizaAñoAnterior)
         PeldenixCargando.RemoveCargando(Me)
-        If respuestaActualizacion.Resultado = ApiEstado.Exitoso Then
+        If respuestaActualizacion.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Productos anteriores Actualizados correctamente.", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(respuestaActualizacion.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -174,7 +174,7 @@ Public Class frmMantenimiento
             ' empty table means the chart of accounts passed the review.
             Dim result = Await Task.Run(Function() ElreNor.ApiContabilidad.RevisarPlandeCuentas())
             PeldenixCargando.RemoveCargando(Me)
-            If result.Item1.Resultado = ApiEstado.Exitoso Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 If result.Item2.Rows.Count > 0 Then
                     PeldenixVentana.Mostrar(New frmPopUpRevisaCuentas With {.listaCuentas = result.Item2}, "Revision de Cuentas", Me, 450, 800, False, False, 0, SizeToContent.Manual, 0, 0, 0)
                 Else
@@ -195,7 +195,7 @@ Public Class frmMantenimiento
             ' informational message instead of the popup.
             Dim result = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercerosSinMovimiento(0))
             PeldenixCargando.RemoveCargando(Me)
-            If result.Item1.Resultado = ApiEstado.Exitoso Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 Dim listaTerceros As List(Of Cliente) = result.Item2
                 If listaTerceros.Count > 0 Then
                     PeldenixVentana.Mostrar(New frmPopUpTercerosSinMovimiento With {.listaClientesSinRelacion = listaTerceros}, "Terceros sin movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual, 50, 0, 0)
@@ -220,14 +220,14 @@ Public Class frmMantenimiento
             PeldenixCargando.SetCargando(Me, "Enviando codigo de verificacion...")
             response = Await Helpers.EnviarCorreoCodigo(miCodigoValidacion, $"Actualizar Productos Año Anterior: Empresa {VelraRo.Parametros.EmpresaIngreso.Codigo}")
             PeldenixCargando.RemoveCargando(Me)
-            If response.Resultado = ApiEstado.Exitoso Then
+            If response.Resultado = ApiEstado.OK Then
                 ventanahija = PeldenixVentana.Mostrar(New frmCodigoVerificacion With {.CodigoVerificacionValida = miCodigoValidacion}, "Codigo Verficiacion", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0, 0, 0)
                 If IsNothing(ventanahija) = False Then
                     If ventanahija.ToString() = miCodigoValidacion Then
                         PeldenixCargando.SetCargando(Me, "Reparando Secuenciaes...")
                         Dim result = Await Task.Run(Function() ElreNor.ApiContabilidad.RepararSecuencialesComprobantes())
                         PeldenixCargando.RemoveCargando(Me)
-                        If result.Resultado = ApiEstado.Exitoso Then
+                        If result.Resultado = ApiEstado.OK Then
                             ' On success the text shown comes from the server's DetalleTexto, not
                             ' a fixed message.
                             PeldenixMensaje.Mostrar(result.DetalleTexto, "Información", MessageBoxButton.OK, MessageBoxImage.Information)
@@ -252,7 +252,7 @@ Public Class frmMantenimiento
             ' to rebuild all versions and foreign keys.
             Dim result As ApiResponse = Await Task.Run(Function() BelneLio.ApiGeneral.ValidarCampos(False))
             PeldenixCargando.RemoveCargando(Me)
-            If result.Resultado = ApiEstado.Exitoso Then
+            If result.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Campos actualizados correctamente", "Validacion Campos")
             Else
                 PeldenixMensaje.Mostrar(result.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -271,7 +271,7 @@ Public Class frmMantenimiento
             ' stated in the confirmation text.
             Dim result As ApiResponse = Await Task.Run(Function() BelneLio.ApiGeneral.ValidarCampos(True))
             PeldenixCargando.RemoveCargando(Me)
-            If result.Resultado = ApiEstado.Exitoso Then
+            If result.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Campos actualizados correctamente", "Validacion Campos")
             Else
                 PeldenixMensaje.Mostrar(result.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -290,7 +290,7 @@ Public Class frmMantenimiento
             ' ApiResponse decides which message is shown.
             Dim result As ApiResponse = Await Task.Run(Function() PeldenixModulo.BorrarDatosTabla())
             PeldenixCargando.RemoveCargando(Me)
-            If result.Resultado = ApiEstado.Exitoso Then
+            If result.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Proceso Finalizado", "Datos Locales", MessageBoxButton.OK)
             Else
                 PeldenixMensaje.Mostrar(result.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -95,11 +95,11 @@ Public Class frmPlanPeldenixDetalles
     End Sub
 
     ''' <summary>
-    ''' Only LicenciaPeldenix notifications trigger a reload. Other event types are ignored.
+    ''' Only ActualizarInformacionPlanEmpresa notifications trigger a reload. Other event types are ignored.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.LicenciaPeldenix
+            Case TiposEventosObservables.ActualizarInformacionPlanEmpresa
                 Await CargarInformacionPlan()
         End Select
     End Sub

@@ -125,7 +125,7 @@ Public Class frmPlantillasRegistro
     Private Async Function CargarPlantillas() As Task(Of Boolean)
         ' Runs off the UI thread. After the Await, the grid is filled on the UI thread.
         Dim resultado = Await Task.Run(Function() ApiGeneral.GetPlantillas(0, Tipo, Nothing))
-        If resultado.Item1.Resultado = ApiEstado.Correcto Then
+        If resultado.Item1.Resultado = ApiEstado.OK Then
             gridPlantillas.Datos = resultado.Item2
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -159,7 +159,7 @@ Public Class frmPlantillasRegistro
         SetCargando(Me, "Guardando Plantilla...")
         Dim response = Await Task.Run(Function() ApiGeneral.GuardarPlantilla(PlantillaActual))
         RemoveCargando(Me)
-        If response.Resultado = ApiEstado.Correcto Then
+        If response.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             LimpiarFormulario()
             Await CargarPlantillas()
@@ -175,7 +175,7 @@ Public Class frmPlantillasRegistro
         SetCargando(Me, "Eliminando Plantilla...")
         Dim response = Await Task.Run(Function() ApiGeneral.EliminarPlantilla(PlantillaActual.Secuencial))
         RemoveCargando(Me)
-        If response.Resultado = ApiEstado.Correcto Then
+        If response.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Platilla Eliminada Correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
             LimpiarFormulario()
             Await CargarPlantillas()

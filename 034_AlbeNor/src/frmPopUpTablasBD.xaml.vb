@@ -53,9 +53,9 @@ Public Class frmPopUpTablasBD
         ' returns to the UI thread, where the grid may be updated.
         Dim tuplaResp = Await Task.Run(Function() ApiGeneral.GetInformacionTablasBD(Me.BaseDatos))
 
-        ' The grid is only filled when the status is SIN_ERROR; on any other status it keeps its
+        ' The grid is only filled when the status is OK; on any other status it keeps its
         ' earlier contents and the error detail is shown instead.
-        If tuplaResp.Item1.Resultado = ApiEstado.SIN_ERROR Then
+        If tuplaResp.Item1.Resultado = ApiEstado.OK Then
             Me.GridTablasBD.Datos = tuplaResp.Item2
             Me.GridTablasBD.RefrescarDatos()
         Else

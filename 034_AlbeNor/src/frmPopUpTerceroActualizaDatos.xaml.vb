@@ -238,7 +238,7 @@ Partial Public Class frmPopUpTerceroActualizaDatos
         ' the list stays empty, and the column's pick list is empty until a later click succeeds.
         Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetPerfilRetencion(0, True))
 
-        If respuesta.Item1.Resultado = ApiEstado.Resultado_OK Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.ListaPerfilesRetencion = respuesta.Item2
         End If
 
@@ -247,7 +247,7 @@ Partial Public Class frmPopUpTerceroActualizaDatos
     Private Async Function CargarCargos() As Task
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetCargos(0, 0, 0, False))
 
-        If respuesta.Item1.Resultado = ApiEstado.Resultado_OK Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.ListaCargos = respuesta.Item2
 
         End If
@@ -256,7 +256,7 @@ Partial Public Class frmPopUpTerceroActualizaDatos
     Private Async Function CargarAreas() As Task
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetAreas(0, 0, False, Nothing))
 
-        If respuesta.Item1.Resultado = ApiEstado.Resultado_OK Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.ListaAreas = respuesta.Item2
 
         End If
@@ -265,7 +265,7 @@ Partial Public Class frmPopUpTerceroActualizaDatos
 
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, True, 0L, 0, 0, False))
 
-        If respuesta.Item1.Resultado = ApiEstado.Resultado_OK Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.ListaVendedores = respuesta.Item2
 
         End If
@@ -281,7 +281,7 @@ Partial Public Class frmPopUpTerceroActualizaDatos
             ' The overlay is removed before the result is checked, so both branches below run
             ' without it.
             PeldenixCargando.RemoveCargando(Me)
-            If respuesta.Item1.Resultado = ApiEstado.Resultado_OK Then
+            If respuesta.Item1.Resultado = ApiEstado.OK Then
                 ' On success Item2 is the server's text reply, and the dialog closes returning
                 ' True.
                 PeldenixMensaje.Mostrar(respuesta.Item2, "Respuesta", MessageBoxButton.OK)

@@ -560,7 +560,7 @@ Partial Public Class frmPrincipal
 
     ''' <summary>
     ''' The previous document's content stops observing and the newly selected one starts. An
-    ''' already known form triggers an ActualizarDatos broadcast to refresh, while a new one is
+    ''' already known form triggers an ActualizarTodos broadcast to refresh, while a new one is
     ''' registered. Exceptions are swallowed so a tab switch is never interrupted.
     ''' </summary>
     Private Sub mdiContainer_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Docking.Base.SelectedItemChangedEventArgs)
@@ -581,7 +581,7 @@ Partial Public Class frmPrincipal
                 If TypeOf Observer Is VelraRo.IObserver Then
                     VelraRo.Observable.Attach(Observer)
                     If EsFormularioExistente(Observer) Then
-                        PeldenixModulo.ActualizarObservadores(VelraRo.TiposEventosObservables.ActualizarDatos)
+                        PeldenixModulo.ActualizarObservadores(VelraRo.TiposEventosObservables.ActualizarTodos)
                     Else
                         RegistrarFormularioAbierto(Observer)
                     End If

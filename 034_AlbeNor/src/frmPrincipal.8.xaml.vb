@@ -86,7 +86,7 @@ Partial Public Class frmPrincipal
                     Dim resp = Await Task.Run(Function() ApiGeneral.ActualizarTransacciones())
                     ' A failed transaction update is only reported, and connecting still
                     ' continues.
-                    If resp.Resultado <> ApiEstado.Exito Then
+                    If resp.Resultado <> ApiEstado.OK Then
                         PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error al actualizar Transacciones", MessageBoxButton.OK, MessageBoxImage.Error)
                     End If
 
@@ -97,7 +97,7 @@ Partial Public Class frmPrincipal
                     PeldenixCargando.SetText("Precargando Parametros Inventario (Configuracion)...", Me)
                     Dim respParam = Await Task.Run(Function() PeldenixModulo.GetParametrosGenerales(0))
                     ' If this fails, ParametrosInventario keeps its previous value.
-                    If respParam.Item1.Resultado = ApiEstado.Exito Then
+                    If respParam.Item1.Resultado = ApiEstado.OK Then
                         Parametros.ParametrosInventario = respParam.Item2
                     End If
 

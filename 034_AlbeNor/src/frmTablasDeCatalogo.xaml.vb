@@ -174,7 +174,7 @@ Public Class frmTablasDeCatalogo
             LimpiarTablaCatalogo()
             Await CargarListaTablas()
             ' Other screens are notified only after this screen has reloaded its own list.
-            Observable.Notify(TiposEventosObservables.Tablas)
+            Observable.Notify(TiposEventosObservables.ActualizarTablasCatalogo)
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -186,7 +186,7 @@ Public Class frmTablasDeCatalogo
         Dim resultado = Await Task.Run(Function() ApiGeneral.GuardarCatalogo(valorTabla))
         If resultado.Item1.Resultado = ApiEstado.OK Then
             ApiGeneral.ListaCatalogo = New List(Of Catalogo)
-            Observable.Notify(TiposEventosObservables.Catalogo)
+            Observable.Notify(TiposEventosObservables.ActualizarDatosCatalogo)
             Await CargarCatalogos()
             LimpiarValorTabla()
             SeleccionadoGridTablaCatalogo(valorTabla.Tabla)
@@ -199,7 +199,7 @@ Public Class frmTablasDeCatalogo
         Dim resultado = Await Task.Run(Function() ApiGeneral.GuardarCatalogoLista(valorTabla))
         If resultado.Item1.Resultado = ApiEstado.OK Then
             ApiGeneral.ListaCatalogo = New List(Of Catalogo)
-            Observable.Notify(TiposEventosObservables.Catalogo)
+            Observable.Notify(TiposEventosObservables.ActualizarDatosCatalogo)
             Await CargarCatalogos()
             LimpiarValorTabla()
             ' First() needs a non-empty list. The only caller passes a list it has already checked
@@ -267,7 +267,7 @@ Public Class frmTablasDeCatalogo
             PeldenixCargando.RemoveCargando(Me)
             If resultado.Item1.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Catalogo Eliminado Correctamente", "")
-                Observable.Notify(TiposEventosObservables.Catalogo)
+                Observable.Notify(TiposEventosObservables.ActualizarDatosCatalogo)
                 Await CargarCatalogos()
                 LimpiarValorTabla()
                 ' The right grid is filtered again from the reloaded list, so the deleted value

@@ -183,7 +183,7 @@ Public Class frmTerceroListado
             ApiGeneral.ListaTerceros = New List(Of Cliente)
             PeldenixCargando.SetCargando(Me, "Actualizando Terceros...")
             Await CargarTerceros()
-            Observable.Notify(TiposEventosObservables.CLIENTES)
+            Observable.Notify(TiposEventosObservables.ActualizarTerceros)
             PeldenixCargando.RemoveCargando(Me)
         End If
 
@@ -215,7 +215,7 @@ Public Class frmTerceroListado
         PeldenixCargando.RemoveCargando(FrmImporta)
 
         If Not IsNothing(ResImportar) Then
-            If ResImportar.Item1.Resultado = ApiEstado.Exito Then
+            If ResImportar.Item1.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Datos de Terceros importados correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                 PeldenixVentana.Cerrar(Nothing, FrmImporta)
                 ' The shared ApiGeneral.ListaTerceros is replaced with an empty list before the
@@ -227,7 +227,7 @@ Public Class frmTerceroListado
                 ' The notification is sent after this screen has reloaded. UpdateFromObservable
                 ' ignores CLIENTES, so this screen does not reload a second time from its own
                 ' notification.
-                Observable.Notify(TiposEventosObservables.CLIENTES)
+                Observable.Notify(TiposEventosObservables.ActualizarTerceros)
 
                 PeldenixCargando.RemoveCargando(Me)
             Else
@@ -287,11 +287,11 @@ Public Class frmTerceroListado
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CARGOS
+            Case TiposEventosObservables.ActualizarCargosTercero
                 Await CargarCargos()
-            Case TiposEventosObservables.AREAS
+            Case TiposEventosObservables.ActualizarAreaTercero
                 Await CargarAreas()
-            Case TiposEventosObservables.PERFILES_RETENCION
+            Case TiposEventosObservables.ActualizarPerfilRetencion
                 Await CargarPerfilesRetencion()
         End Select
 
@@ -303,7 +303,7 @@ Public Class frmTerceroListado
     ''' </summary>
     Private Async Function CargarCargos() As Task
         Dim listRes As (ApiResponse, List(Of Cargo)) = Await Task.Run(Function() ApiGeneral.GetCargos(0, 0, 0, False))
-        If listRes.Item1.Resultado = ApiEstado.Exito Then
+        If listRes.Item1.Resultado = ApiEstado.OK Then
             ListaCargos = listRes.Item2
         Else
             PeldenixMensaje.Mostrar(listRes.Item1.DetalleTexto, "Error cargando Cargos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -312,7 +312,7 @@ Public Class frmTerceroListado
     End Function
     Private Async Function CargarAreas() As Task
         Dim listRes As (ApiResponse, List(Of Area)) = Await Task.Run(Function() ApiGeneral.GetAreas(0, 0, False, Nothing))
-        If listRes.Item1.Resultado = ApiEstado.Exito Then
+        If listRes.Item1.Resultado = ApiEstado.OK Then
             ListaAreas = listRes.Item2
         Else
             PeldenixMensaje.Mostrar(listRes.Item1.DetalleTexto, "Error cargando Áreas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -322,7 +322,7 @@ Public Class frmTerceroListado
     Private Async Function CargarPerfilesRetencion() As Task
         Dim listRes As (ApiResponse, List(Of PerfilRetencion)) = Await Task.Run(Function() ApiContabilidad.GetPerfilRetencion(0, True))
 
-        If listRes.Item1.Resultado = ApiEstado.Exito Then
+        If listRes.Item1.Resultado = ApiEstado.OK Then
             ListaPerfilesRetencion = listRes.Item2
         Else
             PeldenixMensaje.Mostrar(listRes.Item1.DetalleTexto, "Error cargando Perfiles de Retención", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -27,7 +27,7 @@ Partial Public Class frmTerceroReg
 
         resp = Await Task.Run(Function() ApiGeneral.EliminarClientesRetencion(retencionTercero.Secuencial))
 
-        If resp.Item1.Resultado = ApiEstado.Exitoso Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
 
             Await CargarRetencionesTercero()
             LimpiarRetencionTercero()
@@ -43,7 +43,7 @@ Partial Public Class frmTerceroReg
 
         Dim resp = Await Task.Run(Of (ApiResponse, List(Of ClientesRetencion)))(Function() ApiGeneral.GetClientesRetencion(0, TerceroActual.Secuencial))
 
-        If resp.Item1.Resultado = ApiEstado.Exitoso Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             Me.gridRetencionesCliente.Datos = Nothing
             Me.gridRetencionesCliente.Datos = resp.Item2
         Else
@@ -56,7 +56,7 @@ Partial Public Class frmTerceroReg
     Private Async Function CargarTiposRetencion() As Task
         Dim resp = Await Task.Run(Of (ApiResponse, List(Of RetencionTipos)))(Function() ApiContabilidad.GetRetencionTipos(0))
 
-        If resp.Item1.Resultado = ApiEstado.Exitoso Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             txbTipoImpuestoTercero.ListaDatos = resp.Item2
         Else
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto())
@@ -65,7 +65,7 @@ Partial Public Class frmTerceroReg
     Private Async Function CargarConceptosRetencion() As Task(Of Boolean)
         Dim resp = Await Task.Run(Of (ApiResponse, List(Of RetencionConceptos)))(Function() ApiContabilidad.GetConceptosRetencion(0, 0, 0, True))
 
-        If resp.Item1.Resultado = ApiEstado.Exitoso Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             ' On failure the previous list of concepts is kept.
             ListaConceptosRetencion = resp.Item2
         Else
@@ -82,7 +82,7 @@ Partial Public Class frmTerceroReg
         resp = Await Task.Run(Function() ApiGeneral.GuardarClientesRetencion(terceroRetencion))
 
         ' On error the entry is not cleared, so the user can correct it and save again.
-        If resp.Resultado = ApiEstado.Exitoso Then
+        If resp.Resultado = ApiEstado.OK Then
 
             Await CargarRetencionesTercero()
             LimpiarRetencionTercero()
@@ -112,7 +112,7 @@ Partial Public Class frmTerceroReg
         ' error.
         PeldenixCargando.RemoveCargando(Me)
 
-        If resp.Item1.Resultado = ApiEstado.Exitoso Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
 
             PeldenixMensaje.Mostrar("Tercero Eliminado Correctamente", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
 
@@ -128,8 +128,8 @@ Partial Public Class frmTerceroReg
 
             ' Requery the client tables after the delete, one after the other, each off the UI
             ' thread.
-            Await Task.Run(Function() PeldenixModulo.ConsultarTablas("DatosCliente", False, False, TiposEventosObservables.DatosCliente))
-            Await Task.Run(Function() PeldenixModulo.ConsultarTablas("DatosClienteEstab", False, False, TiposEventosObservables.DatosClienteEstab))
+            Await Task.Run(Function() PeldenixModulo.ConsultarTablas("DatosCliente", False, False, TiposEventosObservables.ActualizarTerceros))
+            Await Task.Run(Function() PeldenixModulo.ConsultarTablas("DatosClienteEstab", False, False, TiposEventosObservables.ActualizarTercerosConEstab))
 
             Me.LimpiarFormulario()
         Else

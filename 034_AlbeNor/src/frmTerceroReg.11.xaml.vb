@@ -28,17 +28,17 @@ Partial Public Class frmTerceroReg
         ' Removed before either branch, so the overlay never covers the error message.
         SamitCargando.RemoveCargando(Me)
 
-        If (resp.Resultado = ApiEstado.Exitoso) Then
+        If (resp.Resultado = ApiEstado.OK) Then
             SamitCargando.SetCargando(Me, "Cargando Terceros...")
             ' The shared list is emptied and reloaded before Notify, so screens that react to
-            ' OBSERVABLE_GUARDADO_TER read the list with the saved party in it.
+            ' ActualizarTerceros read the list with the saved party in it.
             ApiGeneral.ListaTerceros = New List(Of Cliente)
             Await CargarTerceros()
-            Observable.Notify(TiposEventosObservables.OBSERVABLE_GUARDADO_TER)
+            Observable.Notify(TiposEventosObservables.ActualizarTerceros)
 
             ApiGeneral.ListaTercerosEstab = New List(Of ClientesEstabConsulta)
             Await Task.Run(Function() ApiGeneral.GetTercerosConEstabBD)
-            Observable.Notify(TiposEventosObservables.OBSERVABLE_ESTABTER)
+            Observable.Notify(TiposEventosObservables.ActualizarTercerosConEstab)
             SamitCargando.RemoveCargando(Me)
 
             SamitMensaje.Mostrar("Tercero guardado correctamente", "OK")

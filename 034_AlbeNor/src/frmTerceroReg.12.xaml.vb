@@ -16,30 +16,30 @@ Partial Public Class frmTerceroReg
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.CatalogoTipoIdentificacion
+            Case TiposEventosObservables.ActualizarDatosCatalogo
                 Await CargarTipoIdentificacion()
                 Await CargarGenero()
                 Await CargarActividades()
                 Await CargarObligaciones()
-            Case TiposEventosObservables.CatalogoZonaVenta
+            Case TiposEventosObservables.ActualizarZonasVenta
                 Await CargarZonaVentas()
-            Case TiposEventosObservables.CatalogoDepartamento
+            Case TiposEventosObservables.ActualizarDepartamentos
                 Await CargarDepartamentos()
-            Case TiposEventosObservables.CatalogoMunicipio
+            Case TiposEventosObservables.ActualizarMunicipios
                 Await CargarMunicipios()
-            Case TiposEventosObservables.CatalogoCargo
+            Case TiposEventosObservables.ActualizarCargosTercero
                 Await CargarCargos()
-            Case TiposEventosObservables.CatalogoArea
+            Case TiposEventosObservables.ActualizarAreaTercero
                 Await CargarAreas()
-            Case TiposEventosObservables.Terceros
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarTerceros()
-            Case TiposEventosObservables.PerfilRetencion
+            Case TiposEventosObservables.ActualizarPerfilRetencion
                 Await CargarPerfilesRetencion()
-            Case TiposEventosObservables.TipoRetencuion
+            Case TiposEventosObservables.ActualizarRetencionTipo
                 Await CargarTiposRetencion()
-            Case TiposEventosObservables.ConceptoRetencion
+            Case TiposEventosObservables.ActualizarRetencionConcepto
                 Await CargarConceptosRetencion()
-            Case TiposEventosObservables.Vendedor
+            Case TiposEventosObservables.ActualizarVendedores
                 Await CargarVendedores()
 
         End Select

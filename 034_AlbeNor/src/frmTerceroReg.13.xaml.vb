@@ -25,19 +25,19 @@ Partial Public Class frmTerceroReg
         Dim Respuesta = Await Task.Run(Function() EditarTercero(Cliente))
         PeldenixCargando.RemoveCargando(Me)
 
-        If Respuesta.Resultado = ApiEstado.Aprobada Then
+        If Respuesta.Resultado = ApiEstado.OK Then
             PeldenixCargando.SetCargando(Me, "Cargando Terceros...")
 
             ApiGeneral.ListaTerceros = New List(Of Cliente)
             Await CargarTerceros()
 
-            Observable.Notify(TiposEventosObservables.OBSERVABLE_TERCEROS)
+            Observable.Notify(TiposEventosObservables.ActualizarTerceros)
 
             ApiGeneral.ListaTercerosEstab = New List(Of ClientesEstabConsulta)
             Await Task.Run(Function() ApiGeneral.GetTercerosConEstabBD)
             ' Each notification follows its awaited reload, so subscribers are told only once the
             ' new list has been loaded.
-            Observable.Notify(TiposEventosObservables.OBSERVABLE_TERCEROS_ESTAB)
+            Observable.Notify(TiposEventosObservables.ActualizarTercerosConEstab)
             PeldenixCargando.RemoveCargando(Me)
 
             PeldenixMensaje.Mostrar("Tercero guardado correctamente", "OK")
@@ -59,7 +59,7 @@ Partial Public Class frmTerceroReg
         If IsNothing(frmHuella) Then Exit Sub
 
         Dim Respuesta = Await Task.Run(Function() GuardarHuellaTercero(frmHuella.Huella.VerificationView))
-        If Respuesta.Resultado = ApiEstado.Aprobada Then
+        If Respuesta.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Huella guardada correctamente.", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(Respuesta.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)

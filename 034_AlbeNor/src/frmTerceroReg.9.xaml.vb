@@ -47,7 +47,7 @@ Partial Public Class frmTerceroReg
         Dim response = Await Task.Run(Function() ApiGeneral.setClienteEstab(TerceroEstablecimiento))
         ' On success the list is reloaded and the form cleared. On failure the entries stay so
         ' they can be corrected.
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
 
             Await CargarEstablecimientos()
             Call LimpiarTerceroEstab()
@@ -62,7 +62,7 @@ Partial Public Class frmTerceroReg
             Return
         End If
         Dim response = Await Task.Run(Function() ApiGeneral.deleteClienteRelacion(TerceroRelacion))
-        If response.Item1.Resultado = ApiEstado.Exitoso Then
+        If response.Item1.Resultado = ApiEstado.OK Then
             Await CargarRelaciones()
         Else
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -74,7 +74,7 @@ Partial Public Class frmTerceroReg
         If Not IsNothing(TerceroRelacionActual) Then
 
             Dim response = Await Task.Run(Function() ApiGeneral.setClienteRelacion(TerceroRelacionActual))
-            If response.Item1.Resultado = ApiEstado.Exitoso Then
+            If response.Item1.Resultado = ApiEstado.OK Then
                 Await CargarRelaciones()
                 Call LimpiarTerceroRelacion()
             Else

@@ -425,7 +425,7 @@ Public Class frmTerceroRegDIAN
                 ' after the reload finishes.
                 Await CargarTerceros()
 
-                VelraRo.Observable.Notify(TiposEventosObservables.TercerosRecargados)
+                VelraRo.Observable.Notify(TiposEventosObservables.ActualizarTerceros)
 
                 'Recargar Lista de Terceros por estab
 
@@ -433,7 +433,7 @@ Public Class frmTerceroRegDIAN
 
                 Await Task.Run(Function() GetTercerosConEstabBD())
 
-                VelraRo.Observable.Notify(TiposEventosObservables.TercerosEstabRecargados)
+                VelraRo.Observable.Notify(TiposEventosObservables.ActualizarTercerosConEstab)
 
                 RemoveCargando(Me)
                 PeldenixMensaje.Mostrar("Tercero guardado correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Net
-Imports System.Net.Sockets
 Imports CalnoLix.Model
 Imports CalnoLix.Model.Sms
 Imports Newtonsoft.Json
@@ -9,12 +8,14 @@ Imports Xunit
 
 ' The relay's fixed https address is sent to a local HttpListener, so nothing leaves the machine.
 Public Class RelayTests
-    Private Shared Puerto As Integer
+    Implements IDisposable
+
+    Private Shared Srv As ApiServidor.Servidor
 
     Private Class AlLocal
         Implements IWebRequestCreate
         Public Function Create(uri As Uri) As WebRequest Implements IWebRequestCreate.Create
-            Return WebRequest.Create($"http://127.0.0.1:{Puerto}{uri.PathAndQuery}")
+            Return WebRequest.Create(Srv.Url & uri.PathAndQuery)
         End Function
     End Class
 
@@ -22,25 +23,18 @@ Public Class RelayTests
         WebRequest.RegisterPrefix("https://mailapi.mailservice.example/", New AlLocal())
     End Sub
 
-    ' Answers one request with the given body; gives back the path and body it received.
-    Private Shared Function Atender(respuesta As String) As Task(Of String())
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Puerto = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Dim http As New HttpListener()
-        http.Prefixes.Add($"http://127.0.0.1:{Puerto}/")
-        http.Start()
-        Return Task.Run(Function()
-                            Dim ctx = http.GetContext()
-                            Dim cuerpo = New StreamReader(ctx.Request.InputStream).ReadToEnd()
-                            Dim b = Text.Encoding.UTF8.GetBytes(respuesta)
-                            ctx.Response.ContentLength64 = b.Length
-                            ctx.Response.OutputStream.Write(b, 0, b.Length)
-                            ctx.Response.Close()
-                            http.Stop()
-                            Return {ctx.Request.Url.AbsolutePath, cuerpo}
-                        End Function)
+    Public Sub New()
+        Srv = New ApiServidor.Servidor()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Srv.Dispose()
+    End Sub
+
+    ' Sets the relay's reply for ruta; gives back the path and the body it received once the call is made.
+    Private Shared Function Atender(respuesta As String, Optional ruta As String = "/Email/SendEmail") As Func(Of String())
+        Srv.FijarRespuesta(ruta, respuesta)
+        Return Function() {ruta, Srv.UltimaPeticion(ruta).Cuerpo}
     End Function
 
     <Fact> ' 024-01
@@ -52,8 +46,8 @@ Public Class RelayTests
         req.SetSmtpSender("de@b.co", "De", "usr", "clave", "smtp.b.co")
 
         Dim r = CalnoLix.PeldenixMailHelper.SendMail(req)
-        Dim j = JObject.Parse(recibido.Result(1))
-        Assert.Equal("/Email/SendEmail", recibido.Result(0))
+        Dim j = JObject.Parse(recibido()(1))
+        Assert.Equal("/Email/SendEmail", recibido()(0))
         Assert.Equal("de@b.co", j("From").Value(Of String)("Email"))
         Assert.Equal("a@b.co", j("To")(0).Value(Of String)("Email"))
         Assert.Equal("SMTP", j("SenderData").Value(Of String)("ServiceType"))
@@ -75,10 +69,10 @@ Public Class RelayTests
     <Fact> ' 024-02
     Public Sub SendSms_EnviaElMensajeYLeeLaRespuesta()
         Dim res = JsonConvert.SerializeObject(New SmsResponse With {.Id = "s1", .SmsWasSent = True})
-        Dim recibido = Atender(JsonConvert.SerializeObject(New With {.Estado = "OK", .ObjetoRes = res}))
+        Dim recibido = Atender(JsonConvert.SerializeObject(New With {.Estado = "OK", .ObjetoRes = res}), "/Sms/SendSms")
         Dim r = CalnoLix.PeldenixSmsHelper.SendSms(New SmsRequest With {.To = "3001234567", .Content = "Hola"})
-        Assert.Equal("/Sms/SendSms", recibido.Result(0))
-        Assert.Equal("3001234567", JObject.Parse(recibido.Result(1)).Value(Of String)("To"))
+        Assert.Equal("/Sms/SendSms", recibido()(0))
+        Assert.Equal("3001234567", JObject.Parse(recibido()(1)).Value(Of String)("To"))
         Assert.Equal("s1", r.ObjetoRes.Id)
         Assert.True(r.ObjetoRes.SmsWasSent)
     End Sub

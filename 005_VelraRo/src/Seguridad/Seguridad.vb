@@ -302,7 +302,8 @@ Public Class Seguridad
                                          Optional codigoEmpresa As Integer = 0,
                                          Optional codigoOficina As Integer = 0,
                                          Optional vigente As Boolean = False) As (ApiResponse, List(Of UsuarioRol))
-        Dim req = New With {.CodigoUsuarioRol = 0, .CodigoUsuario = 0, .CodigoRol = 0, .CodigoEmpresa = 0, .CodigoOficina = 0, .Vigente = ""}
+        ' Vigente goes as "V" (the code of a record in force) when only those are wanted, "" for all.
+        Dim req = New With {.CodigoUsuarioRol = CodigoUsuarioRol, .CodigoUsuario = codigoUsuario, .CodigoRol = codigoRol, .CodigoEmpresa = codigoEmpresa, .CodigoOficina = codigoOficina, .Vigente = If(vigente, "V", "")}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarioRol", req, Nothing, False)
         Dim RequestUsuarioRoles As New List(Of UsuarioRol)
         If ResApi.Resultado = 0 Then
@@ -332,7 +333,7 @@ Public Class Seguridad
     End Function
 
     Public Shared Function GetProducto(Optional codProducto As Integer = 0) As (ApiResponse, List(Of ProductoSoftware))
-        Dim req = New With {.NumeroProducto = 0}
+        Dim req = New With {.NumeroProducto = codProducto}
 
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetProducto", req, Nothing, False)
         Dim RequestProductoSoftwares As New List(Of ProductoSoftware)
@@ -733,7 +734,7 @@ Public Class Seguridad
 
     Public Shared Function GuardarLicenciaPeldenix(ClientePeldenix As ClientePeldenix, Optional ValidarLicencia As Boolean = False) As (ApiResponse, ClientePeldenix)
         Dim req = New With {.ClientePeldenix = ClientePeldenix, .ValidaLicencia = ValidarLicencia}
-        Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetRol", req, Nothing, False)
+        Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetLicenciaPeldenix", req, Nothing, False)
         Dim ReqUsuario As New ClientePeldenix
         If ResApi.Resultado = 0 Then
             If Not IsNothing(ResApi.ObjetoRes) Then
