@@ -68,8 +68,7 @@ Public Class Servidor
         _carpeta = carpetaRespuestas
         _escucha.Prefixes.Add(Url & "/")
         _escucha.Start()
-        Dim hilo As New Thread(AddressOf Escuchar) With {.IsBackground = True}
-        hilo.Start()
+        _escucha.BeginGetContext(AddressOf AlRecibir, Nothing)
     End Sub
 
     Public Shared Function PuertoLibre() As Integer
@@ -108,15 +107,15 @@ Public Class Servidor
                                                      .ObjetoRes = objetoRes, .ObjetoValidacion = CType(Nothing, Object)})
     End Function
 
-    Private Sub Escuchar()
-        While _escucha.IsListening
-            Try
-                Dim contexto = _escucha.GetContext()
-                ThreadPool.QueueUserWorkItem(Sub(estado) Atender(contexto))
-            Catch ex As Exception
-                ' Close() ends GetContext with an exception; anything else is skipped.
-            End Try
-        End While
+    Private Sub AlRecibir(resultado As IAsyncResult)
+        Dim contexto As HttpListenerContext
+        Try
+            contexto = _escucha.EndGetContext(resultado)
+            _escucha.BeginGetContext(AddressOf AlRecibir, Nothing)
+        Catch ex As Exception
+            Return ' Close() ends the pending accept with an exception
+        End Try
+        Atender(contexto)
     End Sub
 
     Private Sub Atender(contexto As HttpListenerContext)
