@@ -9,9 +9,10 @@ Imports VelraRo
 Imports Xunit
 
 ''' <summary>
-''' One test per job of ElreNor (007-01..18): ApiContabilidad / ApiTesoreria calls through the ERP API
+''' One test per job of ElreNor (007-01..17): ApiContabilidad / ApiTesoreria calls through the ERP API
 ''' stand-in (request sent, reply parsed, error path). DocumentoImg (attachment preview) needs WPF,
-''' which Mono lacks, so the attachment test keeps to the calls without it.
+''' which Mono lacks, so the attachment test keeps to the calls without it. 007-18, the log writer, is
+''' built from 016_SolvoTra's copy and tested there (016-08).
 ''' </summary>
 Public Class ApiContabilidadTests
     Implements IDisposable
@@ -274,12 +275,5 @@ Public Class ApiContabilidadTests
         Srv.FijarRespuesta(SetT & "SetObligacionExrajudicial", Fallo)
         Assert.Equal("ERROR", ApiTesoreria.GuardarObligacionExt(New List(Of ObligacionExtrajudicial) From {New ObligacionExtrajudicial With {.CodTipoObligacion = "EM"}}).Estado)
         Assert.Equal("EM", CStr(Cuerpo(SetT & "SetObligacionExrajudicial")("Obligaciones")(0)("CodTipoObligacion")))
-    End Sub
-
-    <Fact> ' 007-18
-    Public Sub EscritorDeLog()
-        Srv.FijarRespuestaOk(SetT & "GuardarLog", Nothing)
-        Call New ApiAppLogWriter(SetT & "GuardarLog").InsertLog("{""Nivel"":""Info""}")
-        Assert.Equal("{""Nivel"":""Info""}", Srv.UltimaPeticion(SetT & "GuardarLog").Cuerpo)
     End Sub
 End Class
