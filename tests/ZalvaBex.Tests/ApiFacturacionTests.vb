@@ -1,0 +1,267 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Text
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+Imports PeldenixOffline
+Imports VelraRo
+Imports Xunit
+
+''' <summary>
+''' One test per library job of ZalvaBex (010-01, 03..14) through the ERP API stand-in: request sent,
+''' reply parsed, error path; cached masters are filtered on the client.
+''' </summary>
+Public Class ApiFacturacionTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Srv As New ApiServidor.Servidor()
+    Private Const GetF = "/Facturacion/GetFacturacion.asmx/"
+    Private Const SetF = "/Facturacion/SetFacturacion.asmx/"
+    Private Const GetI = "/Inventario/GetInventario.asmx/"
+    Private Const SetI = "/Inventario/SetInventario.asmx/"
+    Private Const Fallo = "{""Resultado"":1,""Detalle"":[""fallo""]}"
+
+    Public Sub New()
+        Api.InicializarApi(Srv.Url)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ApiFacturacion.ListaProductos = New List(Of Producto)
+        ApiFacturacion.ListaBodegas = New List(Of Bodegas)
+        ApiFacturacion.ListaIvaTipos = New List(Of IvaTipo)
+        ApiFacturacion.ListaVendedores = New List(Of Vendedor)
+        ApiFacturacion.ListaFormasPago = New List(Of FormaPago)
+        ApiFacturacion.ListaPromociones = New List(Of PrecioPromocion)
+    End Sub
+
+    Private Shared Function Cuerpo(ruta As String) As JObject
+        Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
+    End Function
+
+    <Fact> ' 010-01
+    Public Sub DocumentosDeInventario()
+        Srv.FijarRespuestaOk(SetF & "SetDocumentoInventario", {New With {.Secuencial = 55, .TipoDocumento = "VE"}})
+        ' Lines stay out: MovimientoInventario has a WPF image property, which Mono cannot reflect.
+        Dim req As New RequestDocumentoInventario With {.Documento = New DocumentoInventario With {.TipoDocumento = "VE", .Movimientos = Nothing}}
+        Assert.Equal(55, ApiFacturacion.GuardarDocumento(req).Item2.Secuencial)
+        Dim enviado = Cuerpo(SetF & "SetDocumentoInventario")("Documento")
+        Assert.Equal("VE", CStr(enviado("TipoDocumento")))
+        Assert.True(enviado.Children(Of JProperty).Any(Function(p) p.Name = "MaquinaFacturadora"))
+        Srv.FijarRespuestaOk(GetF & "GetDocumentoPorSecuencial", New With {.Secuencial = 55, .NombreTercero = "ANA"})
+        Assert.Equal("ANA", ApiFacturacion.GetDocumentoPorSecuencial(55, "VE").Item2.NombreTercero)
+        Assert.Equal("VE", CStr(Cuerpo(GetF & "GetDocumentoPorSecuencial")("TipoDoc")))
+        Srv.FijarRespuesta(SetF & "AnularDocumentoInventario", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.AnularDocumentoInventario(55).DetalleTexto)
+        Assert.Equal(55, CInt(Cuerpo(SetF & "AnularDocumentoInventario")("SecuencialDocumento")))
+        Assert.Equal(0, Api.TimeoutSegundos)
+    End Sub
+
+    <Fact> ' 010-03
+    Public Sub MaestroDeProductos()
+        Srv.FijarRespuestaOk(SetI & "SetProducto", New With {.Codigo = "A1", .Nombre = "AZUCAR"})
+        Assert.Equal("AZUCAR", ApiFacturacion.GuardarProducto(New Producto With {.Codigo = "A1"}).Item2.Nombre)
+        Assert.Equal("A1", CStr(Cuerpo(SetI & "SetProducto")("Codigo")))
+        Srv.FijarRespuestaOk(GetI & "GetUnidadMedida", {New With {.CodigoUnidadMedida = 4, .SiglaUnidadMedida = "KG"}})
+        Assert.Equal("KG", ApiFacturacion.GetUnidadMedida(Nothing, True).Item2.Single.SiglaUnidadMedida)
+        Assert.True(CBool(Cuerpo(GetI & "GetUnidadMedida")("SoloVigentes")))
+        Srv.FijarRespuesta(GetI & "GetDatosProducto", Fallo)
+        Dim fallido = ApiFacturacion.GetDatosProducto("A1")
+        Assert.Equal(ApiEstado.ERROR, fallido.Item1.Resultado)
+        Assert.Null(fallido.Item2.Codigo)
+        ' The cached list is filtered on the client by code, category, serial and individual control.
+        ApiFacturacion.ListaProductos = New List(Of Producto) From {
+            New Producto With {.Codigo = "A1", .Categoria = 5, .ManejaSerie = True, .Individualizado = True},
+            New Producto With {.Codigo = "B2", .Categoria = 6}}
+        Assert.Equal("B2", ApiFacturacion.GetProductos("B2").Item2.Single.Codigo)
+        Assert.Equal("A1", ApiFacturacion.GetProductos(categoria:=5).Item2.Single.Codigo)
+        Assert.Equal("A1", ApiFacturacion.GetProductos(ManejaSerial:=True).Item2.Single.Codigo)
+        Assert.Equal("A1", ApiFacturacion.GetProductos(nivel:=1, EsIndividualizado:=True).Item2.Single.Codigo)
+    End Sub
+
+    <Fact> ' 010-04
+    Public Sub BodegasYSaldos()
+        Srv.FijarRespuestaOk(GetI & "GetSaldosProductos", {New With {.Codigo = "A1", .Cantidad = 4}})
+        Assert.Equal(4D, ApiFacturacion.GetSaldosProductos("A1", "A1", BodegaDesde:=3).Item2.Single.Cantidad)
+        Dim enviado = Cuerpo(GetI & "GetSaldosProductos")
+        Assert.Equal({"A1", "3"}, {CStr(enviado("ProductoDesde")), CStr(enviado("BodegaDesde"))})
+        Assert.Equal(JTokenType.Null, enviado("ExcluirProductosenCero").Type)
+        Srv.FijarRespuesta(GetI & "GetSaldosProductos", Fallo)
+        Assert.Empty(ApiFacturacion.GetSaldosProductos("A1").Item2)
+        ApiFacturacion.ListaBodegas = New List(Of Bodegas) From {New Bodegas With {.Codigo = 1, .Estado = "A"}, New Bodegas With {.Codigo = 2, .Estado = "I"}}
+        Assert.Equal(2S, ApiFacturacion.GetBodegas(vigente:=False).Item2.Single.Codigo)
+    End Sub
+
+    <Fact> ' 010-05
+    Public Sub PreciosYPromociones()
+        Srv.FijarRespuestaOk(GetF & "GetPrecioProducto", New With {.ValorUnidad = 1190})
+        Assert.Equal(1190D, ApiFacturacion.GetPrecioProducto("A1", 2, New Date(2024, 5, 1), 1, 900).Item2.ValorUnidad)
+        Assert.Equal(900L, CLng(Cuerpo(GetF & "GetPrecioProducto")("ClienteDoc")))
+        ' Promotions come from the cache: office 0 is any office, expired ones and excluded clients are skipped.
+        Dim hoy = New Date(2024, 5, 1)
+        Dim promo = Function(sec As Integer, fin As Date) New PrecioPromocion With {.Secuencial = sec, .Oficina = "0", .FechaFin = fin,
+            .TerceroIncluye = "{""incluye"":[0],""excluye"":[15]}",
+            .Productos = New List(Of PrecioPromoConfig) From {New PrecioPromoConfig With {.Secuencial = sec, .TipoPromo = "P", .Codigo = "A1", .Porcentaje = sec}}}
+        ApiFacturacion.ListaPromociones = New List(Of PrecioPromocion) From {promo(5, hoy), promo(9, hoy.AddDays(-1))}
+        Dim prod = New Producto With {.Codigo = "A1"}
+        Dim pres = New Presentacion With {.CodigoPresentacion = 2}
+        Assert.Equal(5D, ApiFacturacion.ConsultarPrecioPromocion(1, 1, hoy, prod, pres, 20, True).res.Porcentaje)
+        Srv.FijarRespuesta(GetF & "ConsultarPrecioPromocion", Fallo)
+        Dim excluido = ApiFacturacion.ConsultarPrecioPromocion(1, 1, hoy, prod, pres, 15, True)
+        Assert.Null(excluido.res)
+        Assert.Equal(15L, CLng(Cuerpo(GetF & "ConsultarPrecioPromocion")("Tercero")))
+    End Sub
+
+    <Fact> ' 010-06
+    Public Sub ConfiguracionDeImpuestos()
+        Srv.FijarRespuestaOk(SetF & "SetTipoIva", New With {.CodIva = 7, .PorceIva = 19})
+        Assert.Equal(7S, ApiFacturacion.GuardarTipoIva(New IvaTipo With {.NomIva = "IVA"}).Item2.CodIva)
+        Assert.Equal("IVA", CStr(Cuerpo(SetF & "SetTipoIva")("NomIva")))
+        Srv.FijarRespuesta(SetF & "SetTipoIva", Fallo)
+        Assert.Equal(0S, ApiFacturacion.GuardarTipoIva(New IvaTipo).Item2.CodIva)
+        ApiFacturacion.ListaIvaTipos = New List(Of IvaTipo) From {New IvaTipo With {.CodIva = 1, .EstadoIva = "V"}, New IvaTipo With {.CodIva = 2, .EstadoIva = "I"}}
+        Assert.Equal(2S, ApiFacturacion.GetIvaTipo(2).Item2.Single.CodIva)
+        Assert.Equal(1S, ApiFacturacion.GetIvaTipo(Vigente:=True).Item2.Single.CodIva)
+    End Sub
+
+    <Fact> ' 010-07
+    Public Sub MaestrosDeVenta()
+        Srv.FijarRespuestaOk(GetF & "GetZonaVentas", {New With {.Codigo = 3, .Nombre = "NORTE", .NombreMunicipio = "MEDELLIN"}})
+        Assert.Equal("MEDELLIN", ApiFacturacion.GetZonaVentas(0, True).Item2.Single.NombreMunicipio)
+        Srv.FijarRespuestaOk(SetI & "SetTransportador", New With {.CodTrans = 8, .Identificacion = 900})
+        Assert.Equal(8, ApiFacturacion.GuardarTransportador(New Transportador With {.Identificacion = 900, .Nombre = "TX"}).Item2.CodTrans)
+        Assert.Equal(900L, CLng(Cuerpo(SetI & "SetTransportador")("Identificacion")))
+        Srv.FijarRespuesta(SetI & "EliminarTransportador", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.EliminarTransportador(8).Item2)
+        ' Cached masters: sellers by identification, payment methods by office in a comma list.
+        ApiFacturacion.ListaVendedores = New List(Of Vendedor) From {New Vendedor With {.CodVendedor = 1, .Identificacion = 77}, New Vendedor With {.CodVendedor = 2, .Identificacion = 78}}
+        Assert.Equal(2S, ApiFacturacion.GetVendedores(Identificacion:=78).Item2.Single.CodVendedor)
+        ApiFacturacion.ListaFormasPago = New List(Of FormaPago) From {New FormaPago With {.Codigo = 1, .OficinasAsignadas = "1,2"}, New FormaPago With {.Codigo = 2, .OficinasAsignadas = "12"}}
+        Assert.Equal(1S, ApiFacturacion.GetFormaPago(oficina:=2).Item2.Single.Codigo)
+    End Sub
+
+    <Fact> ' 010-08
+    Public Sub CotizacionesConTextoRtf()
+        Srv.FijarRespuestaOk(SetF & "SetCotizacion", New With {.Secuencial = 31})
+        Assert.Equal(31, ApiFacturacion.GuardarCotizacion(New Cotizacion With {.Asunto = "OFERTA"}).Item2.Secuencial)
+        Assert.Equal("OFERTA", CStr(Cuerpo(SetF & "SetCotizacion")("Asunto")))
+        Srv.FijarRespuesta(SetF & "FacturarCotizacion", Fallo)
+        Assert.Equal(ApiEstado.ERROR, ApiFacturacion.FacturarCotizacion(31).Resultado)
+        Assert.Equal(31, CInt(Cuerpo(SetF & "FacturarCotizacion")("SecuencialDocumento")))
+        ' The quote template gets its fields and an RTF table of the lines.
+        Dim cot As New CotizacionConsulta With {.Asunto = "OFERTA", .NombreCliente = "ANA", .Movimientos = New List(Of CotizacionMovimiento) From {
+            New CotizacionMovimiento With {.Item = 1, .Producto = "A1", .Nombre = "AZÚCAR", .CantidadPresentacion = 2, .ValorUnidad = 500}}}
+        Dim texto = HelpersFacturacion.ReemplazarDatosPlantillaCotizacion("{\rtf1 [CotizacionAsunto] [TerceroNombre] [ProductosLista]}", cot)
+        Assert.StartsWith("{\rtf1 OFERTA ANA {\rtf1", texto)
+        Assert.Contains("\trowd\trqc", texto)
+        Assert.Contains("{AZ\u218?CAR}\cell", texto)
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(texto, "\\row").Count)
+    End Sub
+
+    <Fact> ' 010-09
+    Public Sub Suscripciones()
+        Srv.FijarRespuestaOk(SetF & "SetSuscripcion", New With {.Id = 4})
+        Assert.Equal(4, ApiFacturacion.GuardarSuscripcion(New Suscripcion With {.Plantilla = 7, .Movimientos = Nothing}).Item2.Id)
+        Srv.FijarRespuestaOk(GetF & "CalcularPeriodosPorFacturar", {New With {.Cliente = 900, .Valor = 35000}})
+        Assert.Equal(35000D, ApiFacturacion.GetCalcularPeriodosPorFacturar(7, True).Item2.Single.Valor)
+        Dim enviado = Cuerpo(GetF & "CalcularPeriodosPorFacturar")
+        Assert.Equal({"7", "True"}, {CStr(enviado("plantilla")), CStr(enviado("agrupado"))})
+        Srv.FijarRespuesta(GetF & "CalcularPeriodosPorFacturar", Fallo)
+        Assert.Empty(ApiFacturacion.GetCalcularPeriodosPorFacturar(7).Item2)
+    End Sub
+
+    <Fact> ' 010-10
+    Public Sub FacturaElectronicaYXmlDian()
+        Srv.FijarRespuestaOk(SetF & "EnviarFacturaElectronica", "CUFE123")
+        Assert.Equal(ApiEstado.OK, ApiFacturacion.EnviarFacturaElectronica(12, "nadie", "VE").Resultado)
+        Dim enviado = Cuerpo(SetF & "EnviarFacturaElectronica")
+        Assert.Equal({"12", "VE", "False"}, {CStr(enviado("SecuencialDocumento")), CStr(enviado("TipoDocumento")), CStr(enviado("SubirAdjuntos"))})
+        Assert.Equal(0, Api.TimeoutSegundos)
+        Const Cbc = "urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2"
+        Const Cac = "urn:oasis:names:specification:ubl:schema:xsd:CommonAggregateComponents-2"
+        Dim xml = $"<Invoice xmlns:cbc='{Cbc}' xmlns:cac='{Cac}'><cbc:ID>FE-9</cbc:ID><cbc:IssueDate>2024-05-01</cbc:IssueDate>" &
+            "<cbc:InvoiceTypeCode>01</cbc:InvoiceTypeCode><cac:AccountingSupplierParty><cbc:CompanyID>900</cbc:CompanyID><cbc:RegistrationName>PROV</cbc:RegistrationName></cac:AccountingSupplierParty>" &
+            "<cac:LegalMonetaryTotal><cbc:PayableAmount>119.00</cbc:PayableAmount></cac:LegalMonetaryTotal>" &
+            "<cac:InvoiceLine><cbc:ID>1</cbc:ID><cbc:InvoicedQuantity>2</cbc:InvoicedQuantity><cbc:LineExtensionAmount>100.00</cbc:LineExtensionAmount>" &
+            "<cac:TaxTotal><cac:TaxSubtotal><cbc:TaxAmount>19.00</cbc:TaxAmount><cac:TaxCategory><cbc:Percent>19</cbc:Percent><cac:TaxScheme><cbc:ID>01</cbc:ID></cac:TaxScheme></cac:TaxCategory></cac:TaxSubtotal></cac:TaxTotal>" &
+            "<cac:Item><cbc:Description>AZUCAR</cbc:Description></cac:Item><cac:Price><cbc:PriceAmount>50.00</cbc:PriceAmount></cac:Price></cac:InvoiceLine></Invoice>"
+        Dim fe As New FacturaElectronicaDianXml
+        Assert.True(fe.CargarDesdeXML(xml))
+        Assert.Equal({"FACTURA_VENTA", "FE-9", "PROV"}, {fe.TipoDocumento, fe.Encabezado.NumeroFactura, fe.Encabezado.ProveedorRazonSocial})
+        Assert.Equal(119D, fe.Detalles.Single.TotalLinea)
+        Assert.Throws(Of Exception)(Function() fe.CargarDesdeXML("<Pedido/>"))
+    End Sub
+
+    <Fact> ' 010-11
+    Public Sub InformesDeVentas()
+        Srv.FijarRespuestaOk(GetF & "GetInformeVentas", {New With {.Oficina = 1}})
+        Assert.Single(ApiFacturacion.GetInformeVentas(New Date(2024, 5, 1), New Date(2024, 5, 31), 1).listado)
+        Assert.Equal(1, CInt(Cuerpo(GetF & "GetInformeVentas")("Oficina")))
+        Srv.FijarRespuesta(GetF & "GetInformeVentas", Fallo)
+        Assert.Empty(ApiFacturacion.GetInformeVentas(New Date(2024, 5, 1), New Date(2024, 5, 31)).listado)
+    End Sub
+
+    <Fact> ' 010-12
+    Public Sub MesasYAforos()
+        Srv.FijarRespuestaOk("/Restaurante/GetRestaurante.asmx/GetMesas", {New With {.Numero = 3, .Puestos = 4}})
+        Assert.Equal(4S, ApiFacturacion.GetMesas(3, 1).Item2.Single.Puestos)
+        Srv.FijarRespuestaOk(SetI & "SetAforo", New With {.Secuencial = 6, .Transportadora = 8})
+        Assert.Equal(6, ApiFacturacion.GuardarAforo(New Aforos With {.Transportadora = 8}).Item2.Secuencial)
+        Srv.FijarRespuesta(GetI & "GetAforos", Fallo)
+        Assert.Empty(ApiFacturacion.GetAforos(Transportadora:=8).Item2)
+        Assert.Equal(8, CInt(Cuerpo(GetI & "GetAforos")("Transportadora")))
+    End Sub
+
+    Private Shared Function Comprimido(datos As DatosSincroniza) As String
+        Using salida As New MemoryStream
+            Using gzip As New GZipStream(salida, CompressionMode.Compress)
+                Dim bytes = Encoding.UTF8.GetBytes(JsonConvert.SerializeObject(datos))
+                gzip.Write(bytes, 0, bytes.Length)
+            End Using
+            Return Convert.ToBase64String(salida.ToArray())
+        End Using
+    End Function
+
+    <Fact> ' 010-13
+    Public Sub ProductosSincronizadosConSuPropiaMarca()
+        DatabaseSesion.InicializarBaseDatosLocal(New DatabaseSesion With {.ServidorSQL = "ZalvaBexTests" & Guid.NewGuid().ToString("N")})
+        Try
+            ' Row 1 of Tablas is the chart-of-accounts stamp; products keep theirs in row 2.
+            DatabaseSesion.DatabaseActual.GuardaTipo_InsertaOactualiza(New BdLocalTablas With {.id = 1, .FechaUltSincronizacion = New Date(2020, 1, 1)}, "Tablas")
+            Srv.FijarRespuestaOk(GetI & "GetProductosFecha", Comprimido(New DatosSincroniza With {.FechaActualiza = New Date(2024, 3, 5, 12, 0, 0),
+                .DatosJson = JsonConvert.SerializeObject({New With {.Codigo = "A1"}, New With {.Codigo = "B2"}})}))
+            ApiFacturacion.GetProductosFecha()
+            Assert.Equal("", CStr(Cuerpo(GetI & "GetProductosFecha")("FechaBusca")))
+            Assert.Equal({"A1", "B2"}, ApiFacturacion.ListaProductos.Select(Function(p) p.Codigo))
+            ' The next sync asks from the product stamp; a failed one keeps the local copy.
+            Srv.FijarRespuesta(GetI & "GetProductosFecha", Fallo)
+            ApiFacturacion.GetProductosFecha()
+            Assert.StartsWith("05/03/2024", CStr(Cuerpo(GetI & "GetProductosFecha")("FechaBusca")))
+            Assert.Equal(2, ApiFacturacion.ListaProductos.Count)
+        Finally
+            Dim ruta = DatabaseSesion.SesionActual.RutaDatabaseFile
+            DatabaseSesion.DatabaseActual.DisposeDatabase()
+            DatabaseSesion.DatabaseActual = Nothing
+            For Each archivo In Directory.GetFiles(Path.GetDirectoryName(ruta), Path.GetFileNameWithoutExtension(ruta) & "*")
+                File.Delete(archivo)
+            Next
+        End Try
+    End Sub
+
+    <Fact> ' 010-14
+    Public Sub InformacionDeCajaYEquipo()
+        ' The program builds the path with "\" (a folder on Windows, part of the file name elsewhere).
+        Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & "Config")
+        Dim archivo = AppDomain.CurrentDomain.BaseDirectory & "Config\cajero1_InformacionCaja.json"
+        File.WriteAllText(archivo, "{""PlacaCaja"":""CAJA-7"",""Cajero"":""ANA""}")
+        Try
+            Assert.Equal("CAJA-7", HelpersFacturacion.ObtieneInformacionCajaJson("cajero1").PlacaCaja)
+            Assert.Null(HelpersFacturacion.ObtieneInformacionCajaJson("otro"))
+        Finally
+            File.Delete(archivo)
+        End Try
+        ' Without WMI (off Windows) the machine record is left out rather than half filled.
+        Dim pc = HelpersFacturacion.ObtenerInformacionPC()
+        Assert.True(pc Is Nothing OrElse pc.Nombre = Environment.MachineName)
+    End Sub
+
+End Class
