@@ -1,0 +1,429 @@
+' Stand-in for the other DevExpress WPF controls the XAML and code use (called members only): charts, docking,
+' layout control, document preview, PDF viewer, property grid, diagram, dashboard and flip view. Each keeps the
+' values set on it; none draws, loads, prints or closes anything.
+Imports System.Collections.ObjectModel
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Markup
+
+Namespace DevExpress.Xpf.Charts
+
+    <ContentProperty("Diagram")>
+    Public Class ChartControl
+        Inherits Control
+        Public Property DataSource As Object
+        Public Property Diagram As Diagram
+        Public ReadOnly Property Legends As New ObservableCollection(Of Legend)
+        ''' <summary>The stand-in shows no preview.</summary>
+        Public Sub ShowPrintPreview(owner As Window)
+        End Sub
+    End Class
+
+    Public Class Legend
+        Inherits DependencyObject
+    End Class
+
+    Public Class Diagram
+        Inherits DependencyObject
+        Public ReadOnly Property Series As New ObservableCollection(Of Series)
+    End Class
+
+    Public Class XYDiagram2D
+        Inherits Diagram
+    End Class
+
+    Public Class XYDiagram3D
+        Inherits Diagram
+    End Class
+
+    Public Class SimpleDiagram2D
+        Inherits Diagram
+    End Class
+
+    Public Class SimpleDiagram3D
+        Inherits Diagram
+    End Class
+
+    Public Class SeriesPoint
+        Inherits DependencyObject
+        Public Property Argument As String
+        Public Property Value As Double
+    End Class
+
+    Public Class SeriesLabel
+        Inherits DependencyObject
+        Public Property TextPattern As String
+    End Class
+
+    Public Class PieTotalLabel
+        Inherits DependencyObject
+        Public Property TextPattern As String
+    End Class
+
+    Public Class LineStyle
+        Inherits DependencyObject
+        Public Property Thickness As Integer
+    End Class
+
+    Public Class FlatBar2DModel
+        Inherits DependencyObject
+    End Class
+
+    Public Class GlarePie2DModel
+        Inherits DependencyObject
+    End Class
+
+    Public Class CircleMarker2DModel
+        Inherits DependencyObject
+    End Class
+
+    Public Class Series
+        Inherits DependencyObject
+        Public Property DisplayName As String
+        Public Property ArgumentDataMember As String
+        Public Property ValueDataMember As String
+        Public Property LabelsVisibility As Boolean
+        Public Property LegendTextPattern As String
+        Public Property Label As SeriesLabel
+        Public ReadOnly Property Points As New ObservableCollection(Of SeriesPoint)
+    End Class
+
+    Public Class BarSideBySideSeries2D
+        Inherits Series
+        Public Property Model As FlatBar2DModel
+    End Class
+
+    Public Class BarSideBySideSeries3D
+        Inherits Series
+    End Class
+
+    Public Class AreaSeries2D
+        Inherits Series
+        Public Property Transparency As Double
+        Public Property MarkerVisible As Boolean
+        Public Property MarkerSize As Integer
+    End Class
+
+    Public Class AreaSeries3D
+        Inherits Series
+    End Class
+
+    Public Class PieSeries2D
+        Inherits Series
+        Public Property HoleRadiusPercent As Double
+        Public Property Model As GlarePie2DModel
+        Public Property TotalLabel As PieTotalLabel
+    End Class
+
+    Public Class PieSeries3D
+        Inherits Series
+        Public Property HoleRadiusPercent As Double
+    End Class
+
+    Public Class LineSeries2D
+        Inherits Series
+        Public Property LineStyle As LineStyle
+        Public Property MarkerVisible As Boolean
+        Public Property MarkerSize As Integer
+        Public Property MarkerModel As CircleMarker2DModel
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.Docking
+
+    Public Enum ClosingBehavior
+        ImmediatelyRemove
+    End Enum
+
+    Public Enum DockHint
+        CenterTop
+        CenterBottom
+        SideTop
+        SideBottom
+    End Enum
+
+    Public Class BaseLayoutItem
+        Inherits ContentControl
+        Public Property Caption As Object
+        Public Property CaptionImage As Media.ImageSource
+        Public Property IsActive As Boolean
+        Public Property ClosingBehavior As ClosingBehavior
+    End Class
+
+    Public Class DocumentPanel
+        Inherits BaseLayoutItem
+    End Class
+
+    <ContentProperty("Items")>
+    Public Class LayoutGroup
+        Inherits BaseLayoutItem
+        Public ReadOnly Property Items As New ObservableCollection(Of BaseLayoutItem)
+        Public Property ItemHeight As GridLength
+        Public Property AllowSplitterResize As Boolean = True
+        Public Function GetChildrenCount() As Integer
+            Return Items.Count
+        End Function
+    End Class
+
+    Public Class DocumentGroup
+        Inherits LayoutGroup
+        Public Event SelectedItemChanged As DevExpress.Xpf.Docking.Base.SelectedItemChangedEventHandler
+    End Class
+
+    ''' <summary>Docks, floats and closes the items of a manager; the stand-in only lets the calls be made.</summary>
+    Public Class DockControllerBase
+        Public Function Close(item As BaseLayoutItem) As Boolean
+            Return True
+        End Function
+    End Class
+
+    <ContentProperty("LayoutRoot")>
+    Public Class DockLayoutManager
+        Inherits Control
+        Public Property LayoutRoot As LayoutGroup
+        Public Property AllowCustomization As Boolean = True
+        Public ReadOnly Property DockController As New DockControllerBase
+        Public Event DockItemClosing As DevExpress.Xpf.Docking.Base.DockItemCancelEventHandler
+        Public Event DockItemClosed As DevExpress.Xpf.Docking.Base.DockItemClosedEventHandler
+        Public Event ShowingDockHints As DevExpress.Xpf.Docking.Base.ShowingDockHintsEventHandler
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.Docking.Base
+
+    Public Delegate Sub DockItemCancelEventHandler(sender As Object, e As ItemCancelEventArgs)
+    Public Delegate Sub DockItemClosedEventHandler(sender As Object, e As DockItemClosedEventArgs)
+    Public Delegate Sub ShowingDockHintsEventHandler(sender As Object, e As ShowingDockHintsEventArgs)
+    Public Delegate Sub SelectedItemChangedEventHandler(sender As Object, e As SelectedItemChangedEventArgs)
+
+    Public Class ItemEventArgs
+        Inherits RoutedEventArgs
+        Public Property Item As BaseLayoutItem
+    End Class
+
+    Public Class ItemCancelEventArgs
+        Inherits ItemEventArgs
+    End Class
+
+    Public Class DockItemClosedEventArgs
+        Inherits ItemEventArgs
+    End Class
+
+    Public Class ShowingDockHintsEventArgs
+        Inherits RoutedEventArgs
+        Public Sub Hide(hint As DockHint)
+        End Sub
+    End Class
+
+    Public Class SelectedItemChangedEventArgs
+        Inherits ItemEventArgs
+        Public Property OldItem As BaseLayoutItem
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.LayoutControl
+
+    Public Class LayoutControl
+        Inherits StackPanel
+        Public Property ItemSpace As Double
+        Public Property UseFloatingProperties As Boolean
+        Public Property ItemBorderBrush As Media.Brush
+    End Class
+
+    Public Class LayoutItem
+        Inherits ContentControl
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.DocumentViewer
+
+    Public Enum ZoomMode
+        PageLevel
+    End Enum
+
+End Namespace
+
+Namespace DevExpress.Xpf.Printing
+
+    Public Enum CommandBarStyle
+        Ribbon
+    End Enum
+
+    Public Class DocumentPreviewControl
+        Inherits Control
+        Public Property CommandBarStyle As CommandBarStyle
+        Public ReadOnly Property RibbonCustomizationActions As New DevExpress.Xpf.Bars.BarManagerActionCollection
+        Public Property DocumentSource As Object
+        Public Property ZoomMode As DevExpress.Xpf.DocumentViewer.ZoomMode
+        Public Property AutoShowDocumentMap As Boolean
+        Public Property AutoShowParametersPanel As Boolean = True
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.Printing.Native
+
+    Public NotInheritable Class DefaultPreviewBarItemNames
+        Public Const MainPage As String = "MainPage"
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.PdfViewer
+
+    ''' <summary>The viewer's bar commands, customized through actions.</summary>
+    Public Class PdfCommandProvider
+        Public ReadOnly Property Actions As New DevExpress.Xpf.Bars.BarManagerActionCollection
+    End Class
+
+    Public Class PdfViewerControl
+        Inherits Control
+        ''' <summary>A Uri, a path or a stream; the stand-in keeps it and shows nothing.</summary>
+        Public Property DocumentSource As Object
+        Public ReadOnly Property CommandProvider As New PdfCommandProvider
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.PropertyGrid
+
+    Public Class PropertyDefinition
+        Inherits DependencyObject
+        Public Property Path As String
+        Public Property EditSettings As DevExpress.Xpf.Editors.Settings.BaseEditSettings
+    End Class
+
+    Public Class PropertyGridControl
+        Inherits Control
+        Public Property SelectedObject As Object
+        Public ReadOnly Property PropertyDefinitions As New ObservableCollection(Of PropertyDefinition)
+    End Class
+
+    ''' <summary>A row of the property grid; styles name its state properties.</summary>
+    Public Class RowControlBase
+        Inherits Control
+        Public Shared ReadOnly IsCategoryProperty As DependencyProperty =
+            DependencyProperty.Register("IsCategory", GetType(Boolean), GetType(RowControlBase))
+        Public Shared ReadOnly IsSelectedProperty As DependencyProperty =
+            DependencyProperty.Register("IsSelected", GetType(Boolean), GetType(RowControlBase))
+    End Class
+
+    Public Class RowControl
+        Inherits RowControlBase
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.WindowsUI
+
+    Public Class FlipView
+        Inherits Primitives.Selector
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Diagram.Core
+
+    ''' <summary>A named shape kind of the diagram.</summary>
+    Public Class ShapeDescription
+    End Class
+
+    Public NotInheritable Class BasicFlowchartShapes
+        Public Shared ReadOnly Property Process As New ShapeDescription
+        Public Shared ReadOnly Property Decision As New ShapeDescription
+        Public Shared ReadOnly Property OnPageReference As New ShapeDescription
+    End Class
+
+    Public Class ConnectorType
+        Public Shared ReadOnly Property RightAngle As New ConnectorType
+    End Class
+
+End Namespace
+
+Namespace DevExpress.Xpf.Diagram
+
+    Public Class DiagramSelectionChangedEventArgs
+        Inherits EventArgs
+    End Class
+
+    Public Class DiagramItem
+        Inherits Control
+        Public Property Stroke As Media.Brush
+        Public Property StrokeThickness As Double
+    End Class
+
+    Public Class DiagramShape
+        Inherits DiagramItem
+        Public Property Shape As DevExpress.Diagram.Core.ShapeDescription
+        Public Property Content As Object
+        Public Property Position As Point
+    End Class
+
+    Public Class DiagramConnector
+        Inherits DiagramItem
+        Public Property BeginItem As DiagramItem
+        Public Property EndItem As DiagramItem
+        Public Property Type As DevExpress.Diagram.Core.ConnectorType
+        Public Property Content As Object
+        Public Property BeginItemPointIndex As Integer = -1
+        Public Property EndItemPointIndex As Integer = -1
+        Public Property EndLeftLabel As Object
+    End Class
+
+    Public Class DiagramControl
+        Inherits Control
+        Public ReadOnly Property Items As New ObservableCollection(Of DiagramItem)
+        Public ReadOnly Property SelectedItems As New ObservableCollection(Of DiagramItem)
+        Public Property ZoomFactor As Double = 1
+        Public Event SelectionChanged As EventHandler(Of DiagramSelectionChangedEventArgs)
+        Public Sub FitToItems(items As IEnumerable(Of DiagramItem))
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace DevExpress.DashboardCommon
+
+    Public Class Dashboard
+    End Class
+
+    Public Class DataLoadingEventArgs
+        Inherits EventArgs
+        Public Property DataSourceName As String
+        Public Property DataSourceComponentName As String
+        Public Property Data As Object
+    End Class
+
+    Public Class DataLoadingError
+        Public Property DataSourceName As String
+        Public Property [Error] As String
+    End Class
+
+    Public Class DataLoadingErrorEventArgs
+        Inherits EventArgs
+        Public Property Handled As Boolean
+        Public ReadOnly Property Errors As New List(Of DataLoadingError)
+    End Class
+
+End Namespace
+
+Namespace DevExpress.DashboardWpf
+
+    Public Class DashboardControl
+        Inherits Control
+        Public Property DashboardSource As Object
+        Public Property Dashboard As DevExpress.DashboardCommon.Dashboard
+        Public Property ObjectDataSourceLoadingBehavior As DevExpress.DataAccess.DocumentLoadingBehavior
+        Public Event AsyncDataLoading As EventHandler(Of DevExpress.DashboardCommon.DataLoadingEventArgs)
+        Public Event DataLoadingError As EventHandler(Of DevExpress.DashboardCommon.DataLoadingErrorEventArgs)
+        ''' <summary>The stand-in reads no layout: it keeps an empty dashboard.</summary>
+        Public Sub LoadDashboard(stream As IO.Stream)
+            Dashboard = New DevExpress.DashboardCommon.Dashboard()
+        End Sub
+    End Class
+
+End Namespace
