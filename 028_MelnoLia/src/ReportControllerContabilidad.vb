@@ -671,7 +671,7 @@ Public Class ReportControllerContabilidad
         listaRetencionCertificados As List(Of RetencionCertificados),
         reportSesion As ReportSesionInfo) As DevExpress.XtraReports.UI.XtraReport
 
-        Dim documentacion As New rtpRetencionCertificados2
+        Dim documentacion As New rtpRetencionCertificados
 
         documentacion.subHeader.ReportSource = ReportController.GetReporteCabecera(
             "Certificado de Retenciones Año " & reportSesion.FechaTrabajo.Year.ToString,
@@ -698,7 +698,7 @@ Public Class ReportControllerContabilidad
         Optional ParametrosTxt As String = "") _
     As DevExpress.XtraReports.UI.XtraReport
 
-        Dim documentacion As New rtpRetencionCertificados2
+        Dim documentacion As New rtpRetencionCertificados
 
         documentacion.subHeader.ReportSource = ReportController.GetReporteCabecera(
             "Certificado de Retenciones Año " & reportSesion.FechaTrabajo.Year.ToString,
@@ -1458,13 +1458,13 @@ Public Class ReportControllerContabilidad
         ' The Nit is printed with group separators and no decimals.
         reporte.LblNit.Text = $"Nit: {FormatNumber(reportSesion.Empresa.Nit, 0)}"
 
-        ' The report is bound to this filtered list, so the printed movements come from
-        ' listaFinal.
-        Dim listaFinal As List(Of SaldosAuxiliares) = FiltrarParaReporte(listaSaldos)
-
         If Tercero > 0 Then
             listaSaldos = listaSaldos.Where(Function(a) a.Tercero = Tercero).ToList
         End If
+
+        ' The report is bound to this filtered list, so the printed movements come from
+        ' listaFinal, after the third-party filter.
+        Dim listaFinal As List(Of SaldosAuxiliares) = FiltrarParaReporte(listaSaldos)
         Dim paramsTxt As String
         paramsTxt = $"Cuenta Desde: {ctaDesde}      Hasta: {ctaHasta}         Fecha Desde: {fechaDesde}       Hasta: {fechaHasta}"
 

@@ -101,7 +101,7 @@ Partial Public Class ReportControllerFacturacion
             reporte.subHeader.ReportSource = ReportController.GetReporteCabecera("Orden de Compra", reportSesion, True, "", TipoLogoReporte.Automatico, TipoLogoReporte.Automatico, Nothing)
         End If
 
-        reporte.Margins = New Printing.Margins(OrdenCompra.ObjetoComprobante.MargenIzquierdo, OrdenCompra.ObjetoComprobante.MargenDerecho, OrdenCompra.ObjetoComprobante.MargenSuperior, OrdenCompra.ObjetoComprobante.MargenInferior)
+        reporte.Margins = New System.Drawing.Printing.Margins(OrdenCompra.ObjetoComprobante.MargenIzquierdo, OrdenCompra.ObjetoComprobante.MargenDerecho, OrdenCompra.ObjetoComprobante.MargenSuperior, OrdenCompra.ObjetoComprobante.MargenInferior)
 
         ' The spaced text is printed across the page as the voided marker; an empty string clears
         ' any designer watermark.
@@ -171,7 +171,7 @@ Partial Public Class ReportControllerFacturacion
         Lista_OrdenCompras.Add(OrdenCompra)
 
         ' Receipt printer margins come from the voucher type settings.
-        reporte.Margins = New Printing.Margins(OrdenCompra.ObjetoComprobante.MargenIzquierdo, OrdenCompra.ObjetoComprobante.MargenDerecho, OrdenCompra.ObjetoComprobante.MargenSuperior, OrdenCompra.ObjetoComprobante.MargenInferior)
+        reporte.Margins = New System.Drawing.Printing.Margins(OrdenCompra.ObjetoComprobante.MargenIzquierdo, OrdenCompra.ObjetoComprobante.MargenDerecho, OrdenCompra.ObjetoComprobante.MargenSuperior, OrdenCompra.ObjetoComprobante.MargenInferior)
         reporte.DataSource = Lista_OrdenCompras
         reporte.CreateDocument()
 
@@ -183,7 +183,7 @@ Partial Public Class ReportControllerFacturacion
         Dim reporte = New rptRemision
         reporte.subHeader.ReportSource = ReportController.GetReporteCabecera("REMISION", reportSesion, True, "", TipoLogoReporte.Automatico, TipoLogoReporte.Automatico, Nothing)
 
-        reporte.Margins = New Printing.Margins(Remision.ObjetoComprobante.MargenIzquierdo, Remision.ObjetoComprobante.MargenDerecho, Remision.ObjetoComprobante.MargenSuperior, Remision.ObjetoComprobante.MargenInferior)
+        reporte.Margins = New System.Drawing.Printing.Margins(Remision.ObjetoComprobante.MargenIzquierdo, Remision.ObjetoComprobante.MargenDerecho, Remision.ObjetoComprobante.MargenSuperior, Remision.ObjetoComprobante.MargenInferior)
 
         If Remision.Anulado = True Then
             reporte.Watermark.Text = "A N U L A D O"
@@ -216,16 +216,16 @@ Partial Public Class ReportControllerFacturacion
 
             ' Placeholders are filled from the quotation before the text is loaded, because this
             ' branch binds no data source and all content comes from the merged RTF.
-            Dim textoRTF = Helpers.ReemplazarDatosPlantillaCotizacion(plantilla.TextoRTF, Cotizacion)
+            Dim textoRTF = HelpersFacturacion.ReemplazarDatosPlantillaCotizacion(plantilla.TextoRTF, Cotizacion)
 
             reporte.rtTextoRTF.rtf = textoRTF
 
             ' Template margins win only when the template defines a margin string; otherwise the
             ' voucher type's margins apply.
             If Not String.IsNullOrWhiteSpace(plantilla.Margenes) Then
-                reporte.Margins = New Printing.Margins(plantilla.MargenIzquierdo, plantilla.MargenDerecho, plantilla.MargenSuperior, plantilla.MargenInferior)
+                reporte.Margins = New System.Drawing.Printing.Margins(plantilla.MargenIzquierdo, plantilla.MargenDerecho, plantilla.MargenSuperior, plantilla.MargenInferior)
             Else
-                reporte.Margins = New Printing.Margins(Cotizacion.ObjetoComprobante.MargenIzquierdo, Cotizacion.ObjetoComprobante.MargenDerecho, Cotizacion.ObjetoComprobante.MargenSuperior, Cotizacion.ObjetoComprobante.MargenInferior)
+                reporte.Margins = New System.Drawing.Printing.Margins(Cotizacion.ObjetoComprobante.MargenIzquierdo, Cotizacion.ObjetoComprobante.MargenDerecho, Cotizacion.ObjetoComprobante.MargenSuperior, Cotizacion.ObjetoComprobante.MargenInferior)
             End If
 
 
@@ -272,7 +272,7 @@ Partial Public Class ReportControllerFacturacion
             reporte = New rptCotizacion
             reporte.subHeader.ReportSource = ReportController.GetReporteCabeceraInv(reportSesion, reportSesion.Oficina, Nothing, Cotizacion.ObjetoComprobante, Nothing)
 
-            reporte.Margins = New Printing.Margins(Cotizacion.ObjetoComprobante.MargenIzquierdo, Cotizacion.ObjetoComprobante.MargenDerecho, Cotizacion.ObjetoComprobante.MargenSuperior, Cotizacion.ObjetoComprobante.MargenInferior)
+            reporte.Margins = New System.Drawing.Printing.Margins(Cotizacion.ObjetoComprobante.MargenIzquierdo, Cotizacion.ObjetoComprobante.MargenDerecho, Cotizacion.ObjetoComprobante.MargenSuperior, Cotizacion.ObjetoComprobante.MargenInferior)
 
             If Cotizacion.ObjetoComprobante.UsaMarcaAgua AndAlso Not String.IsNullOrWhiteSpace(reportSesion.UrlPeldenixApiHosted) Then
                 ' A failed download or an unreadable image leaves the report without a watermark

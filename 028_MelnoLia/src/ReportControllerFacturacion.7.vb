@@ -75,7 +75,7 @@ Partial Public Class ReportControllerFacturacion
 
             objReporte.lbValorEnLetras.Text = "( " + VelraRo.NumeroALetras.NumEnLetras(Total, reportSesion.Empresa) + " )"
 
-            objReporte.subHeader.ReportSource = GetReporteCabecera("Traslado de Mercancia", reportSesion, True, "", TipoLogoReporte.LogoEmpresa)
+            objReporte.subHeader.ReportSource = ReportController.GetReporteCabecera("Traslado de Mercancia", reportSesion, True, "", TipoLogoReporte.LogoEmpresa)
 
             Dim secComp = regBase.SecComp.ToString
             objReporte.lbDocNo.Text = regBase.TipoComp & "-" & regBase.IdTipoComp & "  " & secComp.PadLeft(6, "0"c)
@@ -124,7 +124,7 @@ Partial Public Class ReportControllerFacturacion
         Dim Reporte As rptPromociones
         Reporte = New rptPromociones
 
-        Reporte.subHeader.ReportSource = GetReporteCabecera("Informe de Promociones", reportSesion, True)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera("Informe de Promociones", reportSesion, True)
         Reporte.DataSource = listapromocionesConProducto
         Reporte.lbUsuario.Text = reportSesion.Usuario.Nombre
         Reporte.lbTerminal.Text = reportSesion.Usuario.Terminal
@@ -151,7 +151,7 @@ Partial Public Class ReportControllerFacturacion
         ' promotion on a second line, which stays blank when neither is given.
         subTitle = " Fecha Desde :  " & fechaDesde & "  Fecha Hasta :  " & fechaHasta & vbLf & "  " & tituloAdicional
 
-        Reporte.subHeader.ReportSource = GetReporteCabecera("Informe de Ventas y Devoluciones Por Listas y Promociones", reportSesion, True, subTitle)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera("Informe de Ventas y Devoluciones Por Listas y Promociones", reportSesion, True, subTitle)
         Reporte.lbUsuario.Text = reportSesion.Usuario.Nombre
         Reporte.lbTerminal.Text = reportSesion.Usuario.Terminal
         Reporte.DataSource = listaRegistroVentasPromociones
@@ -168,10 +168,10 @@ Partial Public Class ReportControllerFacturacion
         Dim SubTitulo As String =
             String.Format("Fecha Desde: {0} Hasta: {1} {2} Oficina: {3}", fechaDesde.ToShortDateString,
                           fechaHasta.ToShortDateString, vbLf, oficina)
-        Reporte.subHeader.ReportSource = GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
 
         ' The footer subreport shows the user and terminal instead of labels on the main report.
-        Reporte.subFooter.ReportSource = GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
+        Reporte.subFooter.ReportSource = ReportController.GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
         Reporte.DataSource = InformeDiarioCompras
         Reporte.rptResumenFormaPago.ReportSource = GetRptResumenFormaPago(listaResumenFormasPago, False)
         Reporte.rptConsecutivoDocumento.ReportSource = GetRptConsecutivoDocumento(listaConsecutivoDocumento)
@@ -200,9 +200,9 @@ Partial Public Class ReportControllerFacturacion
         Dim SubTitulo As String =
             String.Format("Fecha Desde: {0} Hasta: {1} {2} Oficina: {3}", fechaDesde.ToShortDateString,
                           fechaHasta.ToShortDateString, vbLf, oficina)
-        Reporte.subHeader.ReportSource = GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
 
-        Reporte.subFooter.ReportSource = GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
+        Reporte.subFooter.ReportSource = ReportController.GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
 
         Reporte.DataSource = ResumenCompras
 
@@ -240,9 +240,9 @@ Partial Public Class ReportControllerFacturacion
         ' The summary subreport is built from its own list, separate from the detail rows.
         Reporte.rptResumenVentas.ReportSource = GetRptResumenVentas(listaResumen)
 
-        Reporte.subHeader.ReportSource = GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
 
-        Reporte.subFooter.ReportSource = GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
+        Reporte.subFooter.ReportSource = ReportController.GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
 
         Reporte.DataSource = InformeVentas
         Return Reporte
@@ -272,9 +272,9 @@ Partial Public Class ReportControllerFacturacion
                           fechaHasta.ToShortDateString, vbLf, Oficina, vbLf, formaPago)
         Reporte.rptResumenFormaPago.ReportSource = GetRptResumenFormaPago(listaResumen, True)
 
-        Reporte.subHeader.ReportSource = GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
 
-        Reporte.subFooter.ReportSource = GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
+        Reporte.subFooter.ReportSource = ReportController.GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
 
         Reporte.DataSource = InformeVentas
 
@@ -293,9 +293,9 @@ Partial Public Class ReportControllerFacturacion
             String.Format("Fecha Desde: {0} Hasta: {1} {2} Oficina: {3}  Impuestos: {4}", fechaDesde.ToShortDateString,
                           fechaHasta.ToShortDateString, vbLf, oficina, impuesto)
 
-        Reporte.subHeader.ReportSource = GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera(titulo, reportSesion, True, SubTitulo)
 
-        Reporte.subFooter.ReportSource = GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
+        Reporte.subFooter.ReportSource = ReportController.GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal)
 
         Reporte.DataSource = InformeVentas
 
@@ -325,7 +325,7 @@ Partial Public Class ReportControllerFacturacion
 
         Reporte.IbNomOficina.Text = Oficina.Nombre
 
-        Reporte.subHeader.ReportSource = GetReporteCabecera(titulo, reportSesion, True, subTitle)
+        Reporte.subHeader.ReportSource = ReportController.GetReporteCabecera(titulo, reportSesion, True, subTitle)
 
         Reporte.lbUsuario.Text = reportSesion.Usuario.Nombre
         Reporte.lbTerminal.Text = reportSesion.Usuario.Terminal

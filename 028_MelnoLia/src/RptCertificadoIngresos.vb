@@ -8,6 +8,7 @@ Imports DevExpress.XtraPrinting.Drawing
 Imports DevExpress.XtraReports.UI
 
 Public Class RptCertificadoIngresos
+    Inherits DevExpress.XtraReports.UI.XtraReport
     '---------------------------------------------------------------
     ' CONSTRUCCION DEL REPORTE
     '

@@ -130,6 +130,6 @@ Public Class RptDesprendible3
     End Sub
 
     Private Sub RptDesprendible3_BeforePrint(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.BeforePrint
-        Me.Bookmark = "Desprendibles de N�mina"
+        Me.Bookmark = "Desprendibles de Nómina"
     End Sub
 End Class

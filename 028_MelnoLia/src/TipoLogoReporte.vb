@@ -5,4 +5,8 @@ Public Enum TipoLogoReporte
     Automatico = 0
     LogoEmpresa = 1
     LogoOficina = 2
+    ''' <summary>
+    ''' No logo is printed.
+    ''' </summary>
+    Ninguno = 3
 End Enum
