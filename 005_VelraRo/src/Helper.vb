@@ -7,7 +7,7 @@ Imports Newtonsoft.Json
 ''' <summary>
 ''' Process-wide flags of the client and small helpers shared by the API layers.
 ''' </summary>
-Public Module Helper
+Partial Public Module Helper
 
     ''' <summary>
     ''' Identifier of this installation, sent with the token request.

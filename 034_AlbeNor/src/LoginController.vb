@@ -16,13 +16,13 @@ Public Class LoginController
         Dim tokenAuto As ResponseToken = EjecutarIngresoAutomatico(formParent)
         If Not IsNothing(tokenAuto) Then Return tokenAuto
 
-        Dim responseFormConexion As Object = SamitVentana.Mostrar(New frmConexionLogin(), "Conexion SAMIT", formParent, 0, 500, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
+        Dim responseFormConexion As Object = PeldenixVentana.Mostrar(New frmConexionLogin(), "Conexion SAMIT", formParent, 0, 500, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
         If IsNothing(responseFormConexion) Then Return Nothing
 
         Dim anonimo = New With {.parametros = New ResponseParametros, .servidor = "", .instancia = "", .usuario = "", .clave = ""}
         Dim responseConexion = JsonConvert.DeserializeAnonymousType(responseFormConexion.ToString, anonimo)
 
-        Dim responseFormParametros = SamitVentana.Mostrar(New frmConexionParams With {
+        Dim responseFormParametros = PeldenixVentana.Mostrar(New frmConexionParams With {
                                                        .ParametrosActual = responseConexion.parametros,
                                                        .Servidor = responseConexion.servidor,
                                                        .Instancia = responseConexion.instancia,
@@ -43,7 +43,7 @@ Public Class LoginController
 
         Dim ventana As New frmIngresoAutomatico()
 
-        Dim responseFormAuto = SamitVentana.Mostrar(ventana, "Conexion SAMIT", formParent, 170, 420, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
+        Dim responseFormAuto = PeldenixVentana.Mostrar(ventana, "Conexion SAMIT", formParent, 170, 420, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
         Dim tokken = TryCast(responseFormAuto, ResponseToken)
         If tokken Is Nothing Then Return Nothing
 

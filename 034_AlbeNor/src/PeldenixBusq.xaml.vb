@@ -1277,3 +1277,10 @@ fin:
         ValidarMostrarAuxiliar()
     End Sub
 End Class
+
+''' <summary>
+''' Connection a PeldenixBusq can be given through its Conexion property; the lookup itself reads
+''' its rows from ListaDatos, so no member of the connection is used.
+''' </summary>
+Public Class ConexionPELDENIX
+End Class

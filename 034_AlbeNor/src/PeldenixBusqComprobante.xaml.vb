@@ -115,7 +115,7 @@ Partial Public Class PeldenixBusqComprobante
 		End Get
 		Set(value As String)
 			_TextoLabel = value
-			txbTipoComprobante.TextoLabel = _TextoLabel
+			txbTipoComprobante.Titulo = _TextoLabel
 		End Set
 	End Property
 	Dim _TextoLabel As String = "Comprobante:"

@@ -174,7 +174,7 @@ Public Class PeldenixBusquedaMultiple
             .Titulo = "Seleccionar",
             .Dato = "Seleccionar",
             .Editable = True,
-            .TipoDato = Enumeraciones.TipoDatoGrilla.Booleano}
+            .TipoDato = TipoDatoGrilla.Booleano}
     End Function
 
     Private Sub FiltrarGrilla()

@@ -1232,7 +1232,7 @@ Public Class PeldenixGrilla
         Using headerRange = worksheet.Cells(1, 1, 1, worksheet.Dimension.End.Column)
             headerRange.Style.Font.Bold = True
             headerRange.Style.Fill.PatternType = OfficeOpenXml.Style.ExcelFillStyle.Solid
-            headerRange.Style.Fill.BackgroundColor.SetColor(Drawing.Color.LightGray)
+            headerRange.Style.Fill.BackgroundColor.SetColor(System.Drawing.Color.LightGray)
             headerRange.Style.Border.Bottom.Style = OfficeOpenXml.Style.ExcelBorderStyle.Medium
         End Using
 
@@ -1245,15 +1245,15 @@ Public Class PeldenixGrilla
 
             For i = 1 To worksheet.Dimension.End.Column
                 Dim encabezado = worksheet.Cells(1, i).Value?.ToString()?.Trim()
-                Dim colorRelleno As Drawing.Color? = Nothing
+                Dim colorRelleno As System.Drawing.Color? = Nothing
 
                 Select Case encabezado
                     Case "Total Devengado"
-                        colorRelleno = Drawing.Color.FromArgb(226, 239, 218) ' Verde claro
+                        colorRelleno = System.Drawing.Color.FromArgb(226, 239, 218) ' Verde claro
                     Case "Total Deducido"
-                        colorRelleno = Drawing.Color.FromArgb(252, 228, 214) ' Naranja claro
+                        colorRelleno = System.Drawing.Color.FromArgb(252, 228, 214) ' Naranja claro
                     Case "Neto a Pagar"
-                        colorRelleno = Drawing.Color.FromArgb(221, 235, 247) ' Azul claro
+                        colorRelleno = System.Drawing.Color.FromArgb(221, 235, 247) ' Azul claro
                 End Select
 
                 If colorRelleno IsNot Nothing Then

@@ -392,7 +392,8 @@ Partial Public Class PeldenixModulo
             End If
 
         End If
-        Return DatosEliminado
+        ' A deletion that maps to no local table gives Nothing, so the caller skips it.
+        Return If(String.IsNullOrEmpty(DatosEliminado.NombreTabla), Nothing, DatosEliminado)
     End Function
 
 #End Region

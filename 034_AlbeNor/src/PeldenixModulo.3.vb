@@ -2,7 +2,6 @@ Imports System.Security.Permissions
 Imports System.Timers
 Imports DevExpress.ClipboardSource.SpreadsheetML
 Imports DevExpress.XtraSpreadsheet.Export.Xls
-Imports DPUruNet.DataResult
 Imports Microsoft.Win32
 Imports Newtonsoft.Json
 
@@ -44,11 +43,11 @@ Partial Public Class PeldenixModulo
 
     Public Shared Function CargarModulosConMenus(Optional ByVal nombreModulo As String = Nothing) As List(Of PeldenixModulo)
 
-        Dim data = JsonConvert.DeserializeObject(Of List(Of PeldenixModulo))(Helper.GetMenusJson())
+        Dim data = JsonConvert.DeserializeObject(Of List(Of PeldenixModulo))(VelraRo.Helper.GetMenusJson())
         If Not String.IsNullOrWhiteSpace(nombreModulo) Then
             ' Keeps modules whose title contains the name as a case-sensitive substring, so more
             ' than one module can match.
-            data = data.Where(Function(m) m.Titulo.Contains(nombreModulo)).ToList()
+            data = data.Where(Function(m) m.Nombre.Contains(nombreModulo)).ToList()
         End If
 
         'Si esta en modo produccion remuevo tomo menos los que no esta habilitado para produccion
@@ -72,11 +71,11 @@ Partial Public Class PeldenixModulo
         For Each mod_iten As PeldenixModulo In data
             ' Licences that handle inventory hide the sales "Productos" category. The title match
             ' is exact.
-            If mod_iten.ListaCategorias IsNot Nothing AndAlso Parametros.ConfiguracionLicencia.ManejaInventario = True AndAlso mod_iten.Modulo = Modulos.Ventas Then
+            If mod_iten.ListaCategorias IsNot Nothing AndAlso Parametros.ConfiguracionLicencia.ManejaInventario = True AndAlso mod_iten.Modulo = Modulos.Facturacion Then
                 mod_iten.ListaCategorias = mod_iten.ListaCategorias.Where(Function(c) c.Titulo <> "Productos").ToList()
             End If
             ' The sales "Pos" category shows only when the licence handles offline POS.
-            If mod_iten.ListaCategorias IsNot Nothing AndAlso Parametros.ConfiguracionLicencia.ManejaPosOffline = False AndAlso mod_iten.Modulo = Modulos.Ventas Then
+            If mod_iten.ListaCategorias IsNot Nothing AndAlso Parametros.ConfiguracionLicencia.ManejaPosOffline = False AndAlso mod_iten.Modulo = Modulos.Facturacion Then
                 mod_iten.ListaCategorias = mod_iten.ListaCategorias.Where(Function(c) c.Titulo <> "Pos").ToList()
             End If
         Next

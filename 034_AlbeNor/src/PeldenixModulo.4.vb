@@ -20,14 +20,14 @@ Partial Public Class PeldenixModulo
 
                 Dim tabla = New Tablas() With {.NombreTabla = "cl_unidad_medidafl", .Descripcion = "la unidad utilizada cuando su tipo de facturacion es factura latam", .Estado = "V"}
 
-                Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GuardarEditarTabla(tabla, 0))
+                Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GuardarTabla(tabla))
                 If respuesta.Item1.Resultado = ApiEstado.OK Then
 
                     ' The unit code is the Codigo of the last entry in ListaTablas plus one; for
                     ' example, a last Codigo of 41 gives 42.
                     Dim codigoUnidad = ApiGeneral.ListaTablas(ApiGeneral.ListaTablas.Count - 1).Codigo + 1
                     resultado = True
-                    Await Task.Run(Function() ZalvaBex.ApiFacturador.GuardarEditarUnidadesLatam(New UnidadMedidaFl With {.idFl = codigoUnidad}, 0))
+                    Await Task.Run(Function() ZalvaBex.ApiFacturacion.SetDatosTablaFacturaLatam(codigoUnidad))
 
                 End If
             End If
@@ -99,7 +99,7 @@ Partial Public Class PeldenixModulo
 
         Do
 
-            Dim apiRes = Await Task.Run(Function() VelraRo.ApiClient.GET(apiConsulta, parametros))
+            Dim apiRes = Await Task.Run(Function() Api.ApiPOST(apiConsulta, parametros))
 
             If apiRes.Resultado = ApiEstado.OK Then
                 Dim respuestaDatos = DeserializarDatos(Of DatosSincroniza)(apiRes.ObjetoRes.ToString)
@@ -131,7 +131,7 @@ Partial Public Class PeldenixModulo
 
     Private Shared Async Function ActualizarBdLocal(numBdLocal As Integer, nomTablaLocal As String, cantidadDatos As Integer, sincronizoDato As Boolean) As Task
         'esta funcion guarda la fecha de ultima actualizacion de la tabla para determinar si esta actualizda o no
-        Dim bdActual = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas").FirstOrDefault(Function(p) p.IDBdLocal = numBdLocal)
+        Dim bdActual = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas").FirstOrDefault(Function(p) p.id = numBdLocal)
 
         ' Reusing the stored id updates the existing record. The sync date advances only when data
         ' arrived, but the attempt date is always set.

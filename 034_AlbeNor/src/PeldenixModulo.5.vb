@@ -77,7 +77,7 @@ Partial Public Class PeldenixModulo
                     ' Entries that map to no local table come back as Nothing and are skipped.
                     Dim DatosTabla = PeldenixModulo.SeleccionarDatosTabla(ListaEliminado)
                     If DatosTabla IsNot Nothing Then
-                        Await Task.Run(Sub() DatabaseSesion.DatabaseActual.BorrarDatosTablas(DatosTabla.NombreTr, DatosTabla.CondicionTr))
+                        Await Task.Run(Sub() DatabaseSesion.DatabaseActual.BorrarDatosTablas(DatosTabla.NombreTabla, DatosTabla.Id))
                         ActualizoRegistrosEliminados = True
                     End If
                 Next
@@ -136,4 +136,16 @@ Partial Public Class PeldenixModulo
         DatabaseSesion.DatabaseActual.BorrarDatosTablas(NombreTabla)
         Await ConsultarTablas(NombreTabla, True, False, ActualizarObservadorEspecifico)
     End Function
+End Class
+
+''' <summary>
+''' Request of a sync query sent to the server: the date from which changes are wanted (FechaBusca)
+''' and the filter given when it is created.
+''' </summary>
+Public Class q(Of T)
+    Public Sub New(filtro As T)
+        Me.Filtro = filtro
+    End Sub
+    Public Property Filtro As T
+    Public Property FechaBusca As String
 End Class

@@ -106,7 +106,7 @@ Partial Public Class PeldenixModulo
         If IsNothing(NombreTabla) OrElse NombreTabla = "DatosCatalogo" Then BelneLio.ApiGeneral.ListaCatalogo = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BelneLio.Catalogo)("DatosCatalogo").OrderBy(Function(c) c.Codigo).ToList()
         If IsNothing(NombreTabla) OrElse NombreTabla = "DatosDivisas" Then BelneLio.ApiGeneral.ListaDivisas = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BelneLio.Divisa)("DatosDivisas")
         If IsNothing(NombreTabla) OrElse NombreTabla = "DatosCuentas" Then ElreNor.ApiContabilidad.ListaCuentas = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ElreNor.PlanDeCuentas)("DatosCuentas")
-        If IsNothing(NombreTabla) OrElse NombreTabla = "DatosCentrosCosto" Then ElreNor.ApiContabilidad.ListaCentrosCosto = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ElreNor.CentroCosto)("").OrderBy(Function(c) c.Codigo).ToList()
+        If IsNothing(NombreTabla) OrElse NombreTabla = "DatosCentrosCosto" Then ElreNor.ApiContabilidad.ListaCentrosCosto = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ElreNor.CentroCosto)("DatosCentrosCosto").OrderBy(Function(c) c.Codigo).ToList()
         If IsNothing(NombreTabla) OrElse NombreTabla = "DatosComprobantes" Then ElreNor.ApiContabilidad.ListaComprobantes = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ElreNor.Comprobante)("DatosComprobantes").OrderBy(Function(c) c.Codigo).ToList()
         If IsNothing(NombreTabla) OrElse NombreTabla = "DatosComprobantesResDian" Then ElreNor.ApiContabilidad.ListaComprobantesResDian = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ElreNor.ComprobantesResDian)("DatosComprobantesResDian")
         ' Sorted by CodVendedor instead of Codigo.

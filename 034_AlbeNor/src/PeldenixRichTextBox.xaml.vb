@@ -154,7 +154,7 @@ Public Class PeldenixRichTextBox
 
     Private Sub AplicarLabel()
         If txtPlano Is Nothing Then Return
-        txtPlano.TextoLabel = _TextoLabel
+        txtPlano.Titulo = _TextoLabel
         ' A width of 0 gives a zero-width label column, which hides the label.
         txtPlano.AnchoLabel = New GridLength(_AnchoLabel)
     End Sub

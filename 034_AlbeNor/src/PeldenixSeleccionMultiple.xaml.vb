@@ -126,7 +126,7 @@ Partial Public Class PeldenixSeleccionMultiple
 
     Private Async Sub txbBuscar_TextChanged(sender As Object, e As TextChangedEventArgs)
         FechaInicio = Date.Now
-        Await Task.Run(Sub() Threading.Thread.Sleep(500))
+        Await Task.Run(Sub() System.Threading.Thread.Sleep(500))
 
         ' Debounce: every keystroke resets FechaInicio, so only the last keystroke's wait sees
         ' about 500 ms elapsed. With keys at 0 and 300 ms, the first wait ends at 500 ms with 200

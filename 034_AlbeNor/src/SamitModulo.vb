@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows
 
 
-Partial Public Class SamitModulo
+Partial Public Class PeldenixModulo
     ''' <summary>
     ''' Downloads changed reference tables into the local LiteDB database, one table after another
     ''' in a fixed order. Returns True when the run completes or an existing local database is used,
@@ -14,7 +14,8 @@ Partial Public Class SamitModulo
                                                   Optional VerificarExistenciaBD As Boolean = False,
                                                   Optional ActualizarObservadorEspecifico As VelraRo.TiposEventosObservables = 0) As Task(Of Boolean)
 
-        Dim _ConsultarTablas As Action
+        ' Observers hear of the reloaded lists on the UI thread (it was left unassigned, so Invoke threw).
+        Dim _ConsultarTablas As Action = Sub() ActualizarObservadores(ActualizarObservadorEspecifico)
 
         ' Stopped for the whole run. It is restarted only on the two paths that return True; a
         ' stop request returns False and leaves the timer stopped.
@@ -25,8 +26,8 @@ Partial Public Class SamitModulo
         ' loaded, the timer restarts and the call ends. If the file is missing, the code falls
         ' through to a full download.
         If VerificarExistenciaBD Then
-            SamitOffline.DatabaseSesion.DatabaseActual.ComprobarUbicacionBD()
-            If File.Exists(SamitOffline.DatabaseSesion.SesionActual.RutaDatabaseFile) Then
+            PeldenixOffline.DatabaseSesion.DatabaseActual.ComprobarUbicacionBD()
+            If File.Exists(PeldenixOffline.DatabaseSesion.SesionActual.RutaDatabaseFile) Then
                 AsignarDatosLocales(NombreTabla)
                 Application.Current.Dispatcher.Invoke(_ConsultarTablas)
                 TimerSync.Start()

@@ -53,7 +53,7 @@ Partial Public Class ctrlParametrosDataSource
             If IsNothing(filtro) OrElse Not filtro.Visible Then Continue For
 
             Dim ctrl As New PeldenixTexto()
-            ctrl.TextoLabel = EtiquetaDe(filtro)
+            ctrl.Titulo = EtiquetaDe(filtro)
             ctrl.AnchoLabel = New GridLength(160)
             ctrl.Margin = New Thickness(0, 0, 0, 6)
             ctrl.EsObligatorio = filtro.Required

@@ -76,13 +76,13 @@ Public Class frmAdutoriaBaseDatosLocal
         If Fila IsNot Nothing Then
             PeldenixCargando.SetCargando(Me, $"Cargando {Fila.NombreTabla}")
             ' Clearing must not overlap a running sync, so this polls once a second until
-            ' EjecutandoTimer goes false. There is no timeout, and the loading overlay stays up
+            ' PeldenixModulo.EjecutandoTimer goes false. There is no timeout, and the loading overlay stays up
             ' the whole time.
-            While EjecutandoTimer
+            While PeldenixModulo.EjecutandoTimer
                 Await Task.Delay(1000)
             End While
             ' The delete runs off the UI thread for the same reason.
-            Await Task.Run(Function() BorrarDatosTablaEspefica(Fila.NombreTabla))
+            Await Task.Run(Function() PeldenixModulo.BorrarDatosTablaEspefica(Fila.NombreTabla))
             PeldenixCargando.RemoveCargando(Me)
         End If
     End Sub

@@ -401,7 +401,7 @@ Public Class frmCierreParcial
 
 
     Private Async Function ConsultarResultadoPeriodo() As Task(Of Boolean)
-        Dim ResultadoApi = Await Task.Run(Function() ElreNor.ApiContabilidad.GetEstadoResultadoEstandar(1, 12, , 2))
+        Dim ResultadoApi = Await Task.Run(Function() ElreNor.ApiContabilidad.GetEstadoResultadoEstandar(1, 12, 0, 2))
 
         If ResultadoApi.Item1.Resultado = ApiEstado.OK Then
             Dim listaEstado = ResultadoApi.Item2
@@ -653,7 +653,7 @@ Public Class frmCierreParcial
     Private Async Sub btnInfoImp_MouseEnter(sender As Object, e As MouseEventArgs)
         If btnInfoImp.IsEnabled <> False OrElse btnInfoDisp.IsEnabled <> False Then
             ' The sleep runs on a pool thread, so the UI stays responsive during the delay.
-            Await Task.Run(Sub() Threading.Thread.Sleep(300))
+            Await Task.Run(Sub() System.Threading.Thread.Sleep(300))
             If btnInfoImp.IsMouseOver Then
                 MostrarInfoCierreCtasImpuesto()
             ElseIf btnInfoDisp.IsMouseOver Then
@@ -665,7 +665,7 @@ Public Class frmCierreParcial
     Private Async Sub btnInfoImp_MouseLeave(sender As Object, e As MouseEventArgs)
         ' Each flyout closes 3 seconds after the pointer leaves, unless the pointer has come back
         ' to its button.
-        Await Task.Run(Sub() Threading.Thread.Sleep(3000))
+        Await Task.Run(Sub() System.Threading.Thread.Sleep(3000))
         If Not btnInfoImp.IsMouseOver Then OcultarInfoCerrarCtasImp()
         If Not btnInfoDisp.IsMouseOver Then OcultarInfoCerrarCtasDisp()
     End Sub

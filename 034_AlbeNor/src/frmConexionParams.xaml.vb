@@ -130,7 +130,7 @@ Public Class frmConexionParams
     End Sub
 
     Private Sub BtnCancelar_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub CargarCheckIngresoAutomatico()
@@ -247,12 +247,12 @@ Public Class frmConexionParams
         ' are two different identifiers for the same company.
         Dim codigoEmpresa As Object = If(Helper.CloudModoActivo, empresaSeleccionada.Numero, empresaSeleccionada.Codigo)
         Dim newToken = New RequestToken With {.Servidor = Servidor, .SqlInstancia = Instancia, .GuidEmpresa = empresaSeleccionada.Guid, .Empresa = codigoEmpresa, .GuidOficina = oficinaSeleccionada.Guid, .Oficina = oficinaSeleccionada.Codigo, .Rol = rolSeleccionado, .FechaTrabajo = fechaSeleccionada, .Terminal = terminal, .UsuarioSys = usuarioSistema, .ValidarSesionesActivas = True}
-        SamitCargando.SetCargando(Me, "Iniciando Sesion...")
+        PeldenixCargando.SetCargando(Me, "Iniciando Sesion...")
         Try
             ' Authentication runs off the UI thread so the loading overlay can draw while the
             ' server call is in progress.
             Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.AutenticarConServidor(Usuario, Clave, newToken))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             If resultado.Item1.Resultado = ApiEstado.OK Then
                 Parametros.DatosSesionToken = newToken
                 Parametros.ConfiguracionElectronica = resultado.Item2.ConfiguracionElectronica
@@ -272,12 +272,12 @@ Public Class frmConexionParams
                 ' On success, any detail lines are shown as a five-second notification instead of
                 ' an error.
                 If resultado.Item1.Detalle.Count > 0 Then
-                    SamitNotificacion.Mostrar(resultado.Item1.DetalleTexto, "Notificacion de SAMIT", 5, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
+                    PeldenixNotificacion.Mostrar(resultado.Item1.DetalleTexto, "Notificacion de SAMIT", 5, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
                 End If
 
                 ' A successful sign-in closes with the server result. Cancel closes with Nothing,
                 ' which lets the caller tell the two apart.
-                SamitVentana.Cerrar(resultado.Item2, Me)
+                PeldenixVentana.Cerrar(resultado.Item2, Me)
             Else
                 ' Omitir is called only when the countdown started this attempt. A failed manual
                 ' retry leaves the auto sign-in setting alone.
@@ -285,7 +285,7 @@ Public Class frmConexionParams
                     AutoIngreso.Omitir()
                 End If
 
-                SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                 ' These checks match the server's message text. If the server wording changes, the
                 ' date unlock and billing link stop appearing.
                 If resultado.Item1.DetalleTexto.ToLower.Contains("no existe archivos para la fecha seleccionada") Then

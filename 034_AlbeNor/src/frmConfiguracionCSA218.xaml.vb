@@ -48,8 +48,8 @@ Public Class frmConfiguracionCSA218
 
         ' With no offices returned, the grid is left unfilled and every saved identifier is
         ' filtered out later.
-        If res.listaOficinas.Count > 0 Then
-            listaOficinasEmpresa = res.listaOficinas
+        If res.Item2.Count > 0 Then
+            listaOficinasEmpresa = res.Item2
             gridOficinas.Datos = listaOficinasEmpresa
         Else
             Return False

@@ -128,7 +128,7 @@ Partial Public Class frmEmpresaParams
         Dim lista As New List(Of String)
         Dim fuentes As New InstalledFontCollection()
         ' The names come from the GDI+ installed font collection, which is not WPF's font list.
-        For Each fuente As Drawing.FontFamily In fuentes.Families
+        For Each fuente As System.Drawing.FontFamily In fuentes.Families
             lista.Add(fuente.Name)
         Next
         cbxFuentes.ItemsSource = lista
@@ -317,7 +317,7 @@ Partial Public Class frmEmpresaParams
         If Not String.IsNullOrWhiteSpace(numeroMoneda) Then
             ' This is a suffix match on the currency number. Typing "1" matches 1, 11 or 21, and
             ' the first match in listaDivisas wins.
-            Dim divisasFiltradas As List(Of Divisa) = listaDivisas.Where(Function(p) p.Moneda.ToString.EndsWith(numeroMoneda)).ToList()
+            Dim divisasFiltradas As List(Of Divisa) = listaDivisas.Where(Function(p) p.Numero.ToString.EndsWith(numeroMoneda)).ToList()
             If divisasFiltradas.Count > 0 Then DivisaActual = divisasFiltradas(0) : SetDivisa(DivisaActual)
         End If
     End Sub

@@ -45,26 +45,26 @@ Partial Public Class frmEmpresaParams
         CrearGrillaMatrizRetencion()
 
         ' Primero cargar planes contables para que estén disponibles en cuentas de cierre y editor de plan de cuentas
-        SamitCargando.SetCargando(Me, "Cargando Planes Contables")
+        PeldenixCargando.SetCargando(Me, "Cargando Planes Contables")
         Await CargarPlanesContablesControl()
 
-        SamitCargando.SetText("Cargando Oficinas", Me)
+        PeldenixCargando.SetText("Cargando Oficinas", Me)
         Await CargarOficinasEmpresa()
-        SamitCargando.SetText("Cargando Actividades", Me)
+        PeldenixCargando.SetText("Cargando Actividades", Me)
         Await CargarActividades()
-        SamitCargando.SetText("Cargando Plan de Cuentas", Me)
+        PeldenixCargando.SetText("Cargando Plan de Cuentas", Me)
         Await CargarPlanDeCuentas()
-        SamitCargando.SetText("Cargando Divisas", Me)
+        PeldenixCargando.SetText("Cargando Divisas", Me)
         Await CargarDivisas()
-        SamitCargando.SetText("Cargando Terceros", Me)
+        PeldenixCargando.SetText("Cargando Terceros", Me)
         Await CargarTerceros()
-        SamitCargando.SetText("Cargando Matriz de Retenciones", Me)
+        PeldenixCargando.SetText("Cargando Matriz de Retenciones", Me)
         ' The retention types and the matrix load back to back under a single progress message.
         Await CargarTiposRetencionMatriz()
         Await CargarMatrizRetencion()
         ' The overlay is removed only after every fetch has completed. The font list and images
         ' are filled afterwards without it.
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         CargarFuentesComno()
         CargarImagenesFormulario()

@@ -25,7 +25,7 @@ Partial Public Class frmEmpresaParams
     ''' </summary>
     Private Async Function CargarOficinasEmpresa() As Task(Of Boolean)
         Dim retorno As Boolean = True
-        Dim ou = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, False, False, True))
+        Dim ou = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, False, False, True))
         If ou.Item2.Count > 0 Then
             listaOficinasEmpresa = ou.Item2
             Me.gridOficinasEmpresa.Datos = listaOficinasEmpresa

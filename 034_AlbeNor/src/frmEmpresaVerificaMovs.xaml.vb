@@ -113,21 +113,21 @@ Public Class frmEmpresaVerificaMovs
     End Sub
 
     Private Async Function BuscaMovimientoInconsistente() As Task(Of Boolean)
-        SetCargando(Me, "Consultando Movimientos Inconsistentes...")
+        PeldenixCargando.SetCargando(Me, "Consultando Movimientos Inconsistentes...")
         ' Runs off the UI thread; Item1 carries the status and Item2 the list.
         Dim ResulMovInconsist = Await Task.Run(Function() ApiContabilidad.GetMovimientoInconsistente())
-        RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If ResulMovInconsist.Item1.Resultado = ApiEstado.OK Then
             ListaMovimientos = ResulMovInconsist.Item2
             ' The empty case still falls through to HaceListadoCuentasMovs so both grids are
             ' cleared.
             If ListaMovimientos.Count = 0 Then
-                Mostrar("No se han encontrado Movimientos Inconsistentes. ", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se han encontrado Movimientos Inconsistentes. ", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 btnActualizaMovs.IsEnabled = False
             End If
             HaceListadoCuentasMovs()
         Else
-            Mostrar(ResulMovInconsist.Item1.DetalleTexto, "Error consultando Movimientos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResulMovInconsist.Item1.DetalleTexto, "Error consultando Movimientos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ' Returns True in every branch; the result does not signal success.
@@ -137,14 +137,14 @@ Public Class frmEmpresaVerificaMovs
 
     Private Async Function CargarListaCuentas() As Task(Of Boolean)
 
-        SetCargando(Me, "Cargando Listado de Cuentas ...")
+        PeldenixCargando.SetCargando(Me, "Cargando Listado de Cuentas ...")
         Dim ResulCuentasClientes = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If ResulCuentasClientes.Item1.Resultado = ApiEstado.OK Then
             txbCuentaNueva.ListaDatos = ResulCuentasClientes.Item2
         Else
-            Mostrar(ResulCuentasClientes.Item1.DetalleTexto, "Error consultando Listado de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResulCuentasClientes.Item1.DetalleTexto, "Error consultando Listado de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -158,27 +158,27 @@ Public Class frmEmpresaVerificaMovs
 
         ' A blank or whitespace target stops before any confirmation or server call.
         If Not String.IsNullOrWhiteSpace(CuentaNueva) Then
-            If Mostrar("¿Está seguro que desea actualizar los Movimientos?", " ", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
-                SetCargando(Me, "Actualizando Movimientos...")
+            If PeldenixMensaje.Mostrar("¿Está seguro que desea actualizar los Movimientos?", " ", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
+                PeldenixCargando.SetCargando(Me, "Actualizando Movimientos...")
                 ' Sends the selected account's IdCuenta, so every inconsistent entry in that
                 ' account is moved, not just a selected row.
                 Dim ResultMovAct = Await Task.Run(Function() ApiContabilidad.ActualizaMovInconsistentes(FilaMovSelect.IdCuenta, CuentaNueva))
-                RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
                 If ResultMovAct.Resultado = ApiEstado.OK Then
-                    Mostrar("Se Actualizaron los Movimientos", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
+                    PeldenixMensaje.Mostrar("Se Actualizaron los Movimientos", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                     ' Cleared so the next update needs a fresh target account.
                     txbCuentaNueva.ValordelControl = Nothing
                     ' Re-queries the server instead of editing the local list, so counts reflect
                     ' what the update actually changed.
                     Await BuscaMovimientoInconsistente()
                 Else
-                    Mostrar(ResultMovAct.DetalleTexto, "Error Actualizando Movimientos", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(ResultMovAct.DetalleTexto, "Error Actualizando Movimientos", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
 
             End If
         Else
-            Mostrar("No se ha especificado la cuenta para Actualizar", "Error", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("No se ha especificado la cuenta para Actualizar", "Error", MessageBoxButton.OK, MessageBoxImage.Information)
             txbCuentaNueva.Enfocar()
         End If
 

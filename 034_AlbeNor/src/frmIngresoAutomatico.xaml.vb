@@ -56,7 +56,7 @@ Public Class frmIngresoAutomatico
 
         ' Bloqueado, the hidden cancel button and this call together keep the user from
         ' interrupting once the server calls begin.
-        SamitVentana.PermitirCerrar(Me, False)
+        PeldenixVentana.PermitirCerrar(Me, False)
 
         Await Ingresar()
     End Sub
@@ -122,10 +122,10 @@ Public Class frmIngresoAutomatico
     Private Sub Abandonar(Optional mensaje As String = "")
         AutoIngreso.Omitir()
         If Not String.IsNullOrWhiteSpace(mensaje) Then
-            SamitNotificacion.Mostrar(mensaje, "Ingreso automático", 6, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
+            PeldenixNotificacion.Mostrar(mensaje, "Ingreso automático", 6, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
         End If
         ' Skipped after Unloaded, when the window is already gone.
-        If Not Cerrado Then SamitVentana.Cerrar(Nothing, Me)
+        If Not Cerrado Then PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub BtnCancelar_Click(sender As Object, e As RoutedEventArgs)
@@ -208,7 +208,7 @@ Public Class frmIngresoAutomatico
             End If
 
             ' A cloud user is rejected outside cloud mode unless a debugger is attached.
-            If Not Diagnostics.Debugger.IsAttached And respParametros.Item2.EsUsuarioCloud And Not Helper.CloudModoActivo Then
+            If Not System.Diagnostics.Debugger.IsAttached And respParametros.Item2.EsUsuarioCloud And Not Helper.CloudModoActivo Then
                 Abandonar("El usuario guardado no puede ingresar por esta versión del aplicativo.")
                 Exit Function
             End If
@@ -287,9 +287,9 @@ Public Class frmIngresoAutomatico
 
             ' With Resultado 0, any details are warnings. They are shown, but the session still
             ' opens.
-            If TokenResponse.Item1.Detalle.Count > 0 Then SamitNotificacion.Mostrar(TokenResponse.Item1.DetalleTexto(), "Notificacion de SAMIT", 5, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
+            If TokenResponse.Item1.Detalle.Count > 0 Then PeldenixNotificacion.Mostrar(TokenResponse.Item1.DetalleTexto(), "Notificacion de SAMIT", 5, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
 
-            SamitVentana.Cerrar(TokenResponse.Item2, Me)
+            PeldenixVentana.Cerrar(TokenResponse.Item2, Me)
         Catch ex As Exception
             Abandonar(ex.Message)
         End Try

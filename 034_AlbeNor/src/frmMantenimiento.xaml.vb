@@ -129,7 +129,7 @@ Public Class frmMantenimiento
             ' returned value matches it again.
             miCodigoValidacion = Helpers.GenerarCodigo()
             PeldenixCargando.SetCargando(Me, "Enviando codigo de verificacion...")
-            response = Await Helpers.EnviarCorreoCodigo(miCodigoValidacion, $"Actualizar Productos Año Anterior: Empresa {VelraRo.Parametros.EmpresaIngreso.Codigo}")
+            response = Await Helpers.EnviarCorreoCodigo(miCodigoValidacion, $"Actualizar Productos Año Anterior: Empresa {Parametros.EmpresaIngreso.Codigo}")
             PeldenixCargando.RemoveCargando(Me)
             If response.Resultado = ApiEstado.OK Then
                 ventanahija = PeldenixVentana.Mostrar(New frmCodigoVerificacion With {.CodigoVerificacionValida = miCodigoValidacion}, "Codigo Verficiacion", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0, 0, 0)
@@ -218,7 +218,7 @@ Public Class frmMantenimiento
             ' after the returned code matches the one generated here.
             miCodigoValidacion = Helpers.GenerarCodigo()
             PeldenixCargando.SetCargando(Me, "Enviando codigo de verificacion...")
-            response = Await Helpers.EnviarCorreoCodigo(miCodigoValidacion, $"Actualizar Productos Año Anterior: Empresa {VelraRo.Parametros.EmpresaIngreso.Codigo}")
+            response = Await Helpers.EnviarCorreoCodigo(miCodigoValidacion, $"Actualizar Productos Año Anterior: Empresa {Parametros.EmpresaIngreso.Codigo}")
             PeldenixCargando.RemoveCargando(Me)
             If response.Resultado = ApiEstado.OK Then
                 ventanahija = PeldenixVentana.Mostrar(New frmCodigoVerificacion With {.CodigoVerificacionValida = miCodigoValidacion}, "Codigo Verficiacion", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0, 0, 0)

@@ -18,11 +18,11 @@ Public Class frmPlanPeldenixDetalles
 
     Private Sub GetCarteraEmpresa()
         Try
-            Dim Resp = Seguridad.GetCarteraPeldenix(Parametros.FechaTrabajo.Year, Parametros.EmpresaIngreso.Nit)
+            Dim Resp = Seguridad.Seguridad.GetCarteraPeldenix(Parametros.FechaTrabajo.Year, Parametros.EmpresaIngreso.Nit)
             If Resp.Estado = "OK" AndAlso Not IsNothing(Resp.ObjetoRes) Then
                 ' Only the first debt entry is shown. An empty list yields Nothing and hides the
                 ' panel.
-                Dim ldeuda = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of CarteraPeldenix))(Resp.ObjetoRes.ToString()).FirstOrDefault
+                Dim ldeuda = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of VelraRo.CarteraPeldenix))(Resp.ObjetoRes.ToString()).FirstOrDefault
 
                 pnlCarteraPeldenix.Visibility = If(Not IsNothing(ldeuda), Visibility.Visible, Visibility.Collapsed)
                 If Not IsNothing(ldeuda) Then
@@ -107,16 +107,16 @@ Public Class frmPlanPeldenixDetalles
         ' Task.Run keeps the service calls off the UI thread. Each Await resumes on the UI thread,
         ' so the controls can be set afterwards.
         LicenciaActual = Await Task.Run(Function()
-                                            Return Seguridad.GetLicenciaConsulta(Parametros.EmpresaIngreso.LicenciaPeldenix).Item2
+                                            Return Seguridad.Seguridad.GetLicenciaConsulta(Parametros.EmpresaIngreso.LicenciaPeldenix).Item2
                                         End Function)
 
         lbTituloCantDocumentos.Text = $"Cantidad Documentos {MonthName(Parametros.FechaTrabajo.Month)}"
 
         Dim resp = Await Task.Run(Function()
-                                      Return Seguridad.GetCantidadEmpresasLicencia(Parametros.EmpresaIngreso.LicenciaPeldenix)
+                                      Return Seguridad.Seguridad.GetCantidadEmpresasLicencia(Parametros.EmpresaIngreso.LicenciaPeldenix)
                                   End Function)
         Dim respUsrs = Await Task.Run(Function()
-                                          Return Seguridad.GetCantidadUsuariosAsignadosEmpresa(Parametros.EmpresaIngreso.Codigo)
+                                          Return Seguridad.Seguridad.GetCantidadUsuariosAsignadosEmpresa(Parametros.EmpresaIngreso.Codigo)
                                       End Function)
 
         Dim listaFormasPagoExcluir = {"VE", "CO", "DV"}
@@ -171,6 +171,10 @@ Public Class frmPlanPeldenixDetalles
         Return True
     End Function
 
+    Private Shared Function ObtenerUltimoDiaDelMes(año As Integer, mes As Integer) As Date
+        Return New Date(año, mes, Date.DaysInMonth(año, mes))
+    End Function
+
     Private Async Function CargarInfoDocumentos() As Task(Of Boolean)
         ' The range runs from January 1 to the end of the working month, so the chart shows the
         ' year to date.
@@ -197,14 +201,14 @@ Public Class frmPlanPeldenixDetalles
         Try
             If cargoForm = False Then
                 CargarImagenesFormulario()
-                SetCargando(Me, "Cargando Informacion Plan")
+                PeldenixCargando.SetCargando(Me, "Cargando Informacion Plan")
                 ' Documents must finish loading first, because SetInformacion filters
                 ' ListaInformacionDocumentos. On failure the list keeps its prior contents, which
                 ' is empty on the first load.
                 Await CargarInfoDocumentos()
                 Await SetInformacion()
                 GetCarteraEmpresa()
-                RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If String.IsNullOrWhiteSpace(LicenciaActual.Guid) Then
                     PeldenixMensaje.Mostrar("No se puedo consultar la licencia", "ERROR")
                 End If
@@ -212,7 +216,7 @@ Public Class frmPlanPeldenixDetalles
                 Observable.Attach(Me)
             End If
         Catch ex As Exception
-            RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
         End Try
 
     End Sub

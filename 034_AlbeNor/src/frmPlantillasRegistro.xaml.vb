@@ -102,9 +102,9 @@ Public Class frmPlantillasRegistro
             If Not cargoForm Then
                 CrearGrillaPlantillas()
                 CargarImagenesFormulario()
-                SetCargando(Me, "Cargando plantillas...")
+                PeldenixCargando.SetCargando(Me, "Cargando plantillas...")
                 Await CargarPlantillas()
-                RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 ' Tipo must be set by the host before loading, and it should match one of the
                 ' combo options, Ninguno or COTIZACION.
                 cbxTipo.SelectedValue = Tipo
@@ -139,14 +139,14 @@ Public Class frmPlantillasRegistro
             ' download fails, the value already held stays.
             PlantillaActual = CType(gridPlantillas.ItemSeleccionado, Plantilla)
             SetObjeto(PlantillaActual)
-            SetCargando(Me, "Cargando Plantilla...")
+            PeldenixCargando.SetCargando(Me, "Cargando Plantilla...")
             Try
                 Dim wc = New WebClient()
                 Dim imageBytes = Await Task.Run(Function() wc.DownloadData(Api.HttpUrlServidor & "/Media/GetImage.ashx" & "?tipo=" & "plantillaMarcaAgua" & "&id=" & PlantillaActual.Secuencial & "&token=" & Api.Token))
                 PlantillaActual.MarcaAgua = imageBytes
             Catch
             End Try
-            RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
         End If
     End Sub
 
@@ -156,9 +156,9 @@ Public Class frmPlantillasRegistro
         PlantillaActual.Nombre = txbNombre.ValordelControl
         PlantillaActual.Tipo = cbxTipo.SelectedValue
         PlantillaActual.Vigente = cbxEstado.SelectedValue
-        SetCargando(Me, "Guardando Plantilla...")
+        PeldenixCargando.SetCargando(Me, "Guardando Plantilla...")
         Dim response = Await Task.Run(Function() ApiGeneral.GuardarPlantilla(PlantillaActual))
-        RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If response.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             LimpiarFormulario()
@@ -172,9 +172,9 @@ Public Class frmPlantillasRegistro
         If IsNothing(PlantillaActual) Then
             Return
         End If
-        SetCargando(Me, "Eliminando Plantilla...")
+        PeldenixCargando.SetCargando(Me, "Eliminando Plantilla...")
         Dim response = Await Task.Run(Function() ApiGeneral.EliminarPlantilla(PlantillaActual.Secuencial))
-        RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If response.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Platilla Eliminada Correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
             LimpiarFormulario()

@@ -48,8 +48,6 @@ Imports DevExpress.Xpo.DB.DataStoreLongrunnersWatch
 Partial Public Class frmPrincipal
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents iconoPeldenix As System.Windows.Controls.Image
-    Friend WithEvents efectoLogoPeldenix As System.Windows.Media.Effects.DropShadowEffect
 
     Public Shared Sub RegistrarFormularioAbierto(formulario As Object)
         ' A Nothing form is ignored, both here and in RemoverFormularioAbierto.
@@ -100,8 +98,8 @@ Partial Public Class frmPrincipal
         End If
         Dim modulos_ As List(Of PeldenixModulo) = PeldenixModulo.CargarModulosConMenus(Nothing)
         For Each modx As PeldenixModulo In modulos_
-            ' A module is kept only when at least one licensed code is contained in modx.Modulo.
-            If Parametros.ConfiguracionLicencia.Modulos.Where(Function(c) modx.Modulo.Contains(c)).Count > 0 Then
+            ' A module is kept only when the licence lists its code.
+            If Parametros.ConfiguracionLicencia.Modulos.Where(Function(c) c.Modulo = modx.Modulo).Count > 0 Then
                 ' Beta modules are skipped unless a debugger is attached.
                 If modx.EnDesarrolloBeta And Not chd = True Then Continue For
                 'validando los menus 
@@ -129,6 +127,17 @@ Partial Public Class frmPrincipal
         ' Each load creates a new manager, so this handler is attached to that new instance.
         AddHandler _menuManager.MenuItemClick, AddressOf ItemMenuPanelSuperior_Click
     End Sub
+
+    ''' <summary>
+    ''' The same rules as the side panel: beta menus only under a debugger, inventory menus only
+    ''' with an inventory licence, and the cloud-only / hidden-in-cloud flags.
+    ''' </summary>
+    Private Function Formulario_Menu_EsMostrable(menu As PeldenixMenu) As Boolean
+        If menu.EnDesarrolloBeta AndAlso Not Debugger.IsAttached Then Return False
+        If menu.RequiereInventario AndAlso Not Parametros.ConfiguracionLicencia.ManejaInventario Then Return False
+        If Helper.CloudModoActivo Then Return Not menu.OcultarEnModoCloud
+        Return Not menu.MostrarSoloEnModoCloud
+    End Function
 
 #End Region
 

@@ -17,10 +17,6 @@ Imports MTN = VelraRo
 Partial Public Class frmPrincipal
     Inherits UserControl
 
-    ''' <summary>
-    ''' Set to the active main screen. The shared methods below reach the tab container through it.
-    ''' </summary>
-    Public Shared Property MenuPrincipalActual As frmPrincipal
 
 #Region "Funciones"
 
@@ -258,7 +254,9 @@ Partial Public Class frmPrincipal
         Dim items As List(Of DevExpress.Xpf.Docking.BaseLayoutItem)
         items = mdiContainer.Items.OfType(Of DevExpress.Xpf.Docking.DocumentPanel).
                     Where(Function(dp As DevExpress.Xpf.Docking.DocumentPanel)
-                              Return Not IsNothing(dp.Tag)
+                              ' Only the tabs of this menu count (every tab with a Tag was counted before).
+                              Dim tabMenu = TryCast(dp.Tag, PeldenixMenu)
+                              Return tabMenu IsNot Nothing AndAlso tabMenu.Formulario = menu.Formulario AndAlso ParametroMenu(tabMenu) = ParametroMenu(menu)
                           End Function).Cast(Of DevExpress.Xpf.Docking.BaseLayoutItem).ToList()
 
         Return items
@@ -343,7 +341,7 @@ Partial Public Class frmPrincipal
         AjustarToolTip()
         SalvarMenusRecientesADisco(menu)
         LimpiarBusqueda()
-        Helper.SetCulture()
+        VelraRo.Helper.SetCulture()
 
     End Sub
 
@@ -392,7 +390,7 @@ Partial Public Class frmPrincipal
             AjustarToolTip()
             SalvarMenusRecientesADisco(menu)
             LimpiarBusqueda()
-            Helper.SetCulture()
+            VelraRo.Helper.SetCulture()
         End If
 
     End Sub
@@ -442,7 +440,7 @@ Partial Public Class frmPrincipal
 
         ' Unlike the other open handlers, this one does not save recents or clear the search.
         AjustarToolTip()
-        Helper.SetCulture()
+        VelraRo.Helper.SetCulture()
     End Sub
 
     ''' <summary>
@@ -457,7 +455,7 @@ Partial Public Class frmPrincipal
         }
         MenuPrincipalActual.mdiContainer.Items.Add(item)
         item.IsActive = True
-        Helper.SetCulture()
+        VelraRo.Helper.SetCulture()
     End Sub
 
 

@@ -54,6 +54,29 @@ Partial Public Class frmPrincipal
             End If
         End If
     End Sub
+    ''' <summary>
+    ''' Changes the office of the session (Ctrl+O, security menu): the chosen office goes into the
+    ''' session token data and the session is authenticated again, as for the work date.
+    ''' </summary>
+    Public Async Sub CambioOficina()
+        If Conectado = True Then
+            Dim Respuesta = PeldenixVentana.Mostrar(New frmCambioOficina(), "Cambio de Oficina", Me, 0, 0, False, False, 0, Windows.SizeToContent.Manual, 0, 0, 0)
+            If IsNothing(Respuesta) = False Then
+                Dim oficina As VelraRo.ResponseParamOficina = Respuesta
+                Parametros.DatosSesionToken.Oficina = oficina.Codigo
+                Parametros.DatosSesionToken.GuidOficina = oficina.Guid
+                PeldenixCargando.SetCargando(Me, "Cambiando Oficina")
+                Dim resp = Await RenovarToken()
+                PeldenixCargando.RemoveCargando(Me)
+                If resp.Resultado = 0 Then
+                    MostrarDatosIngreso(True)
+                    Observable.Notify(TiposEventosObservables.ActualizarTodos)
+                Else
+                    PeldenixMensaje.Mostrar(resp.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                End If
+            End If
+        End If
+    End Sub
     Public Async Sub CambioFechaVentas()
         If Conectado = True Then
             Dim Respuesta = PeldenixVentana.Mostrar(New frmCambioFecha() With {.FechaActual = Parametros.OficinaIngreso.FechaVentas}, "Fecha de Ventas", Me, 0, 0, False, False, 0, Windows.SizeToContent.Manual, 0, 0, 0)
@@ -72,7 +95,7 @@ Partial Public Class frmPrincipal
                 End If
                 PeldenixCargando.SetCargando(Me, "Cambiando Fecha de Ventas")
                 Dim resp = Await Task.Run(Function()
-                                              Return ApiFacturacion.Maestros.Configuraciones.CambiarFechaVentas(fecha, oficinaSelect)
+                                              Return Seguridad.Seguridad.CambiarFechaVentasOficina(fecha, Parametros.EmpresaIngreso.Codigo, oficinaSelect)
                                           End Function)
                 PeldenixCargando.RemoveCargando(Me)
                 If resp.Resultado = 0 Then

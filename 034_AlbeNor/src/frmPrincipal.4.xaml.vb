@@ -11,7 +11,6 @@ Imports Newtonsoft.Json
 Partial Public Class frmPrincipal
     Inherits System.Windows.Controls.UserControl
 
-    Const NotasVersionTamanoPagina As Int32 = 10
 
 
     ''' <summary>
@@ -39,7 +38,6 @@ Partial Public Class frmPrincipal
 
 #Region "MouseCapture"
 
-    Public Shared Property isAppActive As Boolean
     Private Sub UserControl_MouseMove(sender As Object, e As MouseEventArgs)
         If Conectado Then
             lastMousePosition = Mouse.GetPosition(Me)
@@ -59,8 +57,8 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub CargarTodasCategorias()
-        For Each modulo In Modulos
-            listadoCategoriaGeneral.AddRange(modulo.ListaCategorias)
+        For Each moduloItem In Modulos
+            listadoCategoriaGeneral.AddRange(moduloItem.ListaCategorias)
         Next
     End Sub
 
@@ -389,8 +387,8 @@ Partial Public Class frmPrincipal
                 If menu.RequiereInventario And Not Parametros.ConfiguracionLicencia.ManejaInventario Then
                     tienePermisos = False
                 End If
-                Dim tempPer As IEnumerable(Of PermisoSistema) = ListadoPermisosUsuario.Where(Function(p) (p.IdModulo = menu.Modulo.Id AndAlso p.IdMenu = menu.Id))
-                ' A menu needs at least one valid permission for its module and menu id. No
+                Dim tempPer As IEnumerable(Of PermisoSistema) = ListadoPermisosUsuario.Where(Function(p) $"{p.Menu}|{p.Parametros}" = $"{menu.Formulario}|{menu.Parametro}")
+                ' A menu needs at least one valid permission for its Formulario and Parametro. No
                 ' matching entry hides it, as does requiring inventory when the license lacks it.
                 If tempPer.Where(Function(p) p.Valido).Count = 0 Then tienePermisos = False
 
@@ -437,7 +435,7 @@ Partial Public Class frmPrincipal
             pnlContenedorRecientes.Visibility = Visibility.Visible
 
             Dim tienePermiso As Boolean = True
-            Dim tempPer As IEnumerable(Of PermisoSistema) = ListadoPermisosUsuario.Where(Function(p) (p.IdModulo = menu.IdModulo AndAlso p.IdMenu = menu.Id))
+            Dim tempPer As IEnumerable(Of PermisoSistema) = ListadoPermisosUsuario.Where(Function(p) $"{p.Menu}|{p.Parametros}" = $"{menu.Formulario}|{menu.Parametro}")
             If tempPer.Where(Function(p) p.Valido).Count = 0 Then
                 tienePermiso = False
             End If
@@ -515,8 +513,9 @@ Partial Public Class frmPrincipal
             .Where(Function(m) m.CodigoEmpresa = Parametros.EmpresaIngreso.Codigo) _
             .ToList()
 
-        ' An entry with the same NombreCompilado is removed first so it is not listed twice.
-        RecientesEmpresas.RemoveAll(Function(m) m.NombreCompilado = menuActual.NombreCompilado)
+        ' An entry of the same screen (Formulario and Parametro) is removed first so it is not listed
+        ' twice; NombreCompilado is the module DLL, shared by all its screens.
+        RecientesEmpresas.RemoveAll(Function(m) m.Formulario = menuActual.Formulario AndAlso m.Parametro = menuActual.Parametro)
 
         ' Index 0 is the oldest, so at most three entries per company remain. Example: [A,B,C]
         ' plus D gives [B,C,D], and [A,B,C] plus B gives [A,C,B].

@@ -32,7 +32,7 @@ Partial Public Class frmPrincipal
             EstiloVersionComoLink(True)
             Dim contenido As NotasVersionPagina = Nothing
             Try
-                contenido = Await Task.Run(Function() NotasVersionPaginaCargar(1))
+                contenido = Await Task.Run(Function() NotasVersionCargarPagina.Invoke(Nothing, NotasVersionTamanoPagina))
             Catch
             End Try
             ' Conectado is checked again after the await because the session can end while the
@@ -42,7 +42,7 @@ Partial Public Class frmPrincipal
 
             ' Determinar si hay novedades pendientes para el usuario actual.
             Dim lastSeen As String = Nothing
-            If NotasVersionGetUltimaLeida IsNot Nothing Then lastSeen = NotasVersionGetUltimaLeida()
+            If NotasVersionGetUltimaLeida IsNot Nothing Then lastSeen = NotasVersionGetUltimaLeida.Invoke()
 
             ' Cleared first so that reconnecting does not keep unread versions from an earlier
             ' check.
@@ -81,7 +81,7 @@ Partial Public Class frmPrincipal
             Dim contenido As NotasVersionPagina = Nothing
             ' Copied to a local so the background task uses the id read on this thread.
             Dim ultimoId = notasVersionUltimoId
-            contenido = Await Task.Run(Function() NotasVersionPaginaCargar(ultimoId))
+            contenido = Await Task.Run(Function() NotasVersionCargarPagina.Invoke(ultimoId, NotasVersionTamanoPagina))
             If contenido Is Nothing Then Return
             MostrarPaginaNotasVersion(contenido, False)
         Catch
@@ -124,7 +124,7 @@ Partial Public Class frmPrincipal
             ' February moves both. An equal or earlier date leaves inventory as it is.
             Dim CambiarInventario = IIf(CambioFechaInventario > EmpresaIngreso.FechaBloqueoInventario, True, False)
 
-            Dim Respuesta = Await Task.Run(Function() ApiGeneral.CambiarFechaBloqueoContabilidadEmpresaDatos(ConfiguracionPeldenix, CambioFechaInventario, CambiarInventario))
+            Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaBloqueoContabilidad(CambioFechaInventario, EmpresaIngreso.Codigo, CambiarInventario))
             If Respuesta.Resultado = ApiEstado.OK Then
                 ' The token is renewed only after the server accepts the change.
                 Await RenovarToken()
@@ -150,7 +150,7 @@ Partial Public Class frmPrincipal
             ' The inventory lock date may equal the accounting lock date but never be earlier.
             If CambioFechaInventario >= EmpresaIngreso.FechaBloqueoContabilidad Then
 
-                Dim Respuesta = Await Task.Run(Function() ApiGeneral.CambiarFechaBloqueoInventarioEmpresaDatos(ConfiguracionPeldenix, CambioFechaInventario))
+                Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaBloqueoInventario(CambioFechaInventario, EmpresaIngreso.Codigo))
                 If Respuesta.Resultado = ApiEstado.OK Then
                     Await RenovarToken()
                 Else

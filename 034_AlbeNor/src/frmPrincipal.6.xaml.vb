@@ -21,12 +21,12 @@ Partial Public Class frmPrincipal
     Private Async Function SubirDocumento(Documento As ZalvaBex.DocumentoInventario) As Task(Of List(Of ZalvaBex.DocumentoInventario))
         If Parametros.ModoOffline = False Then
 
-            Dim ResComprobante = Await Task.Run(Function() ApiContabilidad.ComprobantesGetByCodigoYSecVenta(Documento.CodVenta, Documento.NumeroInterno))
+            Dim ResComprobante = Await Task.Run(Function() ApiContabilidad.GetComprobantePorCodigo(Documento.TipoComprobante, Documento.IdTipoComprobante))
 
             ' With no voucher or tax voucher found, nothing is uploaded and the document stays
             ' in the local table unchanged.
             If Not IsNothing(ResComprobante.Item2) Then
-                Dim ResComprob = (Await Task.Run(Function() ApiContabilidad.ComprobantesDianGetByCodigoAndSecComprobante(ResComprobante.Item2.TipoFactura, ResComprobante.Item2.SecComprobante)))
+                Dim ResComprob = (Await Task.Run(Function() ApiContabilidad.GetComprobanteResDianPorCodigo(ResComprobante.Item2.Codigo, Documento.ResolucionSecuencial)))
 
                 If Not IsNothing(ResComprob.Item2) Then
 
@@ -39,7 +39,7 @@ Partial Public Class frmPrincipal
                             .ValidarExistencia = True
                         }
 
-                    Dim resp As (Respuesta As ApiResponse, DocumentoCreado As ZalvaBex.DocumentoInventario) = Await Task.Run(Function() ApiFacturacion.DocumentoInventarioUpsert(docInventario))
+                    Dim resp As (Respuesta As ApiResponse, DocumentoCreado As ZalvaBex.DocumentoInventario) = Await Task.Run(Function() ApiFacturacion.GuardarDocumento(docInventario))
                     If resp.Respuesta.Resultado = ApiEstado.Ok Then
 
                         Dim ven As ZalvaBex.DocumentoInventario = resp.DocumentoCreado
@@ -49,10 +49,10 @@ Partial Public Class frmPrincipal
                         ' confirmation.
                         If (Comprobante.TipoFactura = 4 Or Comprobante.TipoFactura = 6) And Not String.IsNullOrWhiteSpace(Comprobante.ClaveTecnica) Then
 
-                            Dim Res3 As ApiResponse = Await Task.Run(Function() ApiContabilidad.ComprobantesDianUpdateByKey(ven.TipoDocumento, ven.SecComprobante))
+                            Dim Res3 As ApiResponse = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(ven.Secuencial, Parametros.UsuarioIngreso.Login))
                             If Res3.Resultado = ApiEstado.Ok Then
 
-                                Task.Run(Function() ApiFacturacion.PedidoLiberarByDocId(ven.IdDocVenta))
+                                Task.Run(Function() ApiFacturacion.PedidoLiberarByDocId(ven.Secuencial))
                             ElseIf Not IsNothing(Res3.ObjetoRes) Then ' si tiene error lo guardamos en archivo
                                 ' The file name carries the time down to seconds, so each
                                 ' failure gets its own file.
@@ -64,7 +64,7 @@ Partial Public Class frmPrincipal
                         End If
 
                         ' Borramos de la tabla local
-                        BorrasDatosDocumentoPorId(Documento.Id)
+                        PeldenixModulo.BorrasDatosDocumentoPorId(Documento.Id)
                         Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
 
                     Else ' Guardar en la tablaDocumentos offLine con error
@@ -72,7 +72,7 @@ Partial Public Class frmPrincipal
                         ' rather than deleted, so it is not lost.
                         Documento.TieneError = True
                         Documento.MensajeError = resp.Respuesta.DetalleTexto
-                        Await GuardarDocumentoEnTabla(Documento)
+                        Await PeldenixModulo.GuardarDocumentoEnTabla(Of ZalvaBex.DocumentoInventario)(Documento)
                         Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
                         ' Guardar logs Doc con Error
                         Helper.StringToFileTxt(JsonConvert.SerializeObject(resp.Respuesta), $"{Documento.TipoDocumento}-{Documento.SecComprobante}_{Date.Now:dd-MM-yyyy}", $"{AppDomain.CurrentDomain.BaseDirectory}LogsJsonDocOffline")
@@ -109,12 +109,12 @@ Partial Public Class frmPrincipal
     End Sub
     Private Async Function DetenerSincronizacionLocal() As Task(Of Boolean)
         Try
-            TimerSync.Stop()
-            DetenerSicronizacion = True
+            PeldenixModulo.TimerSync.Stop()
+            PeldenixModulo.DetenerSicronizacion = True
 
             ' Waits for a running sync tick to finish before disposing the database it uses;
-            ' this loops for as long as EjecutandoTimer stays True.
-            While EjecutandoTimer
+            ' this loops for as long as PeldenixModulo.EjecutandoTimer stays True.
+            While PeldenixModulo.EjecutandoTimer
                 Await Task.Delay(1000)
             End While
 

@@ -44,7 +44,7 @@ Partial Public Class frmPrincipal
                 If Parametros.EmpresaIngreso.EmpresaParametrosGenerales.CtrlFecVentasEmpresa = False Then
                     idOficina = Parametros.OficinaIngreso.Codigo
                 End If
-                Await Task.Run(Function() ApiFacturacion.ValidarFechaServidor(idOficina))
+                Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaVentasOficina(Date.Now, Parametros.EmpresaIngreso.Codigo, idOficina))
                 Await RenovarToken()
             End If
         End If
@@ -75,7 +75,7 @@ Partial Public Class frmPrincipal
                     Catch ex As Exception
                         PeldenixCargando.RemoveCargando(Me)
                         MessageBox.Show(ex.Message & " " & vbCrLf & "El Programa se Cerrara")
-                        End
+                        Environment.Exit(0)
                     End Try
 
                     PeldenixCargando.SetCargando(Me, "Precargando Parametros Sistema...")

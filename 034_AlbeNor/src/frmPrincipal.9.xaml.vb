@@ -24,7 +24,6 @@ Imports PeldenixOffline
 
 Partial Public Class frmPrincipal
 	Inherits System.Windows.Controls.UserControl
-	Implements System.Windows.Markup.IComponentConnector
 
 	' <frmPrincipal_Funciones>
 
@@ -144,7 +143,9 @@ Partial Public Class frmPrincipal
 
 	' </frmPrincipal_Funciones>
 
-	Public Structure MINMAXINFO
+	Private Const WM_GETMINMAXINFO As Integer = &H24
+
+	Private Structure MINMAXINFO
 		''' <summary>
 		''' Field order must match the Win32 MINMAXINFO layout for marshaling.
 		''' </summary>

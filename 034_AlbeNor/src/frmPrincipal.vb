@@ -49,7 +49,7 @@ Partial Public Class frmPrincipal
     ''' <summary>
     ''' Modulos cargados para la empresa en la que se ingresó al sistema
     ''' </summary>
-    Public Shared Property Modulos As New List(Of SamitModulo)
+    Public Shared Property Modulos As New List(Of PeldenixModulo)
 
     ''' <summary>
     ''' Indica que está conectado al servidor
@@ -62,7 +62,7 @@ Partial Public Class frmPrincipal
     Private TimerAvisoAuditoria As New DispatcherTimer
     Private Shared _resultadoCartera As CarteraResultado = Nothing
 
-    Private _menuManager As SamitModuloSuperior
+    Private _menuManager As PeldenixModuloSuperior
 
     Private mouseAdentro = False
     Private ReadOnly altoOriginal As Double = 0
@@ -99,52 +99,6 @@ Partial Public Class frmPrincipal
     Private Const FormularioAuditoria As String = "frmAuditoriaDocumentos"
     Private ModoAvisoAuditoria As String = "RESPONDER"
 
-    Friend WithEvents pnlSideBar As System.Windows.Controls.Grid
-    Friend WithEvents iconoSamit As System.Windows.Controls.Image
-    Friend WithEvents efectoLogoSamit As System.Windows.Media.Effects.DropShadowEffect
-    Friend WithEvents brdModulo As System.Windows.Controls.Border
-    Friend WithEvents TxtModulo As System.Windows.Controls.TextBlock
-    Friend WithEvents borderBotones As System.Windows.Controls.Border
-    Friend WithEvents pnlBotones As System.Windows.Controls.StackPanel
-    Friend WithEvents imgEmpresa As System.Windows.Controls.Image
-    Friend WithEvents bordeNombreModulo As System.Windows.Controls.Border
-    Friend WithEvents txbBusqueda As System.Windows.Controls.TextBox
-    Friend WithEvents lbNombreModulo As System.Windows.Controls.TextBlock
-    Friend WithEvents btnBuscar As System.Windows.Controls.Button
-    Friend WithEvents icoBuscar As MaterialDesignThemes.Wpf.PackIcon
-    Friend WithEvents pnlMenus_Old As System.Windows.Controls.Grid
-    Friend WithEvents stackMenus_Old As System.Windows.Controls.StackPanel
-    Friend WithEvents pnlMenus_New As System.Windows.Controls.Grid
-    Friend WithEvents stackMenus_New As System.Windows.Controls.WrapPanel
-    Friend WithEvents mainPanel As System.Windows.Controls.Grid
-    Friend WithEvents pnlBarraSuperior As MaterialDesignThemes.Wpf.ColorZone
-    Friend WithEvents btnConectar As System.Windows.Controls.Button
-    Friend WithEvents iconBotonConectar As MaterialDesignThemes.Wpf.PackIcon
-    Friend WithEvents lbBotonConectar As System.Windows.Controls.TextBlock
-    Friend WithEvents parametrosBadge As MaterialDesignThemes.Wpf.Badged
-    Friend WithEvents btnParametros As System.Windows.Controls.Button
-    Friend WithEvents btnSeguridad As System.Windows.Controls.Button
-    Friend WithEvents mnuCambiarContraseña As System.Windows.Controls.MenuItem
-    Friend WithEvents mnuCambiarOficina As System.Windows.Controls.MenuItem
-    Friend WithEvents mnuCambiarFechaTrabajo As System.Windows.Controls.MenuItem
-    Friend WithEvents mnuCambiarFechaVentas As System.Windows.Controls.MenuItem
-    Friend WithEvents mnuCambiarFechaBloqueoCon As System.Windows.Controls.MenuItem
-    Friend WithEvents mnuCambiarFechaBloqueoInv As System.Windows.Controls.MenuItem
-    Friend WithEvents mnuSistemaParametros As System.Windows.Controls.MenuItem
-    Friend WithEvents pnlContenedorAccesos As System.Windows.Controls.StackPanel
-    Friend WithEvents pnlAccesosRapidos As System.Windows.Controls.StackPanel
-    Friend WithEvents btnConfigAccesos As System.Windows.Controls.Button
-    Friend WithEvents btnSalir As System.Windows.Controls.Button
-    Friend WithEvents lbTextoSalir As System.Windows.Controls.TextBlock
-    Friend WithEvents pnlContenedorBusqueda As System.Windows.Controls.Grid
-    Friend WithEvents btnBuscadorGeneral As System.Windows.Controls.Button
-    Friend WithEvents tooltipBusqueda As DevExpress.Xpf.Editors.Flyout.FlyoutControl
-    Friend WithEvents pnlBusquedaGeneral As System.Windows.Controls.StackPanel
-    Friend WithEvents txbBusquedaGeneral As System.Windows.Controls.TextBox
-    Friend WithEvents lbMenus As System.Windows.Controls.Label
-    Friend WithEvents lbCantResultados As System.Windows.Controls.Label
-    Friend WithEvents scrollMenusBusqueda As System.Windows.Controls.ScrollViewer
-    Friend WithEvents pnlMenusBusqueda As System.Windows.Controls.StackPanel
 
 #Region "Structure para obtener información del monitor en el que está posicionado el puntero del mouse"
 
@@ -266,16 +220,16 @@ Partial Public Class frmPrincipal
                                  'App no activa / ventana minimizada / no tiene foco / está abajo de la ventana principal de Windows pero activa
                                  'la notificación se va a ver arriba de todas las ventanas
                                  If Not isAppActive Then
-                                     SamitNotificacion.Mostrar(mensaje)
+                                     PeldenixNotificacion.Mostrar(mensaje)
                                      Exit Sub
                                  End If
 
                                  ' While pnlNotificacion is already visible, no new tooltip
                                  ' appears, so repeated messages do not pile up.
                                  If Not pnlNotificacion.Visibility = Visibility.Visible Then
-                                     If VelraRo.Helper.CanShowTooltip() Then
+                                     If Helpers.CanShowTooltip() Then
                                          pnlNotificacion.Visibility = Visibility.Visible
-                                         VelraRo.Helper.MostrarTooltipTemporal(btnNotificaciones, "Notificaciones", mensaje, btnNotificaciones, 2000)
+                                         Helpers.MostrarTooltipTemporal(btnNotificaciones, "Notificaciones", mensaje, btnNotificaciones, 2000)
                                      End If
                                  End If
 
@@ -324,7 +278,7 @@ Partial Public Class frmPrincipal
     ''' </summary>
     ''' <param name="carteraVencida"></param>
     ''' <returns>Devuelve True si se mostró la notificación y False si no lo hizo</returns>
-    Private Function MostrarNotificacionCarteraVencida(carteraVencida As CarteraSamit) As Boolean
+    Private Function MostrarNotificacionCarteraVencida(carteraVencida As CarteraPeldenix) As Boolean
         ' A null cartera returns False before the interval is checked, so the last-shown time
         ' stays as it was.
         If IsNothing(carteraVencida) Then Return False
@@ -332,7 +286,7 @@ Partial Public Class frmPrincipal
         If Not DeboMostrarNotificacionVencida() Then Return False
 
         Dim brush As Brush = Brushes.Red
-        SamitNotificacion.Mostrar(
+        PeldenixNotificacion.Mostrar(
             $"Tiene un saldo vencido por el valor de: {carteraVencida.Valor.ToString("$#,##0.00")}.",
             "Cartera Vencida",
             13,
@@ -348,7 +302,7 @@ Partial Public Class frmPrincipal
 
     Private Function DeboMostrarNotificacionVencida() As Boolean
         Dim horaActual As DateTime = GetHoraActual()
-        If IsNothing(ultimaVezMostroCarteraVencida) Then
+        If ultimaVezMostroCarteraVencida = Nothing Then
             ultimaVezMostroCarteraVencida = horaActual
             Return False
         End If
@@ -363,7 +317,7 @@ Partial Public Class frmPrincipal
     ''' <summary>
     ''' Lista de categorías de menú que está visualizndo el usuario
     ''' </summary>
-    Private listaCategoriasActual As New List(Of SamitCategoria)
+    Private listaCategoriasActual As New List(Of PeldenixCategoria)
 
     ''' <summary>
     ''' Variables que me permiten controlar si se debe mostrar una notificación de cartera 
@@ -372,12 +326,12 @@ Partial Public Class frmPrincipal
     ''' </summary>
     Private ReadOnly frecuenciaMinutosCarteraPorVencer = 45
     Private ultimaVezMostroCarteraPorVencer As DateTime = Nothing
-    Private Function MostrarNotificacionCarteraPorVencer(carteraPorVencer As CarteraSamit) As Boolean
+    Private Function MostrarNotificacionCarteraPorVencer(carteraPorVencer As CarteraPeldenix) As Boolean
         If IsNothing(carteraPorVencer) Then Return False
         'Debo mostrar una notificación cada -n- segundos parámetro
         If Not DeboMostrarNotificacionPorVencer() Then Return False
 
-        SamitNotificacion.Mostrar(
+        PeldenixNotificacion.Mostrar(
             $"Tiene una deuda por el valor de: {carteraPorVencer.Valor.ToString("$#,##0.00")} que vence el {carteraPorVencer.FechaVence:dd/MM/yyyy}.",
             "Deuda Pendiente",
             8,
@@ -395,7 +349,7 @@ Partial Public Class frmPrincipal
 
     Private mostrarError As Boolean = True
 
-    Private listadoCategoriaGeneral As New List(Of SamitCategoria)
+    Private listadoCategoriaGeneral As New List(Of PeldenixCategoria)
 
 
 End Class

@@ -9,8 +9,6 @@ Imports BelveRo
 Partial Public Class frmPrincipal
     Inherits UserControl
 
-    Public Property Modulo As String
-    Public Shared Property Modulos As List(Of PeldenixModulo)
 
     Private Function DeboMostrarNotificacionPorVencer() As Boolean
 
@@ -98,11 +96,11 @@ Partial Public Class frmPrincipal
         Dim _modulosConMenus As List(Of PeldenixModulo) = PeldenixModulo.CargarModulosConMenus(Modulo)
 
         ' Modulos is shared by all instances, so it must already be assigned. It is refilled here
-        ' with only the modules whose OpcionMenu appears in the license configuration.
+        ' with only the modules whose code appears in the license configuration.
         Modulos.Clear()
         For Each chi In _modulosConMenus
 
-            Dim elementos = Parametros.ConfiguracionLicencia.Modulos.Where(Function(x) x.OpcionMenu = chi.OpcionMenu)
+            Dim elementos = Parametros.ConfiguracionLicencia.Modulos.Where(Function(x) x.Modulo = chi.Modulo)
 
             If elementos.Count > 0 Then
                 Modulos.Add(chi)
@@ -184,7 +182,7 @@ Partial Public Class frmPrincipal
         For Each Acceso In _accesos
             ' Keeps the saved order. Names that match no current menu are dropped, and a menu
             ' saved twice is added once.
-            Dim menu As PeldenixMenu = menusTodos.FirstOrDefault(Function(m) m.NombreMenu = Acceso.Menu)
+            Dim menu As PeldenixMenu = menusTodos.FirstOrDefault(Function(m) m.Titulo = Acceso.Titulo)
             If IsNothing(menu) = False AndAlso Not _menus.Contains(menu) Then
                 _menus.Add(menu)
             End If
@@ -232,8 +230,8 @@ Partial Public Class frmPrincipal
                     }
 
                     'HABILITAMOS LA OPCIÓN DEL MENÚ SI TIENE UN PERMISO VÁLIDO
-                    Dim _lstPr = _permisos.Where(Function(p) p.Menu = menu.NombreMenu)
-                    ' Shortcuts match permissions by NombreMenu only. The module menu matches them
+                    Dim _lstPr = _permisos.Where(Function(p) p.Menu = menu.Formulario)
+                    ' Shortcuts match permissions by Formulario only. The module menu matches them
                     ' by Formulario and Parametro instead. The shortcut is enabled if any
                     ' permission for the menu is Valido.
                     Dim _habilitarItem As Boolean = _lstPr.Where(Function(p) p.Valido).Count > 0
@@ -372,9 +370,9 @@ Partial Public Class frmPrincipal
             Dim listaMenusFiltrada As List(Of PeldenixMenu) =
                 (From m In categoria.ListaMenus
                  Where _
-                    m.NombreMenu.ToLower.Contains(filtro) OrElse
-                    m.TecnicoMenu.ToLower.Contains(filtro) OrElse
-                    m.TituloOpcion.ToLower.Contains(filtro)
+                    m.Titulo.ToLower.Contains(filtro) OrElse
+                    m.Formulario.ToLower.Contains(filtro) OrElse
+                    If(m.Descripcion, "").ToLower.Contains(filtro)
                  ).ToList
             For Each m In listaMenusFiltrada
                 m.Categoria = categoria

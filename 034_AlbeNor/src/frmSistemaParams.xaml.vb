@@ -61,7 +61,7 @@ Public Class frmSistemaParams
         End If
         PeldenixCargando.SetCargando(Me, "Guardando Datos...")
 
-        Dim resultado = Seguridad.Seguridad.GuardarEmpresaParametrosGenerales(newParametroGeneral:=nuevosParametros)
+        Dim resultado = Seguridad.Seguridad.GuardarEmpresaParametrosGenerales(nuevosParametros)
 
         PeldenixCargando.RemoveCargando(Me)
         If resultado.Resultado = ApiEstado.Ok Then

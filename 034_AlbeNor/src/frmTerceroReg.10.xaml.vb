@@ -25,7 +25,7 @@ Partial Public Class frmTerceroReg
 
         Dim resp As (ApiResponse, String)
 
-        resp = Await Task.Run(Function() ApiGeneral.EliminarClientesRetencion(retencionTercero.Secuencial))
+        resp = Await Task.Run(Function() ApiGeneral.EliminarClienteRetencion(retencionTercero.Tercero, retencionTercero.TipoImpuesto, retencionTercero.Aplica))
 
         If resp.Item1.Resultado = ApiEstado.OK Then
 
@@ -41,7 +41,7 @@ Partial Public Class frmTerceroReg
         ' With no current tercero the grid is left untouched.
         If IsNothing(TerceroActual) Then Return True
 
-        Dim resp = Await Task.Run(Of (ApiResponse, List(Of ClientesRetencion)))(Function() ApiGeneral.GetClientesRetencion(0, TerceroActual.Secuencial))
+        Dim resp = Await Task.Run(Of (ApiResponse, List(Of ClientesRetencion)))(Function() ApiGeneral.GetRetencionCliente(TerceroActual.Identificacion))
 
         If resp.Item1.Resultado = ApiEstado.OK Then
             Me.gridRetencionesCliente.Datos = Nothing
@@ -79,7 +79,7 @@ Partial Public Class frmTerceroReg
 
         Dim resp As ApiResponse
 
-        resp = Await Task.Run(Function() ApiGeneral.GuardarClientesRetencion(terceroRetencion))
+        resp = Await Task.Run(Function() ApiGeneral.GuardarClienteRetencion(terceroRetencion))
 
         ' On error the entry is not cleared, so the user can correct it and save again.
         If resp.Resultado = ApiEstado.OK Then
@@ -106,7 +106,7 @@ Partial Public Class frmTerceroReg
 
         PeldenixCargando.SetCargando(Me, "Eliminando Tercero...")
 
-        Dim resp = Await Task.Run(Of (ApiResponse, String))(Function() ApiGeneral.EliminarCliente(Terceros))
+        Dim resp = Await Task.Run(Of (ApiResponse, String))(Function() ApiGeneral.EliminarTerceroSinMovimiento(Terceros))
 
         ' The overlay is removed before the result is checked, so it is gone on both success and
         ' error.

@@ -23,13 +23,13 @@ Partial Public Class frmTerceroReg
             Return False
         End If
 
-        SamitCargando.SetCargando(Me, "Guardando Datos...")
-        Dim resp = Await Task.Run(Function() GuardarTercero(Cliente))
+        PeldenixCargando.SetCargando(Me, "Guardando Datos...")
+        Dim resp = Await Task.Run(Function() ApiGeneral.GuardarCliente(Cliente))
         ' Removed before either branch, so the overlay never covers the error message.
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If (resp.Resultado = ApiEstado.OK) Then
-            SamitCargando.SetCargando(Me, "Cargando Terceros...")
+            PeldenixCargando.SetCargando(Me, "Cargando Terceros...")
             ' The shared list is emptied and reloaded before Notify, so screens that react to
             ' ActualizarTerceros read the list with the saved party in it.
             ApiGeneral.ListaTerceros = New List(Of Cliente)
@@ -39,9 +39,9 @@ Partial Public Class frmTerceroReg
             ApiGeneral.ListaTercerosEstab = New List(Of ClientesEstabConsulta)
             Await Task.Run(Function() ApiGeneral.GetTercerosConEstabBD)
             Observable.Notify(TiposEventosObservables.ActualizarTercerosConEstab)
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
-            SamitMensaje.Mostrar("Tercero guardado correctamente", "OK")
+            PeldenixMensaje.Mostrar("Tercero guardado correctamente", "OK")
 
             Me.LimpiarFormulario()
             Me.CargarDatosBasicos()
@@ -49,12 +49,12 @@ Partial Public Class frmTerceroReg
             ' A positive DocumentoTercero means the screen was opened for one given party, so it
             ' closes after saving.
             If DocumentoTercero > 0 Then
-                SamitVentana.Cerrar(Nothing, Me)
+                PeldenixVentana.Cerrar(Nothing, Me)
             End If
 
             Return True
         Else
-            SamitMensaje.Mostrar(resp.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resp.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             ' Focus returns to the identification type field of the panel for the current person
             ' type.
             If rbnNatural.IsChecked Then
@@ -96,63 +96,63 @@ Partial Public Class frmTerceroReg
 
         Me.CargarImagenesBotones()
 
-        SamitCargando.SetCargando(Me, "Cargando tipos de identificacion...")
+        PeldenixCargando.SetCargando(Me, "Cargando tipos de identificacion...")
         Await CargarTipoIdentificacion()
 
-        SamitCargando.SetText("Cargando ubicaciones geograficas...", Me)
+        PeldenixCargando.SetText("Cargando ubicaciones geograficas...", Me)
         Await CargarPaises()
 
         Await CargarDepartamentos()
 
         Await CargarMunicipios()
 
-        SamitCargando.SetText("Cargando generos...", Me)
+        PeldenixCargando.SetText("Cargando generos...", Me)
         Await CargarGenero()
 
-        SamitCargando.SetText("Cargando vendedores...", Me)
+        PeldenixCargando.SetText("Cargando vendedores...", Me)
         Await CargarVendedores()
 
-        SamitCargando.SetText("Cargando zona de ventas...", Me)
+        PeldenixCargando.SetText("Cargando zona de ventas...", Me)
         Await CargarZonaVentas()
 
-        SamitCargando.SetText("Cargando actividades economicas...", Me)
+        PeldenixCargando.SetText("Cargando actividades economicas...", Me)
         Await CargarActividades()
 
         ' Terceros already in memory are reused instead of being fetched again.
         If Me.ListaTerceros.Count = 0 Then
-            SamitCargando.SetText("Buscando Terceros...", Me)
+            PeldenixCargando.SetText("Buscando Terceros...", Me)
             Await CargarTerceros()
         Else
             txbTerceroRelaciona.ListaDatos = Me.ListaTerceros
         End If
 
-        SamitCargando.SetText("Cargando obligaciones DIAN...", Me)
+        PeldenixCargando.SetText("Cargando obligaciones DIAN...", Me)
         Await CargarObligaciones()
 
-        SamitCargando.SetText("Cargando Valores Predeterminados...", Me)
+        PeldenixCargando.SetText("Cargando Valores Predeterminados...", Me)
         Await CargarValoresPredeterminados()
 
-        SamitCargando.SetText("Cargando Tipos de Iva No Base Saludable...", Me)
+        PeldenixCargando.SetText("Cargando Tipos de Iva No Base Saludable...", Me)
 
         Await CargarTiposIvaNoBaseSaludables()
 
-        SamitCargando.SetText("Cargando Conceptos y Tipos Retencion...", Me)
+        PeldenixCargando.SetText("Cargando Conceptos y Tipos Retencion...", Me)
 
         Await CargarTiposRetencion()
         Await CargarConceptosRetencion()
 
-        SamitCargando.SetText("Cargando Cargos...", Me)
+        PeldenixCargando.SetText("Cargando Cargos...", Me)
         Await CargarCargos()
 
-        SamitCargando.SetText("Cargando Areas...", Me)
+        PeldenixCargando.SetText("Cargando Areas...", Me)
         Await CargarAreas()
 
-        SamitCargando.SetText("Cargando Perfiles de Retención...", Me)
+        PeldenixCargando.SetText("Cargando Perfiles de Retención...", Me)
         Await CargarPerfilesRetencion()
 
-        SamitCargando.SetText("Cargando Entidades Publicas...", Me)
+        PeldenixCargando.SetText("Cargando Entidades Publicas...", Me)
         Await CargarEntidadesPublicas
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         'Si es forzado se busca el tercero a cargar
         If DocumentoTercero > 0 Then

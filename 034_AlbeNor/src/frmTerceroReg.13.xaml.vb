@@ -22,7 +22,7 @@ Partial Public Class frmTerceroReg
         If IsNothing(Cliente) OrElse (Cliente.Codigo > 0 AndAlso Not PermisoSistema.TransaccionAutorizada(2091, True)) Then Exit Sub
 
         PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-        Dim Respuesta = Await Task.Run(Function() EditarTercero(Cliente))
+        Dim Respuesta = Await Task.Run(Function() ApiGeneral.GuardarCliente(Cliente))
         PeldenixCargando.RemoveCargando(Me)
 
         If Respuesta.Resultado = ApiEstado.OK Then
@@ -58,7 +58,7 @@ Partial Public Class frmTerceroReg
 
         If IsNothing(frmHuella) Then Exit Sub
 
-        Dim Respuesta = Await Task.Run(Function() GuardarHuellaTercero(frmHuella.Huella.VerificationView))
+        Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.GuardarHuellaTercero(TerceroActual.Identificacion, Convert.ToBase64String(Text.Encoding.ASCII.GetBytes(frmHuella))))
         If Respuesta.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Huella guardada correctamente.", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
         Else

@@ -8,7 +8,7 @@ Imports System.Windows.Input
 Imports System.Windows.Media.Animation
 Imports SolvoTra
 Imports MelnoLia
-Imports SamitOffline
+Imports PeldenixOffline
 
 Partial Public Class frmTerceroReg
     Inherits UserControl
@@ -20,7 +20,7 @@ Partial Public Class frmTerceroReg
     ''' </summary>
     Private Async Function BuscarEntidadPublica() As Task(Of Boolean)
         If ListaEntidadesPublicas.Count = 0 Then
-            SamitMensaje.Mostrar("No hay entidades publicas registradas.", "BUSCAR ENTIDAD", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("No hay entidades publicas registradas.", "BUSCAR ENTIDAD", MessageBoxButton.OK, MessageBoxImage.Information)
             Return False
         End If
 
@@ -33,7 +33,7 @@ Partial Public Class frmTerceroReg
         End If
 
         Dim columnasNaturaleza As ListaColumnaGrilla = GetColumnasEntidadPublica()
-        Dim ret = SamitBusqueda.AbrirBusqueda(Of EntidadPublica)(ListaEntidadesPublicas, columnasNaturaleza, numero, "Buscar Entidad Publica", Nothing, "Nit", False, 0)
+        Dim ret = PeldenixBusqueda.AbrirBusqueda(Of EntidadPublica)(ListaEntidadesPublicas, columnasNaturaleza, numero, "Buscar Entidad Publica", Nothing, "Nit", False, 0)
 
         ' Returns False and leaves the form untouched when the search gives back Nothing.
         If IsNothing(ret) Then
@@ -46,7 +46,7 @@ Partial Public Class frmTerceroReg
         rbnJuridica.IsChecked = True
         ' Yields for about 100 ms without blocking the UI thread, so the switch to legal person is
         ' processed before the number is written into its field.
-        Await Task.Run(Sub() Threading.Thread.Sleep(100))
+        Await Task.Run(Sub() System.Threading.Thread.Sleep(100))
 
         txbNumeroIdentificacionJuridica.ValordelControl = Resultado
 
@@ -69,13 +69,13 @@ Partial Public Class frmTerceroReg
 
         ' The service call runs off the UI thread so the screen stays responsive.
         Dim resultado = Await Task.Run(Function()
-                                           Return ApiGeneral.EliminarEstablecimientoTercero(TerceroEstablecimiento.Cliente, TerceroEstablecimiento.Codigo)
+                                           Return ApiGeneral.EliminarTerceroEstablecimiento(TerceroEstablecimiento)
                                        End Function)
 
         If resultado.Item1.Resultado = ApiEstado.OK Then
             Await CargarEstablecimientos()
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             Await CargarEstablecimientos()
         End If
     End Sub
@@ -87,13 +87,13 @@ Partial Public Class frmTerceroReg
         End If
 
         Dim resultado = Await Task.Run(Function()
-                                           Return ApiGeneral.EliminarContactoTercero(ContactoTercero.Cliente, ContactoTercero.Contacto)
+                                           Return ApiGeneral.EliminarContactoTercero(ContactoTercero)
                                        End Function)
 
         If resultado.Item1.Resultado = ApiEstado.OK Then
             Await CargarContactosTercero()
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             Await CargarContactosTercero()
         End If
 

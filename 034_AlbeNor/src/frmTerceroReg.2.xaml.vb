@@ -194,7 +194,7 @@ Partial Public Class frmTerceroReg
             ' lookup.
             Long.TryParse(txbNumeroIdentificacionJuridica.ValordelControl, NitEntidad)
             If NitEntidad > 0 Then
-                Entidad = ListaEntidadesPublicas.FirstOrDefault(Function(v) v.NitEntidad = NitEntidad)
+                Entidad = ListaEntidadesPublicas.FirstOrDefault(Function(v) v.Nit = NitEntidad)
                 If Entidad IsNot Nothing Then
                     txbCodEntidad.Text = Entidad.CodigoEntidad
                     ' The entity name only fills an empty name field, so a name the user typed is

@@ -26,9 +26,9 @@ Partial Public Class frmTerceroReg
         Dim IdentRelacion As String = txbTerceroRelaciona.ValordelControl
 
         If Not String.IsNullOrWhiteSpace(IdentRelacion) Then
-            ' A relation counts as a duplicate when another entry has the same ClienteRelaciona
+            ' A relation counts as a duplicate when another entry has the same TerceroRelacionIdentificacion
             ' value.
-            Dim ClienteRelaciondb = ListaRelacionCliente.Where(Function(x) x.ClienteRelaciona = IdentRelacion)
+            Dim ClienteRelaciondb = ListaRelacionCliente.Where(Function(x) x.TerceroRelacionIdentificacion = IdentRelacion)
 
             If ClienteRelaciondb.Count > 0 Then
                 Dim res = PeldenixMensaje.Mostrar($"La relacion con el tercero {IdentRelacion}, ya esta agregada. Desea modificarla?",
@@ -132,9 +132,9 @@ Partial Public Class frmTerceroReg
         Dim retTipo As RetencionTipos = txbTipoImpuestoTercero.ItemSeleccionado
 
         If Not IsNothing(retTipo) Then
-            ' Both concept pickers get the same list, filtered to the concepts whose RetencionTipo
-            ' matches the selected type's PK.
-            Dim con As List(Of RetencionConceptos) = ListaConceptosRetencion.Where(Function(x) x.RetencionTipo = retTipo.PK).ToList()
+            ' Both concept pickers get the same list, filtered to the concepts whose TipoR
+            ' matches the selected type's Codigo.
+            Dim con As List(Of RetencionConceptos) = ListaConceptosRetencion.Where(Function(x) x.TipoR = retTipo.Codigo).ToList()
             txbConceptoRetencion.ListaDatos = con
             txbConceptoRetencionS.ListaDatos = con
 

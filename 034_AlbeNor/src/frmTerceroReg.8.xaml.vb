@@ -26,11 +26,11 @@ Partial Public Class frmTerceroReg
         End If
     End Sub
 
-    Private Async Function CargarCodigoPostal(ByVal IdMunicipio As String) As Threading.Tasks.Task(Of String)
+    Private Async Function CargarCodigoPostal(ByVal IdMunicipio As String) As Task(Of String)
         Dim CodigoPostal As String = Nothing
         Try
             ' ENCONTRAR CODIGO POSTAL.
-            Dim TerceroEstablResponse = Await Task.Run(Function() ApiGeneral.GetCodigoPostalMunicipio(IdMunicipio))
+            Dim TerceroEstablResponse = Await Task.Run(Function() Seguridad.Seguridad.GetCodigoPostalPorMunicipio(IdMunicipio))
             If TerceroEstablResponse.Item1.Resultado = ApiEstado.Ok Then
                 CodigoPostal = TerceroEstablResponse.Item2
             End If

@@ -44,7 +44,7 @@ Partial Public Class frmTerceroReg
         If IsNothing(TerceroEstablecimiento) Then
             Return
         End If
-        Dim response = Await Task.Run(Function() ApiGeneral.setClienteEstab(TerceroEstablecimiento))
+        Dim response = Await Task.Run(Function() ApiGeneral.GuardarEstablecimientoTercero(TerceroEstablecimiento))
         ' On success the list is reloaded and the form cleared. On failure the entries stay so
         ' they can be corrected.
         If response.Item1.Resultado = ApiEstado.OK Then
@@ -61,7 +61,7 @@ Partial Public Class frmTerceroReg
         If IsNothing(TerceroRelacion) Then
             Return
         End If
-        Dim response = Await Task.Run(Function() ApiGeneral.deleteClienteRelacion(TerceroRelacion))
+        Dim response = Await Task.Run(Function() ApiGeneral.EliminarRelacionTercero(TerceroRelacion.Identificacion, TerceroRelacion.TerceroRelacionIdentificacion))
         If response.Item1.Resultado = ApiEstado.OK Then
             Await CargarRelaciones()
         Else
@@ -73,7 +73,7 @@ Partial Public Class frmTerceroReg
         ' Only TerceroRelacionActual is sent. When it is Nothing, nothing is saved or reloaded.
         If Not IsNothing(TerceroRelacionActual) Then
 
-            Dim response = Await Task.Run(Function() ApiGeneral.setClienteRelacion(TerceroRelacionActual))
+            Dim response = Await Task.Run(Function() ApiGeneral.GuardarRelacionTercero(TerceroRelacionActual))
             If response.Item1.Resultado = ApiEstado.OK Then
                 Await CargarRelaciones()
                 Call LimpiarTerceroRelacion()

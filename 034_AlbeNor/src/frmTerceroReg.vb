@@ -43,7 +43,7 @@ Partial Public Class frmTerceroReg
     Private Async Function GetEntidadPublica(nit As Long) As Task(Of EntidadPublica)
         Dim data = Await Task.Run(
             Function()
-                Return ApiGeneral.GetEntidadPublica(nit)
+                Return ApiGeneral.GetEntidadPublicaPorNit(nit)
 
             End Function)
         Return data.Item2

@@ -415,7 +415,7 @@ Public Class frmTerceroRegDIAN
 
             If IsNothing(NCliente) Then Exit Sub
 
-            SetCargando(Me, "Guardando Datos...")
+            PeldenixCargando.SetCargando(Me, "Guardando Datos...")
 
             Dim Guardar As ApiResponse = Await Task.Run(Function() GuardarCliente(NCliente))
             If Guardar.Resultado = ApiEstado.OK Then
@@ -435,7 +435,7 @@ Public Class frmTerceroRegDIAN
 
                 VelraRo.Observable.Notify(TiposEventosObservables.ActualizarTercerosConEstab)
 
-                RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 PeldenixMensaje.Mostrar("Tercero guardado correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                 Me.LimpiarFormulario()
 
@@ -580,7 +580,7 @@ Public Class frmTerceroRegDIAN
                 End If
             End If
 
-            SetCargando(Me, "Consultando Tercero en la DIAN...")
+            PeldenixCargando.SetCargando(Me, "Consultando Tercero en la DIAN...")
 
             ' Item3 replaces the typed text as the document sent to the lookup. Item1 equal to
             ' "31" tells SepararNombreCompleto to treat the name as a business name.
@@ -628,7 +628,7 @@ Public Class frmTerceroRegDIAN
                 MessageBoxImage.Error
             )
         Finally
-            RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
         End Try
     End Sub
 

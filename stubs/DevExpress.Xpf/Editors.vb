@@ -304,6 +304,7 @@ Namespace DevExpress.Xpf.Editors.Flyout
         Public Property PlacementTarget As UIElement
         Public Property HorizontalOffset As Double
         Public Property VerticalOffset As Double
+        Public Event Closed As EventHandler
     End Class
 
 End Namespace

@@ -1,0 +1,94 @@
+' Enumerations the controls of this library use and that were declared nowhere. Each one has the
+' members that its consumer's own code handles (named beside it); callers use these members.
+
+''' <summary>Kind of data of a PeldenixGrilla column (ColumnaGrilla.TipoDato picks the editor and the mask).</summary>
+Public Enum TipoDatoGrilla
+    Texto
+    Numero
+    Booleano
+    Moneda
+    Moneda4Decimales
+    Fecha
+    FechaHora
+    Imagen
+    DecimalCondicionado
+    Boton
+End Enum
+
+''' <summary>Cell format of a column in the Excel template (ColumnaGrilla.FormatoEnExcel, frmImportarAsistente).</summary>
+Public Enum FormatoColumna
+    Texto
+    Numero
+    _decimal
+    Fecha
+    Booleano
+End Enum
+
+''' <summary>Kind of value of PeldenixBusq and PeldenixTexto (format, mask and validation).</summary>
+Public Enum TipodeDato
+    Cadena
+    CadenaMayuscula
+    Numeros
+    NumerosConFormato
+    NumerosCon_2_Decimales
+    NumerosCon_4_Decimales
+    Moneda
+    MonedaConDecimales
+    Fecha
+    SiNo
+End Enum
+
+''' <summary>Horizontal alignment of a control's text or title.</summary>
+Public Enum AlinearTexto
+    Izquierda
+    Centro
+    Derecha
+End Enum
+
+''' <summary>Kind of search of PeldenixBusq; its name is shown next to "No Encontrado" (0 shows nothing).</summary>
+Public Enum TipoBusqueda
+    Local = 1
+    BusquedaRapida
+    Contiene
+End Enum
+
+''' <summary>What a PeldenixNotificacion toast is about: Cartera and Transaccion act on a click.</summary>
+Public Enum TipoNotificacion
+    NoAplica
+    Transaccion
+    Cartera
+End Enum
+
+''' <summary>Editor of a PeldenixVerticalGrid row.</summary>
+Public Enum TipoEditorVerticalGrid
+    TextEdit
+    CheckEdit
+    ButtonEdit
+    SpinEdit
+    ComboBox
+    DateEdit
+    MemoEdit
+    LookUpEdit
+    ListBox
+    CalcEdit
+    ColorEdit
+End Enum
+
+''' <summary>Place of a StepperItem in a StepperVerticalControl (draws the connecting lines).</summary>
+Public Enum StepperPosition
+    First
+    Middle
+    Last
+End Enum
+
+''' <summary>What frmOpcionesImportarTercero asks for: import new third parties or update fields of existing ones.</summary>
+Public Enum TipoOpcionImportarTercero
+    Importar
+    ActualizarCampos
+End Enum
+
+''' <summary>Brand of a fingerprint reader (ControladorHuella, frmHuella).</summary>
+Public Enum MarcaDispositivoHuella
+    DigitalPersona
+    SecuGen
+End Enum

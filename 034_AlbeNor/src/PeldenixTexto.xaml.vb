@@ -1,0 +1,571 @@
+Imports System.Collections
+Imports System.Globalization
+Imports DevExpress.Xpf.Editors
+
+''' <summary>
+''' Input of a text, number, date, yes/no or list value with its title: the sibling of PeldenixBusq
+''' for values that need no search. TipodeDatos picks the editor (Fecha a date picker, SiNo a check
+''' box, the others a text box that formats numbers on leaving); ModoComboBox shows a list taken from
+''' ItemsSource or OpcionesCombo. ValordelControl holds the typed value and can be bound.
+''' </summary>
+Public Class PeldenixTexto
+
+    Public Shared ReadOnly ValordelControlProperty As DependencyProperty =
+        DependencyProperty.Register("ValordelControl", GetType(Object), GetType(PeldenixTexto),
+                                    New FrameworkPropertyMetadata(Nothing, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault,
+                                                                  AddressOf ValordelControl_Cambiado, AddressOf ValordelControl_Ajustar))
+
+    Private _TipodeDatos As TipodeDato = TipodeDato.Cadena
+    Private _ModoComboBox As Boolean
+    Private _EsPassword As Boolean
+    Private _SoloLectura As Boolean
+    Private _EsObligatorio As Boolean
+    Private _TieneError As Boolean
+    Private _MensajedeAyuda As Object
+    Private _OpcionesCombo As String
+    Private _ValoresCombo As String
+    Private _AlineacionTitulo As AlinearTexto
+    ' True while the editor itself writes ValordelControl, so the editor is not rewritten under the caret.
+    Private _desdeEditor As Boolean
+    Private _valorAlEntrar As Object
+
+    Public Event EntraControl(sender As Object, e As RoutedEventArgs)
+    Public Event SaleControl(sender As Object, e As EventArgs)
+    Public Event PresionaTecla(sender As Object, e As KeyEventArgs)
+    Public Event ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Public Event CambioTexto(sender As Object, e As EditValueChangedEventArgs)
+
+    ''' <summary>Control that gets the focus on Enter; without one the focus moves to the next control.</summary>
+    Public Property ControlDestinoFoco As UIElement
+    ''' <summary>.NET format of numbers; when empty the format follows TipodeDatos.</summary>
+    Public Property FormatoNumero As String
+    ''' <summary>Smallest number or date accepted on leaving (Nothing: no limit).</summary>
+    Public Property ValorMinimo As Object
+    ''' <summary>Largest number or date accepted on leaving (Nothing: no limit).</summary>
+    Public Property ValorMaximo As Object
+    ''' <summary>True when the last visit to the control changed its value.</summary>
+    Public ReadOnly Property ControlCambioValor As Boolean
+
+    Public Sub New()
+        InitializeComponent()
+        MostrarEditor()
+        ' The empty value of the default type ("" for text) from the start.
+        CoerceValue(ValordelControlProperty)
+    End Sub
+
+#Region "Apariencia"
+    Public Property Titulo As String
+        Get
+            Return lbTitulo.Text
+        End Get
+        Set(value As String)
+            lbTitulo.Text = value
+        End Set
+    End Property
+
+    ''' <summary>Grey hint shown inside the empty editor.</summary>
+    Public Property TextoGuia As String
+        Get
+            Return lbGuia.Text
+        End Get
+        Set(value As String)
+            lbGuia.Text = value
+            MostrarGuia()
+        End Set
+    End Property
+
+    Public Property AnchoLabel As GridLength
+        Get
+            Return GrpLabel.Width
+        End Get
+        Set(value As GridLength)
+            GrpLabel.Width = value
+            ' Without a title column there is no gap before the editor.
+            GrpSeparador.Width = New GridLength(If(value.IsAbsolute AndAlso value.Value = 0, 0, 5))
+        End Set
+    End Property
+
+    Public Property AnchoTxt As GridLength
+        Get
+            Return GrpTexto.Width
+        End Get
+        Set(value As GridLength)
+            GrpTexto.Width = value
+        End Set
+    End Property
+
+    Public Property AlineacionTitulo As AlinearTexto
+        Get
+            Return _AlineacionTitulo
+        End Get
+        Set(value As AlinearTexto)
+            _AlineacionTitulo = value
+            Select Case value
+                Case AlinearTexto.Centro
+                    lbTitulo.TextAlignment = TextAlignment.Center
+                Case AlinearTexto.Derecha
+                    lbTitulo.TextAlignment = TextAlignment.Right
+                Case Else
+                    lbTitulo.TextAlignment = TextAlignment.Left
+            End Select
+        End Set
+    End Property
+
+    Public Property MaxLength As Integer
+        Get
+            Return txtValor.MaxLength
+        End Get
+        Set(value As Integer)
+            txtValor.MaxLength = value
+            pwdValor.MaxLength = value
+        End Set
+    End Property
+
+    ''' <summary>The text box takes several lines (Enter writes a new line).</summary>
+    Public Property Multiline As Boolean
+        Get
+            Return txtValor.AcceptsReturn
+        End Get
+        Set(value As Boolean)
+            txtValor.AcceptsReturn = value
+            txtValor.TextWrapping = If(value, TextWrapping.Wrap, TextWrapping.NoWrap)
+            txtValor.VerticalContentAlignment = If(value, VerticalAlignment.Top, VerticalAlignment.Center)
+            lbTitulo.VerticalAlignment = If(value, VerticalAlignment.Top, VerticalAlignment.Center)
+        End Set
+    End Property
+
+    Public Property ConversionTexto As CharacterCasing
+        Get
+            Return txtValor.CharacterCasing
+        End Get
+        Set(value As CharacterCasing)
+            txtValor.CharacterCasing = value
+        End Set
+    End Property
+
+    ''' <summary>Help shown as the tooltip of the control.</summary>
+    Public Property MensajedeAyuda As Object
+        Get
+            Return _MensajedeAyuda
+        End Get
+        Set(value As Object)
+            _MensajedeAyuda = value
+            Me.ToolTip = value
+        End Set
+    End Property
+#End Region
+
+#Region "Tipo de control"
+    Public Property TipodeDatos As TipodeDato
+        Get
+            Return _TipodeDatos
+        End Get
+        Set(value As TipodeDato)
+            _TipodeDatos = value
+            If value = TipodeDato.CadenaMayuscula Then txtValor.CharacterCasing = CharacterCasing.Upper
+            MostrarEditor()
+            CoerceValue(ValordelControlProperty)
+        End Set
+    End Property
+
+    ''' <summary>Shows a drop-down list instead of the editor of TipodeDatos.</summary>
+    Public Property ModoComboBox As Boolean
+        Get
+            Return _ModoComboBox
+        End Get
+        Set(value As Boolean)
+            _ModoComboBox = value
+            MostrarEditor()
+        End Set
+    End Property
+
+    ''' <summary>Hides the typed characters (a password box).</summary>
+    Public Property EsPassword As Boolean
+        Get
+            Return _EsPassword
+        End Get
+        Set(value As Boolean)
+            _EsPassword = value
+            MostrarEditor()
+        End Set
+    End Property
+
+    Private Sub MostrarEditor()
+        Dim combo = _ModoComboBox
+        Dim fecha = Not combo AndAlso _TipodeDatos = TipodeDato.Fecha
+        Dim check = Not combo AndAlso _TipodeDatos = TipodeDato.SiNo
+        Dim clave = Not combo AndAlso Not fecha AndAlso Not check AndAlso _EsPassword
+        cbxValor.Visibility = If(combo, Visibility.Visible, Visibility.Collapsed)
+        dtpValor.Visibility = If(fecha, Visibility.Visible, Visibility.Collapsed)
+        chkValor.Visibility = If(check, Visibility.Visible, Visibility.Collapsed)
+        pwdValor.Visibility = If(clave, Visibility.Visible, Visibility.Collapsed)
+        txtValor.Visibility = If(combo OrElse fecha OrElse check OrElse clave, Visibility.Collapsed, Visibility.Visible)
+        txtValor.HorizontalContentAlignment = If(EsNumero(), HorizontalAlignment.Right, HorizontalAlignment.Left)
+        MostrarGuia()
+    End Sub
+
+    Private Function EditorActual() As Control
+        If _ModoComboBox Then Return cbxValor
+        If _TipodeDatos = TipodeDato.Fecha Then Return dtpValor
+        If _TipodeDatos = TipodeDato.SiNo Then Return chkValor
+        If _EsPassword Then Return pwdValor
+        Return txtValor
+    End Function
+
+    Private Function EsNumero() As Boolean
+        Select Case _TipodeDatos
+            Case TipodeDato.Numeros, TipodeDato.NumerosConFormato, TipodeDato.NumerosCon_2_Decimales,
+                 TipodeDato.NumerosCon_4_Decimales, TipodeDato.Moneda, TipodeDato.MonedaConDecimales
+                Return True
+        End Select
+        Return False
+    End Function
+
+    Private Function FormatoActual() As String
+        If Not String.IsNullOrWhiteSpace(FormatoNumero) Then Return FormatoNumero
+        Select Case _TipodeDatos
+            Case TipodeDato.NumerosConFormato : Return "N0"
+            Case TipodeDato.NumerosCon_2_Decimales : Return "N2"
+            Case TipodeDato.NumerosCon_4_Decimales : Return "N4"
+            Case TipodeDato.Moneda : Return "C0"
+            Case TipodeDato.MonedaConDecimales : Return "C2"
+        End Select
+        Return "0.####"
+    End Function
+#End Region
+
+#Region "Lista"
+    Public Property ItemsSource As IEnumerable
+        Get
+            Return cbxValor.ItemsSource
+        End Get
+        Set(value As IEnumerable)
+            cbxValor.ItemsSource = value
+        End Set
+    End Property
+
+    ''' <summary>Fixed list items written as text separated by commas ("Barras 2D,Barras 3D"): the value is the item's position.</summary>
+    Public Property OpcionesCombo As String
+        Get
+            Return _OpcionesCombo
+        End Get
+        Set(value As String)
+            _OpcionesCombo = value
+            cbxValor.ItemsSource = If(value, "").Split(","c).Select(Function(t, i) New KeyValuePair(Of Integer, String)(i, t.Trim())).ToList()
+            cbxValor.SelectedValuePath = "Key"
+            cbxValor.DisplayMemberPath = "Value"
+        End Set
+    End Property
+
+    ''' <summary>Fixed list items written as text separated by commas ("Ninguno,COTIZACION"): the value is the item's text.</summary>
+    Public Property ValoresCombo As String
+        Get
+            Return _ValoresCombo
+        End Get
+        Set(value As String)
+            _ValoresCombo = value
+            cbxValor.ItemsSource = If(value, "").Split(","c).Select(Function(t) t.Trim()).ToList()
+            cbxValor.SelectedValuePath = ""
+            cbxValor.DisplayMemberPath = ""
+        End Set
+    End Property
+
+    ''' <summary>A position of OpcionesCombo may come as a Boolean (False 0, True 1) or as a number of another type.</summary>
+    Private Function ValorDeLista(valor As Object) As Object
+        If _OpcionesCombo IsNot Nothing AndAlso valor IsNot Nothing AndAlso (TypeOf valor Is Boolean OrElse IsNumeric(valor)) Then
+            Return Convert.ToInt32(valor)
+        End If
+        Return valor
+    End Function
+
+    ''' <summary>Property of the list items used as the value.</summary>
+    Public Property PropiedadValor As String
+        Get
+            Return cbxValor.SelectedValuePath
+        End Get
+        Set(value As String)
+            cbxValor.SelectedValuePath = value
+        End Set
+    End Property
+
+    ''' <summary>Property of the list items shown in the list.</summary>
+    Public Property PropiedadMostrar As String
+        Get
+            Return cbxValor.DisplayMemberPath
+        End Get
+        Set(value As String)
+            cbxValor.DisplayMemberPath = value
+        End Set
+    End Property
+
+    Public Property SelectedValue As Object
+        Get
+            Return cbxValor.SelectedValue
+        End Get
+        Set(value As Object)
+            cbxValor.SelectedValue = ValorDeLista(value)
+        End Set
+    End Property
+
+    Public Property SelectedItem As Object
+        Get
+            Return cbxValor.SelectedItem
+        End Get
+        Set(value As Object)
+            cbxValor.SelectedItem = value
+        End Set
+    End Property
+
+    Public Property SelectedIndex As Integer
+        Get
+            Return cbxValor.SelectedIndex
+        End Get
+        Set(value As Integer)
+            cbxValor.SelectedIndex = value
+        End Set
+    End Property
+#End Region
+
+#Region "Estado"
+    Public Property SoloLectura As Boolean
+        Get
+            Return _SoloLectura
+        End Get
+        Set(value As Boolean)
+            _SoloLectura = value
+            txtValor.IsReadOnly = value
+            pwdValor.IsEnabled = Not value
+            dtpValor.IsEnabled = Not value
+            cbxValor.IsEnabled = Not value
+            chkValor.IsEnabled = Not value
+        End Set
+    End Property
+
+    ''' <summary>Marks the title with a red asterisk; an empty value is an error on leaving.</summary>
+    Public Property EsObligatorio As Boolean
+        Get
+            Return _EsObligatorio
+        End Get
+        Set(value As Boolean)
+            _EsObligatorio = value
+            lbObligatorio.Visibility = If(value, Visibility.Visible, Visibility.Hidden)
+        End Set
+    End Property
+
+    ''' <summary>Shows the editor with a red border while True.</summary>
+    Public Property TieneErrorControl As Boolean
+        Get
+            Return _TieneError
+        End Get
+        Set(value As Boolean)
+            _TieneError = value
+            Dim editor = EditorActual()
+            If value Then
+                editor.BorderBrush = Brushes.Red
+            Else
+                editor.ClearValue(Control.BorderBrushProperty)
+                Me.ToolTip = _MensajedeAyuda
+            End If
+        End Set
+    End Property
+
+    Public Sub ErrorControl(texto As String)
+        Me.ToolTip = texto
+        TieneErrorControl = True
+    End Sub
+
+    Public Sub Enfocar()
+        Helpers.EnfocarControlAsync(EditorActual())
+    End Sub
+
+    Public Function EstaEnfocado() As Boolean
+        Return IsKeyboardFocusWithin
+    End Function
+
+    Public Sub SeleccionarTodoTexto()
+        txtValor.SelectAll()
+    End Sub
+#End Region
+
+#Region "Valor"
+    ''' <summary>
+    ''' The value: a String for text (never Nothing), a Decimal for numbers (0 when empty), a Date or
+    ''' Nothing for dates, a Boolean for SiNo, and the selected value (or item) of a list.
+    ''' </summary>
+    Public Property ValordelControl As Object
+        Get
+            Return GetValue(ValordelControlProperty)
+        End Get
+        Set(value As Object)
+            SetValue(ValordelControlProperty, value)
+        End Set
+    End Property
+
+    Private Shared Function ValordelControl_Ajustar(d As DependencyObject, valor As Object) As Object
+        Dim ctrl = DirectCast(d, PeldenixTexto)
+        If ctrl._ModoComboBox Then Return valor
+        If ctrl.EsNumero() Then
+            Dim numero As Decimal
+            If TypeOf valor Is String Then
+                Decimal.TryParse(CStr(valor), NumberStyles.Any, CultureInfo.CurrentCulture, numero)
+            ElseIf valor IsNot Nothing AndAlso IsNumeric(valor) Then
+                numero = Convert.ToDecimal(valor)
+            End If
+            Return numero
+        End If
+        Select Case ctrl._TipodeDatos
+            Case TipodeDato.Fecha
+                Dim fecha As Date
+                If TypeOf valor Is Date Then Return valor
+                If valor IsNot Nothing AndAlso Date.TryParse(valor.ToString(), fecha) Then Return fecha
+                Return Nothing
+            Case TipodeDato.SiNo
+                Dim si As Boolean
+                If TypeOf valor Is Boolean Then Return valor
+                If valor IsNot Nothing AndAlso Boolean.TryParse(valor.ToString(), si) Then Return si
+                Return valor IsNot Nothing AndAlso IsNumeric(valor) AndAlso Convert.ToDecimal(valor) <> 0
+        End Select
+        Return If(valor Is Nothing, "", valor.ToString())
+    End Function
+
+    Private Shared Sub ValordelControl_Cambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+        Dim ctrl = DirectCast(d, PeldenixTexto)
+        If Not ctrl._desdeEditor Then ctrl.MostrarValor()
+        ctrl.MostrarGuia()
+        ctrl.AvisarCambio()
+    End Sub
+
+    Private Sub AvisarCambio()
+        RaiseEvent CambioTexto(Me, New EditValueChangedEventArgs())
+    End Sub
+
+    ''' <summary>Writes the value into the editor of the current type.</summary>
+    Private Sub MostrarValor()
+        _desdeEditor = True
+        Try
+            Dim valor = ValordelControl
+            If _ModoComboBox Then
+                If String.IsNullOrEmpty(cbxValor.SelectedValuePath) Then cbxValor.SelectedItem = valor Else cbxValor.SelectedValue = ValorDeLista(valor)
+            ElseIf _TipodeDatos = TipodeDato.Fecha Then
+                dtpValor.SelectedDate = If(valor Is Nothing, CType(Nothing, Date?), CDate(valor))
+            ElseIf _TipodeDatos = TipodeDato.SiNo Then
+                chkValor.IsChecked = CBool(valor)
+            ElseIf EsNumero() Then
+                txtValor.Text = CDec(valor).ToString(FormatoActual(), CultureInfo.CurrentCulture)
+            ElseIf _EsPassword Then
+                pwdValor.Password = CStr(valor)
+            Else
+                txtValor.Text = CStr(valor)
+            End If
+        Finally
+            _desdeEditor = False
+        End Try
+    End Sub
+
+    Private Sub ValorDesdeEditor(valor As Object)
+        _desdeEditor = True
+        Try
+            SetCurrentValue(ValordelControlProperty, valor)
+        Finally
+            _desdeEditor = False
+        End Try
+    End Sub
+
+    Private Sub MostrarGuia()
+        Dim vacio = txtValor.Visibility = Visibility.Visible AndAlso txtValor.Text = "" OrElse
+                    pwdValor.Visibility = Visibility.Visible AndAlso pwdValor.Password = ""
+        lbGuia.Visibility = If(vacio AndAlso Not String.IsNullOrEmpty(lbGuia.Text), Visibility.Visible, Visibility.Collapsed)
+    End Sub
+
+    ''' <summary>
+    ''' On leaving: an empty required value or a value outside ValorMinimo/ValorMaximo marks the error;
+    ''' otherwise the error is cleared. Numbers are shown again in their format.
+    ''' </summary>
+    Private Sub ValidarAlSalir()
+        Dim valor = ValordelControl
+        Dim vacio = valor Is Nothing OrElse (TypeOf valor Is String AndAlso String.IsNullOrWhiteSpace(CStr(valor))) OrElse
+                    (_ModoComboBox AndAlso cbxValor.SelectedItem Is Nothing)
+        Dim fuera = False
+        If Not vacio AndAlso (EsNumero() OrElse _TipodeDatos = TipodeDato.Fecha) AndAlso Not _ModoComboBox Then
+            Dim comparable = DirectCast(valor, IComparable)
+            If ValorMinimo IsNot Nothing AndAlso comparable.CompareTo(Convert.ChangeType(ValorMinimo, valor.GetType())) < 0 Then fuera = True
+            If ValorMaximo IsNot Nothing AndAlso comparable.CompareTo(Convert.ChangeType(ValorMaximo, valor.GetType())) > 0 Then fuera = True
+        End If
+        TieneErrorControl = (vacio AndAlso _EsObligatorio) OrElse fuera
+        If EsNumero() AndAlso Not _ModoComboBox Then MostrarValor()
+    End Sub
+#End Region
+
+#Region "Eventos de los editores"
+    Private Sub TxtValor_TextChanged(sender As Object, e As TextChangedEventArgs)
+        If Not _desdeEditor Then ValorDesdeEditor(txtValor.Text)
+        MostrarGuia()
+    End Sub
+
+    Private Sub TxtValor_PreviewTextInput(sender As Object, e As TextCompositionEventArgs)
+        ' Number types take digits, the culture's separators and a sign only.
+        If EsNumero() Then
+            Dim formato = CultureInfo.CurrentCulture.NumberFormat
+            e.Handled = Not e.Text.All(Function(c) Char.IsDigit(c) OrElse formato.NumberDecimalSeparator.Contains(c) OrElse
+                                                     formato.NumberGroupSeparator.Contains(c) OrElse c = "-"c)
+        End If
+    End Sub
+
+    Private Sub PwdValor_PasswordChanged(sender As Object, e As RoutedEventArgs)
+        ValorDesdeEditor(pwdValor.Password)
+        MostrarGuia()
+    End Sub
+
+    Private Sub DtpValor_SelectedDateChanged(sender As Object, e As SelectionChangedEventArgs)
+        If Not _desdeEditor Then ValorDesdeEditor(If(dtpValor.SelectedDate.HasValue, CType(dtpValor.SelectedDate.Value, Object), Nothing))
+    End Sub
+
+    Private Sub ChkValor_Changed(sender As Object, e As RoutedEventArgs)
+        If Not _desdeEditor Then ValorDesdeEditor(chkValor.IsChecked = True)
+    End Sub
+
+    Private Sub CbxValor_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+        If Not _desdeEditor Then
+            ValorDesdeEditor(If(String.IsNullOrEmpty(cbxValor.SelectedValuePath), cbxValor.SelectedItem, cbxValor.SelectedValue))
+        End If
+        RaiseEvent ComboSelectionChanged(Me, e)
+    End Sub
+
+    Private Sub Editor_GotFocus(sender As Object, e As RoutedEventArgs)
+        _valorAlEntrar = ValordelControl
+        If sender Is txtValor Then txtValor.SelectAll()
+        RaiseEvent EntraControl(Me, e)
+    End Sub
+
+    Private Sub Editor_LostFocus(sender As Object, e As RoutedEventArgs)
+        ' A date picker or list moves the focus inside itself; only leaving the whole control counts.
+        If IsKeyboardFocusWithin Then Return
+        ValidarAlSalir()
+        _ControlCambioValor = Not Object.Equals(_valorAlEntrar, ValordelControl)
+        RaiseEvent SaleControl(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub Editor_PreviewKeyDown(sender As Object, e As KeyEventArgs)
+        RaiseEvent PresionaTecla(Me, e)
+        If e.Handled Then Return
+        If e.Key = Key.Enter AndAlso Not (Multiline AndAlso sender Is txtValor) Then
+            If ControlDestinoFoco IsNot Nothing Then
+                e.Handled = True
+                If TypeOf ControlDestinoFoco Is PeldenixTexto Then
+                    DirectCast(ControlDestinoFoco, PeldenixTexto).Enfocar()
+                Else
+                    ControlDestinoFoco.Focus()
+                End If
+            Else
+                Dim enfocado = TryCast(Keyboard.FocusedElement, UIElement)
+                If enfocado IsNot Nothing AndAlso enfocado.MoveFocus(New TraversalRequest(FocusNavigationDirection.Next)) Then e.Handled = True
+            End If
+        End If
+    End Sub
+
+    Private Sub UserControl_IsEnabledChanged(sender As Object, e As DependencyPropertyChangedEventArgs)
+        lbTitulo.Opacity = If(IsEnabled, 1.0, 0.6)
+    End Sub
+#End Region
+
+End Class

@@ -1,0 +1,31 @@
+Imports ApiServidor
+Imports Xunit
+
+' Rules under the screens: the DIAN check digit, and the audit call of the shell's pending-audit button.
+Public Class HelpersTests
+
+    <Fact> ' 034-10, 034-27
+    Public Sub DigitoVerificacionDelNit()
+        Assert.Equal(4, AlbeNor.Helpers.CalculoDigitoVerificacion(800197268))
+        Assert.Equal(8, AlbeNor.Helpers.CalculoDigitoVerificacion(900123456))
+    End Sub
+
+    <Fact> ' 034-05
+    Public Sub PendientesAuditoriaLeeLosConteosYSuError()
+        Const Ruta = "/Auditoria/GetAuditoria.asmx/GetPendientesAuditoria"
+        Using srv As New Servidor()
+            VelraRo.Api.InicializarApi(srv.Url)
+            srv.FijarRespuestaOk(Ruta, New With {.PorResponder = 2, .PorCerrar = 4})
+            Dim r = AlbeNor.ApiAuditoria.GetPendientesAuditoria()
+            Assert.Equal(VelraRo.ApiEstado.OK, r.Item1.Resultado)
+            Assert.Equal(2, r.Item2.PorResponder)
+            Assert.Equal(4, r.Item2.PorCerrar)
+            Assert.Equal("POST", srv.UltimaPeticion(Ruta).Metodo)
+
+            srv.FijarRespuesta(Ruta, "{""Resultado"":1,""Estado"":""ERROR"",""Detalle"":[""sin acceso""]}")
+            r = AlbeNor.ApiAuditoria.GetPendientesAuditoria()
+            Assert.Equal(VelraRo.ApiEstado.ERROR, r.Item1.Resultado)
+            Assert.Equal(0, r.Item2.PorResponder + r.Item2.PorCerrar)
+        End Using
+    End Sub
+End Class
