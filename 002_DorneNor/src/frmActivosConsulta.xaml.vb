@@ -47,7 +47,7 @@ Public Class frmActivosConsulta
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "Clase",
                      .Titulo = "N°Clase",
-                     .TipoDato = TipoDatoGrilla.Entero,
+                     .TipoDato = TipoDatoGrilla.Numero,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Left})
 
@@ -62,7 +62,7 @@ Public Class frmActivosConsulta
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "TipoActivo",
                      .Titulo = "N°Tipo",
-                     .TipoDato = TipoDatoGrilla.Entero,
+                     .TipoDato = TipoDatoGrilla.Numero,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Left})
 
@@ -77,7 +77,7 @@ Public Class frmActivosConsulta
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "GrupoCon",
                     .Titulo = "N°Grupo",
-                    .TipoDato = TipoDatoGrilla.Entero,
+                    .TipoDato = TipoDatoGrilla.Numero,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Left})
 
@@ -92,7 +92,7 @@ Public Class frmActivosConsulta
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "CodACT",
                     .Titulo = "CodACT",
-                    .TipoDato = TipoDatoGrilla.Entero,
+                    .TipoDato = TipoDatoGrilla.Numero,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Left})
 
@@ -121,21 +121,21 @@ Public Class frmActivosConsulta
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "Referencia",
                      .Titulo = "Referencia",
-                     .TipoDato = TipoDatoGrilla.Entero,
+                     .TipoDato = TipoDatoGrilla.Numero,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Left})
 
         columnas.Add(New ColumnaGrilla() With {
                          .Dato = "Oficina",
                          .Titulo = "Oficina",
-                         .TipoDato = TipoDatoGrilla.Entero,
+                         .TipoDato = TipoDatoGrilla.Numero,
                          .AlineacionHeader = HorizontalAlignment.Center,
                          .Alineacion = HorizontalAlignment.Left})
 
         columnas.Add(New ColumnaGrilla() With {
                          .Dato = "UbActual",
                          .Titulo = "UbActual",
-                         .TipoDato = TipoDatoGrilla.Entero,
+                         .TipoDato = TipoDatoGrilla.Numero,
                          .AlineacionHeader = HorizontalAlignment.Center,
                          .Alineacion = HorizontalAlignment.Left})
 
@@ -149,7 +149,7 @@ Public Class frmActivosConsulta
         columnas.Add(New ColumnaGrilla() With {
                          .Dato = "responsable",
                          .Titulo = "Responsable",
-                         .TipoDato = TipoDatoGrilla.Entero,
+                         .TipoDato = TipoDatoGrilla.Numero,
                          .AlineacionHeader = HorizontalAlignment.Center,
                          .Alineacion = HorizontalAlignment.Left})
 
@@ -171,35 +171,35 @@ Public Class frmActivosConsulta
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "VrHistorico",
                      .Titulo = "Vlr Histórico",
-                     .TipoDato = TipoDatoGrilla.Decimal,
+                     .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Right})
 
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "Devaluacion",
                      .Titulo = "Devaluación",
-                     .TipoDato = TipoDatoGrilla.Decimal,
+                     .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Right})
 
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "Deterioro",
                      .Titulo = "Deterioro",
-                     .TipoDato = TipoDatoGrilla.Decimal,
+                     .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Right})
 
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "Valorizacion",
                      .Titulo = "Valorización",
-                     .TipoDato = TipoDatoGrilla.Decimal,
+                     .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Right})
 
         columnas.Add(New ColumnaGrilla() With {
                      .Dato = "VrLibros",
                      .Titulo = "Vlr Libro",
-                     .TipoDato = TipoDatoGrilla.Decimal,
+                     .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Right})
 
@@ -280,7 +280,7 @@ Public Class frmActivosConsulta
     End Function
     <DebuggerStepThrough>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim solicitudApi = Await Task.Run(Function() Seguridad.GetOficinas(0, True, 0L, False))
+        Dim solicitudApi = Await Task.Run(Function() ApiGeneral.GetOficinas(0, True, 0L, False))
 
         If solicitudApi.Item1.Resultado = ApiEstado.OK Then
             ' Unlike the other lists, the offices are assigned even when the list is empty, and no

@@ -66,31 +66,31 @@ Public Class frmActivosFijosDefinir
     ''' </summary>
     Private Sub CrearGrillaListaActivo()
         Dim listaColumnaGrilla As New ListaColumnaGrilla
-        listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero,
+        listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero,
                            .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         If MenuActual.Parametro = "DefinirTipo" Then
             gridLista_Activos_Tipos.Titulo = "Tipo de Activos Existentes"
             listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto,
                                .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Clase", .Titulo = "Clase", .TipoDato = TipoDatoGrilla.Entero,
+            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Clase", .Titulo = "Clase", .TipoDato = TipoDatoGrilla.Numero,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "DesClaseActivo", .Titulo = "Clase Activo", .TipoDato = TipoDatoGrilla.Texto,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "GrupoCon", .Titulo = "Grupo", .TipoDato = TipoDatoGrilla.Entero,
+            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "GrupoCon", .Titulo = "Grupo", .TipoDato = TipoDatoGrilla.Numero,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "DesGrupoContable", .Titulo = "Grupo Contable", .TipoDato = TipoDatoGrilla.Texto,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "VidaUtil", .Titulo = "Vida Útil", .TipoDato = TipoDatoGrilla.Entero,
+            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "VidaUtil", .Titulo = "Vida Útil", .TipoDato = TipoDatoGrilla.Numero,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "VidaUtilNIIF", .Titulo = "Vida Útil NIIF", .TipoDato = TipoDatoGrilla.Entero,
+            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "VidaUtilNIIF", .Titulo = "Vida Útil NIIF", .TipoDato = TipoDatoGrilla.Numero,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "NumActivos", .Titulo = "N° Activos", .TipoDato = TipoDatoGrilla.Entero,
+            listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "NumActivos", .Titulo = "N° Activos", .TipoDato = TipoDatoGrilla.Numero,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Else
             listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto,
                                .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         End If
-        listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.IndicadorBool,
+        listaColumnaGrilla.Add(New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Booleano,
                                .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridLista_Activos_Tipos.Columnas = listaColumnaGrilla
     End Sub
@@ -409,7 +409,7 @@ Public Class frmActivosFijosDefinir
                 listaColumnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Código"})
                 listaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Descripción"})
 
-                Dim busq As New PeldenixBusqueda With {.Datos = listaClases}
+                Dim busq As New PeldenixBusqueda With {.Datos = listaClases, .Columnas = listaColumnas}
 
                 Dim resultadoBusqueda = PeldenixVentana.Mostrar(busq, "Seleccione Un Tipo de Activo", Me, 350, 1000, False, False, 0, SizeToContent.Manual)
 

@@ -121,7 +121,7 @@ Public Class frmActivosPorCuentaConsultar
     ''' control.
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim respuesta = Await Task.Run(Function() ApiGeneral.GetOficinas(0, True, 0, True))
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = respuesta.Item2
         Else
@@ -202,38 +202,38 @@ Public Class frmActivosPorCuentaConsultar
             If ChbConsultaActXCuenta.IsChecked Then
                 Consulta = 1
                 columnas.Add(New ColumnaGrilla() With {.Dato = "CodACT", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-                columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+                columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
                 columnas.Add(New ColumnaGrilla() With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-                columnas.Add(New ColumnaGrilla() With {.Dato = "NomCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+                columnas.Add(New ColumnaGrilla() With {.Dato = "NomCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
             Else
                 Consulta = 0
                 columnas.Add(New ColumnaGrilla() With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-                columnas.Add(New ColumnaGrilla() With {.Dato = "NomCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+                columnas.Add(New ColumnaGrilla() With {.Dato = "NomCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
                 columnas.Add(New ColumnaGrilla() With {.Dato = "CodACT", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-                columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+                columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
             End If
             ' The field name follows Consulta: 0 binds the account-level fields and 1 the
             ' per-asset ones. The same choice is made in CalcularColumnasGrilla; change both
             ' together.
-            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "SAA", "SA")), .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "DBA", "DB")), .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "CRA", "CR")), .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "SFA", "SF")), .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnas.Add(New ColumnaGrilla() With {.Dato = "NomTipo", .Titulo = "Tipo Activo", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-            columnas.Add(New ColumnaGrilla() With {.Dato = "NomClase", .Titulo = "Clase Activo", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "SAA", "SA")), .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "DBA", "DB")), .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "CRA", "CR")), .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = CStr(IIf(Consulta = 0, "SFA", "SF")), .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "NomTipo", .Titulo = "Tipo Activo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "NomClase", .Titulo = "Clase Activo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
 
         Else
             gridListaActivosXCuenta.Titulo = "Balance de Prueba Con Terceros"
-            columnas.Add(New ColumnaGrilla() With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             ' Each balance row shows its child rows from its ActivosXCuenta property in a nested
             ' grid, using the account-level fields.
             gridListaActivosXCuenta.GrillaDetalleCampo = "ActivosXCuenta"
             gridListaActivosXCuenta.GrillaDetalle = CrearColumnaActivo()
-            columnas.Add(New ColumnaGrilla() With {.Dato = "NomCuenta", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-            columnas.Add(New ColumnaGrilla() With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnas.Add(New ColumnaGrilla() With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnas.Add(New ColumnaGrilla() With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnas.Add(New ColumnaGrilla() With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "NomCuenta", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnas.Add(New ColumnaGrilla() With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         End If
 
@@ -256,11 +256,11 @@ Public Class frmActivosPorCuentaConsultar
             Letra.Color = System.Windows.Media.Color.FromRgb(112, 14, 30)
 
             columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "CodACT", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Texto, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 110, .Alineacion = HorizontalAlignment.Right})
-            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "SAA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "DBA", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "CRA", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "SFA", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "SAA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "DBA", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "CRA", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            columnasDetalle.Add(New ColumnaGrilla() With {.ColorTexto = Letra, .ColorFondo = Fondo, .Dato = "SFA", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             grillaDetalle.Columnas = columnasDetalle
         Catch ex As Exception
 

@@ -98,7 +98,7 @@ Public Class frmCalculaActivoFijo
         listaColumnas.Add(New ColumnaGrilla() With {
                 .Dato = "Sucursal",
                 .Titulo = "Sucursal",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             })
@@ -107,7 +107,7 @@ Public Class frmCalculaActivoFijo
         listaColumnas.Add(New ColumnaGrilla() With {
                 .Dato = IIf(ValidSeleccione, "CodAct", "Codigo"),
                 .Titulo = "Activo",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             })
@@ -147,7 +147,7 @@ Public Class frmCalculaActivoFijo
         listaColumnas.Add(New ColumnaGrilla() With {
                 .Dato = "VidaUtilCal",
                 .Titulo = "Vida Útil",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             })
@@ -169,7 +169,7 @@ Public Class frmCalculaActivoFijo
         listaColumnas.Add(New ColumnaGrilla() With {
                .Dato = "Mes",
                .Titulo = "Mes",
-               .TipoDato = TipoDatoGrilla.Numerico,
+               .TipoDato = TipoDatoGrilla.Numero,
                .AlineacionHeader = HorizontalAlignment.Center,
                .Alineacion = HorizontalAlignment.Left,
                .AutoAncho = True
@@ -177,7 +177,7 @@ Public Class frmCalculaActivoFijo
         listaColumnas.Add(New ColumnaGrilla() With {
                .Dato = "Estado",
                .Titulo = "Estado",
-               .TipoDato = TipoDatoGrilla.Si_No,
+               .TipoDato = TipoDatoGrilla.Booleano,
                .AlineacionHeader = HorizontalAlignment.Center,
                .Alineacion = HorizontalAlignment.Left
            })
@@ -189,7 +189,7 @@ Public Class frmCalculaActivoFijo
         listaColumnas.Add(New ColumnaGrilla() With {
                .Dato = "SecProc",
                .Titulo = "Codigo Proceso",
-               .TipoDato = TipoDatoGrilla.Numerico,
+               .TipoDato = TipoDatoGrilla.Numero,
                .AlineacionHeader = HorizontalAlignment.Center,
                .Alineacion = HorizontalAlignment.Center
            })
@@ -219,7 +219,7 @@ Public Class frmCalculaActivoFijo
         listaColumnas.Add(New ColumnaGrilla() With {
                .Dato = "UsrAN",
                .Titulo = "Anulado Por",
-               .TipoDato = TipoDatoGrilla.Numerico,
+               .TipoDato = TipoDatoGrilla.Numero,
                .AlineacionHeader = HorizontalAlignment.Center,
                .Alineacion = HorizontalAlignment.Left
            })
@@ -296,7 +296,7 @@ Public Class frmCalculaActivoFijo
         If notiene Then
             Dim condicion2 As New FormatCondition()
             condicion2.ApplyToRow = True
-            condicion2.FieldName = "Sucusal"
+            condicion2.FieldName = "Sucursal"
             condicion2.ValueRule = DevExpress.Xpf.Core.ConditionalFormatting.ConditionRule.Greater
             condicion2.Value1 = 0
             condicion2.Format = New DevExpress.Xpf.Core.ConditionalFormatting.Format() With {.Background = System.Windows.Media.Brushes.LightCyan}
@@ -310,7 +310,7 @@ Public Class frmCalculaActivoFijo
         If anulado = 0 Then
             Dim condicion2 As New FormatCondition()
             condicion2.ApplyToRow = True
-            condicion2.FieldName = "Sucusal"
+            condicion2.FieldName = "Sucursal"
             condicion2.ValueRule = DevExpress.Xpf.Core.ConditionalFormatting.ConditionRule.Greater
             condicion2.Value1 = 0
             condicion2.Format = New DevExpress.Xpf.Core.ConditionalFormatting.Format() With {.Background = System.Windows.Media.Brushes.LightCoral}
@@ -322,7 +322,7 @@ Public Class frmCalculaActivoFijo
         ElseIf anulado = 1 Then
             Dim condicion2 As New FormatCondition()
             condicion2.ApplyToRow = True
-            condicion2.FieldName = "Sucusal"
+            condicion2.FieldName = "Sucursal"
             condicion2.ValueRule = DevExpress.Xpf.Core.ConditionalFormatting.ConditionRule.Greater
             condicion2.Value1 = 0
             condicion2.Format = New DevExpress.Xpf.Core.ConditionalFormatting.Format() With {.Background = System.Windows.Media.Brushes.LightGreen}
@@ -453,7 +453,7 @@ Public Class frmCalculaActivoFijo
     Private Sub BtnParametros_Click(sender As Object, e As RoutedEventArgs)
         Dim frm As New frmPopUpOficinaComp()
         frm.Lista = ListaOfiComp
-        SamitVentana.Mostrar(frm, "Lista de Oficinas Con Comprobantes Contables Para Activos Fijos",
+        PeldenixVentana.Mostrar(frm, "Lista de Oficinas Con Comprobantes Contables Para Activos Fijos",
                         Me, 400, 750, False, False)
     End Sub
 
@@ -562,7 +562,7 @@ Public Class frmCalculaActivoFijo
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
 #End Region
@@ -579,7 +579,7 @@ Public Class frmCalculaActivoFijo
             ' is 0-based.
             Me.gridMeses.SetItemEnfocado(mes - 1)
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando Meses", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando Meses", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -597,7 +597,7 @@ Public Class frmCalculaActivoFijo
 
             End If
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando Activos", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando Activos", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         End If
         Return ListaCalActivos
 
@@ -611,10 +611,10 @@ Public Class frmCalculaActivoFijo
             Dim MesTraba = gridMeses.GetItemEnfocadoIndex + 1
             lbMes_Año.Text = $"{MonthName(MesTraba, False)} - {Parametros.FechaTrabajo.Year}"
             lbMes_Año.Text = lbMes_Año.Text.ToUpper
-            SamitCargando.SetText("Cargando Activos...", Me)
+            PeldenixCargando.SetText("Cargando Activos...", Me)
             Await CargarProcesos_Mes(MesTraba)
 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
         End If
     End Sub
 
@@ -630,9 +630,9 @@ Public Class frmCalculaActivoFijo
         ' Nothing is loaded until the first tab selection, and that selection loads the months.
         ' Later tab changes only refilter the snapshot already loaded.
         If listaProcesos.Count = 0 And ListaUltimosProcesoDep.Count = 0 Then
-            SamitCargando.SetText("Cargando Meses...", Me)
+            PeldenixCargando.SetText("Cargando Meses...", Me)
             Await CargarMeses()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
         Else
             ' Filters the same source the grid already shows: "0" is a fresh calculation, "1" is a
             ' stored run.
@@ -685,7 +685,7 @@ Public Class frmCalculaActivoFijo
                 End If
 
             Else
-                SamitMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando Activos", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando Activos", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
 
             End If
 
@@ -722,9 +722,9 @@ Public Class frmCalculaActivoFijo
         Dim VlAmortTot As Decimal = 0
         Dim VlAgotTot As Decimal = 0
         Try
-            SamitCargando.SetText("Cargando Activos...", Me)
+            PeldenixCargando.SetText("Cargando Activos...", Me)
             Await Cargar_ActivosDev(MesProceso, CDate(FechaComp))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             ' Cargar_ActivosDev keeps the previous list when the API returns no rows, so this loop
             ' may run over assets from the previously loaded month.
@@ -795,7 +795,7 @@ Public Class frmCalculaActivoFijo
                     listaJsonUltProceso = JsonConvert.SerializeObject(ListaUltimosProcesoDep)
                 End If
             Else
-                SamitMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando ultimo", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando ultimo", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
             End If
 
             lbSumDeprecia.Text = Format(VlDevTot, "$#,##0.00")
@@ -815,7 +815,7 @@ Public Class frmCalculaActivoFijo
         If response.Item1.Resultado = ApiEstado.Ok Then
             ListaOfiComp = response.Item2
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto(), "Error Parametros", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error Parametros", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -824,17 +824,17 @@ Public Class frmCalculaActivoFijo
         Dim boolResProceso As Boolean = False
         Dim ProcesoSeg As Integer = 0
         If listaProcesos.Count > 0 Then
-            ' The base sequence is the first non-zero SecProc in the order the API returned the
-            ' processes. The new run is numbered one above it.
-            ProcesoSeg = listaProcesos.Where(Function(proceso) proceso.SecProc <> 0).Select(Function(proceso) proceso.SecProc).First
+            ' The base sequence is the highest non-zero SecProc, the run the screen shows as the
+            ' latest. The new run is numbered one above it.
+            ProcesoSeg = listaProcesos.Where(Function(proceso) proceso.SecProc <> 0).Select(Function(proceso) proceso.SecProc).Max
         End If
 
         Dim ProcesoGuardar = GetProceso(ProcesoSeg)
-        SamitCargando.SetCargando(Me, "Guardando...")
+        PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim resultadoProc = Await Task.Run(Function() ApiActivos.GuardarProceso(ProcesoGuardar))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If resultadoProc.Item1.Resultado = ApiEstado.ERROR Then
-            SamitMensaje.Mostrar(resultadoProc.Item1.DetalleTexto(), "Error guardando el proceso.  Verifique el servidor y/o llame a soporte técnico", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultadoProc.Item1.DetalleTexto(), "Error guardando el proceso.  Verifique el servidor y/o llame a soporte técnico", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         Else
             boolResProceso = True
         End If
@@ -844,12 +844,12 @@ Public Class frmCalculaActivoFijo
         If boolResProceso Then
             'GUARDAR LOS VALORES DEL PROCESO RECORRER LISTA CALCULA ACTIVOS
             Dim ValoresGuardar = GetProceso(ProcesoSeg, , True)
-            SamitCargando.SetCargando(Me, "Guardando Valores...")
+            PeldenixCargando.SetCargando(Me, "Guardando Valores...")
             Dim resultadoval = Await Task.Run(Function() ApiActivos.GuardarValorProceso(ValoresGuardar))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If resultadoval.Resultado = ApiEstado.ERROR Then
-                SamitMensaje.Mostrar(resultadoval.DetalleTexto(), "Error guardando histórico del cálculo", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(resultadoval.DetalleTexto(), "Error guardando histórico del cálculo", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 boolResProceso = False
             Else
                 boolResProceso = True
@@ -891,7 +891,7 @@ Public Class frmCalculaActivoFijo
         '//Verificar si ya hay reparametrización
         Dim mensaje = ValidarComprobanteOficinas()
         If Not (String.IsNullOrWhiteSpace(mensaje)) Then
-            SamitMensaje.Mostrar(mensaje, "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(mensaje, "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
             Return False
         End If
 
@@ -988,11 +988,11 @@ Public Class frmCalculaActivoFijo
                 request.Documento = DocumentoActual
                 request.NumeroDocumentoAutomatico = True
 
-                SamitCargando.SetCargando(Me, "Guardando Documento...")
+                PeldenixCargando.SetCargando(Me, "Guardando Documento...")
                 Dim respuestaguardarDoc = Await Task.Run(Function()
                                                              Return ApiContabilidad.GuardarDocumentoActivoFijo(request)
                                                          End Function)
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If respuestaguardarDoc.Item1.Resultado = ApiEstado.Ok Then
                     EstaContabilizado = True
                     ' Links the documents the server returned to the run. Each link is awaited
@@ -1010,15 +1010,15 @@ Public Class frmCalculaActivoFijo
             Next
 
             If boolResProce And EstaContabilizado = False Then
-                SamitMensaje.Mostrar("Se Guardó el proceso pero los Registros NO Fueron Ingresados a Contabilidad", "INFORMACIÓN", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
+                PeldenixMensaje.Mostrar("Se Guardó el proceso pero los Registros NO Fueron Ingresados a Contabilidad", "INFORMACIÓN", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
                 Return boolResProce
             ElseIf EstaContabilizado Then
-                SamitMensaje.Mostrar("Todos los Registros Fueron Ingresados a la Contabilidad", "INFORMACIÓN", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
+                PeldenixMensaje.Mostrar("Todos los Registros Fueron Ingresados a la Contabilidad", "INFORMACIÓN", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
                 Return EstaContabilizado
 
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "ERROR")
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR")
         End Try
         Return False
 
@@ -1036,7 +1036,7 @@ Public Class frmCalculaActivoFijo
             ' A month whose Estado is set already has a posted run. It must be voided before it
             ' can be recalculated.
             If VentaMesSelect.Estado Then
-                SamitMensaje.Mostrar($"El mes de {VentaMesSelect.Mes} ya fue Calculado y Contabilizado. Para recalcular Debe Anular el Proceso anterior", "ERROR",
+                PeldenixMensaje.Mostrar($"El mes de {VentaMesSelect.Mes} ya fue Calculado y Contabilizado. Para recalcular Debe Anular el Proceso anterior", "ERROR",
                                                          Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 Return
             End If
@@ -1045,7 +1045,7 @@ Public Class frmCalculaActivoFijo
             ' third parties first.
             Dim ListaTerceros = ApiGeneral.GetTercero(Parametros.EmpresaIngreso.Nit)
             If ListaTerceros.Item2.Count = 0 Then
-                SamitMensaje.Mostrar($"El Nit de la Empresa no esta en la lista de Terceros. Debe crearlo...", "ERROR",
+                PeldenixMensaje.Mostrar($"El Nit de la Empresa no esta en la lista de Terceros. Debe crearlo...", "ERROR",
                                                Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 Return
 
@@ -1053,7 +1053,7 @@ Public Class frmCalculaActivoFijo
             ' Fecha is the last day of the focused month in the working year, so only the working
             ' month itself can be posted.
             If Not (Month(CDate(Fecha)) = Month(Parametros.FechaTrabajo)) Then
-                SamitMensaje.Mostrar("El mes de proceso no coincide con la fecha de trabajo actual.  No se puede guardar el documento", "ERROR",
+                PeldenixMensaje.Mostrar("El mes de proceso no coincide con la fecha de trabajo actual.  No se puede guardar el documento", "ERROR",
                                                          Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 Return
             End If
@@ -1061,16 +1061,16 @@ Public Class frmCalculaActivoFijo
             ' The voucher date must be strictly after the accounting lock date. A date equal to
             ' the lock date is rejected.
             If Not (CDate(Fecha) > Parametros.EmpresaIngreso.FechaBloqueoContabilidad) Then
-                SamitMensaje.Mostrar("No puede ingresar el comprobante con esta fecha, porque ya esta cerrada y/o bloqueada la Contabilidad", "ERROR",
+                PeldenixMensaje.Mostrar("No puede ingresar el comprobante con esta fecha, porque ya esta cerrada y/o bloqueada la Contabilidad", "ERROR",
                                                          Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 Return
             End If
 
-            If SamitMensaje.Mostrar($"¿Esta seguro de Contabilizar el cálculo de depreciación, amortización y agotamiento del mes?", "", Windows.MessageBoxButton.YesNo,
+            If PeldenixMensaje.Mostrar($"¿Esta seguro de Contabilizar el cálculo de depreciación, amortización y agotamiento del mes?", "", Windows.MessageBoxButton.YesNo,
                    Windows.MessageBoxImage.Question) = Windows.MessageBoxResult.Yes Then
 
-                SamitCargando.SetCargando(Me, $"Contabilizando depreciacion del mes {lbMes_Año.Text}...")
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.SetCargando(Me, $"Contabilizando depreciacion del mes {lbMes_Año.Text}...")
+                PeldenixCargando.RemoveCargando(Me)
 
                 Dim response = Await Contabilizar_Depreciacion()
 
@@ -1081,7 +1081,7 @@ Public Class frmCalculaActivoFijo
                     Await CargarMeses()
 
                 Else
-                    SamitMensaje.Mostrar("Se presentaron errores al contabilizar.  El proceso no termino...", "ERROR",
+                    PeldenixMensaje.Mostrar("Se presentaron errores al contabilizar.  El proceso no termino...", "ERROR",
                                                      Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 End If
             End If
@@ -1098,15 +1098,15 @@ Public Class frmCalculaActivoFijo
         Dim mesPro = gridMeses.GetItemEnfocadoIndex() + 1
         Dim NoAnuladoDoc As String = ""
         If Not (procesoSel.anulado) Then
-            If SamitMensaje.Mostrar($"Desea Anular el Proceso Seleccionado?", "", Windows.MessageBoxButton.YesNo,
+            If PeldenixMensaje.Mostrar($"Desea Anular el Proceso Seleccionado?", "", Windows.MessageBoxButton.YesNo,
                 Windows.MessageBoxImage.Question) = Windows.MessageBoxResult.Yes Then
 
-                SamitCargando.SetCargando(Me, $"Anulando Proceso {procesoSel.SecProc}...")
+                PeldenixCargando.SetCargando(Me, $"Anulando Proceso {procesoSel.SecProc}...")
                 ' The API marks the run and returns the documents linked to it. The header is then
                 ' saved again as voided under the same SecProc. Each document is voided
                 ' afterwards, and failures are collected into one message.
                 Dim response = Await Task.Run(Function() ApiActivos.AnularProceso(procesoSel.SecProc))
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If response.Item1.Resultado = ApiEstado.Ok Then
 
                     Dim procesoAnulado = GetProceso(procesoSel.SecProc, True)
@@ -1122,17 +1122,17 @@ Public Class frmCalculaActivoFijo
                             Next
 
                             If Not (String.IsNullOrWhiteSpace(NoAnuladoDoc)) Then
-                                SamitMensaje.Mostrar($"{NoAnuladoDoc}", $"ERROR ANULANDO DOCUMENTO DEL PROCESO", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                                PeldenixMensaje.Mostrar($"{NoAnuladoDoc}", $"ERROR ANULANDO DOCUMENTO DEL PROCESO", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                             Else
-                                SamitMensaje.Mostrar($"Documentos ANULADOS Correctamente, Proceso Anulado", "", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
+                                PeldenixMensaje.Mostrar($"Documentos ANULADOS Correctamente, Proceso Anulado", "", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
                             End If
                         Else
-                            SamitMensaje.Mostrar($"Documento del Proceso Inexistente, Anulando Proceso...", "", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                            PeldenixMensaje.Mostrar($"Documento del Proceso Inexistente, Anulando Proceso...", "", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
 
                         End If
 
                     Else
-                        SamitMensaje.Mostrar(responseActualiza.Item1.DetalleTexto(), $"Error Anulando el Proceso", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                        PeldenixMensaje.Mostrar(responseActualiza.Item1.DetalleTexto(), $"Error Anulando el Proceso", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                     End If
 
                     Await CargarMeses()
@@ -1150,10 +1150,10 @@ Public Class frmCalculaActivoFijo
                 listaUltDocumentos = response.Item2
                 SiHay = True
             Else
-                SamitMensaje.Mostrar($"Documento Inexistente", "", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar($"Documento Inexistente", "", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
             End If
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto(), $"Error Docuentos del Ultimo Procesos", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), $"Error Docuentos del Ultimo Procesos", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         End If
 
         Return SiHay
@@ -1180,16 +1180,16 @@ Public Class frmCalculaActivoFijo
                 listaColumnas.Add(New ColumnaGrilla() With {.Dato = "Elaboro", .Titulo = "Elaboro"})
                 listaColumnas.Add(New ColumnaGrilla() With {.Dato = "Estado", .Titulo = "Estado"})
 
-                Dim frm As New SamitBusqueda
+                Dim frm As New PeldenixBusqueda With {.Columnas = listaColumnas}
                 frm.Datos = listaUltDocumentos
-                Dim elemento = SamitVentana.Mostrar(frm, $" Lista De Documentos Depreciados. Seleccione Para Imprimir.",
+                Dim elemento = PeldenixVentana.Mostrar(frm, $" Lista De Documentos Depreciados. Seleccione Para Imprimir.",
                                     Me, 300, 1050, False, False)
 
                 If Not IsNothing(elemento) Then
                     Dim doc = CType(frm.ItemSeleccionado, ConsultaActivoComprobante)
                     Dim frmcont = New ZentaVo.frmComprobantePrint()
                     frmcont.SecuencialDocumento = doc.Doc_Secuencial
-                    SamitVentana.Mostrar(frmcont, "Imprimir Documento Contable", Me)
+                    PeldenixVentana.Mostrar(frmcont, "Imprimir Documento Contable", Me)
                 End If
             End If
         End If
@@ -1198,7 +1198,7 @@ Public Class frmCalculaActivoFijo
     End Sub
 
     Private Async Sub BtnImprimeListaDevalua_Click(sender As Object, e As RoutedEventArgs)
-        If SamitMensaje.Mostrar($"Desea Imprimir el ultimo registro Devaluado?", "", Windows.MessageBoxButton.YesNo,
+        If PeldenixMensaje.Mostrar($"Desea Imprimir el ultimo registro Devaluado?", "", Windows.MessageBoxButton.YesNo,
               Windows.MessageBoxImage.Question) = Windows.MessageBoxResult.Yes Then
             Dim rpt As XtraReport
             ' Prints the last stored run loaded, not an unsaved calculation. The values are copied
@@ -1206,14 +1206,14 @@ Public Class frmCalculaActivoFijo
             Dim ListaImprimir = ListaUltimosProcesoDep
             Dim MesProceso = lbMes_Año.Text
             Dim ImprimeAgrupando = chbImprimirAgrupadoOficina.IsChecked
-            SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
+            PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
 
             rpt = Await Task.Run(Function()
                                      Return ReportControllerActivos.ImprimirActivoDepreciado(Parametros.GetReportSesion(), ListaImprimir, MesProceso, ImprimeAgrupando)
                                  End Function)
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
-            SamitRptVisualizar.PrevisualizarReporte(rpt)
+            PeldenixRptVisualizar.PrevisualizarReporte(rpt)
         End If
     End Sub
 
@@ -1228,10 +1228,10 @@ Public Class frmCalculaActivoFijo
         CrearGrillaMeses()
         CrearGrillaProcesos()
 
-        SamitCargando.SetCargando(Me, "Cargando Comprobantes Oficina...")
+        PeldenixCargando.SetCargando(Me, "Cargando Comprobantes Oficina...")
         Await CargarOficinasConComprobante()
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         ' Checking the radio sets the default formula. Through MarcaOpciones it also arms later
         ' recalculation.

@@ -63,14 +63,14 @@ Public Class frmGruposActivoFijosCrear
 
     Private Sub CrearGrillaListaGrupoContable()
         Dim columnas = New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = "CodGrupo", .Titulo = "Código", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CodGrupo", .Titulo = "Código", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción de Grupo Contable", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaVrHis", .Titulo = "Cta Vr Histórico", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombreFormaPV", .Titulo = "Método Devalúa", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaPVal", .Titulo = "Cta Devalúa", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaGPVal", .Titulo = "Cta Gasto Devalúa", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaVal", .Titulo = "Cta Valorizaciones", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaDet", .Titulo = "Cta Deterioro", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaVrHis", .Titulo = "Cta Vr Histórico", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombreFormaPV", .Titulo = "Método Devalúa", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaPVal", .Titulo = "Cta Devalúa", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaGPVal", .Titulo = "Cta Gasto Devalúa", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaVal", .Titulo = "Cta Valorizaciones", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaDet", .Titulo = "Cta Deterioro", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "NombreEstado", .Titulo = "Estado Grupo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridListagruposContables.Columnas = columnas
     End Sub
@@ -242,7 +242,7 @@ Public Class frmGruposActivoFijosCrear
                     End If
                 Else
                     If TieneSaldos Or EstaenSucursal Then
-                        SamitMensaje.Mostrar($"La Cuenta { titulolb}: Tiene Saldo y/o Movimientos, No Puede Asignarse. Cuenta {aux.Codigo} {aux.NombreCuenta}", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                        PeldenixMensaje.Mostrar($"La Cuenta { titulolb}: Tiene Saldo y/o Movimientos, No Puede Asignarse. Cuenta {aux.Codigo} {aux.NombreCuenta}", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                         TieneMovimientos = True
                     End If
                 End If
@@ -344,7 +344,7 @@ Public Class frmGruposActivoFijosCrear
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub gridListagruposContables_PresionaBotonExportar(sender As Object, e As CancelEventArgs)
@@ -374,7 +374,7 @@ Public Class frmGruposActivoFijosCrear
                 btnImprimir.IsEnabled = False
             End If
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Grupos Activos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Grupos Activos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -394,7 +394,7 @@ Public Class frmGruposActivoFijosCrear
                 gridListagruposContables.Datos = Nothing
             End If
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Plan de Cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Plan de Cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -406,7 +406,7 @@ Public Class frmGruposActivoFijosCrear
 
 
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Plan de Cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Plan de Cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -427,10 +427,10 @@ Public Class frmGruposActivoFijosCrear
                 columnas.Add(New ColumnaGrilla() With {.Dato = "Descripcion", .Titulo = "Descripción"})
                 columnas.Add(New ColumnaGrilla() With {.Dato = "NombreFormaPV", .Titulo = "Metodo Devalua"})
 
-                Dim ventanamemoria = New SamitBusqueda
+                Dim ventanamemoria = New PeldenixBusqueda With {.Columnas = columnas}
                 ventanamemoria.Datos = ListaGrupos
 
-                Dim resultado = SamitVentana.Mostrar(ventanamemoria, "Seleccione Un grupo Contable", Me, 350, 900, False, False, 0, SizeToContent.Manual)
+                Dim resultado = PeldenixVentana.Mostrar(ventanamemoria, "Seleccione Un grupo Contable", Me, 350, 900, False, False, 0, SizeToContent.Manual)
                 ' A cancelled search leaves the form as it was and returns focus to the code.
                 If IsNothing(resultado) Then
                     txbCodGrupo.Enfocar()
@@ -440,7 +440,7 @@ Public Class frmGruposActivoFijosCrear
                 GrupoActivo = ventanamemoria.ItemSeleccionado
                 SetGrupoActivo(GrupoActivo)
             Else
-                SamitMensaje.Mostrar("No existe Registros a Mostrar", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No existe Registros a Mostrar", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
 
             End If
         ElseIf e.Key = Key.Return Then
@@ -524,7 +524,7 @@ Public Class frmGruposActivoFijosCrear
             ' This runs before GetGrupoActivo, so it tests the code held in GrupoActivo, not the
             ' text in txbCodGrupo.
             If ListaGrupos.Where(Function(a) a.CodGrupo = GrupoActivo.CodGrupo).Count > 0 Then
-                If SamitMensaje.Mostrar($"¿Desea Actualizar el Grupo Activo ({GrupoActivo.CodGrupo} {GrupoActivo.Descripcion}) Para Manejo de Activos Fijos?", "", MessageBoxButton.YesNo) = MessageBoxResult.No Then
+                If PeldenixMensaje.Mostrar($"¿Desea Actualizar el Grupo Activo ({GrupoActivo.CodGrupo} {GrupoActivo.Descripcion}) Para Manejo de Activos Fijos?", "", MessageBoxButton.YesNo) = MessageBoxResult.No Then
                     guardar = False
                 End If
             End If
@@ -536,17 +536,17 @@ Public Class frmGruposActivoFijosCrear
             'Le damos los valores que se le van a enviar
             Datos = GetGrupoActivo()
             'Esto crea un hilo Aparte para que se Pueda ejecutar la accion del api
-            SamitCargando.SetCargando(Me, "Guardando...")
+            PeldenixCargando.SetCargando(Me, "Guardando...")
 
             Dim response = Await Task.Run(Function() ApiActivos.GuardarGrupoActivo(Datos))
 
             'Aqui termina el hilo pero esto tiene que ejecutar luego de terminar el proceso 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             If response.Item1.Resultado = ApiEstado.OK Then
-                SamitMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
+                PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                 Limpiar()
             Else
-                SamitMensaje.Mostrar(response.Item1.DetalleTexto, "No se Pudo Guardar El grupo Contable", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "No se Pudo Guardar El grupo Contable", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
     End Sub
@@ -555,13 +555,13 @@ Public Class frmGruposActivoFijosCrear
         If IsNothing(GrupoActivo) Then
             Exit Sub
         End If
-        If (SamitMensaje.Mostrar($"¿Esta seguro que desea eliminar el Grupo Contable : {GrupoActivo.CodGrupo} {GrupoActivo.Descripcion}?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes) Then
+        If (PeldenixMensaje.Mostrar($"¿Esta seguro que desea eliminar el Grupo Contable : {GrupoActivo.CodGrupo} {GrupoActivo.Descripcion}?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes) Then
             Dim response = Await Task.Run(Function() ApiActivos.EliminarGrupoActivo(GrupoActivo.CodGrupo))
             If response.Item1.Resultado = ApiEstado.OK Then
-                SamitMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
-                SamitCargando.RemoveCargando(Me)
+                PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
+                PeldenixCargando.RemoveCargando(Me)
             Else
-                SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error al Eliminar el Grupo Activo", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error al Eliminar el Grupo Activo", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
             ' The list is reloaded whether the delete succeeded or failed.
             Limpiar()
@@ -576,14 +576,14 @@ Public Class frmGruposActivoFijosCrear
 
         Dim ListaReport = CType(gridListagruposContables.Datos, List(Of ActivoGrupo))
         'Esto crea un hilo Aparte para que se Pueda ejecutar la accion del api
-        SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
+        PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
 
         ' The report is built off the UI thread; only the preview runs back on it.
         Dim Report = Await Task.Run(Function() ReportControllerActivos.GetRptGruposActivos(Parametros.GetReportSesion, ListaReport))
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
-        SamitRptVisualizar.PrevisualizarReporte(Report, Nothing, True)
+        PeldenixRptVisualizar.PrevisualizarReporte(Report, Nothing, True)
 
     End Sub
 #End Region
@@ -597,14 +597,14 @@ Public Class frmGruposActivoFijosCrear
         If cargoForm = True Then Exit Sub
         CargarImagenesFormulario()
         CrearGrillaListaGrupoContable()
-        SamitCargando.SetCargando(Me, "Cargando Lista de Grupos Contables Activos...")
+        PeldenixCargando.SetCargando(Me, "Cargando Lista de Grupos Contables Activos...")
         Await CargarListaGruposActivos()
-        SamitCargando.SetText("Cargando Lista de plan de Cuentas...", Me)
+        PeldenixCargando.SetText("Cargando Lista de plan de Cuentas...", Me)
         Await CargarListaPlandeCuentas()
-        SamitCargando.SetText("Cargando Lista de plan Sucursal...", Me)
+        PeldenixCargando.SetText("Cargando Lista de plan Sucursal...", Me)
         Await CargarListaPlanSucursal()
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         ' Attached only after the account list is loaded, so a later chart-of-accounts change
         ' reloads it through UpdateFromObservable.
         Observable.Attach(Me)

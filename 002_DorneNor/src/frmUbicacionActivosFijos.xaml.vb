@@ -31,17 +31,17 @@ Public Class frmUbicacionActivosFijos
 
     Private Sub CrearGridUbicacionPrincipal()
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = "CodUbicacion", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.TextoDerecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CodUbicacion", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "Sucursal", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NomUbPrin", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.TextoDerecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NomUbPrin", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         gridListaUbiPrincipal.Columnas = columnas
     End Sub
 
     Private Sub CrearGridUbicacionEsp()
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = "Ub_Especifica", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.TextoDerecha, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Ub_Especifica", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "NomUbEsp", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "EsAlmacen", .Titulo = "Es almacen", .TipoDato = TipoDatoGrilla.Emoji, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "EsAlmacen", .Titulo = "Es almacen", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
 
         gridListaUbicacionEsp.Columnas = columnas
     End Sub
@@ -229,7 +229,7 @@ Public Class frmUbicacionActivosFijos
     End Function
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim ofi = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
+        Dim ofi = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, Nothing))
 
         If ofi.Item1.Resultado = ApiEstado.OK Then
             txbOficinaUbiPrincipal.ListaDatos = ofi.Item2

@@ -22,7 +22,7 @@ Public Class frmAgregarGrupo
         ' Nothing is sent while any required field is empty.
         If Not ValidarControles(gridInfo) Then
             PeldenixNotificacion.Mostrar("Complete los campos obligatorios", "Validación",
-                3, Nothing, Brushes.Red, TipoNotificacion.Informacion, Nothing, False)
+                3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
             Exit Sub
         End If
 
@@ -88,7 +88,7 @@ Public Class frmAgregarGrupo
             Dim respuesta As ApiResponse = response
             If respuesta Is Nothing Then
                 AlbeNor.PeldenixMensaje.Mostrar("No se recibió respuesta del servidor",
-                                                    "Error", MessageBoxImage.Error)
+                                                    "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return False
             End If
 
@@ -96,12 +96,12 @@ Public Class frmAgregarGrupo
             ' can tell a save from Salir, which closes with Nothing.
             If respuesta.Estado = "OK" Then
                 AlbeNor.PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Catálogo de clasificación",
-                                                         3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
+                                                         3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
                 AlbeNor.PeldenixMensaje.Mostrar(respuesta.DetalleTexto(),
-                                                    "Error", MessageBoxImage.Error)
+                                                    "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception

@@ -19,7 +19,7 @@ Public Class frmAgregarTipoUnidadOperativa
         Dim nombre As String = Convert.ToString(txtNombre.ValordelControl).Trim()
 
         If codigo = "" OrElse nombre = "" Then
-            PeldenixMensaje.Mostrar("Código y nombre son obligatorios.", "Validación", MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Código y nombre son obligatorios.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -40,17 +40,17 @@ Public Class frmAgregarTipoUnidadOperativa
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarTipoUnidadOperativa(request))
 
             If respuesta Is Nothing OrElse respuesta.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Tipo de Unidad Operativa", MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Tipo de Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
                 ' Exit Try still runs Finally, which re-enables Guardar so the user can correct
                 ' and retry.
                 Exit Try
             End If
 
-            PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Tipos de Unidad Operativa", 3, Nothing, Media.Brushes.Green, TipoNotificacion.Success)
+            PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Tipos de Unidad Operativa", 3, Nothing, Media.Brushes.Green, TipoNotificacion.NoAplica)
             ' Closes with True, unlike Cancelar, which closes with Nothing.
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible guardar el tipo de unidad operativa. Intente nuevamente.", "Tipo de Unidad Operativa", MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar el tipo de unidad operativa. Intente nuevamente.", "Tipo de Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -23,20 +23,20 @@ Partial Public Class frmCambiarEstadoTipoUnidadOperativa
     End Sub
 
     Private Sub Cancelar_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Async Sub Confirmar_Click(sender As Object, e As RoutedEventArgs)
         If ocupado OrElse Tipo Is Nothing Then Return
 
         If Tipo.EsSistema Then
-            SamitMensaje.Mostrar("Los tipos de sistema no permiten cambio de estado.", "Validación", MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Los tipos de sistema no permiten cambio de estado.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return
         End If
 
         Dim motivo = Convert.ToString(txtMotivo.ValordelControl).Trim()
         If motivo = "" Then
-            SamitMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return
         End If
 
@@ -51,23 +51,23 @@ Partial Public Class frmCambiarEstadoTipoUnidadOperativa
         ocupado = True
         btnConfirmar.IsEnabled = False
         Try
-            SamitCargando.SetCargando(Me, "Actualizando estado...")
+            PeldenixCargando.SetCargando(Me, "Actualizando estado...")
             ' Task.Run keeps the blocking service call off the UI thread; after Await the code
             ' resumes on the UI thread, so controls can be touched again.
             Dim res = Await System.Threading.Tasks.Task.Run(Function() ApiAlmacen.CambiarEstadoTipoUnidadOperativa(request))
             If res Is Nothing OrElse res.Estado <> "OK" Then
-                SamitMensaje.Mostrar(If(res Is Nothing, "No hubo respuesta del servicio.", res.DetalleTexto()), "Estado", MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(res Is Nothing, "No hubo respuesta del servicio.", res.DetalleTexto()), "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return
             End If
 
-            SamitNotificacion.Mostrar(res.DetalleTexto(), "Estado", 3, Nothing, Brushes.Green)
-            SamitVentana.Cerrar(True, Me)
+            PeldenixNotificacion.Mostrar(res.DetalleTexto(), "Estado", 3, Nothing, Brushes.Green)
+            PeldenixVentana.Cerrar(True, Me)
         Catch
-            SamitMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             ' Finally also runs after the early Return on a failed response and after closing, so
             ' the form is always unlocked.
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             ocupado = False
             btnConfirmar.IsEnabled = True
         End Try

@@ -168,7 +168,7 @@ Public Class frmEditarConsecutivo
     Private Async Sub btnGuardar_Click(sender As Object, e As RoutedEventArgs)
         If Consecutivo Is Nothing Then Exit Sub
         If Not ValidarControles(gridInfo) Then
-            PeldenixNotificacion.Mostrar("Complete los campos obligatorios", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.Normal, Nothing, False)
+            PeldenixNotificacion.Mostrar("Complete los campos obligatorios", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
             Exit Sub
         End If
 
@@ -176,7 +176,7 @@ Public Class frmEditarConsecutivo
         Dim longitudNumerica = ObtenerOpcionalInt(Convert.ToString(txbLongitud.ValordelControl))
         ' Empty means no fixed length. Only 0 or negatives are rejected here.
         If longitudNumerica.HasValue AndAlso longitudNumerica.Value <= 0 Then
-            PeldenixNotificacion.Mostrar("La longitud numérica debe ser vacía o mayor que 0.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.Normal, Nothing, False)
+            PeldenixNotificacion.Mostrar("La longitud numérica debe ser vacía o mayor que 0.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
             txbLongitud.TieneErrorControl = True
             Exit Sub
         End If
@@ -189,7 +189,7 @@ Public Class frmEditarConsecutivo
             ' After first use, going from unlimited to a finite limit would shrink the range, so
             ' it is rejected.
             If Not valorHastaActual.HasValue AndAlso valorHastaNuevo.HasValue Then
-                PeldenixNotificacion.Mostrar("No es posible reducir el valor máximo de Ilimitado a un valor finito.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.Normal, Nothing, False)
+                PeldenixNotificacion.Mostrar("No es posible reducir el valor máximo de Ilimitado a un valor finito.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
                 txbValorHasta.TieneErrorControl = True
                 Exit Sub
             End If
@@ -197,7 +197,7 @@ Public Class frmEditarConsecutivo
             ' With a current limit of 1000, 500 is rejected while 1000, 2000 or empty (unlimited)
             ' are accepted.
             If valorHastaActual.HasValue AndAlso valorHastaNuevo.HasValue AndAlso valorHastaNuevo.Value < valorHastaActual.Value Then
-                PeldenixNotificacion.Mostrar("El valor máximo solo puede mantenerse o ampliarse.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.Normal, Nothing, False)
+                PeldenixNotificacion.Mostrar("El valor máximo solo puede mantenerse o ampliarse.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
                 txbValorHasta.TieneErrorControl = True
                 Exit Sub
             End If
@@ -266,23 +266,23 @@ Public Class frmEditarConsecutivo
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarConsecutivo(request))
 
             If respuesta Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return False
             End If
 
             If respuesta.Estado = "OK" Then
-                PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Consecutivos", 3, Nothing, Brushes.Green, TipoNotificacion.Normal, Nothing, False)
+                PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Consecutivos", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
                 ' The window closes with True only on success. On an error it stays open with the
                 ' user's edits intact.
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return False
             End If
 
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible guardar el consecutivo. Intente nuevamente.", "Error", MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar el consecutivo. Intente nuevamente.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             Return False
         Finally
             PeldenixCargando.RemoveCargando(Me)

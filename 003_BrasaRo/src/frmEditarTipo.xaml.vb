@@ -96,7 +96,7 @@ Partial Public Class frmEditarTipo
         If codigo.Length > 30 OrElse Not Regex.IsMatch(codigo, "^[A-Z0-9_]+$") Then
             PeldenixNotificacion.Mostrar("El código solo admite letras mayúsculas A-Z, dígitos 0-9 y guion bajo (_), máximo 30 caracteres.",
                                       "Validación", 3, Nothing, System.Windows.Media.Brushes.Red,
-                                      AlbeNor.TipoNotificacion.Ninguno, Nothing, False)
+                                      AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
             txbCodigo.TieneErrorControl = True
             Return False
         End If
@@ -135,7 +135,7 @@ Partial Public Class frmEditarTipo
     Private Async Sub btnGuardar_Click(sender As Object, e As System.Windows.RoutedEventArgs)
 
         If ValidarControles(gridInfo) = False Then
-            PeldenixNotificacion.Mostrar("Complete los campos obligatorios", "Validación", 3, Nothing, System.Windows.Media.Brushes.Red, AlbeNor.TipoNotificacion.Ninguno, Nothing, False)
+            PeldenixNotificacion.Mostrar("Complete los campos obligatorios", "Validación", 3, Nothing, System.Windows.Media.Brushes.Red, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
             Return
         End If
 
@@ -150,7 +150,7 @@ Partial Public Class frmEditarTipo
             If String.IsNullOrWhiteSpace(Convert.ToString(txbMotivo.ValordelControl)) Then
                 PeldenixNotificacion.Mostrar("El motivo es obligatorio para cambiar el código o el nombre.",
                                           "Validación", 3, Nothing, System.Windows.Media.Brushes.Red,
-                                          AlbeNor.TipoNotificacion.Ninguno, Nothing, False)
+                                          AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                 txbMotivo.TieneErrorControl = True
                 Return
             End If
@@ -191,18 +191,18 @@ Partial Public Class frmEditarTipo
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarTipoMovimiento(info))
 
             If respuesta Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return False
             End If
 
             If respuesta.Estado = "OK" Then
-                PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Tipos de Movimiento", 3, Nothing, System.Windows.Media.Brushes.Green, AlbeNor.TipoNotificacion.Ninguno, Nothing, False)
+                PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Tipos de Movimiento", 3, Nothing, System.Windows.Media.Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                 ' Closes with True only when the service answers "OK", so the caller can tell
                 ' a save from a cancel, which passes Nothing.
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return False
             End If
 

@@ -69,7 +69,7 @@ Public Class frmGestionarGrupos
 
         columnas.Add(New ColumnaGrilla With {.Dato = "CantidadSubgrupos",
                                               .Titulo = "Subgr.",
-                                              .TipoDato = TipoDatoGrilla.Entero,
+                                              .TipoDato = TipoDatoGrilla.Numero,
                                               .AlineacionHeader = HorizontalAlignment.Center,
                                               .Alineacion = HorizontalAlignment.Center})
 

@@ -96,7 +96,7 @@ Partial Public Class frmTiposMovimientos
     Private Async Sub btnNuevoSubtipo_Click(sender As Object, e As RoutedEventArgs)
         ' Repeats the rule behind btnNuevoSubtipo.IsEnabled before opening the dialog.
         If TipoSeleccionado Is Nothing OrElse Not TipoSeleccionado.Activo Then
-            PeldenixNotificacion.Mostrar("Debe seleccionar un tipo activo antes de agregar un subtipo", "Tipos de Movimiento", 3, Nothing, Nothing, TipoNotificacion.Advertencia, Nothing, False)
+            PeldenixNotificacion.Mostrar("Debe seleccionar un tipo activo antes de agregar un subtipo", "Tipos de Movimiento", 3, Nothing, Nothing, TipoNotificacion.NoAplica, Nothing, False)
             Return
         End If
         Dim frm As New frmAgregarSubtipo With {

@@ -11,12 +11,12 @@ Partial Public Class frmTiposMovimientos
     ''' </summary>
     Private Async Function ConsultarTiposAsync() As Task
 
-        Dim request As TipoMovimientoConsultaRequest = New TipoMovimientoConsultaRequest()
+        Dim request As TipoMovimientoConsultaRequest = New TipoMovimientoConsultaRequest With {.Estado = ObtenerEstadoTipo(), .TextoBusqueda = txbBuscar.ValordelControl}
         Dim res As ApiResponse = Await ApiAlmacen.EjecutarPostAsync(Function()
                                                                         Return ApiAlmacen.ConsultarTiposMovimiento(request)
                                                                     End Function)
-        If Not res.LanzoExcepcion Then
-            Dim lista As List(Of TipoMovimientoAlmacen) = res.Resultado
+        If res.Resultado = ApiEstado.OK Then
+            Dim lista As List(Of TipoMovimientoAlmacen) = CType(res.ObjetoRes, Newtonsoft.Json.Linq.JArray).ToObject(Of List(Of TipoMovimientoAlmacen))()
             Xaml.VaciarObservable(Of TipoMovimientoAlmacen)(gridTipos.Datos)
             Xaml.FillObservable(Of TipoMovimientoAlmacen)(gridTipos.Datos, lista)
             ' Counts are loaded before the selection is restored, so the subtype panel waits for
@@ -30,15 +30,15 @@ Partial Public Class frmTiposMovimientos
     Private Async Function CargarConteoSubtiposAsync(lista As List(Of TipoMovimientoAlmacen)) As Task
         For Each itm In lista
             Dim request As SubtipoMovimientoConsultaRequest = New SubtipoMovimientoConsultaRequest With {
-                .Activo = "TODOS",
-                .Buscar = "",
+                .Estado = "TODOS",
+                .TextoBusqueda = "",
                 .TipoMovimientoId = itm.Id
                 }
             Dim res As ApiResponse = Await ApiAlmacen.EjecutarPostAsync(Function()
                                                                             Return ApiAlmacen.ConsultarSubtiposMovimiento(request)
                                                                         End Function)
-            If Not res.LanzoExcepcion AndAlso res.Resultado IsNot Nothing Then
-                Dim listaSub As List(Of SubtipoMovimientoAlmacen) = res.Resultado
+            If res.Resultado = ApiEstado.OK AndAlso res.ObjetoRes IsNot Nothing Then
+                Dim listaSub As List(Of SubtipoMovimientoAlmacen) = CType(res.ObjetoRes, Newtonsoft.Json.Linq.JArray).ToObject(Of List(Of SubtipoMovimientoAlmacen))()
                 itm.CantidadSubtipos = listaSub.Count
             Else
                 itm.CantidadSubtipos = 0
@@ -63,15 +63,15 @@ Partial Public Class frmTiposMovimientos
         If TipoSeleccionado IsNot Nothing Then tipoId = TipoSeleccionado.Id
 
         Dim request As SubtipoMovimientoConsultaRequest = New SubtipoMovimientoConsultaRequest With {
-            .Activo = "TODOS",
-            .Buscar = "",
+            .Estado = ObtenerEstadoSubtipo(),
+            .TextoBusqueda = txbBuscarSub.ValordelControl,
             .TipoMovimientoId = tipoId
             }
         Dim res As ApiResponse = Await ApiAlmacen.EjecutarPostAsync(Function()
                                                                         Return ApiAlmacen.ConsultarSubtiposMovimiento(request)
                                                                     End Function)
-        If Not res.LanzoExcepcion Then
-            Dim lista As List(Of SubtipoMovimientoAlmacen) = res.Resultado
+        If res.Resultado = ApiEstado.OK Then
+            Dim lista As List(Of SubtipoMovimientoAlmacen) = CType(res.ObjetoRes, Newtonsoft.Json.Linq.JArray).ToObject(Of List(Of SubtipoMovimientoAlmacen))()
             Xaml.VaciarObservable(Of SubtipoMovimientoAlmacen)(gridSubtipos.Datos)
             If TipoSeleccionado IsNot Nothing Then
                 ' TipoSeleccionado is read after the await. If another type was picked meanwhile,

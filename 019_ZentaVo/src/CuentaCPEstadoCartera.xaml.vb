@@ -24,38 +24,40 @@ Partial Public Class frmCuentaCPEstadoCartera
     Private Sub CrearColumnasGrilla()
         Dim Columnas As New ListaColumnaGrilla
         If TipoForm = "vendedor" Then
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Vendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "NombreVendedor", .Titulo = "Nombre del Vendedor", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Vendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "NombreVendedor", .Titulo = "Nombre del Vendedor", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         End If
         If TipoForm = "general" Or TipoForm = "vendedor" Or TipoForm = "municipio" Then
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Text, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "NombreTer", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "NombreTer", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         End If
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked.Value})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Sucursal", .Titulo = "Ofi", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre de la Cuenta", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NumDoc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked.Value})
+        If TipoForm <> "municipio" Then ' municipio mode adds its own Estab column below
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked.Value})
+        End If
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Sucursal", .Titulo = "Ofi", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre de la Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NumDoc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked.Value})
         Columnas.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "FechaVence", .Titulo = "Vence", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "DiasMora", .Titulo = "Días de Mora", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "DiasMora", .Titulo = "Días de Mora", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Saldo", .Titulo = "Valor Saldo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ' Contact columns exist only in "estado" and "general" modes. Even there they stay hidden
         ' unless chbIncluirDireccion was checked.
         If TipoForm = "estado" Or TipoForm = "general" Then
-            Columnas.Add(New ColumnaGrilla With {.Dato = "TextoVencido", .titulo = "Estado", .tipodato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Correo", .titulo = "Correo", .tipodato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "dir", .titulo = "Direccion", .tipodato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "T1", .titulo = "Telefono 1", .tipodato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "T2", .titulo = "Telefono 2", .tipodato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "cel", .titulo = "Celular", .tipodato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "TextoVencido", .titulo = "Estado", .tipodato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Correo", .titulo = "Correo", .tipodato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "dir", .titulo = "Direccion", .tipodato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "T1", .titulo = "Telefono 1", .tipodato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "T2", .titulo = "Telefono 2", .tipodato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "cel", .titulo = "Celular", .tipodato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked.Value})
         End If
         If TipoForm = "municipio" Then
-            Columnas.Add(New ColumnaGrilla With {.Dato = "MunicipioNombre", .Titulo = "Municipio", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Ciudad", .Titulo = "Ciudad Estab.", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "ZonaNombre", .Titulo = "Zona", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "MunicipioNombre", .Titulo = "Municipio", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Ciudad", .Titulo = "Ciudad Estab.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "ZonaNombre", .Titulo = "Zona", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
             Columnas.Add(New ColumnaGrilla With {.Dato = "Rango0", .Titulo = "Rango0", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             Columnas.Add(New ColumnaGrilla With {.Dato = "Rango1", .Titulo = "Rango1", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             Columnas.Add(New ColumnaGrilla With {.Dato = "Rango2", .Titulo = "Rango2", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})

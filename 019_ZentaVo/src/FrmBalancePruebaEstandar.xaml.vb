@@ -63,10 +63,10 @@ Public Class frmBalancePruebaEstandar
                 New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center}, 'Codigo de la cuenta
                 New ColumnaGrilla With {.Dato = "EsdeMovimiento", .Titulo = "Es de Movimiento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Visible = False},
                 New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True}, 'Nombre de la cuenta
-                New ColumnaGrilla With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right},
-                New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")},
-                New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")},
-                New ColumnaGrilla With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right}
+                New ColumnaGrilla With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right},
+                New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")},
+                New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")},
+                New ColumnaGrilla With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right}
             }
         End With
 
@@ -173,7 +173,7 @@ Public Class frmBalancePruebaEstandar
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As Windows.RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
 #End Region
@@ -194,15 +194,15 @@ Public Class frmBalancePruebaEstandar
         cbxMesHasta.ValordelControl = Parametros.FechaTrabajo.Month
         cbxNivel.ValordelControl = 6
 
-        SamitCargando.SetCargando(Me, "Cargando Oficinas...")
+        PeldenixCargando.SetCargando(Me, "Cargando Oficinas...")
         Await CargarOficinas()
 
         txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
 
-        SamitCargando.SetText("Cargando Listado de Cuentas...", Me)
+        PeldenixCargando.SetText("Cargando Listado de Cuentas...", Me)
         Await CargarListaCuentas()
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         ' Registers for change events only after offices and accounts have loaded the first time.
         Attach(Me)
 
@@ -230,8 +230,8 @@ Public Class frmBalancePruebaEstandar
 
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim CargarResultado = Await Task.Run(Function() GetOficinas(0, True, 0, True))
-        If CargarResultado.Item1.Resultado = ApiEstado.Ok Then txbOficina.ListaDatos = CargarResultado.Item2 Else SamitMensaje.Mostrar(CargarResultado.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+        Dim CargarResultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
+        If CargarResultado.Item1.Resultado = ApiEstado.Ok Then txbOficina.ListaDatos = CargarResultado.Item2 Else PeldenixMensaje.Mostrar(CargarResultado.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
 
         ' Returns True even when loading fails; the error is reported only through the message
         ' box.
@@ -244,7 +244,7 @@ Public Class frmBalancePruebaEstandar
             txbCuentaDesde.ListaDatos = CargarResultado.Item2
             txbCuentaHasta.ListaDatos = CargarResultado.Item2
         Else
-            SamitMensaje.Mostrar(CargarResultado.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(CargarResultado.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -267,13 +267,13 @@ Public Class frmBalancePruebaEstandar
         Dim FechaDesde = PrimerDiaDelMes(New DateTime(Parametros.FechaTrabajo.Year, cbxMesDesde.SelectedValue, 1)).ToShortDateString
         Dim FechaHasta = UltimoDiaDelMes(New DateTime(Parametros.FechaTrabajo.Year, cbxMesHasta.SelectedValue, 1)).ToShortDateString
 
-        SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
+        PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
         Dim rptComprobante = Await Task.Run(Function() GetRptBalancePrueba(Titulo, CuentaDesde, CuentaHasta,
                                                                            FechaDesde,
                                                                            FechaHasta,
                                                                            ListaBalancePruebaEstandar, "Estandar", Parametros.GetReportSesion))
-        SamitCargando.RemoveCargando(Me)
-        SamitRptVisualizar.PrevisualizarReporte(rptComprobante)
+        PeldenixCargando.RemoveCargando(Me)
+        PeldenixRptVisualizar.PrevisualizarReporte(rptComprobante)
     End Sub
     Private Async Sub BtnConsultar_Click(sender As Object, e As Windows.RoutedEventArgs)
         ' Blocks a second query while one is awaiting the server, even if the click arrives before
@@ -294,9 +294,9 @@ Public Class frmBalancePruebaEstandar
             Long.TryParse(txbCuentaDesde.ValordelControl, CuentaDesde)
             Long.TryParse(txbCuentaHasta.ValordelControl, CuentaHasta)
 
-            SamitCargando.SetCargando(Me, "Consultando Balance...")
+            PeldenixCargando.SetCargando(Me, "Consultando Balance...")
             Dim ResultadoConsulta = Await Task.Run(Function() GetBalancePruebaStandar(CuentaDesde, CuentaHasta, MesDesde, MesHasta, Nivel, Oficina))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If ResultadoConsulta.Item1.Resultado = ApiEstado.Ok Then
                 grillaBalancePruebaEstandar.Datos = ResultadoConsulta.Item2
@@ -313,7 +313,7 @@ Public Class frmBalancePruebaEstandar
                     btnInforme.IsEnabled = True
                 End If
             Else
-                SamitMensaje.Mostrar(ResultadoConsulta.Item1.DetalleTexto, "Error Generando el Balance de Prueba Estandar", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(ResultadoConsulta.Item1.DetalleTexto, "Error Generando el Balance de Prueba Estandar", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
             btnConsultar.IsEnabled = True
             btnConsultar.Focus()

@@ -64,7 +64,7 @@ Public Class frmExogenaParametrizacion
         columnas.Add(New ColumnaGrilla With {.Dato = "CuentaDesde", .Titulo = "Cuenta Desde", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = 0})
         columnas.Add(New ColumnaGrilla With {.Dato = "CuentaHasta", .Titulo = "Cuenta Hasta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = 0})
         columnas.Add(New ColumnaGrilla With {.Dato = "NombreFormaCalculo", .Titulo = "Forma de Calculo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = 0})
-        columnas.Add(New ColumnaGrilla With {.Dato = "UnSoloNit", .Titulo = "Un solo Nit", .TipoDato = TipoDatoGrilla.Check, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = 0})
+        columnas.Add(New ColumnaGrilla With {.Dato = "UnSoloNit", .Titulo = "Un solo Nit", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = 0})
         columnas.Add(New ColumnaGrilla With {.Dato = "NitUnico", .Titulo = "Nit", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = 0})
         columnas.Add(New ColumnaGrilla With {.Dato = "Incluye", .Titulo = "Comprobantes Incluye", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = 0})
         gridParametros.Columnas = columnas
@@ -146,7 +146,7 @@ Public Class frmExogenaParametrizacion
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub CbxComprobantes_SelectedIndexChanged(sender As Object, e As RoutedEventArgs)
@@ -182,7 +182,7 @@ Public Class frmExogenaParametrizacion
     Private Async Function SeleccionarFormatoyVersion() As Task(Of Boolean)
         Dim result As Boolean
         ' A result of Nothing means the user cancelled. Loaded then closes the control.
-        Dim formato As FormatoVersion = SamitVentana.Mostrar(New frmPopUpExogenaVersionFormato, "Seleccione La version y el formato ", Me, 500, 850, False, False, 0, SizeToContent.Manual)
+        Dim formato As FormatoVersion = PeldenixVentana.Mostrar(New frmPopUpExogenaVersionFormato, "Seleccione La version y el formato ", Me, 500, 850, False, False, 0, SizeToContent.Manual)
         If IsNothing(formato) Then
             result = False
         Else
@@ -190,9 +190,9 @@ Public Class frmExogenaParametrizacion
             VersionActual = formato.Version
             ' Año holds a date, and the title shows only its year.
             gridParametros.Titulo = $"Columnas configuradas Formato {FormatoActual.CodigoFormato}  AÑO {Year(VersionActual.Año)}  | {FormatoActual.NombreFormato}"
-            SamitCargando.SetCargando(Me, "Cargando Columnas")
+            PeldenixCargando.SetCargando(Me, "Cargando Columnas")
             Await CargarColumnas()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             txbColumna.Enfocar()
             result = True
         End If
@@ -207,7 +207,7 @@ Public Class frmExogenaParametrizacion
         If columnas.Item1.Resultado = ApiEstado.OK Then
             txbColumna.ListaDatos = columnas.Item2.Where(Function(c) c.Tipo = 13).ToList
         Else
-            SamitMensaje.Mostrar(columnas.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(columnas.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -216,7 +216,7 @@ Public Class frmExogenaParametrizacion
         If conceptos.Item1.Resultado = ApiEstado.OK Then
             txbConcepto.ListaDatos = conceptos.Item2
         Else
-            SamitMensaje.Mostrar(conceptos.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(conceptos.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -226,7 +226,7 @@ Public Class frmExogenaParametrizacion
             txbCuentaDesde.ListaDatos = cuentas.Item2
             txbCuentaHasta.ListaDatos = cuentas.Item2
         Else
-            SamitMensaje.Mostrar(cuentas.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(cuentas.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -235,7 +235,7 @@ Public Class frmExogenaParametrizacion
         If comprobantes.Item1.Resultado = ApiEstado.OK Then
             cbxComprobantes.ItemsSource = comprobantes.Item2
         Else
-            SamitMensaje.Mostrar(comprobantes.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(comprobantes.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -244,7 +244,7 @@ Public Class frmExogenaParametrizacion
         If terceros.Item1.Resultado = ApiEstado.OK Then
             txbTercero.ListaDatos = terceros.Item2
         Else
-            SamitMensaje.Mostrar(terceros.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(terceros.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -255,7 +255,7 @@ Public Class frmExogenaParametrizacion
             listaConfiguracion = configuraciones.Item2
             gridParametros.Datos = listaConfiguracion
         Else
-            SamitMensaje.Mostrar(configuraciones.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(configuraciones.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -274,9 +274,9 @@ Public Class frmExogenaParametrizacion
         txbTercero.ValordelControl = Nothing
         cbxComprobantes.EditValue = Nothing
         txbColumna.SoloLectura = False
-        SamitCargando.SetCargando(Me, "Cargando Configuracions")
+        PeldenixCargando.SetCargando(Me, "Cargando Configuracions")
         Await CargarConfiguracionFormato()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         txbColumna.Enfocar()
     End Sub
     ''' <summary>
@@ -285,13 +285,13 @@ Public Class frmExogenaParametrizacion
     ''' </summary>
     Private Async Function GuardarConfiguracion() As Task(Of Boolean)
         Dim nueva = GetConfiguracion()
-        SamitCargando.SetCargando(Me, "Guardando Datos...")
+        PeldenixCargando.SetCargando(Me, "Guardando Datos...")
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GuardarExogenaConfiguracion(nueva))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             LimpiarFormulario()
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -300,7 +300,7 @@ Public Class frmExogenaParametrizacion
         Try
             Await GuardarConfiguracion()
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "ERROR")
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR")
         End Try
     End Sub
 
@@ -309,20 +309,20 @@ Public Class frmExogenaParametrizacion
             Dim configuracion = GetConfiguracion()
             ' With code 0, nothing happens and no message is shown.
             If configuracion.CodigoConfiguracion > 0 Then
-                If SamitMensaje.Mostrar("Seguro que desea eliminar la configuracion seleccionada?", "Mensaje", MessageBoxButton.YesNo, MessageBoxImage.Information) = MessageBoxResult.Yes Then
-                    SamitCargando.SetCargando(Me, "Eliminando configuracion...")
+                If PeldenixMensaje.Mostrar("Seguro que desea eliminar la configuracion seleccionada?", "Mensaje", MessageBoxButton.YesNo, MessageBoxImage.Information) = MessageBoxResult.Yes Then
+                    PeldenixCargando.SetCargando(Me, "Eliminando configuracion...")
                     ' The format is sent along with the rule.
                     Dim res = Await Task.Run(Function() ApiGeneral.EliminarExogenaConfiguracion(FormatoActual, configuracion))
-                    SamitCargando.RemoveCargando(Me)
+                    PeldenixCargando.RemoveCargando(Me)
                     If res.Item1.Resultado = ApiEstado.OK Then
                         LimpiarFormulario()
                     Else
-                        SamitMensaje.Mostrar(res.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                        PeldenixMensaje.Mostrar(res.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                     End If
                 End If
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "ERROR")
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR")
         End Try
     End Sub
 
@@ -344,24 +344,24 @@ Public Class frmExogenaParametrizacion
             ' Every later load uses FormatoActual, so the control closes if no format was chosen.
             Dim cargoFormato = Await SeleccionarFormatoyVersion()
             If Not cargoFormato Then
-                SamitVentana.Cerrar(Nothing, Me)
+                PeldenixVentana.Cerrar(Nothing, Me)
                 Return
             End If
             ' One overlay spans all loads, and only its text changes. The rules are loaded last,
             ' after the lookup lists are filled.
-            SamitCargando.SetCargando(Me, "Cargando Conceptos")
+            PeldenixCargando.SetCargando(Me, "Cargando Conceptos")
             Await CargarConceptos()
-            SamitCargando.SetText("Cargando Cuentas", Me)
+            PeldenixCargando.SetText("Cargando Cuentas", Me)
             Await CargarCuentas()
-            SamitCargando.SetText("Cargando Comprobantes", Me)
+            PeldenixCargando.SetText("Cargando Comprobantes", Me)
             Await CargarComprobantes()
 
-            SamitCargando.SetText("Cargando Terceros", Me)
+            PeldenixCargando.SetText("Cargando Terceros", Me)
             Await CargarTerceros()
-            SamitCargando.SetText("Cargando Configuracion", Me)
+            PeldenixCargando.SetText("Cargando Configuracion", Me)
 
             Await CargarConfiguracionFormato()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             ' After the third party is entered, focus jumps to Save.
             txbTercero.ControlDestinoFoco = btnGuardar

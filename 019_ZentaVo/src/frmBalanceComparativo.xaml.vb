@@ -188,7 +188,7 @@ Public Class frmBalanceComparativo
         Lista.Add(New ColumnaGrilla With {
                 .Dato = "Corriente",
                 .Titulo = "Cte",
-                .TipoDato = TipoDatoGrilla.ValorEntero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center
             })
         Lista.Add(New ColumnaGrilla With {
@@ -201,7 +201,7 @@ Public Class frmBalanceComparativo
         Lista.Add(New ColumnaGrilla With {
                 .Dato = "Saldo1",
                 .Titulo = FechaComparacion,
-                .TipoDato = TipoDatoGrilla.ValorDecimal,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             })
@@ -209,7 +209,7 @@ Public Class frmBalanceComparativo
         Lista.Add(New ColumnaGrilla With {
                 .Dato = "Porc1",
                 .Titulo = "% Part",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .FormatoDato = "0.00",
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
@@ -218,7 +218,7 @@ Public Class frmBalanceComparativo
         Lista.Add(New ColumnaGrilla With {
                 .Dato = "Saldo0",
                 .Titulo = FechaCorte,
-                .TipoDato = TipoDatoGrilla.ValorDecimal,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             })
@@ -226,7 +226,7 @@ Public Class frmBalanceComparativo
         Lista.Add(New ColumnaGrilla With {
                 .Dato = "Porc0",
                 .Titulo = "% Part",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .FormatoDato = "0.00",
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
@@ -235,7 +235,7 @@ Public Class frmBalanceComparativo
         Lista.Add(New ColumnaGrilla With {
                 .Dato = "Variacion",
                 .Titulo = "Variación",
-                .TipoDato = TipoDatoGrilla.ValorDecimal,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             })
@@ -243,7 +243,7 @@ Public Class frmBalanceComparativo
         Lista.Add(New ColumnaGrilla With {
                 .Dato = "PorVar",
                 .Titulo = "% Variación",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .FormatoDato = "0.00",
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
@@ -344,7 +344,7 @@ Public Class frmBalanceComparativo
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim resp = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
         If resp.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = resp.Item2

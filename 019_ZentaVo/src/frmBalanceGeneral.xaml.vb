@@ -58,13 +58,13 @@ Public Class frmBalanceGeneral
 
     Private Sub CrearGrillaBalanceGeneral()
         Dim listaColumnas As New Albenor.ListaColumnaGrilla From {
-           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.CodCta), .Titulo = "Cuenta", .TipoDato = AlbeNor.TipoDatoGrilla.cadena, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Left},
-           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.NomCta), .Titulo = "Descripcion", .TipoDato = AlbeNor.TipoDatoGrilla.cadena, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Left, .AutoAncho = True},
-           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel4), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.dinero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
-           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel3), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.dinero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
-           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel2), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.dinero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
-           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel01), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.dinero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
-           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.Nivel), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.dinero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right, .Visible = False}
+           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.CodCta), .Titulo = "Cuenta", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Left},
+           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.NomCta), .Titulo = "Descripcion", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Left, .AutoAncho = True},
+           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel4), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
+           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel3), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
+           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel2), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
+           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.SaNivel01), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right},
+           New ColumnaGrilla With {.Dato = NameOf(BalanceGeneral.Nivel), .Titulo = " ", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Right, .Visible = False}
        }
 
         ' Columns already on the grid are kept and placed after the ones defined here.
@@ -348,7 +348,7 @@ Public Class frmBalanceGeneral
     End Sub
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim t = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim t = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         txbOficina.ListaDatos = t.Item2
         Return True
 

@@ -47,10 +47,10 @@ Public Class frmBalanceMesaMes
             New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.Cuenta), .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.EsdeMovimiento), .Titulo = "Es de Movimiento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Visible = False},
             New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.NomCuenta), .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.SA), .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.DB), .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")},
-            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.CR), .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")},
-            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.SF), .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
+            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.SA), .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.DB), .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")},
+            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.CR), .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")},
+            New ColumnaGrilla With {.Dato = NameOf(BalancesPrueba.SF), .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
             }
 
     End Sub
@@ -114,7 +114,7 @@ Public Class frmBalanceMesaMes
     End Sub
 
     Private Sub Limpiar()
-        ' Level 6 is the highest value in cbxNivel's ListaValores and matches the default set on
+        ' Level 6 is the highest value in cbxNivel's ValoresCombo and matches the default set on
         ' load.
         cbxNivel.ValordelControl = 6
         txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
@@ -220,7 +220,7 @@ Public Class frmBalanceMesaMes
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' Runs off the UI thread. Only the result is applied to controls after the Await.
-        Dim resultado = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If resultado.Item1.Resultado = ApiEstado.Ok Then
             txbOficina.ListaDatos = resultado.Item2
         Else

@@ -283,7 +283,7 @@ Public Class frmBalancePruebaAcumulado
 
         PeldenixCargando.SetCargando(Me, "Consultando Balance...")
 
-        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaMesAcumulado(contable, oficina, ctadesde, ctahasta))
+        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetBalanceGeneralMes(contable, oficina, ctadesde, ctahasta, Nothing))
         PeldenixCargando.RemoveCargando(Me)
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             ListaBalanceAcumulado = respuesta.Item2
@@ -347,7 +347,7 @@ Public Class frmBalancePruebaAcumulado
     End Sub
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             txbOficina.ListaDatos = respuesta.Item2
         Else

@@ -79,14 +79,14 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "SA",
                 .Titulo = "Saldo Anterior",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             },
             New ColumnaGrilla With {
                 .Dato = "DB",
                 .Titulo = "Débitos",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right,
                 .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")
@@ -94,7 +94,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "CR",
                 .Titulo = "Créditos",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right,
                 .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")
@@ -102,7 +102,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "SF",
                 .Titulo = "Saldo Final",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             }
@@ -114,7 +114,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
          New ColumnaGrilla With {
                  .Dato = "Tercero",
                  .Titulo = "Tercero",
-                 .TipoDato = TipoDatoGrilla.entero,
+                 .TipoDato = TipoDatoGrilla.Numero,
                  .FormatoDato = "N0",
                  .AlineacionHeader = HorizontalAlignment.Center
              },
@@ -128,14 +128,14 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "SA",
                 .Titulo = "Saldo Anterior",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             },
             New ColumnaGrilla With {
                 .Dato = "DB",
                 .Titulo = "Débitos",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right,
                 .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")
@@ -143,7 +143,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "CR",
                 .Titulo = "Créditos",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right,
                 .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")
@@ -151,7 +151,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "SF",
                 .Titulo = "Saldo Final",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             }
@@ -416,7 +416,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' Same contract as CargarCuentas: returns True even on failure, after showing the error.
-        Dim TraerOficinas = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim TraerOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If (TraerOficinas.Item1.Resultado = ApiEstado.Ok) Then
             Me.txbOficina.ListaDatos = TraerOficinas.Item2
         Else
@@ -521,7 +521,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "Tercero",
                 .Titulo = "Tercero",
-                .TipoDato = TipoDatoGrilla.entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .FormatoDato = "N0",
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Left
@@ -537,14 +537,14 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "SA",
                 .Titulo = "Saldo Anterior",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             },
             New ColumnaGrilla With {
                 .Dato = "DB",
                 .Titulo = "Débitos",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right,
                 .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")
@@ -552,7 +552,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "CR",
                 .Titulo = "Créditos",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right,
                 .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")
@@ -560,7 +560,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             New ColumnaGrilla With {
                 .Dato = "SF",
                 .Titulo = "Saldo Final",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             }

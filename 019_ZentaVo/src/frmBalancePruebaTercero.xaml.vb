@@ -23,7 +23,7 @@ Public Class frmBalancePruebaTercero : Implements IObserver
     ''' <summary>
     ''' This defaults to True. Loaded reads it to decide whether the office field is editable.
     ''' </summary>
-    <PermisoSistema(PermisosVistas.frmBalancePruebaTercero_txbOficina)>
+    <PermisoSistema(2280)>
     Private ModificarOficina As Boolean = True
 
     Private cargoForm As Boolean
@@ -52,15 +52,15 @@ Public Class frmBalancePruebaTercero : Implements IObserver
         columnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         ' This column shows the third-party count that Consultar stores in Tercero, not an
         ' identification.
-        columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "N Tercero", .TipoDato = TipoDatoGrilla.LongInt, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "N Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         ' GrillaDetalleCampo must name the property that Consultar fills with the detail rows.
         gridBalancePruebaTercero.GrillaDetalleCampo = "Terceros"
         gridBalancePruebaTercero.GrillaDetalle = CrearGrillaSaldosTerceros()
-        columnas.Add(New ColumnaGrilla With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
-        columnas.Add(New ColumnaGrilla With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
+        columnas.Add(New ColumnaGrilla With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         gridBalancePruebaTercero.Columnas = columnas
         ' With sorting disabled, rows keep the order the API returned them in.
         gridBalancePruebaTercero.PermitirOrdenarColumnas = False
@@ -71,13 +71,13 @@ Public Class frmBalancePruebaTercero : Implements IObserver
         Dim columnasTerceros As New ListaColumnaGrilla
         Dim back As New SolidColorBrush With {.Color = Color.FromRgb(246, 247, 230)}
         Dim fore As New SolidColorBrush With {.Color = Color.FromRgb(112, 14, 30)}
-        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.LongInt, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 110, .Alineacion = HorizontalAlignment.Right})
+        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 110, .Alineacion = HorizontalAlignment.Right})
         columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "NomTercero", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
+        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnasTerceros.Add(New ColumnaGrilla With {.ColorTexto = fore, .ColorFondo = back, .Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
         gridSaldosTerceros.Columnas = columnasTerceros
         Return gridSaldosTerceros
     End Function
@@ -316,12 +316,12 @@ Public Class frmBalancePruebaTercero : Implements IObserver
         Dim columnas As New ListaColumnaGrilla
         columnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.LongInt, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "NomTercero", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
-        columnas.Add(New ColumnaGrilla With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "SA", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
+        columnas.Add(New ColumnaGrilla With {.Dato = "SF", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Return columnas
     End Function
 
@@ -331,7 +331,7 @@ Public Class frmBalancePruebaTercero : Implements IObserver
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
 
-        Dim resp As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim resp As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
         txbOficina.ListaDatos = resp.Item2
 

@@ -166,7 +166,7 @@ Public Class frmComprobanteBuscar
     ''' was.
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim oficinas = Await Task.Run(Function() ApiClient.Seguridad.Seguridad.GetOficinas(0, True, 0L, True))
+        Dim oficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, True))
 
         If oficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = oficinas.Item2

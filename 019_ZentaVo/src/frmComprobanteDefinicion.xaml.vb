@@ -647,7 +647,7 @@ Public Class frmComprobanteDefinicion
     End Function
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim Resultado = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim Resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
 
         If Resultado.Item1.Resultado = ApiEstado.Ok Then
             txbOficinaCom.ListaDatos = Resultado.Item2
@@ -692,21 +692,21 @@ Public Class frmComprobanteDefinicion
             .Dato = "TipoComprobante",
             .Titulo = "Tipo",
             .AlineacionHeader = HorizontalAlignment.Center,
-            .TipoDato = TipoDatoGrilla.TextoPequeño,
+            .TipoDato = TipoDatoGrilla.Texto,
             .Alineacion = HorizontalAlignment.Center
         })
         columnasBuscar.Add(New ColumnaGrilla With {
             .Dato = "IdComprobante",
             .Titulo = "Codigo",
             .AlineacionHeader = HorizontalAlignment.Center,
-            .TipoDato = TipoDatoGrilla.TextoPequeño,
+            .TipoDato = TipoDatoGrilla.Texto,
             .Alineacion = HorizontalAlignment.Center
         })
         columnasBuscar.Add(New ColumnaGrilla With {
             .Dato = "DescripcionComprobante",
             .Titulo = "Descripcion",
             .AlineacionHeader = HorizontalAlignment.Center,
-            .TipoDato = TipoDatoGrilla.TextoPequeño,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AutoAncho = True
         })
 

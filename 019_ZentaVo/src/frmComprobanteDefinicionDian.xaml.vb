@@ -73,11 +73,11 @@ Public Class frmComprobanteDefinicionDian
             New ColumnaGrilla With {.Dato = "Prefijo", .Titulo = "Prefijo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NumeroDesde", .Titulo = "Rango Desde", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NumeroHasta", .Titulo = "Rango Hasta", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "AVTermRes", .Titulo = "Activa Mensajes", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Check, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "AVTermRes", .Titulo = "Activa Mensajes", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Booleano, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "FacAV", .Titulo = "Facturas Avisa", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "DiasAV", .Titulo = "Dias Avisa", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "ClaveTecnica", .Titulo = "Clave Técnica", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Check, .Alineacion = HorizontalAlignment.Center}
+            New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Booleano, .Alineacion = HorizontalAlignment.Center}
         }
 
         gridResolucion.Columnas = lst
@@ -483,7 +483,7 @@ Public Class frmComprobanteDefinicionDian
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
 
         ' The call runs on a worker thread to keep the screen responsive while offices load.
-        Dim _ApiResponse = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim _ApiResponse = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If _ApiResponse.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaOficinas = _ApiResponse.Item2
         Else

@@ -6,7 +6,7 @@ Imports AlbeNor
 
 Public Class frmComprobanteDefinicionImpresion
     Public Property ComprobanteActual As New Comprobante
-    Dim listaModelos As List(Of FormatoReporte) = FormatoReporte.ListaModelos()
+    Dim listaModelos As List(Of FormatoReporte) = FormatoReporte.ListaModelos
     Dim ModeloFactura As FormatoReporte
 
     Private Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)

@@ -39,7 +39,7 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
         columnas.Add(New ColumnaGrilla With {.Dato = "Proceso", .Titulo = "Proceso", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "TipoComprobante", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "IdComprobante", .Titulo = "# Comprobante", .TipoDato = TipoDatoGrilla.NumeroEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "IdComprobante", .Titulo = "# Comprobante", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "DetalleComprobante", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         gridComprobantesAsignados.Columnas = columnas
 
@@ -172,7 +172,7 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
 
     Public Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim req = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim req = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
 
         If req.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = req.Item2

@@ -153,7 +153,7 @@ Public Class frmComprobanteDiario
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' The office request runs on a worker thread so the UI stays responsive while it waits.
         ' Item1 carries the status and Item2 the list.
-        Dim responseOfc = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim responseOfc = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If responseOfc.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = responseOfc.Item2
         Else

@@ -97,7 +97,7 @@ Partial Public Class frmComprobanteIngreso
             If Not IsNothing(movimiento) Then
                 If PeldenixMensaje.Mostrar("¿Esta seguro que desea eliminar el movimiento seleccionado?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                     ' The index is read before removal so focus can move to the preceding row.
-                    ' Removing the first row gives -1.
+                    ' Removing the first row moves focus to the new first row.
                     Dim IndexQuitar As Integer = DocumentoActual.Movimientos.IndexOf(movimiento)
                     ' The line is found by reference, not Equals, so an identical duplicate is
                     ' never removed in its place.
@@ -109,7 +109,7 @@ Partial Public Class frmComprobanteIngreso
                     If DocumentoActual.Movimientos.Count = 0 Then
                         btnVerSaldosDespuesMov.Visibility = Windows.Visibility.Collapsed
                     End If
-                    gridMovimientos.SetItemEnfocado(IndexQuitar - 1, 0)
+                    gridMovimientos.SetItemEnfocado(Math.Max(IndexQuitar - 1, 0), 0)
                 End If
             End If
         Catch ex As Exception
@@ -136,7 +136,7 @@ Partial Public Class frmComprobanteIngreso
         If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
             Dim oficinaCodigo As Integer = txbOficina.ValordelControl
             ' Only voucher types of the selected office are offered.
-            Me.txbTipo.ListaDatos = Me.ListaComprobantes.Where(Function(comp) comp.OficinaCodigo = oficinaCodigo).ToList
+            Me.txbTipo.ListaDatos = Me.ListaComprobantes.Where(Function(comp) comp.Oficina = oficinaCodigo).ToList
         End If
     End Sub
 

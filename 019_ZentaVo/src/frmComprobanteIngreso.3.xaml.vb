@@ -490,7 +490,7 @@ Partial Public Class frmComprobanteIngreso
 
     Private Sub TxbObservaciones_EntraControl(sender As Object, e As RoutedEventArgs)
         ' The field grows to 80 while being edited and shrinks back to 26 on exit.
-        txbObservaciones.TipodeDatos = TipodeDato.TEXTO_EXTENSO
+        txbObservaciones.TipodeDatos = TipodeDato.Cadena
         txbObservaciones.Height = 80
     End Sub
 

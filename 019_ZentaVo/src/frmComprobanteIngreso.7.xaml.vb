@@ -21,7 +21,7 @@ Partial Public Class frmComprobanteIngreso
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' Task.Run keeps the lookup off the UI thread; the code after Await resumes on the UI
         ' thread, so setting ListaDatos there is allowed.
-        Dim resultado = Await Task.Run(Function() GetOficinas(0, True, 0L, Nothing))
+        Dim resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, Nothing))
         If resultado.Item1.Resultado = ApiEstado.Ok Then
             txbOficina.ListaDatos = resultado.Item2
         Else

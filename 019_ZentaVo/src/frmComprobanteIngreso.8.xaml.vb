@@ -11,8 +11,7 @@ Partial Public Class frmComprobanteIngreso : Inherits UserControl : Implements V
 #Region "Helper"
     Public Async Function CargarActivosEnCuentas(Cuenta As String) As Task(Of Boolean)
         Dim lista = Await Task.Run(Function()
-                                       Dim clsActivos As New PrireNor.ClsActivos
-                                       Return clsActivos.GetActivosByCuenta(Cuenta)
+                                       Return PrireNor.ApiActivos.GetExisteActivoEnCuentas(Cuenta)
                                    End Function)
         Dim cargado As Boolean = False
         ' Returns False on an API error or an empty list, leaving the asset list already in
@@ -93,8 +92,7 @@ Partial Public Class frmComprobanteIngreso : Inherits UserControl : Implements V
     Private Async Function GetDocumentoCompleto(secComprobante As Integer, tipoComp As String, idComp As String) As Task(Of Documento)
         Dim doc As Documento = Nothing
         Dim respuesta = Await Task.Run(Function()
-                                           Dim clsConta As New ElreNor.ClsContabilidad
-                                           Return clsConta.GetComprobantesByFiltro("3", secComprobante, tipoComp, idComp)
+                                           Return ApiContabilidad.GetDocumento(traeMovimientos:=True, secComp:=secComprobante, tipoComp:=tipoComp, idTipoComp:=idComp)
                                        End Function)
         ' Only the first matching record is used; Nothing means an API error or no match.
         If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
@@ -108,8 +106,7 @@ Partial Public Class frmComprobanteIngreso : Inherits UserControl : Implements V
     Private Async Function GetListaModificacionesANT(Secuencial As Integer) As Task(Of List(Of DocumentoContabilidadANT))
         Dim lista = New List(Of DocumentoContabilidadANT)
         Dim respuesta = Await Task.Run(Function()
-                                           Dim clsConta As New ElreNor.ClsContabilidad
-                                           Return clsConta.GetDocumentoAnexoByID(2, Secuencial)
+                                           Return ApiContabilidad.GetModificacionesPorDocumentoANT(Secuencial)
                                        End Function)
         ' An API error yields an empty list, never Nothing.
         If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then

@@ -52,7 +52,7 @@ Partial Public Class frmComprobanteIngreso
     ''' whatever it held before.
     ''' </summary>
     Private Async Function ConsultaSaldosRojos(mov As Movimiento) As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() Contabilidad.ConsultaSaldoRojo(mov))
+        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual))
         If respuesta.Item1.Resultado = ApiEstado.ok Then
             If respuesta.Item2.Rows.Count > 0 Then
                 TableSaldosRojos = respuesta.Item2
@@ -210,12 +210,12 @@ Partial Public Class frmComprobanteIngreso
                         ' outright. Any other account only asks for confirmation.
                         If CuentaAsociada.PermiteSaldoCNat = False And TableSaldosRojos.Select("SaldoRojo = True").Length > 0 Then
                             'No se permite saldos rojo, y genera saldo rojo
-                            SamitMensaje.Mostrar("El movimiento que intenta ingresar generaria un saldo contrario a la Naturaleza de la Cuenta. La cuenta está " &
+                            PeldenixMensaje.Mostrar("El movimiento que intenta ingresar generaria un saldo contrario a la Naturaleza de la Cuenta. La cuenta está " &
                                         $"parametrizada para NO permitirlo. {vbNewLine} Haga las modificaciones " &
                                         "necesarias al movimiento para corregir esta situación. ", "Error al agregar item")
                             ProcederAProcesarMovimiento = False
                         ElseIf TableSaldosRojos.Select("SaldoRojo = True").Length > 0 Then
-                            Dim ResMsg = SamitMensaje.Mostrar("El Movimiento que intenta Ingresar generaria un saldo contrario a la naturaleza de la Cuenta. " & vbNewLine &
+                            Dim ResMsg = PeldenixMensaje.Mostrar("El Movimiento que intenta Ingresar generaria un saldo contrario a la naturaleza de la Cuenta. " & vbNewLine &
                                                   "¿Está seguro de agregar este movimiento?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question)
                             If ResMsg = MessageBoxResult.No Then
                                 ProcederAProcesarMovimiento = False
@@ -251,11 +251,11 @@ Partial Public Class frmComprobanteIngreso
                     End If
 
                 Catch ex As Exception
-                    SamitMensaje.Mostrar(ex.ToString, "Error al agregar item al documento contable")
+                    PeldenixMensaje.Mostrar(ex.ToString, "Error al agregar item al documento contable")
                 End Try
 
             Else
-                SamitMensaje.Mostrar("Este tipo de documento no puede ser Ingresado y/o Modificado por contabilidad")
+                PeldenixMensaje.Mostrar("Este tipo de documento no puede ser Ingresado y/o Modificado por contabilidad")
             End If
 
         End If
@@ -273,22 +273,22 @@ Partial Public Class frmComprobanteIngreso
                 'Realizar el proceso de anular
 
 
-                SamitCargando.SetCargando(Me, "Anulando Documento...")
+                PeldenixCargando.SetCargando(Me, "Anulando Documento...")
                 ' The service call runs off the UI thread. The loading overlay is removed before
                 ' the result is inspected, so it goes away on success and on an error result.
-                Dim GuardarRes = Await Task.Run(Function() ContabilidadInterface.AnularDocumento(DocumentoActual))
-                SamitCargando.RemoveCargando(Me)
+                Dim GuardarRes = Await Task.Run(Function() ApiContabilidad.AnularDocumento(DocumentoActual.Secuencial))
+                PeldenixCargando.RemoveCargando(Me)
 
 
                 If GuardarRes.Item1.Resultado = ApiEstado.ok Then
-                    SamitMensaje.Mostrar("Documento ANULADO correctamente", "Datos Guardados")
+                    PeldenixMensaje.Mostrar("Documento ANULADO correctamente", "Datos Guardados")
                     ' The document returned by the service is reloaded, so the form shows its
                     ' voided state.
                     If IsNothing(GuardarRes.Item2) = False Then
                         CargarDocumento(GuardarRes.Item2)
                     End If
                 Else
-                    SamitMensaje.Mostrar(GuardarRes.Item1.DetalleTexto, "Error al anular Documento")
+                    PeldenixMensaje.Mostrar(GuardarRes.Item1.DetalleTexto, "Error al anular Documento")
                 End If
 
             End If
@@ -305,18 +305,18 @@ Partial Public Class frmComprobanteIngreso
                 'Realizar el proceso de recuperar
 
 
-                SamitCargando.SetCargando(Me, "Recuperando Documento...")
-                Dim GuardarRes = Await Task.Run(Function() ContabilidadInterface.RecuperarDocumento(DocumentoActual))
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.SetCargando(Me, "Recuperando Documento...")
+                Dim GuardarRes = Await Task.Run(Function() ApiContabilidad.RecuperarDocumento(DocumentoActual.Secuencial))
+                PeldenixCargando.RemoveCargando(Me)
 
 
                 If GuardarRes.Item1.Resultado = ApiEstado.ok Then
-                    SamitMensaje.Mostrar("Documento RECUPERADO correctamente", "Datos Guardados")
+                    PeldenixMensaje.Mostrar("Documento RECUPERADO correctamente", "Datos Guardados")
                     If IsNothing(GuardarRes.Item2) = False Then
                         CargarDocumento(GuardarRes.Item2)
                     End If
                 Else
-                    SamitMensaje.Mostrar(GuardarRes.Item1.DetalleTexto, "Error al recuperar Documento")
+                    PeldenixMensaje.Mostrar(GuardarRes.Item1.DetalleTexto, "Error al recuperar Documento")
                 End If
 
             End If

@@ -54,64 +54,6 @@ Partial Public Class frmComprobanteIngreso
     Dim CuentaCPActual As CuentasCP
     Dim editoNaturaleza As Object = False
 
-    Friend WithEvents pnlDatosDocumento As System.Windows.Controls.Grid
-    Friend WithEvents txbOficina As AlbeNor.PeldenixBusq
-    Friend WithEvents txbTipo As AlbeNor.PeldenixBusq
-    Friend WithEvents txbNumero As AlbeNor.PeldenixTexto
-    Friend WithEvents dtpFechaDocumento As AlbeNor.PeldenixTexto
-    Friend WithEvents txbTerceroDocumento As AlbeNor.PeldenixBusq
-    Friend WithEvents txbDetalleDocumento As AlbeNor.PeldenixTexto
-    Friend WithEvents txbCentrodeCostoDocumento As AlbeNor.PeldenixBusq
-    Friend WithEvents txbObservaciones As AlbeNor.PeldenixTexto
-    Friend WithEvents pnlDatosMovimiento As System.Windows.Controls.Grid
-    Friend WithEvents btnAbonos As System.Windows.Controls.Button
-    Friend WithEvents menuBtnAbonos As System.Windows.Controls.ContextMenu
-    Friend WithEvents menuAbonoCxC As System.Windows.Controls.MenuItem
-    Friend WithEvents menuAbonoCxP As System.Windows.Controls.MenuItem
-    Friend WithEvents btnNuevaCC As System.Windows.Controls.Button
-    Friend WithEvents btnNuevaCP As System.Windows.Controls.Button
-    Friend WithEvents btnLimpiarMovimiento As System.Windows.Controls.Button
-    Friend WithEvents txbItem As AlbeNor.PeldenixTexto
-    Friend WithEvents txbCuenta As AlbeNor.PeldenixBusq
-    Friend WithEvents txbTerceroMovimiento As AlbeNor.PeldenixBusq
-    Friend WithEvents txbConcepto As AlbeNor.PeldenixBusq
-    Friend WithEvents txbBase As AlbeNor.PeldenixTexto
-    Friend WithEvents txbActivo As AlbeNor.PeldenixBusq
-    Friend WithEvents txbCentrodeCostoMovimiento As AlbeNor.PeldenixBusq
-    Friend WithEvents txbDocumento As AlbeNor.PeldenixTexto
-    Friend WithEvents txbControlP As AlbeNor.PeldenixBusq
-    Friend WithEvents txbDetalleMovimiento As AlbeNor.PeldenixTexto
-    Friend WithEvents txbDC As AlbeNor.PeldenixTexto
-    Friend WithEvents txbValor As AlbeNor.PeldenixTexto
-    Friend WithEvents btnConfirmarMovimiento As System.Windows.Controls.Button
-    Friend WithEvents gridMovimientos As AlbeNor.PeldenixGrilla
-    Friend WithEvents cardInfo As MaterialDesignThemes.Wpf.Card
-    Friend WithEvents lbInfo As System.Windows.Controls.TextBlock
-    Friend WithEvents btnVerSaldosDespuesMov As System.Windows.Controls.Button
-    Friend WithEvents lbDiferencia As System.Windows.Controls.TextBlock
-    Friend WithEvents lbSumaDebitos As System.Windows.Controls.TextBlock
-    Friend WithEvents lbSumaCreditos As System.Windows.Controls.TextBlock
-    Friend WithEvents btnReCargar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnReCargar As System.Windows.Controls.Image
-    Friend WithEvents btnDigitalizar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnDigitalizar As System.Windows.Controls.Image
-    Friend WithEvents btnHistorico As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnHistorico As System.Windows.Controls.Image
-    Friend WithEvents btnLimpiar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnLimpiar As System.Windows.Controls.Image
-    Friend WithEvents btnBuscar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnBuscar As System.Windows.Controls.Image
-    Friend WithEvents btnImprimir As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnImprimir As System.Windows.Controls.Image
-    Friend WithEvents btnGuardar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnGuardar As System.Windows.Controls.Image
-    Friend WithEvents btnAnular As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnAnular As System.Windows.Controls.Image
-    Friend WithEvents btnRecuperar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnRecuperar As System.Windows.Controls.Image
-    Friend WithEvents btnSalir As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnSalir As System.Windows.Controls.Image
-
     ''' <summary>
     ''' InitializeComponent builds the XAML tree and connects the WithEvents controls. Until it runs
     ''' they are Nothing, so no control may be touched before this call.
@@ -154,22 +96,22 @@ Partial Public Class frmComprobanteIngreso
         ' always shown as dd/MM/yyyy, whatever the current culture's date order.
         Dim cols As New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .PlantillaTooltip = Me.Resources("tooltipCuenta")},
-            New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numerico, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .PlantillaTooltip = Me.Resources("tooltipTercero")},
+            New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .PlantillaTooltip = Me.Resources("tooltipCuenta")},
+            New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .PlantillaTooltip = Me.Resources("tooltipTercero")},
             New ColumnaGrilla With {.Dato = "TerceroEstablecimiento", .Titulo = "Est.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "CentroCostoString", .Titulo = "C.C.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NumeroFactura", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.ValorNumerico, .Ancho = 150, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")},
-            New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.ValorNumerico, .Ancho = 150, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")},
+            New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Ancho = 150, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")},
+            New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Ancho = 150, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")},
             New ColumnaGrilla With {.Dato = "FechaVencimiento", .Titulo = "Vence", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "CodigoConceptoRetencion", .Titulo = "C. Ret.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "BaseRetencion", .Titulo = "Base Ret.", .TipoDato = TipoDatoGrilla.ValorNumerico, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "BaseRetencion", .Titulo = "Base Ret.", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "ConceptoIva", .Titulo = "T. Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.ValorNumerico, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right},
             New ColumnaGrilla With {.Dato = "CodigoActivoFijo", .Titulo = "A. Fijo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "ControlPerzonalizado", .Titulo = "C.P.", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center}
+            New ColumnaGrilla With {.Dato = "ControlPerzonalizado", .Titulo = "C.P.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center}
         }
 
         gridMovimientos.PermitirOrdenarColumnas = False

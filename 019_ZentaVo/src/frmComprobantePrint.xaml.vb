@@ -117,12 +117,12 @@ Public Class frmComprobantePrint
         rtp.PrinterName = NombreImpresora
         Select Case TamañoPapel
             Case TamañoPagina.Carta
-                rtp.PaperKind = Drawing.Printing.PaperKind.Letter
+                rtp.PaperKind = PaperKind.Letter
             Case TamañoPagina.Oficio
-                rtp.PaperKind = Drawing.Printing.PaperKind.Legal
+                rtp.PaperKind = PaperKind.Legal
 
             Case TamañoPagina.MediaCarta
-                rtp.PaperKind = Drawing.Printing.PaperKind.Custom
+                rtp.PaperKind = PaperKind.Custom
                 ' Only the height is set for half letter; the width stays as the report has it.
                 rtp.PageHeight = 1397
         End Select

@@ -43,11 +43,11 @@ Public Class frmComprobanteTipos
 
     Private Sub CreargrillaTiposComprobantes()
         Dim ListaColumna As New ListaColumnaGrilla
-        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.String, .Alineacion = HorizontalAlignment.Center})
-        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.String, .AutoAncho = True})
-        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.String, .Alineacion = HorizontalAlignment.Center, .Visible = False})
-        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "TextoEstado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.String, .Alineacion = HorizontalAlignment.Center})
-        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "CantComprobantes", .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.String, .Alineacion = HorizontalAlignment.Center})
+        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center, .Visible = False})
+        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "TextoEstado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+        ListaColumna.Add(New ColumnaGrilla() With {.Dato = "CantComprobantes", .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
 
         grillaTiposComprobantes.Columnas = ListaColumna
     End Sub

@@ -67,13 +67,13 @@ Public Class frmControlPersonalizadoCrear
         listaColumnas.Add(New ColumnaGrilla With {
            .Dato = "ControlxTercero",
            .Titulo = "Tercero",
-           .TipoDato = TipoDatoGrilla.CheckBox,
+           .TipoDato = TipoDatoGrilla.Booleano,
            .AlineacionHeader = HorizontalAlignment.Center,
            .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {
            .Dato = "solonumeros",
            .Titulo = "Solo Numeros",
-           .TipoDato = TipoDatoGrilla.CheckBox,
+           .TipoDato = TipoDatoGrilla.Booleano,
            .AlineacionHeader = HorizontalAlignment.Center,
            .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {
@@ -216,10 +216,10 @@ Public Class frmControlPersonalizadoCrear
             ' Unlike the loads, this save call is not wrapped in Task.Run.
             Dim resultcp = ApiContabilidad.GuardarControlPersonalizado(ControlPersonalizado)
             PeldenixCargando.RemoveCargando(Me)
-            If resultcp.response.Resultado = ApiEstado.OK Then
+            If resultcp.Item1.Resultado = ApiEstado.OK Then
                 LimpiarFormulario()
             Else
-                PeldenixMensaje.Mostrar(resultcp.response.DetalleTexto, "Error")
+                PeldenixMensaje.Mostrar(resultcp.Item1.DetalleTexto, "Error")
             End If
         End If
     End Sub
@@ -230,10 +230,10 @@ Public Class frmControlPersonalizadoCrear
         PeldenixCargando.RemoveCargando(Me)
         ' Both outcomes reload through LimpiarFormulario, so after a failed delete the grids still
         ' match the server.
-        If result.response.Resultado = ApiEstado.OK Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             LimpiarFormulario()
         Else
-            PeldenixMensaje.Mostrar(result.response.DetalleTexto, "Error")
+            PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
             LimpiarFormulario()
         End If
     End Sub
@@ -242,10 +242,10 @@ Public Class frmControlPersonalizadoCrear
         PeldenixCargando.SetCargando(Me, "Eliminado Control Personalizado...")
         Dim result = ApiContabilidad.EliminarControlPersonalizado(codCp)
         PeldenixCargando.RemoveCargando(Me)
-        If result.response.Resultado = ApiEstado.OK Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             LimpiarFormulario()
         Else
-            PeldenixMensaje.Mostrar(result.response.DetalleTexto, "Error")
+            PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
             LimpiarFormulario()
         End If
     End Sub
@@ -382,21 +382,21 @@ Public Class frmControlPersonalizadoCrear
         ' Task.Run keeps the service call off the UI thread. After Await, WPF resumes on the UI
         ' thread, so setting the grid data is allowed.
         Dim result = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizadoTipo)
-        listaControlesTipo = result.response2
+        listaControlesTipo = result.Item2
         gridTipoControl.Datos = listaControlesTipo
         Return True
     End Function
 
     Private Async Function CargarControlPersonalizado() As Task(Of Boolean)
         Dim result = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizado)
-        listaControlesPersonalizados = result.response2
+        listaControlesPersonalizados = result.Item2
         Return True
     End Function
 
     Private Async Function CargarTercerosControl() As Task(Of Boolean)
         Dim resultcliente = Await Task.Run(Function() ApiGeneral.GetTercero)
-        If resultcliente.response.Resultado = ApiEstado.OK Then
-            If Not IsNothing(resultcliente.response2) Then txbTercero.ListaDatos = resultcliente.response2
+        If resultcliente.Item1.Resultado = ApiEstado.OK Then
+            If Not IsNothing(resultcliente.Item2) Then txbTercero.ListaDatos = resultcliente.Item2
         End If
         Return True
     End Function
@@ -404,7 +404,7 @@ Public Class frmControlPersonalizadoCrear
     Private Async Function TraerNumSiguienteControlTipo() As Task(Of Boolean)
         ' Called after every clear, because clearing the type form empties the sequence box.
         Dim result = Await Task.Run(Function() ApiContabilidad.GetNumSiguienteControlPersonalizadoTipo)
-        Dim bdNumControl As Integer = result.response2
+        Dim bdNumControl As Integer = result.Item2
         txbSecuencialTipoControl.ValordelControl = bdNumControl
         Return True
     End Function
@@ -416,10 +416,10 @@ Public Class frmControlPersonalizadoCrear
             PeldenixCargando.SetCargando(Me, "Guardando Datos...")
             Dim result = ApiContabilidad.GuardarControlPersonalizadoTipo(ControlPersonalizadoTipo)
             PeldenixCargando.RemoveCargando(Me)
-            If result.response.Resultado = ApiEstado.OK Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 LimpiarFormulario()
             Else
-                PeldenixMensaje.Mostrar(result.response.DetalleTexto, "Error")
+                PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
                 ' On a failed save the typed values stay in the form and only the next sequence
                 ' number is refreshed.
                 Await TraerNumSiguienteControlTipo()

@@ -732,7 +732,7 @@ Partial Public Class frmCuentaCPAcumulada
     ''' An API error shows a message and leaves the previous office list in place.
     ''' </summary>
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim response = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim response = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If response.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = response.Item2
         Else

@@ -50,37 +50,37 @@ Public Class frmCuentaCPEdad : Implements IObserver
     Private Sub CrearColumnasGrilla()
         Dim listacol As New ListaColumnaGrilla
 
-        listacol.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.TextoIzquierda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
-        listacol.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.ValorSinDecimales, .FormatoDato = "N0", .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        listacol.Add(New ColumnaGrilla With {.Dato = "NombreTer", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.TextoIzquierda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True})
+        listacol.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
+        listacol.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        listacol.Add(New ColumnaGrilla With {.Dato = "NombreTer", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True})
 
         ' Document-level columns appear only in the detailed menus. Summarized rows would show
         ' values from a single row of each group.
         If menuActual.Parametro = "cobrar" Or menuActual.Parametro = "pagar" Then
-            listacol.Add(New ColumnaGrilla With {.Dato = "NumDoc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.TextoIzquierda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+            listacol.Add(New ColumnaGrilla With {.Dato = "NumDoc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
             listacol.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
             listacol.Add(New ColumnaGrilla With {.Dato = "FechaVence", .Titulo = "Vence", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-            listacol.Add(New ColumnaGrilla With {.Dato = "DiasMora", .Titulo = "Días de Mora", .TipoDato = TipoDatoGrilla.TextoIzquierda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+            listacol.Add(New ColumnaGrilla With {.Dato = "DiasMora", .Titulo = "Días de Mora", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
         End If
-        listacol.Add(New ColumnaGrilla With {.Dato = "Saldo", .Titulo = "Valor Saldo", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        listacol.Add(New ColumnaGrilla With {.Dato = "Saldo", .Titulo = "Valor Saldo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
 
         If rbnDe0a360.IsChecked Then
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango1", .Titulo = "al día", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango2", .Titulo = "de 1 a 30", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango3", .Titulo = "de 31 a 60", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango4", .Titulo = "de 61 a 90", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango5", .Titulo = "de 91 a 180", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango6", .Titulo = "de 181 a 360", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango7", .Titulo = " > 360", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango1", .Titulo = "al día", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango2", .Titulo = "de 1 a 30", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango3", .Titulo = "de 31 a 60", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango4", .Titulo = "de 61 a 90", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango5", .Titulo = "de 91 a 180", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango6", .Titulo = "de 181 a 360", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango7", .Titulo = " > 360", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
         End If
         ' The 0 to 720 layout has six buckets, so Rango7 is not shown.
         If rbnDe0a720.IsChecked Then
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango1", .Titulo = "al día", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango2", .Titulo = "de 1 a 90", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango3", .Titulo = "de 91 a 181", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango4", .Titulo = "de 181 a 360", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango5", .Titulo = "de 361 a 720", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-            listacol.Add(New ColumnaGrilla With {.Dato = "Rango6", .Titulo = " > 720", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango1", .Titulo = "al día", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango2", .Titulo = "de 1 a 90", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango3", .Titulo = "de 91 a 181", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango4", .Titulo = "de 181 a 360", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango5", .Titulo = "de 361 a 720", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+            listacol.Add(New ColumnaGrilla With {.Dato = "Rango6", .Titulo = " > 720", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
         End If
         gridSaldos.Columnas = listacol
 
@@ -326,7 +326,7 @@ Public Class frmCuentaCPEdad : Implements IObserver
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
         ' The call runs off the UI thread. After Await, the list is assigned back on the UI
         ' thread.
-        Dim resp = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
         If resp.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = resp.Item2
@@ -577,9 +577,9 @@ Public Class frmCuentaCPEdad : Implements IObserver
 
                 ' The "|" keeps keys distinct. Without it, tercero 12 with cuenta "345" and
                 ' tercero 123 with cuenta "45" would both become "12345" and merge.
-                Dim ListaSaldosGrupo As List(Of Linq.IGrouping(Of String, SaldosDetalles)) = ListaSaldos.GroupBy(Function(g) g.Tercero & "|" & g.Cuenta).ToList
+                Dim ListaSaldosGrupo As List(Of System.Linq.IGrouping(Of String, SaldosDetalles)) = ListaSaldos.GroupBy(Function(g) g.Tercero & "|" & g.Cuenta).ToList
 
-                For Each Grupo As Linq.IGrouping(Of String, SaldosDetalles) In ListaSaldosGrupo
+                For Each Grupo As System.Linq.IGrouping(Of String, SaldosDetalles) In ListaSaldosGrupo
                     Dim NuevoSaldo As New SaldosDetalles
 
                     ' The first row of each group is reused rather than copied. Its Saldo and

@@ -10,63 +10,6 @@ Partial Public Class frmCuentaCPEstadoCartera
     Inherits UserControl
     Implements IObserver
 
-    Friend WithEvents pnlFiltros As Card
-    Friend WithEvents rbnSaldoActual As RadioButton
-    Friend WithEvents rbnAunCorte As RadioButton
-    Friend WithEvents cbxMesCorte As SamitTexto
-    Friend WithEvents rbnCualquierFecha As RadioButton
-    Friend WithEvents txbFecha As SamitTexto
-    Friend WithEvents txbOficina As SamitBusq
-    Friend WithEvents txbNit As SamitBusq
-    Friend WithEvents chbIncluirDescripcion As CheckBox
-    Friend WithEvents chbIncluirDireccion As CheckBox
-    Friend WithEvents chbInformesSeparados As CheckBox
-    Friend WithEvents chbRangosEdades As CheckBox
-    Friend WithEvents chbCalculaMora As CheckBox
-    Friend WithEvents chbMostrarCuotaYEstab As CheckBox
-    Friend WithEvents chbSoloCarteraVencida As CheckBox
-    Friend WithEvents pnlAgrupar As Card
-    Friend WithEvents rbtAgruparCuenta As RadioButton
-    Friend WithEvents rbtAgruparDeudor As RadioButton
-    Friend WithEvents rbtAgruparMunicipio As RadioButton
-    Friend WithEvents rbtAgruparZona As RadioButton
-    Friend WithEvents chbEstadoCuenta As CheckBox
-    Friend WithEvents txbCuentaDesde As SamitBusq
-    Friend WithEvents txbCuentaHasta As SamitBusq
-    Friend WithEvents txbNitDesde As SamitBusq
-    Friend WithEvents txbNitHasta As SamitBusq
-    Friend WithEvents txbVendedorDesde As SamitBusq
-    Friend WithEvents txbVendedorHasta As SamitBusq
-    Friend WithEvents txbMunicipioDeudor As SamitBusq
-    Friend WithEvents txbZonaDeudor As SamitBusq
-    Friend WithEvents pnlTitulo As System.Windows.Controls.Grid
-    Friend WithEvents lbTitulo As TextBlock
-    Friend WithEvents cardEstados As Card
-    Friend WithEvents rbnTodosEstados As RadioButton
-    Friend WithEvents rbnSoloVencidas As RadioButton
-    Friend WithEvents rbnSoloPorVencer As RadioButton
-    Friend WithEvents rbnVencenEntre As RadioButton
-    Friend WithEvents txbFechaDesde As SamitTexto
-    Friend WithEvents txbFechaHasta As SamitTexto
-    Friend WithEvents cardUtilizarVendedor As Card
-    Friend WithEvents rbtVendedorTercero As RadioButton
-    Friend WithEvents rbtVendedorFactura As RadioButton
-    Friend WithEvents gridEstadoCartera As SamitGrilla
-    Friend WithEvents pnlEtiquetas As StackPanel
-    Friend WithEvents chbVencidas As SamitIndicadorSeleccionable
-    Friend WithEvents chbNoVencidas As SamitIndicadorSeleccionable
-    Friend WithEvents lbTituloTotalSaldos As TextBlock
-    Friend WithEvents lbTotalSaldos As TextBlock
-    Friend WithEvents btnGestion As Button
-    Friend WithEvents imgBtnGestion As System.Windows.Controls.Image
-    Friend WithEvents btnLimpiar As Button
-    Friend WithEvents imgBtnLimpiar As System.Windows.Controls.Image
-    Friend WithEvents btnConsultar As Button
-    Friend WithEvents imgBtnConsultar As System.Windows.Controls.Image
-    Friend WithEvents btnInforme As Button
-    Friend WithEvents imgBtnImprimir As System.Windows.Controls.Image
-    Friend WithEvents btnSalir As Button
-    Friend WithEvents imgBtnSalir As System.Windows.Controls.Image
 
     Private Sub Calcular()
         Dim lista As List(Of SaldosDetalles) = gridEstadoCartera.Datos
@@ -156,12 +99,12 @@ Partial Public Class frmCuentaCPEstadoCartera
             .ClienteGestion = cliente,
             .ListadoSaldos = ListaSaldos}
 
-        SamitVentana.Mostrar(f, "GESTIÓN DE CARTERA SAMIT SQL", Me, 550, 650)
+        PeldenixVentana.Mostrar(f, "GESTIÓN DE CARTERA SAMIT SQL", Me, 550, 650)
 
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
 End Class

@@ -14,7 +14,7 @@ Partial Public Class frmCuentaCPEstadoCartera
         Dim mensaje As ApiResponse
         ' Task.Run keeps the blocking lookup off the UI thread. After Await, the code resumes on
         ' the WPF dispatcher, so assigning to the pickers afterwards is allowed.
-        Dim salida As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim salida As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         mensaje = salida.Item1
 
         ' Any result other than OK shows the message, and the picker keeps whatever list it
@@ -42,9 +42,8 @@ Partial Public Class frmCuentaCPEstadoCartera
             resultadofiltrado = "P"
         End If
 
-        ' resultadofiltrado stays an empty string when TipoCP is neither "cobrar" nor "pagar". The
-        ' same letter is passed in both the third and fifth positions.
-        Dim salidalca = Await Task.Run(Function() BuscarCuentasCPCartera(FiltroActivas, 0, resultadofiltrado, 0, resultadofiltrado))
+        ' resultadofiltrado stays an empty string when TipoCP is neither "cobrar" nor "pagar".
+        Dim salidalca = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, resultadofiltrado, True, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
 
         mensaje = salidalca.Item1
 

@@ -17,14 +17,14 @@ Partial Public Class frmCuentaCPEstadoCartera
     ''' on TipoForm.
     ''' </summary>
     Private Async Function ConsultaCP(TipoDetalle As String, NitDesde As String, NitHasta As String, CuentaDesde As String, CuentaHasta As String, Oficina As Integer, SaldoActual As Boolean, IncluyeObservaciones As Boolean, IncluyeTodos As Boolean, IncluyeDireccionTelefonos As Boolean, AunCorte As Boolean, muestraCuotasYEstab As Boolean, aCualquierFecha As Boolean, Corte As Integer, Fecha As String, Optional carteraVendedor As Boolean = False, Optional vendedorDesde As Integer = 0, Optional vendedorHasta As Integer = 0, Optional vendedorDelTercero As Boolean = False, Optional SoloCarteraVencida As Boolean = False, Optional CalculaComercial As Boolean = True, Optional EsCarteraMunicipio As Boolean = False, Optional GenRangosEdades As Boolean = False, Optional Municipio As String = "", Optional Zona As String = "") As Task(Of Boolean)
-        SamitCargando.SetCargando(Me, "Consultando Datos...")
+        PeldenixCargando.SetCargando(Me, "Consultando Datos...")
 
         ' The API call runs off the UI thread so the loading overlay stays responsive.
         Dim respuesta = Await Task.Run(Function()
 
-                                           Return New SamitConta_CLI().CuentaxPagarCarteraCorteAsync(TipoDetalle, NitDesde, NitHasta, CuentaDesde, CuentaHasta, Oficina, SaldoActual,
+                                           Return ApiContabilidad.GetEstadoCuentasCP(TipoDetalle, NitDesde, NitHasta, CuentaDesde, CuentaHasta, Oficina, SaldoActual,
                                                                                                      IncluyeObservaciones, IncluyeTodos, IncluyeDireccionTelefonos, AunCorte, muestraCuotasYEstab,
-                                                                                                     aCualquierFecha, Corte, Fecha, carteraVendedor, vendedorDesde, vendedorHasta, vendedorDelTercero,
+                                                                                                     aCualquierFecha, Corte, Fecha, "", carteraVendedor, vendedorDesde, vendedorHasta, vendedorDelTercero,
                                                                                                      SoloCarteraVencida, CalculaComercial, EsCarteraMunicipio, GenRangosEdades, Municipio, Zona)
 
                                        End Function)
@@ -32,7 +32,7 @@ Partial Public Class frmCuentaCPEstadoCartera
 
         ' The overlay is removed before the result is checked, so it is cleared on both the
         ' success path and the error path.
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             Dim lista = respuesta.Item2
 
@@ -90,7 +90,7 @@ Partial Public Class frmCuentaCPEstadoCartera
                 btnInforme.IsEnabled = False
             End If
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
 
@@ -257,47 +257,37 @@ Partial Public Class frmCuentaCPEstadoCartera
         End If
 
         ' The overlay is set only after validation has passed.
-        SamitCargando.SetCargando(Me, "Cargando Reporte...")
+        PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
         Dim doc As DevExpress.XtraReports.UI.XtraReport
 
         If TipoForm = "vendedor" Then
 
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
-                                     Return SamitConta_General.ReportesDocumentos.CarteraVendedores(Tercero, informesSeparados, TipoCorte,
-                                                                                                   NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
-                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
-                                                                                                    agruparPor)
+                                     Return MelnoLia.ReportControllerContabilidad.GetRptCarteraVendedor(Parametros.GetReportSesion(), ListaSaldos, CuentaDesde, CuentaHasta, ConObservaciones, agruparPor, informesSeparados, oficinaNula)
 
                                  End Function)
 
-            SamitRptVisualizar.PrevisualizarReporte(doc)
+            PeldenixRptVisualizar.PrevisualizarReporte(doc)
         ElseIf TipoForm = "municipio" Then
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
-                                     Return SamitConta_General.ReportesDocumentos.CreaDocumentoCarteraMunicipios(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   TipoCorte, PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
-                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
-                                                                                                    agruparPor)
+                                     Return MelnoLia.ReportControllerContabilidad.GetRptCarteraMunicipio(Parametros.GetReportSesion(), ListaSaldos, CuentaDesde, CuentaHasta, ConObservaciones, agruparPor, oficinaNula)
 
                                  End Function)
-            SamitRptVisualizar.PrevisualizarReporte(doc)
+            PeldenixRptVisualizar.PrevisualizarReporte(doc)
         Else
 
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
-                                     Return SamitConta_General.ReportesDocumentos.CreaDocumentoCarteraMultiple(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   TipoCorte, PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
-                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
-                                                                                                    agruparPor)
+                                     Return MelnoLia.ReportControllerContabilidad.GetRptCuentaCPEstadoCartera(Parametros.GetReportSesion(), Todos, Vencidas, PorVencer, EntreFechas, CuentaDesde, CuentaHasta, NitDesde, NitHasta, ListaSaldos, TipoCorte, FechaDesde, FechaHasta, conEstadoCuenta, agruparPor, mostrarCuotasYEst, ConDireccion, ConObservaciones, oficinaNula)
 
                                  End Function)
-            SamitRptVisualizar.PrevisualizarReporte(doc)
+            PeldenixRptVisualizar.PrevisualizarReporte(doc)
         End If
 
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         Return True
 
     End Function

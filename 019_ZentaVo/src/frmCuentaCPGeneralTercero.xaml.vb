@@ -34,21 +34,21 @@ Partial Public Class frmCuentaCPGeneralTercero
     Private Sub CrearColumnasGrilla()
         Dim ListaCol As New ListaColumnaGrilla
         With ListaCol
-            .Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked})
-            .Add(New ColumnaGrilla With {.Dato = "Sucursal", .Titulo = "Ofi", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            .Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-            .Add(New ColumnaGrilla With {.Dato = "NumDoc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked})
+            .Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked})
+            .Add(New ColumnaGrilla With {.Dato = "Sucursal", .Titulo = "Ofi", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            .Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+            .Add(New ColumnaGrilla With {.Dato = "NumDoc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked})
             .Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "FechaVence", .Titulo = "Vence", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "DiasMora", .Titulo = "Días de Mora", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "DiasMora", .Titulo = "Días de Mora", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "Saldo", .Titulo = "Valor Saldo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            .Add(New ColumnaGrilla With {.Dato = "Correo", .Titulo = "Correo", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
-            .Add(New ColumnaGrilla With {.Dato = "dir", .Titulo = "Direccion", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
-            .Add(New ColumnaGrilla With {.Dato = "T1", .Titulo = "Telefono 1", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
-            .Add(New ColumnaGrilla With {.Dato = "T2", .Titulo = "Telefono 2", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
-            .Add(New ColumnaGrilla With {.Dato = "cel", .Titulo = "Celular", .TipoDato = TipoDatoGrilla.TextoCorto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
+            .Add(New ColumnaGrilla With {.Dato = "Correo", .Titulo = "Correo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
+            .Add(New ColumnaGrilla With {.Dato = "dir", .Titulo = "Direccion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
+            .Add(New ColumnaGrilla With {.Dato = "T1", .Titulo = "Telefono 1", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
+            .Add(New ColumnaGrilla With {.Dato = "T2", .Titulo = "Telefono 2", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
+            .Add(New ColumnaGrilla With {.Dato = "cel", .Titulo = "Celular", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Visible = chbIncluirDireccion.IsChecked})
         End With
         ' Both grids receive the same column list, so any column added here appears in both tabs.
         gridCuentasCobrar.Columnas = ListaCol
@@ -260,7 +260,7 @@ Partial Public Class frmCuentaCPGeneralTercero
     End Sub
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = respuesta.Item2
         Else

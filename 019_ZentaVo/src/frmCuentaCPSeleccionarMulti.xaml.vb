@@ -75,7 +75,7 @@ Public Class frmCuentaCPSeleccionarMulti
 
   Private Async Sub CargarCP(Tercero As Long)
     PeldenixCargando.SetCargando(Me, "Cargando Documentos...")
-    Dim Task As Task(Of (Api As ApiResponse, listas As List(Of CuentasCP))) = Task.Run(Function() ApiContabilidad.GetCuentasCPBasico(Tercero, Oficina, TipoCP))
+    Dim Task As Task(Of (Api As ApiResponse, listas As List(Of CuentasCP))) = Task.Run(Function() ApiContabilidad.GetCuentasCPBasico(Tercero, Oficina, TipoCP, 0))
     Dim resultado = Await Task
     PeldenixCargando.RemoveCargando(Me)
     If resultado.Api.Resultado = ApiEstado.Ok Then

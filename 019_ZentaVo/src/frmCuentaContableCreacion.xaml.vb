@@ -165,8 +165,8 @@ Public Class frmCuentaContableCreacion
                     New ColumnaGrilla With {.Dato = "NombreCuenta", .Titulo = "Nombre de Cuenta", .AutoAncho = True}
                 }
 
-                Dim busqueCuentas = New SamitBusqueda With {.Datos = ListadoCuentas, .Columnas = columnas, .Filtro = busqueda}
-                Dim datosCuenta = SamitVentana.Mostrar(busqueCuentas, "Listado de cuentas", Me, 400, 600, False, False, 0, SizeToContent.Manual)
+                Dim busqueCuentas = New PeldenixBusqueda With {.Datos = ListadoCuentas, .Columnas = columnas, .Filtro = busqueda}
+                Dim datosCuenta = PeldenixVentana.Mostrar(busqueCuentas, "Listado de cuentas", Me, 400, 600, False, False, 0, SizeToContent.Manual)
 
                 If Not IsNothing(datosCuenta) Then
                     CuentaActual = busqueCuentas.ItemSeleccionado
@@ -200,7 +200,7 @@ Public Class frmCuentaContableCreacion
 
         Else
 
-            SamitMensaje.Mostrar("No se puede eliminar un concepto de retencion que esta marcado como Predeterminado.", "Accion Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No se puede eliminar un concepto de retencion que esta marcado como Predeterminado.", "Accion Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
     End Sub
@@ -222,7 +222,7 @@ Public Class frmCuentaContableCreacion
             gridRetenciones.Datos = listaRetencionesCuenta
         Else
 
-            SamitMensaje.Mostrar("Ya el concepto esta marcado como Predeterminado.", "Accion Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("Ya el concepto esta marcado como Predeterminado.", "Accion Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
     End Sub
@@ -438,7 +438,7 @@ Public Class frmCuentaContableCreacion
                 txbRetencion.ValordelControl = Nothing
                 txbRetencion.Enfocar()
             Else
-                SamitMensaje.Mostrar("El concepto de retencion: " & concRet.Codigo & "-" & concRet.NombreConcepto & " ya esta agregado a la lista.", "Accion Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("El concepto de retencion: " & concRet.Codigo & "-" & concRet.NombreConcepto & " ya esta agregado a la lista.", "Accion Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
     End Sub
@@ -614,7 +614,7 @@ Public Class frmCuentaContableCreacion
     End Sub
 
     Private Sub BtnCancelar_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
 #End Region
@@ -627,18 +627,18 @@ Public Class frmCuentaContableCreacion
         txbCodigo1.SoloLectura = True
         txbCodigo2.SoloLectura = True
 
-        SamitCargando.SetCargando(Me, "Cargando...")
+        PeldenixCargando.SetCargando(Me, "Cargando...")
 
         'cargue listados
-        SamitCargando.SetText("Cargando Listado de Terceros...", Me)
+        PeldenixCargando.SetText("Cargando Listado de Terceros...", Me)
         Await CargarListaTerceros()
-        SamitCargando.SetText("Cargando Controles Personalizados...", Me)
+        PeldenixCargando.SetText("Cargando Controles Personalizados...", Me)
         Await CargarTipoControlPersonalizado()
 
-        SamitCargando.SetText("Cargando Retenciones...", Me)
+        PeldenixCargando.SetText("Cargando Retenciones...", Me)
         Await CargarConceptosRetenciones()
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         'grilla
         Dim botonEliminar As New DevExpress.Xpf.Bars.BarButtonItem
@@ -680,7 +680,7 @@ Public Class frmCuentaContableCreacion
                     Await SetObjeto(CuentaActual)
 
                 Catch ex As Exception
-                    SamitMensaje.Mostrar(ex.Message, "ERROR")
+                    PeldenixMensaje.Mostrar(ex.Message, "ERROR")
                 End Try
             Else
                 If String.IsNullOrEmpty(CuentaActual.Codigo) Then
@@ -813,8 +813,8 @@ Public Class frmCuentaContableCreacion
             End If
             gridRetenciones.Datos = listaRetencionesCuenta
         Else
-            SamitMensaje.Mostrar("Error al consultar los conceptos de retencion asociados a la cuenta", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
-            SamitVentana.Cerrar(Nothing, Me)
+            PeldenixMensaje.Mostrar("Error al consultar los conceptos de retencion asociados a la cuenta", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixVentana.Cerrar(Nothing, Me)
         End If
         Return True
     End Function
@@ -841,7 +841,7 @@ Public Class frmCuentaContableCreacion
             frmCambio.CuentaNuevaNombre = NombreCuentaNuevaCambio
 
 
-            Dim aceptoCambio = SamitVentana.Mostrar(frmCambio, "Confirmar cambio", Me, 0, 0, False, False, 0, SizeToContent.Manual)
+            Dim aceptoCambio = PeldenixVentana.Mostrar(frmCambio, "Confirmar cambio", Me, 0, 0, False, False, 0, SizeToContent.Manual)
 
             If Not IsNothing(aceptoCambio) Then
 
@@ -881,39 +881,39 @@ Public Class frmCuentaContableCreacion
                     CuentaActual.RetencionesCuenta = listaRetencionesCuenta
 
                     If (CuentaActual.TerCuenta = "R" And CuentaActual.RetencionesCuenta.Count < 1) Then
-                        SamitMensaje.Mostrar("la Cuenta es de Retencion y No tiene asignada Ninguna", "Error Retenciones", MessageBoxButton.OK, MessageBoxImage.Error)
+                        PeldenixMensaje.Mostrar("la Cuenta es de Retencion y No tiene asignada Ninguna", "Error Retenciones", MessageBoxButton.OK, MessageBoxImage.Error)
                     ElseIf txbCodigo1.TieneErrorControl = True Then
-                        SamitMensaje.Mostrar("Código de Cuenta Inválido. Debe tener un Tamaño de dígitos Válido.", "Error Cuenta", MessageBoxButton.OK, MessageBoxImage.Information)
+                        PeldenixMensaje.Mostrar("Código de Cuenta Inválido. Debe tener un Tamaño de dígitos Válido.", "Error Cuenta", MessageBoxButton.OK, MessageBoxImage.Information)
                         txbCodigo1.Enfocar()
                     Else
 
-                        SamitCargando.SetCargando(Me, "Guardando...")
+                        PeldenixCargando.SetCargando(Me, "Guardando...")
                         Dim respuesta As ApiResponse = Await Task.Run(Function() ApiContabilidad.GuardarCuentaContable(CuentaActual))
-                        SamitCargando.RemoveCargando(Me)
+                        PeldenixCargando.RemoveCargando(Me)
 
                         ' The shared plan cache is cleared and observers notified before closing.
                         ' The saved account is returned to the caller.
                         If respuesta.Resultado = ApiEstado.OK Then
                             ApiContabilidad.ListaCuentas = New List(Of PlanDeCuentas)
                             Observable.Notify(TiposEventosObservables.ActualizarCuentas)
-                            SamitMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
-                            SamitVentana.Cerrar(CuentaActual, Me)
+                            PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
+                            PeldenixVentana.Cerrar(CuentaActual, Me)
                         Else
-                            SamitMensaje.Mostrar(respuesta.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+                            PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
                         End If
 
                     End If
                 Else
-                    SamitMensaje.Mostrar("La Cuenta no tiene nivel Superior", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar("La Cuenta no tiene nivel Superior", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
 
                 End If
 
             Else
-                SamitMensaje.Mostrar("El Código de la Cuenta es Obligatorio", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("El Código de la Cuenta es Obligatorio", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
 
         Catch ex As Exception
-            SamitMensaje.Mostrar("Interno Local: " & ex.Message, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("Interno Local: " & ex.Message, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
     End Sub
@@ -928,7 +928,7 @@ Public Class frmCuentaContableCreacion
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             txbTerceroCierre.ListaDatos = respuesta.Item2
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando terceros", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -943,7 +943,7 @@ Public Class frmCuentaContableCreacion
                 txbControl.ListaDatos = respuesta.Item2
             End If
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Tipos de Controles Personalizados", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Tipos de Controles Personalizados", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -952,7 +952,7 @@ Public Class frmCuentaContableCreacion
 #Region "Condiciones por ListBoxEdit"
 
     Private Async Sub TxbTerceros_ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        Dim TercoNew As SamitTexto = sender
+        Dim TercoNew As PeldenixTexto = sender
         Dim TercoOriginal As String = CuentaOriginal.TerCuenta
         Dim TercoActual As String = Convert.ToString(TercoNew.ValordelControl)
         Dim nuevoTipoCambio As TipoCambioCuenta = TipoCambioCuenta.Ninguno
@@ -1030,7 +1030,7 @@ Public Class frmCuentaContableCreacion
                     TercoNew.Enfocar()
                 End If
             Else
-                SamitMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 TercoNew.ValordelControl = TercoOriginal
                 TercoNew.Enfocar()
             End If
@@ -1070,7 +1070,7 @@ Public Class frmCuentaContableCreacion
     ''' restores the original nature.
     ''' </summary>
     Private Async Sub TxbNaturaleza_ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        Dim NatControl As SamitTexto = sender
+        Dim NatControl As PeldenixTexto = sender
         Dim NatOriginal As Boolean = CuentaOriginal.NaturalezaCuenta
         Dim NatActual As Boolean = Convert.ToBoolean(NatControl.ValordelControl)
         Dim nuevoTipoCambio As TipoCambioCuenta = TipoCambioCuenta.Ninguno
@@ -1097,7 +1097,7 @@ Public Class frmCuentaContableCreacion
                         NatControl.Enfocar()
                     End If
                 Else
-                    SamitMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     NatControl.ValordelControl = NatOriginal
                     NatControl.Enfocar()
                 End If
@@ -1111,7 +1111,7 @@ Public Class frmCuentaContableCreacion
     ''' on and off.
     ''' </summary>
     Private Async Sub TxbDetalla_ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        Dim DetallaControl As SamitTexto = sender
+        Dim DetallaControl As PeldenixTexto = sender
         Dim DetallaOriginal As String = CuentaOriginal.Detalla
         Dim DetallaActual As String = Convert.ToString(DetallaControl.ValordelControl)
         Dim nuevoTipoCambio As TipoCambioCuenta = TipoCambioCuenta.Ninguno
@@ -1172,7 +1172,7 @@ Public Class frmCuentaContableCreacion
                 End If
             End If
         Else
-            SamitMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             DetallaControl.ValordelControl = DetallaOriginal
             DetallaControl.Enfocar()
         End If
@@ -1183,7 +1183,7 @@ Public Class frmCuentaContableCreacion
     ''' confirmation restores the original value.
     ''' </summary>
     Private Async Sub TxbCentrodeCostos_ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        Dim CentroCosComp As SamitTexto = sender
+        Dim CentroCosComp As PeldenixTexto = sender
         Dim CentroCosOri As Boolean = CuentaOriginal.ManejaCentroCostos
         Dim CentroCosAct As Boolean = Convert.ToBoolean(CentroCosComp.ValordelControl)
         Dim nuevoTipoCambio As TipoCambioCuenta = TipoCambioCuenta.Ninguno
@@ -1210,7 +1210,7 @@ Public Class frmCuentaContableCreacion
                         CentroCosComp.Enfocar()
                     End If
                 Else
-                    SamitMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     CentroCosComp.ValordelControl = CentroCosOri
                     CentroCosComp.Enfocar()
                 End If

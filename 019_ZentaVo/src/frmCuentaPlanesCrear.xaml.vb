@@ -22,10 +22,10 @@ Public Class frmCuentaPlanesCrear : Inherits UserControl
     ''' </summary>
     Private Sub CrearGrillaPlanCuentas()
         Dim ColsGrilla As New AlbeNor.ListaColumnaGrilla
-        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CodPlan", .Titulo = "Codigo", .TipoDato = AlbeNor.TipoDatoGrilla.Text, .Ancho = 40})
-        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NombrePlan", .Titulo = "Nombre", .TipoDato = AlbeNor.TipoDatoGrilla.Text, .Ancho = 200})
-        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = AlbeNor.TipoDatoGrilla.Text, .AutoAncho = True})
-        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CantCuentas", .Titulo = "Cuentas", .TipoDato = AlbeNor.TipoDatoGrilla.Text, .Ancho = 100})
+        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CodPlan", .Titulo = "Codigo", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .Ancho = 40})
+        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NombrePlan", .Titulo = "Nombre", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .Ancho = 200})
+        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AutoAncho = True})
+        ColsGrilla.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CantCuentas", .Titulo = "Cuentas", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .Ancho = 100})
         gridPlanes.Columnas = ColsGrilla
     End Sub
     ''' <summary>

@@ -29,7 +29,7 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
     Private filtroGrupo = False
 
     'VARIABLES DE CONSULTA DE CUENTAS
-    Private TipoConsulta As CaracteristicasCuentas = CaracteristicasCuentas.Transaccion
+    Private TipoConsulta As CaracteristicasCuentas = CaracteristicasCuentas.TodasLasCaracteristicas
 
     'VARIABLES DE CONSULTA DE SALDOS
     Private listaSaldosAuxiliares As New List(Of SaldosAuxiliares)
@@ -135,32 +135,32 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
     Private Sub CrearGrillaCuentas()
         Dim ListaColumnas As New ListaColumnaGrilla
 
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CuentaNombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CuentaNombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
         If filtroCcosto = True Then
-            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CC", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCostoNombre", .Titulo = "Nombre CC", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
+            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCostoNombre", .Titulo = "Nombre CC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         End If
 
         If filtroTercero = True Then
             ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0",
                                                       .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TerceroNombre", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
+            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TerceroNombre", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         End If
 
         If filtroGrupo = True Then
-            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "GrupoCC", .Titulo = "Grupo", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreGrupo", .Titulo = "Nombre Grupo", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
+            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "GrupoCC", .Titulo = "Grupo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreGrupo", .Titulo = "Nombre Grupo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         End If
 
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoAnterior", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Numero5Decimales,
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoAnterior", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                                                   .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TotalDebitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Numero5Decimales,
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TotalDebitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                                                   .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TotalCreditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Numero5Decimales,
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TotalCreditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                                                   .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Numero5Decimales,
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                                                   .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadMovimientos", .Titulo = "# Movimiento", .TipoDato = TipoDatoGrilla.Numero,
                                                   .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
@@ -170,26 +170,26 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
     Private Sub CrearGrillaMovimientos()
         Dim ListaColumnas As New ListaColumnaGrilla
 
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoOficina", .Titulo = "Oficina", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoOficina", .Titulo = "Oficina", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoFechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoNombre", .Titulo = "Documento", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .Alineacion = HorizontalAlignment.Center,
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoNombre", .Titulo = "Documento", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .Alineacion = HorizontalAlignment.Center,
                                                   .CriterioFiltro = DevExpress.Data.Filtering.Helpers.ClauseType.Contains})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
         If MenuActual.Parametro = "Retencion" Then
-            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TerceroTipoPersona", .Titulo = "N/J", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
+            ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TerceroTipoPersona", .Titulo = "N/J", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
         End If
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .FormatoDato = "N0", .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Descripción", .Ancho = 300, .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Debitos", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Creditos", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CC", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroFactura", .Titulo = "Doc Cruce", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoRetencion", .Titulo = "Concepto Retención", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 120, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseRetencion", .Titulo = "Base Retención", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoIva", .Titulo = "Tipo de Iva", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 80})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoActivoFijo", .Titulo = "Activo Fijo", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Descripción", .Ancho = 300, .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Debitos", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Creditos", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CC", .VisibleEnReporte = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 50, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroFactura", .Titulo = "Doc Cruce", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoRetencion", .Titulo = "Concepto Retención", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 120, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseRetencion", .Titulo = "Base Retención", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoIva", .Titulo = "Tipo de Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 80})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoActivoFijo", .Titulo = "Activo Fijo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80})
 
         grillaMovimientos.Columnas = ListaColumnas
     End Sub
@@ -387,26 +387,26 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
     Private Function ListaColumnasExcel() As ListaColumnaGrilla
         Dim ListaColumnas As New ListaColumnaGrilla
 
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoOficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoFechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoNombre", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CuentaNombre", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TerceroNombreCompleto", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoAnterior", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Debitos", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Creditos", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CC", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroFactura", .Titulo = "Doc Cruce", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoRetencion", .Titulo = "Concepto Retención", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseRetencion", .Titulo = "Base Retención", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoIva", .Titulo = "Tipo de Iva", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.Numero5Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoActivoFijo", .Titulo = "Activo Fijo", .TipoDato = TipoDatoGrilla.Letra, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoOficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoFechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DocumentoNombre", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CuentaNombre", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TerceroNombreCompleto", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoAnterior", .Titulo = "Saldo Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Debitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Creditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroFactura", .Titulo = "Doc Cruce", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoRetencion", .Titulo = "Concepto Retención", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseRetencion", .Titulo = "Base Retención", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoIva", .Titulo = "Tipo de Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoActivoFijo", .Titulo = "Activo Fijo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
 
         Return ListaColumnas
     End Function
@@ -683,7 +683,7 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim mensaje = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim mensaje = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
 
         If mensaje.Item1.Resultado = ApiEstado.Ok Then
@@ -701,23 +701,23 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
         Dim soloCuentasNiff As Boolean? = Nothing
 
 
-        ' Tercero mode matches no branch, so it keeps the Transaccion default and queries the plan
+        ' Tercero mode matches no branch, so it keeps the TodasLasCaracteristicas default and queries the plan
         ' of accounts with no type, active or NIIF filter. General also sends no filter, but
-        ' switches to CuentasAuxiliarBancos.
+        ' switches to DeMovimiento.
         If MenuActual.Parametro = "General" Then
-            TipoConsulta = CaracteristicasCuentas.CuentasAuxiliarBancos
+            TipoConsulta = CaracteristicasCuentas.DeMovimiento
         ElseIf MenuActual.Parametro = "Bancos" Then
             cuentaActiva = True
-            TipoConsulta = CaracteristicasCuentas.CuentasBanco
+            TipoConsulta = CaracteristicasCuentas.DeBancos
         ElseIf MenuActual.Parametro = "Retencion" Then
             tipoCuenta = "R"
-            TipoConsulta = CaracteristicasCuentas.CuentasRetencion
+            TipoConsulta = CaracteristicasCuentas.DeRetencion
         ElseIf MenuActual.Parametro = "Iva" Then
             tipoCuenta = "I"
-            TipoConsulta = CaracteristicasCuentas.CuentasIVA
+            TipoConsulta = CaracteristicasCuentas.DeIVA
         ElseIf MenuActual.Parametro = "CCosto" Or MenuActual.Parametro = "GrupoCCosto" Then
             soloCuentasNiff = True
-            TipoConsulta = CaracteristicasCuentas.CuentasMovimientoCcosto
+            TipoConsulta = CaracteristicasCuentas.DeManejoCentroCOSTOS
         End If
 
         Dim mensaje = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, tipoCuenta, Nothing, True, True, 0, Nothing, cuentaActiva, Nothing, Nothing, soloCuentasNiff))

@@ -36,7 +36,7 @@ Public Class frmDeterioroConfig
 
     Private Sub CrearColumnasGridConfiguracion()
         Dim columnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "CodConfig", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.NumeroEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "CodConfig", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "CtaCartera", .Titulo = "Cuenta Cartera", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "CtaDeterioro", .Titulo = "Cuenta Deterioro", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "CtaGasto", .Titulo = "Cuenta Gasto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
@@ -49,10 +49,10 @@ Public Class frmDeterioroConfig
     Private Sub CrearColumnasGridRangos()
 
         Dim columnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "CodConfig", .Titulo = "Configuracion", .TipoDato = TipoDatoGrilla.NumeroEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "RangoDesde", .Titulo = "Rango Desde", .TipoDato = TipoDatoGrilla.NumeroEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "RangoHasta", .Titulo = "Rango Hasta", .TipoDato = TipoDatoGrilla.NumeroEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.NumeroDecimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "CodConfig", .Titulo = "Configuracion", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "RangoDesde", .Titulo = "Rango Desde", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "RangoHasta", .Titulo = "Rango Hasta", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
             New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}
         }
 

@@ -52,7 +52,7 @@ Public Class frmDeterioroInforme
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, FormularioPadre)
+        PeldenixVentana.Cerrar(Nothing, FormularioPadre)
     End Sub
 
     Private Function GetFechaConsulta() As Date
@@ -97,19 +97,19 @@ Public Class frmDeterioroInforme
             Integer.TryParse(txbDeterioroConfig.ValordelControl, NumDeterioroCuenta)
             Dim FechaConsulta As Date = GetFechaConsulta()
 
-            SamitCargando.SetCargando(Me, "Cargando Deterioro por Configuracion")
+            PeldenixCargando.SetCargando(Me, "Cargando Deterioro por Configuracion")
             ' Task.Run keeps the UI thread responsive during the API call; Item1 holds the status
             ' and Item2 the rows.
             Dim Resultado = Await Task.Run(Function() ApiContabilidad.GetReporteDeterioroPorConfiguracion(NumOficina, NumDeterioroCuenta, FechaConsulta))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If Resultado.Item1.Resultado = ApiEstado.OK Then
                 gridDeterioroRango.Datos = Resultado.Item2
             Else
-                SamitMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch exc As Exception
-            SamitMensaje.Mostrar(exc.Message, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(exc.Message, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         ' Focus returns to the office after success and after any error.
         txbOficina.Enfocar()
@@ -119,7 +119,7 @@ Public Class frmDeterioroInforme
         ' ValidarDatos checks every field before returning, so all missing inputs are flagged at
         ' once.
         If ValidarDatos() = False Then
-            SamitMensaje.Mostrar("Faltan Datos por Ingresar", "Error Contabilizando", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("Faltan Datos por Ingresar", "Error Contabilizando", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Sub
         End If
 
@@ -130,16 +130,16 @@ Public Class frmDeterioroInforme
         Dim ConsiderarCorreciones = True
         Dim FechaConsulta As Date = GetFechaConsulta()
 
-        SamitCargando.SetCargando(Me, "Contabilizando Deterioro de Cartera")
+        PeldenixCargando.SetCargando(Me, "Contabilizando Deterioro de Cartera")
         ' The cut-off date is computed by the same rule as the report, so the posting matches what
         ' was shown.
         Dim Resultado = Await Task.Run(Function() ApiContabilidad.ContabilizarDeterioroCartera(FechaConsulta, TipoComprobante, NumeroComprobante, NumOficina, Usuario, ConsiderarCorreciones))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If Resultado.Item1.Resultado = ApiEstado.OK Then
-            SamitMensaje.Mostrar("Deterioro de Cartera Contabilizado Correctamente.", "", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("Deterioro de Cartera Contabilizado Correctamente.", "", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
-            SamitMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error Contabilizando", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error Contabilizando", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 #End Region
@@ -181,7 +181,7 @@ Public Class frmDeterioroInforme
             ' The office defaults to the user's login office.
             txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Oficinas")
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Oficinas")
         End If
     End Function
 
@@ -193,7 +193,7 @@ Public Class frmDeterioroInforme
             ' the field stays empty for the user.
             If Not IsNothing(resultado.Item2) AndAlso resultado.Item2.Count = 1 Then txbDeterioroConfig.ValordelControl = resultado.Item2(0).CodConfig
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Cuentas Contables", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Cuentas Contables", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Function
 #End Region

@@ -22,21 +22,21 @@ Public Class frmEstadoDeResultado
 
     Private Sub CrearGrillaEstadoResultado(nivel As Integer)
         Dim listColGrilla As New ListaColumnaGrilla
-        listColGrilla.Add(New ColumnaGrilla With {.Dato = "CodCta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        listColGrilla.Add(New ColumnaGrilla With {.Dato = "NomCta", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Alfabetico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        listColGrilla.Add(New ColumnaGrilla With {.Dato = "CodCta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        listColGrilla.Add(New ColumnaGrilla With {.Dato = "NomCta", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         ' The amount columns depend on the level, from most detailed to least. Level 4 shows
         ' SaNivel345, SaNivel2 and SaNivel01; level 2 shows SaNivel2 and SaNivel01; level 1 shows
         ' only SaNivel01.
         If nivel > 2 Then
-            listColGrilla.Add(New ColumnaGrilla With {.Dato = "SaNivel345", .Titulo = "Nivel [3,4,5]", .Ancho = 150, .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            listColGrilla.Add(New ColumnaGrilla With {.Dato = "SaNivel345", .Titulo = "Nivel [3,4,5]", .Ancho = 150, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         End If
         If nivel > 1 Then
-            listColGrilla.Add(New ColumnaGrilla With {.Dato = "SaNivel2", .Titulo = "Nivel [2]", .Ancho = 150, .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            listColGrilla.Add(New ColumnaGrilla With {.Dato = "SaNivel2", .Titulo = "Nivel [2]", .Ancho = 150, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         End If
-        listColGrilla.Add(New ColumnaGrilla With {.Dato = "SaNivel01", .Titulo = "Nivel [1]", .Ancho = 150, .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listColGrilla.Add(New ColumnaGrilla With {.Dato = "SaNivel01", .Titulo = "Nivel [1]", .Ancho = 150, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ' Nivel stays hidden but must remain a column, because the row format conditions match on
         ' this field.
-        listColGrilla.Add(New ColumnaGrilla With {.Dato = "Nivel", .Titulo = " ", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
+        listColGrilla.Add(New ColumnaGrilla With {.Dato = "Nivel", .Titulo = " ", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
 
         ' Si hay alguna otra columna en la grilla, aquella que no esta dentro de las asignadas aqui, se le agrega a la lista de columnas
         ' esto hace que no se borren columnas de la grilla que no se configuran aqui.
@@ -75,7 +75,7 @@ Public Class frmEstadoDeResultado
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub CbxNivel_SaleControl(sender As Object, e As EventArgs)
@@ -214,20 +214,20 @@ Public Class frmEstadoDeResultado
             ' The button's Tag is bound to RowData.Row, so it carries the EstadoResultados row
             ' that was clicked.
             Dim cuenta As EstadoResultados = sender.tag
-            Dim frmNotas As New frmPopUpConsultaNotaEstadoFinanciero With {.Estado = 2, .Cuenta = cuenta.CodCta, .NomCuenta = cuenta.NomCta, .EstadoFinanciero = TipoEstadoFinanciero.EstadoResultados}
-            SamitVentana.Mostrar(frmNotas, "Notas de un Estado Financiero", Me, 450, 650, False, False, 0, SizeToContent.Manual)
+            Dim frmNotas As New frmPopUpConsultaNotaEstadoFinanciero With {.Estado = 2, .Cuenta = cuenta.CodCta, .NomCuenta = cuenta.NomCta, .EstadoFinanciero = TipoEstadoFinanciero.EstadosResultado}
+            PeldenixVentana.Mostrar(frmNotas, "Notas de un Estado Financiero", Me, 450, 650, False, False, 0, SizeToContent.Manual)
         End If
     End Sub
 
     Private Async Sub BtnConsultar_Click(sender As Object, e As RoutedEventArgs)
-        SamitCargando.SetCargando(Me, "Consultando Datos...")
+        PeldenixCargando.SetCargando(Me, "Consultando Datos...")
         ' The loading overlay is removed on both paths. An exception from Consultar is swallowed,
         ' so the grid keeps its previous data.
         Try
             Await Consultar()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
         Catch ex As Exception
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
         End Try
         txbOficina.Enfocar()
     End Sub
@@ -274,7 +274,7 @@ Public Class frmEstadoDeResultado
                 gridEstadoResultado.Datos = listaEstadoResultado
                 CalcularSaldos()
             Else
-                SamitMensaje.Mostrar(resutaldo.apiResponse.DetalleTexto, "Error consultando estado de resultado", MessageBoxButton.OK, MessageBoxImage.Hand)
+                PeldenixMensaje.Mostrar(resutaldo.apiResponse.DetalleTexto, "Error consultando estado de resultado", MessageBoxButton.OK, MessageBoxImage.Hand)
             End If
         End If
         btnConsultar.IsEnabled = True
@@ -328,41 +328,41 @@ Public Class frmEstadoDeResultado
             If IncluirNotas Then
                 Dim codigosCuentas As String = ObtenerCodigosCuentas()
 
-                SamitCargando.SetCargando(Me, "Cargando Notas a los Estados Financieros...")
+                PeldenixCargando.SetCargando(Me, "Cargando Notas a los Estados Financieros...")
 
                 ' Notes are requested only up to mesHasta. If this call fails, ConsultaEnBlanco is
                 ' set and no report is produced.
                 Dim resultadoNotas As (apiResponse As ApiResponse, dataResponse As List(Of NotasEstadosFinancieros)) = Await Task.Run(Function() ApiContabilidad.GetNotasEstadosFinancieros(codigosCuentas, mesHasta, 2))
 
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
                 If resultadoNotas.apiResponse.Resultado = ApiEstado.OK Then
                     listanotas = resultadoNotas.dataResponse
                 Else
-                    SamitMensaje.Mostrar(resultadoNotas.apiResponse.DetalleTexto, "Error cargando Notas", MessageBoxButton.OK, MessageBoxImage.Hand)
+                    PeldenixMensaje.Mostrar(resultadoNotas.apiResponse.DetalleTexto, "Error cargando Notas", MessageBoxButton.OK, MessageBoxImage.Hand)
                     ConsultaEnBlanco = True
                 End If
 
             End If
 
             If Not ConsultaEnBlanco Then
-                SamitCargando.SetCargando(Me, "Consultando Estado Resultados...")
+                PeldenixCargando.SetCargando(Me, "Consultando Estado Resultados...")
 
                 Dim resutaldo As (apiResponse As ApiResponse, dataResponse As List(Of EstadoResultados)) = Await Task.Run(Function() ApiContabilidad.GetEstadoResultadoNiveles(mesDesde, mesHasta, oficina, nivel, Nothing))
 
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
                 If resutaldo.apiResponse.Resultado = ApiEstado.OK Then
-                    SamitCargando.SetCargando(Me, "Cargando Reporte...")
+                    PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
 
                     Dim rpt As DevExpress.XtraReports.UI.XtraReport = Await Task.Run(Function() ReportControllerContabilidad.GetRptEstadoResultadoEstandar(mesDesde, mesHasta, nivel, oficina, firmas, codCuentas, resutaldo.dataResponse, Parametros.GetReportSesion, False, Nothing, Nothing, listanotas))
 
-                    SamitCargando.RemoveCargando(Me)
+                    PeldenixCargando.RemoveCargando(Me)
 
-                    SamitRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
+                    PeldenixRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
 
                 Else
-                    SamitMensaje.Mostrar(resutaldo.apiResponse.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
+                    PeldenixMensaje.Mostrar(resutaldo.apiResponse.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
                 End If
 
             End If
@@ -398,13 +398,13 @@ Public Class frmEstadoDeResultado
             cbxMesDesde.ValordelControl = Parametros.FechaTrabajo.Month
             cbxMesHasta.ValordelControl = Parametros.FechaTrabajo.Month
 
-            SamitCargando.SetCargando(Me, "Cargando Oficinas...")
+            PeldenixCargando.SetCargando(Me, "Cargando Oficinas...")
             ' The office list is loaded before the office code is assigned, so the search box has
             ' data to match that code against.
             Await CargarListaOficinas()
 
             txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             CrearGrillaEstadoResultado(2)
             CrearCondicionesGrilla()
             CargarImagenesBotones()
@@ -437,11 +437,11 @@ Public Class frmEstadoDeResultado
 #Region "Metodos Privados Para Preparar Datos"
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim oficinas As (apiResponse As ApiResponse, dataResponse As List(Of Oficina)) = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim oficinas As (apiResponse As ApiResponse, dataResponse As List(Of Oficina)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If oficinas.apiResponse.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = oficinas.dataResponse
         Else
-            SamitMensaje.Mostrar(oficinas.apiResponse.DetalleTexto, "Error consultando las oficinas", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(oficinas.apiResponse.DetalleTexto, "Error consultando las oficinas", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
         Return True
     End Function

@@ -226,7 +226,7 @@ Public Class frmEstadoResultadoComparativo
     End Sub
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim respuestaOficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim respuestaOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If respuestaOficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = respuestaOficinas.Item2
         Else

@@ -75,11 +75,11 @@ Public Class frmExogenaColumna
 
         ' Each Dato names the ExogenaColumnas property shown in that grid column.
         Dim listaColumnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "Numero", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Normal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
-             New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre de la columna", .TipoDato = TipoDatoGrilla.Normal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Normal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Información", .TipoDato = TipoDatoGrilla.Normal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
-             New ColumnaGrilla With {.Dato = "Formato", .Titulo = "Formato Columna", .TipoDato = TipoDatoGrilla.Normal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left}
+            New ColumnaGrilla With {.Dato = "Numero", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
+             New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre de la columna", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Información", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
+             New ColumnaGrilla With {.Dato = "Formato", .Titulo = "Formato Columna", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left}
         }
         gridColumnas.Columnas = listaColumnas
     End Sub

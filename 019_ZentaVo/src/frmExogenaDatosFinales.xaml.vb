@@ -20,7 +20,7 @@ Public Class frmExogenaDatosFinales
             CargarImagenesBotones()
             Dim cargoFormatoVersion As Boolean = SeleccionarFormatoyVersion()
             If cargoFormatoVersion = False Then
-                SamitVentana.Cerrar(Nothing, Me)
+                PeldenixVentana.Cerrar(Nothing, Me)
                 Return
             End If
             CargoElementos()
@@ -53,7 +53,7 @@ Public Class frmExogenaDatosFinales
 
 
     Private Function SeleccionarFormatoyVersion() As Boolean
-        Dim formatoVersion As FormatoVersion = SamitVentana.Mostrar(New frmPopUpExogenaVersionFormato, "Seleccione La version y el formato ", Me, 500, 850, False, False, 0, SizeToContent.Manual)
+        Dim formatoVersion As FormatoVersion = PeldenixVentana.Mostrar(New frmPopUpExogenaVersionFormato, "Seleccione La version y el formato ", Me, 500, 850, False, False, 0, SizeToContent.Manual)
         If IsNothing(formatoVersion) = False Then
             FormatoActual = formatoVersion.Formato
             VersionActual = (formatoVersion.Version)
@@ -81,15 +81,15 @@ Public Class frmExogenaDatosFinales
     Private Async Sub CargoElementos()
         ' Year takes the year part of Año, so a version dated in 2023 shows "AÑO 2023".
         gridDatosFinales.Titulo = $"Datos finales Formato {FormatoActual.CodigoFormato} AÑO {Year(VersionActual.Año)} | {FormatoActual.NombreFormato}"
-        SamitCargando.SetCargando(Me, "Cargando Columnas")
+        PeldenixCargando.SetCargando(Me, "Cargando Columnas")
         Await CargarColumnas()
-        SamitCargando.SetText("Cargando Configuracion", Me)
+        PeldenixCargando.SetText("Cargando Configuracion", Me)
         Await CargarConfiguracionFormato()
-        SamitCargando.SetText("Cargando Columnas Dinamicas", Me)
+        PeldenixCargando.SetText("Cargando Columnas Dinamicas", Me)
         Await CargarColumnasDinamicas()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If listaConfiguracion.Count <= 0 Then
-            SamitMensaje.Mostrar("No existen parametrizacion configuradas", "ERROR")
+            PeldenixMensaje.Mostrar("No existen parametrizacion configuradas", "ERROR")
             Exit Sub
         End If
     End Sub
@@ -104,7 +104,7 @@ Public Class frmExogenaDatosFinales
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             listaColumnas = respuesta.Item2
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
         Return True
     End Function
@@ -117,7 +117,7 @@ Public Class frmExogenaDatosFinales
                 listaColumnasDinamicas = respuesta.Item2
                 CrearColumnasDinamicas(listaColumnasDinamicas)
             Else
-                SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
+                PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
             End If
         End If
         Return True
@@ -132,20 +132,20 @@ Public Class frmExogenaDatosFinales
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             listaConfiguracion = respuesta.Item2
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error cargando configuraciones", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error cargando configuraciones", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
         Return True
     End Function
 
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Async Sub BtnGenerar_Click(sender As Object, e As RoutedEventArgs)
-        SamitCargando.SetCargando(Me, "Cargando Datos Finales")
+        PeldenixCargando.SetCargando(Me, "Cargando Datos Finales")
         Await CargarInformacionFinal()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
     End Sub
 
     Public Async Function CargarInformacionFinal() As Task(Of Boolean)
@@ -155,7 +155,7 @@ Public Class frmExogenaDatosFinales
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             gridDatosFinales.Datos = respuesta.Item2
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error generandoInformacion", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error generandoInformacion", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
         Return True
     End Function

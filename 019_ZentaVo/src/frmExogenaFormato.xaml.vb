@@ -52,7 +52,7 @@ Public Class frmExogenaFormato
                 .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "MontoMinimo",
                 .Titulo = "Monto Mínimo",
-                .TipoDato = TipoDatoGrilla.Decimal,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Left,
                 .FormatoDato = "$#,##0.00"},
@@ -94,7 +94,7 @@ Public Class frmExogenaFormato
                 .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "AñoVerion",
                 .Titulo = "Año Version",
-                .TipoDato = TipoDatoGrilla.DateTime,
+                .TipoDato = TipoDatoGrilla.FechaHora,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Left,
                 .FormatoDato = "yyyy"}}
@@ -279,7 +279,7 @@ Public Class frmExogenaFormato
 
         Dim columnas As ListaColumnaGrilla
         columnas = New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = "Año", .Titulo = "Año", .TipoDato = TipoDatoGrilla.DateTime, .FormatoDato = "yyyy"})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Año", .Titulo = "Año", .TipoDato = TipoDatoGrilla.FechaHora, .FormatoDato = "yyyy"})
         columnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .AutoAncho = True})
 
         Dim buscador As New PeldenixBusqueda With {.Datos = listaFormatos, .Columnas = columnas}

@@ -13,16 +13,16 @@ Public Class frmExogenaResumenInformacion
 
     Private Sub CrearGrillaResumen()
         Dim colGrilla As New ListaColumnaGrilla
-        colGrilla.Add(New ColumnaGrilla With {.Dato = "Formato", .Titulo = "Formato", .TipoDato = TipoDatoGrilla.GrillaTexto,
+        colGrilla.Add(New ColumnaGrilla With {.Dato = "Formato", .Titulo = "Formato", .TipoDato = TipoDatoGrilla.Texto,
                                               .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        colGrilla.Add(New ColumnaGrilla With {.Dato = "CodExogena", .Titulo = "Cod.Exogena", .TipoDato = TipoDatoGrilla.GrillaTexto,
+        colGrilla.Add(New ColumnaGrilla With {.Dato = "CodExogena", .Titulo = "Cod.Exogena", .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        colGrilla.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.GrillaTexto,
+        colGrilla.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        colGrilla.Add(New ColumnaGrilla With {.Dato = "NombreCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.GrillaTexto,
+        colGrilla.Add(New ColumnaGrilla With {.Dato = "NombreCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto,
                                               .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         ' Totals show grouped with two decimals, e.g. 1234567.5 becomes 1,234,567.50 under en-US.
-        colGrilla.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.GrillaPrecio,
+        colGrilla.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda,
                                               .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .FormatoDato = "#,##0.00"})
         gridResumen.Columnas = colGrilla
     End Sub

@@ -35,7 +35,7 @@ Partial Public Class frmExogenaVersion
         Columnas.Add(New ColumnaGrilla With {
                     .Dato = "Descripcion",
                      .Titulo = "Descripción",
-                     .TipoDato = TipoDatoGrilla.Caracteres,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Left,
                      .AutoAncho = True

@@ -63,8 +63,8 @@ Public Class frmFlujoEfectivo : Implements IObserver
         columnas.Add(New ColumnaGrilla With {.Dato = "TipoActividad", .Titulo = "Tipo de Actividad", .TipoDato = TipoDatoGrilla.TEXTO, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "Concepto", .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.TEXTO, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "NomConcepto", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.TEXTO, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Entradas", .Titulo = "Entradas", .TipoDato = TipoDatoGrilla.DECIMAL_2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Salidas", .Titulo = "Salidas", .TipoDato = TipoDatoGrilla.DECIMAL_2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Entradas", .Titulo = "Entradas", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Salidas", .Titulo = "Salidas", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ' The Notas column declared in XAML is appended after the code-built columns, so it always
         ' ends up last.
         For Each Columna As ColumnaGrilla In gridFlujoEfectivo.Columnas
@@ -255,7 +255,7 @@ Public Class frmFlujoEfectivo : Implements IObserver
     End Sub
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim Res = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim Res = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If Res.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = Res.Item2
         Else

@@ -27,27 +27,27 @@ Public Class frmFlujoEfectivoAsociar
         columnas.Add(New ColumnaGrilla With {
             .Dato = NameOf(FlujoEfectivoConcepto.FE_TipoAC),
             .Titulo = "Tipo",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
        .Dato = NameOf(FlujoEfectivoConcepto.Tipo),
        .Titulo = "Actividad",
-       .TipoDato = TipoDatoGrilla.TextoCorto,
+       .TipoDato = TipoDatoGrilla.Texto,
        .AlineacionHeader = HorizontalAlignment.Center
    })
         columnas.Add(New ColumnaGrilla With {
             .Dato = NameOf(FlujoEfectivoConcepto.FE_Codigo),
             .Titulo = "Codigo",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = NameOf(FlujoEfectivoConcepto.FE_Detalle),
             .Titulo = "Detalle",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .AutoAncho = True
         })
@@ -61,47 +61,47 @@ Public Class frmFlujoEfectivoAsociar
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Codigo",
             .Titulo = "Cuenta",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "NombreCuenta",
             .Titulo = "Nombre",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .AutoAncho = True
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Disponible",
             .Titulo = "Disponible",
-            .TipoDato = TipoDatoGrilla.Logico,
+            .TipoDato = TipoDatoGrilla.Booleano,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "CodFEDB",
             .Titulo = "Cod DB",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "NomConDB",
             .Titulo = "Concepto Débitos",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "CodFECR",
             .Titulo = "Cod CR",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "NomConCR",
             .Titulo = "Concepto Créditos",
-            .TipoDato = TipoDatoGrilla.TextoCorto,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center
         })
 

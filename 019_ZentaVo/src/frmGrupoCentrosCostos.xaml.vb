@@ -80,10 +80,10 @@ Public Class frmGrupoCentrosCostos
         'Crear primero los titulos de la grilla antes de configurarla
         Dim listaColumnas As ListaColumnaGrilla = New ListaColumnaGrilla
         With listaColumnas
-            .Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Alfanumerico, .Alineacion = HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Grupo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Alfanumerico, .AutoAncho = True})
-            .Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion del Grupo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Alfanumerico, .AutoAncho = True})
-            .Add(New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Boleano, .Alineacion = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Grupo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+            .Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion del Grupo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+            .Add(New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Booleano, .Alineacion = HorizontalAlignment.Center})
             gridGrupoCentroCosto.Columnas = listaColumnas
             gridGrupoCentroCosto.MostrarFiltroGeneral = False
         End With
@@ -92,8 +92,8 @@ Public Class frmGrupoCentrosCostos
         'Crear primero los titulos de la grilla antes de configurarla
         Dim listaColumnas As ListaColumnaGrilla = New ListaColumnaGrilla
         With listaColumnas
-            .Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "CC", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Alfanumerico, .Alineacion = HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Centro de Costos", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Alfanumerico, .AutoAncho = True})
+            .Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "CC", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Centro de Costos", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
             gridCentroCostoGrupo.Columnas = listaColumnas
             gridGrupoCentroCosto.MostrarFiltroGeneral = False
         End With
@@ -131,7 +131,7 @@ Public Class frmGrupoCentrosCostos
         Await CargarGrupoCentroCosto()
     End Sub
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>
@@ -187,18 +187,18 @@ Public Class frmGrupoCentrosCostos
             ' query returned no table; any returned table, even one with no rows, shows the
             ' "already has cost centres" message instead.
             If IsNothing(listaCentroCosto) Then
-                SamitCargando.SetCargando(Me, "Eliminando Grupo de Centros de Costos...")
+                PeldenixCargando.SetCargando(Me, "Eliminando Grupo de Centros de Costos...")
                 ' The API call runs on the UI thread between SetCargando and RemoveCargando.
                 Dim rta = ApiContabilidad.ElimiarGrupoCentroCosto(GrupoCentroCostoActual.Codigo)
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If rta.Item1.Resultado = VelraRo.ApiEstado.Ok Then
                     Await CargarGrupoCentroCosto()
                     LimpiarFormulario()
                 Else
-                    AlbeNor.SamitMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
+                    AlbeNor.PeldenixMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
                     LimpiarFormulario()
                 End If
-            Else : AlbeNor.SamitMensaje.Mostrar("El grupo ya tiene asociados Centros de Costos", "Error")
+            Else : AlbeNor.PeldenixMensaje.Mostrar("El grupo ya tiene asociados Centros de Costos", "Error")
             End If
         End If
     End Sub
@@ -219,9 +219,9 @@ Public Class frmGrupoCentrosCostos
             centrCosto.CentroCosto = (CentrosCostos.Codigo)
         End If
 
-        SamitCargando.SetCargando(Me, "Guardando Datos...")
+        PeldenixCargando.SetCargando(Me, "Guardando Datos...")
         rta = ApiContabilidad.GuardarCentroCostoDelGrupo(centrCosto)
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If rta.Item1.Resultado = VelraRo.ApiEstado.Ok Then
 
@@ -230,7 +230,7 @@ Public Class frmGrupoCentrosCostos
             Await CargarCentroCostoDelGrupo(itemCodiGrupo.Codigo)
             txbCentroCostos.ValordelControl = Nothing
         Else
-            SamitMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
+            PeldenixMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
         End If
 
     End Sub
@@ -241,10 +241,10 @@ Public Class frmGrupoCentrosCostos
         Dim rta = Await Task.Run(Function() ApiContabilidad.GetCentroCostoGrupo(0, False, True))
         If rta.Item2.Count > 0 Then
             Dim listaGrupos = rta.Item2
-            SamitCargando.SetCargando(Me, "Generando Informe...")
+            PeldenixCargando.SetCargando(Me, "Generando Informe...")
             Dim rpt = Await Task.Run(Function() ReportControllerContabilidad.GetRptGruposCentrosCosto(Parametros.GetReportSesion, listaGrupos))
-            SamitCargando.RemoveCargando(Me)
-            SamitRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
         End If
 
     End Sub
@@ -266,23 +266,23 @@ Public Class frmGrupoCentrosCostos
                             End If
                         Next
                         If esta Then
-                            SamitCargando.SetCargando(Me, "Eliminando Centro de Costo del grupo...")
+                            PeldenixCargando.SetCargando(Me, "Eliminando Centro de Costo del grupo...")
                             Dim rta = ApiContabilidad.ElimiarCentroCostoDelGrupoAsociado(itemSeleccionado.Codigo, itemDeGrilla.Codigo)
-                            SamitCargando.RemoveCargando(Me)
+                            PeldenixCargando.RemoveCargando(Me)
 
 
                             If rta.Item1.Resultado = VelraRo.ApiEstado.Ok Then
                                 Await CargarCentroCostoDelGrupo(itemSeleccionado.Codigo)
                                 txbCentroCostos.ValordelControl = Nothing
-                                AlbeNor.SamitMensaje.Mostrar("Se Elimino (1) Relación, con el Grupo " & itemSeleccionado.Codigo, "Ok")
+                                AlbeNor.PeldenixMensaje.Mostrar("Se Elimino (1) Relación, con el Grupo " & itemSeleccionado.Codigo, "Ok")
                             Else
-                                AlbeNor.SamitMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
+                                AlbeNor.PeldenixMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
                             End If
                         End If
                     End If
                 End If
             Else
-                AlbeNor.SamitMensaje.Mostrar("Debe Seleccionar un centro de costos", "Error")
+                AlbeNor.PeldenixMensaje.Mostrar("Debe Seleccionar un centro de costos", "Error")
             End If
         End If
     End Sub
@@ -294,12 +294,12 @@ Public Class frmGrupoCentrosCostos
             Me.CrearGrillaCentroCostoGrupo()
             Me.CargarImganesBotones()
             Me.cbxEstadoGrupoCentroCosto.SelectedValue = "1"
-            SamitCargando.SetCargando(Me, Nothing)
-            SamitCargando.SetText("Cargando Grupo de Centro de Costo", Me)
+            PeldenixCargando.SetCargando(Me, Nothing)
+            PeldenixCargando.SetText("Cargando Grupo de Centro de Costo", Me)
             Await Me.CargarGrupoCentroCosto()
-            AlbeNor.SamitCargando.SetText("Cargando Centros de Costos", Me)
+            AlbeNor.PeldenixCargando.SetText("Cargando Centros de Costos", Me)
             Await Me.CargarCentrosCostos()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             ' Attached after both initial loads, so a refresh event does not reload the
             ' cost-centre list while the first load is still running.
             VelraRo.Observable.Attach(Me)
@@ -333,18 +333,18 @@ Public Class frmGrupoCentrosCostos
         If errores = False Then
             Dim grupoCc = GetGrupoCentroCosto()
 
-            SamitCargando.SetCargando(Me, "Guardando Datos...")
+            PeldenixCargando.SetCargando(Me, "Guardando Datos...")
             ' grupoCc and GrupoCentroCostoActual are the same instance, because
             ' GetGrupoCentroCosto returns the field.
             Dim rta = ApiContabilidad.GuardarCentroCostoGrupo(GrupoCentroCostoActual)
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If rta.Item1.Resultado = VelraRo.ApiEstado.Ok Then
 
                 Await Me.CargarGrupoCentroCosto()
                 LimpiarFormulario()
             Else
-                AlbeNor.SamitMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
+                AlbeNor.PeldenixMensaje.Mostrar(rta.Item1.DetalleTexto, "Error")
             End If
 
         End If

@@ -32,11 +32,11 @@ Public Class frmImportarCuentasBase
             New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.NombreCuentaBase), .Titulo = "Nombre Cuenta", .Editable = False, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True},
              New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.CodigoCuenta), .Titulo = "Codigo", .Editable = False, .TipoDato = TipoDatoGrilla.Texto},
            New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.NombreCuenta), .Titulo = "Nombre Cuenta Registrada", .Editable = True, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True},
-           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Naturaleza), .Titulo = "Debito", .Editable = True, .TipoDato = TipoDatoGrilla.Boolean},
-           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Clasificacion), .Titulo = "Corriente", .Editable = True, .TipoDato = TipoDatoGrilla.Boolean},
-           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Disponible), .Titulo = "Disponible", .Editable = True, .TipoDato = TipoDatoGrilla.Boolean},
-           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.CentroCosto), .Titulo = "CentroCosto", .Editable = True, .TipoDato = TipoDatoGrilla.Boolean},
-           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Adicionar), .Titulo = "Seleccionar", .Editable = True, .TipoDato = TipoDatoGrilla.Boolean}
+           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Naturaleza), .Titulo = "Debito", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano},
+           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Clasificacion), .Titulo = "Corriente", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano},
+           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Disponible), .Titulo = "Disponible", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano},
+           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.CentroCosto), .Titulo = "CentroCosto", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano},
+           New ColumnaGrilla With {.Dato = NameOf(PlanCuentasBase.Adicionar), .Titulo = "Seleccionar", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano}
        }
 
         ' Rows with no registered code are shaded WhiteSmoke, so registered accounts stay white as

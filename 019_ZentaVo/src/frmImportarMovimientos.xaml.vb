@@ -51,22 +51,22 @@ Partial Public Class frmImportarMovimientos
         ' renamed too.
         Dim listaColumnas As New ListaColumnaGrilla
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocOficina", .Titulo = "DocOficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocTipoComp", .Titulo = "DocTipoComp", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocTipoComp", .Titulo = "DocTipoComp", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocIdComp", .Titulo = "DocIdComp", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocNumero", .Titulo = "DocNumero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocFecha", .Titulo = "DocFecha", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 80})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocTercero", .Titulo = "DocTercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocDetalle", .Titulo = "DocDetalle", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocCheque", .Titulo = "DocCheque", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocComentario", .Titulo = "DocComentario", .TipoDato = TipoDatoGrilla.Decimales, .Alineacion = HorizontalAlignment.Right, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Left, .Ancho = 60})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "DocComentario", .Titulo = "DocComentario", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Left, .Ancho = 60})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Left, .Ancho = 60})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CentroCosto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Naturaleza", .Titulo = "Naturaleza", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Factura", .Titulo = "Factura", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaVence", .Titulo = "FechaVence", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80})
@@ -108,15 +108,15 @@ Partial Public Class frmImportarMovimientos
         Dim grillaDetalle As New PeldenixGrilla
         Dim listaColumnas As New ListaColumnaGrilla
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 40})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 70})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 70})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "TerceroEstablecimiento", .Titulo = "Est.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 40})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "C.C.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 40})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroFactura", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Ancho = 80})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 40})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .Alineacion = HorizontalAlignment.Left})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimales, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimales, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right, .Ancho = 100})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaVencimiento", .Titulo = "Vence", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 80})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "ConceptoRetencion", .Titulo = "C. Ret.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 40})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseRetencion", .Titulo = "Base Ret.", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Right, .Ancho = 80})
@@ -124,7 +124,7 @@ Partial Public Class frmImportarMovimientos
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Right, .Ancho = 80})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoActivoFijo", .Titulo = "A. Fijo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 40})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "ControlPerzonalizado", .Titulo = "C.P.", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 40})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Det.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .Ancho = 30})
         grillaDetalle.Columnas = listaColumnas
 
@@ -183,7 +183,7 @@ Partial Public Class frmImportarMovimientos
                     ' Date.TryParse uses the current culture, so "03/04/2024" is read as 3 April
                     ' or as 4 March depending on the machine settings.
                     Date.TryParse(item.DocFecha, documento.FechaDocumento)
-                    Long.TryParse(item.Tercero, documento.Tercero)
+                    Long.TryParse(item.DocTercero, documento.Tercero)
                     documento.Detalle = item.DocDetalle
                     documento.NumeroCheque = item.DocCheque
                     documento.Comentario = item.DocComentario
@@ -215,7 +215,8 @@ Partial Public Class frmImportarMovimientos
                         Date.TryParse(movImp.FechaVence, movimiento.FechaVencimiento)
                         Decimal.TryParse(movImp.BaseRet, movimiento.Base)
                         Integer.TryParse(movImp.ConceptoRet, movimiento.ConceptoRetencion)
-                        Decimal.TryParse(movImp.BaseIva, movimiento.Base)
+                        ' Base holds one value: a withholding line keeps its BaseRet, the VAT base applies otherwise.
+                        If movimiento.ConceptoRetencion = 0 Then Decimal.TryParse(movImp.BaseIva, movimiento.Base)
                         Integer.TryParse(movImp.CodigoIva, movimiento.ConceptoIva)
                         movimiento.CodigoActivoFijo = movImp.Activo
                         movimiento.ControlPerzonalizado = movImp.CodigoCP

@@ -31,8 +31,8 @@ Class frmImpuestoMunicipio
             New ColumnaGrilla With {.Dato = "Ciiu", .Titulo = "Cod. Ciiu", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "Municipio", .Titulo = "Municipio", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "NombreMunicipio", .Titulo = "Nombre Municipio", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "Base", .Titulo = "Base", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda2Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Tarifa", .Titulo = "Tarifa %", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda2Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Base", .Titulo = "Base", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Tarifa", .Titulo = "Tarifa %", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
             New ColumnaGrilla With {.Dato = "Clase", .Titulo = "Clase", .TipoDato = AlbeNor.TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         }
 
@@ -163,20 +163,20 @@ Class frmImpuestoMunicipio
                                          .AnchoEnExcel = 30})
         cols.Add(New ColumnaGrilla With {.Dato = "Base",
                                          .Titulo = "Base",
-                                         .FormatoEnExcel = FormatoColumna.Numero2Decimales,
+                                         .FormatoEnExcel = FormatoColumna._decimal,
                                          .FormatoDatoEnExcel = "0.00",
                                          .ValidarDatoEnExcel = True,
-                                         .TipoDato = TipoDatoGrilla.Moneda2Decimales,
+                                         .TipoDato = TipoDatoGrilla.Moneda,
                                          .Nota = "Valor base sobre el cual se calculará el impuesto. Debe ser un número mayor o igual a cero (0 = sin base mínima).",
                                          .AlineacionHeader = HorizontalAlignment.Center,
                                          .Alineacion = HorizontalAlignment.Right,
                                          .AnchoEnExcel = 30})
         cols.Add(New ColumnaGrilla With {.Dato = "Tarifa",
                                          .Titulo = "Tarifa %",
-                                         .FormatoEnExcel = FormatoColumna.Numero2Decimales,
+                                         .FormatoEnExcel = FormatoColumna._decimal,
                                          .FormatoDatoEnExcel = "0.00",
                                          .ValidarDatoEnExcel = True,
-                                         .TipoDato = TipoDatoGrilla.Moneda2Decimales,
+                                         .TipoDato = TipoDatoGrilla.Moneda,
                                          .Nota = "Porcentaje de impuesto a aplicar. Ejemplo: 5, 5.5, 10, según la configuración del sistema.",
                                          .AlineacionHeader = HorizontalAlignment.Center,
                                          .Alineacion = HorizontalAlignment.Right,
@@ -305,11 +305,11 @@ Class frmImpuestoMunicipio
 
     Private Async Function CargarActividadesEconomicas() As Task
         Dim resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetCatalogo("cl_actividad", True, Nothing, 0))
-        txbCodCiiu.ListaDatos = resp.listCatalogo
+        txbCodCiiu.ListaDatos = resp.Item2
     End Function
     Private Async Function CargarMunicipios() As Task
         Dim resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetMunicipios("", "", ""))
-        txbMunicipio.ListaDatos = resp.listMunicipios
+        txbMunicipio.ListaDatos = resp.Item2
     End Function
 
     ''' <summary>
@@ -329,7 +329,7 @@ Class frmImpuestoMunicipio
 
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
         If resp.Resultado = VelraRo.ApiEstado.OK Then
-            AlbeNor.PeldenixNotificacion.Mostrar(resp.DetalleTexto(), "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Informacion, Nothing, False)
+            AlbeNor.PeldenixNotificacion.Mostrar(resp.DetalleTexto(), "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
             ' The form is cleared before reloading, so the saved object is no longer the current
             ' one. The next save starts from a new instance.
             LimpiarFormulario()

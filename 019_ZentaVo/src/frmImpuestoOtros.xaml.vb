@@ -108,10 +108,10 @@ Public Class frmImpuestoOtros
         lista.Add(New ColumnaGrilla With {
             .Dato = "BaseDesde",
             .Titulo = "Base Desde",
-            .FormatoEnExcel = FormatoColumna.Moneda,
+            .FormatoEnExcel = FormatoColumna._decimal,
             .FormatoDatoEnExcel = "0.00",
             .ValidarDatoEnExcel = True,
-            .TipoDato = TipoDatoGrilla.DecimalMoneda,
+            .TipoDato = TipoDatoGrilla.Moneda,
                 .Nota = "Límite inferior del tramo (en pesos). Número mayor o igual a cero.",
                 .AlineacionHeader = Windows.HorizontalAlignment.Center,
                 .Alineacion = Windows.HorizontalAlignment.Right,
@@ -122,10 +122,10 @@ Public Class frmImpuestoOtros
         lista.Add(New ColumnaGrilla With {
             .Dato = "BaseHasta",
             .Titulo = "Base Hasta",
-            .FormatoEnExcel = FormatoColumna.Moneda,
+            .FormatoEnExcel = FormatoColumna._decimal,
             .FormatoDatoEnExcel = "0.00",
             .ValidarDatoEnExcel = True,
-            .TipoDato = TipoDatoGrilla.DecimalMoneda,
+            .TipoDato = TipoDatoGrilla.Moneda,
                 .Nota = "Límite superior del tramo. Use 0 para 'sin tope'. No puede ser menor que Base Desde.",
                 .AlineacionHeader = Windows.HorizontalAlignment.Center,
                 .Alineacion = Windows.HorizontalAlignment.Right,
@@ -136,10 +136,10 @@ Public Class frmImpuestoOtros
         lista.Add(New ColumnaGrilla With {
             .Dato = "Porcentaje",
             .Titulo = "Porcentaje %",
-            .FormatoEnExcel = FormatoColumna.Moneda,
+            .FormatoEnExcel = FormatoColumna._decimal,
             .FormatoDatoEnExcel = "0.00",
             .ValidarDatoEnExcel = True,
-            .TipoDato = TipoDatoGrilla.DecimalMoneda,
+            .TipoDato = TipoDatoGrilla.Moneda,
                 .Nota = "Porcentaje a aplicar sobre la base (o sobre el excedente si aplica).",
                 .AlineacionHeader = Windows.HorizontalAlignment.Center,
                 .Alineacion = Windows.HorizontalAlignment.Right,
@@ -150,10 +150,10 @@ Public Class frmImpuestoOtros
         lista.Add(New ColumnaGrilla With {
             .Dato = "ValorAdicionar",
             .Titulo = "Valor Adicionar",
-            .FormatoEnExcel = FormatoColumna.Moneda,
+            .FormatoEnExcel = FormatoColumna._decimal,
             .FormatoDatoEnExcel = "0.00",
             .ValidarDatoEnExcel = True,
-            .TipoDato = TipoDatoGrilla.DecimalMoneda,
+            .TipoDato = TipoDatoGrilla.Moneda,
              .Nota = "Valor fijo a sumar (para tablas progresivas por tramos). Puede ser 0.",
            .AlineacionHeader = Windows.HorizontalAlignment.Center,
            .Alineacion = Windows.HorizontalAlignment.Right,
@@ -164,7 +164,7 @@ Public Class frmImpuestoOtros
         lista.Add(New ColumnaGrilla With {
             .Dato = "SobreExcedente",
             .Titulo = "Sobre Excedente",
-            .TipoDato = TipoDatoGrilla.Opcion,
+            .TipoDato = TipoDatoGrilla.Texto,
             .FormatoEnExcel = FormatoColumna.Numero,
             .ValidarDatoEnExcel = True,
              .Nota = "Digite el número " & vbCrLf &
@@ -212,22 +212,22 @@ Public Class frmImpuestoOtros
 
             .Add(New ColumnaGrilla With {.Dato = "BaseDesde",
                                       .Titulo = "Base Desde",
-                                      .TipoDato = TipoDatoGrilla.DecimalMoneda,
+                                      .TipoDato = TipoDatoGrilla.Moneda,
                                       .AlineacionHeader = HorizontalAlignment.Center,
                                       .Alineacion = HorizontalAlignment.Right})
             .Add(New ColumnaGrilla With {.Dato = "BaseHasta",
                                       .Titulo = "Base Hasta",
-                                      .TipoDato = TipoDatoGrilla.DecimalMoneda,
+                                      .TipoDato = TipoDatoGrilla.Moneda,
                                       .AlineacionHeader = HorizontalAlignment.Center,
                                       .Alineacion = HorizontalAlignment.Right})
             .Add(New ColumnaGrilla With {.Dato = "Porcentaje",
                                       .Titulo = "Porcentaje %",
-                                      .TipoDato = TipoDatoGrilla.DecimalMoneda,
+                                      .TipoDato = TipoDatoGrilla.Moneda,
                                       .AlineacionHeader = HorizontalAlignment.Center,
                                       .Alineacion = HorizontalAlignment.Right})
             .Add(New ColumnaGrilla With {.Dato = "ValorAdicionar",
                                       .Titulo = "Valor Adiciona",
-                                      .TipoDato = TipoDatoGrilla.DecimalMoneda,
+                                      .TipoDato = TipoDatoGrilla.Moneda,
                                       .AlineacionHeader = HorizontalAlignment.Center,
                                       .Alineacion = HorizontalAlignment.Right})
 
@@ -495,7 +495,7 @@ Public Class frmImpuestoOtros
 
             If resultadoTask.Resultado = ApiEstado.OK Then
 
-                PeldenixNotificacion.Mostrar(resultadoTask.DetalleTexto, "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
+                PeldenixNotificacion.Mostrar(resultadoTask.DetalleTexto, "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
 
                 PeldenixCargando.SetCargando(Me, "Cargando Impuestos")
 
@@ -560,7 +560,7 @@ Public Class frmImpuestoOtros
 
         txbTabla.ListaDatos = resultado.ListaTablas
 
-        CargarTablasImpuestos = True
+        Return True
 
     End Function
 

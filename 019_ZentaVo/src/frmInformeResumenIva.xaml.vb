@@ -48,10 +48,10 @@ Public Class frmInformeResumenIva
         columnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla With {.Dato = "Porc", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "ValorD", .Titulo = "Valor Débitos", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "ValorC", .Titulo = "Valor Créditos", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "BaseD", .Titulo = "Base Débitos", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "BaseC", .Titulo = "Base Créditos", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "ValorD", .Titulo = "Valor Débitos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "ValorC", .Titulo = "Valor Créditos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "BaseD", .Titulo = "Base Débitos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "BaseC", .Titulo = "Base Créditos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         grillaCuentas.Columnas = columnas
     End Sub
@@ -249,7 +249,7 @@ Public Class frmInformeResumenIva
     End Sub
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim RspOficinas = Await Task.Run(Function() GetOficinas(0, True, 0, True))
+        Dim RspOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If RspOficinas.Item1.Resultado = 0 Then
             txbOficina.ListaDatos = RspOficinas.Item2
         Else

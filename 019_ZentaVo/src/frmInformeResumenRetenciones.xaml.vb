@@ -42,10 +42,10 @@ Partial Public Class frmInformeResumenRetenciones
         columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.NomCuenta), .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.Porc), .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.Cuantos), .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.ValorD), .Titulo = "Valor Débitos", .TipoDato = TipoDatoGrilla.monetario, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.ValorC), .Titulo = "Valor Créditos", .TipoDato = TipoDatoGrilla.monetario, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.BaseD), .Titulo = "Base Débitos", .TipoDato = TipoDatoGrilla.monetario, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.BaseC), .Titulo = "Base Créditos", .TipoDato = TipoDatoGrilla.monetario, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.ValorD), .Titulo = "Valor Débitos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.ValorC), .Titulo = "Valor Créditos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.BaseD), .Titulo = "Base Débitos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla() With {.Dato = NameOf(InformeResumenRetenciones.BaseC), .Titulo = "Base Créditos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         grillaCuentas.Columnas = columnas
     End Sub
@@ -65,7 +65,7 @@ Partial Public Class frmInformeResumenRetenciones
 
 #Region "Consulta de Datos Combos"
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim consultaOficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, True))
+        Dim consultaOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, True))
         If consultaOficinas.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = consultaOficinas.Item2
         Else

@@ -58,11 +58,11 @@ Public Class frmLibroDiario
   Private Sub CrearGrillaBalanceEstandar()
     Dim ListaColumnas As New ListaColumnaGrilla
     ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})
-    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Cta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Alfanumerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "cant", .Titulo = "Cantd Movtos", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Nom", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Alfanumerico, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
-    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
+    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Cta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "cant", .Titulo = "Cantd Movtos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Nom", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "DB", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
+    ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CR", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
     grillaLibroDiario.Columnas = ListaColumnas
   End Sub
 

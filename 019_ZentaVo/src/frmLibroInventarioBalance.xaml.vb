@@ -37,13 +37,13 @@ Public Class frmLibroInventarioBalance
     Private Sub CrearGrillaLibroInventarioBalance()
 
         Dim Lista As New ListaColumnaGrilla
-        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.StringType, .AlineacionHeader = HorizontalAlignment.Center})
-        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.StringType, .AlineacionHeader = HorizontalAlignment.Center})
-        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.StringType, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.StringType, .AlineacionHeader = HorizontalAlignment.Center})
-        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Parcial", .TipoDato = TipoDatoGrilla.StringType, .AlineacionHeader = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Parcial", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ' Only Saldo is currency-typed and right-aligned; Cantidad and Parcial are shown as text.
-        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Saldo", .TipoDato = TipoDatoGrilla.DolarType, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Lista.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Saldo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Me.grillaLibroInventarioBalance.Columnas = Lista
 
     End Sub
@@ -148,7 +148,7 @@ Public Class frmLibroInventarioBalance
 
         ' Task.Run keeps the API call off the UI thread; after the Await, the code resumes on the
         ' UI thread, so the control can be assigned directly.
-        Dim oficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim oficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
         If oficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = oficinas.Item2

@@ -44,15 +44,15 @@ Public Class frmListarDocumentos
     Private Sub CrearGrillaListaComprobantes()
 
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "TipoComprobante", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "IdComprobante", .Titulo = "Cod", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NumeroDocumento", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "IdComprobante", .Titulo = "Cod", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NumeroDocumento", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Decripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Debitos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Items", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Items", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Me.gridListaComprobantes.Columnas = columnas
     End Sub
@@ -101,7 +101,7 @@ Public Class frmListarDocumentos
         Me.gridListaComprobantes.ExportarExcel("", Nothing)
     End Sub
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>
@@ -112,10 +112,10 @@ Public Class frmListarDocumentos
 
         'Cargar El Combo Con Los diferentes tipos de Comprobante
         Dim resComp = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, 0, True, 0, False, False))
-        If resComp.resp.Resultado = ApiEstado.OK Then
-            Me.txbTipo.ListaDatos = resComp.lista
+        If resComp.Item1.Resultado = ApiEstado.OK Then
+            Me.txbTipo.ListaDatos = resComp.Item2
         Else
-            SamitMensaje.Mostrar(resComp.resp.DetalleTexto, "Error consultando comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resComp.Item1.DetalleTexto, "Error consultando comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -147,10 +147,10 @@ Public Class frmListarDocumentos
         ' The filter values are read into locals before Task.Run because WPF controls may only be
         ' touched on the UI thread.
         Dim resDocConsult = Await Task.Run(Function() ApiContabilidad.GetDocumentosBusqueda(oficina, fecha1, fecha2, lrInicio, lrFin, tipoComp, idtipoComp, Nothing, 0, 0L, Nothing, incluirMovimientos))
-        If resDocConsult.resp.Resultado = ApiEstado.OK Then
-            listTemp = resDocConsult.lista
+        If resDocConsult.Item1.Resultado = ApiEstado.OK Then
+            listTemp = resDocConsult.Item2
         Else
-            AlbeNor.SamitMensaje.Mostrar(resDocConsult.resp.DetalleTexto, "Error Consultando Comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(resDocConsult.Item1.DetalleTexto, "Error Consultando Comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return listTemp
@@ -161,11 +161,11 @@ Public Class frmListarDocumentos
 
         ' Buscar stays disabled until the query returns, so searches cannot overlap.
         btnBuscar.IsEnabled = False
-        SamitCargando.SetCargando(Me, "Consultando...")
+        PeldenixCargando.SetCargando(Me, "Consultando...")
 
         'Consulta Los Documentos A Mostrar
         Dim listaDoc = Await GetListaComprobantes()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         ' On a failed query the list is empty, so the grid clears and the totals show $0.00.
         Me.ListaComprobantes = listaDoc
@@ -188,14 +188,14 @@ Public Class frmListarDocumentos
             ' Only items with a positive Secuencial are looked up.
             If numeroComprobante > 0 Then
 
-                SamitCargando.SetCargando(Me, "Consultando...")
+                PeldenixCargando.SetCargando(Me, "Consultando...")
                 Dim resDocConsult = Await Task.Run(Function() ApiContabilidad.GetDocumento(numeroComprobante, True, 0, Nothing, 0, Nothing))
-                Dim listaDocumentoComprobante = resDocConsult.lista
+                Dim listaDocumentoComprobante = resDocConsult.Item2
                 ' The overlay is removed before the result is checked, so it also goes away on
                 ' error.
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
-                If (resDocConsult.resp.Resultado = ApiEstado.OK) Then
+                If (resDocConsult.Item1.Resultado = ApiEstado.OK) Then
                     ' An empty result opens no window and shows no message.
                     If listaDocumentoComprobante.Count > 0 Then
                         Dim documentoComprobante = listaDocumentoComprobante(0)
@@ -204,11 +204,11 @@ Public Class frmListarDocumentos
                         Dim frmMovimiento As New frmMovimientoDocumento
                         frmMovimiento.DocumentoActual = documentoComprobante
                         frmMovimiento.MovimientoSeleccionado = itemMovimiento
-                        SamitVentana.Mostrar(frmMovimiento, "Movimientos del Documento: " + documentoComprobante.DocumentoNombre, Me, 500, 800, False, False, 0, SizeToContent.Manual)
+                        PeldenixVentana.Mostrar(frmMovimiento, "Movimientos del Documento: " + documentoComprobante.DocumentoNombre, Me, 500, 800, False, False, 0, SizeToContent.Manual)
 
                     End If
                 Else
-                    AlbeNor.SamitMensaje.Mostrar(resDocConsult.resp.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
+                    AlbeNor.PeldenixMensaje.Mostrar(resDocConsult.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
 
             End If
@@ -223,12 +223,12 @@ Public Class frmListarDocumentos
         Dim fecha1 As Date = txbFechaDesde.ValordelControl
         Dim fecha2 As Date = txbFechaHasta.ValordelControl
         If Not IsNothing(comp) Then comp = txbTipo.ItemSeleccionado
-        SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
+        PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
         ' The report uses the rows from the last search. Its dates and type are read from the
         ' controls at print time.
         Dim rptComp = Await Task.Run(Function() ReportControllerContabilidad.GetRptListarDocumentos(Parametros.GetReportSesion, Me.ListaComprobantes, fecha1.ToShortDateString, fecha2.ToShortDateString, comp))
-        SamitCargando.RemoveCargando(Me)
-        SamitRptVisualizar.PrevisualizarReporte(rptComp, Nothing, True)
+        PeldenixCargando.RemoveCargando(Me)
+        PeldenixRptVisualizar.PrevisualizarReporte(rptComp, Nothing, True)
 
     End Sub
 
@@ -247,14 +247,14 @@ Public Class frmListarDocumentos
             txbFechaHasta.ValordelControl = FechaHasta
 
             'Cargar Oficinas
-            SamitCargando.SetCargando(Me, "Cargando Oficinas...")
+            PeldenixCargando.SetCargando(Me, "Cargando Oficinas...")
             Await CargarOficinas()
             txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
 
             'Cargar ComboComprobantes
-            SamitCargando.SetText("Cargando Comprobantes...", Me)
+            PeldenixCargando.SetText("Cargando Comprobantes...", Me)
             Await CargarComprobantes()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             'Atado Al Observador
             Observable.Attach(Me)
@@ -288,11 +288,11 @@ Public Class frmListarDocumentos
     Public Async Function CargarOficinas() As Task(Of Boolean)
 
         'Cargar el Combo Con Las Oficinas
-        Dim resOfic = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
-        If resOfic.resp.Resultado = ApiEstado.OK Then
-            Me.txbOficina.ListaDatos = resOfic.lista
+        Dim resOfic = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
+        If resOfic.Item1.Resultado = ApiEstado.OK Then
+            Me.txbOficina.ListaDatos = resOfic.Item2
         Else
-            SamitMensaje.Mostrar(resOfic.resp.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resOfic.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
 

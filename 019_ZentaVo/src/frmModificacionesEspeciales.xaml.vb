@@ -62,14 +62,14 @@ Public Class frmModificacionesEspeciales
             txbOficinaNueva.Visibility = Visibility.Visible
             txbOficinaNueva.Enfocar()
         ElseIf (rbtCambiarCheque.IsChecked = True) Then
-            txbChequeNumero.TextoLabel = "Nuevo N° Cheque :"
+            txbChequeNumero.Titulo = "Nuevo N° Cheque :"
             txbChequeNumero.Visibility = Visibility.Visible
             txbChequeNumero.Enfocar()
         ElseIf (rbtRecuperarComp.IsChecked = True) Then
         ElseIf (rbtCambiarNumComprobante.IsChecked = True) Then
             ' The cheque box is shared with the voucher number change, so its label is reset on
             ' every selection. Recuperar Anulado needs no input and shows no box.
-            txbChequeNumero.TextoLabel = "Nuevo N° Comp :"
+            txbChequeNumero.Titulo = "Nuevo N° Comp :"
             txbChequeNumero.Visibility = Visibility.Visible
             txbChequeNumero.Enfocar()
         End If
@@ -198,7 +198,7 @@ Public Class frmModificacionesEspeciales
     End Function
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim QlOficinas = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim QlOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
         If QlOficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = QlOficinas.Item2
             txbOficinaNueva.ListaDatos = QlOficinas.Item2

@@ -45,21 +45,21 @@ Partial Public Class frmMovimientoAuxiliarConsulta
         Else
             columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Detalle", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 380})
         End If
-        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Debitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
-        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Creditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
+        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Debitos", .Titulo = "Débitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
+        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Creditos", .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
         ' The running balance column exists only when balances are requested, matching the opening
         ' and closing cards hidden in UserControl_Loaded.
         If OpcionesConsulta.CalcularSaldos Then
-            columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "SaldoFinal", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
+            columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "SaldoFinal", .Titulo = "Saldo Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
 
         End If
         columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "CentroCosto", .Titulo = "C.C.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "NumeroFactura", .Titulo = "Doc Cruce", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 120, .Alineacion = HorizontalAlignment.Center})
         columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "ConceptoRetencion", .Titulo = "Ret.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "BaseRetencion", .Titulo = "Base Ret.", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
+        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "BaseRetencion", .Titulo = "Base Ret.", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
         columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "ConceptoIva", .Titulo = "Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
+        columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "BaseIva", .Titulo = "Base Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
         columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "CodigoActivoFijo", .Titulo = "A. Fijo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         If OpcionesConsulta.CalcularSaldos = False Or OpcionesConsulta.CuentaActual.EsdeMovimiento = False Then
             columnasGrilla.Add(New ColumnaGrilla() With {.Dato = "CuentaNombre", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})

@@ -68,7 +68,7 @@ Public Class frmMovimientoAuxiliarOpciones
                     frmT.OpcionesConsulta = OpcionesConsulta
                     PeldenixVentana.Mostrar(frmT, "Saldos por Tercero", parent, 550, 1120)
                 Else
-                    PeldenixMensaje.Mostrar(msg, "ERROR DESARROLLO",, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(msg, "ERROR DESARROLLO", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
             Case "CARTERA"
                 Dim frmC As New frmCuentaCPEstadoCartera
@@ -144,10 +144,10 @@ Public Class frmMovimientoAuxiliarOpciones
                     PeldenixVentana.Mostrar(frm, "Opciones de Consulta", parent)
                 End If
             Else
-                PeldenixMensaje.Mostrar("No se encontro la cuenta '" & cuenta & "'", "Error", , MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se encontro la cuenta '" & cuenta & "'", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Else
-            PeldenixMensaje.Mostrar(cuentasRqu.Item1.DetalleTexto, "Error", , MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(cuentasRqu.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 End Class

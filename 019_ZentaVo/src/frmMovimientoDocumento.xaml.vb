@@ -40,38 +40,38 @@ Public Class frmMovimientoDocumento
 
     Private Sub CrearGrillaMovimientosDocumento()
         Dim Columnas As New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Item), .Titulo = "Item", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Cuenta), .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.CuentaNombre), .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Item), .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Cuenta), .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.CuentaNombre), .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ' N0 shows the third-party id with group separators and no decimals, for example 900000001
         ' as "900,000,001" under en-US.
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Tercero), .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numerico, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Detalle), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Debitos), .Titulo = "Debitos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Creditos), .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Tercero), .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Detalle), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Debitos), .Titulo = "Debitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ElreNor.Movimiento.Creditos), .Titulo = "Créditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         grillaMovimientoDocumento.Columnas = Columnas
     End Sub
 
     Private Sub CrearGrillaMovimientosInventario()
         Dim Columnas As New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.Item), .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.Producto), .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.NombreProducto), .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.Costo), .Titulo = "Costo", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.ValorVenta), .Titulo = "Valor Venta", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.ValorIva), .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.ValorOtroImpuesto), .Titulo = "Otro Imp", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.Item), .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.Producto), .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.NombreProducto), .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.Costo), .Titulo = "Costo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.ValorVenta), .Titulo = "Valor Venta", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.ValorIva), .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(ZalvaBex.MovimientoInventario.ValorOtroImpuesto), .Titulo = "Otro Imp", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridMovimientosInventario.Columnas = Columnas
     End Sub
 
     Private Sub CrearGrillaFormasPago()
         Dim Columnas As New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Clase), .Titulo = "Clase", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Nombre), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Valor), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Cuota), .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Doc_CxP), .Titulo = "Doc. Cruce", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Clase), .Titulo = "Clase", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Nombre), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Valor), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.Cuota), .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoOtros.DocumentoCxP), .Titulo = "Doc. Cruce", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridFormaPago.Columnas = Columnas
     End Sub

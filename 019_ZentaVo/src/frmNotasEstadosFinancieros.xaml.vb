@@ -44,35 +44,35 @@ Public Class frmNotasEstadosFinancieros
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = "EstadoNombre",
             .Titulo = "Estado Financiero",
-            .TipoDato = TipoDatoGrilla.TextoSimple,
+            .TipoDato = TipoDatoGrilla.Texto,
         .AlineacionHeader = HorizontalAlignment.Center,
             .AutoAncho = True
         })
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = "EncabezadoLetras",
             .Titulo = "Encabezado",
-            .TipoDato = TipoDatoGrilla.TextoSimple,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = "Codigo",
             .Titulo = "# Nota",
-            .TipoDato = TipoDatoGrilla.TextoSimple,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = "Cuenta",
             .Titulo = "Cuenta",
-            .TipoDato = TipoDatoGrilla.TextoSimple,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = "Descripcion",
             .Titulo = "Descripción",
-            .TipoDato = TipoDatoGrilla.TextoSimple,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .AutoAncho = True
         })
@@ -86,7 +86,7 @@ Public Class frmNotasEstadosFinancieros
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = "Documento",
             .Titulo = "Documento",
-            .TipoDato = TipoDatoGrilla.TextoSimple,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })

@@ -17,12 +17,12 @@ Public Class frmPopUpConsultaNotaEstadoFinanciero
 #Region "Metodos"
     Private Sub CrearGrillaNotas()
         Dim Columnas = New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "EstadoNombre", .Titulo = "Estado Financiero", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "EncabezadoLetras", .Titulo = "Encabezado", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "# Nota", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Mes", .Titulo = "Mes", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "EstadoNombre", .Titulo = "Estado Financiero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "EncabezadoLetras", .Titulo = "Encabezado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "# Nota", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Mes", .Titulo = "Mes", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         GridNotas.Columnas = Columnas
     End Sub
 
@@ -52,7 +52,7 @@ Public Class frmPopUpConsultaNotaEstadoFinanciero
         PeldenixCargando.SetCargando(Me, "Cargando Notas Financieras de la Cuenta")
         ' The query runs on a worker thread so the window stays responsive, and the Await brings
         ' execution back to the UI thread before the grid is touched.
-        Dim DatosApi = Await Task.Run(Function() ApiContabilidad.ConsultaNotasEstados(TipoEstadoFinanciero.NIF, Estado, Cuenta))
+        Dim DatosApi = Await Task.Run(Function() ApiContabilidad.ConsultaNotasEstados(MesNota, Estado, Cuenta))
         PeldenixCargando.RemoveCargando(Me)
         If DatosApi.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaNotas = DatosApi.Item2

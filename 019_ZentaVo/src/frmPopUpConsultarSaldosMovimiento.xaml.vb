@@ -24,6 +24,6 @@ Public Class frmPopUpConsultarSaldosMovimiento
     End Sub
 
     Private Sub btnAceptar_Click(sender As Object, e As RoutedEventArgs)
-        PeldenixVentana.Cerrar(, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 End Class

@@ -10,31 +10,31 @@ Partial Public Class frmPopUpCrearGestion
     '''Elemento cbxTipoGestion.
     '''</summary>
     <System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1823:AvoidUnusedPrivateFields")>  _
-    Friend WithEvents cbxTipoGestion As Global.AlbeNor.SamitTexto
+    Friend WithEvents cbxTipoGestion As Global.AlbeNor.PeldenixTexto
     
     '''<summary>
     '''Elemento txbDescripcion.
     '''</summary>
     <System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1823:AvoidUnusedPrivateFields")>  _
-    Friend WithEvents txbDescripcion As Global.AlbeNor.SamitTexto
+    Friend WithEvents txbDescripcion As Global.AlbeNor.PeldenixTexto
     
     '''<summary>
     '''Elemento cbxTipoCompromiso.
     '''</summary>
     <System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1823:AvoidUnusedPrivateFields")>  _
-    Friend WithEvents cbxTipoCompromiso As Global.AlbeNor.SamitTexto
+    Friend WithEvents cbxTipoCompromiso As Global.AlbeNor.PeldenixTexto
     
     '''<summary>
     '''Elemento txbObservacionCompromiso.
     '''</summary>
     <System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1823:AvoidUnusedPrivateFields")>  _
-    Friend WithEvents txbObservacionCompromiso As Global.AlbeNor.SamitTexto
+    Friend WithEvents txbObservacionCompromiso As Global.AlbeNor.PeldenixTexto
     
     '''<summary>
     '''Elemento TxbFechaCompromiso.
     '''</summary>
     <System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1823:AvoidUnusedPrivateFields")>  _
-    Friend WithEvents TxbFechaCompromiso As Global.AlbeNor.SamitTexto
+    Friend WithEvents TxbFechaCompromiso As Global.AlbeNor.PeldenixTexto
     
     '''<summary>
     '''Elemento chbEnvioEmail.
@@ -102,23 +102,23 @@ Partial Public Class frmPopUpCrearGestion
             Return
         End If
         If (connectionId = 2) Then
-            Me.cbxTipoGestion = CType(target,Global.AlbeNor.SamitTexto)
+            Me.cbxTipoGestion = CType(target,Global.AlbeNor.PeldenixTexto)
             Return
         End If
         If (connectionId = 3) Then
-            Me.txbDescripcion = CType(target,Global.AlbeNor.SamitTexto)
+            Me.txbDescripcion = CType(target,Global.AlbeNor.PeldenixTexto)
             Return
         End If
         If (connectionId = 4) Then
-            Me.cbxTipoCompromiso = CType(target,Global.AlbeNor.SamitTexto)
+            Me.cbxTipoCompromiso = CType(target,Global.AlbeNor.PeldenixTexto)
             Return
         End If
         If (connectionId = 5) Then
-            Me.txbObservacionCompromiso = CType(target,Global.AlbeNor.SamitTexto)
+            Me.txbObservacionCompromiso = CType(target,Global.AlbeNor.PeldenixTexto)
             Return
         End If
         If (connectionId = 6) Then
-            Me.TxbFechaCompromiso = CType(target,Global.AlbeNor.SamitTexto)
+            Me.TxbFechaCompromiso = CType(target,Global.AlbeNor.PeldenixTexto)
             Return
         End If
         If (connectionId = 7) Then

@@ -72,16 +72,16 @@ Public Class frmPopUpCrearGestion
     End Sub
 
     Private Sub btnCerrar_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
-        SamitCargando.SetCargando(Me, "Cargando Tipos Gestión")
+        PeldenixCargando.SetCargando(Me, "Cargando Tipos Gestión")
         ' Both catalogs are loaded before any value is assigned to the combos below.
         Await CargarTiposGestion()
-        SamitCargando.SetText("Cargando Tipos Compromiso...", Me)
+        PeldenixCargando.SetText("Cargando Tipos Compromiso...", Me)
         Await CargarTiposCompromiso()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If Not IsNothing(ClienteGestionActual) Then
             SetGestion()
@@ -93,7 +93,7 @@ Public Class frmPopUpCrearGestion
             btnGuardar.IsEnabled = True
             ' A client without an email can still save, but the email option is disabled.
             If String.IsNullOrWhiteSpace(ClienteNuevaGestion.Correo) Then
-                SamitMensaje.Mostrar("Cliente no tiene Correo registrado, No podrá enviar correos de gestión a este cliente.", "", MessageBoxButton.OK, MessageBoxImage.Information)
+                PeldenixMensaje.Mostrar("Cliente no tiene Correo registrado, No podrá enviar correos de gestión a este cliente.", "", MessageBoxButton.OK, MessageBoxImage.Information)
                 chbEnvioEmail.IsEnabled = False
             End If
         End If
@@ -110,7 +110,7 @@ Public Class frmPopUpCrearGestion
                 cbxTipoGestion.ItemsSource = Nothing
             End If
         Else
-            SamitMensaje.Mostrar(ResGestion.Item1.DetalleTexto, "Error cargando Tipos de Gestión", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResGestion.Item1.DetalleTexto, "Error cargando Tipos de Gestión", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -124,7 +124,7 @@ Public Class frmPopUpCrearGestion
                 cbxTipoCompromiso.ItemsSource = Nothing
             End If
         Else
-            SamitMensaje.Mostrar(ResCompromiso.Item1.DetalleTexto, "Error cargando Tipos de Compromiso", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResCompromiso.Item1.DetalleTexto, "Error cargando Tipos de Compromiso", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -149,21 +149,21 @@ Public Class frmPopUpCrearGestion
             End If
             ' Every missing field is flagged before exiting, not just the first one.
             If ErrorCamposObligatorios Then Exit Sub
-            SamitCargando.SetCargando(Me, "Guardando Gestión")
+            PeldenixCargando.SetCargando(Me, "Guardando Gestión")
             Dim ResGestion As (ApiResponse, GestionCartera) = Await Task.Run(Function() ApiContabilidad.GuardarGestionCartera(Gestion))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             If ResGestion.Item1.Resultado = ApiEstado.OK Then
-                SamitMensaje.Mostrar("Gestión Guardada Correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
+                PeldenixMensaje.Mostrar("Gestión Guardada Correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
                 ' Emails the record returned by the save, not the one built locally. GetGestion
                 ' never sets NombreGestion or NombreCompromiso, and the email body reads both.
                 If chbEnvioEmail.IsChecked Then EnviarEmail(ResGestion.Item2)
             Else
-                SamitMensaje.Mostrar(ResGestion.Item1.DetalleTexto, "Error guardando la Gestión", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(ResGestion.Item1.DetalleTexto, "Error guardando la Gestión", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
         ' Runs after a save attempt whether it succeeded or failed. A form with missing required
         ' fields exits earlier and stays open for correction.
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Public Async Sub EnviarEmail(ClienteGestion As GestionCartera)
@@ -187,9 +187,9 @@ Public Class frmPopUpCrearGestion
         If chbAdjuntoCartera.IsChecked Then
             Dim Cliente = ClienteGestion.Tercero
             ' The statement is limited to this client, which is used as both the lower and the
-            ' upper bound. It is built from ListaSaldos, which the caller must supply.
+            ' upper bound. It is built from ListaSaldos, which the caller must supply; its rows give the CxC or CxP kind.
             Dim Reporte As DevExpress.XtraReports.UI.XtraReport =
-                Await Task.Run(Function() ReportControllerContabilidad.GetRptCuentaCPEstadoCartera(Parametros.GetReportSesion, True, True, False, False, "", "", Cliente, Cliente, ListaSaldos))
+                Await Task.Run(Function() ReportControllerContabilidad.GetRptCuentaCPEstadoCartera(Parametros.GetReportSesion, True, True, False, False, "", "", Cliente, Cliente, ListaSaldos, ListaSaldos.FirstOrDefault()?.Detalla))
             ' For Tercero "900" the file is named "CarteraCliente - 900 .pdf", with a space before
             ' the extension.
             Dim nombreArchivo = $"CarteraCliente - {Cliente} .pdf"
@@ -198,15 +198,15 @@ Public Class frmPopUpCrearGestion
             Dim fileBytes = memoryStream.ToArray()
             CorreoEnvio.Adjuntos.Add(New EmailAdjunto With {.Nombre = nombreArchivo, .Archivo = fileBytes})
         End If
-        SamitCargando.SetCargando(Me, "Enviando Correo Electronico")
+        PeldenixCargando.SetCargando(Me, "Enviando Correo Electronico")
         ' Runs synchronously on the calling thread, unlike the save and report calls, which go
         ' through Task.Run.
         Dim ResCorreo As ApiResponse = ApiGeneral.EnviarCorreo(CorreoEnvio)
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If ResCorreo.Resultado = ApiEstado.OK Then
-            SamitMensaje.Mostrar("Correo Electronico enviado correctamente", "OK", MessageBoxButton.OK)
+            PeldenixMensaje.Mostrar("Correo Electronico enviado correctamente", "OK", MessageBoxButton.OK)
         Else
-            SamitMensaje.Mostrar(ResCorreo.DetalleTexto, "Error al enviar el correo", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResCorreo.DetalleTexto, "Error al enviar el correo", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 

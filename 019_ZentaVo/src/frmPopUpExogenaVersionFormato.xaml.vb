@@ -4,7 +4,7 @@ Imports AlbeNor
 
 ''' <summary>
 ''' Pop-up that returns the chosen version and format as a FormatoVersion through
-''' SamitVentana.Cerrar.
+''' PeldenixVentana.Cerrar.
 ''' </summary>
 Public Class frmPopUpExogenaVersionFormato
 
@@ -40,7 +40,7 @@ Public Class frmPopUpExogenaVersionFormato
                 If Not IsNothing(DatoFormato) Then
                     Dim RetonarObjeto As New FormatoVersion With {.Formato = CType(DatoFormato, ExogenaFormatoPorVersionConsulta), .Version = CType(DatoVersion, ExogenaVersionFormato)}
 
-                    SamitVentana.Cerrar(RetonarObjeto, Me)
+                    PeldenixVentana.Cerrar(RetonarObjeto, Me)
                 End If
             End If
 
@@ -84,10 +84,10 @@ Public Class frmPopUpExogenaVersionFormato
 
     Public Async Function CargarFormato(Version As Integer) As Task(Of List(Of ExogenaFormatoPorVersionConsulta))
 
-        SamitCargando.SetCargando(Me, "Cargando...")
+        PeldenixCargando.SetCargando(Me, "Cargando...")
         Dim ResultadoLlamada = Await Task.Run(Function() ApiGeneral.GetExogenaFormatoPorVersion(Version))
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         ' On a failed call FormatoActual keeps the previous version's list, and that list is
         ' returned and shown.
         If ResultadoLlamada.Item1.Resultado = ApiEstado.OK Then

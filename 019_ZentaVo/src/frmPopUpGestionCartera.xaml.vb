@@ -62,7 +62,7 @@ Class frmPopUpGestionCartera
             ' Nothing.
             Dim ListadoSaldosC = ListadoSaldos.Where(Function(c) c.Tercero = ClienteGestion.Tercero).ToList
             Dim VtnInfo = New frmPopUpCrearGestion With {.ClienteNuevaGestion = ClienteGestion, .ListaSaldos = ListadoSaldosC}
-            SamitVentana.Mostrar(VtnInfo, "Crear gestión de cartera sql", Me, 360, 400, False, False, 0, SizeToContent.Manual)
+            PeldenixVentana.Mostrar(VtnInfo, "Crear gestión de cartera sql", Me, 360, 400, False, False, 0, SizeToContent.Manual)
         End If
     End Sub
 
@@ -79,13 +79,13 @@ Class frmPopUpGestionCartera
         Dim numdoc As String = ClienteGestion.NumDoc
         Dim cuota As Integer = ClienteGestion.Cuota
 
-        SamitCargando.SetCargando(Me, "Consultando Gestiones")
+        PeldenixCargando.SetCargando(Me, "Consultando Gestiones")
         Dim ConsultaGestiones = Await Task.Run(Function() ApiContabilidad.ConsultaGestionPorAño(FechaDesde, FechaHasta, cuenta, Sucursal, tercero, numdoc, cuota))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If ConsultaGestiones.Item1.Resultado = VelraRo.ApiEstado.OK Then
             GridGestiones.Datos = ConsultaGestiones.Item2
         Else
-            SamitMensaje.Mostrar(ConsultaGestiones.Item1.DetalleTexto, "Error consultando Gestiones", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(ConsultaGestiones.Item1.DetalleTexto, "Error consultando Gestiones", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
     End Sub
 
@@ -100,11 +100,11 @@ Class frmPopUpGestionCartera
         If Not IsNothing(ClienteGestionActual) Then
             Dim ListadoSaldosC As List(Of SaldosDetalles) = ListadoSaldos.Where(Function(c) c.Tercero = ClienteGestionActual.Tercero).ToList
             Dim VtnInfo = New frmPopUpCrearGestion With {.ClienteGestionActual = ClienteGestionActual, .ListaSaldos = ListadoSaldosC}
-            SamitVentana.Mostrar(VtnInfo, "Gestión Cartera del Cliente", Me, 360, 400, False, False, 0, SizeToContent.Manual)
+            PeldenixVentana.Mostrar(VtnInfo, "Gestión Cartera del Cliente", Me, 360, 400, False, False, 0, SizeToContent.Manual)
         End If
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 End Class

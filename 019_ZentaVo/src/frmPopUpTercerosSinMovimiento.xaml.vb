@@ -25,13 +25,13 @@ Public Class frmPopUpTercerosSinMovimiento
         Lista.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .Alineacion = HorizontalAlignment.Right, .TipoDato = TipoDatoGrilla.Texto})
         Lista.Add(New ColumnaGrilla With {.Dato = "NombreTercero", .Titulo = "Nombre del Tercero ", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         ' Dato must match the Cliente property filtered in the delete handler.
-        Lista.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "", .TipoDato = TipoDatoGrilla.CheckBox, .Editable = True})
+        Lista.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "", .TipoDato = TipoDatoGrilla.Booleano, .Editable = True})
 
         gridTerceros.Columnas = Lista
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        PeldenixVentana.Cerrar(, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Async Sub btnEliminarTerceros_Click(sender As Object, e As RoutedEventArgs)
@@ -53,7 +53,7 @@ Public Class frmPopUpTercerosSinMovimiento
                 ' error text.
                 If resp.response.Resultado = ApiEstado.Ok Then
                     PeldenixMensaje.Mostrar("Terceros Eliminados Correctamente", "Información")
-                    PeldenixVentana.Cerrar(, Me)
+                    PeldenixVentana.Cerrar(Nothing, Me)
                 Else
                     PeldenixMensaje.Mostrar(resp.response.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If

@@ -34,11 +34,11 @@ Public Class frmPopUpDocumentoOrigen
         ' may be assigned to this grid.
         Dim _Cols As New ListaColumnaGrilla
 
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Prefijo", .Titulo = "Prefijo", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "NumComprobante", .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Prefijo", .Titulo = "Prefijo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "NumComprobante", .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         _Cols.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.ListaConValor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         Me.GridDocumentos.Columnas = _Cols
     End Sub
@@ -46,14 +46,14 @@ Public Class frmPopUpDocumentoOrigen
     Private Sub CrearGrillaMovimientos()
         Dim _Cols As New ListaColumnaGrilla
 
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cant Pres", .TipoDato = TipoDatoGrilla.numentero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.numentero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.numdecimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.numdecimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        _Cols.Add(New ColumnaGrilla With {.Dato = "DC", .Titulo = "DC", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cant Pres", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        _Cols.Add(New ColumnaGrilla With {.Dato = "DC", .Titulo = "DC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
 
         Me.GridMovimientos.Columnas = _Cols
     End Sub

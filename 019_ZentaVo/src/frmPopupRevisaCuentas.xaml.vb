@@ -78,10 +78,10 @@ Public Class frmPopupRevisaCuentas
             Dim response As VelraRo.ApiResponse = Await Task.Run(Function() ElreNor.ApiContabilidad.RepararPlanDeCuentas())
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
             If response.Resultado = VelraRo.ApiEstado.OK Then
-                AlbeNor.PeldenixMensaje.Mostrar(CStr(response.ObjetoRes), "Mensaje",, MessageBoxImage.Error)
+                AlbeNor.PeldenixMensaje.Mostrar(CStr(response.ObjetoRes), "Mensaje", MessageBoxButton.OK, MessageBoxImage.Error)
                 Await VerificaCuentas()
             Else
-                AlbeNor.PeldenixMensaje.Mostrar(response.DetalleTexto(), "ERROR",, MessageBoxImage.Error)
+                AlbeNor.PeldenixMensaje.Mostrar(response.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
     End Sub
@@ -103,7 +103,7 @@ Public Class frmPopupRevisaCuentas
             End If
             VerificaCuentasConError()
         Else
-            AlbeNor.PeldenixMensaje.Mostrar(response.response.DetalleTexto(), "ERROR",, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(response.response.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         ' Always returns True. Callers only await completion.
         Return True

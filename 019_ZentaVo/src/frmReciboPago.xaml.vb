@@ -46,9 +46,9 @@ Public Class frmReciboPago : Implements IObserver
     Private Detalla As String
     Private listaCuentas As List(Of PlanDeCuentas)
     Private listaComprobantes As List(Of Comprobante)
-    <PermisoSistema(PermisosSistema.RecibosPago.GuardarDoc)>
+    <PermisoSistema(RecibosPago.GuardarDoc)>
     Private PuedeGuardar As Boolean = True
-    <PermisoSistema(PermisosSistema.RecibosPago.ModificarDoc)>
+    <PermisoSistema(RecibosPago.ModificarDoc)>
     Private PuedeModificar As Boolean = True
     Private TimerActualizaNumSiguiente As DispatcherTimer
     ''' <summary>
@@ -666,7 +666,7 @@ Public Class frmReciboPago : Implements IObserver
                     'Recalculo el numero del Item para nuevos movimientos
                     CalcularNumeroItemMov()
 
-                    gridMovimientos.SetItemEnfocado(IndexLinea - 1, 0)
+                    gridMovimientos.SetItemEnfocado(Math.Max(IndexLinea - 1, 0), 0)
                 End If
             End If
 
@@ -1005,7 +1005,7 @@ Public Class frmReciboPago : Implements IObserver
 #Region "Cargar Oficinas"
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, True))
+        Dim resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, True))
 
         If resultado.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = resultado.Item2

@@ -49,7 +49,7 @@ Public Class frmRetencionCertificados
         Dim listacolumnas As New ListaColumnaGrilla
         listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionCertificados.Identificacion), .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
         listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionCertificados.NombreTercero), .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionCertificados.ValRetenido), .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionCertificados.ValRetenido), .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionCertificados.Email), .Titulo = "Email", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionCertificados.Enviar), .Titulo = "Enviar", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
@@ -64,14 +64,14 @@ Public Class frmRetencionCertificados
     Private Function CrearGrillaTipoImpuesto() As PeldenixGrilla
         Dim grilla As New PeldenixGrilla
         Dim listacolumnas As New ListaColumnaGrilla
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoRetenciones.TipoR), .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoRetenciones.NomTR), .Titulo = "Tipo Impuesto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoRetenciones.ValorBase), .Titulo = "Base", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoRetenciones.ValorRetenido), .Titulo = "Retenido", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoRetenciones.Cant), .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoDeRetencion.TipoR), .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoDeRetencion.NomTR), .Titulo = "Tipo Impuesto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoDeRetencion.ValorBase), .Titulo = "Base", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoDeRetencion.ValorRetenido), .Titulo = "Retenido", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(TipoDeRetencion.Cant), .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
 
         grilla.Columnas = listacolumnas
-        grilla.GrillaDetalleCampo = NameOf(TipoRetenciones.ConcepRet)
+        grilla.GrillaDetalleCampo = NameOf(TipoDeRetencion.ConcepRet)
         grilla.GrillaDetalle = CrearGrillaConceptoRetencion()
 
         Return grilla
@@ -81,13 +81,13 @@ Public Class frmRetencionCertificados
     Private Function CrearGrillaConceptoRetencion() As PeldenixGrilla
         Dim grilla As New PeldenixGrilla
         Dim listacolumnas As New ListaColumnaGrilla
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(ConceptoRetencion.TipoR), .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(ConceptoRetencion.CodConcepto), .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(ConceptoRetencion.NombreConcepto), .Titulo = "Nombre del Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(ConceptoRetencion.Porcentaje), .Titulo = "Porc", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 120})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(ConceptoRetencion.ValorBase), .Titulo = "Base", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(ConceptoRetencion.ValorRetenido), .Titulo = "Retenido", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(ConceptoRetencion.Cant), .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionConceptos.TipoR), .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionConceptos.CodConcepto), .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionConceptos.NombreConcepto), .Titulo = "Nombre del Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionConceptos.Porcentaje), .Titulo = "Porc", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 120})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionConceptos.ValorBase), .Titulo = "Base", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionConceptos.ValorRetenido), .Titulo = "Retenido", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 150})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(RetencionConceptos.Cant), .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
 
         grilla.Columnas = listacolumnas
 

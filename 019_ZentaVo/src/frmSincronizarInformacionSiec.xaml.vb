@@ -41,47 +41,47 @@ Public Class frmSincronizarInformacionSiec
                     .Titulo = "Año",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "MES",
                     .Titulo = "Mes",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "TIPO",
                     .Titulo = "Tipo",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "CUENTA_CONTABLE",
                     .Titulo = "Cuenta Contable",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "NATURALEZA",
                     .Titulo = "Naturaleza",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "VALOR",
                     .Titulo = "Valor",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Decimal
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado
                 },
                 New ColumnaGrilla With {
                     .Dato = "CONCNUM",
                     .Titulo = "Concnum",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "FECHA_MOVIMIENTO",
@@ -106,53 +106,53 @@ Public Class frmSincronizarInformacionSiec
                     .Dato = "CD_BANCO",
                     .Titulo = "Código Banco",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "SUCURSAL",
                     .Titulo = "Sucursal",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "EXTRACTO",
                     .Titulo = "Extracto",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "CUENTA_CONTABLE",
                     .Titulo = "Cuenta Contable",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "SIGNO",
                     .Titulo = "Signo",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "VALOR",
                     .Titulo = "Valor",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Decimal
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado
                 },
                 New ColumnaGrilla With {
                     .Dato = "SBRBRO_PRSPSTAL",
                     .Titulo = "Subrubro Presupuestal",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "COMCNUM",
                     .Titulo = "Comcnum",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "FECHA",
@@ -166,14 +166,14 @@ Public Class frmSincronizarInformacionSiec
                     .Titulo = "Comcnump",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "NOMBRE_BANCO",
                     .Titulo = "Nombre Banco",
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .AutoAncho = True,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "FECHA_CONSIGNACION_SIEC",
@@ -200,13 +200,13 @@ Public Class frmSincronizarInformacionSiec
                     .Dato = "NUMERO_COMPROBANTE",
                     .Titulo = "Número Comprobante",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.Entero
+                    .TipoDato = TipoDatoGrilla.Numero
                 },
                 New ColumnaGrilla With {
                     .Dato = "ESTADO_SIEC",
                     .Titulo = "Estado SIEC",
                     .AlineacionHeader = HorizontalAlignment.Center,
-                    .TipoDato = TipoDatoGrilla.TextoLibre
+                    .TipoDato = TipoDatoGrilla.Texto
                 },
                 New ColumnaGrilla With {
                     .Dato = "FECHA_ESTADO",

@@ -25,7 +25,7 @@ Public Class frmTerceroConsultaSaldosCuenta
     ''' <summary>
     ''' This stays Nothing until the first successful query.
     ''' </summary>
-    Private ListaTerceroConsultaSaldosCuenta As List(Of SaldosTerceros)
+    Private ListaTerceroConsultaSaldosCuenta As List(Of ElreNor.SaldosTerceros)
 
     <PermisoSistema(2280)>
     Private ModificarOficina As Boolean = True
@@ -193,7 +193,7 @@ Public Class frmTerceroConsultaSaldosCuenta
     End Sub
 
     Private Sub GrillaSaldosTercerosCuenta_SeleccionaItem(sender As Object, e As EventArgs)
-        Dim saldoCuenta As SaldosTerceros = grillaSaldosTercerosCuenta.ItemSeleccionado
+        Dim saldoCuenta As ElreNor.SaldosTerceros = grillaSaldosTercerosCuenta.ItemSeleccionado
         If IsNothing(saldoCuenta) Then Return
 
         Dim oficina As Integer
@@ -276,7 +276,7 @@ Public Class frmTerceroConsultaSaldosCuenta
 #Region "Funciones y Procesos Asincronos"
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         ' On error the message is shown and the previous office list is kept. The function returns
         ' True on every path.
         If resultado.Item1.Resultado <> ApiEstado.OK Then

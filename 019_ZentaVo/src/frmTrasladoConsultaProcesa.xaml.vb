@@ -41,16 +41,16 @@ Public Class frmTrasladoConsultaProcesa
         columnas.Add(New ColumnaGrilla With {.Dato = "Tr_NomTipo", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla With {.Dato = "FechaTras", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         columnas.Add(New ColumnaGrilla With {.Dato = "OfiOrigen", .Titulo = "Ofi Origen", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "TxtDocOrigen", .Titulo = "Doc Origen", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "OfiDestino", .Titulo = "Ofi Destino", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "TxtDocDestino", .Titulo = "Doc Destino", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "EstadoT", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "UsrRecibe", .Titulo = "Usuario Recibe", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        columnas.Add(New ColumnaGrilla With {.Dato = "FecRecibe", .Titulo = "Fecha Recibe", .TipoDato = TipoDatoGrilla.Fecha_Hora, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        columnas.Add(New ColumnaGrilla With {.Dato = "FecRecibe", .Titulo = "Fecha Recibe", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         columnas.Add(New ColumnaGrilla With {.Dato = "UsrAnula", .Titulo = "Usuario Anula", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        columnas.Add(New ColumnaGrilla With {.Dato = "FecAnula", .Titulo = "Fecha Anula", .TipoDato = TipoDatoGrilla.Fecha_Hora, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        columnas.Add(New ColumnaGrilla With {.Dato = "FecAnula", .Titulo = "Fecha Anula", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
 
 
         gridTraslados.Columnas = columnas
@@ -103,7 +103,7 @@ Public Class frmTrasladoConsultaProcesa
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>
@@ -136,9 +136,9 @@ Public Class frmTrasladoConsultaProcesa
     End Sub
 
     Private Async Sub BtnConsultar_Click(sender As Object, e As RoutedEventArgs)
-        SamitCargando.SetCargando(Me, "Consultando Traslados")
+        PeldenixCargando.SetCargando(Me, "Consultando Traslados")
         Dim Hecho As Boolean = Await ConsultarTraslados()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
     End Sub
 
@@ -171,7 +171,7 @@ Public Class frmTrasladoConsultaProcesa
             gridTraslados.Datos = listaTraslados
 
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error al consultar traslados", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error al consultar traslados", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -189,7 +189,7 @@ Public Class frmTrasladoConsultaProcesa
     End Function
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim respuesta As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() GetOficinas(0, True, 0, True))
+        Dim respuesta As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         listaOficinas = respuesta.Item2
         ' Both office pickers share one list, and printing also uses it to resolve office names.
         txbOficinaOrigen.ListaDatos = listaOficinas
@@ -205,55 +205,55 @@ Public Class frmTrasladoConsultaProcesa
             If Not IsNothing(trasladoBuscado) Then
                 Dim trasladoActual As (ApiResponse, Traslados)
 
-                SamitCargando.SetCargando(Me, "Consultando Traslado Actual")
+                PeldenixCargando.SetCargando(Me, "Consultando Traslado Actual")
                 ' The transfer is re-read by code so the checks below use its current state, not
                 ' the possibly stale grid row.
                 trasladoActual = Await Task.Run(Function() GetTrasladoPorCodigo(trasladoBuscado.CodTraslado, 0, 0))
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
                 If Not IsNothing(trasladoActual.Item2) Then
 
                     Dim trasladoParametro As Traslados = trasladoActual.Item2
                     ' Only the office that generated the transfer may cancel it.
                     If trasladoParametro.OficinaOrigen <> Parametros.OficinaIngreso.Codigo Then
-                        SamitMensaje.Mostrar("El traslado solo puede ser anulado en la oficina que fue generado: " & trasladoParametro.OficinaOrigen, "Error")
+                        PeldenixMensaje.Mostrar("El traslado solo puede ser anulado en la oficina que fue generado: " & trasladoParametro.OficinaOrigen, "Error")
                         Exit Sub
                     End If
 
                     ' States "R" and "A" are refused here even though the grid enables cancel for
                     ' them. Only other states reach the confirmation.
                     If trasladoParametro.Estado = "R" Then
-                        SamitMensaje.Mostrar("El traslado ya fue recibido, no se puede anular", "Error")
+                        PeldenixMensaje.Mostrar("El traslado ya fue recibido, no se puede anular", "Error")
                         Exit Sub
                     End If
 
                     If trasladoParametro.Estado = "A" Then
-                        SamitMensaje.Mostrar("El traslado ya fue actualizado, no se puede anular", "Error")
+                        PeldenixMensaje.Mostrar("El traslado ya fue actualizado, no se puede anular", "Error")
                         Exit Sub
                     End If
 
                     ' The confirmation is asked only after every check passes, so the user is
                     ' never asked about a transfer that would be refused.
-                    If SamitMensaje.Mostrar("Esta Seguro de Anular el traslado seleccionado", "Mensaje", MessageBoxButton.YesNo) <> MessageBoxResult.Yes Then
+                    If PeldenixMensaje.Mostrar("Esta Seguro de Anular el traslado seleccionado", "Mensaje", MessageBoxButton.YesNo) <> MessageBoxResult.Yes Then
                         Exit Sub
                     End If
 
                     Dim respuesta As (ApiResponse, String)
 
-                    SamitCargando.SetCargando(Me, "Anulando Traslado Actual")
+                    PeldenixCargando.SetCargando(Me, "Anulando Traslado Actual")
                     respuesta = Await Task.Run(Function() AnulaTraslado(trasladoParametro))
-                    SamitCargando.RemoveCargando(Me)
+                    PeldenixCargando.RemoveCargando(Me)
 
                     If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
                         Dim Hecho As Boolean = Await ConsultarTraslados()
                     Else
-                        SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
+                        PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
                     End If
 
                 End If
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message(), "ERROR")
+            PeldenixMensaje.Mostrar(ex.Message(), "ERROR")
         End Try
 
     End Sub
@@ -266,15 +266,15 @@ Public Class frmTrasladoConsultaProcesa
             If Not IsNothing(trasladoBuscado) Then
 
                 ' Here the confirmation comes before the transfer is re-read and checked.
-                If SamitMensaje.Mostrar("Esta Seguro de Recibir el traslado seleccionado", "Mensaje", MessageBoxButton.YesNo) <> MessageBoxResult.Yes Then
+                If PeldenixMensaje.Mostrar("Esta Seguro de Recibir el traslado seleccionado", "Mensaje", MessageBoxButton.YesNo) <> MessageBoxResult.Yes Then
                     Exit Sub
                 End If
 
                 Dim trasladoActual As (ApiResponse, Traslados)
 
-                SamitCargando.SetCargando(Me, "Consultando Traslado Actual")
+                PeldenixCargando.SetCargando(Me, "Consultando Traslado Actual")
                 trasladoActual = Await Task.Run(Function() GetTrasladoPorCodigo(trasladoBuscado.CodTraslado, 0, 0))
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
                 If Not IsNothing(trasladoActual.Item2) Then
 
@@ -282,14 +282,14 @@ Public Class frmTrasladoConsultaProcesa
                     ' Only the destination office may receive. The destination is taken from the
                     ' grid row, and the message names that office.
                     If trasladoBuscado.OfiDestino <> Parametros.OficinaIngreso.Codigo Then
-                        SamitMensaje.Mostrar("No puede recibir el Traslado. Este debe ser recibido estando en la Oficina: " & trasladoBuscado.OfiDestino, "Error")
+                        PeldenixMensaje.Mostrar("No puede recibir el Traslado. Este debe ser recibido estando en la Oficina: " & trasladoBuscado.OfiDestino, "Error")
                         Exit Sub
                     End If
 
                     ' A transfer dated on or before the accounting lock date is refused. With a
                     ' lock on 31/01, a transfer of 31/01 is refused and one of 01/02 is accepted.
                     If trasladoRecibir.FechaTraslado <= Parametros.EmpresaIngreso.FechaBloqueoContabilidad Then
-                        SamitMensaje.Mostrar("No se puede recibir el traslado, porque la contabilidad en esa fecha esta bloqueada", "Error")
+                        PeldenixMensaje.Mostrar("No se puede recibir el traslado, porque la contabilidad en esa fecha esta bloqueada", "Error")
                         Exit Sub
                     End If
 
@@ -301,21 +301,21 @@ Public Class frmTrasladoConsultaProcesa
                         Case "E" 'EN ESPERA
 
                             If Not RecibeTrasladoEspera Then
-                                SamitMensaje.Mostrar("Transaccion no autorizada (2067) no puede recibir traslados en espera ", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                                PeldenixMensaje.Mostrar("Transaccion no autorizada (2067) no puede recibir traslados en espera ", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                                 Exit Sub
                             End If
 
                             Dim respuesta As (ApiResponse, String)
 
-                            SamitCargando.SetCargando(Me, "Recibiendo Traslado")
+                            PeldenixCargando.SetCargando(Me, "Recibiendo Traslado")
                             respuesta = Await Task.Run(Function() RecibeTraslado(trasladoRecibir))
-                            SamitCargando.RemoveCargando(Me)
+                            PeldenixCargando.RemoveCargando(Me)
 
                             If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
                                 Dim Hecho As Boolean = Await ConsultarTraslados()
-                                SamitMensaje.Mostrar("El traslado fue Recibido y Actualizado", "OK")
+                                PeldenixMensaje.Mostrar("El traslado fue Recibido y Actualizado", "OK")
                             Else
-                                SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
+                                PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
                             End If
 
                         ' A sent transfer is marked received locally, with the user and time. The
@@ -328,15 +328,15 @@ Public Class frmTrasladoConsultaProcesa
 
                             Dim respuesta As (ApiResponse, Traslados)
 
-                            SamitCargando.SetCargando(Me, "Recibiendo Traslado")
+                            PeldenixCargando.SetCargando(Me, "Recibiendo Traslado")
                             respuesta = Await Task.Run(Function() GuardarTraslado(trasladoRecibir))
-                            SamitCargando.RemoveCargando(Me)
+                            PeldenixCargando.RemoveCargando(Me)
 
                             If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
                                 Dim Hecho As Boolean = Await ConsultarTraslados()
 
                             Else
-                                SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
+                                PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
                             End If
 
                     End Select
@@ -344,7 +344,7 @@ Public Class frmTrasladoConsultaProcesa
                 End If
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message(), "ERROR")
+            PeldenixMensaje.Mostrar(ex.Message(), "ERROR")
         End Try
 
     End Sub
@@ -357,15 +357,15 @@ Public Class frmTrasladoConsultaProcesa
 
         Dim respuesta As (ApiResponse, Traslados)
 
-        SamitCargando.SetCargando(Me, "Actualizando Traslado")
+        PeldenixCargando.SetCargando(Me, "Actualizando Traslado")
         respuesta = Await Task.Run(Function() GuardarTraslado(trasladoActual))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
             Dim Hecho As Boolean = Await ConsultarTraslados()
 
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
         End If
     End Sub
 
@@ -377,7 +377,7 @@ Public Class frmTrasladoConsultaProcesa
 
             Dim respuesta As (ApiResponse, List(Of TrasladosBusqueda))
             Dim reporte As rptTraslados
-            SamitCargando.SetCargando(Me, "Cargando...")
+            PeldenixCargando.SetCargando(Me, "Cargando...")
             respuesta = Await Task.Run(Function() GetImprimeTraslado(trasladoActual.CodTraslado, False))
 
             ' An empty or missing result produces no report and no message. The loading indicator
@@ -386,7 +386,7 @@ Public Class frmTrasladoConsultaProcesa
                 If respuesta.Item2.Count > 0 Then
 
                     reporte = New rptTraslados
-                    reporte.subHeader.ReportSource = GetReporteCabecera(Parametros.OficinaIngreso.NombreComercial, Parametros.GetReportSesion(), True, "", TipoLogoReporte.Empresa, TipoLogoReporte.Ninguno, Nothing)
+                    reporte.subHeader.ReportSource = GetReporteCabecera(Parametros.OficinaIngreso.NombreComercial, Parametros.GetReportSesion(), True, "", TipoLogoReporte.LogoEmpresa, TipoLogoReporte.Ninguno, Nothing)
                     reporte.lbUsuario.Text = Parametros.UsuarioIngreso.Login
                     ' Office names come from the list loaded at startup. An unknown origin falls
                     ' back to its code, while an unknown destination leaves the label as the
@@ -407,12 +407,12 @@ Public Class frmTrasladoConsultaProcesa
                     End If
 
                     reporte.DataSource = respuesta.Item2
-                    SamitCargando.SetText("Cargando Reporte...", Me)
-                    SamitRptVisualizar.PrevisualizarReporte(reporte, Nothing, True)
+                    PeldenixCargando.SetText("Cargando Reporte...", Me)
+                    PeldenixRptVisualizar.PrevisualizarReporte(reporte, Nothing, True)
                 End If
             End If
 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
         End If
     End Sub
@@ -428,17 +428,17 @@ Public Class frmTrasladoConsultaProcesa
                 txbFechaDesde.ValordelControl = CDate(Date.Now.ToString("dd/MM/yyyy"))
                 txbFechaHasta.ValordelControl = CDate(Date.Now.ToString("dd/MM/yyyy"))
 
-                SamitCargando.SetCargando(Me, "Consultando Tipos Traslados")
+                PeldenixCargando.SetCargando(Me, "Consultando Tipos Traslados")
                 Dim respuestatt As Boolean = Await CargarTrasladosTipo()
 
-                SamitCargando.SetText("Consultando Oficinas", Me)
+                PeldenixCargando.SetText("Consultando Oficinas", Me)
                 Dim respuestaOfi = Await CargarOficinas()
 
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
                 txbTipoTraslado.Enfocar()
             Catch ex As Exception
-                SamitMensaje.Mostrar(ex.Message(), "ERROR")
+                PeldenixMensaje.Mostrar(ex.Message(), "ERROR")
             End Try
 
             ' This runs after the try block, so the observer is registered even when loading

@@ -15,7 +15,7 @@ Partial Public Class frmTrasladoGenera
         If Not IsNothing(Oficina) Then
             ' Only vouchers belonging to the chosen destination office are offered. Clearing the
             ' office clears the list.
-            txbDocumentoDestino.ListaDatos = ListaComprobantes.Where(Function(c) c.IdOficina = Oficina.Codigo).ToList()
+            txbDocumentoDestino.ListaDatos = ListaComprobantes.Where(Function(c) c.Oficina = Oficina.Codigo).ToList()
         Else
             txbDocumentoDestino.ListaDatos = Nothing
 

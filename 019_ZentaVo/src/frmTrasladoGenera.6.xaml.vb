@@ -36,7 +36,7 @@ Partial Public Class frmTrasladoGenera
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' Origin and destination offices share one list. Like the voucher load, this returns True
         ' whether or not the call succeeds.
-        Dim Resultado = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim Resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If Resultado.Item1.Resultado = ApiEstado.Ok Then
             listaOficinas = Resultado.Item2
 
@@ -115,7 +115,7 @@ Partial Public Class frmTrasladoGenera
         txbTerceroMovimiento.IsEnabled = True
         If cuenta.TerCuenta = "R" Then
             ' If this call fails, the combo keeps its earlier list but is still enabled.
-            Dim ResultadoRetencion = Await Task.Run(Function() ApiContabilidad.GetRetencionConceptos())
+            Dim ResultadoRetencion = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion())
             If ResultadoRetencion.Item1.Resultado = ApiEstado.Ok Then
                 txbConcepto.ListaDatos = ResultadoRetencion.Item2
             End If

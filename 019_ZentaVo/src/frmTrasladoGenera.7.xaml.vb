@@ -25,7 +25,7 @@ Partial Public Class frmTrasladoGenera
 
             ' The offices are compared by Codigo, not by instance.
             If oficinaOrigen.Codigo = oficinaDestino.Codigo Then
-                AlbeNor.SamitMensaje.Mostrar("La oficina de destino debe ser diferente a la oficina origen.", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                AlbeNor.PeldenixMensaje.Mostrar("La oficina de destino debe ser diferente a la oficina origen.", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Sub
             End If
 
@@ -87,7 +87,7 @@ Partial Public Class frmTrasladoGenera
             TimerActualizaConsecutivoSiguiente.Stop()
 
             If ValidarDocumento() Then
-                If AlbeNor.SamitMensaje.Mostrar("¿Desea guardar el traslado contable?", "Confirmacion", MessageBoxButton.OKCancel, MessageBoxImage.Question) = MessageBoxResult.OK Then
+                If AlbeNor.PeldenixMensaje.Mostrar("¿Desea guardar el traslado contable?", "Confirmacion", MessageBoxButton.OKCancel, MessageBoxImage.Question) = MessageBoxResult.OK Then
 
                     Dim trasladoTemp As Traslados
                     Dim responseTraslado As ApiResponse
@@ -116,9 +116,9 @@ Partial Public Class frmTrasladoGenera
                         trasladoTemp.Estado = "A"
                     End If
 
-                    SamitCargando.SetCargando(Me, "Guardando Documento...")
+                    PeldenixCargando.SetCargando(Me, "Guardando Documento...")
                     Dim responseGuardarTraslado = Await Task.Run(Function() ApiContabilidad.GuardarTrasladoConDocumentos(trasladoTemp, requestMultiDocumento, TrasladoTipoActual))
-                    SamitCargando.RemoveCargando(Me)
+                    PeldenixCargando.RemoveCargando(Me)
 
                     If responseGuardarTraslado.Item1.Resultado = ApiEstado.OK Then
 
@@ -134,11 +134,11 @@ Partial Public Class frmTrasladoGenera
 
                             If responseConsultarTraslados.Item2.Count > 0 Then
 
-                                SamitCargando.SetCargando(Me, $"Preparando La Impresión del Documento...")
+                                PeldenixCargando.SetCargando(Me, $"Preparando La Impresión del Documento...")
                                 Dim reporte = Await Task.Run(Function() ReportControllerContabilidad.GetRptTraslados(CType(Parametros.GetReportSesion(), ReportSesionInfo), oficinaOrigenSeleccionada, oficinaDestinoSeleccionada, responseConsultarTraslados.Item2))
-                                SamitCargando.RemoveCargando(Me)
+                                PeldenixCargando.RemoveCargando(Me)
 
-                                AlbeNor.SamitRptVisualizar.PrevisualizarReporte(reporte, Nothing, True)
+                                AlbeNor.PeldenixRptVisualizar.PrevisualizarReporte(reporte, Nothing, True)
 
                             End If
 
@@ -150,7 +150,7 @@ Partial Public Class frmTrasladoGenera
                         End If
 
                     Else
-                        AlbeNor.SamitMensaje.Mostrar(responseGuardarTraslado.Item1.DetalleTexto(), "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
+                        AlbeNor.PeldenixMensaje.Mostrar(responseGuardarTraslado.Item1.DetalleTexto(), "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
                         ' The offsetting line is always the last one added, so removing the last
                         ' line of each document undoes what was added before the save attempt.
                         Dim indMovDiferencia = DocumentoActual.Movimientos.IndexOf(DocumentoActual.Movimientos.Last)

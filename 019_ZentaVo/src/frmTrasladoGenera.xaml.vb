@@ -41,80 +41,6 @@ Partial Public Class frmTrasladoGenera
     Dim CuentaCPActual As ElreNor.CuentasCP
     Dim editoNaturaleza = False
 
-    Friend WithEvents txbTipoTraslado As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbCuenta As AlbeNor.PeldenixBusq
-
-    Friend WithEvents dtpFechaDocumento As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbDescripcion As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbOficinaOrigen As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbDocumentoOrigen As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbDocOrigen As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbOficinaDestino As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbDocumentoDestino As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbDocDestino As AlbeNor.PeldenixTexto
-
-    Friend WithEvents pnlDatosMovimiento As System.Windows.Controls.Grid
-
-    Friend WithEvents btnNuevaCC As System.Windows.Controls.Button
-
-    Friend WithEvents btnNuevaCP As System.Windows.Controls.Button
-
-    Friend WithEvents btnActivos As System.Windows.Controls.Button
-
-    Friend WithEvents btnLimpiarMovimiento As System.Windows.Controls.Button
-
-    Friend WithEvents txbItem As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbCuentaMov As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbTerceroMovimiento As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbConcepto As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbBase As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbActivo As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbCentrodeCostoMovimiento As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbDocumento As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbControlP As AlbeNor.PeldenixBusq
-
-    Friend WithEvents txbDetalleMovimiento As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbDC As AlbeNor.PeldenixTexto
-
-    Friend WithEvents txbValor As AlbeNor.PeldenixTexto
-
-    Friend WithEvents btnConfirmarMovimiento As System.Windows.Controls.Button
-
-    Friend WithEvents gridMovimientos As AlbeNor.PeldenixGrilla
-
-    Friend WithEvents btnLimpiar As System.Windows.Controls.Button
-
-    Friend WithEvents ImgBtnLimpiar As System.Windows.Controls.Image
-
-    Friend WithEvents btnTipo As System.Windows.Controls.Button
-
-    Friend WithEvents ImgBtnTipo As System.Windows.Controls.Image
-
-    Friend WithEvents btnGuardar As System.Windows.Controls.Button
-
-    Friend WithEvents ImgBtnGuardar As System.Windows.Controls.Image
-
-    Friend WithEvents btnSalir As System.Windows.Controls.Button
-
-    Friend WithEvents ImgBtnSalir As System.Windows.Controls.Image
-
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -141,7 +67,7 @@ Partial Public Class frmTrasladoGenera
 
             If msj = MessageBoxResult.Yes Then
                 ' Take the index before removing, because the grid focus goes back to the row that
-                ' sat just above the removed entry. When the first row is removed, pos - 1 is -1.
+                ' sat just above the removed entry, or to the new first row when the first is removed.
                 Dim pos = DocumentoActual.Movimientos.IndexOf(movimiento)
                 ' Matches by reference, not by value, so only this exact object is removed even if
                 ' another entry holds the same data.
@@ -150,7 +76,7 @@ Partial Public Class frmTrasladoGenera
                 ' grid.
                 RecalcularNumItemMovimientos(True)
                 CalcularNumeroItemMov()
-                gridMovimientos.SetItemEnfocado(pos - 1, 0)
+                gridMovimientos.SetItemEnfocado(Math.Max(pos - 1, 0), 0)
 
                 ' The transfer type sets the account and the debit or credit side for every entry,
                 ' so it can't change while entries exist. It becomes available again only when the
@@ -206,14 +132,14 @@ Partial Public Class frmTrasladoGenera
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Cuenta",
             .Titulo = "Cuenta",
-            .TipoDato = TipoDatoGrilla.Numerico,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center
         })
 
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Tercero",
             .Titulo = "Tercero",
-            .TipoDato = TipoDatoGrilla.Numerico,
+            .TipoDato = TipoDatoGrilla.Numero,
             .FormatoDato = "N0",
             .AlineacionHeader = HorizontalAlignment.Center
         })
@@ -319,7 +245,7 @@ Partial Public Class frmTrasladoGenera
         columnas.Add(New ColumnaGrilla With {
             .Dato = "ControlPerzonalizado",
             .Titulo = "C.P.",
-            .TipoDato = TipoDatoGrilla.Fecha,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center
         })
 
@@ -434,7 +360,7 @@ Partial Public Class frmTrasladoGenera
 
             ' Only vouchers of the chosen source office are offered. With no office selected, the
             ' list is cleared so no voucher from another office can be picked.
-            txbDocumentoOrigen.ListaDatos = ListaComprobantes.Where(Function(a) a.Oficina = oficina.Oficina).ToList
+            txbDocumentoOrigen.ListaDatos = ListaComprobantes.Where(Function(a) a.Oficina = oficina.Codigo).ToList
 
         Else
             txbDocumentoOrigen.ListaDatos = Nothing

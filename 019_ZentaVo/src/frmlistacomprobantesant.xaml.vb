@@ -54,9 +54,9 @@ Public Class frmListaComprobantesANT
         colDatos.Add(New ColumnaGrilla() With {.Dato = "Mov_DocDetalle", .Titulo = "Doc. Cruce", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         colDatos.Add(New ColumnaGrilla() With {.Dato = "Mov_CentroCosto", .Titulo = "CC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         colDatos.Add(New ColumnaGrilla() With {.Dato = "Mov_Concepto", .Titulo = "Concep", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        colDatos.Add(New ColumnaGrilla() With {.Dato = "Mov_Base", .Titulo = "Base", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        colDatos.Add(New ColumnaGrilla() With {.Dato = "Debitos", .Titulo = "Debitos", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        colDatos.Add(New ColumnaGrilla() With {.Dato = "Creditos", .Titulo = "Creditos", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        colDatos.Add(New ColumnaGrilla() With {.Dato = "Mov_Base", .Titulo = "Base", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        colDatos.Add(New ColumnaGrilla() With {.Dato = "Debitos", .Titulo = "Debitos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        colDatos.Add(New ColumnaGrilla() With {.Dato = "Creditos", .Titulo = "Creditos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridMovimientosMod.Columnas = colDatos
     End Sub

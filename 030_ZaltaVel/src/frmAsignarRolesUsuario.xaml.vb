@@ -44,7 +44,7 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
             New ColumnaGrilla With {.Dato = "NombreRol", .Titulo = "Nombre Rol", .TipoDato = TipoDatoGrilla.Numero, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "Empresa", .Titulo = "Empresa", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 60, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 60, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "EstadoTexto", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Boleano, .Ancho = 120, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "EstadoTexto", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Booleano, .Ancho = 120, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "FechaCreacion", .Titulo = "Fecha Creado", .TipoDato = TipoDatoGrilla.Fecha, .Ancho = 150}
     }
     End Sub
@@ -52,7 +52,7 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
     ''' <summary>
     ''' Carga los datos al formulario tomados desde la grilla
     ''' </summary>
-    Private Sub GridRolesUsuario_SeleccionaItemDobleClick(sender As Object, e As KeyEventArgs)
+    Private Sub GridRolesUsuario_SeleccionaItemDobleClick(sender As Object, e As EventArgs)
         Try
             Dim consulta As UsuarioRolConsulta = gridRolesUsuario.ItemSeleccionado
             If Not IsNothing(consulta) Then
@@ -240,7 +240,7 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
 
     Private Async Function CargarOficinas(empresa As Integer) As Task(Of Boolean)
 
-        Dim resListaOficinas = Await Task.Run(Function() GetOficinasPorEmpresa(empresa))
+        Dim resListaOficinas = Await Task.Run(Function() GetOficinasPorEmpresa(empresa, Nothing))
 
         ' An office typed earlier survives only if its Codigo exists for the new company.
         ' Otherwise it is blanked, so an office from another company is never saved.
@@ -299,7 +299,7 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
             Await CargarRolesControl()
             PeldenixCargando.RemoveCargando(Me)
             Observable.Attach(Me)
-            ' Starts each new assignment as "V" (Vigente, per ValoresCombo).
+            ' Starts each new assignment as "V" (Vigente; ValoresCombo lists V and A).
             cbxEstadoUsuarioRol.ValordelControl = "V"
             txbUsuario.Enfocar()
             cargoForm = True

@@ -27,10 +27,10 @@ Public Class frmCreacionRoles
 
         Dim DatosGrillas As New ListaColumnaGrilla
 
-        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.TextoEnriquecido, .Alineacion = HorizontalAlignment.Center})
-        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.TextoEnriquecido, .AutoAncho = True})
-        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.TextoEnriquecido, .AutoAncho = True})
-        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.TextoEnriquecido, .Alineacion = HorizontalAlignment.Center})
+        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+        DatosGrillas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
 
         gridRolUsuarios.Columnas = DatosGrillas
 
@@ -138,7 +138,7 @@ Public Class frmCreacionRoles
         End If
     End Sub
 
-    Private Async Sub GridRolUsuarios_SeleccionaItemDobleClick(sender As Object, e As KeyEventArgs)
+    Private Async Sub GridRolUsuarios_SeleccionaItemDobleClick(sender As Object, e As EventArgs)
         If Not IsNothing(gridRolUsuarios.ItemSeleccionado) Then
 
             cbxRolReferencia.Visibility = Windows.Visibility.Collapsed
@@ -198,6 +198,7 @@ Public Class frmCreacionRoles
         Dim Roles = Await Task.Run(Function() Seguridad.Seguridad.GetRoles(0, "", False, True))
         If Roles.Item1.Resultado = ApiEstado.Ok Then
             gridRolUsuarios.Datos = Roles.Item2
+            cbxRolReferencia.ItemsSource = Roles.Item2
         Else
             PeldenixMensaje.Mostrar(Roles.Item1.DetalleTexto, "Error consultando Roles", MessageBoxButton.OK, MessageBoxImage.Error)
         End If

@@ -34,13 +34,13 @@ Public Class frmInvitacionUsuario
         cols.Add(New ColumnaGrilla With {
                 .Dato = NameOf(InvitacionUsuario.CodigoOficina),
                 .Titulo = "Oficina",
-                .TipoDato = TipoDatoGrilla.Numerico
+                .TipoDato = TipoDatoGrilla.Numero
                 })
 
         cols.Add(New ColumnaGrilla With {
                     .Dato = NameOf(InvitacionUsuario.NumeroRol),
                     .Titulo = "Rol",
-                    .TipoDato = TipoDatoGrilla.Numerico
+                    .TipoDato = TipoDatoGrilla.Numero
                     })
 
         cols.Add(New ColumnaGrilla With {
@@ -181,7 +181,7 @@ Public Class frmInvitacionUsuario
         PeldenixCargando.SetCargando(Me, "Cargando Información")
         ' Task.Run keeps the UI thread free during the API call; the await returns to it before
         ' the grid is touched.
-        Dim Tupla = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetSolicitudesUsuarios(Nothing))
+        Dim Tupla = Await Task.Run(Function() Invitaciones.GetSolicitudesUsuarios())
         PeldenixCargando.RemoveCargando(Me)
 
         ' On failure ListaSolicitudes and the grid keep the rows from the previous load.

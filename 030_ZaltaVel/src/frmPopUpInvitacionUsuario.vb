@@ -86,7 +86,7 @@ Public Class frmPopUpInvitacionUsuario
 
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim t As Task(Of (ApiResponse, List(Of Oficina))) = Task.Run(Function() GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo))
+        Dim t As Task(Of (ApiResponse, List(Of Oficina))) = Task.Run(Function() GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo, Parametros.EmpresaIngreso.Guid))
         Await t
         Dim datos As (ApiResponse, List(Of Oficina)) = t.Result
         If datos.Item1.Resultado = ApiEstado.OK Then
@@ -102,7 +102,7 @@ Public Class frmPopUpInvitacionUsuario
             If ValidarDatosInvitacion() Then
                 Call GetDatosSolicitud()
                 PeldenixCargando.SetCargando(Me, "Enviando Solicitud")
-                Dim respuesta As ApiResponse = Await Task.Run(Function() EnviarSolicitudInvitacionUsuario(InvitacionActual))
+                Dim respuesta As ApiResponse = Await Task.Run(Function() Invitaciones.EnviarSolicitudInvitacionUsuario(InvitacionActual))
                 PeldenixCargando.RemoveCargando(Me)
                 If respuesta.Resultado = ApiEstado.OK Then
                     PeldenixMensaje.Mostrar("Solicitud enviada correctamente")

@@ -58,7 +58,7 @@ Public Class frmPopUpParametrizaTransaccion
             ListaUsuariosAsignados.Clear()
             For Each s In usu
                 Dim rol = ListaRoles.FirstOrDefault(Function(o) o.Codigo = s)
-                ListaUsuariosAsignados.Add(rol)
+                If rol IsNot Nothing Then ListaUsuariosAsignados.Add(rol)
             Next
             ' The same list object is assigned each time, so Datos is cleared before it is set
             ' again.
@@ -69,8 +69,8 @@ Public Class frmPopUpParametrizaTransaccion
 
     Private Sub CrearColumnasGrilla()
         Dim cols As New ListaColumnaGrilla
-        cols.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center})
-        cols.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        cols.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
+        cols.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         gridUsuariosEspecificos.Columnas = cols
     End Sub
 

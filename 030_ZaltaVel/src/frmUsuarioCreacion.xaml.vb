@@ -20,13 +20,13 @@ Public Class frmUsuarioCreacion
     End Sub
     Private Sub CrearGrillaUsuario()
         Dim Columnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "NumUsuario", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.NumericoEntero, .Ancho = 60},
+            New ColumnaGrilla With {.Dato = "NumUsuario", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 60},
             New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "Login", .Titulo = "Login", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 100},
             New ColumnaGrilla With {.Dato = "FechaCreacion", .Titulo = "Fecha Creacion", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy"},
             New ColumnaGrilla With {.Dato = "FechaVigencia", .Titulo = "Vigente Hasta", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy"},
             New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 60, .Alineacion = System.Windows.HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "EsUsuarioCloud", .Titulo = "Usuario Cloud", .TipoDato = TipoDatoGrilla.SiNo, .Ancho = 90, .Alineacion = System.Windows.HorizontalAlignment.Center}
+            New ColumnaGrilla With {.Dato = "EsUsuarioCloud", .Titulo = "Usuario Cloud", .TipoDato = TipoDatoGrilla.Booleano, .Ancho = 90, .Alineacion = System.Windows.HorizontalAlignment.Center}
             }
         gridUsuarios.Columnas = Columnas
     End Sub

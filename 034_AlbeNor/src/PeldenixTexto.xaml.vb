@@ -43,6 +43,8 @@ Public Class PeldenixTexto
     Public Property ValorMinimo As Object
     ''' <summary>Largest number or date accepted on leaving (Nothing: no limit).</summary>
     Public Property ValorMaximo As Object
+    ''' <summary>While True (a dialog opened from EntraControl is showing), the focus leaving and coming back raises no event.</summary>
+    Public Property cancelaFocus As Boolean
     ''' <summary>True when the last visit to the control changed its value.</summary>
     Public ReadOnly Property ControlCambioValor As Boolean
 
@@ -532,6 +534,7 @@ Public Class PeldenixTexto
     End Sub
 
     Private Sub Editor_GotFocus(sender As Object, e As RoutedEventArgs)
+        If cancelaFocus Then Return
         _valorAlEntrar = ValordelControl
         If sender Is txtValor Then txtValor.SelectAll()
         RaiseEvent EntraControl(Me, e)
@@ -539,7 +542,7 @@ Public Class PeldenixTexto
 
     Private Sub Editor_LostFocus(sender As Object, e As RoutedEventArgs)
         ' A date picker or list moves the focus inside itself; only leaving the whole control counts.
-        If IsKeyboardFocusWithin Then Return
+        If IsKeyboardFocusWithin OrElse cancelaFocus Then Return
         ValidarAlSalir()
         _ControlCambioValor = Not Object.Equals(_valorAlEntrar, ValordelControl)
         RaiseEvent SaleControl(Me, EventArgs.Empty)
