@@ -195,10 +195,10 @@ Public Class UCInformacionGeneral
         cmbTipoContratacion.Enfocar()
 
     End Sub
-    Private Async Function CargarTiposContratacion() As Threading.Tasks.Task
+    Private Async Function CargarTiposContratacion() As Task
         ' The blocking API call runs off the UI thread. Code after the Await touches the controls
         ' back on the UI thread. Item1 holds the status and Item2 the data.
-        Dim resultado = Await Threading.Tasks.Task.Run(Function()
+        Dim resultado = Await Task.Run(Function()
 
                                                            Return ApiContratacion.GetTiposContratacion("", "", True)
 
@@ -210,8 +210,8 @@ Public Class UCInformacionGeneral
         End If
     End Function
 
-    Private Async Function CargarClasesSolicitud() As Threading.Tasks.Task
-        Dim resultado = Await Threading.Tasks.Task.Run(Function()
+    Private Async Function CargarClasesSolicitud() As Task
+        Dim resultado = Await Task.Run(Function()
 
                                                            Return ApiContratacion.GetClaseSolicitudContratacion("", "", "", True)
 
@@ -223,8 +223,8 @@ Public Class UCInformacionGeneral
         End If
     End Function
 
-    Private Async Function CargarModalidadesProcesos() As Threading.Tasks.Task
-        Dim resultado = Await Threading.Tasks.Task.Run(Function()
+    Private Async Function CargarModalidadesProcesos() As Task
+        Dim resultado = Await Task.Run(Function()
 
                                                            Return ApiContratacion.GetModalidadProcesoContratacion("", "", "", True)
 
@@ -236,8 +236,8 @@ Public Class UCInformacionGeneral
         End If
     End Function
 
-    Private Async Function CargarTerceros() As Threading.Tasks.Task
-        Dim resultado = Await Threading.Tasks.Task.Run(Function()
+    Private Async Function CargarTerceros() As Task
+        Dim resultado = Await Task.Run(Function()
 
                                                            Return ApiGeneral.GetTercero(0, Nothing, True, Nothing)
 
@@ -249,8 +249,8 @@ Public Class UCInformacionGeneral
         End If
     End Function
 
-    Private Async Function CargarAreas() As Threading.Tasks.Task
-        Dim resultado = Await Threading.Tasks.Task.Run(Function()
+    Private Async Function CargarAreas() As Task
+        Dim resultado = Await Task.Run(Function()
 
                                                            Return ApiGeneral.GetAreas(0, 0, True, False)
 
@@ -266,8 +266,8 @@ Public Class UCInformacionGeneral
         End If
     End Function
 
-    Private Async Function CargarCargos() As Threading.Tasks.Task
-        Dim resultado = Await Threading.Tasks.Task.Run(Function()
+    Private Async Function CargarCargos() As Task
+        Dim resultado = Await Task.Run(Function()
 
                                                            Return ApiGeneral.GetCargos(0, 0, 0, True)
 

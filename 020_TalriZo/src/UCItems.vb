@@ -52,7 +52,7 @@ Public Class UCItems
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Cantidad",
             .Titulo = "Cantidad",
-            .TipoDato = TipoDatoGrilla.Miles,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .Ancho = 120,
             .Alineacion = HorizontalAlignment.Center,
             .AlineacionHeader = HorizontalAlignment.Center
@@ -61,7 +61,7 @@ Public Class UCItems
         columnas.Add(New ColumnaGrilla With {
             .Dato = "ValorUnitario",
             .Titulo = "Valor Unitario",
-            .TipoDato = TipoDatoGrilla.Decimal,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .Ancho = 160,
             .Alineacion = HorizontalAlignment.Right,
             .AlineacionHeader = HorizontalAlignment.Center
@@ -70,7 +70,7 @@ Public Class UCItems
         columnas.Add(New ColumnaGrilla With {
             .Dato = "ValorTotal",
             .Titulo = "Valor Total",
-            .TipoDato = TipoDatoGrilla.Decimal,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .Ancho = 170,
             .Alineacion = HorizontalAlignment.Right,
             .AlineacionHeader = HorizontalAlignment.Center,
@@ -394,11 +394,12 @@ Public Class UCItems
 
     ''' <summary>
     ''' Renumbers from 1 with no gaps and keeps the existing relative order. OrderBy is stable, so
-    ''' equal values keep list order. For example, 1, 3, 4 after a removal become 1, 2, 3.
+    ''' equal values keep list order. For example, 1, 3, 4 after a removal become 1, 2, 3; a new
+    ''' item (Orden 0) goes last.
     ''' </summary>
     Private Sub ReordenarItems()
         Dim orden As Integer = 1
-        For Each item In ListaItems.OrderBy(Function(x) x.Orden)
+        For Each item In ListaItems.OrderBy(Function(x) If(x.Orden = 0, Integer.MaxValue, x.Orden))
             item.Orden = orden
             orden += 1
         Next

@@ -23,9 +23,9 @@ Partial Public Class frmListaSolicitudes
             New ColumnaGrilla With {.Dato = "AreaSolicitanteNombre", .Titulo = "Área Solicitante", .TipoDato = TipoDatoGrilla.TEXTO, .Ancho = 180, .Alineacion = HorizontalAlignment.Left, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "FuncionarioSolicitante", .Titulo = "Solicitante", .TipoDato = TipoDatoGrilla.TEXTO, .Ancho = 160, .Alineacion = HorizontalAlignment.Left, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "ValorEstimado", .Titulo = "Valor Estimado", .TipoDato = TipoDatoGrilla.MONEDA, .Ancho = 170, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center, .ColorFondo = New BrushConverter().ConvertFrom("#F3F4F6")},
-            New ColumnaGrilla With {.Dato = "Vigencia", .Titulo = "Vigencia", .TipoDato = TipoDatoGrilla.ENTERO, .Ancho = 100, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Vigencia", .Titulo = "Vigencia", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 100, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "FechaSolicitud", .Titulo = "Fecha Solicitud", .TipoDato = TipoDatoGrilla.FECHA, .Ancho = 140, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Activo", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.SIN_NO, .Ancho = 90, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center}
+            New ColumnaGrilla With {.Dato = "Activo", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Booleano, .Ancho = 90, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center}
         }
         Me.gridSolicitudes.Columnas = listaColumnas
     End Sub

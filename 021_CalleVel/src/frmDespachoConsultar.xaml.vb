@@ -57,26 +57,26 @@ Public Class frmDespachoConsultar
 
 	Private Sub CargarGrillaListaDespachos()
 		Dim Columnas As New ListaColumnaGrilla
-		Columnas.Add(New ColumnaGrilla With {.Dato = "codigodespacho", .Titulo = "Despacho", .TipoDato = TipoDatoGrilla.TextoCentro, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.TextoCentro, .FormatoDato = "MM/dd/yy h:mm:ss", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Doc. Cliente", .TipoDato = TipoDatoGrilla.TextoNumerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "nombretercero", .Titulo = "Nom. Cliente", .TipoDato = TipoDatoGrilla.TextoDerecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "docRetira", .Titulo = "Doc. Retirador", .TipoDato = TipoDatoGrilla.TextoNumerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "nombreRetira", .Titulo = "Nom. Retirador", .TipoDato = TipoDatoGrilla.TextoMuestra, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "comentario", .Titulo = "Comentarios", .TipoDato = TipoDatoGrilla.TextoMuestra, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "anulado", .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.SiNo, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "codigodespacho", .Titulo = "Despacho", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Texto, .FormatoDato = "MM/dd/yy h:mm:ss", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Doc. Cliente", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "nombretercero", .Titulo = "Nom. Cliente", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "docRetira", .Titulo = "Doc. Retirador", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "nombreRetira", .Titulo = "Nom. Retirador", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "comentario", .Titulo = "Comentarios", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "anulado", .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
 
 		GridListaDespachos.Columnas = Columnas
 	End Sub
 
 	Private Sub CargarGrillaMovimientoDespacho()
 		Dim Columnas As New ListaColumnaGrilla
-		Columnas.Add(New ColumnaGrilla With {.Dato = "NDoc", .Titulo = "Factura", .TipoDato = TipoDatoGrilla.TextoCentro, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.TextoCentro, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "itemid", .Titulo = "Item", .TipoDato = TipoDatoGrilla.TextoNumerico, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "producto", .Titulo = "producto", .TipoDato = TipoDatoGrilla.TextoNumerico, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.TextoCentro, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-		Columnas.Add(New ColumnaGrilla With {.Dato = "cantidad", .Titulo = "cantidad", .TipoDato = TipoDatoGrilla.TextoNumerico, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right, .FormatoDato = "#0.00"})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "NDoc", .Titulo = "Factura", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "itemid", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "producto", .Titulo = "producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+		Columnas.Add(New ColumnaGrilla With {.Dato = "cantidad", .Titulo = "cantidad", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right, .FormatoDato = "#0.00"})
 		GridListaMovimientos.Columnas = Columnas
 	End Sub
 

@@ -33,11 +33,11 @@ Public Class frmDespachoVerDetalles
         Dim ListaColumnas = New ListaColumnaGrilla From {
                 New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Left, .Alineacion = Windows.HorizontalAlignment.Left},
                 New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
-                New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Doc. Tercero", .TipoDato = TipoDatoGrilla.Documento, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
+                New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Doc. Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
                 New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Descripción Del Producto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True},
-                New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Facturado", .TipoDato = TipoDatoGrilla.Decimal2, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right},
-                New ColumnaGrilla With {.Dato = "CantDesp", .Titulo = "Despachado", .TipoDato = TipoDatoGrilla.Decimal2, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right},
-                New ColumnaGrilla With {.Dato = "CantPend", .Titulo = "Pendiente", .TipoDato = TipoDatoGrilla.Decimal2, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right}
+                New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Facturado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right},
+                New ColumnaGrilla With {.Dato = "CantDesp", .Titulo = "Despachado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right},
+                New ColumnaGrilla With {.Dato = "CantPend", .Titulo = "Pendiente", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right}
                 }
 
         GridListaDespachos.Columnas = ListaColumnas

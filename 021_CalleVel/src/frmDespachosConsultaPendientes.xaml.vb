@@ -64,7 +64,7 @@ Public Class frmDespachosConsultaPendientes
             lc.Add(New ColumnaGrilla With {.Dato = "NomTercero", .Titulo = "Nombre Tercero", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
             lc.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
             lc.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = 1, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-            lc.Add(New ColumnaGrilla With {.Dato = "FechaFact", .Titulo = "Fecha Doc.", .TipoDato = 4, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+            lc.Add(New ColumnaGrilla With {.Dato = "FechaFact", .Titulo = "Fecha Doc.", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
 
             GridDespachosPendientes.Titulo = "Lista Despachos Pendientes"
             GridDespachosPendientes.ToolTip = "Doble Click para mostrar Despachos del Documento"
@@ -73,9 +73,9 @@ Public Class frmDespachosConsultaPendientes
         ' Options 2 and 3 both split quantities by warehouse.
         If Opcion = 3 Or Opcion = 2 Then lc.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = 1, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
-        lc.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Facturado", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "CantDesp", .Titulo = "Despachado", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "CantPend", .Titulo = "Pendiente", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Facturado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "CantDesp", .Titulo = "Despachado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "CantPend", .Titulo = "Pendiente", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         GridDespachosPendientes.Columnas = lc
 
@@ -147,7 +147,7 @@ Public Class frmDespachosConsultaPendientes
                 PeldenixVentana.Mostrar(New frmDespachoConsultar With {.CodFacturaSelect = dc.Documento, .ListaFacturas = ListaFacturas},
                                      "Consultar Despacho | Despachos del Documento : " & dc.Documento, Me, 550, 900, False, False, 0, SizeToContent.Manual)
             Else
-                PeldenixVentana.Mostrar(New frmDespachoVerDetalles With {.Producto = dc.Producto, .IncluyeOficinas = con, .ListaFacturas = ListaFacturas},
+                PeldenixVentana.Mostrar(New frmDespachoVerDetalles With {.Producto = dc.Producto, .IncluyeOficinas = (con = "0"), .ListaFacturas = ListaFacturas},
                                    "Detalles Documentos por Producto | Documentos Del producto : " & dc.Producto, Me, 540, 900, False, False, 0, SizeToContent.Manual)
             End If
         End If
@@ -198,7 +198,7 @@ Public Class frmDespachosConsultaPendientes
         Dim rtanew = Await Task.Run(Function() As ValueTuple(Of ApiResponse, List(Of Oficina))
                                         ' The permission flag is passed to the office lookup as
                                         ' its last argument.
-                                        Return Seguridad.Seguridad.GetOficinas(0, True, 0, PermiteConsultarTodasOficina)
+                                        Return BelneLio.ApiGeneral.GetOficinas(0, True, 0, PermiteConsultarTodasOficina)
                                     End Function)
 
         If rtanew.Item1.Resultado = ApiEstado.OK Then

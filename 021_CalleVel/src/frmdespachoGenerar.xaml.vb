@@ -40,9 +40,9 @@ Public Class frmDespachoGenerar
         Dim columnas As New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "pronombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad Facturada", .TipoDato = TipoDatoGrilla.NumeroDecimal, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad Facturada", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
             New ColumnaGrilla With {.Dato = "cantdis", .FormatoDato = "0.00", .Titulo = "Cantidad Pendiente", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.NumeroDecimal, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left}
+            New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left}
             }
         GridItems.Columnas = columnas
     End Sub
@@ -52,8 +52,8 @@ Public Class frmDespachoGenerar
 
         Dim columnas As New ListaColumnaGrilla() From {
             New ColumnaGrilla With {.Dato = "pronombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad Desp.", .TipoDato = TipoDatoGrilla.NumeroDecimal, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Res", .Titulo = "Cantidad Faltante", .TipoDato = TipoDatoGrilla.NumeroDecimal, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right}
+            New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad Desp.", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Res", .Titulo = "Cantidad Faltante", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right}
             }
         GridProductos.Columnas = columnas
 
@@ -152,7 +152,7 @@ Public Class frmDespachoGenerar
         If Not IsNothing(GridItems.ItemSeleccionado) Then
             Dim prod As ProductoConsultarFacturas = GridItems.ItemSeleccionado
             ' Items with more than one unit pending go through the quantity dialog. Items with one
-            ' or less are added straight away, and IngresarProd then sets their quantity to 1.
+            ' or less are added straight away, and IngresarProd then dispatches all that is pending.
             If prod.cantdis > 1 Then
                 txbInfoProducto.ValordelControl = prod.Producto
                 txbCantidad.IsEnabled = True
@@ -199,7 +199,7 @@ Public Class frmDespachoGenerar
                 Dim _Producto As Producto = txbInfoProducto.ItemSeleccionado
                 Dim _cantidad As Double = txbCantidad.ValordelControl
                 Dim prod As ProductoConsultarFacturas = GridItems.ItemSeleccionado
-                Dim _Result = SamitVentana.Mostrar(New frmDespachoCantidad With {.Producto = _Producto.Nombre, .CantidadPendiente = prod.cantdis, .CantidadDigitada = _cantidad}, "Digite la Cantidad a Despachar ", Me, 140, 500, False, False, 0, SizeToContent.Manual)
+                Dim _Result = PeldenixVentana.Mostrar(New frmDespachoCantidad With {.Producto = _Producto.Nombre, .CantidadPendiente = prod.cantdis, .CantidadDigitada = _cantidad}, "Digite la Cantidad a Despachar ", Me, 140, 500, False, False, 0, SizeToContent.Manual)
                 If Not _Result Is Nothing Then
                     txbCantidad.ValordelControl = _Result
                     Helpers.EnfocarControlAsync(BtnAddProducto)
@@ -225,7 +225,7 @@ Public Class frmDespachoGenerar
             txbInfoProducto.ValordelControl = Nothing
             txbCantidad.ValordelControl = Nothing
         Else
-            SamitMensaje.Mostrar("Necesita Seleccionar un Item.", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("Necesita Seleccionar un Item.", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
         End If
     End Sub
 
@@ -235,7 +235,7 @@ Public Class frmDespachoGenerar
     ''' </summary>
     Private Sub IngresarProd(producto As ProductoConsultarFacturas, Optional cantidad As Double = 0)
         If ListaProductosDespachar.Where(Function(p) p.Documento = producto.Documento And p.Producto = producto.Producto).Count > 0 And Not estaEditando Then
-            SamitMensaje.Mostrar("Producto Seleccionado ya se encuentra en la lista.", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("Producto Seleccionado ya se encuentra en la lista.", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
             Exit Sub
         Else
             ' Removal is by object reference. Re-adding the edited object moves it to the end of
@@ -247,8 +247,8 @@ Public Class frmDespachoGenerar
                 producto.Res = Convert.ToDouble(producto.cantdis) - cantidad
                 producto.Cantidad = cantidad
             Else
-                ' With one or less pending the quantity is forced to 1 and Res is left as it was.
-                producto.Cantidad = 1
+                ' With one or less pending all of it is dispatched (e.g. 0.5) and Res is left as it was.
+                producto.Cantidad = producto.cantdis
             End If
             ListaProductosDespachar.Add(producto)
             GridProductos.Datos = Nothing
@@ -329,7 +329,7 @@ Public Class frmDespachoGenerar
         If Not IsNothing(Prod) Then
             ' Removal needs confirmation and updates only the dispatch list. The invoice items in
             ' GridItems are untouched.
-            If SamitMensaje.Mostrar("¿Está Seguro que quiere Quitar el Item de la lista de Despachos?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
+            If PeldenixMensaje.Mostrar("¿Está Seguro que quiere Quitar el Item de la lista de Despachos?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                 Dim index As Integer = ListaProductosDespachar.IndexOf(Prod)
                 ListaProductosDespachar.RemoveAt(index)
                 GridProductos.Datos = Nothing
@@ -395,7 +395,7 @@ Public Class frmDespachoGenerar
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
 
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
 
     End Sub
 
@@ -406,7 +406,7 @@ Public Class frmDespachoGenerar
                 txbInfoProducto.ListaDatos = _response.Lista
             End If
         Else
-            SamitMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -419,7 +419,7 @@ Public Class frmDespachoGenerar
                 txbCliente.ListaDatos = _response.Lista
                 txbRetirador.ListaDatos = _response.Lista
             Else
-                SamitMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
             ex.ToString()
@@ -442,7 +442,7 @@ Public Class frmDespachoGenerar
             Next
             txbDocumento.ListaDatos = ListaDocumentosVE
         Else
-            SamitMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Consultando Facturas ", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Consultando Facturas ", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
 
@@ -479,11 +479,11 @@ Public Class frmDespachoGenerar
         End If
         If error1 Then Exit Sub
 
-        SamitCargando.SetCargando(Me, "Cargando Lista de Facturas...")
+        PeldenixCargando.SetCargando(Me, "Cargando Lista de Facturas...")
         Dim _response As (response As ApiResponse, Lista As List(Of DespachoConsultaFacturas)) = Await Task.Run(Function() ApiDespacho.GetConsultaFacturas(CDate(FechaDesde), CDate(FechaHasta), tipoConsulta, codoficina, tercero, documento))
         ' The overlay is removed before the result is checked, so it is gone on error as well as
         ' on success.
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If _response.response.Resultado = ApiEstado.OK Then
             RListaFacturas.Clear()
             ' Invoice items from the previous query are dropped. ListaProductosDespachar is not
@@ -496,10 +496,10 @@ Public Class frmDespachoGenerar
             Else
                 RListaFacturas.Clear()
                 If tipoConsulta = 1 Then
-                    SamitMensaje.Mostrar("No Se encontraron Documentos del Cliente por Despachar ", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
+                    PeldenixMensaje.Mostrar("No Se encontraron Documentos del Cliente por Despachar ", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
                     txbCliente.Enfocar()
                 Else
-                    SamitMensaje.Mostrar("Este Documento no tiene Items Pendientes ", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
+                    PeldenixMensaje.Mostrar("Este Documento no tiene Items Pendientes ", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
                     txbDocumento.Enfocar()
                 End If
             End If
@@ -509,15 +509,15 @@ Public Class frmDespachoGenerar
             txbRetirador.Enfocar()
             GridItems.Datos = Nothing
         Else
-            SamitMensaje.Mostrar(_response.response.DetalleTexto, "Error Consultando Facturas ", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(_response.response.DetalleTexto, "Error Consultando Facturas ", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
     End Sub
 
     Private Async Function SelecionaComprobante() As Task(Of Boolean)
-        SamitCargando.SetCargando(Me, "Cargando Lista de Comprobantes...")
+        PeldenixCargando.SetCargando(Me, "Cargando Lista de Comprobantes...")
         Dim _response As (response As ApiResponse, Lista As List(Of Comprobante)) = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True, 20, False, False))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         Dim ListaCajas As List(Of Comprobante) = _response.Lista
         Dim columnas As New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Cod"},
@@ -526,16 +526,16 @@ Public Class frmDespachoGenerar
             New ColumnaGrilla With {.Dato = "DescripcionComprobante", .Titulo = "Nombre", .AutoAncho = True}
            }
 
-        Dim Busqueda As New SamitBusqueda With {
+        Dim Busqueda As New PeldenixBusqueda With {
               .Datos = ListaCajas,
               .Columnas = columnas
             }
 
-        Dim result = SamitVentana.Mostrar(Busqueda, $"Seleccione Comprobante, Oficina - {Parametros.OficinaIngreso.Codigo} {Parametros.OficinaIngreso.Nombre}", Me, 0, 0, False, False, 0, SizeToContent.Manual)
+        Dim result = PeldenixVentana.Mostrar(Busqueda, $"Seleccione Comprobante, Oficina - {Parametros.OficinaIngreso.Codigo} {Parametros.OficinaIngreso.Nombre}", Me, 0, 0, False, False, 0, SizeToContent.Manual)
         ' Cancelling the voucher picker closes the whole screen. Returning False keeps Loaded from
         ' marking the form as loaded.
         If IsNothing(result) Then
-            SamitVentana.Cerrar(Nothing, Me)
+            PeldenixVentana.Cerrar(Nothing, Me)
             Return False
         End If
         ComprobanteSelec = Busqueda.ItemSeleccionado
@@ -559,11 +559,11 @@ Public Class frmDespachoGenerar
             msnError = "El Despacho que desea guardar no tiene los datos de un tercero Retirador"
         End If
         If String.IsNullOrWhiteSpace(msnError) Then
-            SamitCargando.SetCargando(Me, "Guardando Despacho...")
+            PeldenixCargando.SetCargando(Me, "Guardando Despacho...")
             Dim _response As (ApiResponse As ApiResponse, t2 As String) = Await Task.Run(Function() ApiDespacho.GuardarDespacho(DespachoGuardar))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             If _response.ApiResponse.Resultado = ApiEstado.OK Then
-                SamitMensaje.Mostrar("Despacho Guardado Correctamente ", "Guardado Correcto", MessageBoxButton.OK, MessageBoxImage.Information)
+                PeldenixMensaje.Mostrar("Despacho Guardado Correctamente ", "Guardado Correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                 ' The form is cleared before printing. The report uses the Despacho returned by
                 ' the server, which carries CodDespacho.
                 Limpiar()
@@ -572,10 +572,10 @@ Public Class frmDespachoGenerar
                     Await GenerarReporte(despachoActual)
                 End If
             Else
-                SamitMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Guardando despacho ", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Guardando despacho ", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Else
-            SamitMensaje.Mostrar(msnError, "Acción Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(msnError, "Acción Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         OcupadoGuardando = False
     End Sub
@@ -593,11 +593,11 @@ Public Class frmDespachoGenerar
 
                         Dim Rpt As XtraReport
                         Dim ListaDocumento As List(Of ConsultaGeneraDocumento) = resultado.Lista
-                        SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
+                        PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
                         Rpt = Await Task.Run(Function() ReportControllerDespacho.GetRptDocumentoDespacho(Parametros.GetReportSesion(), ListaDocumento, despachoActual, Nothing, Nothing, False))
 
-                        SamitCargando.RemoveCargando(Me)
-                        SamitRptVisualizar.PrevisualizarReporte(Rpt, Nothing, True)
+                        PeldenixCargando.RemoveCargando(Me)
+                        PeldenixRptVisualizar.PrevisualizarReporte(Rpt, Nothing, True)
                     End If
                 End If
             End If
@@ -623,14 +623,14 @@ Public Class frmDespachoGenerar
             CrearGrillaProdDespachar()
             ' Products, terceros and invoices load one after another under a single overlay, whose
             ' text is updated at each step. The voucher type is asked for last.
-            SamitCargando.SetCargando(Me, "Cargando Lista Productos...")
+            PeldenixCargando.SetCargando(Me, "Cargando Lista Productos...")
 
             Await CargarListaProductos()
-            SamitCargando.SetText("Cargando Lista Terceros...", Me)
+            PeldenixCargando.SetText("Cargando Lista Terceros...", Me)
             Await CargarTerceros()
-            SamitCargando.SetText("Consultando Facturas...", Me)
+            PeldenixCargando.SetText("Consultando Facturas...", Me)
             Await CargarFacturas()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             Dim CargoModulo As Boolean = Await SelecionaComprobante()
             If CargoModulo Then
                 Dim QuitarItem As New BarButtonItem() With {

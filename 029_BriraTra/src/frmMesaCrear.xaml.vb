@@ -46,11 +46,11 @@ Public Class frmMesaCrear
 
     Private Sub CrearGrillaMesas()
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.OficinaNombre), .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.STRING, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Numero), .Titulo = "Número", .TipoDato = TipoDatoGrilla.ENTERO, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Descripcion), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.STRING, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Puestos), .Titulo = "Puestos", .TipoDato = TipoDatoGrilla.ENTERO, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Estado), .Titulo = "Estado", .TipoDato = TipoDatoGrilla.STRING, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.OficinaNombre), .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Numero), .Titulo = "Número", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Descripcion), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Puestos), .Titulo = "Puestos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Mesa.Estado), .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridMesas.Columnas = columnas
     End Sub
 

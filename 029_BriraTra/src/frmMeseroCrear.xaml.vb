@@ -38,7 +38,7 @@ Public Class frmMeseroCrear
     Private Sub CrearGrillaMeseros()
         Dim opcionesColumna As New ListaColumnaGrilla
 
-        opcionesColumna.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Código", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center})
+        opcionesColumna.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Código", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
         opcionesColumna.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         opcionesColumna.Add(New ColumnaGrilla With {.Dato = "OficinasTexto", .Titulo = "Oficinas", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         opcionesColumna.Add(New ColumnaGrilla With {.Dato = "VendedorNombre", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})

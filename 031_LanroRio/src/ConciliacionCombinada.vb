@@ -334,3 +334,12 @@ Public Class CombinacionParcial
     Public Property IndiceActual As Integer
     Public Property SumaActual As Decimal
 End Class
+
+''' <summary>
+''' One combined match: a ledger movement and the bank movements whose amounts add up to it.
+''' </summary>
+Public Class ConciliacionCombinadaResult
+    Public Property MovimientoContable As PeldenixApiConciliacionBancaria.ListaConciliacionBancaria
+    Public Property MovimientosBancarios As List(Of PeldenixApiConciliacionBancaria.ListaConciliacionBancaria)
+    Public Property DiferenciaMonto As Decimal
+End Class

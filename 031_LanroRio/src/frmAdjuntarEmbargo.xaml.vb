@@ -191,7 +191,7 @@ Partial Public Class frmAdjuntarEmbargo
         ' existing obligation that already has an attachment id reaches the service.
         If ObligacionExtActual.Nuevo OrElse String.IsNullOrEmpty(ObligacionExtActual.IdDocumentoAdjunto) Then
             AdjuntosManager.Instance.AgregarAdjunto(ObligacionExtActual.IdObligacionExtrajudicial, DocumentoActual)
-            PeldenixNotificacion.Mostrar("Documento agregado correctamente", titulo:="Obligaciones extrajudiciales", tiempoEspera:=3, colorFondo:=Brushes.Green, tipo:=TipoNotificacion.Success)
+            PeldenixNotificacion.Mostrar("Documento agregado correctamente", titulo:="Obligaciones extrajudiciales", duracionSegundos:=3, colorFondo:=Brushes.Green, TipoNotificacion:=TipoNotificacion.NoAplica)
             PeldenixVentana.Cerrar(True, Me)
             ' For a new obligation this assignment is what makes the next load reach
             ' AdjuntosManager, because SetDocumentoActual only looks for an attachment when
@@ -209,10 +209,10 @@ Partial Public Class frmAdjuntarEmbargo
         PeldenixCargando.RemoveCargando(Me)
 
         If apiResult.Resultado = ApiEstado.Ok Then
-            PeldenixNotificacion.Mostrar("Documento guardado correctamente", titulo:="Obligaciones extrajudiciales", tiempoEspera:=3, colorFondo:=Brushes.Green, tipo:=TipoNotificacion.Success)
+            PeldenixNotificacion.Mostrar("Documento guardado correctamente", titulo:="Obligaciones extrajudiciales", duracionSegundos:=3, colorFondo:=Brushes.Green, TipoNotificacion:=TipoNotificacion.NoAplica)
             PeldenixVentana.Cerrar(True, Me)
         Else
-            AlbeNor.PeldenixMensaje.Mostrar(apiResult.Detalle.Item(1), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(apiResult.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
     Private Sub btnCancelar_Click(sender As Object, e As RoutedEventArgs)

@@ -39,13 +39,13 @@ Public Class frmComprobanteEgreso
     Private CargoForm As Boolean = False
     Private Sub CrearGrillaPagos()
         Dim listaColumnas As New ListaColumnaGrilla
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Concepto", .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuota", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
         gridMovimientos.PermitirOrdenarColumnas = False
         gridMovimientos.Columnas = listaColumnas
         ' "Detalles" must match the property that ConstruirVistaPagos fills on PagoMaster.
@@ -60,11 +60,11 @@ Public Class frmComprobanteEgreso
     End Sub
     Private Sub CrearGrillaObligaciones()
         Dim listaColumnas As New ListaColumnaGrilla
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Concepto", .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
         gridObligaciones.PermitirOrdenarColumnas = False
         gridObligaciones.Columnas = listaColumnas
         ' "Detalles" must match the property that ConstruirVistaObligaciones fills on
@@ -78,20 +78,20 @@ Public Class frmComprobanteEgreso
         AddHandler MenuQuitar.ItemClick, AddressOf MenuQuitar_ItemClick
         gridObligaciones.AccionesMenu.Add(MenuQuitar)
     End Sub
-    Private Function CrearGrillaDetallePagos() As SamitGrilla
-        Dim grillaDet = New SamitGrilla
+    Private Function CrearGrillaDetallePagos() As PeldenixGrilla
+        Dim grillaDet = New PeldenixGrilla
         Dim listaColumnas As New ListaColumnaGrilla
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FormaPago", .Titulo = "FormaPago", .TipoDato = TipoDatoGrilla.Entero, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FormaPago", .Titulo = "FormaPago", .TipoDato = TipoDatoGrilla.Numero, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado})
         grillaDet.Columnas = listaColumnas
         Return grillaDet
     End Function
-    Private Function CrearGrillaDetalleObligaciones() As SamitGrilla
-        Dim grillaDet = New SamitGrilla
+    Private Function CrearGrillaDetalleObligaciones() As PeldenixGrilla
+        Dim grillaDet = New PeldenixGrilla
         Dim listaColumnas As New ListaColumnaGrilla
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Obligación", .TipoDato = TipoDatoGrilla.Entero, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FormaPago", .Titulo = "Forma de pago", .TipoDato = TipoDatoGrilla.Entero, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Obligación", .TipoDato = TipoDatoGrilla.Numero, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FormaPago", .Titulo = "Forma de pago", .TipoDato = TipoDatoGrilla.Numero, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado})
         grillaDet.Columnas = listaColumnas
         Return grillaDet
     End Function
@@ -117,7 +117,7 @@ Public Class frmComprobanteEgreso
                 ' origin.
                 Dim obligaciones = listaMovimientos.Where(Function(x) x.TipoMovimiento = "OBLIGACION" AndAlso x.IdMovimientoOrigen = fila.Id).ToList()
                 If obligaciones.Any() Then
-                    Dim resp = SamitMensaje.Mostrar($"El pago seleccionado tiene {obligaciones.Count} obligaciones asociadas. ¿Desea eliminarlas también?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question)
+                    Dim resp = PeldenixMensaje.Mostrar($"El pago seleccionado tiene {obligaciones.Count} obligaciones asociadas. ¿Desea eliminarlas también?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question)
 
                     If resp <> MessageBoxResult.Yes Then
                         Return
@@ -128,7 +128,7 @@ Public Class frmComprobanteEgreso
                     Next
                 End If
             Else
-                Dim result = SamitMensaje.Mostrar("¿Está seguro que desea eliminar el movimiento seleccionado?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question)
+                Dim result = PeldenixMensaje.Mostrar("¿Está seguro que desea eliminar el movimiento seleccionado?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question)
                 If result <> MessageBoxResult.Yes Then Return
             End If
 
@@ -167,7 +167,7 @@ Public Class frmComprobanteEgreso
 
             ValidarBotonGuardar()
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
     End Sub
@@ -194,10 +194,10 @@ Public Class frmComprobanteEgreso
                                                   }
                                                          End Function).Where(Function(s) s.Saldo > 0).ToList()
         If String.IsNullOrWhiteSpace(Me.txbOficina.ValordelControl) Then
-            Call SamitMensaje.Mostrar("Debe seleccionar una oficina")
+            Call PeldenixMensaje.Mostrar("Debe seleccionar una oficina")
             Return
         End If
-        Dim AbonosCuentasPagos = SamitVentana.Mostrar(New frmCuentasEgresoXPagar With {.Tercero = Me.txbTercero.ValordelControl, .Oficina = Me.txbOficina.ValordelControl, .listaSaldos = saldosDisponibles}, "Abono Cuentas por PAGAR", Me, 450, 1350, False, False, 0, SizeToContent.Manual, 0, 0, 0)
+        Dim AbonosCuentasPagos = PeldenixVentana.Mostrar(New frmCuentasEgresoXPagar With {.Tercero = Me.txbTercero.ValordelControl, .Oficina = Me.txbOficina.ValordelControl, .listaSaldos = saldosDisponibles}, "Abono Cuentas por PAGAR", Me, 450, 1350, False, False, 0, SizeToContent.Manual, 0, 0, 0)
         If Not IsNothing(AbonosCuentasPagos) Then
             Dim listaCuentas = CType(AbonosCuentasPagos, List(Of CuentasCP))
             For Each cuenta In listaCuentas
@@ -216,7 +216,7 @@ Public Class frmComprobanteEgreso
                                 ' accounts are still added. For example, a balance of 500, 300
                                 ' already paid and a new 250 gives 550 > 500, which is refused.
                                 If (totalAbonado + nuevoValor) > saldoActual.Saldo Then
-                                    SamitMensaje.Mostrar($"No puedes abonar. Ya llevas {totalAbonado:N0} y el saldo es {saldoActual.Saldo:N0}", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+                                    PeldenixMensaje.Mostrar($"No puedes abonar. Ya llevas {totalAbonado:N0} y el saldo es {saldoActual.Saldo:N0}", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
                                 Else
                                     ' Each payment form becomes its own PAGO row with a new Guid
                                     ' Id, which obligations later reference as IdMovimientoOrigen.
@@ -501,7 +501,7 @@ Public Class frmComprobanteEgreso
         LimpiarFormulario()
     End Sub
     Private Sub btnPagarObligaciones_Click(sender As Object, e As RoutedEventArgs)
-        Dim obligacionesSeleccionadas = SamitVentana.Mostrar(New frmObligacionesXPagar With {.Tercero = txbTercero.ValordelControl, .ListaObligacionesTercero = ListaObligaciones, .listaMovimientosHechos = listaMovimientos}, "Abono a Obligaciones", Me, 450, 1350, False, False, 0, SizeToContent.Manual, 0, 0, 0)
+        Dim obligacionesSeleccionadas = PeldenixVentana.Mostrar(New frmObligacionesXPagar With {.Tercero = txbTercero.ValordelControl, .ListaObligacionesTercero = ListaObligaciones, .listaMovimientosHechos = listaMovimientos}, "Abono a Obligaciones", Me, 450, 1350, False, False, 0, SizeToContent.Manual, 0, 0, 0)
         If Not IsNothing(obligacionesSeleccionadas) Then
             ' The available balance of each PAGO is its Total minus the obligations already
             ' deducted from it. For example, 500,000 with 120,000 deducted leaves 380,000. Members
@@ -574,12 +574,12 @@ Public Class frmComprobanteEgreso
     End Sub
     Private Sub btnBuscar_Click(sender As Object, e As RoutedEventArgs)
         If String.IsNullOrWhiteSpace(Me.txbOficina.ValordelControl) Then
-            Call SamitMensaje.Mostrar("Debe seleccionar una oficina")
+            Call PeldenixMensaje.Mostrar("Debe seleccionar una oficina")
             Return
         End If
         ' Opens a saved "CE" voucher of the selected office for viewing only. Pay, pay-obligations
         ' and save are all disabled afterwards.
-        Dim recibo = SamitVentana.Mostrar(New frmComprobanteReciboBuscar With {.Oficina = CType(txbOficina.ValordelControl, Integer), .TipoComprobante = "CE"}, "Buscar Comprobante de Tesoreria", Me, 0, 0, False, False, 0, SizeToContent.Manual, 70, 0, 0)
+        Dim recibo = PeldenixVentana.Mostrar(New frmComprobanteReciboBuscar With {.Oficina = CType(txbOficina.ValordelControl, Integer), .TipoComprobante = "CE"}, "Buscar Comprobante de Tesoreria", Me, 0, 0, False, False, 0, SizeToContent.Manual, 70, 0, 0)
         If Not IsNothing(recibo) Then
             Dim DocTesoreria = CType(recibo, DocumentoTesoreria)
             listaMovimientos.Clear()
@@ -727,7 +727,7 @@ Public Class frmComprobanteEgreso
         Me.lbNetoAPagar.Text = netoAPagar.ToString("C2")
     End Sub
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
     ''' <summary>
     ''' Catalogues load before the grids are created. Payment buttons stay off until a tercero with
@@ -735,7 +735,7 @@ Public Class frmComprobanteEgreso
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If CargoForm = False Then
-            SamitCargando.SetCargando(Me, "Cargando...")
+            PeldenixCargando.SetCargando(Me, "Cargando...")
             Dim continuar = Await CargarListadoOficinas()
             Await CargarTerceros()
             Await CargarCuentasBancarias()
@@ -743,7 +743,7 @@ Public Class frmComprobanteEgreso
             CargarImagenesFormulario()
             CrearGrillaPagos()
             CrearGrillaObligaciones()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             Me.btnPagar.IsEnabled = False
             Me.txbOficina.Enfocar()
             Me.btnPagarObligaciones.IsEnabled = False
@@ -756,14 +756,14 @@ Public Class frmComprobanteEgreso
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             Dim lista = respuesta.Item2
             If lista.Count = 0 Then
-                SamitNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Media.Brushes.Red, TipoNotificacion.Informacion, Nothing, False)
+                PeldenixNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Media.Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
             Else
                 ' Only concepts of Tipo "D" are kept. An obligation whose concept is not among
                 ' them is rejected when deductions are allocated.
                 listaConceptos = lista.Where(Function(x) x.Tipo = "D").ToList()
             End If
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando los conceptos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando los conceptos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -777,7 +777,7 @@ Public Class frmComprobanteEgreso
                 Me.txbOficina.ValordelControl = respuesta.Item2.FirstOrDefault().Codigo
             End If
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -788,7 +788,7 @@ Public Class frmComprobanteEgreso
             Me.txbTercero.ListaDatos = resp
 
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "Error cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ex.Message, "Error cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
         Return True
@@ -801,7 +801,7 @@ Public Class frmComprobanteEgreso
                 Me.listaCuentasBancarias = respuesta.Item2
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar("Error en CargarCuentasBancarias: " & ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("Error en CargarCuentasBancarias: " & ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
     End Function
@@ -826,7 +826,7 @@ Public Class frmComprobanteEgreso
                 Me.btnPagarObligaciones.IsEnabled = listaPagosTercero IsNot Nothing AndAlso listaPagosTercero.Count > 0
                 Me.btnGuardar.IsEnabled = Not btnPagarObligaciones.IsEnabled
             Else
-                SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error los pagos por tercero", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error los pagos por tercero", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
 
 
@@ -850,11 +850,11 @@ Public Class frmComprobanteEgreso
                 Dim tipoComprobante As Integer = Me.listaConfigOficina.FirstOrDefault.TipoCompContab
                 Await CargarComprobanteContable(tipoComprobante)
             Else
-                SamitMensaje.Mostrar("No hay Configuraciones de un tipo de documento para esta oficina")
+                PeldenixMensaje.Mostrar("No hay Configuraciones de un tipo de documento para esta oficina")
             End If
 
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
         Return True
@@ -864,9 +864,9 @@ Public Class frmComprobanteEgreso
     ''' </summary>
     Private Async Sub txbOficina_SaleControl(sender As Object, e As EventArgs)
         If String.IsNullOrWhiteSpace(Me.txbOficina.ValordelControl) Then Return
-        SamitCargando.SetCargando(Me, "Cargando...")
+        PeldenixCargando.SetCargando(Me, "Cargando...")
         Dim contin As Boolean = Await CargarConfigTipo()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         Me.txbTercero.Enfocar()
     End Sub
     Private Async Sub txbTercero_SaleControl(sender As Object, e As EventArgs)
@@ -907,7 +907,7 @@ Public Class frmComprobanteEgreso
     ''' </summary>
     Private Async Sub btnGuardar_Click(sender As Object, e As RoutedEventArgs)
         If Me.listaMovimientos Is Nothing OrElse Me.listaMovimientos.Count = 0 Then
-            Call SamitMensaje.Mostrar("No hay movimientos para guardar")
+            Call PeldenixMensaje.Mostrar("No hay movimientos para guardar")
             Return
         End If
         Dim listaDocsTesoreria = ConstruirDocumentosTesoreria()
@@ -932,9 +932,9 @@ Public Class frmComprobanteEgreso
             Dim docTesoreria As DocumentoTesoreria = listaDocsTesoreria(i)
             Dim requerimiento As New RequestDocumento With {.Documento = docContable, .NumeroDocumentoAutomatico = True}
 
-            SamitCargando.SetCargando(Me, "guardando documento Contable...")
+            PeldenixCargando.SetCargando(Me, "guardando documento Contable...")
             Dim respuesta = Await Task.Run(Function() ApiContabilidad.GuardarDocumento(requerimiento))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             If respuesta.Item1.Resultado = ApiEstado.OK Then
                 Dim docGuardado = CType(respuesta.Item2, Documento)
                 ' SecDocContable is set only when the accounting save succeeds. Until then it
@@ -948,7 +948,7 @@ Public Class frmComprobanteEgreso
                 ' A missing accounting sequential is reported, but the obligation payments are
                 ' still recorded, with that sequential as text.
                 If docTes.SecDocContable <= 0 Then
-                    SamitMensaje.Mostrar("No se generó el comprobante contable.")
+                    PeldenixMensaje.Mostrar("No se generó el comprobante contable.")
                 End If
                 'Aquí va el guardado de las obligaciones
                 Dim obligaciones = docTes.Movimientos.Where(Function(x) x.TipoMovimiento = "OBLIGACION")
@@ -962,17 +962,17 @@ Public Class frmComprobanteEgreso
                     }
                     Dim respuestaPago = ApiTesoreria.GuardarObligacionPago(pago)
                     If respuestaPago.Resultado <> ApiEstado.OK Then
-                        SamitMensaje.Mostrar($"Error guardando obligación {obligacion.IdObligacionExt}: {respuestaPago.DetalleTexto()}")
+                        PeldenixMensaje.Mostrar($"Error guardando obligación {obligacion.IdObligacionExt}: {respuestaPago.DetalleTexto()}")
                         ' The first failed obligation payment stops the rest, and the form is not
                         ' cleared, so the user still sees the movements.
                         Return
                     End If
                 Next
             Next
-            SamitNotificacion.Mostrar("documentos guardados correctamente", "tesoreria", 3, Nothing, Media.Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
+            PeldenixNotificacion.Mostrar("documentos guardados correctamente", "tesoreria", 3, Nothing, Media.Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             LimpiarFormulario()
         Else
-            SamitMensaje.Mostrar(respuestaTesoreria.DetalleTexto(), "error")
+            PeldenixMensaje.Mostrar(respuestaTesoreria.DetalleTexto(), "error")
         End If
     End Sub
 End Class

@@ -28,7 +28,7 @@ Public Class frmComprobanteReciboBuscar
 
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaUlActualizacion", .Titulo = "Fecha Doc", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Movimientos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Monto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         grillaBuscarComprobante.Columnas = ListaColumnas
     End Sub
 

@@ -39,25 +39,25 @@ Public Class frmConceptosTesoreria
         Dim Lista As New ListaColumnaGrilla
 
         Lista.Add(
-        New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.STRING, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
         Lista.Add(
-        New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.STRING, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
         Lista.Add(
-        New ColumnaGrilla() With {.Dato = "TipoDescripcion", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.STRING, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        New ColumnaGrilla() With {.Dato = "TipoDescripcion", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
         Lista.Add(
-        New ColumnaGrilla() With {.Dato = "CuentaContable", .Titulo = "Cuenta Contable", .TipoDato = TipoDatoGrilla.STRING, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
+        New ColumnaGrilla() With {.Dato = "CuentaContable", .Titulo = "Cuenta Contable", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
 
         Lista.Add(
-        New ColumnaGrilla() With {.Dato = "CuentaPresupuestal", .Titulo = "Cuenta presupuestal", .TipoDato = TipoDatoGrilla.STRING, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        New ColumnaGrilla() With {.Dato = "CuentaPresupuestal", .Titulo = "Cuenta presupuestal", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
         Lista.Add(
-        New ColumnaGrilla() With {.Dato = "FuentePto", .Titulo = "FuentePto", .TipoDato = TipoDatoGrilla.STRING, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        New ColumnaGrilla() With {.Dato = "FuentePto", .Titulo = "FuentePto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
         Lista.Add(
-                New ColumnaGrilla() With {.Dato = "ActivoTexto", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.STRING, .Ancho = 100, .AlineacionHeader = HorizontalAlignment.Center})
+                New ColumnaGrilla() With {.Dato = "ActivoTexto", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 100, .AlineacionHeader = HorizontalAlignment.Center})
 
         Lista.Add(
         New ColumnaGrilla() With {.Dato = "FechaCrea", .Titulo = "Fecha creación", .TipoDato = TipoDatoGrilla.FECHAHORA, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})

@@ -50,7 +50,7 @@ Public Class frmConfigTipoDoc
         .Dato = "IdConfigTipoDoc",
         .Visible = False,
         .Titulo = "Id",
-        .TipoDato = TipoDatoGrilla.GeneralText,
+        .TipoDato = TipoDatoGrilla.Texto,
         .AlineacionHeader = HorizontalAlignment.Center,
         .Alineacion = HorizontalAlignment.Left,
         .AutoAncho = True
@@ -59,7 +59,7 @@ Public Class frmConfigTipoDoc
         List.Add(New ColumnaGrilla With {
             .Dato = "Oficina",
             .Titulo = "Oficina",
-            .TipoDato = TipoDatoGrilla.BusqOficina,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Left
         })
@@ -67,7 +67,7 @@ Public Class frmConfigTipoDoc
         List.Add(New ColumnaGrilla With {
         .Dato = "NombreTipoDoc",
         .Titulo = "Tipo documento",
-        .TipoDato = TipoDatoGrilla.GeneralText,
+        .TipoDato = TipoDatoGrilla.Texto,
         .AlineacionHeader = HorizontalAlignment.Center,
         .Alineacion = HorizontalAlignment.Left,
         .AutoAncho = True
@@ -76,7 +76,7 @@ Public Class frmConfigTipoDoc
         List.Add(New ColumnaGrilla With {
         .Dato = "DescripcionComp",
         .Titulo = "Comprobante contable",
-        .TipoDato = TipoDatoGrilla.GeneralText,
+        .TipoDato = TipoDatoGrilla.Texto,
         .AlineacionHeader = HorizontalAlignment.Center,
         .Alineacion = HorizontalAlignment.Left,
         .AutoAncho = True
@@ -85,7 +85,7 @@ Public Class frmConfigTipoDoc
         List.Add(New ColumnaGrilla With {
             .Dato = "DescripcionCompAnulacion",
             .Titulo = "Anulación contable",
-            .TipoDato = TipoDatoGrilla.GeneralText,
+            .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Left,
             .AutoAncho = True
@@ -94,7 +94,7 @@ Public Class frmConfigTipoDoc
         List.Add(New ColumnaGrilla With {
         .Dato = "NombreTipoCompPresupuestal",
         .Titulo = "Comprobante presupuestal",
-        .TipoDato = TipoDatoGrilla.GeneralText,
+        .TipoDato = TipoDatoGrilla.Texto,
         .AlineacionHeader = HorizontalAlignment.Center,
         .Alineacion = HorizontalAlignment.Left,
         .AutoAncho = True
@@ -103,7 +103,7 @@ Public Class frmConfigTipoDoc
         List.Add(New ColumnaGrilla With {
         .Dato = "NombreTipoCompPresupuestalAnulacion",
         .Titulo = "Anulación presupuestal",
-        .TipoDato = TipoDatoGrilla.GeneralText,
+        .TipoDato = TipoDatoGrilla.Texto,
         .AlineacionHeader = HorizontalAlignment.Center,
         .Alineacion = HorizontalAlignment.Left,
         .AutoAncho = True
@@ -239,7 +239,7 @@ Public Class frmConfigTipoDoc
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub CargarImagenesFormulario()
@@ -273,7 +273,7 @@ Public Class frmConfigTipoDoc
 
     ''' <summary>
     ''' Walks the whole visual tree under grid recursively. It keeps going after the first error so
-    ''' that every required, blank SamitTexto or SamitBusq is flagged. Returns True only when none
+    ''' that every required, blank PeldenixTexto or PeldenixBusq is flagged. Returns True only when none
     ''' are blank.
     ''' </summary>
     Private Function ValidarControles(grid As DependencyObject) As Boolean
@@ -283,9 +283,9 @@ Public Class frmConfigTipoDoc
         For i = 0 To VisualTreeHelper.GetChildrenCount(grid) - 1
             Dim child As DependencyObject = VisualTreeHelper.GetChild(grid, i)
 
-            If TypeOf (child) Is SamitTexto Then
+            If TypeOf (child) Is PeldenixTexto Then
 
-                Dim txb As SamitTexto = CType(child, SamitTexto)
+                Dim txb As PeldenixTexto = CType(child, PeldenixTexto)
                 If txb.EsObligatorio Then
                     If String.IsNullOrWhiteSpace(txb.ValordelControl) Then
                         txb.TieneErrorControl = True
@@ -293,18 +293,18 @@ Public Class frmConfigTipoDoc
                     End If
                 End If
 
-            ElseIf TypeOf (child) Is SamitBusq Then
+            ElseIf TypeOf (child) Is PeldenixBusq Then
 
-                Dim txb As SamitBusq = CType(child, SamitBusq)
+                Dim txb As PeldenixBusq = CType(child, PeldenixBusq)
                 If txb.EsObligatorio Then
                     If String.IsNullOrWhiteSpace(txb.ValordelControl) Then
                         txb.TieneErrorControl = True
                         TieneError = True
                     End If
                 End If
-            ElseIf TypeOf (child) Is SamitTexto AndAlso (CType(child, SamitTexto)).ModoComboBox Then
+            ElseIf TypeOf (child) Is PeldenixTexto AndAlso (CType(child, PeldenixTexto)).ModoComboBox Then
 
-                Dim cbx As SamitTexto = CType(child, SamitTexto)
+                Dim cbx As PeldenixTexto = CType(child, PeldenixTexto)
                 If cbx.EsObligatorio Then
                     If String.IsNullOrWhiteSpace(cbx.ValordelControl) Then
                         cbx.TieneErrorControl = True
@@ -349,7 +349,7 @@ Public Class frmConfigTipoDoc
             cbxTipoDocumento.ItemsSource = resultado.Item2
 
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto(),
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(),
                          "Error consultando los tipos de documento",
                          MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -381,7 +381,7 @@ Public Class frmConfigTipoDoc
 
             End If
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto(),
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(),
                          "Error consultando las oficinas",
                          MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -402,7 +402,7 @@ Public Class frmConfigTipoDoc
 
             End If
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto(),
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(),
                          "Error consultando los tipos de comprobantes contables",
                          MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -429,7 +429,7 @@ Public Class frmConfigTipoDoc
 
             End If
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto(),
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(),
                          "Error consultando los tipos de comprobantes de presupuesto",
                          MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -442,7 +442,7 @@ Public Class frmConfigTipoDoc
 
         If Not ValidarControles(gridParamsDoc) Then
 
-            SamitMensaje.Mostrar(
+            PeldenixMensaje.Mostrar(
                   "Complete los campos obligatorios.",
                   "Validación",
                   MessageBoxButton.OK,
@@ -457,13 +457,13 @@ Public Class frmConfigTipoDoc
         ' the existing one. A success code is 0 on both paths.
         If ConfigTipoDocActual.IdConfigTipoDoc Is Nothing Then
 
-            SamitCargando.SetCargando(Me, "Guardando configuración...")
+            PeldenixCargando.SetCargando(Me, "Guardando configuración...")
 
             Dim resultado = Await Task.Run(Function() ApiTesoreria.GuardarConfigTipoDoc(ConfigTipoDocActual))
 
             ' The loading overlay is removed before the result is checked, so an error message is
             ' never hidden behind it.
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If resultado.Resultado = 0 Then
 
@@ -471,28 +471,28 @@ Public Class frmConfigTipoDoc
 
                 Await CargarConfigTipoDoc()
 
-                SamitNotificacion.Mostrar("Configuración guardada correctamente", "Configuración ", 3, Nothing, Brushes.Green)
+                PeldenixNotificacion.Mostrar("Configuración guardada correctamente", "Configuración ", 3, Nothing, Brushes.Green)
             Else
-                SamitMensaje.Mostrar(resultado.DetalleTexto(),
+                PeldenixMensaje.Mostrar(resultado.DetalleTexto(),
                                  "Error",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
             End If
         Else
-            SamitCargando.SetCargando(Me, "Actualizando configuración...")
+            PeldenixCargando.SetCargando(Me, "Actualizando configuración...")
 
             Dim resultado = Await Task.Run(Function() ApiTesoreria.ActualizarConfigTipoDoc(ConfigTipoDocActual))
 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If resultado.Resultado = 0 Then
                 Limpiar()
 
                 Await CargarConfigTipoDoc()
 
-                SamitNotificacion.Mostrar("Configuración actualizada correctamente", "Configuración ", 3, Nothing, Brushes.Green)
+                PeldenixNotificacion.Mostrar("Configuración actualizada correctamente", "Configuración ", 3, Nothing, Brushes.Green)
             Else
-                SamitMensaje.Mostrar(resultado.DetalleTexto(),
+                PeldenixMensaje.Mostrar(resultado.DetalleTexto(),
                                  "Error",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
@@ -507,11 +507,11 @@ Public Class frmConfigTipoDoc
         ' A filled office is taken as the sign that a configuration is selected. The record
         ' deleted is ConfigTipoDocActual.
         If txbOficina.ValordelControl Is Nothing OrElse String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
-            SamitNotificacion.Mostrar("Debe de seleccionar una configuracion para poder eliminarla.", "Tesoreria")
+            PeldenixNotificacion.Mostrar("Debe de seleccionar una configuracion para poder eliminarla.", "Tesoreria")
             Return
         End If
 
-        Dim resp = SamitMensaje.Mostrar("¿Está seguro de que desea eliminar esta configuracion?",
+        Dim resp = PeldenixMensaje.Mostrar("¿Está seguro de que desea eliminar esta configuracion?",
                                         "Confirmar eliminación", MessageBoxButton.YesNo, MessageBoxImage.Question)
 
         If resp <> MessageBoxResult.Yes Then Return
@@ -522,13 +522,13 @@ Public Class frmConfigTipoDoc
 
             Limpiar()
 
-            SamitNotificacion.Mostrar("Configuracion eliminada correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
+            PeldenixNotificacion.Mostrar("Configuracion eliminada correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
 
-            SamitCargando.SetCargando(Me, "Cargando...")
+            PeldenixCargando.SetCargando(Me, "Cargando...")
 
             Await CargarConfigTipoDoc()
 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
         End If
 
@@ -691,9 +691,9 @@ Public Class frmConfigTipoDoc
     End Sub
 
     Private Async Sub btnRefrescar_Click(sender As Object, e As RoutedEventArgs)
-        SamitCargando.SetCargando(Me, "Cargando...")
+        PeldenixCargando.SetCargando(Me, "Cargando...")
         Await CargarConfigTipoDoc()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
     End Sub
 
     ''' <summary>
@@ -711,27 +711,27 @@ Public Class frmConfigTipoDoc
 
             CrearGrillaConfigTipoDoc()
 
-            SamitCargando.SetCargando(Me, "Cargando tipos de comprobante...")
+            PeldenixCargando.SetCargando(Me, "Cargando tipos de comprobante...")
 
             Await CargarTiposComprobantesContables()
 
-            SamitCargando.SetText("Cargando tipos de comprobante de presupuesto...", Me)
+            PeldenixCargando.SetText("Cargando tipos de comprobante de presupuesto...", Me)
 
             Await CargarTiposComprobantesPresupuestales()
 
-            SamitCargando.SetText("Cargando oficinas...", Me)
+            PeldenixCargando.SetText("Cargando oficinas...", Me)
 
             Await CargarOficinas()
 
-            SamitCargando.SetText("Cargando tipos de documento...", Me)
+            PeldenixCargando.SetText("Cargando tipos de documento...", Me)
 
             Await CargarTiposDocumento()
 
-            SamitCargando.SetText("Cargando configuraciones...", Me)
+            PeldenixCargando.SetText("Cargando configuraciones...", Me)
 
             Await CargarConfigTipoDoc()
 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             ValidarTransaccion()
 
@@ -760,11 +760,11 @@ Public Class frmConfigTipoDoc
             If ListaConfig IsNot Nothing AndAlso ListaConfig.Count > 0 Then
                 gridListaConfigTipoDoc.Datos = ListaConfig
             Else
-                SamitNotificacion.Mostrar("No existen configuraciones", "Configuración")
+                PeldenixNotificacion.Mostrar("No existen configuraciones", "Configuración")
             End If
 
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto(),
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(),
                          "Error Cargando la lista de configuraciones",
                          MessageBoxButton.OK, MessageBoxImage.Error)
 

@@ -26,7 +26,7 @@ Public Class frmCrearBanco
             New ColumnaGrilla With {.Dato = "NitBanco", .Titulo = "NIT", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "NombreBanco", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "NombreCiudad", .Titulo = "Ciudad", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left}
+            New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left}
         }
         gridListaBancos.Columnas = columnas
     End Sub
@@ -256,7 +256,7 @@ Public Class frmCrearBanco
     End Function
     'Cargar los clientes Especificos
     Private Async Function GetClientesEspecificos() As Task(Of Boolean)
-        Dim resultado = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.ClienteBanco))
+        Dim resultado = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.Juridica))
         If resultado.Item1.Resultado = ApiEstado.OK Then
             Dim Lista = resultado.Item2
             If Lista IsNot Nothing AndAlso Lista.Count > 0 Then

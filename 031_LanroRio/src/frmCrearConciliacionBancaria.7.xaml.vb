@@ -11,9 +11,9 @@ Partial Public Class frmCrearConciliacionBancaria
     Inherits UserControl
 
     Private Async Sub btnBuscar_Click(sender As Object, e As RoutedEventArgs)
-        SetCargando("Cargando Conciliaciones...")
+        SetCargando(Me, "Cargando Conciliaciones...")
         Dim consulta = Await Task.Run(Function() ApiConciliacion.GetConciliados(0, "", 0, True))
-        RemoveCargando()
+        RemoveCargando(Me)
         ' Any other result leaves the screen unchanged and shows no message; the loading indicator
         ' was already removed.
         If consulta.Item1.Resultado = ApiEstado.OK Then
@@ -68,7 +68,7 @@ Partial Public Class frmCrearConciliacionBancaria
     End Sub
 
     Private Async Sub btnAuto_Click(sender As Object, e As RoutedEventArgs)
-        SetCargando("Conciliando Automaticamente...")
+        SetCargando(Me, "Conciliando Automaticamente...")
 
         Try
             ' After this await the matching below runs back on the UI thread, not inside the task.
@@ -84,7 +84,7 @@ Partial Public Class frmCrearConciliacionBancaria
 
             Dim coincidencias = BuscarConciliacionesCombinadas()
 
-            RemoveCargando()
+            RemoveCargando(Me)
 
             ' The message depends only on the combined-entry pass; matches made by the
             ' amount-and-date or exact-reference passes do not change it.
@@ -95,7 +95,7 @@ Partial Public Class frmCrearConciliacionBancaria
             End If
         Catch ex As Exception
             ' The indicator is removed here too, so a failed pass never leaves it showing.
-            RemoveCargando()
+            RemoveCargando(Me)
 
             PeldenixMensaje.Mostrar($"Ocurrió un error: {ex.Message}")
         End Try
@@ -122,9 +122,9 @@ Partial Public Class frmCrearConciliacionBancaria
                         Dim conciliabanco = JsonConvert.DeserializeObject(Of ConciliacionBancaria)(datosBase.JsonConcilia)
                         Me.AuditoriaConciliacion = JsonConvert.DeserializeObject(Of List(Of ConciliacionAuditoria))(datosBase.JsonAuditoria)
 
-                        ' Only entries whose CodigoMes equals the previous month are taken; older
+                        ' Only entries of the previous month itself (MesAnterior 0) are taken; older
                         ' entries carried inside that reconciliation are skipped.
-                        Dim noConciliados = conciliabanco.ListaNoConciliaCuenta.Where(Function(c) c.CodigoMes = codigoMesAnterior).ToList()
+                        Dim noConciliados = conciliabanco.ListaNoConciliaCuenta.Where(Function(c) c.MesAnterior = 0).ToList()
                         Dim cantidad = noConciliados.Count
                         If cantidad > 0 Then
                             Me.ConciliacionActual.ListaNoConciliaCuenta.AddRange(noConciliados)

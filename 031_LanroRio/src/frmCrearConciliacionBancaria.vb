@@ -32,14 +32,10 @@ Partial Public Class frmCrearConciliacionBancaria
         End If
         Try
             Dim Resultado = Await Task.Run(Function()
-                                               Dim busquedaClass As New ConciliacionBancaria
-                                               busquedaClass.ConfigConcilia.Anio = Parametros.FechaTrabajo.Year
                                                ' DirectCast needs Mes to be a boxed Integer. Any
                                                ' other type throws, and the Catch turns that into a
                                                ' message and a False result.
-                                               busquedaClass.ConfigConcilia.Mes = DirectCast(Mes, Integer?)
-                                               busquedaClass.ConfigConcilia.CodCuenta = Cta
-                                               Return TesoreriaApiClient.ApiBuscarConciliacionBancaria(busquedaClass)
+                                               Return ApiConciliacion.GetConciliados(0, Cta, DirectCast(Mes, Integer?), True)
                                            End Function)
             ' A failed call or an empty result returns False with no message. Only the first saved
             ' reconciliation found is restored.
@@ -92,7 +88,7 @@ Partial Public Class frmCrearConciliacionBancaria
 
         PeldenixCargando.SetCargando(Me, "Consultando...")
         Dim Resp = Await Task.Run(Function()
-                                      Return ContabilidadApiClient.ApiConsultarSaldosAuxiliaresCuenta(codOficina, CStr(Cta), fechaperiodoini, fechaperiodofin, SaldosConMovimientos:=True)
+                                      Return ApiContabilidad.GetSaldosAuxiliares(fechaperiodoini, fechaperiodofin, CStr(Cta), CStr(Cta), codOficina, incluirMovimientos:=True)
                                   End Function)
         PeldenixCargando.RemoveCargando(Me)
 
@@ -210,7 +206,7 @@ Partial Public Class frmCrearConciliacionBancaria
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión de la Conciliación...")
             'Imprimimos el Listado
             Dim Reporte = Await Task.Run(Function()
-                                             Return PeldenixRptVisualizar.ImprimirConciliacionBancaria(ConciliacionReporte)
+                                             Return MelnoLia.ReportControllerConciliacion.ImprimirConciliacionCompleta(Parametros.GetReportSesion(), ConciliacionReporte)
                                          End Function)
             PeldenixCargando.RemoveCargando(Me)
             PeldenixRptVisualizar.PrevisualizarReporte(Reporte, Nothing, True, False)

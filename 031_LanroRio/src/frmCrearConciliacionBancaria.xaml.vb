@@ -39,52 +39,6 @@ Partial Public Class frmCrearConciliacionBancaria
     ''' </summary>
     Private ReadOnly ArchivoBackup As Object = System.IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "ArcConciliacionesJson.txt")
 
-    Friend WithEvents lbNameConciliacion As TextBlock
-    Friend WithEvents pnlGuardando As StackPanel
-    Friend WithEvents proSave As ProgressBar
-    Friend WithEvents iconOk As PackIcon
-    Friend WithEvents iconError As PackIcon
-    Friend WithEvents lbInfoSave As TextBlock
-    Friend WithEvents drpParametros As DevExpress.Xpf.Core.DropDownButton
-    Friend WithEvents pnlInformacionConciliacion As Border
-    Friend WithEvents cbxCodigoMes As PeldenixTexto
-    Friend WithEvents txbCodigoCuenta As PeldenixBusq
-    Friend WithEvents txbDetalle As PeldenixTexto
-    Friend WithEvents txbObservaciones As PeldenixTexto
-    Friend WithEvents btnRecargar As System.Windows.Controls.Button
-    Friend WithEvents btnImportarMovimientoContable As System.Windows.Controls.Button
-    Friend WithEvents btnImportAuxsinconciliar As System.Windows.Controls.Button
-    Friend WithEvents btnImportarExtractoBancario As System.Windows.Controls.Button
-    Friend WithEvents btnImportExtractsinconciliar As System.Windows.Controls.Button
-    Friend WithEvents DckCociliaciones As DevExpress.Xpf.Docking.DockLayoutManager
-    Friend WithEvents pnlBotonesNoConcilia As System.Windows.Controls.Grid
-    Friend WithEvents txtSigConciliacion As TextBlock
-    Friend WithEvents btnConciliar As System.Windows.Controls.Button
-    Friend WithEvents pknConciliar As PackIcon
-    Friend WithEvents lbConciliar As System.Windows.Controls.Label
-    Friend WithEvents btnAuto As System.Windows.Controls.Button
-    Friend WithEvents pknAutoConciliacion As PackIcon
-    Friend WithEvents gridNoConciliadasCuentas As PeldenixGrilla
-    Friend WithEvents gridNoConciliadasBancos As PeldenixGrilla
-    Friend WithEvents pnlNoSelecAux As Card
-    Friend WithEvents lbSumaNoSelecAux As TextBlock
-    Friend WithEvents lbTotalEntraNoSelecAux As TextBlock
-    Friend WithEvents lbTotalSaleNoSelecAux As TextBlock
-    Friend WithEvents pnlNoSelecBancos As Card
-    Friend WithEvents lbSumaNoSelecBancos As TextBlock
-    Friend WithEvents lbTotalEntraNoSelecBanco As TextBlock
-    Friend WithEvents lbTotalSaleNoSelecBanco As TextBlock
-    Friend WithEvents btnDesc As System.Windows.Controls.Button
-    Friend WithEvents pknNOConciliar As PackIcon
-    Friend WithEvents lbNOConciliar As System.Windows.Controls.Label
-    Friend WithEvents gridConcilidasCuentas As PeldenixGrilla
-    Friend WithEvents gridConcilidasBancos As PeldenixGrilla
-    Friend WithEvents btnAuditoria As PeldenixBoton
-    Friend WithEvents btnBuscar As PeldenixBoton
-    Friend WithEvents btnImprimir As PeldenixBoton
-    Friend WithEvents btnLimpiar As PeldenixBoton
-    Friend WithEvents btnGuardar As PeldenixBoton
-    Friend WithEvents btnSalir As PeldenixBoton
 
     Public Sub New()
         InitializeComponent()
@@ -110,14 +64,14 @@ Partial Public Class frmCrearConciliacionBancaria
     ''' </summary>
     Private Sub CrearGrillaConciliaciones()
         Dim cols As New ListaColumnaGrilla
-        cols.Add(New ColumnaGrilla With {.Dato = "NumeroConciliacion", .Titulo = "#", .TipoDato = TipoDatoGrilla.entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        cols.Add(New ColumnaGrilla With {.Dato = "NumeroConciliacion", .Titulo = "#", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         cols.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        cols.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        cols.Add(New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        cols.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        cols.Add(New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         ' The debit and credit amounts are pinned to the right edge so they stay visible while
         ' Detalle stretches. Their different background colours tell the two sides apart.
-        cols.Add(New ColumnaGrilla With {.Dato = "ValorEntra", .Titulo = "Entrada (DB)", .TipoDato = TipoDatoGrilla.numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .CongelarColumna = FixedStyle.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
-        cols.Add(New ColumnaGrilla With {.Dato = "ValorSale", .Titulo = "Salida (CR)", .TipoDato = TipoDatoGrilla.numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .CongelarColumna = FixedStyle.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
+        cols.Add(New ColumnaGrilla With {.Dato = "ValorEntra", .Titulo = "Entrada (DB)", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .CongelarColumna = FixedStyle.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e3e3e3")})
+        cols.Add(New ColumnaGrilla With {.Dato = "ValorSale", .Titulo = "Salida (CR)", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .CongelarColumna = FixedStyle.Right, .ColorFondo = New BrushConverter().ConvertFrom("#add2d9")})
         gridNoConciliadasCuentas.Columnas = cols
         gridNoConciliadasBancos.Columnas = cols
         gridConcilidasCuentas.Columnas = cols

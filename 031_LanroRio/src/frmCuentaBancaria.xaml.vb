@@ -105,7 +105,7 @@ Public Class frmCuentaBancaria
         columnas.Add(New ColumnaGrilla With {
                 .Dato = "SobregiroAutorizado",
                 .Titulo = "Sobregiro Autorizado",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center
                 })
 
@@ -134,7 +134,7 @@ Public Class frmCuentaBancaria
         columnas.Add(New ColumnaGrilla With {
                 .Dato = "ChequeraActual",
                 .Titulo = "Chequera Actual",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center
                 })
 
@@ -335,7 +335,7 @@ Public Class frmCuentaBancaria
                     New ColumnaGrilla With {
         .Dato = "CodChequera",
         .Titulo = "Cod Chequera",
-        .TipoDato = TipoDatoGrilla.Numerico,
+        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
         .Ancho = 150,
         .AlineacionHeader = HorizontalAlignment.Center
     },
@@ -349,28 +349,28 @@ Public Class frmCuentaBancaria
                     New ColumnaGrilla With {
         .Dato = "NumCheques",
         .Titulo = "Total de cheques",
-        .TipoDato = TipoDatoGrilla.Numerico,
+        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
         .Ancho = 105,
         .AlineacionHeader = HorizontalAlignment.Center
     },
                     New ColumnaGrilla With {
         .Dato = "NumInicial",
         .Titulo = "Inicio",
-        .TipoDato = TipoDatoGrilla.Numerico,
+        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
         .Ancho = 60,
         .AlineacionHeader = HorizontalAlignment.Center
     },
                     New ColumnaGrilla With {
         .Dato = "NumFinal",
         .Titulo = "Fin",
-        .TipoDato = TipoDatoGrilla.Numerico,
+        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
         .Ancho = 60,
         .AlineacionHeader = HorizontalAlignment.Center
     },
                     New ColumnaGrilla With {
         .Dato = "NumSiguiente",
         .Titulo = "Próximo Cheque",
-        .TipoDato = TipoDatoGrilla.Numerico,
+        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
         .Ancho = 100,
         .AlineacionHeader = HorizontalAlignment.Center
     },

@@ -54,11 +54,11 @@ Public Class frmCuentasEgresoXPagar
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "CentroCosto", .Titulo = "CC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "NumDoc", .Titulo = "Doc", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True, .Alineacion = Windows.HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 120, .Alineacion = Windows.HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "Cuota", .Titulo = "Cuotas", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 60, .Alineacion = Windows.HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "Cuota", .Titulo = "Cuotas", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 60, .Alineacion = Windows.HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "FechaVence", .Titulo = "Fecha Vence", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 120, .Alineacion = Windows.HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "Monto", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "SaldoFinal", .Titulo = "Saldo", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "ValorFormasPago", .Titulo = "Abono", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "Monto", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "SaldoFinal", .Titulo = "Saldo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "ValorFormasPago", .Titulo = "Abono", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
 
         ' ListaTemp is the same list as ListaColumnas. Columns already on the grid are appended
         ' after the ones defined here.
@@ -81,7 +81,7 @@ Public Class frmCuentasEgresoXPagar
 
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "NumReferencia", .Titulo = "Num Referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Left, .Ancho = 100, .Alineacion = Windows.HorizontalAlignment.Right, .Editable = True})
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "NumCheque", .Titulo = "Num Cheque", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Left, .Ancho = 100, .Alineacion = Windows.HorizontalAlignment.Right, .Editable = True})
-        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "Valor", .Titulo = "Vr Abono", .TipoDato = TipoDatoGrilla.Valor, .Alineacion = Windows.HorizontalAlignment.Right, .Ancho = 100, .Editable = True})
+        ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "Valor", .Titulo = "Vr Abono", .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = Windows.HorizontalAlignment.Right, .Ancho = 100, .Editable = True})
 
 
         Dim ListaTemp As ListaColumnaGrilla = ListaColumnas
@@ -206,7 +206,7 @@ Public Class frmCuentasEgresoXPagar
             ' Without a selected debt there is no balance to cap against, so the value is reset.
             If DeudaActual Is Nothing Then
                 formaPagoActual.Valor = 0
-                SamitMensaje.Mostrar("Debe seleccionar una deuda antes de ingresar un valor.")
+                PeldenixMensaje.Mostrar("Debe seleccionar una deuda antes de ingresar un valor.")
                 Return
             End If
 
@@ -341,14 +341,14 @@ Public Class frmCuentasEgresoXPagar
                 For Each f In Deuda.FormasPago
                     If f.Valor > 0 Then
                         If f.RequiereReferencia AndAlso String.IsNullOrWhiteSpace(f.NumReferencia) Then
-                            SamitMensaje.Mostrar(
+                            PeldenixMensaje.Mostrar(
                             $"La forma de pago '{f.NombreFormaPago}' en el documento {Deuda.NumDoc} requiere número de referencia.",
                             "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
                             Return
                         End If
 
                         If f.RequiereNumeroCheque AndAlso String.IsNullOrWhiteSpace(f.NumCheque) Then
-                            SamitMensaje.Mostrar(
+                            PeldenixMensaje.Mostrar(
                             $"La forma de pago '{f.NombreFormaPago}' en el documento {Deuda.NumDoc} requiere número de cheque.",
                             "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
                             Return
@@ -358,10 +358,10 @@ Public Class frmCuentasEgresoXPagar
             End If
         Next
         ' The caller receives the paid debts from every concept. Cancelar returns Nothing instead.
-        SamitVentana.Cerrar(ListaDeudas, Me)
+        PeldenixVentana.Cerrar(ListaDeudas, Me)
     End Sub
     Private Sub btnCancelar_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>
@@ -370,11 +370,11 @@ Public Class frmCuentasEgresoXPagar
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
 
         Me.txbTercero.SoloLectura = True
-        SamitCargando.SetCargando(Me, "Cargando Documentos...")
+        PeldenixCargando.SetCargando(Me, "Cargando Documentos...")
         Await CargarTerceros()
         Await CargarConceptos()
         Await CargarFormasPagoTesoreria()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         Call CrearGrillaDeuda()
         Call CrearGrillaFormasPago()
@@ -393,7 +393,7 @@ Public Class frmCuentasEgresoXPagar
             Me.txbTercero.ListaDatos = rs.Item2
             Me.txbTercero.ValordelControl = Me.Tercero
         Else
-            AlbeNor.SamitMensaje.Mostrar(rs.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(rs.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -405,14 +405,14 @@ Public Class frmCuentasEgresoXPagar
 
         If rs.Item1.Resultado = ApiEstado.OK Then
             If rs.Item2.Count = 0 Then
-                SamitNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Brushes.Red, TipoNotificacion.Informacion, Nothing, False)
+                PeldenixNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
             Else
                 ' Only concepts of type "E" are offered. When the API returns none, the list is
                 ' left unset and a notification is shown.
                 txbConcepto.ListaDatos = rs.Item2.Where(Function(x) x.Tipo = "E").ToList()
             End If
         Else
-            AlbeNor.SamitMensaje.Mostrar(rs.Item1.DetalleTexto, "Error consultando los conceptos", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(rs.Item1.DetalleTexto, "Error consultando los conceptos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -427,7 +427,7 @@ Public Class frmCuentasEgresoXPagar
             Me.ListaFormaPagoTesoreria = rs.Item2.Where(Function(x) x.TipoAplicacion = "E").ToList()
             gridFormasPago.Datos = Me.ListaFormaPagoTesoreria
         Else
-            AlbeNor.SamitMensaje.Mostrar(rs.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(rs.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -479,7 +479,7 @@ Public Class frmCuentasEgresoXPagar
                     If ListaCuentasCP.Any(Function(c) c.ValorFormasPago > 0) Then
                         ' Declining restores the previous concept's text and leaves the live list
                         ' and cache untouched.
-                        Dim resultado = SamitMensaje.Mostrar("Se guardarán los abonos realizados en este concepto. ¿Desea continuar?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Exclamation)
+                        Dim resultado = PeldenixMensaje.Mostrar("Se guardarán los abonos realizados en este concepto. ¿Desea continuar?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Exclamation)
                         If resultado = MessageBoxResult.No Then
                             txbConcepto.ValordelControl = ConceptoAnteriorValor
                             Exit Sub

@@ -45,12 +45,12 @@ Public Class frmCuentasPorPagar
         Dim listaColumnas As New ListaColumnaGrilla
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "CentroCosto", .Titulo = "CC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "NumDoc", .Titulo = "Doc", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaCorta, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 120, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuotas", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaVence", .Titulo = "Fecha Vence", .TipoDato = TipoDatoGrilla.FechaCorta, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 120, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Monto", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Dinero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo", .TipoDato = TipoDatoGrilla.Dinero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorFormasPago", .Titulo = "Abono", .TipoDato = TipoDatoGrilla.Dinero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 120, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cuota", .Titulo = "Cuotas", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 60, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaVence", .Titulo = "Fecha Vence", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 120, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Monto", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Saldo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorFormasPago", .Titulo = "Abono", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = HorizontalAlignment.Right})
 
         ' Columns already declared on the grid are kept after the ones defined here.
         For Each item In gridDeudas.Columnas
@@ -65,7 +65,7 @@ Public Class frmCuentasPorPagar
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreFormaPago", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "NumReferencia", .Titulo = "Num Referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Ancho = 100, .Alineacion = HorizontalAlignment.Right, .Editable = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "NumCheque", .Titulo = "Num Cheque", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Ancho = 100, .Alineacion = HorizontalAlignment.Right, .Editable = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Vr Abono", .TipoDato = TipoDatoGrilla.Dinero, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .Editable = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Vr Abono", .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = HorizontalAlignment.Right, .Ancho = 100, .Editable = True})
         For Each item In gridFormasPago.Columnas
             listaColumnas.Add(item)
         Next
@@ -407,7 +407,7 @@ Public Class frmCuentasPorPagar
         If resultado.Item1.Resultado = ApiEstado.OK Then
             ' With no concepts at all, a notification is shown and the selector stays empty.
             If (resultado.Item2.Count = 0) Then
-                AlbeNor.PeldenixNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Media.Brushes.Red, TipoNotificacion.Normal, Nothing, False)
+                AlbeNor.PeldenixNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Media.Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
                 Return True
             End If
             ' Concepts are filtered by TipoComprobante, so the caller must set it before the

@@ -47,7 +47,7 @@ Public Class frmDefinirPlanCuotas
 
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroCuota",
                                                   .Titulo = "Número",
-                                                  .TipoDato = TipoDatoGrilla.Entero,
+                                                  .TipoDato = TipoDatoGrilla.Numero,
                                                   .AlineacionHeader = HorizontalAlignment.Center,
                                                   .Alineacion = HorizontalAlignment.Left,
                                                   .AutoAncho = True})

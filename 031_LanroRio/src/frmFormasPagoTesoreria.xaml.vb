@@ -50,14 +50,14 @@ Partial Public Class frmFormasPagoTesoreria
     ''' </summary>
     Private Sub CrearGrillaFormas()
         Dim _ListaColumnas As New ListaColumnaGrilla
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreFormaPago", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.TextoSimple, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ActivoTexto", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.TextoSimple, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TipoAplicacionDescripcion", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.TextoSimple, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereReferencia", .Titulo = "Requiere Referencia", .TipoDato = TipoDatoGrilla.TextoBooleano, .AlineacionHeader = HorizontalAlignment.Center})
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereBanco", .Titulo = "Requiere Banco", .TipoDato = TipoDatoGrilla.TextoBooleano, .AlineacionHeader = HorizontalAlignment.Center})
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereNumeroCheque", .Titulo = "Requiere Num Cheque", .TipoDato = TipoDatoGrilla.TextoBooleano, .AlineacionHeader = HorizontalAlignment.Center})
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereFechaVencimiento", .Titulo = "Requiere Fecha Vencimiento", .TipoDato = TipoDatoGrilla.TextoBooleano, .AlineacionHeader = HorizontalAlignment.Center})
-        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PermiteMultiplesRegistros", .Titulo = "Permite Multiples Registros", .TipoDato = TipoDatoGrilla.TextoBooleano, .AlineacionHeader = HorizontalAlignment.Center})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreFormaPago", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ActivoTexto", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "TipoAplicacionDescripcion", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereReferencia", .Titulo = "Requiere Referencia", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereBanco", .Titulo = "Requiere Banco", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereNumeroCheque", .Titulo = "Requiere Num Cheque", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereFechaVencimiento", .Titulo = "Requiere Fecha Vencimiento", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+        _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PermiteMultiplesRegistros", .Titulo = "Permite Multiples Registros", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
         _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaCrea", .Titulo = "Fecha creación", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         _ListaColumnas.Add(New ColumnaGrilla With {.Dato = "UsuarioCrea", .Titulo = "Usuario Crea", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         Me.gridListaFormasPago.Columnas = _ListaColumnas
@@ -346,7 +346,7 @@ Partial Public Class frmFormasPagoTesoreria
                 ' Clearing before the reload puts the form back in insert mode, so the next save
                 ' creates a new method.
                 Me.LimpiarCampos()
-                PeldenixNotificacion.Mostrar("Forma de pago actualizada correctamente", "Tesoreria", 3, Nothing, Brushes.Green, TipoNotificacion.Success)
+                PeldenixNotificacion.Mostrar("Forma de pago actualizada correctamente", "Tesoreria", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica)
                 PeldenixCargando.SetCargando(Me, "Cargando...")
                 Await CargarFormasPagoTesoreria()
                 PeldenixCargando.RemoveCargando(Me)
@@ -362,7 +362,7 @@ Partial Public Class frmFormasPagoTesoreria
             Dim estado As ApiResponse = ApiTesoreria.SetInsertarFormaPago(DatosJson)
             If estado.Resultado = ApiEstado.OK Then
                 Me.LimpiarCampos()
-                PeldenixNotificacion.Mostrar("Forma de pago guardada correctamente", "Tesoreria", 3, Nothing, Brushes.Green, TipoNotificacion.Success)
+                PeldenixNotificacion.Mostrar("Forma de pago guardada correctamente", "Tesoreria", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica)
                 PeldenixCargando.SetCargando(Me, "Cargando...")
                 Await CargarFormasPagoTesoreria()
                 PeldenixCargando.RemoveCargando(Me)
@@ -375,7 +375,7 @@ Partial Public Class frmFormasPagoTesoreria
     Private Async Sub btnEliminar_Click(sender As Object, e As RoutedEventArgs)
         ' FormaPagoActual is set only by a grid selection, and LimpiarCampos clears it again.
         If Me.FormaPagoActual Is Nothing Then
-            PeldenixNotificacion.Mostrar("Debe de seleccionar un concepto para poder eliminarlo.", "Tesoreria", 3, Nothing, Brushes.Red, TipoNotificacion.Success)
+            PeldenixNotificacion.Mostrar("Debe de seleccionar un concepto para poder eliminarlo.", "Tesoreria", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica)
             Exit Sub
         End If
 
@@ -399,7 +399,7 @@ Partial Public Class frmFormasPagoTesoreria
             ' Clears the form before reloading so FormaPagoActual does not keep pointing at the
             ' deleted method.
             Me.LimpiarCampos()
-            PeldenixNotificacion.Mostrar("Forma de pago eliminada correctamente", "Tesoreria", 3, Nothing, Brushes.Green, TipoNotificacion.Success)
+            PeldenixNotificacion.Mostrar("Forma de pago eliminada correctamente", "Tesoreria", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica)
             PeldenixCargando.SetCargando(Me, "Cargando...")
             Await CargarFormasPagoTesoreria()
             PeldenixCargando.RemoveCargando(Me)

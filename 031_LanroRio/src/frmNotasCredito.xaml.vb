@@ -60,11 +60,11 @@ Public Class frmNotasCredito
 
     Private Sub CrearGrillaNotasCredito()
         Dim Columnas As New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "CuentaBanco", .Titulo = "Cuenta Banco", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Concepto", .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Left, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.ValorNumerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Left, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 100})
 
         ' Columns already defined on the grid are appended after these five, so they keep showing
         ' to the right of them.
@@ -90,7 +90,7 @@ Public Class frmNotasCredito
         Try
             ' With no selected line nothing happens; AndAlso keeps the question from being asked
             ' at all.
-            If Not IsNothing(Movimiento) AndAlso SamitMensaje.Mostrar("¿Esta seguro que desea eliminar el movimiento seleccionado?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
+            If Not IsNothing(Movimiento) AndAlso PeldenixMensaje.Mostrar("¿Esta seguro que desea eliminar el movimiento seleccionado?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                 listaMovimientos.Remove(Movimiento)
                 ' Renumbers the remaining lines so items stay 1..n without gaps. For example,
                 ' removing item 2 of 3 leaves items 1 and 2, and NumItem becomes 3.
@@ -107,7 +107,7 @@ Public Class frmNotasCredito
                 gridNotasCredito.Datos = listaMovimientos
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
@@ -159,7 +159,7 @@ Public Class frmNotasCredito
         Dim TerceroSeleccionado As ClientesEstabConsulta = TryCast(txbTercero.ItemSeleccionado, ClientesEstabConsulta)
         If TerceroSeleccionado Is Nothing Then
             txbTercero.TieneErrorControl = True
-            SamitMensaje.Mostrar("Seleccione el tercero antes de escoger un concepto de cartera.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Seleccione el tercero antes de escoger un concepto de cartera.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             txbTercero.Enfocar()
             Exit Sub
         End If
@@ -169,7 +169,7 @@ Public Class frmNotasCredito
         Integer.TryParse(txbOficina.ValordelControl, OficinaNum)
         If OficinaNum <= 0 Then
             txbOficina.TieneErrorControl = True
-            SamitMensaje.Mostrar("Seleccione la oficina antes de escoger un concepto de cartera.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Seleccione la oficina antes de escoger un concepto de cartera.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             txbOficina.Enfocar()
             Exit Sub
         End If
@@ -197,7 +197,7 @@ Public Class frmNotasCredito
         ' dialog is ignored.
         ProcesandoCuentaCP = True
 
-        Dim resp = SamitVentana.Mostrar(New ZentaVo.frmCuentaCPSeleccionar With {
+        Dim resp = PeldenixVentana.Mostrar(New ZentaVo.frmCuentaCPSeleccionar With {
             .TipoCP = CuentaContable.Detalla,
             .Tercero = TerceroSeleccionado.Identificacion,
             .Establecimiento = TerceroSeleccionado.Establecimiento,
@@ -236,20 +236,20 @@ Public Class frmNotasCredito
 
         For i = 0 To Media.VisualTreeHelper.GetChildrenCount(grid) - 1
             Dim child = Media.VisualTreeHelper.GetChild(grid, i)
-            If TypeOf child Is SamitTexto Then
-                Dim campoTexto = DirectCast(child, SamitTexto)
+            If TypeOf child Is PeldenixTexto Then
+                Dim campoTexto = DirectCast(child, PeldenixTexto)
                 If campoTexto.EsObligatorio AndAlso String.IsNullOrWhiteSpace(campoTexto.ValordelControl) Then
                     campoTexto.TieneErrorControl = True
                     tieneErrores = True
                 End If
-            ElseIf TypeOf child Is SamitBusq Then
-                Dim campoBusq = DirectCast(child, SamitBusq)
+            ElseIf TypeOf child Is PeldenixBusq Then
+                Dim campoBusq = DirectCast(child, PeldenixBusq)
                 If campoBusq.EsObligatorio AndAlso String.IsNullOrWhiteSpace(campoBusq.ValordelControl) Then
                     campoBusq.TieneErrorControl = True
                     tieneErrores = True
                 End If
-            ElseIf TypeOf child Is SamitTexto AndAlso DirectCast(child, SamitTexto).ModoComboBox Then
-                Dim campoCombo = DirectCast(child, SamitTexto)
+            ElseIf TypeOf child Is PeldenixTexto AndAlso DirectCast(child, PeldenixTexto).ModoComboBox Then
+                Dim campoCombo = DirectCast(child, PeldenixTexto)
                 If campoCombo.EsObligatorio AndAlso String.IsNullOrWhiteSpace(campoCombo.ValordelControl) Then
                     campoCombo.TieneErrorControl = True
                     tieneErrores = True
@@ -346,12 +346,12 @@ Public Class frmNotasCredito
         ' Only the first line is compared. Every line passed this check when added, so all lines
         ' equal the first.
         If PrimerMovimiento.Tercero <> TerceroActual Then
-            SamitMensaje.Mostrar("El tercero debe ser el mismo para todos los movimientos.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El tercero debe ser el mismo para todos los movimientos.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return False
         End If
 
         If PrimerMovimiento.CentroCosto <> CentroCostoActual Then
-            SamitMensaje.Mostrar("El centro de costo debe ser el mismo para todos los movimientos.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El centro de costo debe ser el mismo para todos los movimientos.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return False
         End If
 
@@ -361,14 +361,14 @@ Public Class frmNotasCredito
     Private Function ValidarSeleccionMovimiento(cuentaBancaria As CuentaBancariaVista, concepto As ConceptoTesoreria) As Boolean
         If cuentaBancaria Is Nothing Then
             txbCuentaBancaria.TieneErrorControl = True
-            SamitMensaje.Mostrar("Seleccione una cuenta bancaria válida.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Seleccione una cuenta bancaria válida.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             txbCuentaBancaria.Enfocar()
             Return False
         End If
 
         If concepto Is Nothing Then
             txbConceptoTesoreria.TieneErrorControl = True
-            SamitMensaje.Mostrar("Seleccione un concepto válido.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Seleccione un concepto válido.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             txbConceptoTesoreria.Enfocar()
             Return False
         End If
@@ -495,7 +495,7 @@ Public Class frmNotasCredito
         Dim movimientoValido = ValidarControles(gridContenedorMovimiento)
 
         If Not encabezadoValido OrElse Not movimientoValido Then
-            SamitMensaje.Mostrar("Existen campos obligatorios sin diligenciar.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Existen campos obligatorios sin diligenciar.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             Exit Sub
         ElseIf Not EditandoMovimiento AndAlso Not ValidarMismoTerceroYCentroCosto() Then
             Exit Sub
@@ -679,17 +679,17 @@ Public Class frmNotasCredito
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As Windows.RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub btnBuscar_Click(sender As Object, e As Windows.RoutedEventArgs)
         If String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
-            SamitMensaje.Mostrar("Debe seleccionar una oficina")
+            PeldenixMensaje.Mostrar("Debe seleccionar una oficina")
             Exit Sub
         End If
 
         ' The search is limited to the selected office and to "NC" documents.
-        Dim resp = SamitVentana.Mostrar(New frmComprobanteReciboBuscar With {.Oficina = CInt(txbOficina.ValordelControl), .TipoComprobante = "NC"}, "Buscar Comprobante de Tesoreria", Me, 0, 0, False, False, 0, SizeToContent.Manual, 70)
+        Dim resp = PeldenixVentana.Mostrar(New frmComprobanteReciboBuscar With {.Oficina = CInt(txbOficina.ValordelControl), .TipoComprobante = "NC"}, "Buscar Comprobante de Tesoreria", Me, 0, 0, False, False, 0, SizeToContent.Manual, 70)
 
         If Not IsNothing(resp) Then
             Dim DocTesoreria As DocumentoTesoreria = resp
@@ -740,14 +740,14 @@ Public Class frmNotasCredito
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As Windows.RoutedEventArgs)
         If CargoForm Then Return
-        SamitCargando.SetCargando(Me, "Cargando...")
+        PeldenixCargando.SetCargando(Me, "Cargando...")
         Await CargarListadoOficinas()
         Await CargarCuentasBancarias()
         Await CargarConceptos()
         Await CargarCuentasContables()
         Await CargarTerceros()
         Await CargarCentrodeCosto()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         CrearGrillaNotasCredito()
         AgregarTotalesGrid()
@@ -762,7 +762,7 @@ Public Class frmNotasCredito
             Dim response = Await Task.Run(Function() ApiGeneral.GetTercerosConEstabLiteBD)
             txbTercero.ListaDatos = response
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "Error cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ex.Message, "Error cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
     End Function
@@ -774,7 +774,7 @@ Public Class frmNotasCredito
             txbCentrodeCostoDocumento.ListaDatos = response.Item2
 
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando centros de costos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando centros de costos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -789,7 +789,7 @@ Public Class frmNotasCredito
                 txbOficina.ValordelControl = Response.Item2.FirstOrDefault.Codigo
             End If
         Else
-            SamitMensaje.Mostrar(Response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -798,10 +798,10 @@ Public Class frmNotasCredito
         If String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then Exit Sub
         ' Guards the other handlers while the configuration and voucher load.
         CargandoFormulario = True
-        SamitCargando.SetCargando(Me, "Cargando...")
+        PeldenixCargando.SetCargando(Me, "Cargando...")
 
         Await CargarConfigTipo()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         txbTercero.Enfocar()
         CargandoFormulario = False
     End Sub
@@ -823,10 +823,10 @@ Public Class frmNotasCredito
                 Dim IdComprobante As Integer = listaConfigOficina.FirstOrDefault.TipoCompContab
                 Await CargarComprobanteContable(IdComprobante)
             Else
-                SamitMensaje.Mostrar("No hay Configuraciones de un tipo de documento para esta oficina")
+                PeldenixMensaje.Mostrar("No hay Configuraciones de un tipo de documento para esta oficina")
             End If
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -850,7 +850,7 @@ Public Class frmNotasCredito
                 txbCuentaBancaria.ListaDatos = listaCuentasBancarias
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar("Error en CargarCuentasBancarias: " & ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("Error en CargarCuentasBancarias: " & ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
     End Function
@@ -866,10 +866,10 @@ Public Class frmNotasCredito
             txbConceptoTesoreria.ListaDatos = ConceptosTipoNC
             ' The warning is based on the full concept list, before the NC filter.
             If response.Item2.Count = 0 Then
-                SamitNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Brushes.Red)
+                PeldenixNotificacion.Mostrar("No hay Conceptos.", "Tesoreria", 3, Nothing, Brushes.Red)
             End If
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando los conceptos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando los conceptos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -880,7 +880,7 @@ Public Class frmNotasCredito
         If response.Item1.Resultado = ApiEstado.OK Then
             ListaPlanCuentas = response.Item2
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando el plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error consultando el plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -894,7 +894,7 @@ Public Class frmNotasCredito
     Private Async Sub btnGuardar_Click(sender As Object, e As Windows.RoutedEventArgs)
         Try
             If listaMovimientos Is Nothing OrElse listaMovimientos.Count = 0 Then
-                SamitMensaje.Mostrar("No hay movimientos para guardar")
+                PeldenixMensaje.Mostrar("No hay movimientos para guardar")
                 Exit Sub
             End If
 
@@ -914,9 +914,9 @@ Public Class frmNotasCredito
                     Dim Response = Await Task.Run(Function() ApiPresupuesto.SetDocumentoPresupuesto(Presupestal, False))
 
                     If Response.Resultado <> ApiEstado.OK Then
-                        SamitMensaje.Mostrar(Response.DetalleTexto)
+                        PeldenixMensaje.Mostrar(Response.DetalleTexto)
                     Else
-                        SamitNotificacion.Mostrar("Comprobante Presupuestal generado correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
+                        PeldenixNotificacion.Mostrar("Comprobante Presupuestal generado correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
                     End If
 
                 Next
@@ -930,33 +930,33 @@ Public Class frmNotasCredito
                 Dim DocTes = listaDocumentosTesoreria(i)
                 ' The document number is assigned on save.
                 Dim request = New RequestDocumento With {.Documento = Documento, .NumeroDocumentoAutomatico = True}
-                SamitCargando.SetCargando(Me, "guardando documento Contable...")
+                PeldenixCargando.SetCargando(Me, "guardando documento Contable...")
                 Dim Resp = Await Task.Run(Function() ApiContabilidad.GuardarDocumento(request))
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If Resp.Item1.Resultado = ApiEstado.OK Then
                     ' Links the treasury record to its accounting document; it stays unset when
                     ' that save failed.
                     DocTes.SecDocContable = Resp.Item2.Secuencial
-                    SamitNotificacion.Mostrar("Comprobante Contable generado correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
+                    PeldenixNotificacion.Mostrar("Comprobante Contable generado correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
                 Else
-                    SamitMensaje.Mostrar(Resp.Item1.Detalle.FirstOrDefault)
-                    SamitNotificacion.Mostrar("No se pudo generar el comprobante contable", "Tesoreria", 3, Nothing, Brushes.Red)
+                    PeldenixMensaje.Mostrar(Resp.Item1.Detalle.FirstOrDefault)
+                    PeldenixNotificacion.Mostrar("No se pudo generar el comprobante contable", "Tesoreria", 3, Nothing, Brushes.Red)
                 End If
 
             Next
 
             Dim ResponseTesorero = ApiTesoreria.SetInsertarDocumentoTesoreria(listaDocumentosTesoreria)
             If ResponseTesorero.Resultado = ApiEstado.OK Then
-                SamitNotificacion.Mostrar("documentos guardados correctamente", "tesoreria", 3, Nothing, Brushes.Green)
+                PeldenixNotificacion.Mostrar("documentos guardados correctamente", "tesoreria", 3, Nothing, Brushes.Green)
                 ' The form is cleared only when the treasury save succeeds; otherwise the lines
                 ' stay on screen for another attempt.
                 LimpiarFormulario()
             Else
-                SamitMensaje.Mostrar(ResponseTesorero.DetalleTexto, "error")
+                PeldenixMensaje.Mostrar(ResponseTesorero.DetalleTexto, "error")
             End If
 
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 End Class

@@ -346,7 +346,7 @@ Public Class frmObligacionExtrajudicial
         gridListaObligacionesExt.RefrescarDatos()
     End Sub
 
-    Public Function EsValido() As Boolean
+    Public Function EsValido() As Boolean Implements IFormularioDinamico.EsValido
         Return True
     End Function
 
@@ -395,7 +395,7 @@ Public Class frmObligacionExtrajudicial
     ''' For embedding as a workflow step. Hides save, exit, refresh and print, leaving add and clear
     ''' available.
     ''' </summary>
-    Public Sub DeshabilitarControles()
+    Public Sub DeshabilitarControles() Implements IFormularioDinamico.DeshabilitarControles
         btnGuardar.Visibility = Visibility.Collapsed
         btnSalir.Visibility = Visibility.Collapsed
         btnRefrescar.Visibility = Visibility.Collapsed
@@ -939,7 +939,7 @@ Public Class frmObligacionExtrajudicial
     ''' the grid is rebound to the local list instead of being reloaded from the server. Returns
     ''' False when there is nothing to save or the API reports an error.
     ''' </summary>
-    Public Async Function Guardar() As Task(Of Boolean)
+    Public Async Function Guardar() As Task(Of Boolean) Implements IFormularioDinamico.Guardar
         Dim lObl = ObtenerDatosSinId()
 
         If lObl IsNot Nothing AndAlso lObl.Count > 0 Then

@@ -38,11 +38,11 @@ Public Class frmConciliacionAuditoria
       columnas.Add(New ColumnaGrilla With {.Dato = "TerminalCambio", .Titulo = "Terminal Cambio", .TipoDato = TipoDatoGrilla.Texto,
                                              .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
 
-      columnas.Add(New ColumnaGrilla With {.Dato = "FechaCambio", .Titulo = "Fecha Cambio", .TipoDato = TipoDatoGrilla.DatetimeH,
+      columnas.Add(New ColumnaGrilla With {.Dato = "FechaCambio", .Titulo = "Fecha Cambio", .TipoDato = TipoDatoGrilla.FechaHora,
                                              .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
 
       ' The change type is shown as its raw integer value.
-      columnas.Add(New ColumnaGrilla With {.Dato = "TipoAuditar", .Titulo = "Tipo Cambio", .TipoDato = TipoDatoGrilla.Entero,
+      columnas.Add(New ColumnaGrilla With {.Dato = "TipoAuditar", .Titulo = "Tipo Cambio", .TipoDato = TipoDatoGrilla.Numero,
                                              .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
 
       gridlistaCambios.Columnas = columnas

@@ -498,7 +498,7 @@ Partial Public Class frmAgregarPaso
                 Dim MensajeApi As ApiResponse = ApiTramites.SetPasoFlujoActualizar(Actualizacion)
                 PeldenixCargando.RemoveCargando(Me)
                 If MensajeApi.Resultado = ApiEstado.OK Then
-                    PeldenixNotificacion.Mostrar("Flujo actualizado correctamente", "Flujos", 3, Nothing, Brushes.Green, TipoNotificacion.Exito)
+                    PeldenixNotificacion.Mostrar("Flujo actualizado correctamente", "Flujos", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica)
                     LimpiarCampos()
                     AlbeNor.PeldenixVentana.Cerrar(PasoActualizar.IdDefinicionFlujo, Me)
                 Else
@@ -534,7 +534,7 @@ Partial Public Class frmAgregarPaso
                         ' instead.
                         AsignarPermiso(pasoCreado.Id, permiso)
 
-                        PeldenixNotificacion.Mostrar("Flujo guardado correctamente", "Flujos", 3, Nothing, Brushes.Green, TipoNotificacion.Exito)
+                        PeldenixNotificacion.Mostrar("Flujo guardado correctamente", "Flujos", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica)
                         LimpiarCampos()
 
                         ' PasosSegunFlujo is not changed by this method, so this finds the same
@@ -817,13 +817,13 @@ Partial Public Class frmAgregarPaso
 
     End Sub
 
-    Private Async Function CargarEstadosFlujo() As Threading.Tasks.Task(Of Boolean)
+    Private Async Function CargarEstadosFlujo() As Task(Of Boolean)
 
     End Function
 
-    Private Async Function CargarCargos() As Threading.Tasks.Task
+    Private Async Function CargarCargos() As Task
 
-        Dim respuesta = Await Threading.Tasks.Task.Run(Function() ApiGeneral.GetCargos(0, 0, 0, False))
+        Dim respuesta = Await Task.Run(Function() ApiGeneral.GetCargos(0, 0, 0, False))
 
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaCargos = respuesta.Item2
@@ -836,9 +836,9 @@ Partial Public Class frmAgregarPaso
 
     End Function
 
-    Private Async Function CargarAreas() As Threading.Tasks.Task
+    Private Async Function CargarAreas() As Task
 
-        Dim respuesta = Await Threading.Tasks.Task.Run(Function() ApiGeneral.GetAreas(0, 0, False, Nothing))
+        Dim respuesta = Await Task.Run(Function() ApiGeneral.GetAreas(0, 0, False, Nothing))
 
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaAreas = respuesta.Item2
@@ -854,7 +854,7 @@ Partial Public Class frmAgregarPaso
 
     Private Async Function CargarUsuarios() As Task
 
-        Dim respuesta = Await Threading.Tasks.Task.Run(Function() VelraRo.Seguridad.Seguridad.GetUsuarios(0, "", False, False, False))
+        Dim respuesta = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetUsuarios(0, "", False, False, False))
 
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             ListaUsuarios = respuesta.Item2
@@ -868,9 +868,9 @@ Partial Public Class frmAgregarPaso
 
     End Function
 
-    Private Async Function CargarVistas() As Threading.Tasks.Task(Of Boolean)
+    Private Async Function CargarVistas() As Task(Of Boolean)
 
-        Dim respuesta = Await Threading.Tasks.Task.Run(Function() ApiTramites.GetVistas())
+        Dim respuesta = Await Task.Run(Function() ApiTramites.GetVistas())
 
         If respuesta.Item1.Resultado = ApiEstado.OK Then
 
@@ -882,9 +882,9 @@ Partial Public Class frmAgregarPaso
         Return True
     End Function
 
-    Private Async Function CargarAcciones() As Threading.Tasks.Task(Of Boolean)
+    Private Async Function CargarAcciones() As Task(Of Boolean)
 
-        Dim respuesta = Await Threading.Tasks.Task.Run(Function() ApiTramites.GetAcciones())
+        Dim respuesta = Await Task.Run(Function() ApiTramites.GetAcciones())
 
         If respuesta.Item1.Resultado = ApiEstado.OK Then
 
@@ -903,7 +903,7 @@ Partial Public Class frmAgregarPaso
         Return True
     End Function
 
-    Private Async Function CargarAsignados() As Threading.Tasks.Task(Of Boolean)
+    Private Async Function CargarAsignados() As Task(Of Boolean)
 
     End Function
 
@@ -981,7 +981,7 @@ Partial Public Class frmAgregarPaso
 
         Dim Columnas As New ListaColumnaGrilla
 
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NumUsuario", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NumUsuario", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero})
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "Login", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
 
@@ -997,7 +997,7 @@ Partial Public Class frmAgregarPaso
 
         Dim Columnas As New ListaColumnaGrilla
 
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Id", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Id", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero})
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "NombreCargo", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
 
@@ -1010,7 +1010,7 @@ Partial Public Class frmAgregarPaso
 
         Dim Columnas As New ListaColumnaGrilla
 
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Id", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Id", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero})
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
 

@@ -200,7 +200,7 @@ Partial Public Class frmBandejaEntrada
                           3,
                           Nothing,
                           Brushes.Green,
-                          TipoNotificacion.Informacion,
+                          TipoNotificacion.NoAplica,
                           Nothing,
                           False
                           )
@@ -257,7 +257,7 @@ Partial Public Class frmBandejaEntrada
               3,
               Nothing,
               Nothing,
-              TipoNotificacion.Informacion,
+              TipoNotificacion.NoAplica,
               Nothing,
               False
                    )
@@ -300,5 +300,20 @@ Partial Public Class frmBandejaEntrada
 
     End Sub
 
+
+    ''' <summary>
+    ''' Loads the steps of the flow in json ({"IdDefinicionFlujo": ...}) into listaPasosDTO, in the
+    ''' order the server returns them. It runs on the calling thread, so the list is ready when it
+    ''' returns; on failure the previous list stays and the error is shown.
+    ''' </summary>
+    Private Sub CargarPasosFlujo(json As String)
+        Dim respuesta = ApiTramites.GetPasosFlujos(json)
+        If respuesta.Resultado = ApiEstado.OK Then
+            ConsultaPasosFlujos = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of PasosFlujoResponse))(respuesta.ObjetoRes.ToString())
+            listaPasosDTO = ConsultaPasosFlujos.SelectMany(Function(x) If(x.PasosFlujo, New List(Of PasoFlujoDto))).ToList()
+        Else
+            PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error consultando los pasos del flujo", MessageBoxButton.OK, MessageBoxImage.Error)
+        End If
+    End Sub
 
 End Class

@@ -39,13 +39,13 @@ Public Class frmBandejaSalida
 
         Dim columnas As New ListaColumnaGrilla
 
-        columnas.Add(New ColumnaGrilla With {.Dato = "Consecutivo", .Titulo = "Trámite", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = False})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombreFlujo", .Titulo = "Flujo", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "UsuarioInicia", .Titulo = "Iniciado por", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "FechaHoraInicio", .Titulo = "Fecha de creación", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombrePaso", .Titulo = "Paso actual", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombreEstadoTramite", .Titulo = "Estado ", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "FechaModificacion", .Titulo = "Fecha de modificación", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Consecutivo", .Titulo = "Trámite", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = False})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombreFlujo", .Titulo = "Flujo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Ancho = 100, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "UsuarioInicia", .Titulo = "Iniciado por", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "FechaHoraInicio", .Titulo = "Fecha de creación", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombrePaso", .Titulo = "Paso actual", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombreEstadoTramite", .Titulo = "Estado ", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "FechaModificacion", .Titulo = "Fecha de modificación", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
 
         ' Columns already on the grid are appended after the fixed ones, so the fixed columns
@@ -84,7 +84,7 @@ Public Class frmBandejaSalida
     Private Sub VerHistorialAcciones_Click(sender As Object, e As RoutedEventArgs)
         ' Takes the grid's selected item, not the row that owns the clicked button.
         tramiteActual = gridBandejaSalida.ItemSeleccionado
-        PeldenixVentana.Mostrar(New frmHistorialAcciones With {.TramiteActual = tramiteActual}, "Detalle del trámite", Me, EstadoInicialVentana.Predeterminado, AccionesVentana.Todas, False, False, 0, SizeToContent.Manual, 90, 0, 0)
+        PeldenixVentana.Mostrar(New frmHistorialAcciones With {.TramiteActual = tramiteActual}, "Detalle del trámite", Me, 0, 0, False, False, 0, SizeToContent.Manual, 90, 0, 0)
     End Sub
 
 #End Region
@@ -121,7 +121,7 @@ Public Class frmBandejaSalida
     End Function
 
     Private Async Sub btnRefrescar_Click(sender As Object, e As RoutedEventArgs)
-        Call Await CargarTramites()
+        Await CargarTramites()
     End Sub
 
     ''' <summary>
@@ -165,15 +165,15 @@ Public Class frmBandejaSalida
 
         CargarImagenesFormulario()
         CrearGrillaBandejaSalida()
-        Call Await CargarTercero()
-        Call Await CargarUsuario()
+        Await CargarTercero()
+        Await CargarUsuario()
 
         ' Set only after the first-load steps finish, so an exception before this point lets the
         ' next load retry them.
         CargoForm = True
 
 CargarBandeja:
-        Call Await CargarTramites()
+        Await CargarTramites()
     End Sub
 
 #End Region

@@ -468,7 +468,7 @@ Public Class frmContenedorRecursos
             Dim result = ApiTramites.SetTramiteInformacion(jsonGuardarTramite)
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
             If result.Resultado = 0 Then
-                AlbeNor.PeldenixNotificacion.Mostrar("Información del trámite guardada correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Informacion, Nothing, False)
+                AlbeNor.PeldenixNotificacion.Mostrar("Información del trámite guardada correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                 ' Reloading after the save shows the form with the information the server now
                 ' holds.
                 CargarInformacionFormulario()
@@ -556,7 +556,7 @@ Public Class frmContenedorRecursos
                 Dim resultLiberacion = ApiTramites.LiberarTramite(tramiteBloqueado.LockToken)
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
                 If resultLiberacion.Resultado = 0 Then
-                    AlbeNor.PeldenixNotificacion.Mostrar("Trámite finalizado correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Informacion, Nothing, False)
+                    AlbeNor.PeldenixNotificacion.Mostrar("Trámite finalizado correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                     AlbeNor.PeldenixVentana.Cerrar(Nothing, Me)
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar("Se ejecutó la acción pero no se pudo liberar el bloqueo", "Advertencia")
@@ -763,7 +763,7 @@ Public Class frmContenedorRecursos
                 Dim resultLiberacion = ApiTramites.LiberarTramite(tramiteBloqueado.LockToken)
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
                 If resultLiberacion.Resultado = 0 Then
-                    AlbeNor.PeldenixNotificacion.Mostrar("Se ejecutó la acción correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Informacion, Nothing, False)
+                    AlbeNor.PeldenixNotificacion.Mostrar("Se ejecutó la acción correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar("Se ejecutó la acción pero no se pudo liberar el bloqueo", "Advertencia")
                 End If

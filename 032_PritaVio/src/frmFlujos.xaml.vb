@@ -77,7 +77,7 @@ Partial Public Class frmFlujos
         Dim columnas As New ListaColumnaGrilla
         columnas.Add(New ColumnaGrilla() With {.Dato = "NombrePaso", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla() With {.Dato = "NombreFlujo", .Titulo = "Flujo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "OrdenPaso", .Titulo = "Orden", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 50})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "OrdenPaso", .Titulo = "Orden", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 50})
         Dim lista As ListaColumnaGrilla = columnas
         For Each columna In gridPasos.Columnas
             lista.Add(columna)
@@ -468,6 +468,45 @@ Partial Public Class frmFlujos
         Await CargarFlujos()
         limpiarCampos()
         gridPasos.Datos = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Loads the steps of the flow in json ({"IdDefinicionFlujo": ...}) into listaPasosDTO, in the
+    ''' order the server returns them. It runs on the calling thread, so the list is ready when it
+    ''' returns; on failure the previous list stays and the error is shown.
+    ''' </summary>
+    Private Sub cargarPasosFlujo(json As String)
+        Dim respuesta = ApiTramites.GetPasosFlujos(json)
+        If respuesta.Resultado = ApiEstado.OK Then
+            ConsultaPasosFlujos = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of PasosFlujoResponse))(respuesta.ObjetoRes.ToString())
+            listaPasosDTO = ConsultaPasosFlujos.SelectMany(Function(x) If(x.PasosFlujo, New List(Of PasoFlujoDto))).ToList()
+            TotalRegistros = If(ConsultaPasosFlujos.FirstOrDefault()?.TotalRegistros, 0)
+            gridPasos.Datos = listaPasosDTO
+        Else
+            PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error consultando los pasos del flujo", MessageBoxButton.OK, MessageBoxImage.Error)
+        End If
+    End Sub
+
+    Private Sub btnAgregarPaso_Click(sender As Object, e As RoutedEventArgs)
+        AbrirPaso(New PasoFlujoDto, False)
+    End Sub
+
+    Private Sub gridPasos_SeleccionaItem(sender As Object, e As EventArgs)
+        If gridPasos.ItemSeleccionado Is Nothing Then Return
+        PasoActual = gridPasos.ItemSeleccionado
+        AbrirPaso(PasoActual, True)
+    End Sub
+
+    ''' <summary>
+    ''' Opens frmAgregarPaso for FlujoActual (new step or the given one). The window closes with the
+    ''' flow's Id after a save, and then the steps are reloaded.
+    ''' </summary>
+    Private Sub AbrirPaso(paso As PasoFlujoDto, esEdicion As Boolean)
+        Dim resultado = PeldenixVentana.Mostrar(New frmAgregarPaso With {.FlujoActual = FlujoActual, .PasoActual = paso, .Edicion = esEdicion,
+                                                .PasosSegunFlujo = listaPasosDTO, .TotalRegistro = TotalRegistros}, "Paso del flujo", Me)
+        If resultado IsNot Nothing Then
+            cargarPasosFlujo(Newtonsoft.Json.JsonConvert.SerializeObject(New With {.IdDefinicionFlujo = FlujoActual.Id}))
+        End If
     End Sub
 
 End Class

@@ -25,21 +25,21 @@ Partial Public Class frmHistorialAcciones
             New ColumnaGrilla() With {
                 .Dato = "NombreAccion",
                 .Titulo = "Acción",
-                .TipoDato = TipoDatoGrilla.InfoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .AutoAncho = True
             },
             New ColumnaGrilla() With {
                 .Dato = "NombrePaso",
                 .Titulo = "Paso",
-                .TipoDato = TipoDatoGrilla.InfoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .AutoAncho = True
             },
             New ColumnaGrilla() With {
                 .Dato = "UsuarioModificacion",
                 .Titulo = "Usuario",
-                .TipoDato = TipoDatoGrilla.InfoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Ancho = 100,
                 .AutoAncho = True
@@ -47,7 +47,7 @@ Partial Public Class frmHistorialAcciones
             New ColumnaGrilla() With {
                 .Dato = "FechaModificacion",
                 .Titulo = "Fecha de modificación",
-                .TipoDato = TipoDatoGrilla.InfoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .AutoAncho = True
             }

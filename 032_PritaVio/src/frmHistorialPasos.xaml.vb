@@ -51,7 +51,7 @@ Partial Public Class frmHistorialPasos
         Dim Lista2 As ListaColumnaGrilla = New ListaColumnaGrilla
 
         Lista2.Add(New ColumnaGrilla() With {.Dato = "Accion", .Titulo = "Nombre Acción", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Left, .AutoAncho = True})
-        Lista2.Add(New ColumnaGrilla() With {.Dato = "DuracionSegundos", .Titulo = "Duracion en segundos", .TipoDato = TipoDatoGrilla.decimales, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        Lista2.Add(New ColumnaGrilla() With {.Dato = "DuracionSegundos", .Titulo = "Duracion en segundos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .AutoAncho = True})
         Lista2.Add(New ColumnaGrilla() With {.Dato = "ModificadoPor", .Titulo = "Modificado por", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .AutoAncho = True})
         Lista2.Add(New ColumnaGrilla() With {.Dato = "MotivoRechazo", .Titulo = "Observación ", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .AutoAncho = True})
 

@@ -63,7 +63,7 @@ Partial Public Class frmHistorialTramite
         ColumnasAux.Add(New ColumnaGrilla With {
                         .Dato = "FechaHoraInicio",
                         .Titulo = "Fecha Inicio",
-                        .TipoDato = TipoDatoGrilla.DateTime,
+                        .TipoDato = TipoDatoGrilla.FechaHora,
                         .AlineacionHeader = HorizontalAlignment.Center,
                         .AutoAncho = True
                          })

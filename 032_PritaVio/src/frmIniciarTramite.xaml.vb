@@ -348,4 +348,33 @@ Partial Public Class frmIniciarTramite
         Await CargarFlujosPublicados()
 
     End Sub
+    ''' <summary>
+    ''' Loads the steps of the flow in json ({"IdDefinicionFlujo": ...}) into listaPasosDTO, in the
+    ''' order the server returns them. It runs on the calling thread, so the list is ready when it
+    ''' returns; on failure the previous list stays and the error is shown.
+    ''' </summary>
+    Private Sub CargarPasosFlujo(json As String)
+        Dim respuesta = ApiTramites.GetPasosFlujos(json)
+        If respuesta.Resultado = ApiEstado.OK Then
+            ConsultaPasosFlujos = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of PasosFlujoResponse))(respuesta.ObjetoRes.ToString())
+            listaPasosDTO = ConsultaPasosFlujos.SelectMany(Function(x) If(x.PasosFlujo, New List(Of PasoFlujoDto))).ToList()
+        Else
+            PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error consultando los pasos del flujo", MessageBoxButton.OK, MessageBoxImage.Error)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Loads the first steps of the published flows in json ({"Definiciones": [...]}) into
+    ''' ConsultaPasosFlujos, one entry per flow. Always returns True; a failure is shown.
+    ''' </summary>
+    Private Async Function CargarPasosIniciales(json As String) As Task(Of Boolean)
+        Dim respuesta = Await Task.Run(Function() ApiTramites.GetPasosIniciales(json))
+        If respuesta.Resultado = ApiEstado.OK Then
+            ConsultaPasosFlujos = JsonConvert.DeserializeObject(Of List(Of PasosFlujoResponse))(respuesta.ObjetoRes.ToString())
+        Else
+            PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error consultando los pasos iniciales", MessageBoxButton.OK, MessageBoxImage.Error)
+        End If
+        Return True
+    End Function
+
 End Class

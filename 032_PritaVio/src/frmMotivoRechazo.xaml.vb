@@ -33,7 +33,7 @@ Public Class frmMotivoRechazo
         ' closing and flags the field.
         If Not ValidarControles(Me) Then
 
-            PeldenixNotificacion.Mostrar("Debe ingresar el motivo del rechazo para continuar.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.Normal, Nothing, False)
+            PeldenixNotificacion.Mostrar("Debe ingresar el motivo del rechazo para continuar.", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
             Return
         End If
 

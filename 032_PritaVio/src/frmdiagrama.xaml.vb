@@ -619,7 +619,7 @@ Public Class frmDiagrama
         If PasosRecibidos IsNot Nothing Then
             Me.PasosFlujo = PasosRecibidos
         Else
-            PeldenixNotificacion.Mostrar("No hay pasos para mostrar", "Diagrama", 3, Nothing, Brushes.DodgerBlue, TipoNotificacion.Informacion, Nothing, False)
+            PeldenixNotificacion.Mostrar("No hay pasos para mostrar", "Diagrama", 3, Nothing, Brushes.DodgerBlue, TipoNotificacion.NoAplica, Nothing, False)
             ' With no steps returned, the view closes itself and nothing is drawn.
             PeldenixVentana.Cerrar(Nothing, Me)
             Return True

@@ -138,8 +138,8 @@ Public Class frmAsginacionPresupuestal
                     .ValorMovimiento = itm.ValorAsignar,
                     .Observacion = "",
                     .VigenciaFutura = itm.VigenciaFutura,
-                    .TipoMovimientoEnum = VelraRo.TipoMovimientoPresupuestal.Reserva,
-                    .NaturalezaEnum = VelraRo.TipoMovimientoSaldo.Debito}
+                    .TipoMovimientoEnum = VelraRo.TipoMovimientoPresupuestal.Asignacion,
+                    .NaturalezaEnum = VelraRo.TipoMovimientoSaldo.Entrada}
 
                 Lista.Add(nuev)
             Next
@@ -158,7 +158,7 @@ Public Class frmAsginacionPresupuestal
     ''' from AsignarvaloresRubro.
     ''' </summary>
     Private Sub GetDocumento()
-        DocumentoActual.TipoDocumentoEnum = VelraRo.TipoDocumentoPresupuestoFuturo.AsignacionVigenciaFutura
+        DocumentoActual.TipoDocumentoEnum = VelraRo.TipoDocumentoPresupuestoFuturo.Asignacion_Presupuestal
         DocumentoActual.VigenciaBase = txbVigenciaBase.ValordelControl
         DocumentoActual.FechaDocumento = txbFechadocumento.ValordelControl
         DocumentoActual.Observacion = txbComentario.ValordelControl
@@ -201,7 +201,7 @@ Public Class frmAsginacionPresupuestal
     End Function
     Private Async Function CargarAreasPresupuestales() As Task
 
-        Dim resp As (ApiResponse, List(Of Area)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetAreas(EstadoAreaEnum.Todos, 0, False, True))
+        Dim resp As (ApiResponse, List(Of Area)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetAreas(0, 0, False, True))
 
         If resp.Item1.Resultado = 0 Then
 
@@ -260,7 +260,7 @@ Public Class frmAsginacionPresupuestal
                 ' Clearing happens only on success. After an error the document and its rows stay,
                 ' so saving can be retried without re-entering them.
                 LimpiarFormulario()
-                AlbeNor.PeldenixNotificacion.Mostrar("Reserva Presupuestal guardada correctamente", "Reserva Presupuestal", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Informacion, Nothing, False)
+                AlbeNor.PeldenixNotificacion.Mostrar("Reserva Presupuestal guardada correctamente", "Reserva Presupuestal", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
 
             Else
                 AlbeNor.PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error Guardando Documento", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -163,14 +163,14 @@ Public Class frmAsignacionesPComprometer
 
         ' Only rows added with the button count. Amounts typed but not added are not returned.
         If ListaCompromisos.Count = 0 Then
-            SamitMensaje.Mostrar("Debe ingresar al menos un valor a comprometer.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+            PeldenixMensaje.Mostrar("Debe ingresar al menos un valor a comprometer.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
             Exit Sub
         End If
-        SamitVentana.Cerrar(ListaCompromisos, Me)
+        PeldenixVentana.Cerrar(ListaCompromisos, Me)
     End Sub
 
     Private Sub btnCancelar_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
@@ -178,9 +178,9 @@ Public Class frmAsignacionesPComprometer
         ' the data from being reloaded and the grid from being rebuilt.
         If Not CargoForm Then
 
-            SamitCargando.SetCargando(Me, "Cargando...")
+            PeldenixCargando.SetCargando(Me, "Cargando...")
             Dim Carg = Await CargarAsignacionesDelRubro()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             CrearGrillaAsignaciones()
             CrearCondicionesGrilla()
             CargoForm = True
@@ -196,7 +196,7 @@ Public Class frmAsignacionesPComprometer
         ' duplicate check below skips them.
         Dim ListaAComprometer = ListaAsignaciones.Where(Function(x) x.ValorAComprometer > 0).ToList
         If ListaAComprometer.Count = 0 Then
-            SamitMensaje.Mostrar("Debe ingresar al menos un valor a comprometer.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+            PeldenixMensaje.Mostrar("Debe ingresar al menos un valor a comprometer.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
             Exit Sub
         End If
 
@@ -207,14 +207,14 @@ Public Class frmAsignacionesPComprometer
 
             Dim IdAsignacionPresupuestalYaAgregada = ListaCompromisos.First.IdAsignacionPresupuestalFutura
             If ListaAComprometer.Any(Function(x) x.IdAsignacionPresupuestalFutura <> IdAsignacionPresupuestalYaAgregada) Then
-                SamitMensaje.Mostrar("Solo es posible comprometer asignaciones del mismo documento de asignación para este contrato.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+                PeldenixMensaje.Mostrar("Solo es posible comprometer asignaciones del mismo documento de asignación para este contrato.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
                 Exit Sub
             End If
 
         Else
             'Validar que solo se compromete asignaciones de un solo doccumento
             If ListaAComprometer.Select(Function(x) x.IdAsignacionPresupuestalFutura).Distinct.Count > 1 Then
-                SamitMensaje.Mostrar("Solo es posible comprometer asignaciones del mismo documento de asignación para este contrato.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+                PeldenixMensaje.Mostrar("Solo es posible comprometer asignaciones del mismo documento de asignación para este contrato.", "Validación", MessageBoxButton.OK, MessageBoxImage.Exclamation)
                 Exit Sub
             End If
         End If
@@ -258,7 +258,7 @@ Public Class frmAsignacionesPComprometer
             End If
 
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "Error cargando Asignaciones", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ex.Message, "Error cargando Asignaciones", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
     End Function

@@ -421,7 +421,7 @@ Public Class frmCompromisoPresupuestal
         Dim respuesta = Await Task.Run(Function() ApiVigencia.SetCompromisoPresupuestal(ListaDocCompromisos))
         PeldenixCargando.RemoveCargando(Me)
         If respuesta.Resultado = ApiEstado.OK Then
-            PeldenixNotificacion.Mostrar("Compromiso guardado correctamente.", "Vigencias", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
+            PeldenixNotificacion.Mostrar("Compromiso guardado correctamente.", "Vigencias", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             Limpiar()
         Else
             PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error")

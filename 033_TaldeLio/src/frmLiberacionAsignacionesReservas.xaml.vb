@@ -29,11 +29,11 @@ Public Class frmLiberacionAsignacionesReservas
 
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CodigoRubroSnapshot", .Titulo = "Rubro", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NumeroDocumento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorReservado", .Titulo = "Reservado", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorAsignado", .Titulo = "Asignado Disponible", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorLiberadoAsignacion", .Titulo = "Liberado Asignación", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "SaldoDisponible", .Titulo = "Saldo Disponible", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "AsignacionesActivas", .Titulo = "Asignaciones Activas", .Ancho = 150, .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorReservado", .Titulo = "Reservado", .AutoAncho = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorAsignado", .Titulo = "Asignado Disponible", .AutoAncho = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorLiberadoAsignacion", .Titulo = "Liberado Asignación", .AutoAncho = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "SaldoDisponible", .Titulo = "Saldo Disponible", .AutoAncho = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "AsignacionesActivas", .Titulo = "Asignaciones Activas", .Ancho = 150, .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "VigenciaBase", .Titulo = "Vigencia Base", .AnchoMinimo = 100, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "VigenciasFuturas", .Titulo = "Vigencia Futura", .AnchoMinimo = 100, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .Ancho = 150, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
@@ -50,7 +50,7 @@ Public Class frmLiberacionAsignacionesReservas
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NumeroDocumento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "TipoOrigen", .Ancho = 150, .Titulo = "Origen", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NumeroOrigen", .Ancho = 150, .Titulo = "Contrato / referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorTotalAsignado", .Titulo = "Total Asignado", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorTotalAsignado", .Titulo = "Total Asignado", .AutoAncho = True, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Estado", .AutoAncho = True, .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
         ' The lambda drops the click arguments. The release acts on the grid's focused allocation,
         ' not on the row that raised the click.
@@ -63,9 +63,9 @@ Public Class frmLiberacionAsignacionesReservas
         Dim ListadoColumnas As New AlbeNor.ListaColumnaGrilla
 
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "VigenciaFutura", .Titulo = "Vigencia Futura", .AnchoMinimo = 100, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorAsignado", .AutoAncho = True, .Titulo = "Valor Asignado", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorLiberadoAsignacion", .AutoAncho = True, .Titulo = "Liberado", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "SaldoAsignacion", .AutoAncho = True, .Titulo = "Saldo Asignación", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorAsignado", .AutoAncho = True, .Titulo = "Valor Asignado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorLiberadoAsignacion", .AutoAncho = True, .Titulo = "Liberado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "SaldoAsignacion", .AutoAncho = True, .Titulo = "Saldo Asignación", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
         ListadoColumnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Estado", .AutoAncho = True, .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
 
         GridAsignacionesDetalle.Columnas = ListadoColumnas
@@ -212,7 +212,7 @@ Public Class frmLiberacionAsignacionesReservas
                     Dim Respuesta = Await Task.Run(Function() ApiVigencia.LiberarAsignacion(liberacion))
 
                     If Respuesta.Resultado = ApiEstado.OK Then
-                        PeldenixNotificacion.Mostrar("Asignacion Liberada correctamente.", "Liberacion de Reservas y Asignaciones", 3, Nothing, Brushes.Green, TipoNotificacion.Exito, Nothing, False)
+                        PeldenixNotificacion.Mostrar("Asignacion Liberada correctamente.", "Liberacion de Reservas y Asignaciones", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
                         ' Re-querying reuses the current Request, so the grids reflect balances
                         ' after the release.
                         Await Consultar()
@@ -258,7 +258,7 @@ Public Class frmLiberacionAsignacionesReservas
         PeldenixCargando.RemoveCargando(Me)
 
         If Respuesta.Resultado = ApiEstado.OK Then
-            PeldenixNotificacion.Mostrar("Reserva Liberada correctamente.", "Liberacion de Reservas y Asignaciones", 3, Nothing, Brushes.Green, TipoNotificacion.Exito, Nothing, False)
+            PeldenixNotificacion.Mostrar("Reserva Liberada correctamente.", "Liberacion de Reservas y Asignaciones", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             ' Grids are emptied first so the allocations and details of the released reservation
             ' are not left on screen while the new query runs.
             limpiarGrillas()

@@ -22,29 +22,29 @@ Public Class frmLiberacionCompromiso
 
     Private Sub CrearGrillaAsignaciones()
         Dim Columnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "DocumentoAsignacion", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "NombreRubroSnapshot", .AutoAncho = True, .Titulo = "Rubro", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "VigenciaFutura", .AutoAncho = True, .Titulo = "Vigencia", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "SaldoInicialAsignado", .AutoAncho = True, .Titulo = "Saldo Inicial Asignado", .TipoDato = TipoDatoGrilla.DatoMoneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "ComprometidoActivo", .AutoAncho = True, .Titulo = "Comprometido activo", .TipoDato = TipoDatoGrilla.DatoMoneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "SaldoDisponible", .AutoAncho = True, .Titulo = "Saldo disponible", .TipoDato = TipoDatoGrilla.DatoMoneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "CantidadCompromisos", .AutoAncho = True, .Titulo = "Cant. compromisos", .TipoDato = TipoDatoGrilla.datoEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Estado", .AutoAncho = True, .Titulo = "Estado", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}
+            New ColumnaGrilla With {.Dato = "DocumentoAsignacion", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "NombreRubroSnapshot", .AutoAncho = True, .Titulo = "Rubro", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "VigenciaFutura", .AutoAncho = True, .Titulo = "Vigencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "SaldoInicialAsignado", .AutoAncho = True, .Titulo = "Saldo Inicial Asignado", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "ComprometidoActivo", .AutoAncho = True, .Titulo = "Comprometido activo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "SaldoDisponible", .AutoAncho = True, .Titulo = "Saldo disponible", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "CantidadCompromisos", .AutoAncho = True, .Titulo = "Cant. compromisos", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "Estado", .AutoAncho = True, .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}
         }
         GridAsignaciones.Columnas = Columnas
     End Sub
     Private Sub CrearGrillaCompronisos()
         Dim Columnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "Compromiso", .Titulo = "Compromiso", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Contrato", .AutoAncho = True, .Titulo = "Contrato", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Tercero", .AutoAncho = True, .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "DocumentoTercero", .AutoAncho = True, .Titulo = "Documento tercero", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Vigencia", .AutoAncho = True, .Titulo = "Vigencia", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "ValorComprometido", .AutoAncho = True, .Titulo = "Valor comprometido", .TipoDato = TipoDatoGrilla.DatoMoneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Liberado", .AutoAncho = True, .Titulo = "Liberado", .TipoDato = TipoDatoGrilla.DatoMoneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "SaldoCompromiso", .AutoAncho = True, .Titulo = "Saldo compromiso", .TipoDato = TipoDatoGrilla.DatoMoneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Estado", .AutoAncho = True, .Titulo = "Estado", .TipoDato = TipoDatoGrilla.datoTexto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.TipoDato = TipoDatoGrilla.datoBoton, .Titulo = "Anular", .BtnVisibleSi = "Anular", .Alineacion = HorizontalAlignment.Center, .IconoBoton = MaterialDesignThemes.Wpf.PackIconKind.Trashcan, .ClickEvento = AddressOf AnularCompromisoPresupuestal}
+            New ColumnaGrilla With {.Dato = "Compromiso", .Titulo = "Compromiso", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "Contrato", .AutoAncho = True, .Titulo = "Contrato", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "Tercero", .AutoAncho = True, .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "DocumentoTercero", .AutoAncho = True, .Titulo = "Documento tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "Vigencia", .AutoAncho = True, .Titulo = "Vigencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "ValorComprometido", .AutoAncho = True, .Titulo = "Valor comprometido", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "Liberado", .AutoAncho = True, .Titulo = "Liberado", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "SaldoCompromiso", .AutoAncho = True, .Titulo = "Saldo compromiso", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "Estado", .AutoAncho = True, .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.TipoDato = TipoDatoGrilla.Boton, .Titulo = "Anular", .BtnVisibleSi = "Anular", .Alineacion = HorizontalAlignment.Center, .IconoBoton = MaterialDesignThemes.Wpf.PackIconKind.Trashcan, .ClickEvento = AddressOf AnularCompromisoPresupuestal}
         }
         GridCompromisos.Columnas = Columnas
     End Sub

@@ -90,21 +90,21 @@ Public Class frmPopUpAsignarReserva
         columnas.Add(New ColumnaGrilla With {
             .Dato = "ValorReservado",
             .Titulo = "Valor Vigencia",
-            .TipoDato = TipoDatoGrilla.Monetario,
+            .TipoDato = TipoDatoGrilla.Moneda,
             .Alineacion = HorizontalAlignment.Right,
             .AlineacionHeader = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "ValorAsignado",
             .Titulo = "Valor Asignado",
-            .TipoDato = TipoDatoGrilla.Monetario,
+            .TipoDato = TipoDatoGrilla.Moneda,
             .Alineacion = HorizontalAlignment.Right,
             .AlineacionHeader = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla With {
             .Dato = "SaldoDisponible",
             .Titulo = "Saldo Disponible",
-            .TipoDato = TipoDatoGrilla.Monetario,
+            .TipoDato = TipoDatoGrilla.Moneda,
             .Alineacion = HorizontalAlignment.Right,
             .AlineacionHeader = HorizontalAlignment.Center
         })
@@ -113,7 +113,7 @@ Public Class frmPopUpAsignarReserva
         columnas.Add(New ColumnaGrilla With {
             .Dato = "ValorAsignar",
             .Titulo = "Valor Asignar",
-            .TipoDato = TipoDatoGrilla.Monetario,
+            .TipoDato = TipoDatoGrilla.Moneda,
             .Alineacion = HorizontalAlignment.Right,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Editable = True,

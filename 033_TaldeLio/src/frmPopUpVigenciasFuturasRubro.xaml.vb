@@ -17,7 +17,7 @@ Public Class frmPopUpVigenciasFuturasRubro
 
     Private Sub CrearColumnasGrilla()
         Dim vListaColumnas = New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "VigenciaFutura", .Titulo = "Vigencia Futura", .TipoDato = TipoDatoGrilla.Numerica,
+            New ColumnaGrilla With {.Dato = "VigenciaFutura", .Titulo = "Vigencia Futura", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "ValorReservado", .Titulo = "Valor Reservado", .AutoAncho = True,
                                     .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = HorizontalAlignment.Right,

@@ -40,11 +40,11 @@ Public Class frmReservaPresupuestal
         Dim Columnas As New ListaColumnaGrilla
         ' Each Dato must match a MovimientoPresupuestalFuturo property name for the column to show
         ' data.
-        Columnas.Add(New ColumnaGrilla With {.Dato = "CodigoRubroSnapshot", .Titulo = "Rubro Presupuestal", .TipoDato = TipoDatoGrilla.CadenaCaracteres, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NombreRubroSnapshot", .Titulo = "Nombre Rubro Presupuestal", .AutoAncho = True, .TipoDato = TipoDatoGrilla.CadenaCaracteres, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "VigenciaBase", .Titulo = "Vigencia Base", .TipoDato = TipoDatoGrilla.CadenaCaracteres, .Alineacion = Windows.HorizontalAlignment.Center, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "VigenciaFutura", .Titulo = "Vigencia Futura", .TipoDato = TipoDatoGrilla.CadenaCaracteres, .Alineacion = Windows.HorizontalAlignment.Center, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMovimiento", .Titulo = "Valor Reserva", .TipoDato = TipoDatoGrilla.Decimal, .Alineacion = Windows.HorizontalAlignment.Right, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "CodigoRubroSnapshot", .Titulo = "Rubro Presupuestal", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NombreRubroSnapshot", .Titulo = "Nombre Rubro Presupuestal", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "VigenciaBase", .Titulo = "Vigencia Base", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = Windows.HorizontalAlignment.Center, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "VigenciaFutura", .Titulo = "Vigencia Futura", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = Windows.HorizontalAlignment.Center, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMovimiento", .Titulo = "Valor Reserva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = Windows.HorizontalAlignment.Right, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         GridDetallesReserva.Columnas = Columnas
         AgregarTotalesGrid()
     End Sub
@@ -165,7 +165,7 @@ Public Class frmReservaPresupuestal
     ''' always Aprobado.
     ''' </summary>
     Private Sub GetDocumento()
-        DocumentoActual.TipoDocumentoEnum = TipoDocumentoPresupuestoFuturo.Reserva
+        DocumentoActual.TipoDocumentoEnum = TipoDocumentoPresupuestoFuturo.Reserva_Presupuestal
         DocumentoActual.VigenciaBase = txbVigenciaBase.ValordelControl
         DocumentoActual.FechaDocumento = txbFechadocumento.ValordelControl
         DocumentoActual.Observacion = txbComentario.ValordelControl
@@ -269,9 +269,9 @@ Public Class frmReservaPresupuestal
         MovimientoActual.NombreRubroSnapshot = RubroSelect.NomCtaPto
         ' Guid.Parse throws a FormatException when the rubro Id is not a GUID string.
         MovimientoActual.IdRubroPresupuestoActual = Guid.Parse(RubroSelect.Id)
-        ' Every reservation line is a debit against budget accounts.
-        MovimientoActual.TipoMovimientoEnum = TipoMovimientoPresupuestal.CuentasPresupuestales
-        MovimientoActual.NaturalezaEnum = TipoMovimientoSaldo.Debito
+        ' Every reservation line is a Reserva movement entering the future-year balance.
+        MovimientoActual.TipoMovimientoEnum = TipoMovimientoPresupuestal.Reserva
+        MovimientoActual.NaturalezaEnum = TipoMovimientoSaldo.Entrada
 
         ' While editing, the line at the stored position is replaced; otherwise the line is
         ' appended to the document.
@@ -353,7 +353,7 @@ Public Class frmReservaPresupuestal
                 ' The form is cleared only on success. On failure the lines stay so the save can
                 ' be retried.
                 LimpiarFormulario()
-                PeldenixNotificacion.Mostrar("Reserva Presupuestal guardada correctamente", "Reserva Presupuestal", 3, Nothing, Brushes.Green, TipoNotificacion.Info, Nothing, False)
+                PeldenixNotificacion.Mostrar("Reserva Presupuestal guardada correctamente", "Reserva Presupuestal", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             Else
                 PeldenixMensaje.Mostrar(Resultado.DetalleTexto(), "Error Guardando Documento", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
