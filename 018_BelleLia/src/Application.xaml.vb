@@ -400,7 +400,7 @@ Class Application
         ' This waits about 500 ms on a pool thread before showing the window, without blocking the
         ' UI thread.
         Await Task.Run(Sub()
-                           Threading.Thread.Sleep(500)
+                           Thread.Sleep(500)
                        End Sub)
         pal.Show()
     End Sub

@@ -64,7 +64,7 @@ Public Class MainWindow
             Dim imgWarnig As New BitmapImage(New Uri("/AlbeNor;component/Recursos/warning.png", UriKind.Relative))
             Dim titulo = "Error en actualización"
             Dim mensaje As String = "No se pudieron obtener nuevas actualizaciones. Por favor verifique su conexión a internet."
-            PeldenixNotificacion.Mostrar(mensaje, titulo, 10, imgWarnig, Media.Brushes.Red, TipoNotificacion.Informacion, Nothing, True)
+            PeldenixNotificacion.Mostrar(mensaje, titulo, 10, imgWarnig, Media.Brushes.Red, TipoNotificacion.NoAplica, Nothing, True)
         End If
     End Sub
 End Class

@@ -387,6 +387,70 @@ Public Class PeldenixTexto
     Public Sub SeleccionarTodoTexto()
         txtValor.SelectAll()
     End Sub
+
+    ''' <summary>Read-only text box while the control stays enabled, so its keys still reach PresionaTecla.</summary>
+    Public Property SololecturaTexto As Boolean
+        Get
+            Return txtValor.IsReadOnly
+        End Get
+        Set(value As Boolean)
+            txtValor.IsReadOnly = value
+        End Set
+    End Property
+
+    ''' <summary>Alignment of the typed text (as in PeldenixBusq).</summary>
+    Public Property AlineacionTexto As AlinearTexto
+        Get
+            Select Case txtValor.HorizontalContentAlignment
+                Case System.Windows.HorizontalAlignment.Center : Return AlinearTexto.Centro
+                Case System.Windows.HorizontalAlignment.Right : Return AlinearTexto.Derecha
+                Case Else : Return AlinearTexto.Izquierda
+            End Select
+        End Get
+        Set(value As AlinearTexto)
+            txtValor.HorizontalContentAlignment = If(value = AlinearTexto.Centro, System.Windows.HorizontalAlignment.Center,
+                                                     If(value = AlinearTexto.Derecha, System.Windows.HorizontalAlignment.Right, System.Windows.HorizontalAlignment.Left))
+        End Set
+    End Property
+
+    ''' <summary>Height of the control (as in PeldenixBusq); 0 until set.</summary>
+    Public Property AltodelControl As Integer
+        Get
+            Return _AltodelControl
+        End Get
+        Set(value As Integer)
+            _AltodelControl = value
+            Me.Height = value
+        End Set
+    End Property
+    Private _AltodelControl As Integer
+
+    ''' <summary>When False, Enter still raises PresionaTecla but the control does not move the focus itself.</summary>
+    Public Property DesencadenaPresionaTeclaConEnter As Boolean = True
+
+    ''' <summary>Also checks the minimum and maximum on every text change, not only on leaving.</summary>
+    Public Property RevisarInvalidoCambiaTexto As Boolean
+
+    ''' <summary>Moves the focus to ControlDestinoFoco, or else to the next control (as in PeldenixBusq).</summary>
+    Public Sub MoveToNextUIElement(e As KeyEventArgs)
+        If ControlDestinoFoco IsNot Nothing Then
+            e.Handled = True
+            If TypeOf ControlDestinoFoco Is PeldenixTexto Then
+                DirectCast(ControlDestinoFoco, PeldenixTexto).Enfocar()
+            Else
+                ControlDestinoFoco.Focus()
+            End If
+        Else
+            Dim enfocado = TryCast(Keyboard.FocusedElement, UIElement)
+            If enfocado IsNot Nothing AndAlso enfocado.MoveFocus(New TraversalRequest(FocusNavigationDirection.Next)) Then e.Handled = True
+        End If
+    End Sub
+
+    ''' <summary>Moves the focus to the previous control.</summary>
+    Public Sub MoveToPreviusUIElement(e As KeyEventArgs)
+        Dim enfocado = TryCast(Keyboard.FocusedElement, UIElement)
+        If enfocado IsNot Nothing AndAlso enfocado.MoveFocus(New TraversalRequest(FocusNavigationDirection.Previous)) Then e.Handled = True
+    End Sub
 #End Region
 
 #Region "Valor"
@@ -502,6 +566,11 @@ Public Class PeldenixTexto
     Private Sub TxtValor_TextChanged(sender As Object, e As TextChangedEventArgs)
         If Not _desdeEditor Then ValorDesdeEditor(txtValor.Text)
         MostrarGuia()
+        If RevisarInvalidoCambiaTexto AndAlso Not _desdeEditor AndAlso EsNumero() AndAlso TypeOf ValordelControl Is IComparable Then
+            Dim valor = DirectCast(ValordelControl, IComparable)
+            TieneErrorControl = (ValorMinimo IsNot Nothing AndAlso valor.CompareTo(Convert.ChangeType(ValorMinimo, valor.GetType())) < 0) OrElse
+                                (ValorMaximo IsNot Nothing AndAlso valor.CompareTo(Convert.ChangeType(ValorMaximo, valor.GetType())) > 0)
+        End If
     End Sub
 
     Private Sub TxtValor_PreviewTextInput(sender As Object, e As TextCompositionEventArgs)
@@ -550,7 +619,7 @@ Public Class PeldenixTexto
 
     Private Sub Editor_PreviewKeyDown(sender As Object, e As KeyEventArgs)
         RaiseEvent PresionaTecla(Me, e)
-        If e.Handled Then Return
+        If e.Handled OrElse Not DesencadenaPresionaTeclaConEnter Then Return
         If e.Key = Key.Enter AndAlso Not (Multiline AndAlso sender Is txtValor) Then
             If ControlDestinoFoco IsNot Nothing Then
                 e.Handled = True
