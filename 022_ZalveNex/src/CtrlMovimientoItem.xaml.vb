@@ -36,6 +36,20 @@ Partial Public Class ctrlMovimientoItem
         End Set
     End Property
 
+    ''' <summary>
+    ''' Stored on the municipality search box, like ListaProductos. Only a host that needs the
+    ''' municipality sets it, and setting it shows the box.
+    ''' </summary>
+    Public Property ListaMunicipios As List(Of Municipios)
+        Get
+            Return Me.txbMunicipio.ListaDatos
+        End Get
+        Set(value As List(Of Municipios))
+            Me.txbMunicipio.ListaDatos = value
+            Me.txbMunicipio.Visibility = Visibility.Visible
+        End Set
+    End Property
+
     Public Property Titulo As String
         Get
             Return Me.lbFormMovimiento.Text
@@ -209,63 +223,5 @@ Partial Public Class ctrlMovimientoItem
     Private _PermiteSubTotalSinImpuestos As Boolean = False
     Private _PermiteFletesOtrosBaseImpuestos As Boolean = False
 
-    Friend WithEvents pnlMovimiento As System.Windows.Controls.Grid
-    Friend WithEvents lbFormMovimiento As System.Windows.Controls.TextBlock
-    Friend WithEvents chbProductoInexistente As System.Windows.Controls.CheckBox
-    Friend WithEvents btnLimpiarMovimiento1 As System.Windows.Controls.Button
-    Friend WithEvents pnlBodega As System.Windows.Controls.StackPanel
-    Friend WithEvents txbBodega As AlbeNor.PeldenixBusq
-    Friend WithEvents txbCentroCosto As AlbeNor.PeldenixBusq
-    Friend WithEvents pnlProducto As System.Windows.Controls.StackPanel
-    Friend WithEvents lbItem As System.Windows.Controls.TextBlock
-    Friend WithEvents txbItem As AlbeNor.PeldenixTexto
-    Friend WithEvents pnlDatosProducto As System.Windows.Controls.StackPanel
-    Friend WithEvents txbProducto As AlbeNor.PeldenixBusq
-    Friend WithEvents TooltipProducto As DevExpress.Xpf.Editors.Flyout.FlyoutControl
-    Friend WithEvents lbProdNombre As System.Windows.Documents.Run
-    Friend WithEvents lbProdIva As System.Windows.Documents.Run
-    Friend WithEvents pnlPresentacion As System.Windows.Controls.StackPanel
-    Friend WithEvents cbxPresentacion As AlbeNor.PeldenixTexto
-    Friend WithEvents pnlTalla As System.Windows.Controls.StackPanel
-    Friend WithEvents txbTalla As AlbeNor.PeldenixBusq
-    Friend WithEvents txbNombre As AlbeNor.PeldenixTexto
-    Friend WithEvents iconPromocion As MaterialDesignThemes.Wpf.PackIcon
-    Friend WithEvents ImgDian As System.Windows.Controls.Image
-    Friend WithEvents colEntraSale As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colValUnitario As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colCantidad As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colDesPor As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colDescuento As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colSubTotalSinImptos As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colFletesOtrosBaseImptos As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colOtrosNoBaseImptos As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colValorImpuestos As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colValorTotal As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents colBoton As System.Windows.Controls.ColumnDefinition
-    Friend WithEvents pnlEntraSale As System.Windows.Controls.Grid
-    Friend WithEvents cbxEntraSale As AlbeNor.PeldenixTexto
-    Friend WithEvents lbTextoPrecioUnitario As System.Windows.Controls.TextBlock
-    Friend WithEvents txbPrecioUnitario As AlbeNor.PeldenixTexto
-    Friend WithEvents TooltipPrecio As DevExpress.Xpf.Editors.Flyout.FlyoutControl
-    Friend WithEvents lbTitulosPrecio As System.Windows.Controls.TextBlock
-    Friend WithEvents lbDatosPrecio As System.Windows.Controls.TextBlock
-    Friend WithEvents lbCantidad As System.Windows.Controls.TextBlock
-    Friend WithEvents txbCantidad As AlbeNor.PeldenixTexto
-    Friend WithEvents txbPorcDesc As AlbeNor.PeldenixTexto
-    Friend WithEvents txbDescuento As AlbeNor.PeldenixTexto
-    Friend WithEvents txbSubTotalSinImptos As AlbeNor.PeldenixTexto
-    Friend WithEvents lbFletesYOtros As System.Windows.Controls.TextBlock
-    Friend WithEvents txbFletesOtrosBaseImptos As AlbeNor.PeldenixTexto
-    Friend WithEvents txbOtroBaseImpuesto As AlbeNor.PeldenixTexto
-    Friend WithEvents txbImpuestos As AlbeNor.PeldenixTexto
-    Friend WithEvents TooltipImpuestos As DevExpress.Xpf.Editors.Flyout.FlyoutControl
-    Friend WithEvents lbTitulosImpuestos As System.Windows.Controls.TextBlock
-    Friend WithEvents lbDatosImpuestos As System.Windows.Controls.TextBlock
-    Friend WithEvents lbTituloPerfilIMP As System.Windows.Controls.TextBlock
-    Friend WithEvents lbDatosPefilImpuestos As System.Windows.Controls.TextBlock
-    Friend WithEvents lbTextoValorTotal As System.Windows.Controls.TextBlock
-    Friend WithEvents txbTotal As AlbeNor.PeldenixTexto
-    Friend WithEvents btnAgregar As System.Windows.Controls.Button
-    Friend WithEvents txbDetalleItem As AlbeNor.PeldenixTexto
 
 End Class

@@ -17,15 +17,15 @@ Public Class frmPopUpCorregirCostos
     Private Sub CrearGridDocumentos()
         Dim columnas As New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "SecDoc", .Titulo = "DocSec", .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Cadena, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Tipodoc", .Titulo = "TipoDoc", .TipoDato = TipoDatoGrilla.Numerico, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "DC", .Titulo = "DC", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "Actualizado", .Titulo = "Actualizado", .TipoDato = TipoDatoGrilla.Verdadero_Falso, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Contabilizado", .Titulo = "Contabilizado", .TipoDato = TipoDatoGrilla.Verdadero_Falso, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Tipodoc", .Titulo = "TipoDoc", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "DC", .Titulo = "DC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
+            New ColumnaGrilla With {.Dato = "Actualizado", .Titulo = "Actualizado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Contabilizado", .Titulo = "Contabilizado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Fechadoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
             New ColumnaGrilla With {.Dato = "Costo", .Titulo = "Costo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
             New ColumnaGrilla With {.Dato = "NuevoCosto", .Titulo = "CostoNuevo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
@@ -133,7 +133,7 @@ Public Class frmPopUpCorregirCostos
     End Sub
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim resp = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
 
         If resp.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = resp.Item2

@@ -5,7 +5,7 @@ Imports VelraRo
 Imports ElreNor
 Imports DradeNo
 Imports ZentaVo
-Imports SamitOffline
+Imports PeldenixOffline
 Imports AlbeNor
 
 Partial Public Class frmFacturacionVentas
@@ -13,9 +13,9 @@ Partial Public Class frmFacturacionVentas
     Implements IObserver
 
     Private Async Function SeleccionarComprobante() As Task(Of Boolean)
-        SamitCargando.SetCargando(Me, "Cargando...")
+        PeldenixCargando.SetCargando(Me, "Cargando...")
         Dim response = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True, NumeroFormato, False, False))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         Dim ComprobantesBusqueda = response.Item2
         Dim Columnas As New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "", .Visible = False},
@@ -23,15 +23,15 @@ Partial Public Class frmFacturacionVentas
             New ColumnaGrilla With {.Dato = "IdComprobante", .Titulo = "Cod."},
             New ColumnaGrilla With {.Dato = "DescripcionComprobante", .Titulo = "Nombre", .AutoAncho = True}
         }
-        Dim sbComprobantes As New SamitBusqueda With {.Datos = ComprobantesBusqueda, .Columnas = Columnas}
-        Dim oResp = SamitVentana.Mostrar(sbComprobantes, "Seleccione comprobante, Oficina: " & Parametros.OficinaIngreso.Codigo & "-" & Parametros.OficinaIngreso.Nombre, Me, 0, 0, False, False, 0, SizeToContent.Manual)
+        Dim sbComprobantes As New PeldenixBusqueda With {.Datos = ComprobantesBusqueda, .Columnas = Columnas}
+        Dim oResp = PeldenixVentana.Mostrar(sbComprobantes, "Seleccione comprobante, Oficina: " & Parametros.OficinaIngreso.Codigo & "-" & Parametros.OficinaIngreso.Nombre, Me, 0, 0, False, False, 0, SizeToContent.Manual)
         ' A Nothing response means the search was cancelled, so the screen closes.
-        If IsNothing(oResp) Then SamitVentana.Cerrar(Nothing, Me) : Return False
+        If IsNothing(oResp) Then PeldenixVentana.Cerrar(Nothing, Me) : Return False
         ComprobanteActual = sbComprobantes.ItemSeleccionado
         pnlMovimiento.CentroCosto = ComprobanteActual.CentroCosto
         Await MostrarDatosComp(True)
         Dim okComp As Boolean = Await ValidaResolucion(True)
-        If okComp = False Then SamitVentana.Cerrar(Nothing, Me) : Return False
+        If okComp = False Then PeldenixVentana.Cerrar(Nothing, Me) : Return False
 
         Return True
     End Function
@@ -39,11 +39,11 @@ Partial Public Class frmFacturacionVentas
         ' This checks ComprobanteActual.Codigo, not the Codigo argument. On an API failure the
         ' error is only shown, the old list is kept, and True is still returned.
         If ComprobanteActual.Codigo > 0 Then
-            Dim ComprobantesResDian = Await Task.Run(Function() ApiContabilidad.GetComprobantesResDian(Codigo))
+            Dim ComprobantesResDian = Await Task.Run(Function() ApiContabilidad.GetComprobanteResDian(Codigo))
             If ComprobantesResDian.Item1.Resultado = ApiEstado.OK Then
                 ComprobanteActual.ListaComprobanteResDian = ComprobantesResDian.Item2
             Else
-                SamitMensaje.Mostrar(ComprobantesResDian.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(ComprobantesResDian.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
         Return True
@@ -51,7 +51,7 @@ Partial Public Class frmFacturacionVentas
     Private Async Function MostrarDatosComp(recargar As Boolean) As Task(Of Boolean)
         If IsNothing(ComprobanteActual) Then Return True
         If recargar = True Then
-            Dim response = Await Task.Run(AddressOf ConsultarComprobanteActual)
+            Dim response = Await Task.Run(Function() ApiContabilidad.GetComprobante(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
             ' An empty reload keeps the document chosen in the search grid instead of clearing it.
             If response.Item2.Count > 0 Then
                 ComprobanteActual = response.Item2(0)
@@ -128,8 +128,8 @@ Partial Public Class frmFacturacionVentas
                 ' The control is disabled first so nothing can be edited while the error shows and
                 ' the screen closes.
                 IsEnabled = False
-                SamitMensaje.Mostrar("El comprobante seleccionado no tiene ninguna resolución asignada.", "Resolución Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
-                SamitVentana.Cerrar(Nothing, Me)
+                PeldenixMensaje.Mostrar("El comprobante seleccionado no tiene ninguna resolución asignada.", "Resolución Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixVentana.Cerrar(Nothing, Me)
             Else
                 lbTitulos.Text &= "● Datos Resolucion" & vbCrLf
                 lbDatos.Text &= vbCrLf

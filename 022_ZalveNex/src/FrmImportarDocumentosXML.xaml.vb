@@ -40,7 +40,7 @@ Public Class frmImportarDocumentosXML
     End Sub
     Private Sub CrearGrillaProductosItemsXml()
         Dim list As New ListaColumnaGrilla
-        list.Add(New ColumnaGrilla With {.Dato = "NumeroLinea", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        list.Add(New ColumnaGrilla With {.Dato = "NumeroLinea", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
         list.Add(New ColumnaGrilla With {.Dato = "CodigoProductoProveedor", .Titulo = "Cod.Prov", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         list.Add(New ColumnaGrilla With {.Dato = "CodigoExternoElegido", .Titulo = "Cod. Elegido", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         list.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})

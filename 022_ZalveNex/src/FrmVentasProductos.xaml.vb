@@ -48,7 +48,7 @@ Public Class frmVentasProductos
         ' or in categoria mode.
         If chbVentasAcumuladas.IsChecked = True OrElse TipoMenu = "categoria" Then
             Visible = True
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Codvendedor", .Titulo = "Vend", .TipoDato = TipoDatoGrilla.LongNumerico,
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Codvendedor", .Titulo = "Vend", .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center, .Visible = Visible})
             Columnas.Add(New ColumnaGrilla With {.Dato = "Vendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
@@ -59,7 +59,7 @@ Public Class frmVentasProductos
             Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         End If
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Categoria", .Titulo = "Categ", .TipoDato = TipoDatoGrilla.LongNumerico,
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Categoria", .Titulo = "Categ", .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center, .Visible = Visible})
         Columnas.Add(New ColumnaGrilla With {.Dato = "NombreCategoria", .Titulo = "Nombre Categoria", .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center})
@@ -74,24 +74,24 @@ Public Class frmVentasProductos
             For Each Mes In ListaMonths
                 ' Field names are built from the month code, so a month with Codigo 3 gives Venta3
                 ' and Cantidad3. The rows must expose properties with those names.
-                Columnas.Add(New ColumnaGrilla With {.Dato = $"Venta{Mes.Codigo}", .Titulo = $"Venta {Mes.Nombre}", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-                Columnas.Add(New ColumnaGrilla With {.Dato = $"Cantidad{Mes.Codigo}", .Titulo = $"Cant {Mes.Nombre}", .TipoDato = TipoDatoGrilla.LongNumerico, .FormatoDato = "###0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+                Columnas.Add(New ColumnaGrilla With {.Dato = $"Venta{Mes.Codigo}", .Titulo = $"Venta {Mes.Nombre}", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+                Columnas.Add(New ColumnaGrilla With {.Dato = $"Cantidad{Mes.Codigo}", .Titulo = $"Cant {Mes.Nombre}", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "###0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             Next
         End If
         If TipoMenu = "categoria" Then
-            Columnas.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor Venta", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "DevValor", .Titulo = "Dev. Valor", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "DevIva", .Titulo = "Dev. Iva", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor Venta", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "DevValor", .Titulo = "Dev. Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "DevIva", .Titulo = "Dev. Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             ' In categoria mode the columns are indexed 0 to 9 in the order added here:
             ' Codvendedor, Vendedor, Categoria, NombreCategoria, ValorVenta, ValorIva, DevValor,
             ' DevIva, BaseCalculo and BaseCalculoSinIva. chbTotalesVendedor_Checked hides indices
             ' 2 and 3, and chbIncluirIva_Checked toggles 8 and 9, so inserting or reordering
             ' columns here breaks those handlers.
-            Columnas.Add(New ColumnaGrilla With {.Dato = "BaseCalculo", .Titulo = "Base Calculo", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "BaseCalculoSinIva", .Titulo = "Base Calculo", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "BaseCalculo", .Titulo = "Base Calculo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "BaseCalculoSinIva", .Titulo = "Base Calculo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
         Else
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Ventatotal", .Titulo = "Venta Total", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Ventatotal", .Titulo = "Venta Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             Columnas.Add(New ColumnaGrilla With {.Dato = "CantidadTotal", .Titulo = "Cant Total", .TipoDato = TipoDatoGrilla.Moneda, .FormatoDato = "###0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         End If
         gridVentas.Columnas = Columnas
@@ -571,7 +571,7 @@ Public Class frmVentasProductos
 
 #Region "Controles"
     Public Async Function CargarOficinas() As Task(Of Boolean)
-        Dim tplResultadoConsultaOficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim tplResultadoConsultaOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
         If tplResultadoConsultaOficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = tplResultadoConsultaOficinas.Item2

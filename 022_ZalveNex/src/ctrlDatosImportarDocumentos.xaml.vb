@@ -125,7 +125,7 @@ Public Class ctrlDatosImportarDocumentos
 
     End Sub
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim rec = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim rec = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If rec.Item1.Resultado = VelraRo.ApiEstado.OK Then
             txbOficina.ListaDatos = rec.Item2
         Else

@@ -28,7 +28,7 @@ Partial Public Class ctrlMovimientoItem
         ' compared with the stock value.
         Decimal.TryParse(txbTotal.ValordelControl, productoActualCostoTotal)
         productoActualCostoTotal = Math.Round(productoActualCostoTotal, 2)
-        Dim resp = Await Task.Run(Function() Informes.ObtenerCostoProducto(producto, UsuarioActual.Empresa, bodega))
+        Dim resp = Await Task.Run(Function() ApiFacturacion.GetSaldosProductos(ProductoD:=producto, ProductoH:=producto, BodegaDesde:=bodega, Bodegahasta:=bodega))
 
         ' If the cost query does not come back SATISFACTORIO, no check is made and the function
         ' returns True.

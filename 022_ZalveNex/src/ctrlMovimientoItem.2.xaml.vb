@@ -367,11 +367,11 @@ Partial Public Class ctrlMovimientoItem
             Dim listaImpuestosMovimiento As List(Of MovimientoInventarioImpuesto) = MovimientoActual.ImpuestosMovimiento
             ' This overwrites the public CantidadCostoCero on every calculation, so a value set
             ' from outside lasts only until the next run. It is True only for purchase entries.
-            CantidadCostoCero = tipoDocumento = TipoDocumentoInventario.EntradasPorCompras
+            CantidadCostoCero = tipoDocumento = TipoDocumentoInventario.Compra
             Dim EditarCostoCero = False
             ' Zero-cost editing applies only when an existing purchase-entry line with value 0 is
             ' being edited. New lines never get it.
-            If mov.Valor = 0 And tipoDocumento = TipoDocumentoInventario.EntradasPorCompras And EditandoMovimiento = True Then
+            If mov.Valor = 0 And tipoDocumento = TipoDocumentoInventario.Compra And EditandoMovimiento = True Then
                 EditarCostoCero = True
             End If
 
@@ -382,7 +382,7 @@ Partial Public Class ctrlMovimientoItem
 
             ' On a failed calculation the whole line is cleared and focus goes back to the
             ' product. The previous values stay as they were.
-            If result.Resultado.Resultado <> Resultado.EXITO Then
+            If result.Resultado.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(result.Resultado.DetalleTexto, "Error calculando precios", MessageBoxButton.OK, MessageBoxImage.Error)
                 LimpiarFormularioMovimiento(True, True)
                 txbProducto.Enfocar()
@@ -420,7 +420,7 @@ Partial Public Class ctrlMovimientoItem
 
             ' The general rule runs first: taxes are editable only in modoInexistente or for
             ' production. The purchase block below can then reopen the field.
-            If modoInexistente Or tipoDocumento = TipoDocumentoInventario.Produccion Then
+            If modoInexistente Or tipoDocumento = TipoDocumentoInventario.NotaProduccion Then
                 txbImpuestos.SoloLectura = False
             Else
                 txbImpuestos.SoloLectura = True
@@ -428,7 +428,7 @@ Partial Public Class ctrlMovimientoItem
             ' For purchase documents of inventory items, when VAT entry is allowed and the third
             ' party is responsible for VAT or consumption tax, the field accepts changes but its
             ' text stays read-only. Changes are made through F5.
-            If (tipoDocumento = TipoDocumentoInventario.Compras) And (Me.TipoItem = TipoMovimientoItem.InventarioItem) Then
+            If (tipoDocumento = TipoDocumentoInventario.Compra) And (Me.TipoItem = TipoMovimientoItem.InventarioItem) Then
                 If Parametros.ParametrosInventario.PermiteDigitarIvaCompras Then
                     If Me.Tercero IsNot Nothing AndAlso (tercero.ResponsableIVA Or tercero.ResponsableImpoconsumo) Then
                         txbImpuestos.SoloLectura = False
@@ -466,14 +466,14 @@ Partial Public Class ctrlMovimientoItem
         MovimientoActual.PreciosConfig.PreciosOtrasListas = precios
     End Sub
 
-    Public Property TipoItem As TipoMovimientoItem
-        Get
-            Return _TipoItem
-        End Get
-        Set(ByVal value As TipoMovimientoItem)
-            _TipoItem = value
-        End Set
-    End Property
+    Private _TipoDoc As String
+    Private _LargoCodigosProducto As Integer
+    Private _FechaDocumento As Date?
+    Private _Tercero As BelneLio.Cliente
+    Private _ControlDestinoFoco As UIElement
+    Private _ListaMovFacturado As List(Of MovimientoInventario)
+    Private _EditandoMovimiento As Boolean
+    Private _CantidadCostoCero As Boolean
 
     Public Property TipoDoc As String
         Get
@@ -519,33 +519,6 @@ Partial Public Class ctrlMovimientoItem
         End Get
         Set(ByVal value As UIElement)
             _ControlDestinoFoco = value
-        End Set
-    End Property
-
-    Public Property MovimientoActual As MovimientoInventario
-        Get
-            Return _MovimientoActual
-        End Get
-        Set(ByVal value As MovimientoInventario)
-            _MovimientoActual = value
-        End Set
-    End Property
-
-    Public Property copiaMovimientoActual As MovimientoInventario
-        Get
-            Return _copiaMovimientoActual
-        End Get
-        Set(ByVal value As MovimientoInventario)
-            _copiaMovimientoActual = value
-        End Set
-    End Property
-
-    Public Property ListaMovDocDevolver As List(Of MovimientoInventario)
-        Get
-            Return _ListaMovDocDevolver
-        End Get
-        Set(ByVal value As List(Of MovimientoInventario))
-            _ListaMovDocDevolver = value
         End Set
     End Property
 

@@ -114,7 +114,7 @@ Partial Public Class ctrlMovimientoItem
         Dim tipoDocInventario As TipoDocumentoInventario = TipoDocHelper.CastStringToTipoDocumentoInventario(TipoDoc)
         ' A negative subtotal is rejected only on credit notes. The message is shown only when no
         ' earlier check failed.
-        If subtotalSinImp < Decimal.Zero AndAlso tipoDocInventario = TipoDocumentoInventario.NotaCredito Then
+        If subtotalSinImp < Decimal.Zero AndAlso tipoDocInventario = TipoDocumentoInventario.DevolucionVenta Then
             If resultado = True Then
                 PeldenixMensaje.Mostrar("El valor subtotal sin Impuestos no puede tener un valor negativo.", "Invalido", MessageBoxButton.OK, MessageBoxImage.Error)
                 txbPrecioUnitario.Enfocar()
@@ -178,7 +178,7 @@ Partial Public Class ctrlMovimientoItem
 
 
         chbProductoInexistente.IsChecked = False
-        txbCantidad.TipodeDatos = TipodeDato.Numerico
+        txbCantidad.TipodeDatos = TipodeDato.Numeros
         ' The quantity goes back to a whole-number format, for example 1234 shows as "1,234".
         txbCantidad.FormatoNumero = "#,##0"
 

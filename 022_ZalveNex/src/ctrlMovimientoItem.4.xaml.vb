@@ -42,7 +42,7 @@ Partial Public Class ctrlMovimientoItem
     ''' </summary>
     Private Sub AbrirToolTipImpuestos()
         If Not TooltipImpuestos.IsOpen Then
-            If CalcularPrecioResult IsNot Nothing And CalcularPrecioResult.ImpuestosResult IsNot Nothing Then
+            If CalcularPrecioResult IsNot Nothing AndAlso CalcularPrecioResult.ImpuestosResult IsNot Nothing Then
                 If MovimientoActual.PreciosConfig.ImpuestosConfig IsNot Nothing Then
                     Dim impconfig = MovimientoActual.PreciosConfig.ImpuestosConfig
                     lbTitulosImpuestos.Text = ""
@@ -53,7 +53,7 @@ Partial Public Class ctrlMovimientoItem
                     For Each item In CalcularPrecioResult.ImpuestosResult.ImpuestosMovimiento
                         ' Taxes are matched to the profile by CodTipoIva. A result with no
                         ' matching profile entry is left out of the popup.
-                        Dim impconf = impconfig.PerfilImpConfig.FirstOrDefault(Function(x) x.TipoIva.CodTipoIva = item.CodigoImpuesto)
+                        Dim impconf = impconfig.PerfilImpConfig.FirstOrDefault(Function(x) x.TipoIva.CodIva = item.CodigoImpuesto)
                         If impconf IsNot Nothing Then
                             Dim tipoAplica = IIf(item.EsPorcentaje, "Porc", "Valor")
                             Dim tiva = impconf.TipoIva.TextoClaseImp.ToLower
@@ -196,7 +196,7 @@ Partial Public Class ctrlMovimientoItem
     ''' </summary>
     Private Sub SeleccionarListaPrecio()
         Dim columnasBusqueda As New ListaColumnaGrilla
-        columnasBusqueda.Add(New ColumnaGrilla With {.Dato = "NumeroLista", .Titulo = "Cod.", .TipoDato = TipoDatoGrilla.Numerico})
+        columnasBusqueda.Add(New ColumnaGrilla With {.Dato = "NumeroLista", .Titulo = "Cod.", .TipoDato = TipoDatoGrilla.DecimalCondicionado})
         columnasBusqueda.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
         columnasBusqueda.Add(New ColumnaGrilla With {.Dato = "PrecioMedio", .Titulo = "Precio", .TipoDato = TipoDatoGrilla.Moneda})
         Dim busquedadLista As New AlbeNor.PeldenixBusqueda With
@@ -228,7 +228,7 @@ Partial Public Class ctrlMovimientoItem
     End Sub
     Private Sub TxbDetalleItem_EntraControl(sender As Object, e As RoutedEventArgs)
         ' Expands to a multiline box of 80 only while it is being edited.
-        txbDetalleItem.TipodeDatos = TipodeDato.TextoMultilinea
+        txbDetalleItem.Multiline = True
         txbDetalleItem.Height = 80
     End Sub
 #End Region
@@ -363,7 +363,7 @@ Partial Public Class ctrlMovimientoItem
             Dim codbod = CInt(txbBodega.ValordelControl)
             If Not IsNothing(MovimientoActual.DatosProducto) Then
                 If MovimientoActual.DatosProducto.ExistenciasBodegas.Count > 0 Then
-                    Dim productoBodega = MovimientoActual.DatosProducto.ExistenciasBodegas.Find(Function(x) x.Codbod = codbod)
+                    Dim productoBodega = MovimientoActual.DatosProducto.ExistenciasBodegas.Find(Function(x) x.CodBodega = codbod)
                     Return productoBodega
                 End If
             End If

@@ -4,7 +4,6 @@ Imports AlbeNor
 
 Partial Public Class ctrlMovimientoItem
     Inherits System.Windows.Controls.UserControl
-    Implements System.Windows.Markup.IComponentConnector
 
     ''' <summary>
     ''' F5 on the non-base "other" amount opens the per-unit health tax popup. Any other key, or a
@@ -23,7 +22,7 @@ Partial Public Class ctrlMovimientoItem
                         ' ImpuestosTerId matches it are offered. With no third party, or no such
                         ' tax set, every configured product tax is offered.
                         Dim listaImp = (From imp In listaImpuestosPU
-                                        Where imp.ConfigImpuesto.ImpuestoConf.ImpuestosTerId = Tercero.IncluyeImpNoBaseSaludable
+                                        Where imp.CodTipoIva = Tercero.IncluyeImpNoBaseSaludable
                                         Select imp).ToList
                         listaImpuestosPU = listaImp
                     End If
@@ -87,19 +86,5 @@ Partial Public Class ctrlMovimientoItem
                 End If
             End If
         End If
-    End Sub
-
-    '''<summary>
-    '''InitializeComponent
-    '''</summary>
-    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-     Global.System.CodeDom.Compiler.GeneratedCodeAttribute("PresentationBuildTasks", "4.0.0.0")>  _
-    Public Sub InitializeComponent() Implements Global.System.Windows.Markup.IComponentConnector.InitializeComponent
-        If _contentLoaded Then
-            Return
-        End If
-        _contentLoaded = true
-        Dim resourceLocater As Global.System.Uri = New Global.System.Uri("/ZalveNex;component/vistas/facturacion/ctrlmovimientoitem.xaml", Global.System.UriKind.Relative)
-        Global.System.Windows.Application.LoadComponent(Me, resourceLocater)
     End Sub
 End Class

@@ -17,7 +17,7 @@ Partial Public Class ctrlMovimientoItem
         Dim codigoBodega = txbBodega.ValordelControl
         Dim SeCambioAlgo As Boolean = False
 
-        Dim res As (ApiResponse, List(Of ZalvaBex.InformeSaldoProductos)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.ObtenerSaldosProductosListaconTallas(TxbProducto.ValordelControl, codigoBodega, 1, 1))
+        Dim res As (ApiResponse, List(Of ZalvaBex.InformeSaldoProductos)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetSaldosProductos(ProductoD:=TxbProducto.ValordelControl, ProductoH:=TxbProducto.ValordelControl, ConsultaPorTalla:=True, BodegaDesde:=codigoBodega, Bodegahasta:=codigoBodega))
         If res.Item2.Count > 0 Then
             saldoProducto = res.Item2.First
             If Not IsNothing(saldoProducto) Then
@@ -81,7 +81,7 @@ Partial Public Class ctrlMovimientoItem
             producto = ListaProductos.First(Function(dato) dato.Codigo = codigo.Trim)
             res.Estado = "OK"
         Else
-            productoList = Await Task.Run(Function() ZalvaBex.ApiFacturacion.ObtenerProductoCodigo(codigo))
+            productoList = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetDatosProducto(codigo))
             producto = productoList.Item2
             res = productoList.Item1
         End If
@@ -99,10 +99,10 @@ Partial Public Class ctrlMovimientoItem
             Decimal.TryParse(txbCantidad.ValordelControl, cantEntrada)
             If prod.PermiteCantDecimales Then
                 txbCantidad.FormatoNumero = "#,##0.0000"
-                txbCantidad.TipodeDatos = TipodeDato.Decimal
+                txbCantidad.TipodeDatos = TipodeDato.NumerosCon_2_Decimales
             Else
                 txbCantidad.FormatoNumero = "#,##0"
-                txbCantidad.TipodeDatos = TipodeDato.Entero
+                txbCantidad.TipodeDatos = TipodeDato.Numeros
             End If
             ' An empty, unparsable or non-positive quantity becomes 1.
             If cantEntrada <= 0 Then
@@ -144,7 +144,7 @@ Partial Public Class ctrlMovimientoItem
             ' empty list, so promotions from a previous product do not carry over. A failed call
             ' leaves the previous list in place.
             If (prod.TipoProducto = "R" Or prod.TipoProducto = "D") And TipoDoc = "VE" Then
-                Dim ResPro As (ApiResponse, List(Of Promocion)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.ObtenerPromocionxCodProdxCodTercero(codigo, ControlDocumento.Tercero?.Identificacion))
+                Dim ResPro As (ApiResponse, List(Of Promocion)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetPromociones(codigo))
                 If ResPro.Item1.Resultado = ApiEstado.OK Then
                     MovimientoActual.Promociones = ResPro.Item2
                 End If
@@ -201,7 +201,7 @@ Partial Public Class ctrlMovimientoItem
                     preciosPresentacion = PrecioProductoOffline(prod.Codigo, pres.CodigoPresentacion, Parametros.ParametrosInventario, idTercero)
                     Resp.Estado = "OK"
                 Else
-                    Dim respesta As (ApiResponse, PreciosPresentacion) = Await Task.Run(Function() ApiFacturacion.ObtenerPrecioProducto(prod.Codigo, pres.CodigoPresentacion, FechaFiltro, nit, idTercero))
+                    Dim respesta As (ApiResponse, PreciosPresentacion) = Await Task.Run(Function() ApiFacturacion.GetPrecioProducto(prod.Codigo, pres.CodigoPresentacion, FechaFiltro, Parametros.OficinaIngreso.Codigo, nit, idTercero))
                     preciosPresentacion = respesta.Item2
                     Resp = respesta.Item1
                 End If
@@ -237,7 +237,7 @@ Partial Public Class ctrlMovimientoItem
                         ' Tabla Impuesto condicionado
                         If Not IsNothing(pres) Then
 
-                            Dim ResImpuesto As (ApiResponse, List(Of ImpuestoCondicionado)) = Await Task.Run(Function() ApiFacturacion.ObtenerImpuestoCondicionadoporProductoCliFech(prod.Codigo, nit, FechaFiltro))
+                            Dim ResImpuesto As (ApiResponse, List(Of ImpuestoCondicionado)) = Await Task.Run(Function() ApiFacturacion.ValidarImpuestoCondicionado(prod.Codigo, FechaFiltro))
                             If ResImpuesto.Item1.Resultado = ApiEstado.OK Then
                                 If ResImpuesto.Item2.Count > 0 Then
                                     ImgDian.Visibility = Windows.Visibility.Visible

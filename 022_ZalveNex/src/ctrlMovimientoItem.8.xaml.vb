@@ -84,7 +84,9 @@ Partial Public Class ctrlMovimientoItem
                                                                ' The search fills the list through an argument, so
                                                                ' the list travels back in the tuple with the
                                                                ' response.
-                                                               Dim busqueda = buscarProductoPorCodigoODescripcion(tCodigo, productosEncontrados)
+                                                               Dim resBusqueda = ApiFacturacion.GetProductos(parametroBusqueda:=tCodigo)
+                                                               Dim busqueda = resBusqueda.Item1
+                                                               productosEncontrados = resBusqueda.Item2
                                                                Return (busqueda, productosEncontrados)
                                                            End Function)
 
@@ -164,7 +166,9 @@ Partial Public Class ctrlMovimientoItem
             If Not FechaConsulta.HasValue Then FechaConsulta = FechaTrabajo
             Dim respuesta = Await Task.Run(Function()
                                                Dim existenciaProducto As List(Of InformeSaldoProductos) = Nothing
-                                               Dim apiResp As ApiResponse = saberSiHayExistenciasDeProducto(productoActual, existenciaProducto, productoHijoPromo, consultaSaldoPorTalla, codigoTalla)
+                                               Dim saldos = ApiFacturacion.GetSaldosProductos(ProductoD:=productoActual, ProductoH:=productoActual, ConsultaPorTalla:=consultaSaldoPorTalla, BodegaDesde:=bodega, Bodegahasta:=bodega, talla:=codigoTalla)
+                                               Dim apiResp As ApiResponse = saldos.res
+                                               existenciaProducto = saldos.listSaldos
 
                                                Return (apiResp, existenciaProducto)
                                            End Function)
@@ -222,7 +226,7 @@ Partial Public Class ctrlMovimientoItem
                         ' For a promotion child, the line quantity is scaled by the child's total
                         ' promotion quantity. For example, 3 units with child quantities 1 and 1
                         ' give 6.
-                        Multiplicador = ListaPromocion.Where(Function(c) c.ProductoHijo = productoHijoPromo).Sum(Function(c) c.Cantidad)
+                        Multiplicador = ListaPromocion.Where(Function(c) c.CodigoProducto = productoHijoPromo).Sum(Function(c) c.Cantidad)
                         CantPres = CDec(ItemDetalleProducto.Cantidad * Multiplicador)
                     End If
 
@@ -230,7 +234,7 @@ Partial Public Class ctrlMovimientoItem
                     If Not IsNothing(ListaMovFacturado) AndAlso SumaItemsPedidos = 0 Then
                         'Habilitado Para Promociones que manejan la suma total de los hijos asi no tengan pedidos
                         If IsNothing(productoHijoPromo) Then
-                            SumaItemsPedidos = ListaMovFacturado.Where(Function(c) c.ProductoPadre = productoHijoPromo).Sum(Function(c) c.CantidadPresentacion)
+                            SumaItemsPedidos = ListaMovFacturado.Where(Function(c) c.Producto = productoHijoPromo).Sum(Function(c) c.CantidadPresentacion)
                             existenciaEnBodega = existenciaEnBodega + SumaItemsPedidos
                         Else
                             SumaItemsPedidos = CantPres

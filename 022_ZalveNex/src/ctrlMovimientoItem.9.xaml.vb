@@ -17,14 +17,14 @@ Partial Public Class ctrlMovimientoItem
 
         For Each itExistencia In listaComponentesPromocion
 
-            Dim resRespuesta = Await Task.Run(Function() ServicioProducto.ObtenerProducto(itExistencia.CodigoProducto))
+            Dim resRespuesta = Await Task.Run(Function() ApiFacturacion.GetDatosProducto(itExistencia.CodigoProducto))
 
             ' A failed lookup adds no error for this component.
             If resRespuesta.Item1.Resultado = ApiEstado.OK Then
                 Dim productoTmp As Producto = resRespuesta.Item2
 
                 Dim listpresentacionesPorDefecto = productoTmp.Presentaciones.Where(Function(p) p.Predeterminado = True).ToList
-                Dim listExistenciaBodega = productoTmp.ExistenciasBodegas.Where(Function(p) p.Bodega = bodega).ToList
+                Dim listExistenciaBodega = productoTmp.ExistenciasBodegas.Where(Function(p) p.CodBodega = bodega).ToList
 
                 If listExistenciaBodega.Count > 0 Then
                     If listpresentacionesPorDefecto.Count > 0 Then

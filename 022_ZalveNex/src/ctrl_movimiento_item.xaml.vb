@@ -32,7 +32,7 @@ Partial Public Class ctrlMovimientoItem
         Dim fechaValidacion = CDate(IIf(FechaDocumento.HasValue, FechaDocumento, Parametros.FechaTrabajo))
         If ControlDocumento.ConsultarPromociones AndAlso Not IsNothing(Presen) AndAlso
            (Prod.TipoProducto = "P" Or Prod.TipoProducto = "S") Then
-            Dim resultadoPromo = Await Task.Run(Function() ApiFacturacion.GetPrecioProductoEnPromocion(prod.Codigo, CInt(Presen.CodigoPresentacion), Presen.factor, Cant, fechaValidacion, Parametros.OficinaIngreso.Codigo, IIf(CodPromo > 0, CodPromo, 0)))
+            Dim resultadoPromo = Await Task.Run(Function() ApiFacturacion.ConsultarPrecioPromocion(Parametros.OficinaIngreso.Codigo, Cant, fechaValidacion, Prod, Presen))
             Dim resp = resultadoPromo.Item1
             Dim NewPromo = resultadoPromo.Item2
             If resp.Resultado = ApiEstado.OK Then
@@ -64,7 +64,7 @@ Partial Public Class ctrlMovimientoItem
     End Sub
 
     Private async function CargarProductosyExistencias(Optional bodega As Integer = 0) as Task(of Boolean)
-        Dim resultadoProductos = await Task.Run(Function() ApiFacturacion.GetProductosConExistencia(bodega, OficinaMovimiento.Codigo, Parametros.FechaTrabajo))
+        Dim resultadoProductos = await Task.Run(Function() ApiFacturacion.BusquedaProductos(Parametros.OficinaIngreso.Codigo, Parametros.FechaTrabajo, bodega))
         Dim resp = resultadoProductos.Item1
         Dim ListProduc = resultadoProductos.Item2
         If resp.Resultado = ApiEstado.OK Then

@@ -68,7 +68,7 @@ Partial Public Class frmAforoConsultar
         columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Aforos.DireccionEnvio), .Titulo = "Dirección", .TipoDato = TipoDatoGrilla.Texto,
                    .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
 
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Aforos.Anulado), .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Logico,
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(Aforos.Anulado), .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Booleano,
                    .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
 

@@ -183,12 +183,12 @@ Public Class frmAforoDatosPaquete
                 cbxEmpaque.ItemsSource = Resultado.Item2
                 cbxEmpaque.ValordelControl = Resultado.Item2.First.Codigo
             Else
-                Mostrar("La Tabla de Catalogo cl_empaque_aforos no existe o no tiene datos", "", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("La Tabla de Catalogo cl_empaque_aforos no existe o no tiene datos", "", MessageBoxButton.OK, MessageBoxImage.Error)
                 ' An empty catalog closes the dialog with Nothing, the same result as Salir.
                 Cerrar(Nothing, Me)
             End If
         Else
-            Mostrar(Resultado.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function

@@ -27,7 +27,7 @@ Public Class frmAsignarListaClientes : Implements IObserver
         LColumnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         LColumnas.Add(New ColumnaGrilla With {.Dato = "NombreTercero", .Titulo = "Nombre del Cliente", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ' Seleccionado is the only editable column; it carries the assignment that Guardar sends.
-        LColumnas.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "En lista", .TipoDato = TipoDatoGrilla.SiNo, .AlineacionHeader = HorizontalAlignment.Center, .Editable = True})
+        LColumnas.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "En lista", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Editable = True})
 
         gridClientes.Columnas = LColumnas
     End Sub

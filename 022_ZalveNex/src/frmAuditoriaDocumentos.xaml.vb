@@ -152,19 +152,19 @@ Partial Public Class frmAuditoriaDocumentos
 
     Private Sub CrearGrillaDocumentos()
         Dim lista As New ListaColumnaGrilla
-        lista.Add(New ColumnaGrilla With {.Dato = "OrigenTexto", .Titulo = "Origen", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Doc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .CriterioFiltro = ClauseType.BeginsWith})
-        lista.Add(New ColumnaGrilla With {.Dato = "TipoDocumento", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha Doc.", .TipoDato = TipoDatoGrilla.FechaGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
-        lista.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lista.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Creado Por", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "DiasCaptura", .Titulo = "Dias Captura", .TipoDato = TipoDatoGrilla.NumeroGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Modificado", .Titulo = "Modificado", .TipoDato = TipoDatoGrilla.SiNoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "EstadoDocumentoTexto", .Titulo = "Estado Doc.", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "EstadoRevisionTexto", .Titulo = "Revision", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "UsuarioRevision", .Titulo = "Reviso", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "OrigenTexto", .Titulo = "Origen", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Doc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .CriterioFiltro = ClauseType.BeginsWith})
+        lista.Add(New ColumnaGrilla With {.Dato = "TipoDocumento", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha Doc.", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
+        lista.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Creado Por", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "DiasCaptura", .Titulo = "Dias Captura", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Modificado", .Titulo = "Modificado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "EstadoDocumentoTexto", .Titulo = "Estado Doc.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "EstadoRevisionTexto", .Titulo = "Revision", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "UsuarioRevision", .Titulo = "Reviso", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridDocumentos.Columnas = lista
 
         gridDocumentos.AgregarTotalesAColumna.Clear()
@@ -193,14 +193,14 @@ Partial Public Class frmAuditoriaDocumentos
 
     Private Sub CrearGrillaContenido()
         Dim lista As New ListaColumnaGrilla
-        lista.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.NumeroGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
-        lista.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lista.Add(New ColumnaGrilla With {.Dato = "ValUnidad", .Titulo = "Vr. Unitario", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lista.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Vr. Venta", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lista.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Vr. Iva", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lista.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
+        lista.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "ValUnidad", .Titulo = "Vr. Unitario", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Vr. Venta", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Vr. Iva", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         gridContenido.Columnas = lista
 
         gridContenido.AgregarTotalesAColumna.Clear()
@@ -213,13 +213,13 @@ Partial Public Class frmAuditoriaDocumentos
 
     Private Sub CrearGrillaAsiento()
         Dim lista As New ListaColumnaGrilla
-        lista.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.NumeroGrilla, .Ancho = 50, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.TextoGrilla, .Ancho = 90, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "CuentaNombre", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.TextoGrilla, .Ancho = 240, .AlineacionHeader = HorizontalAlignment.Center, .CriterioFiltro = ClauseType.BeginsWith})
-        lista.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N0", .Ancho = 110, .AlineacionHeader = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.TextoGrilla, .AutoAncho = True, .AnchoMinimo = 300, .AlineacionHeader = HorizontalAlignment.Center, .CriterioFiltro = ClauseType.BeginsWith})
-        lista.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Debito", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .Ancho = 130, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lista.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Credito", .TipoDato = TipoDatoGrilla.NumeroGrilla, .FormatoDato = "N2", .Ancho = 130, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 50, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 90, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "CuentaNombre", .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 240, .AlineacionHeader = HorizontalAlignment.Center, .CriterioFiltro = ClauseType.BeginsWith})
+        lista.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .Ancho = 110, .AlineacionHeader = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AnchoMinimo = 300, .AlineacionHeader = HorizontalAlignment.Center, .CriterioFiltro = ClauseType.BeginsWith})
+        lista.Add(New ColumnaGrilla With {.Dato = "Debitos", .Titulo = "Debito", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .Ancho = 130, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lista.Add(New ColumnaGrilla With {.Dato = "Creditos", .Titulo = "Credito", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .Ancho = 130, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         gridAsiento.Columnas = lista
 
         gridAsiento.AgregarTotalesAColumna.Clear()
@@ -230,20 +230,20 @@ Partial Public Class frmAuditoriaDocumentos
 
     Private Sub CrearGrillaBitacora()
         Dim lista As New ListaColumnaGrilla
-        lista.Add(New ColumnaGrilla With {.Dato = "FechaSys", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaHoraGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Accion", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Terminal", .Titulo = "Terminal", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Motivo", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
+        lista.Add(New ColumnaGrilla With {.Dato = "FechaSys", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Accion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Terminal", .Titulo = "Terminal", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Motivo", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
         gridBitacora.Columnas = lista
     End Sub
 
     Private Sub CrearGrillaObservaciones()
         Dim lista As New ListaColumnaGrilla
-        lista.Add(New ColumnaGrilla With {.Dato = "FechaSys", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaHoraGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = TipoDatoGrilla.TextoGrilla, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
+        lista.Add(New ColumnaGrilla With {.Dato = "FechaSys", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = ClauseType.BeginsWith})
         gridObservaciones.Columnas = lista
     End Sub
 
@@ -278,8 +278,8 @@ Partial Public Class frmAuditoriaDocumentos
             lbCobertura.Text = $"Revisados {revisados:N0} de {totalDocumentos:N0} documentos ({porcentaje:N1} %) - {valorTocado:N0} de {valorTotal:N0}"
             ' The pending breakdown appears only when at least one document has an observation.
             If observados > 0 Then
-                Dim porResponder = ListaDocumentos.Count(Function(d) d.EsperaRespuesta)
-                Dim porCerrar = ListaDocumentos.Count(Function(d) d.EsperaCierre)
+                Dim porResponder = ListaDocumentos.Where(Function(d) d.EsperaRespuesta).Count
+                Dim porCerrar = ListaDocumentos.Where(Function(d) d.EsperaCierre).Count
                 lbCobertura.Text &= $"   |   Observaciones: {porResponder:N0} por responder, {porCerrar:N0} respondidas por cerrar"
             End If
         End If
@@ -638,7 +638,7 @@ Partial Public Class frmAuditoriaDocumentos
     End Sub
 
     Private Async Sub btnConforme_Click(sender As Object, e As RoutedEventArgs)
-        Await EjecutarAccion(RevisionComentario.TipoComentario.Conforme)
+        Await EjecutarAccion(RevisionComentario.TipoComentario.MarcaConforme)
     End Sub
 
     Private Async Sub btnObservar_Click(sender As Object, e As RoutedEventArgs)
@@ -675,7 +675,7 @@ Partial Public Class frmAuditoriaDocumentos
             ' Each action type maps to one server call. A type not listed leaves respuesta Nothing
             ' and reports a connection error.
             Select Case tipo
-                Case RevisionComentario.TipoComentario.Conforme
+                Case RevisionComentario.TipoComentario.MarcaConforme
                     respuesta = Await Task.Run(Function() ApiAuditoria.MarcarDocumentoConforme(documento.Origen, documento.Documento, texto))
                 Case RevisionComentario.TipoComentario.Observacion
                     respuesta = Await Task.Run(Function() ApiAuditoria.ObservarDocumento(documento.Origen, documento.Documento, texto))
@@ -696,7 +696,7 @@ Partial Public Class frmAuditoriaDocumentos
                 Return
             End If
 
-            PeldenixNotificacion.Mostrar($"Revision del documento {documento.Doc} guardada", "Auditoria", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
+            PeldenixNotificacion.Mostrar($"Revision del documento {documento.Doc} guardada", "Auditoria", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             Ocupado = False

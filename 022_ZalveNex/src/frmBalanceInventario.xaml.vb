@@ -30,13 +30,13 @@ Partial Public Class frmBalanceInventario
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadAnterior", .Titulo = "Cant Anterior", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorAnterior", .Titulo = "Val Anterior", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadEntra", .Titulo = "Cant Entra", .TipoDato = TipoDatoGrilla.CantidadDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorEntra", .Titulo = "Val Entra", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadSale", .Titulo = "Cant Sale", .TipoDato = TipoDatoGrilla.CantidadDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorSale", .Titulo = "Val Sale", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadFinal", .Titulo = "Cant Final", .TipoDato = TipoDatoGrilla.CantidadDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorFinal", .Titulo = "Val Final", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorAnterior", .Titulo = "Val Anterior", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadEntra", .Titulo = "Cant Entra", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorEntra", .Titulo = "Val Entra", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadSale", .Titulo = "Cant Sale", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorSale", .Titulo = "Val Sale", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadFinal", .Titulo = "Cant Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorFinal", .Titulo = "Val Final", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridBalanceInventario.Columnas = ListaColumnas
     End Sub
@@ -56,7 +56,7 @@ Partial Public Class frmBalanceInventario
             txbBodegaHasta.IsEnabled = True
             txbBodegaDesde.Enfocar()
         Else
-            SamitMensaje.Mostrar("La Oficina no tiene Bodegas Asignadas", "Error cargando Bodegas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("La Oficina no tiene Bodegas Asignadas", "Error cargando Bodegas", MessageBoxButton.OK, MessageBoxImage.Error)
             txbBodegaDesde.IsEnabled = False
             txbBodegaHasta.IsEnabled = False
             txbOficina.Enfocar()
@@ -96,10 +96,10 @@ Partial Public Class frmBalanceInventario
                 txbProductoDesde.ListaDatos = ProductosResponse.Item2
                 txbProductoHasta.ListaDatos = ProductosResponse.Item2
             Else
-                SamitMensaje.Mostrar(ProductosResponse.Item1.DetalleTexto, "No Existen Productos", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(ProductosResponse.Item1.DetalleTexto, "No Existen Productos", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Else
-            SamitMensaje.Mostrar(ProductosResponse.Item1.DetalleTexto, "Error consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ProductosResponse.Item1.DetalleTexto, "Error consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ' Always returns True. Failures are only reported through the message box.
@@ -115,7 +115,7 @@ Partial Public Class frmBalanceInventario
                 txbCategoriaHasta.ListaDatos = CategoriasResponse.Item2
             End If
         Else
-            SamitMensaje.Mostrar(CategoriasResponse.Item1.DetalleTexto, "Error consultando Categorias", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(CategoriasResponse.Item1.DetalleTexto, "Error consultando Categorias", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -128,7 +128,7 @@ Partial Public Class frmBalanceInventario
                 txbMarca.ListaDatos = MarcasResponse.Item2
             End If
         Else
-            SamitMensaje.Mostrar(MarcasResponse.Item1.DetalleTexto, "Error consultando Marcas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(MarcasResponse.Item1.DetalleTexto, "Error consultando Marcas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -201,14 +201,14 @@ Partial Public Class frmBalanceInventario
         If Not hayError Then
             ' The overlay is removed before any result check, so an error message box is never
             ' shown under it.
-            SamitCargando.SetCargando(Me, "Cargando Balance de Inventario...")
+            PeldenixCargando.SetCargando(Me, "Cargando Balance de Inventario...")
 
             ' Blank or unparsable numeric filters reach the API as 0, and blank product codes as
             ' empty strings. The report title, totals and grid all come from the list this call
             ' returns.
             Dim BalanceResponse = Await Task.Run(Function() ApiFacturacion.GetBalanceInventario(OficinaP, MesDesdeP, MesHastaP, BodegaDesdeP, BodegaHastaP, ProductoDesdeP, ProductoHastaP, CategoriaDesdeP, CategoriaHastaP, AplicacionP, MarcaP, Nothing, Nothing, False, False, Nothing, False, Nothing))
 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If BalanceResponse.Item1.Resultado = ApiEstado.OK Then
                 ' An empty result leaves the previous grid rows, totals and button states as they
@@ -223,7 +223,7 @@ Partial Public Class frmBalanceInventario
                     btnImprimir.IsEnabled = True
                 End If
             Else
-                SamitMensaje.Mostrar(BalanceResponse.Item1.DetalleTexto, "Error Cargando Saldos de Inventario", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(BalanceResponse.Item1.DetalleTexto, "Error Cargando Saldos de Inventario", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
 
@@ -323,17 +323,17 @@ Partial Public Class frmBalanceInventario
         Dim MesDesde As CodigoNombreTipo = txbMesDesde.SelectedItem
         Dim MesHasta As CodigoNombreTipo = txbMesHasta.SelectedItem
 
-        SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
+        PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
 
         ' The report is built from the last fetched list. Filter fields edited after the search
         ' still change the month names in the title, but not the rows.
         Dim Reporte = Await Task.Run(Function() ReportControllerFacturacion.GetRptBalanceInventario(ListaBalanceInventario, MesDesde.Nombre, MesHasta.Nombre, Parametros.GetReportSesion))
-        SamitCargando.RemoveCargando(Me)
-        SamitRptVisualizar.PrevisualizarReporte(Reporte, Nothing, True)
+        PeldenixCargando.RemoveCargando(Me)
+        PeldenixRptVisualizar.PrevisualizarReporte(Reporte, Nothing, True)
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub gridBalanceInventario_SeleccionaItem(sender As Object, e As EventArgs)
@@ -348,7 +348,7 @@ Partial Public Class frmBalanceInventario
             .Producto = BalanceSeleccionado.Codigo,
             .Bodega = BalanceSeleccionado.Bodega,
             .TipoDocumento = ""}
-        SamitVentana.Mostrar(New frmConsultaMovimientosVentas With {.OpcionesConsulta = Opcionesconsulta, .DevolverSeleccionado = False}, "Consulta Movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual)
+        PeldenixVentana.Mostrar(New frmConsultaMovimientosVentas With {.OpcionesConsulta = Opcionesconsulta, .DevolverSeleccionado = False}, "Consulta Movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual)
     End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
@@ -359,21 +359,21 @@ Partial Public Class frmBalanceInventario
             CrearGrillaBalanceInventario()
             txbMesDesde.ItemsSource = Parametros.ListaMeses
             txbMesHasta.ItemsSource = Parametros.ListaMeses
-            SamitCargando.SetCargando(Me, "Cargando Oficinas...")
+            PeldenixCargando.SetCargando(Me, "Cargando Oficinas...")
             ' Offices must be loaded before the office value is set, and warehouses before
             ' FiltrarBodegas reads the cache.
             Await CargarOficinas()
             txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
-            SamitCargando.SetText("Cargando Bodegas...", Me)
+            PeldenixCargando.SetText("Cargando Bodegas...", Me)
             Await CargarBodegas()
             FiltrarBodegas(Parametros.OficinaIngreso.Codigo)
-            SamitCargando.SetText("Cargando Productos...", Me)
+            PeldenixCargando.SetText("Cargando Productos...", Me)
             Await CargarProductos()
-            SamitCargando.SetText("Cargando Categorias...", Me)
+            PeldenixCargando.SetText("Cargando Categorias...", Me)
             Await CargarCategorias()
-            SamitCargando.SetText("Cargando Marcas...", Me)
+            PeldenixCargando.SetText("Cargando Marcas...", Me)
             Await CargarMarcas()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             ' The form attaches only after every list is loaded, so change notifications never
             ' arrive mid-load.
@@ -405,12 +405,12 @@ Partial Public Class frmBalanceInventario
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' On error the office picker keeps its previous list.
-        Dim OficinasResponse = Await Task.Run(Function() GetOficinas(0, True, 0, False))
+        Dim OficinasResponse = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
 
         If OficinasResponse.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos() = OficinasResponse.Item2
         Else
-            SamitMensaje.Mostrar(OficinasResponse.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(OficinasResponse.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -423,7 +423,7 @@ Partial Public Class frmBalanceInventario
                 ListadoBodegas = BodegasResponse.Item2
             End If
         Else
-            SamitMensaje.Mostrar(BodegasResponse.Item1.DetalleTexto, "Error Cargando Bodegas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(BodegasResponse.Item1.DetalleTexto, "Error Cargando Bodegas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function

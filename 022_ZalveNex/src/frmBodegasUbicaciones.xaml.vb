@@ -45,7 +45,7 @@ Public Class frmBodegasUbicaciones
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Codigo",
             .Titulo = "Bodega",
-            .TipoDato = TipoDatoGrilla.Numerico,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .AlineacionHeader = System.Windows.HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
@@ -53,7 +53,7 @@ Public Class frmBodegasUbicaciones
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Oficina",
             .Titulo = "Oficina",
-            .TipoDato = TipoDatoGrilla.Numerico,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .AlineacionHeader = System.Windows.HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
@@ -61,7 +61,7 @@ Public Class frmBodegasUbicaciones
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Centrocosto",
             .Titulo = "CC",
-            .TipoDato = TipoDatoGrilla.Numerico,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .AlineacionHeader = System.Windows.HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
@@ -99,7 +99,7 @@ Public Class frmBodegasUbicaciones
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Secuencial",
             .Titulo = "Secuencial",
-            .TipoDato = TipoDatoGrilla.Numerico,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .AlineacionHeader = System.Windows.HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
@@ -137,7 +137,7 @@ Public Class frmBodegasUbicaciones
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Vigente",
             .Titulo = "Vigente",
-            .TipoDato = TipoDatoGrilla.Check,
+            .TipoDato = TipoDatoGrilla.Booleano,
             .AlineacionHeader = System.Windows.HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
         })
@@ -358,7 +358,7 @@ Public Class frmBodegasUbicaciones
     ''' return value.
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim resultado = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
         If resultado.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = resultado.Item2
         Else

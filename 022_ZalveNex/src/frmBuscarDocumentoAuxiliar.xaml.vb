@@ -437,7 +437,7 @@ Public Class frmBuscarDocumentoAuxiliar
 
                 'Transforma la cotizacion en documento de inventario si es facturacion
                 If Me.Facturacion Then
-                    Dim CotizacionInventarioTransformado = CType(Cotizacion, ZalvaBex.Cotizacion).ToDocumentoInv
+                    Dim CotizacionInventarioTransformado = CType(Cotizacion, ZalvaBex.Cotizacion).ToDocumentoInv(Parametros.EmpresaIngreso, Parametros.ParametrosInventario)
 
                     'Si tiene movientos
                     If CotizacionInventarioTransformado.Movimientos.Count > 0 Then

@@ -113,11 +113,11 @@ Public Class frmCajasCreacion
     Private Sub CrearGrillCajas()
         Dim ListaColumnas As New ListaColumnaGrilla
 
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "OficinaCaja", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "OficinaCaja", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodCaja", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NomCaja", .Titulo = "Nombre Caja", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PuertoPos", .Titulo = "Puerto Impresora", .TipoDato = TipoDatoGrilla.CadenaCaracteres, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PuertoBalanza", .Titulo = "Puerto Balanza", .TipoDato = TipoDatoGrilla.CadenaCaracteres, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PuertoPos", .Titulo = "Puerto Impresora", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PuertoBalanza", .Titulo = "Puerto Balanza", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridCajas.Columnas = ListaColumnas
     End Sub
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
@@ -165,7 +165,7 @@ Public Class frmCajasCreacion
 
     Public Async Function CargarOficinas() As Task(Of Boolean)
         Dim Res As Boolean
-        Dim Resp As (Resp As ApiResponse, Lista As List(Of Oficina)) = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim Resp As (Resp As ApiResponse, Lista As List(Of Oficina)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
 
         If Resp.Resp.Resultado = ApiEstado.Ok Then
             txbOficina.ListaDatos = Resp.Lista

@@ -126,7 +126,7 @@ Partial Public Class frmCajerosCreacion
             CajeroActual.MiIni = MiIni.DateTime
             CajeroActual.MiFin = MiFin.DateTime
             CajeroActual.JuIni = JuIni.DateTime
-            CajeroActual.JuFin = CalleVel.DateTime
+            CajeroActual.JuFin = JuFin.DateTime
             CajeroActual.ViIni = ViIni.DateTime
             CajeroActual.ViFin = ViFin.DateTime
             CajeroActual.SaIni = SaIni.DateTime
@@ -177,7 +177,7 @@ Partial Public Class frmCajerosCreacion
         MiIni.EditValue = Cajero.MiIni
         MiFin.EditValue = Cajero.MiFin
         JuIni.EditValue = Cajero.JuIni
-        CalleVel.EditValue = Cajero.JuFin
+        JuFin.EditValue = Cajero.JuFin
         ViIni.EditValue = Cajero.ViIni
         ViFin.EditValue = Cajero.ViFin
         SaIni.EditValue = Cajero.SaIni
@@ -305,7 +305,7 @@ Partial Public Class frmCajerosCreacion
         MiIni.EditValue = "00:00"
         MiFin.EditValue = "23:59"
         JuIni.EditValue = "00:00"
-        CalleVel.EditValue = "23:59"
+        JuFin.EditValue = "23:59"
         ViIni.EditValue = "00:00"
         ViFin.EditValue = "23:59"
         SaIni.EditValue = "00:00"
@@ -396,7 +396,7 @@ Partial Public Class frmCajerosCreacion
     End Function
 
     Public Async Function CargarOficinas() As Task(Of Boolean)
-        Dim OficinasDB = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim OficinasDB = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
         If OficinasDB.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = OficinasDB.Item2
         Else

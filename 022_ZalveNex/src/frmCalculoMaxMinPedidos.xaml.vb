@@ -77,11 +77,11 @@ Public Class frmCalculoMaxMinPedidos
         ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantSalidas", .Titulo = "Total Ventas", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
         ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "UnidVendidas", .Titulo = "Total Unidades", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
         ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "VentaDiaria", .Titulo = "Venta Diaria", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "0.0000", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadActual", .Titulo = "Cantidad Actual", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadActual", .Titulo = "Cantidad Actual", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
         ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Diasdeinventario", .Titulo = "Dias Stock", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadParaDias", .Titulo = "Cant Dias", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadSugerida", .Titulo = "Cantidad Sugerida", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadAPedir", .Titulo = "Cantidad Final", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadParaDias", .Titulo = "Cant Dias", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadSugerida", .Titulo = "Cantidad Sugerida", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        ListaColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CantidadAPedir", .Titulo = "Cantidad Final", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
         gridProductos.Columnas = ListaColumnasGrilla
         gridProductos.grid.SortBy("Nombre")
     End Sub
@@ -383,7 +383,7 @@ Public Class frmCalculoMaxMinPedidos
 
 #Region "Cargando Controles Asíncronos"
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim ConsultaOficinas = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim ConsultaOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If ConsultaOficinas.Item1.Resultado = ApiEstado.Ok Then
             ' Assigned even when the list is empty, unlike the other lookups.
             txbOficina.ListaDatos = ConsultaOficinas.Item2

@@ -35,11 +35,11 @@ Public Class frmCambioPreciosFijos
     Private Sub CrearGrillaListaPrecioProducto()
         Dim columnas As New ListaColumnaGrilla
 
-        columnas.Add(New ColumnaGrilla With {.Dato = "Lista", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombreProd", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Presenta", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombrePres", .Titulo = "NombrePres", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Lista", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombreProd", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Presenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombrePres", .Titulo = "NombrePres", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "UltCompra", .Titulo = "UltFecCompra", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "UltValCompra", .Titulo = "UltValCompra", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         columnas.Add(New ColumnaGrilla With {.Dato = "UltVenta", .Titulo = "UltFecVenta", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})

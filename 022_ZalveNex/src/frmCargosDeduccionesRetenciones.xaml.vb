@@ -67,7 +67,7 @@ Public Class frmCargosDeduccionesRetenciones
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As Windows.RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As Windows.RoutedEventArgs)
@@ -85,15 +85,15 @@ Public Class frmCargosDeduccionesRetenciones
         CargarGrillaConceptos()
 
         'Cargar los conceptos de retencion
-        SamitCargando.SetCargando(Me, "Cargando Conceptos Retencione")
+        PeldenixCargando.SetCargando(Me, "Cargando Conceptos Retencione")
         ' The two loads run one after the other so the overlay text matches the request in
         ' progress. The overlay is removed only after both finish.
         Await CargarConceptosRetencion()
 
-        SamitCargando.SetText("Cargando Conceptos Contrapartida", Me)
+        PeldenixCargando.SetText("Cargando Conceptos Contrapartida", Me)
         Await CargarConceptoContrapartida()
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         cargoForm = True
     End Sub
@@ -108,7 +108,7 @@ Public Class frmCargosDeduccionesRetenciones
         Else
             ' On failure the picker keeps whatever items it had before, which is none on first
             ' load.
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ' This returns True even when the service reports an error, which is surfaced only through
@@ -122,7 +122,7 @@ Public Class frmCargosDeduccionesRetenciones
         If response.Item1.Resultado = ApiEstado.OK Then
             cbxConceptoContrapartida.ItemsSource = response.Item2
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -135,7 +135,7 @@ Public Class frmCargosDeduccionesRetenciones
             ' The list is replaced only on OK; on failure the previous list stays.
             listaAutoRetenciones = response.Item2
         Else
-            SamitMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True

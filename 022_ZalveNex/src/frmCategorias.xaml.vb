@@ -66,11 +66,11 @@ Public Class frmCategorias
     ''' </summary>
     Private Sub CrearGrillaCategorias()
         Dim ListaColumnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "CodigoCategoria", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "CodigoCategoria", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
            New ColumnaGrilla With {.Dato = "NombreCategoria", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
            New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
            New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
-           New ColumnaGrilla With {.Dato = "NumeroProductos", .Titulo = "Productos", .TipoDato = TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Center},
+           New ColumnaGrilla With {.Dato = "NumeroProductos", .Titulo = "Productos", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "EsEnConsignacionTexto", .Titulo = "Consignación", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center}
         }
         gridCategorias.Columnas = ListaColumnas

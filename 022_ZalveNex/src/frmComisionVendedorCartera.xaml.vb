@@ -259,7 +259,7 @@ Public Class frmComisionVendedorCartera
     End Function
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim resp = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
+        Dim resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, Nothing))
         If resp.Item1.Resultado = ApiEstado.Ok Then
             ' Unlike the other loaders, this one assigns the result even when it is empty.
             txbOficina.ListaDatos = resp.Item2

@@ -75,10 +75,10 @@ Public Class frmComprasVentas
         ldc.Add(New ColumnaGrilla With {.Dato = "TipoDoc", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center})
         ldc.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.fecha, .AlineacionHeader = HorizontalAlignment.Center})
         ldc.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ldc.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ldc.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ldc.Add(New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .Visible = False})
         ldc.Add(New ColumnaGrilla With {.Dato = "NombreTercero", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        ldc.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.cantidad, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ldc.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ldc.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ldc.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Iva", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ldc.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
@@ -305,7 +305,7 @@ Public Class frmComprasVentas
     ''' previous ListaDatos in place.
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim oficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim oficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If oficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficinaDesde.ListaDatos = oficinas.Item2
             txbOficinaHasta.ListaDatos = oficinas.Item2

@@ -28,8 +28,8 @@ Public Class frmConfigFacturacionElectronicaPos
     Private Sub CrearGrillPosElectronica()
         Dim listaColumnas As New ListaColumnaGrilla
         With listaColumnas
-            .Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "MontoDesde", .Titulo = "Monto Aplica", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            .Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "MontoDesde", .Titulo = "Monto Aplica", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             .Add(New ColumnaGrilla With {.Dato = "DocFacElect", .Titulo = "Doc Elect", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
             .Add(New ColumnaGrilla With {.Dato = "Mensaje", .Titulo = "Mensaje", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
             .Add(New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
@@ -151,7 +151,7 @@ Public Class frmConfigFacturacionElectronicaPos
         End If
     End Function
     Async Function CargarOficinas() As Task(Of Boolean)
-        Dim dataOfic = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim dataOfic = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If dataOfic.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = dataOfic.Item2
         Else

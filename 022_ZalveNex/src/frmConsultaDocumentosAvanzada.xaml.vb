@@ -34,7 +34,7 @@ Partial Public Class frmConsultaDocumentosAvanzada
         Columnas.Add(New ColumnaGrilla With {.Dato = "Doc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
-        Columnas.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.TextoFecha,
+        Columnas.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto,
@@ -42,7 +42,7 @@ Partial Public Class frmConsultaDocumentosAvanzada
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Decimales,
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         gridDocumentos.Columnas = Columnas
 
@@ -65,9 +65,9 @@ Partial Public Class frmConsultaDocumentosAvanzada
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center,
                      .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.TextoFecha,
+        Columnas.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Anulado", .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Logico,
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Anulado", .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Booleano,
                      .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridDocumentos.Columnas = Columnas
         gridDocumentos.grid.SortBy("Secuencial")
@@ -130,7 +130,7 @@ Partial Public Class frmConsultaDocumentosAvanzada
                 ' second call.
                 Dim MovsRes = ApiFacturacion.GetConversionDocumentoMovimiento(Item.Secuencial)
                 Item.Movimientos = MovsRes.Item2
-                Cerrar(Item, Me)
+                PeldenixVentana.Cerrar(Item, Me)
             End If
         Else
 
@@ -141,7 +141,7 @@ Partial Public Class frmConsultaDocumentosAvanzada
                 ' the grid row.
                 Dim ResDoc = ApiFacturacion.GetDocumentoPorSecuencial(Item.Secuencial, "", 0, Item.BD)
                 Dim Retorno As DocumentoInventarioConsulta = ResDoc.Item2
-                Cerrar(Retorno, Me)
+                PeldenixVentana.Cerrar(Retorno, Me)
             End If
 
         End If
@@ -149,7 +149,7 @@ Partial Public Class frmConsultaDocumentosAvanzada
     End Sub
     Private Sub BtnCancelar_Click(sender As Object, e As RoutedEventArgs)
         ' Nothing tells the caller that no document was chosen.
-        Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>

@@ -48,10 +48,10 @@ Public Class frmConsultaDocumentosCSA218
         oListaColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroSecuencial", .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
         oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         oListaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Cedula", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Cedula", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor Documento", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Anulado", .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor Documento", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        oListaColumnas.Add(New ColumnaGrilla With {.Dato = "Anulado", .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridDocumentos.Columnas = oListaColumnas
     End Sub
     ''' <summary>

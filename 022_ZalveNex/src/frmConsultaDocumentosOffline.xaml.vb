@@ -7,7 +7,7 @@ Imports DevExpress.Xpf.Bars
 Imports VelraRo
 Imports ElreNor
 Imports ZalvaBex
-Imports SamitOffline
+Imports PeldenixOffline
 Imports AlbeNor
 
 ''' <summary>
@@ -65,16 +65,16 @@ Public Class frmConsultaDocumentosOffline
 
       ' Editing changes the document through the server, so it is refused while offline.
       If Parametros.ModoOffline Then
-        SamitMensaje.Mostrar("Aun no hay conexion con el servidor para editar el documento", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Information)
+        PeldenixMensaje.Mostrar("Aun no hay conexion con el servidor para editar el documento", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Information)
         Return
       End If
 
       Dim nombreForm As String = ""
-      Dim menuForm As SamitMenu
+      Dim menuForm As PeldenixMenu
       Dim iconoForm As ImageSource
 
       ' A fresh random value on every click, so each opened tab carries its own instance code.
-      menuForm = New SamitMenu() With {.CodInstanciaActual = New Random().NextDouble().ToString, .Parametro = docSeleccionado.TipoDocumento}
+      menuForm = New PeldenixMenu() With {.CodInstanciaActual = New Random().NextDouble().ToString, .Parametro = docSeleccionado.TipoDocumento}
       nombreForm = "Registrar Ventas"
       iconoForm = New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/Ventas_20x20.png", UriKind.Relative))
       ' Sales is the default. Only "CO" changes the tab title and icon, and both kinds open in
@@ -89,7 +89,7 @@ Public Class frmConsultaDocumentosOffline
       ' list.
       docSeleccionado.Terminado = False
 
-      Await SamitModulo.GuardarDocumentoEnTabla(docSeleccionado)
+      Await PeldenixModulo.GuardarDocumentoEnTabla(Of DocumentoInventario)(docSeleccionado)
       Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
 
       Dim FormVentas = New frmFacturacionVentas() With {
@@ -98,7 +98,7 @@ Public Class frmConsultaDocumentosOffline
       frmPrincipal.AbrirFormularioEnTab(FormVentas, nombreForm, iconoForm, menuForm)
 
     Catch ex As Exception
-      SamitMensaje.Mostrar($"Ocurrio un error y no se puede editar el documento:{ex.Message}", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Error)
+      PeldenixMensaje.Mostrar($"Ocurrio un error y no se puede editar el documento:{ex.Message}", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Error)
     End Try
 
   End Sub
@@ -111,7 +111,7 @@ Public Class frmConsultaDocumentosOffline
   Private Sub QuitarDocumento(documento As DocumentoInventario)
     ' Nothing happens when no row is selected.
     If Not IsNothing(documento) Then
-      SamitModulo.BorrasDatosDocumentoPorId(documento.Id)
+      PeldenixModulo.BorrasDatosDocumentoPorId(documento.Id)
       ' Every attached screen reloads its list, including this one through UpdateFromObservable.
       Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
 
@@ -140,14 +140,14 @@ Public Class frmConsultaDocumentosOffline
               New ColumnaGrilla() With {
                 .Dato = "TipoDocumento",
                 .Titulo = "Tipo Documento",
-                .TipoDato = TipoDatoGrilla.DatoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
                },
               New ColumnaGrilla() With {
                 .Dato = "TipoDocTexto",
                 .Titulo = "Nombre",
-                .TipoDato = TipoDatoGrilla.DatoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Left,
                 .AutoAncho = True
@@ -163,14 +163,14 @@ Public Class frmConsultaDocumentosOffline
               New ColumnaGrilla() With {
                 .Dato = "Tercero",
                 .Titulo = "Doc. Identidad",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
               },
               New ColumnaGrilla() With {
                 .Dato = "TerEstab",
                 .Titulo = "Estab",
-                .TipoDato = TipoDatoGrilla.Numerico,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center
              },
              New ColumnaGrilla() With {
@@ -190,7 +190,7 @@ Public Class frmConsultaDocumentosOffline
               New ColumnaGrilla() With {
                 .Dato = "MensajeError",
                 .Titulo = "Error",
-                .TipoDato = TipoDatoGrilla.DatoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Left,
                 .AutoAncho = True
@@ -217,13 +217,13 @@ Public Class frmConsultaDocumentosOffline
     gridDocumentos.GrillaDetalle = CrearGrillaMovimientos()
   End Sub
 
-  Private Function CrearGrillaMovimientos() As SamitGrilla
-    Dim grillaMov As SamitGrilla = New SamitGrilla()
+  Private Function CrearGrillaMovimientos() As PeldenixGrilla
+    Dim grillaMov As PeldenixGrilla = New PeldenixGrilla()
     Dim listaColumnas As ListaColumnaGrilla = New ListaColumnaGrilla() From {
             New ColumnaGrilla() With {
                 .Dato = "Item",
                 .Titulo = "Item",
-                .TipoDato = TipoDatoGrilla.DatoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center,
                 .Ancho = 60.0
@@ -231,21 +231,21 @@ Public Class frmConsultaDocumentosOffline
             New ColumnaGrilla() With {
                 .Dato = "Producto",
                 .Titulo = "Producto",
-                .TipoDato = TipoDatoGrilla.DatoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Ancho = 80.0
             },
             New ColumnaGrilla() With {
                 .Dato = "ProductoDescripcion",
                 .Titulo = "Nombre Producto",
-                .TipoDato = TipoDatoGrilla.DatoTexto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .AutoAncho = True
             },
             New ColumnaGrilla() With {
                 .Dato = "CantidadPresentacion",
                 .Titulo = "Cantidad",
-                .TipoDato = TipoDatoGrilla.Entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center,
                 .Ancho = 60.0
@@ -312,18 +312,18 @@ Public Class frmConsultaDocumentosOffline
   End Sub
 
   Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-    SamitVentana.Cerrar(Nothing, Me)
+    PeldenixVentana.Cerrar(Nothing, Me)
   End Sub
 
   Private Sub gridDocumentos_SeleccionaItem(sender As Object, e As EventArgs)
     Dim DocumentoSeleccionado As DocumentoInventario = gridDocumentos.ItemSeleccionado
     ' Selecting a row closes the window and hands the document back to whoever opened it.
-    SamitVentana.Cerrar(DocumentoSeleccionado, Me)
+    PeldenixVentana.Cerrar(DocumentoSeleccionado, Me)
   End Sub
 
   Private Async Sub BtnSubirDocumento_Click(sender As Object, e As RoutedEventArgs)
     If Parametros.ModoOffline Then
-      SamitMensaje.Mostrar("Aun no se puede subir el documento porque no hay conexion con el servidor, intentelo mas tarde.", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Information)
+      PeldenixMensaje.Mostrar("Aun no se puede subir el documento porque no hay conexion con el servidor, intentelo mas tarde.", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Information)
       Return
     End If
 
@@ -344,9 +344,9 @@ Public Class frmConsultaDocumentosOffline
                                                              .Contabilizar = True,
                                                              .ValidarExistencia = True}
 
-          SamitCargando.SetCargando(Me, "Guardando Documento...")
+          PeldenixCargando.SetCargando(Me, "Guardando Documento...")
           Dim guardarDocResp = Await Task.Run(Function() ApiFacturacion.GuardarDocumento(reqDoc))
-          SamitCargando.RemoveCargando(Me)
+          PeldenixCargando.RemoveCargando(Me)
 
           If guardarDocResp.Item1.Resultado = ApiEstado.Ok Then
 
@@ -359,10 +359,10 @@ Public Class frmConsultaDocumentosOffline
             ' it has a non-blank ClaveTecnica. Purchases without a resolution go straight to
             ' printing.
             If Not IsNothing(ComprobanteResDian.Item2) AndAlso ((ComprobanteResDian.Item2.TipoFactura = 4 Or ComprobanteResDian.Item2.TipoFactura = 6) And Not String.IsNullOrWhiteSpace(ComprobanteResDian.Item2.ClaveTecnica)) Then
-              SamitCargando.SetCargando(Me, "Enviando documento electronico...")
+              PeldenixCargando.SetCargando(Me, "Enviando documento electronico...")
               'Se intenta enviar la factura electronica
               Dim FactResp = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(doc.Secuencial, Parametros.UsuarioIngreso.Login))
-              SamitCargando.RemoveCargando(Me)
+              PeldenixCargando.RemoveCargando(Me)
 
               If FactResp.Resultado = ApiEstado.Ok Then
                 ' Not awaited, so the print window opens without waiting for the attachments
@@ -370,9 +370,9 @@ Public Class frmConsultaDocumentosOffline
                 Task.Run(Function() ApiFacturacion.SubirAdjuntosFacturaElectronica(doc.Secuencial))
 
                 Dim IconoDian As New BitmapImage(New Uri("/AlbeNor;component/Recursos/dian.png", UriKind.Relative))
-                SamitNotificacion.Mostrar("Documento electronico enviado correctamente", "Facturacion Electronica", 3, IconoDian, Brushes.Green)
+                PeldenixNotificacion.Mostrar("Documento electronico enviado correctamente", "Facturacion Electronica", 3, IconoDian, Brushes.Green)
               Else
-                SamitMensaje.Mostrar(FactResp.DetalleTexto(), "Error Facturacion Electronica", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(FactResp.DetalleTexto(), "Error Facturacion Electronica", MessageBoxButton.OK, MessageBoxImage.Error)
                 If Not IsNothing(FactResp.ObjetoRes) Then
                   ' The failed response is kept as JSON in a text file named from "VE_", the
                   ' Secuencial and the current time. That keeps it available after the message box
@@ -385,22 +385,22 @@ Public Class frmConsultaDocumentosOffline
             ' Printing follows any successful save, whether or not the electronic invoice was sent
             ' or accepted.
             Dim formPrint As frmDocumentoPrint = New frmDocumentoPrint With {.SecuencialDocumento = doc.Secuencial}
-            SamitVentana.Mostrar(formPrint, "Imprimir Documento", Me)
+            PeldenixVentana.Mostrar(formPrint, "Imprimir Documento", Me)
 
             ' The local copy is deleted only after the server save succeeded. A failed save leaves
             ' it listed so it can be retried. The local Id is used here, not the server document.
-            SamitModulo.BorrasDatosDocumentoPorId(docSeleccionado.Id)
+            PeldenixModulo.BorrasDatosDocumentoPorId(docSeleccionado.Id)
             BuscarDocumentos()
 
           Else
-            SamitMensaje.Mostrar(guardarDocResp.Item1.DetalleTexto(), "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(guardarDocResp.Item1.DetalleTexto(), "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
           End If
         End If
       Else
-        SamitMensaje.Mostrar("No se pudo consultar el comprobante", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        PeldenixMensaje.Mostrar("No se pudo consultar el comprobante", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
       End If
     Else
-      SamitMensaje.Mostrar(ComprobanteResp.Item1.DetalleTexto(), "Error al consultar el comprobante Documento", MessageBoxButton.OK, MessageBoxImage.Error)
+      PeldenixMensaje.Mostrar(ComprobanteResp.Item1.DetalleTexto(), "Error al consultar el comprobante Documento", MessageBoxButton.OK, MessageBoxImage.Error)
     End If
   End Sub
 End Class

@@ -83,7 +83,7 @@ Public Class frmConsultaMovimientosVentas
         With ColumnasGrilla
             .Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "DocumentoNombre", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaCorta, .AlineacionHeader = HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})
 
             ' With no third party chosen (0 or less), rows can mix third parties, so third-party
             ' columns are shown.
@@ -100,8 +100,8 @@ Public Class frmConsultaMovimientosVentas
 
             .Add(New ColumnaGrilla With {.Dato = "Comprobante", .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bod", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = Windows.HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "CantEntra", .Titulo = "Cant Entra", .TipoDato = TipoDatoGrilla.Integer, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "CantSale", .Titulo = "Cant Sale", .TipoDato = TipoDatoGrilla.Integer, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "CantEntra", .Titulo = "Cant Entra", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "CantSale", .Titulo = "Cant Sale", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "ValEntra", .Titulo = "Valor Entra", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
             .Add(New ColumnaGrilla With {.Dato = "ValSale", .Titulo = "Valor Sale", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
             .Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor Venta", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
@@ -446,7 +446,7 @@ Public Class frmConsultaMovimientosVentas
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim response = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, Nothing))
+        Dim response = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, Nothing))
 
         If response.Item1.Resultado = ApiEstado.Ok Then
             txbOficina.ListaDatos = response.Item2

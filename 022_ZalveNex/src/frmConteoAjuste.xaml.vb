@@ -37,7 +37,7 @@ Public Class frmConteoAjuste
                    {
                     .Dato = "Producto",
                     .Titulo = "Producto",
-                    .TipoDato = TipoDatoGrilla.CadenaTexto,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center
                    }
         )
@@ -46,7 +46,7 @@ Public Class frmConteoAjuste
                    {
                     .Dato = "NombreProducto",
                     .Titulo = "Nombre del Producto",
-                    .TipoDato = TipoDatoGrilla.CadenaTexto,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .AutoAncho = True
                    }
@@ -56,7 +56,7 @@ Public Class frmConteoAjuste
                {
                 .Dato = "CantidadEntra",
                 .Titulo = "Cantidad Entra",
-                .TipoDato = TipoDatoGrilla.NumeroDecimales,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
                }
@@ -66,7 +66,7 @@ Public Class frmConteoAjuste
                {
                 .Dato = "CantidadSale",
                 .Titulo = "Cantidad Sale",
-                .TipoDato = TipoDatoGrilla.NumeroDecimales,
+                .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
                }

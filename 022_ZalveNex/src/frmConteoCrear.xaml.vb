@@ -32,14 +32,14 @@ Public Class frmConteoCrear
 
         ' NameOf ties each column to its ConteoNew property, so renaming a property keeps the
         ' binding.
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.IdConteo), .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.NombreConteo), .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.IdConteo), .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.NombreConteo), .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.FechaCorteINV), .Titulo = "Fecha Corte", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.Oficina), .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.NombreBodega), .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.Terminado), .Titulo = "Terminado", .TipoDato = TipoDatoGrilla.Check, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.Contabilizado), .Titulo = "Contabilizado", .TipoDato = TipoDatoGrilla.Check, .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.Oficina), .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.NombreBodega), .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.Terminado), .Titulo = "Terminado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(ConteoNew.Contabilizado), .Titulo = "Contabilizado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
         gridConteos.Columnas = ColumnasGrilla
     End Sub
 
@@ -300,7 +300,7 @@ Public Class frmConteoCrear
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
         'Cargar las Oficinas
-        Dim respuesta = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             Me.txbOficina.ListaDatos = respuesta.Item2
         Else

@@ -25,19 +25,19 @@ Public Class frmConteoEntrada
 
     Private Sub CrearGrillaProductos()
         Dim listaColumnas As New ListaColumnaGrilla
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CodConteo", .Titulo = "Conteo", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CodConteo", .Titulo = "Conteo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ' Current stock and its value are hidden, so the grid shows only the physical count.
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Existencia", .Titulo = "Cant. Actual", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CostoExistencia", .Titulo = "Valor Actual", .TipoDato = TipoDatoGrilla.Dinero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ConteoFisico", .Titulo = "Conteo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Editable = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CostoConteoFisico", .Titulo = "Costo Conteo", .TipoDato = TipoDatoGrilla.Dinero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Ubicacion", .Titulo = "Ubicacion General", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "UbicacionEsp", .Titulo = "Ubicacion Especifica", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Ajustado", .Titulo = "Ajustado", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Existencia", .Titulo = "Cant. Actual", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CostoExistencia", .Titulo = "Valor Actual", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Visible = False})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ConteoFisico", .Titulo = "Conteo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Editable = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CostoConteoFisico", .Titulo = "Costo Conteo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Ubicacion", .Titulo = "Ubicacion General", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "UbicacionEsp", .Titulo = "Ubicacion Especifica", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Ajustado", .Titulo = "Ajustado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridConteoDatos.Columnas = listaColumnas
         gridConteoDatos.grid.View.SearchPanelHorizontalAlignment = HorizontalAlignment.Stretch
     End Sub

@@ -33,13 +33,13 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
         ' Each Dato must match a property name on ZalvaBex.Contratos, because the grid
         ' is fed that list directly.
         lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NumContrato", .Titulo = "Número Contrato", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = AlbeNor.TipoDatoGrilla.TextoLargo, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "FechaInicia", .Titulo = "Fecha Inicio", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "FechaFin", .Titulo = "Fecha Fin", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Monto", .Titulo = "Monto", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .TipoDato = AlbeNor.TipoDatoGrilla.TextoCheck, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "LimitaMonto", .Titulo = "Limitado", .TipoDato = AlbeNor.TipoDatoGrilla.TextoCheck, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UsrCrea", .Titulo = "Creado", .TipoDato = AlbeNor.TipoDatoGrilla.TextoLargo, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .TipoDato = AlbeNor.TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "LimitaMonto", .Titulo = "Limitado", .TipoDato = AlbeNor.TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UsrCrea", .Titulo = "Creado", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         lista.Add(New AlbeNor.ColumnaGrilla With {.Dato = "FechaCrea", .Titulo = "Fecha", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         Me.gridListaContratoClientes.Columnas = lista
@@ -164,7 +164,7 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
     End Function
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub LimpiarFormulario()
@@ -215,7 +215,7 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
 
             Dim contrato As ZalvaBex.Contratos = GetClienteContrato()
 
-            SamitCargando.SetCargando(Me, "Guardando...")
+            PeldenixCargando.SetCargando(Me, "Guardando...")
 
             Result = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GuardarContratoCliente(contrato))
 
@@ -223,7 +223,7 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
 
             ' The overlay is removed before the result is checked, so it never stays up after a
             ' failed save.
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If ApiRespuesta.Resultado = ApiEstado.Ok Then
 
@@ -235,7 +235,7 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
                 Me.txbNumContrato.Enfocar()
 
             Else
-                SamitMensaje.Mostrar(ApiRespuesta.DetalleTexto, "Error Guardando", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(ApiRespuesta.DetalleTexto, "Error Guardando", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
 
         End If
@@ -263,12 +263,12 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
             Me.CargarImagenesFormulario()
             CrearGrillaListaPromocion()
 
-            SamitCargando.SetCargando(Me, "Cargando Lista de Clientes...")
+            PeldenixCargando.SetCargando(Me, "Cargando Lista de Clientes...")
             ' Clients load before sellers, and the overlay text changes between the two calls.
             Await CargarClientes()
-            SamitCargando.SetText("Cargando Lista de Vendedores...", Me)
+            PeldenixCargando.SetText("Cargando Lista de Vendedores...", Me)
             Await CargarVendedores()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             ' Attached after the first lists are loaded. Later change events reload clients or
             ' sellers through UpdateFromObservable.
@@ -314,7 +314,7 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
             End If
 
         Else
-            SamitMensaje.Mostrar(ApiRespuesta.DetalleTexto, "Error consultando Clientes", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ApiRespuesta.DetalleTexto, "Error consultando Clientes", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ok = True
@@ -340,7 +340,7 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
             txbVendedor.ListaDatos = ListaVendedores
 
         Else
-            SamitMensaje.Mostrar(ApiRespuesta.DetalleTexto, "Error consultando Vendedores", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ApiRespuesta.DetalleTexto, "Error consultando Vendedores", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ok = True

@@ -33,16 +33,16 @@ Public Class frmConvenioCrear
     Private Sub CrearGrillaListaDescuentos()
         Dim listaColumnas As New ListaColumnaGrilla
 
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereReferencia", .Titulo = "Req.", .TipoDato = TipoDatoGrilla.Visto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "RequiereReferencia", .Titulo = "Req.", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "TituloReferencia", .Titulo = "Titulo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "UsuarioMod", .Titulo = "Usuario Mod", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaMod", .Titulo = "Fecha Mod", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "TerminalMod", .Titulo = "Terminal Mod", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Activo", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Visto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Activo", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridListaDescuentos.Columnas = listaColumnas
     End Sub

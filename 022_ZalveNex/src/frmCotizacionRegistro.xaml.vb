@@ -250,7 +250,7 @@ Public Class frmCotizacionRegistro
         lColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         lColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         lColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        lColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         lColumnas.Add(New ColumnaGrilla With {.Dato = "ValorUnidad", .Titulo = "Valor Unidad", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         lColumnas.Add(New ColumnaGrilla With {.Dato = "Descuento", .Titulo = "Descuento", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         lColumnas.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor sin Imp.", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
@@ -407,7 +407,7 @@ Public Class frmCotizacionRegistro
         Dim newDoc As Cotizacion = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Cotizacion)(Newtonsoft.Json.JsonConvert.SerializeObject(DocumentoActual))
 
         frm.CotizacionFacturar = newDoc
-        frm.DocumentoActual = newDoc.ToDocumentoInv
+        frm.DocumentoActual = newDoc.ToDocumentoInv(Parametros.EmpresaIngreso, Parametros.ParametrosInventario)
         ' A new random instance code on each click.
         Dim smParam As New PeldenixMenu With {.Parametro = "VE", .CodInstanciaActual = New Random().NextDouble().ToString()}
         Dim icono As ImageSource = New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/CajaRegistradora_20x20.png", UriKind.Relative))
@@ -752,7 +752,7 @@ Public Class frmCotizacionRegistro
                                 PeldenixCargando.SetCargando(Me, "Guardando Cotizacion...")
                             End If
 
-                            resComp = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GuardarCotizacion(Me.DocumentoActual))
+                            resComp = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GuardarCotizacion(Me.DocumentoActual).Item1)
 
                             If mostrarAlertas Then
                                 PeldenixCargando.RemoveCargando(Me)

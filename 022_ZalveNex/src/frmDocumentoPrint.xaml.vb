@@ -434,13 +434,13 @@ Public Class frmDocumentoPrint
 
                 Select Case TamañoPapel
                     Case TamañoPagina.Carta
-                        Reporte.PaperKind = Drawing.Printing.PaperKind.Letter
+                        Reporte.PaperKind = System.Drawing.Printing.PaperKind.Letter
                     Case TamañoPagina.Oficio
-                        Reporte.PaperKind = Drawing.Printing.PaperKind.Legal
+                        Reporte.PaperKind = System.Drawing.Printing.PaperKind.Legal
                     Case TamañoPagina.MediaCarta
                         ' Custom paper kind so the explicit width and height are used instead of a
                         ' standard size.
-                        Reporte.PaperKind = Drawing.Printing.PaperKind.Custom
+                        Reporte.PaperKind = System.Drawing.Printing.PaperKind.Custom
                         Reporte.PageWidth = 2100
                         Reporte.PageHeight = 1397
                 End Select
@@ -460,7 +460,7 @@ Public Class frmDocumentoPrint
         ' settings; other types keep the report's own margins.
         If Not IsNothing(DocumentoActual) Then
             If Not IsNothing(DocumentoActual.ObjetoComprobante) Then
-                Reporte.Margins = New Drawing.Printing.Margins(DocumentoActual.ObjetoComprobante.MargenIzquierdo,
+                Reporte.Margins = New System.Drawing.Printing.Margins(DocumentoActual.ObjetoComprobante.MargenIzquierdo,
                                                        DocumentoActual.ObjetoComprobante.MargenDerecho,
                                                        DocumentoActual.ObjetoComprobante.MargenSuperior,
                                                        DocumentoActual.ObjetoComprobante.MargenInferior)

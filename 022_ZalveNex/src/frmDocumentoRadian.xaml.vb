@@ -113,12 +113,12 @@ Public Class frmDocumentoRadian
     ''' </summary>
     Private Function ValidarInformacionUsuario() As Boolean
         If Parametros.UsuarioIngreso.Tercero = 0 Then
-            SamitMensaje.Mostrar("El usuario en sesión debe tener un tercero relacionado para poder generar eventos radian")
+            PeldenixMensaje.Mostrar("El usuario en sesión debe tener un tercero relacionado para poder generar eventos radian")
             Return False
         End If
 
         If String.IsNullOrWhiteSpace(Parametros.RolIngreso.Nombre) Then
-            SamitMensaje.Mostrar("El rol actual debe tener un nombre", "Datos Invalidos")
+            PeldenixMensaje.Mostrar("El rol actual debe tener un nombre", "Datos Invalidos")
             Return False
         End If
 
@@ -192,18 +192,18 @@ Public Class frmDocumentoRadian
         If Not IsNothing(documento) Then
             ' The document's Cufe is passed as the trackId query value.
             Dim url As String = "https://catalogo-vpfe.dian.gov.co/Document/DownloadPDF?trackId=" & documento.Cufe
-            SamitVentana.Mostrar(New SamitVisorPdf With {.Url = url}, "", Me, 600, 1000)
+            PeldenixVentana.Mostrar(New PeldenixVisorPdf With {.Url = url}, "", Me, 600, 1000)
         End If
     End Sub
 
     Private Sub btnBuscar_Click(sender As Object, e As Windows.RoutedEventArgs)
-        SamitCargando.SetCargando(Me, "Cargando Documentos Radian...")
+        PeldenixCargando.SetCargando(Me, "Cargando Documentos Radian...")
         CargarDocumentosEnGrid()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
     End Sub
 
     Private Sub btnAgregar_Click(sender As Object, e As Windows.RoutedEventArgs)
-        SamitVentana.Mostrar(New frmPopUpAgregarRadian, "Registro de Factura", Me)
+        PeldenixVentana.Mostrar(New frmPopUpAgregarRadian, "Registro de Factura", Me)
     End Sub
 
     Private Sub btnEditar_Click(sender As Object, e As Windows.RoutedEventArgs)
@@ -211,7 +211,7 @@ Public Class frmDocumentoRadian
         If Not IsNothing(factura) Then
             ' The selected row is handed to the popup as RadianActual so it opens in edit mode
             ' instead of creating a new entry.
-            SamitVentana.Mostrar(New frmPopUpAgregarRadian With {.RadianActual = factura}, "Editar Datos Factura", Me)
+            PeldenixVentana.Mostrar(New frmPopUpAgregarRadian With {.RadianActual = factura}, "Editar Datos Factura", Me)
         End If
     End Sub
 
@@ -237,7 +237,7 @@ Public Class frmDocumentoRadian
         If resultado.Item1.Resultado = ApiEstado.OK Then
             txbEmisor.ListaDatos = resultado.Item2
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -252,7 +252,7 @@ Public Class frmDocumentoRadian
         If resultado.Item1.Resultado = ApiEstado.OK Then
             listaRadian = resultado.Item2
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Documentos Radian", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Cargando Documentos Radian", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return listaRadian
     End Function
@@ -266,7 +266,7 @@ Public Class frmDocumentoRadian
         If resultado.Item1.Resultado = ApiEstado.OK Then
             listaEventos = resultado.Item2
         Else
-            SamitMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando eventos del Documento", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando eventos del Documento", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return listaEventos
     End Function
@@ -292,15 +292,15 @@ Public Class frmDocumentoRadian
     Private Async Sub gridDocumentos_SeleccionaItem(sender As Object, e As EventArgs)
         Dim documento As DocumentoRadian = gridDocumentos.ItemSeleccionado
         If Not IsNothing(documento) Then
-            SamitCargando.SetCargando(Me, "Cargando...")
+            PeldenixCargando.SetCargando(Me, "Cargando...")
             Dim listaEventos As List(Of EventoRadian) = Await ConsultarEventosDocumento(documento.Id)
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             Dim timeLine As New frmPopUpTimeLine With {
            .IdDocumento = documento.Id,
            .ListaEventos = listaEventos
        }
-            SamitVentana.Mostrar(timeLine, "Historial de Eventos", Me)
+            PeldenixVentana.Mostrar(timeLine, "Historial de Eventos", Me)
         End If
     End Sub
 
@@ -311,15 +311,15 @@ Public Class frmDocumentoRadian
     Private Async Sub BotonEliminar_ItemClick(sender As Object, e As DevExpress.Xpf.Bars.ItemClickEventArgs)
         Dim documento As DocumentoRadian = gridDocumentos.ItemSeleccionado
         If Not IsNothing(documento) Then
-            Dim respuesta = SamitMensaje.Mostrar($"Seguro que desea Eliminar el documento de consecutivo {documento.Id}?", "Confirmación", MessageBoxButton.YesNo)
+            Dim respuesta = PeldenixMensaje.Mostrar($"Seguro que desea Eliminar el documento de consecutivo {documento.Id}?", "Confirmación", MessageBoxButton.YesNo)
             If respuesta = MessageBoxResult.Yes Then
-                SamitCargando.SetCargando(Me, "Eliminando Documento...")
+                PeldenixCargando.SetCargando(Me, "Eliminando Documento...")
                 Dim respuestaApi = Await Task.Run(Function() ApiFacturacion.EliminarDocumentoRadian(documento.Id))
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If respuestaApi.Resultado = ApiEstado.OK Then
                     CargarDocumentosEnGrid()
                 Else
-                    SamitMensaje.Mostrar(respuestaApi.DetalleTexto, "Error")
+                    PeldenixMensaje.Mostrar(respuestaApi.DetalleTexto, "Error")
                 End If
 
             End If
@@ -328,7 +328,7 @@ Public Class frmDocumentoRadian
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As Windows.RoutedEventArgs)
-        SamitVentana.Cerrar((Nothing), Me)
+        PeldenixVentana.Cerrar((Nothing), Me)
     End Sub
 
     ''' <summary>
@@ -346,11 +346,11 @@ Public Class frmDocumentoRadian
             txbFechaHasta.ValordelControl = FechaHasta
             Dim usuarioValido As Boolean = ValidarInformacionUsuario()
             If Not usuarioValido Then
-                SamitVentana.Cerrar((Nothing), Me)
+                PeldenixVentana.Cerrar((Nothing), Me)
             End If
-            SamitCargando.SetCargando(Me, "Cargando Terceros...")
+            PeldenixCargando.SetCargando(Me, "Cargando Terceros...")
             Await CargarTerceros()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             ' Registers for those refresh events only after setup, so an event cannot reload a
             ' grid that has no columns yet.
             Observable.Attach(Me)

@@ -193,16 +193,16 @@ Public Class frmDocumentosIndividualizados
             .Dato = "Telefonos", .Titulo = "Telefonos", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla() With {
-            .Dato = "Subtotal", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
+            .Dato = "Subtotal", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
         })
         columnas.Add(New ColumnaGrilla() With {
-            .Dato = "ValIva", .Titulo = "IVA", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
+            .Dato = "ValIva", .Titulo = "IVA", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
         })
         columnas.Add(New ColumnaGrilla() With {
-            .Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 140, .Alineacion = HorizontalAlignment.Right
+            .Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 140, .Alineacion = HorizontalAlignment.Right
         })
         columnas.Add(New ColumnaGrilla() With {
-            .Dato = "Individualizado", .Titulo = "Ind.", .TipoDato = TipoDatoGrilla.Boolean, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False
+            .Dato = "Individualizado", .Titulo = "Ind.", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False
         })
 
         columnas.Add(New ColumnaGrilla() With {
@@ -212,10 +212,10 @@ Public Class frmDocumentosIndividualizados
             .Dato = "NumeroIndiv", .Titulo = "N° Indiv.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center
         })
         columnas.Add(New ColumnaGrilla() With {
-            .Dato = "ValEfectivo", .Titulo = "Efectivo", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
+            .Dato = "ValEfectivo", .Titulo = "Efectivo", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
         })
         columnas.Add(New ColumnaGrilla() With {
-            .Dato = "ValCredito", .Titulo = "Crédito", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
+            .Dato = "ValCredito", .Titulo = "Crédito", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 130, .Alineacion = HorizontalAlignment.Right
         })
         ' Names the Seriales collection of each document as the source for the detail grid
         ' assigned below.
@@ -486,12 +486,12 @@ Public Class frmDocumentosIndividualizados
         columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 120})
         columnas.Add(New ColumnaGrilla With {.Dato = "NombreTercero", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 200})
         columnas.Add(New ColumnaGrilla With {.Dato = "NombreVendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Subtotal", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
-        columnas.Add(New ColumnaGrilla With {.Dato = "IVA", .Titulo = "IVA", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Subtotal", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "IVA", .Titulo = "IVA", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
         columnas.Add(New ColumnaGrilla With {.Dato = "NumeroIndiv", .Titulo = "N° Indiv.", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 80})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Efectivo", .Titulo = "Efectivo", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Credito", .Titulo = "Crédito", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Efectivo", .Titulo = "Efectivo", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Credito", .Titulo = "Crédito", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
 
         ' Columnas dinámicas de seriales
         For Each columnaSerial In columnasSeriales
@@ -519,12 +519,12 @@ Public Class frmDocumentosIndividualizados
         columnas.Add(New ColumnaGrilla With {.Dato = "Numero", .Titulo = "Número", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 80})
         columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 120})
         columnas.Add(New ColumnaGrilla With {.Dato = "NombreTercero", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 200, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Subtotal", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
-        columnas.Add(New ColumnaGrilla With {.Dato = "IVA", .Titulo = "IVA", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Subtotal", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "IVA", .Titulo = "IVA", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
         columnas.Add(New ColumnaGrilla With {.Dato = "NumeroIndiv", .Titulo = "N° Indiv.", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 80})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Efectivo", .Titulo = "Efectivo", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Credito", .Titulo = "Crédito", .TipoDato = TipoDatoGrilla.ValorMoneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Efectivo", .Titulo = "Efectivo", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Credito", .Titulo = "Crédito", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120})
 
         ' Columnas de seriales
         columnas.Add(New ColumnaGrilla With {.Dato = "CodigoSerial", .Titulo = "Código Serial", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 100})

@@ -52,14 +52,14 @@ Public Class frmDocumentosPorAprobar
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Doc", .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .CriterioFiltro = DevExpress.Data.Filtering.Helpers.ClauseType.BeginsWith})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Factura", .Titulo = "Factura", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha Doc.", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Cliente", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = DevExpress.Data.Filtering.Helpers.ClauseType.BeginsWith})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreVendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Items", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Items", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Creado Por", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaSistema", .Titulo = "Fecha Creacion", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "DiasEnEspera", .Titulo = "Dias Espera", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "DiasEnEspera", .Titulo = "Dias Espera", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridPendientes.Columnas = listaColumnas
     End Sub
@@ -87,15 +87,15 @@ Public Class frmDocumentosPorAprobar
     Private Sub CrearGrillaDetalle()
         Dim listaColumnas As New ListaColumnaGrilla
 
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .CriterioFiltro = DevExpress.Data.Filtering.Helpers.ClauseType.BeginsWith})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValUnidad", .Titulo = "Vr. Unitario", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Vr. Venta", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Vr. Iva", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValUnidad", .Titulo = "Vr. Unitario", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Vr. Venta", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Vr. Iva", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N2", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridDetalle.Columnas = listaColumnas
     End Sub

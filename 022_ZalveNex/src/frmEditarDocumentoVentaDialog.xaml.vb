@@ -38,8 +38,8 @@ Partial Public Class frmPopupDatosDocumento
             Dim retencionesClienteLista = Await Task.Run(Function() ApiGeneral.GetRetencionCliente(DocumentoActual.Tercero, 0))
             If retencionesClienteLista.Item1.Resultado = ApiEstado.OK Then
                 Dim retenClientes = retencionesClienteLista.Item2
-                For Each reteC In retenClientes.Where(Function(x) x.Tipo = tipoCargoDescuento).ToList
-                    For Each concepto In ConceptosRetencion.Item2.Where(Function(x) x.Grupo = reteC.Concepto).ToList
+                For Each reteC In retenClientes.Where(Function(x) x.Aplica = (tipoCargoDescuento = 1)).ToList
+                    For Each concepto In ConceptosRetencion.Item2.Where(Function(x) x.Concepto = reteC.ConceptoProductos).ToList
                         Dim valorBase As Decimal = 0D
                         Dim valorRetencion As Decimal = 0D
                         Dim vlrIVA As Decimal = DocumentoActual.ValorIva
@@ -92,7 +92,7 @@ Partial Public Class frmPopupDatosDocumento
         If esCompras Then
             esC = True
         End If
-        Dim respFP = Await Task.Run(Function() ApiFacturacion.GetFormasPago(Nothing, Nothing, esV, esC))
+        Dim respFP = Await Task.Run(Function() ApiFacturacion.GetFormaPago(Nothing, Nothing, esV, esC))
         If respFP.Item1.Resultado = ApiEstado.OK Then
             txbMedioPago.ListaDatos = respFP.Item2
         Else
@@ -104,7 +104,7 @@ Partial Public Class frmPopupDatosDocumento
         Dim tipoConcepto As String = "D"
         ' Documents of type NA load E concepts. All others load D concepts.
         If DocumentoActual.TipoDocumento = "NA" Then tipoConcepto = "E"
-        Dim respC = Await Task.Run(Function() ApiFacturacion.GetConceptoCargoDeduccion(Nothing, tipoConcepto, Nothing))
+        Dim respC = Await Task.Run(Function() ApiFacturacion.GetCargosDeduccionesConcepto(Tipo:=tipoConcepto))
         If respC.Item1.Resultado = ApiEstado.OK Then
             ' CalcularRetenciones filters this list, so it must be loaded before withholdings are
             ' calculated.

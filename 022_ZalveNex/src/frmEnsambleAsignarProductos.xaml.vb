@@ -52,14 +52,14 @@ Public Class frmEnsambleAsignarProductos
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = NameOf(ConversionProducto.Cantidad),
             .Titulo = "Cantidad",
-            .TipoDato = TipoDatoGrilla.Decimal,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center})
 
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = NameOf(ConversionProducto.Costo),
             .Titulo = "Costo",
-            .TipoDato = TipoDatoGrilla.Dinero,
+            .TipoDato = TipoDatoGrilla.Moneda,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Right})
 
@@ -86,7 +86,7 @@ Public Class frmEnsambleAsignarProductos
         ListaColumnas.Add(New ColumnaGrilla With {
             .Dato = NameOf(ConversionOtros.Valor),
             .Titulo = "Costo",
-            .TipoDato = TipoDatoGrilla.Dinero,
+            .TipoDato = TipoDatoGrilla.Moneda,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Left})
 
@@ -191,7 +191,7 @@ Public Class frmEnsambleAsignarProductos
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>
@@ -206,7 +206,7 @@ Public Class frmEnsambleAsignarProductos
                 txbProducto.ListaDatos = resp.Item2
             End If
         Else
-            SamitMensaje.Mostrar(resp.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto,
                                  "Error Cargando la lista de Productos",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
@@ -221,7 +221,7 @@ Public Class frmEnsambleAsignarProductos
                 txbConcepto.ListaDatos = resp.Item2
             End If
         Else
-            SamitMensaje.Mostrar(resp.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto,
                                  "Error Cargando la lista de Conceptos que Intervienen",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
@@ -237,7 +237,7 @@ Public Class frmEnsambleAsignarProductos
                 txbEnsamble.ListaDatos = ListaEnsamble
             End If
         Else
-            SamitMensaje.Mostrar(resp.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto,
                                  "Error Cargando la lista de Ensambles",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
@@ -260,7 +260,7 @@ Public Class frmEnsambleAsignarProductos
                 btnImprimir.IsEnabled = False
             End If
         Else
-            SamitMensaje.Mostrar(Resp.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(Resp.Item1.DetalleTexto,
                                  "Error Cargando los Productos del Ensamble",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
@@ -277,7 +277,7 @@ Public Class frmEnsambleAsignarProductos
                 gridListaConceptos.Datos = Nothing
             End If
         Else
-            SamitMensaje.Mostrar(Resp.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(Resp.Item1.DetalleTexto,
                                  "Error Cargando la lista de Otros Conceptos",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
@@ -343,7 +343,7 @@ Public Class frmEnsambleAsignarProductos
                 End If
             End If
         Else
-            SamitMensaje.Mostrar(RespProducto.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(RespProducto.Item1.DetalleTexto,
                                  "Error Consultando Costo del Producto",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)
@@ -391,9 +391,9 @@ Public Class frmEnsambleAsignarProductos
         If HaErrores Then Exit Sub
 
         Dim ProductoEnsamble As ConversionProducto = GetProductoConversion()
-        SamitCargando.SetCargando(Me, "Guardando...")
+        PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GuardarConversionProducto(ProductoEnsamble))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If Resp.Item1.Resultado = ApiEstado.OK Then
 
             ' The list is reloaded by the conversion code taken from the saved object, and the
@@ -411,16 +411,16 @@ Public Class frmEnsambleAsignarProductos
     Private Async Sub BtnEliminarProducto_Click(sender As Object, e As RoutedEventArgs)
         Dim ProductoEnsamble As ConversionProducto = gridListaProductosEnsamble.ItemSeleccionado
         If Not IsNothing(ProductoEnsamble) Then
-            If SamitMensaje.Mostrar("¿Está Seguro que desea eliminar El producto del Ensamble?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
-                SamitCargando.SetCargando(Me, "Guardando Datos...")
+            If PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar El producto del Ensamble?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
+                PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                 Dim Resp = Await Task.Run(Function() ApiFacturacion.EliminarConversionProducto(ProductoEnsamble.CodProducto))
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If Resp.Item1.Resultado = ApiEstado.OK Then
                     Await CargarProductosConversion(ProductoEnsamble.CodigoConversion)
                     LimpiarProductoEnsamble()
                     txbProducto.Enfocar()
                 Else
-                    SamitMensaje.Mostrar(Resp.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(Resp.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
             End If
         End If
@@ -446,9 +446,9 @@ Public Class frmEnsambleAsignarProductos
         If HaErrores Then Exit Sub
 
         Dim ConceptoEnsamble As ConversionOtros = GetConcepto()
-        SamitCargando.SetCargando(Me, "Guardando...")
+        PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GuardarConceptoEnsamble(ConceptoEnsamble))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If Resp.Item1.Resultado = ApiEstado.OK Then
             Await CargarOtrosConceptos(ConceptoEnsamble.CodigoConversion)
             LimpiarConcepto()
@@ -459,16 +459,16 @@ Public Class frmEnsambleAsignarProductos
     Private Async Sub BtnEliminarConcepto_Click(sender As Object, e As RoutedEventArgs)
         Dim ConceptoEnsamble As ConversionOtros = gridListaConceptos.ItemSeleccionado
         If Not IsNothing(ConceptoEnsamble) Then
-            If SamitMensaje.Mostrar("¿Está Seguro que desea eliminar El Concepto?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
-                SamitCargando.SetCargando(Me, "Guardando Datos...")
+            If PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar El Concepto?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
+                PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                 Dim Resp = ApiFacturacion.EliminarConceptoEnsamble(ConceptoEnsamble.CodigoConcepto)
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 If Resp.Item1.Resultado = ApiEstado.OK Then
                     Await CargarOtrosConceptos(ConceptoEnsamble.CodigoConversion)
                     LimpiarConcepto()
                     txbConcepto.Enfocar()
                 Else
-                    SamitMensaje.Mostrar(Resp.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(Resp.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
             End If
         End If
@@ -485,12 +485,12 @@ Public Class frmEnsambleAsignarProductos
             If resp.Item1.Resultado = ApiEstado.OK Then
                 Dim ListaEnsamble = resp.Item2
                 If ListaEnsamble.Count > 0 Then
-                    SamitCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
+                    PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
                     ' The report is built on a background thread while the loading overlay stays
                     ' up. The overlay is removed before the preview opens.
                     Dim rpt As XtraReport = Await Task.Run(Function() MelnoLia.ReportControllerFacturacion.GetRptInformeConfigConversiones(Parametros.GetReportSesion, ListaEnsamble))
-                    SamitCargando.RemoveCargando(Me)
-                    AlbeNor.SamitRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
+                    PeldenixCargando.RemoveCargando(Me)
+                    AlbeNor.PeldenixRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
                 End If
             End If
         End If
@@ -505,15 +505,15 @@ Public Class frmEnsambleAsignarProductos
         CargarImagenesFormulario()
         CrearGrillaListaProducto()
         CrearGrillaListaConceptos()
-        SamitCargando.SetCargando(Me, "Cargando Lista de Ensambles...")
+        PeldenixCargando.SetCargando(Me, "Cargando Lista de Ensambles...")
         Await CargarConversiones()
-        SamitCargando.SetText("Cargando Lista de Productos...", Me)
+        PeldenixCargando.SetText("Cargando Lista de Productos...", Me)
         Await CargarListaProductos()
-        SamitCargando.SetText("Cargando Lista de Bodegas...", Me)
+        PeldenixCargando.SetText("Cargando Lista de Bodegas...", Me)
         Await CargarListaBodegas()
-        SamitCargando.SetText("Cargando Lista de Conceptos...", Me)
+        PeldenixCargando.SetText("Cargando Lista de Conceptos...", Me)
         Await CargarConceptosInterviene()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         ' The observer is attached only after the initial lists are loaded, so a settings change
         ' cannot trigger a reload in the middle of setup.
         Observable.Attach(Me)
@@ -550,7 +550,7 @@ Public Class frmEnsambleAsignarProductos
                 txbBodega.ListaDatos = Resp.Item2
             End If
         Else
-            SamitMensaje.Mostrar(Resp.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(Resp.Item1.DetalleTexto,
                                  "Error Cargando la lista de Bodegas",
                                  MessageBoxButton.OK,
                                  MessageBoxImage.Error)

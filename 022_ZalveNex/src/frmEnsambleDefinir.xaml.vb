@@ -20,7 +20,7 @@ Partial Public Class frmEnsambleDefinir
 		ListaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreConversion", .Titulo = "Nombre Ensamble", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
 		ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
 		ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-		ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CalcularImp", .Titulo = "Calcula Imp.", .TipoDato = TipoDatoGrilla.SiNo, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+		ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CalcularImp", .Titulo = "Calcula Imp.", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 		ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 		gridEnsamblesProductos.Columnas = ListaColumnas
 	End Sub

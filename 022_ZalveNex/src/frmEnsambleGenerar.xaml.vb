@@ -29,11 +29,11 @@ Public Class frmEnsambleGenerar
         Dim lstColumnas As New ListaColumnaGrilla
 
         ' Each Dato names a ConversionDocumentoMovimiento property shown in the grid.
-        lstColumnas.Add(New ColumnaGrilla With {.Dato = "NumConversion", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna item
-        lstColumnas.Add(New ColumnaGrilla With {.Dato = "NombreConversion", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}) 'columna linea de producto
-        lstColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Cantidad, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna linea de producto
-        lstColumnas.Add(New ColumnaGrilla With {.Dato = "BodOrigen", .Titulo = "Bodega Origen", .TipoDato = TipoDatoGrilla.Dato, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna linea de producto
-        lstColumnas.Add(New ColumnaGrilla With {.Dato = "BodDestino", .Titulo = "Bodega Destino", .TipoDato = TipoDatoGrilla.Dato, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna linea de producto
+        lstColumnas.Add(New ColumnaGrilla With {.Dato = "NumConversion", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna item
+        lstColumnas.Add(New ColumnaGrilla With {.Dato = "NombreConversion", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}) 'columna linea de producto
+        lstColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna linea de producto
+        lstColumnas.Add(New ColumnaGrilla With {.Dato = "BodOrigen", .Titulo = "Bodega Origen", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna linea de producto
+        lstColumnas.Add(New ColumnaGrilla With {.Dato = "BodDestino", .Titulo = "Bodega Destino", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}) 'columna linea de producto
 
         gridEnsambles.Columnas = lstColumnas
     End Sub
@@ -393,7 +393,7 @@ Public Class frmEnsambleGenerar
     ''' </summary>
     Private Async Function SeleccionarComprobante() As Task(Of Boolean)
         PeldenixCargando.SetCargando(Me, "Cargando...")
-        Dim resp = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True, TipoDocumento.EnsambleSK, False, False))
+        Dim resp = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True, 17, False, False))
         PeldenixCargando.RemoveCargando(Me)
 
         Dim lstComprobantes = resp.Item2
@@ -444,7 +444,7 @@ Public Class frmEnsambleGenerar
         Return True
     End Function
     Private Async Function CargarBodegas() As Task(Of Boolean)
-        Dim AccionBodegas As Threading.Tasks.Task(Of (VelraRo.ApiResponse, List(Of Bodegas))) = Task.Run(Function() ApiFacturacion.GetBodegas(0, Parametros.OficinaIngreso.Codigo, Nothing, Nothing))
+        Dim AccionBodegas As System.Threading.Tasks.Task(Of (VelraRo.ApiResponse, List(Of Bodegas))) = Task.Run(Function() ApiFacturacion.GetBodegas(0, Parametros.OficinaIngreso.Codigo, Nothing, Nothing))
         Dim listBodegas = Await AccionBodegas
 
         If listBodegas.Item1.Resultado = ApiEstado.OK Then

@@ -82,7 +82,7 @@ Partial Public Class frmFacturacionVentas
 
                     ' The lines are calculated first, then numbered, then totalled.
                     Await CalcularListaMovimientos(listaMovimientos)
-                    Await Task.Run(Sub() Threading.Thread.Sleep(100))
+                    Await Task.Run(Sub() System.Threading.Thread.Sleep(100))
                     CalcularNumeroItemMov()
                     CalcularTotales()
                 End If

@@ -19,9 +19,9 @@ Partial Public Class frmFacturacionVentas
     ''' </summary>
     Private Async Function ValidarResolucionPosElectronica() As Task(Of Boolean)
       Dim validacionOk = True
-      If ResolucionActual.TipoFactura = FactElect_TipoRes.PosElectronica Then
+      If ResolucionActual.TipoFactura = 7 Then
         SetCargando(Me, "Validando Cajas asignadas")
-        Dim resultadoCajas = Await Task.Run(AddressOf VerificarComprobanteFacturado)
+        Dim resultadoCajas = Await Task.Run(Function() ApiPos.GetCajas(0, 0, ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
         RemoveCargando(Me)
 
         If resultadoCajas.Item1.Estado = "OK" Then
@@ -31,7 +31,7 @@ Partial Public Class frmFacturacionVentas
             validacionOk = False
           End If
           If validacionOk Then
-            Dim infoCaja = Helpers.ObtieneInformacionCajaJson(Parametros.UsuarioIngreso.Login)
+            Dim infoCaja = HelpersFacturacion.ObtieneInformacionCajaJson(Parametros.UsuarioIngreso.Login)
             If IsNothing(infoCaja) Then
               Dim infoCajaUI As New frmParametrosDatosCajaPc
               Dim resultadoForm = PeldenixVentana.Mostrar(infoCajaUI, "Datos Caja", Me)
@@ -96,7 +96,7 @@ Partial Public Class frmFacturacionVentas
                 ' Skipped while the field has focus and once the number was edited, so typed input
                 ' is not overwritten on the next tick.
                 If Not txbNumero.EstaEnfocado Then
-                  Dim resultado = Await Task.Run(AddressOf ObtenerSecuenciaDocumento)
+                  Dim resultado = Await Task.Run(Function() ElreNor.ApiContabilidad.GetComprobanteNumSiguiente(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
                   If resultado.Item1.Resultado = ApiEstado.OK Then txbNumero.ValordelControl = resultado.Item2
                 End If
 

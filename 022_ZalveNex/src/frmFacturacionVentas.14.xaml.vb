@@ -30,9 +30,8 @@ Partial Public Class frmFacturacionVentas
         Dim blAÑoAnterior As Boolean = False
         PeldenixCargando.SetCargando(Me, "Buscando Documentos Año Anterior")
 
-        Dim ApiRespuesta = Await Task.Run(Function() ApiFacturacion.Consultar(
-                                                   DocumentoInventarioConsulta.FiltroConsultaSQL.AñoSiguiente, ,
-                                                   txbFechaDocumento.ValordelControl))
+        Dim ApiRespuesta = Await Task.Run(Function() ApiFacturacion.GetDocumentosInventarioBusqueda(
+                                                   fechaDesde:=New Date(CDate(txbFechaDocumento.ValordelControl).Year + 1, 1, 1)))
 
         ' The loading overlay is removed before the result is read, so it clears on API errors
         ' too.
@@ -180,7 +179,7 @@ Partial Public Class frmFacturacionVentas
     End Function
     Private Async Function CargarListaDivisas() As Task(Of Boolean)
         ' Only active currencies are requested.
-        Dim ListaD = Await Task.Run(Function() ApiGeneral.GetDivisas(activos:=True))
+        Dim ListaD = Await Task.Run(Function() ApiGeneral.GetDivisas(esVigente:=True))
 
         If ListaD.Item1.Resultado = ApiEstado.Ok Then
             cbxMoneda.ItemsSource = ListaD.Item2

@@ -158,10 +158,10 @@ Partial Public Class frmFacturacionVentas
         ' validation error.
         f.ListaColumnas = New ListaColumnaGrilla From {
             New ColumnaGrilla() With {.Dato = "CodigoProducto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AnchoEnExcel = 10, .Nota = "Codigo del Producto Ejemplo: 000001"},
-            New ColumnaGrilla() With {.Dato = "CodigoPresentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Center, .Nota = "Codigo de la presentacion del producto"},
-            New ColumnaGrilla() With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Center, .Nota = "Codigo de la presentacion del producto"},
-            New ColumnaGrilla() With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numerico, .Alineacion = HorizontalAlignment.Center, .Nota = "Se debe digitar algun valor numerico"},
-            New ColumnaGrilla() With {.Dato = "ValorTotal", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = HorizontalAlignment.Right, .Nota = "Se debe digitar algun valor numerico", .FormatoEnExcel = FormatoColumna.Numerico_2},
+            New ColumnaGrilla() With {.Dato = "CodigoPresentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center, .Nota = "Codigo de la presentacion del producto"},
+            New ColumnaGrilla() With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center, .Nota = "Codigo de la presentacion del producto"},
+            New ColumnaGrilla() With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Center, .Nota = "Se debe digitar algun valor numerico"},
+            New ColumnaGrilla() With {.Dato = "ValorTotal", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = HorizontalAlignment.Right, .Nota = "Se debe digitar algun valor numerico", .FormatoEnExcel = FormatoColumna._decimal},
             New ColumnaGrilla() With {.Dato = "DC", .Titulo = "DC", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center, .ValidarDatoEnExcel = True, .ListaValidaTexto = {"D", "C"}, .FormatoEnExcel = FormatoColumna.Texto, .Nota = "D (Entrada) C (Salida)"},
             New ColumnaGrilla() With {.Dato = "Lote", .Titulo = "Lote", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center, .Nota = "Se debe digitar el codigo del lote si el producto maneja Lotes"},
             New ColumnaGrilla() With {.Dato = "FechaVence", .Titulo = "Fecha Vence", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center, .Nota = "Se debe digitar la fecha del lote si el producto maneja lotes"},

@@ -42,7 +42,7 @@ Partial Public Class frmFacturacionVentas
 
         For Each caja In filtrosCaja.Item2
 
-            Dim filtrosFacturas = Await Task.Run(Function() ApiPos.GetFacturasCaja(0, 0, caja.Secuencial))
+            Dim filtrosFacturas = Await Task.Run(Function() ApiPos.GetFacturasCaja(0, 0, caja.SecCaja))
 
             For Each factura In filtrosFacturas.Item2
                 Await Task.Run(Function() ApiPos.ImprimirFacturaPos(factura.Secuencial))

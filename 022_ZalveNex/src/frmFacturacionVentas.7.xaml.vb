@@ -129,9 +129,9 @@ Partial Public Class frmFacturacionVentas
 
                         PeldenixCargando.SetCargando(Me, "Guardando Documento...")
 
-                        ' The blocking PostAsync().Result runs on a pool thread, so the UI thread
+                        ' The blocking save runs on a pool thread, so the UI thread
                         ' stays free while the overlay is shown.
-                        Dim respuesta = Await Task.Run(Function() request.PostAsync().Result)
+                        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GuardarDocumento(request))
 
                         PeldenixCargando.RemoveCargando(Me)
 
@@ -152,7 +152,7 @@ Partial Public Class frmFacturacionVentas
                             Dim respuestaCotizacion As ApiResponse
 
                             If Me.CotizacionFacturar.Secuencial > 0 Then
-                                respuestaCotizacion = Await Task.Run(Function() Me.SaveCotizacionFacturada())
+                                respuestaCotizacion = Await Task.Run(Function() ApiFacturacion.FacturarCotizacion(Me.CotizacionFacturar.Secuencial))
                             End If
 
                             ' Document types that use a resolution send the current one. Returns
@@ -182,9 +182,9 @@ Partial Public Class frmFacturacionVentas
                                     PeldenixCargando.SetCargando(Me, "Enviando documento electronico...")
 
                                     If Me.TipoDoc = "DS" Or Me.TipoDoc = "DC" Then
-                                        respuestaEnviarDian = Await Task.Run(Function() Me.EnviarNotaCredito())
+                                        respuestaEnviarDian = Await Task.Run(Function() ApiFacturacion.EnviarDocumentoSoporte(Me.DocumentoActual.Secuencial))
                                     ElseIf (Me.TipoDoc = "VE" Or Me.TipoDoc = "DV") Then
-                                        respuestaEnviarDian = Await Task.Run(Function() Me.EnviarFacturaSinResolucion())
+                                        respuestaEnviarDian = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(Me.DocumentoActual.Secuencial, Parametros.UsuarioIngreso.Login, Me.TipoDoc))
                                     End If
                                     PeldenixCargando.RemoveCargando(Me)
 
@@ -194,7 +194,7 @@ Partial Public Class frmFacturacionVentas
                                         'si nos retorna informacion, deberiamos verificar la factura en el servidor para ver si es aprobada la electronica o no.
                                         If Me.TipoDoc = "VE" Or Me.TipoDoc = "DV" Then
                                             'verifica el documento que se envia a la dian.
-                                            Task.Run(Function() Me.VerificarFacturaDian())
+                                            Task.Run(Function() ApiFacturacion.SubirAdjuntosFacturaElectronica(Me.DocumentoActual.Secuencial))
                                         End If
 
                                         Dim bitmapImage1 = New BitmapImage(New Uri("/AlbeNor;component/Recursos/dian.png", UriKind.Relative))
@@ -221,7 +221,7 @@ Partial Public Class frmFacturacionVentas
 
                                 PeldenixCargando.SetCargando(Me, "Enviando documento electronico...")
 
-                                respDian = Await Task.Run(Function() Me.EnviarNotaCreditoLogistica())
+                                respDian = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(Me.DocumentoActual.Secuencial, Parametros.UsuarioIngreso.Login, Me.TipoDoc))
 
                                 PeldenixCargando.RemoveCargando(Me)
 
@@ -229,7 +229,7 @@ Partial Public Class frmFacturacionVentas
                                     'si nos retorna informacion, deberiamos verificar la nota en el servidor para ver si es aprobada la electronica o no.
                                     If (TipoDoc = "VE" Or TipoDoc = "DV") Then
                                         'verifica el documento que se envia a la dian.
-                                        Task.Run(Function() Me.VerificarNotaDianLogistica())
+                                        Task.Run(Function() ApiFacturacion.SubirAdjuntosFacturaElectronica(Me.DocumentoActual.Secuencial))
                                     End If
 
                                     Dim bitmapImage1 = New BitmapImage(New Uri("/AlbeNor;component/Recursos/dian.png", UriKind.Relative))
@@ -280,7 +280,7 @@ Partial Public Class frmFacturacionVentas
         If Me.btnVerCliente.IsEnabled Then
             ' The sleep runs off the UI thread, and the info only shows if the cursor is still
             ' over the button after 300 ms, so passing the mouse across it does nothing.
-            Await Task.Run(Sub() Threading.Thread.Sleep(300))
+            Await Task.Run(Sub() System.Threading.Thread.Sleep(300))
 
             If Me.btnVerCliente.IsMouseOver Then
                 MostrarInfoCliente()

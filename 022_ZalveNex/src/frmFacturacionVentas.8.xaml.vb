@@ -132,7 +132,7 @@ Partial Public Class frmFacturacionVentas
                 End If
             End If
 
-            NuevoId = Await AlbeNor.PeldenixModulo.GuardarDocumentoEnTabla(DocumentoActual)
+            NuevoId = Await AlbeNor.PeldenixModulo.GuardarDocumentoEnTabla(Of DocumentoInventario)(DocumentoActual)
             Dim JSON = Newtonsoft.Json.JsonConvert.SerializeObject(DocumentoActual)
             EscribirJSONenArchivo(JSON)
             CantidadMovimientosLocal()

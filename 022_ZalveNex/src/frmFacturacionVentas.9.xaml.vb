@@ -31,8 +31,7 @@ Partial Public Class frmFacturacionVentas
         ' Zero, negative or unparsable input never reaches the server and is rejected here.
         If int > 0 Then
 
-            Dim resp As ApiResponse = Await Task.Run(Function() lCliente.ValidarNumeroDocumento(TipoDoc,
-                                                                                            New DatosNumeroComprobante(secComp, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion)))
+            Dim resp As ApiResponse = Await Task.Run(Function() ApiFacturacion.ExistePrefijoYNumero(txbPrefijo.ValordelControl, secComp))
 
             If resp.Resultado = ApiEstado.OK Then
                 removerError = True
@@ -50,7 +49,7 @@ Partial Public Class frmFacturacionVentas
         ' Clearing editoSecDocumento skips later checks until the user edits the number again.
         If removerError = False Then
 
-            Dim resSecuencial = Await Task.Run(Function() lCliente.GetSecuencial(TipoDoc, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion))
+            Dim resSecuencial = Await Task.Run(Function() ElreNor.ApiContabilidad.GetComprobanteNumSiguiente(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
 
             If resSecuencial.Item1.Resultado = ApiEstado.OK Then
                 txbNumero.ValordelControl = resSecuencial.Item2
@@ -65,7 +64,7 @@ Partial Public Class frmFacturacionVentas
 
     Private Async Sub ValidaNumeroUnico(tercero As Long, numComprobante As String)
 
-        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaNumeroUnicoTercero(tercero, numComprobante, TipoDoc, sfd.Sesion))
+        Dim resValidacion As ApiResponse = Await Task.Run(Function() ApiFacturacion.ExisteNumeroCompraParaTercero(tercero, numComprobante))
 
         If resValidacion.Resultado = ApiEstado.ERROR Then
 
@@ -86,7 +85,7 @@ Partial Public Class frmFacturacionVentas
         ' An empty prefix or number fails without a message.
         If String.IsNullOrEmpty(prefijo) Or String.IsNullOrEmpty(numComprobante) Then Return False
 
-        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaPrefijoNumeroUnicoTercero(prefijo, numComprobante, TipoDoc, sfd.Sesion.cKeyEmpresa))
+        Dim resValidacion As ApiResponse = Await Task.Run(Function() ApiFacturacion.ExistePrefijoYNumero(prefijo, numComprobante))
         If resValidacion.Resultado = ApiEstado.OK Then
             Return True
         Else
@@ -146,12 +145,12 @@ Partial Public Class frmFacturacionVentas
         ' The current grid rows are sent with the new movements so the server calculates against
         ' them.
         Dim movimientosGrid As List(Of MovimientoInventario) = gridMovimientos.Datos
-        Dim Tercero As Tercero = GetTerceroSeleccionado()
+        Dim Tercero As BelneLio.Cliente = GetTerceroSeleccionado()
 
         If Not IsNothing(Tercero) Then
 
             PeldenixCargando.SetCargando(Me, "Cargando Items...")
-            Dim respuesta = Await Task.Run(Function() lCliente.CalcularMovimientos(movimientos, movimientosGrid, Tercero, sfd.Sesion))
+            Dim respuesta = Await Task.Run(Function() ApiFacturacion.CalcularListaMovimientosInventario(Tercero.Identificacion, txbFechaDocumento.ValordelControl, Parametros.OficinaIngreso.Codigo, movimientos, movimientosGrid, TipoDoc, Parametros.ParametrosInventario, Tercero:=Tercero))
 
             ' The loading indicator is cleared before the result is checked, so it goes away on
             ' both success and failure.

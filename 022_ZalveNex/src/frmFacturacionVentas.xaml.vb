@@ -41,24 +41,6 @@ Partial Public Class frmFacturacionVentas
     ''' does not replace it.
     ''' </summary>
     Private TimerFacturaVencidas As New System.Windows.Threading.DispatcherTimer
-    ''' <summary>
-    ''' Every permission flag starts as True, so until something sets them to False,
-    ''' ValidarTransaccion enables every action it controls.
-    ''' </summary>
-    Private PuedeGuardarCompra As Boolean = True
-    Private PuedeModificarCompra As Boolean = True
-    Private PuedeAnularFactCompra As Boolean = True
-    Private PuedeGuardarVenta As Boolean = True
-    Private PuedeModificarVenta As Boolean = True
-    Private AnularfactVenta As Boolean = True
-    Private PuedeimprimirVenta As Boolean = True
-    Private PuedeGuardarDevolucionCompra As Boolean = True
-    Private PuedeGuardarDevolucionVenta As Boolean = True
-    Private PuedeFacturarSinValidarVendedor As Boolean = True
-    Private PuedeFacturarFacVencidas As Boolean = True
-    Private PuedeFacurarFueraRango As Boolean = True
-    Private PuedeCambiarClienteEnModifica As Boolean = True
-    Private PuedeGuardarDocumentoSoporte As Boolean = True
     Private editoSecDocumento As Boolean = False
 
     ''' <summary>
@@ -120,7 +102,7 @@ Partial Public Class frmFacturacionVentas
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "Item",
                           .Titulo = "Item",
-                          .TipoDato = TipoDatoGrilla.Cadena,
+                          .TipoDato = TipoDatoGrilla.Texto,
                           .AlineacionHeader = Windows.HorizontalAlignment.Center,
                           .Alineacion = Windows.HorizontalAlignment.Center})
         ' The "Tipo" column exists only for "NA". CrearCondicionesGrilla formats rows by this
@@ -129,7 +111,7 @@ Partial Public Class frmFacturacionVentas
             listaColumnas.Add(New ColumnaGrilla With {
                               .Dato = "NombreDC",
                               .Titulo = "Tipo",
-                              .TipoDato = TipoDatoGrilla.Cadena,
+                              .TipoDato = TipoDatoGrilla.Texto,
                               .AlineacionHeader = Windows.HorizontalAlignment.Center,
                               .Alineacion = Windows.HorizontalAlignment.Left})
         End If
@@ -137,7 +119,7 @@ Partial Public Class frmFacturacionVentas
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "Producto",
                           .Titulo = "Producto",
-                          .TipoDato = TipoDatoGrilla.Cadena,
+                          .TipoDato = TipoDatoGrilla.Texto,
                           .AlineacionHeader = Windows.HorizontalAlignment.Center
                           })
         listaColumnas.Add(New ColumnaGrilla With {
@@ -149,26 +131,26 @@ Partial Public Class frmFacturacionVentas
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "ProductoDescripcion",
                            .Titulo = "Nombre Producto",
-                           .TipoDato = TipoDatoGrilla.Cadena,
+                           .TipoDato = TipoDatoGrilla.Texto,
                            .AlineacionHeader = Windows.HorizontalAlignment.Center,
                            .AutoAncho = True})
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "Talla",
                           .Titulo = "Talla",
-                          .TipoDato = TipoDatoGrilla.Cadena,
+                          .TipoDato = TipoDatoGrilla.Texto,
                           .AlineacionHeader = Windows.HorizontalAlignment.Center,
                           .Alineacion = Windows.HorizontalAlignment.Center,
                           .Ancho = 35})
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "CantidadPresentacion",
                           .Titulo = "Cantidad",
-                          .TipoDato = TipoDatoGrilla.Entero,
+                          .TipoDato = TipoDatoGrilla.Numero,
                           .AlineacionHeader = Windows.HorizontalAlignment.Center,
                           .Alineacion = Windows.HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "ValUnidad",
                           .Titulo = "Valor Unidad",
-                          .TipoDato = TipoDatoGrilla.Decimal,
+                          .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                           .AlineacionHeader = Windows.HorizontalAlignment.Center,
                           .Alineacion = Windows.HorizontalAlignment.Right})
 
@@ -179,19 +161,19 @@ Partial Public Class frmFacturacionVentas
             listaColumnas.Add(New ColumnaGrilla With {
                               .Dato = "ValorDescuento",
                               .Titulo = "Descuento",
-                              .TipoDato = TipoDatoGrilla.Decimal,
+                              .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                               .AlineacionHeader = Windows.HorizontalAlignment.Center,
                               .Alineacion = Windows.HorizontalAlignment.Right})
             listaColumnas.Add(New ColumnaGrilla With {
                               .Dato = "Valor",
                               .Titulo = "Valor sin Imp.",
-                              .TipoDato = TipoDatoGrilla.Decimal,
+                              .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                               .AlineacionHeader = Windows.HorizontalAlignment.Center,
                               .Alineacion = Windows.HorizontalAlignment.Right})
             listaColumnas.Add(New ColumnaGrilla With {
                               .Dato = "ValorIva",
                               .Titulo = "Valor Impuestos",
-                              .TipoDato = TipoDatoGrilla.Decimal,
+                              .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                               .AlineacionHeader = Windows.HorizontalAlignment.Center,
                               .Alineacion = Windows.HorizontalAlignment.Right})
         End If
@@ -202,13 +184,13 @@ Partial Public Class frmFacturacionVentas
             listaColumnas.Add(New ColumnaGrilla With {
                               .Dato = "VrNoBase",
                               .Titulo = "No Base",
-                              .TipoDato = TipoDatoGrilla.DecimalConDecimales,
+                              .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                               .AlineacionHeader = Windows.HorizontalAlignment.Center,
                               .Alineacion = Windows.HorizontalAlignment.Right})
             listaColumnas.Add(New ColumnaGrilla With {
                               .Dato = "Fletes",
                               .Titulo = "Fletes",
-                              .TipoDato = TipoDatoGrilla.DecimalConDecimales,
+                              .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                               .AlineacionHeader = Windows.HorizontalAlignment.Center,
                               .Alineacion = Windows.HorizontalAlignment.Right})
         End If
@@ -216,14 +198,14 @@ Partial Public Class frmFacturacionVentas
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "ValorTotal",
                           .Titulo = "Total",
-                          .TipoDato = TipoDatoGrilla.Decimal,
+                          .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                           .AlineacionHeader = Windows.HorizontalAlignment.Center,
                           .Alineacion = Windows.HorizontalAlignment.Right
                           })
         listaColumnas.Add(New ColumnaGrilla With {
                           .Dato = "Detalle",
                           .Titulo = "Det.",
-                          .TipoDato = TipoDatoGrilla.Cadena,
+                          .TipoDato = TipoDatoGrilla.Texto,
                           .AlineacionHeader = HorizontalAlignment.Left,
                           .Alineacion = HorizontalAlignment.Left,
                           .Ancho = 30})
@@ -317,7 +299,7 @@ Partial Public Class frmFacturacionVentas
             Me.pnlMovimiento.ControlDocumento.ValidarExistenciaProductos = True
             Me.pnlMovimiento.ControlDocumento.ConsultarPromociones = True
         ElseIf TipoDoc = "DV" Then
-            Me.txbComp.TextoLabel = "Documento:"
+            Me.txbComp.Titulo = "Documento:"
             Me.txbComp.AnchoLabel = New GridLength(70)
             Me.txbTercero.AnchoLabel = New GridLength(70)
             Me.pnlDevolucion.Visibility = Visibility.Visible
@@ -355,7 +337,7 @@ Partial Public Class frmFacturacionVentas
             Me.txbComp.Visibility = Visibility.Collapsed
             Me.txbComp.AnchoLabel = New GridLength(0)
             Me.txbNumero.AnchoLabel = New GridLength(70)
-            Me.txbNumero.TextoLabel = "Factura:"
+            Me.txbNumero.Titulo = "Factura:"
             Me.colFactura.Width = New GridLength(1, GridUnitType.Auto)
             Me.btnCargar.Visibility = Visibility.Visible
             Me.btnRemision.Visibility = Visibility.Collapsed

@@ -134,7 +134,7 @@ Public Class frmFormasPago
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Codigo",
                      .Titulo = "Codigo",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Center,
                      .VisibleEnReporte = True})
@@ -142,7 +142,7 @@ Public Class frmFormasPago
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Nombre",
                      .Titulo = "Nombre",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .AutoAncho = True,
                      .VisibleEnReporte = True})
@@ -150,14 +150,14 @@ Public Class frmFormasPago
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Cuenta",
                      .Titulo = "Cuenta",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .VisibleEnReporte = True})
 
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "NombreCuenta",
                      .Titulo = "Nombre Cuenta",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .AutoAncho = True,
                      .VisibleEnReporte = True})
@@ -165,7 +165,7 @@ Public Class frmFormasPago
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Estado",
                      .Titulo = "Estado",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Center,
                      .VisibleEnReporte = True})
@@ -173,19 +173,19 @@ Public Class frmFormasPago
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Ventas_FP",
                      .Titulo = "Usa en Ventas",
-                     .TipoDato = TipoDatoGrilla.CheckBox,
+                     .TipoDato = TipoDatoGrilla.Booleano,
                      .AlineacionHeader = HorizontalAlignment.Center})
 
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Compras_FP",
                      .Titulo = "Usa en Compras",
-                     .TipoDato = TipoDatoGrilla.CheckBox,
+                     .TipoDato = TipoDatoGrilla.Booleano,
                      .AlineacionHeader = HorizontalAlignment.Center})
 
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "UsaOtraCuenta",
                      .Titulo = "Usa Otra Cuenta",
-                     .TipoDato = TipoDatoGrilla.CheckBox,
+                     .TipoDato = TipoDatoGrilla.Booleano,
                      .AlineacionHeader = HorizontalAlignment.Center})
 
         gridMediosPago.Columnas = Columnas
@@ -199,13 +199,13 @@ Public Class frmFormasPago
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Codigo",
                      .Titulo = "Codigo",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center})
 
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Nombre",
                      .Titulo = "Nombre",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .AutoAncho = True})
 
@@ -220,27 +220,27 @@ Public Class frmFormasPago
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Ofi",
                      .Titulo = "Oficina",
-                     .TipoDato = TipoDatoGrilla.Medida,
+                     .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .Alineacion = HorizontalAlignment.Center})
 
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "OficinaNombre",
                      .Titulo = "Nombre",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .AutoAncho = True})
 
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "Cuenta",
                      .Titulo = "Cuenta",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center})
 
         Columnas.Add(New ColumnaGrilla With {
                      .Dato = "CuentaNombre",
                      .Titulo = "Nombre Cta.",
-                     .TipoDato = TipoDatoGrilla.Text,
+                     .TipoDato = TipoDatoGrilla.Texto,
                      .AlineacionHeader = HorizontalAlignment.Center,
                      .AutoAncho = True})
 
@@ -582,7 +582,7 @@ Public Class frmFormasPago
         ' catalog table.
         If ListaClasesPago.Count = 0 Then
             e.Cancel = True
-            PeldenixMensaje.Mostrar("La Tabla de Catalogo cl_FormasdePagoDian no existe o no tiene datos", , , MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("La Tabla de Catalogo cl_FormasdePagoDian no existe o no tiene datos", "", MessageBoxButton.OK, MessageBoxImage.Information)
         End If
 
     End Sub
@@ -591,7 +591,7 @@ Public Class frmFormasPago
 
         If ListaMediosPago.Count = 0 Then
             e.Cancel = True
-            PeldenixMensaje.Mostrar("La Tabla de Catalogo cl_MediosdePagoDian no existe o no tiene datos", , , MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("La Tabla de Catalogo cl_MediosdePagoDian no existe o no tiene datos", "", MessageBoxButton.OK, MessageBoxImage.Information)
         End If
 
     End Sub
@@ -646,14 +646,14 @@ Public Class frmFormasPago
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim Respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
 
         If Respuesta.Item1.Resultado = ApiEstado.OK Then
             ListadoOficinas = Respuesta.Item2
             txbOficinaAsignar.ListaDatos = ListadoOficinas
             txbOficinaDistinta.ListaDatos = ListadoOficinas
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Oficinas", , MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -668,7 +668,7 @@ Public Class frmFormasPago
             txbCuentaPredeterminada.ListaDatos = Respuesta.Item2
             txbCuentaDistinta.ListaDatos = Respuesta.Item2
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error consultando plan de cuentas", , MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -682,7 +682,7 @@ Public Class frmFormasPago
         If Respuesta.Item1.Resultado = ApiEstado.OK Then
             txbTerceroNombre.ListaDatos = Respuesta.Item2
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error consultando Terceros", , MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -703,7 +703,7 @@ Public Class frmFormasPago
                 txbClasePago.ListaDatos = Nothing
             End If
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Clases de pago", , MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Clases de pago", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -722,7 +722,7 @@ Public Class frmFormasPago
                 txbMedioPagoCatalogo.ListaDatos = Nothing
             End If
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Medios de pago", , Global.System.Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Medios de pago", MessageBoxButton.OK, Global.System.Windows.MessageBoxImage.Error)
         End If
 
         Return True
@@ -737,7 +737,7 @@ Public Class frmFormasPago
             ListaMediosPagos = Respuesta.Item2
             gridMediosPago.Datos = ListaMediosPagos
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Medios de pago", , Global.System.Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Medios de pago", MessageBoxButton.OK, Global.System.Windows.MessageBoxImage.Error)
         End If
 
         Return True
@@ -759,7 +759,7 @@ Public Class frmFormasPago
                 gridOficinasDistintaCuenta.Datos = MedioPagoActual.ListaOficinasDistintaCuenta
             End If
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Oficinas con Distinta Cuenta", , MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error cargando Oficinas con Distinta Cuenta", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -847,9 +847,9 @@ Public Class frmFormasPago
             ' stored.
             LimpiarFormulario()
             Await CargarMediosPago()
-            PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", , MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
-            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error al guardar Medio de Pago", , Global.System.Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error al guardar Medio de Pago", MessageBoxButton.OK, Global.System.Windows.MessageBoxImage.Error)
         End If
 
     End Sub
@@ -887,7 +887,7 @@ Public Class frmFormasPago
 
         ' Delete only runs for a positive code and after a Yes answer.
         If MedioPagoActual.Codigo > 0 Then
-            If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar El Medio de Pago?", ,
+            If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar El Medio de Pago?", "",
                                     MessageBoxButton.YesNo) = Windows.MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                 Dim Respuesta = ZalvaBex.ApiFacturacion.EliminarFormadePago(MedioPagoActual.Codigo)

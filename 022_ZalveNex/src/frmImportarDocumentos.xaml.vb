@@ -36,17 +36,17 @@ Partial Public Class frmImportarDocumentos
 		AddHandler FrmImportar.ConfirmaImportacion, AddressOf FrmImportar_ConfirmaImportacion
 
 		Dim LColumnas As New ListaColumnaGrilla
-		LColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroDoc", .Titulo = "NumeroDoc", .TipoDato = TipoDatoGrilla.Numerico_Entero, .Nota = "Se enumeran los documentos que se van a importar iniciando en 1"})
+		LColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroDoc", .Titulo = "NumeroDoc", .TipoDato = TipoDatoGrilla.Numero, .Nota = "Se enumeran los documentos que se van a importar iniciando en 1"})
 		LColumnas.Add(New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "FechaDoc", .TipoDato = TipoDatoGrilla.Fecha})
-		LColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numerico_Entero, .FormatoDato = "N0", .Nota = "Nit del tercero sin puntos ni comas. Debe estar creado en PELDENIX"})
+		LColumnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .Nota = "Nit del tercero sin puntos ni comas. Debe estar creado en PELDENIX"})
 		LColumnas.Add(New ColumnaGrilla With {.Dato = "NumeroComprobante", .Titulo = "NumeroComprobante", .TipoDato = TipoDatoGrilla.Texto, .Nota = "Solo ingresar en compras, es el numero de comprobante que da el proveedor"})
-		LColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoVendedor", .Titulo = "CodigoVendedor", .TipoDato = TipoDatoGrilla.Numerico_Entero, .Nota = "Solo en Ventas. Es el mismo que se selecciona en el menu de facturacion"})
-		LColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Numerico_Entero, .Nota = "Codigo numerico. Bodega donde ingresa el producto"})
+		LColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoVendedor", .Titulo = "CodigoVendedor", .TipoDato = TipoDatoGrilla.Numero, .Nota = "Solo en Ventas. Es el mismo que se selecciona en el menu de facturacion"})
+		LColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Numero, .Nota = "Codigo numerico. Bodega donde ingresa el producto"})
 		LColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoProducto", .Titulo = "CodigoProducto", .TipoDato = TipoDatoGrilla.Texto, .Nota = "Debe estar creado en PELDENIX", .FormatoEnExcel = FormatoColumna.Texto})
 		LColumnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .Nota = "Descripcion del producto solo si es diferente al registrado", .AutoAncho = True})
-		LColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoPresentacion", .Titulo = "CodigoPresentacion", .TipoDato = TipoDatoGrilla.Numerico_Entero, .Alineacion = HorizontalAlignment.Center, .Nota = "Codigo numerico. Debe estar creada en el producto"})
-		LColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numerico_3Dec, .Alineacion = HorizontalAlignment.Center})
-		LColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "ValorTotal", .TipoDato = TipoDatoGrilla.Numerico_Moneda, .Alineacion = HorizontalAlignment.Right, .Nota = "Valor del producto por la cantidad incluido el iva"})
+		LColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoPresentacion", .Titulo = "CodigoPresentacion", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center, .Nota = "Codigo numerico. Debe estar creada en el producto"})
+		LColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Center})
+		LColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "ValorTotal", .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = HorizontalAlignment.Right, .Nota = "Valor del producto por la cantidad incluido el iva"})
 		' ErrorValidacion is left out of the exported template and is filled only from the rows
 		' the service sends back.
 		LColumnas.Add(New ColumnaGrilla With {.Dato = "ErrorValidacion", .Titulo = "Error", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .VisibleExporta = False})

@@ -35,7 +35,7 @@ Public Class frmInformeCarteraCobrador : Implements VelraRo.IObserver
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Fecha", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Vence", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Días de Mora", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Valor Saldo", .TipoDato = AlbeNor.TipoDatoGrilla.Dinero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "", .Titulo = "Valor Saldo", .TipoDato = AlbeNor.TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridCuentasCobrar.Columnas = ListaColumnas
 
@@ -420,7 +420,7 @@ Public Class frmInformeCarteraCobrador : Implements VelraRo.IObserver
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim Datos = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, Nothing))
+        Dim Datos = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, Nothing))
 
         If Datos.Item1.Resultado = VelraRo.ApiEstado.Ok Then
             txbOficina.ListaDatos = Datos.Item2

@@ -68,13 +68,13 @@ Public Class frmInformeDiarioVentas
             New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "TipodeIva", .Titulo = "Tipo de Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "PorcIva", .Titulo = "% Iva", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.ValorDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor IVA", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "ValorImp", .Titulo = "Valor IMP", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "Descuento", .Titulo = "Descuento", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "PorcIva", .Titulo = "% Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor IVA", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "ValorImp", .Titulo = "Valor IMP", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "Descuento", .Titulo = "Descuento", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
             New ColumnaGrilla With {.Dato = "TipoDoc", .Titulo = "Tipo Doc", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             }
         gridInformeVentas.Columnas = ListaColumnasInformeVentas
@@ -333,7 +333,7 @@ Public Class frmInformeDiarioVentas
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim oficina = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim oficina = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If oficina.Item1.Resultado = ApiEstado.OK Then
             Me.CbxOficina.ItemsSource = oficina.Item2
             CbxOficina.ValordelControl = 0

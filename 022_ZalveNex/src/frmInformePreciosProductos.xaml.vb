@@ -30,18 +30,18 @@ Public Class frmInformePreciosProductos
 
     Private Sub CrearGrillaPreciosProductos()
         Dim listaColumnas As New ListaColumnaGrilla
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.EnteroTextoIzquierda, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.EnteroTextoIzquierda, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Pre", .Titulo = "Pre", .TipoDato = TipoDatoGrilla.EnteroTextoCentro, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Pre", .Titulo = "Pre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Lista", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.EnteroTextoCentro, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMinimo", .Titulo = "Precio Minimo", .TipoDato = TipoDatoGrilla.DecimalDosCerosDerecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMedio", .Titulo = "Precio Medio", .TipoDato = TipoDatoGrilla.DecimalDosCerosDerecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMaximo", .Titulo = "Precio Maximo", .TipoDato = TipoDatoGrilla.DecimalDosCerosDerecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PorcentajeIva", .Titulo = "% Iva", .TipoDato = TipoDatoGrilla.EnteroTextoIzquierda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "IncluyeIva", .Titulo = "Incluye Iva", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Existencia", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.DecimalSinCeros, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "UltimoValorCompra", .Titulo = "UltimoValCompra", .TipoDato = TipoDatoGrilla.DecimalCuatroDecimales, .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Lista", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMinimo", .Titulo = "Precio Minimo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMedio", .Titulo = "Precio Medio", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMaximo", .Titulo = "Precio Maximo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "PorcentajeIva", .Titulo = "% Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "IncluyeIva", .Titulo = "Incluye Iva", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Existencia", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "UltimoValorCompra", .Titulo = "UltimoValCompra", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center})
 
         Me.gridPreciosProductos.Columnas = listaColumnas
         ' Columns(5) and Columns(7) in chbIncluirPreciosMinMax_Checked refer to PrecioMinimo and

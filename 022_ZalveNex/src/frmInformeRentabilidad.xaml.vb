@@ -142,32 +142,32 @@ Public Class frmInformeRentabilidad
         ' Office columns are added only for Productos. The office grouping relies on the "Oficina"
         ' field, which is why that checkbox is disabled for Derivados.
         If rbtTipoProducto.IsChecked Then
-            Columna = New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            Columna = New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             LstColumnas.Add(Columna)
-            Columna = New ColumnaGrilla With {.Dato = "NombreOficina", .Titulo = "Nombre Oficina", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            Columna = New ColumnaGrilla With {.Dato = "NombreOficina", .Titulo = "Nombre Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             LstColumnas.Add(Columna)
         End If
         If rbtAgrupaProducto.IsChecked Then
-            Columna = New ColumnaGrilla With {.Dato = "CodigoProducto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            Columna = New ColumnaGrilla With {.Dato = "CodigoProducto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             LstColumnas.Add(Columna)
-            Columna = New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            Columna = New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             LstColumnas.Add(Columna)
-            Columna = New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}
+            Columna = New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}
             LstColumnas.Add(Columna)
         ElseIf rbtAgrupaFactura.IsChecked Then
-            Columna = New ColumnaGrilla With {.Dato = "Factura", .Titulo = "Factura", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            Columna = New ColumnaGrilla With {.Dato = "Factura", .Titulo = "Factura", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             LstColumnas.Add(Columna)
-            Columna = New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center}
+            Columna = New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center}
             LstColumnas.Add(Columna)
-            Columna = New ColumnaGrilla With {.Dato = "NombreCliente", .Titulo = "Nombre del Cliente", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}
+            Columna = New ColumnaGrilla With {.Dato = "NombreCliente", .Titulo = "Nombre del Cliente", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}
             LstColumnas.Add(Columna)
         ElseIf rbtAgrupaCategoria.IsChecked Then
-            Columna = New ColumnaGrilla With {.Dato = "Categoria", .Titulo = "Categoría", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            Columna = New ColumnaGrilla With {.Dato = "Categoria", .Titulo = "Categoría", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             LstColumnas.Add(Columna)
-            Columna = New ColumnaGrilla With {.Dato = "DescripcionCategoria", .Titulo = "Nombre de Categoría", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}
+            Columna = New ColumnaGrilla With {.Dato = "DescripcionCategoria", .Titulo = "Nombre de Categoría", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}
             LstColumnas.Add(Columna)
         End If
-        Columna = New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+        Columna = New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
         LstColumnas.Add(Columna)
         Columna = New ColumnaGrilla With {.Dato = "TCosto", .Titulo = "Costo Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         LstColumnas.Add(Columna)
@@ -175,17 +175,17 @@ Public Class frmInformeRentabilidad
         LstColumnas.Add(Columna)
         Columna = New ColumnaGrilla With {.Dato = "Rentabilidad", .Titulo = "Utilidad", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         LstColumnas.Add(Columna)
-        Columna = New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "% Rentab", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+        Columna = New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "% Rentab", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
         LstColumnas.Add(Columna)
-        Columna = New ColumnaGrilla With {.Dato = "PorcUtil", .Titulo = "% Utilidad", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+        Columna = New ColumnaGrilla With {.Dato = "PorcUtil", .Titulo = "% Utilidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
         LstColumnas.Add(Columna)
         Columna = New ColumnaGrilla With {.Dato = "CostoProm", .Titulo = "Costo Promedio", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         LstColumnas.Add(Columna)
         Columna = New ColumnaGrilla With {.Dato = "VentaProm", .Titulo = "Venta Promedio", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         LstColumnas.Add(Columna)
-        Columna = New ColumnaGrilla With {.Dato = "PartVenta", .Titulo = "Part. Venta", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
+        Columna = New ColumnaGrilla With {.Dato = "PartVenta", .Titulo = "Part. Venta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         LstColumnas.Add(Columna)
-        Columna = New ColumnaGrilla With {.Dato = "PartRenta", .Titulo = "Part. Renta", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
+        Columna = New ColumnaGrilla With {.Dato = "PartRenta", .Titulo = "Part. Renta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         LstColumnas.Add(Columna)
 
         gridProductos.Columnas = LstColumnas
@@ -360,7 +360,7 @@ Public Class frmInformeRentabilidad
 #Region "Carga Combobox y Bindings"
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             ' An empty list leaves the previous ListaDatos in place.
             If respuesta.Item2.Count > 0 Then

@@ -46,13 +46,13 @@ Public Class frmInformesComprasVentas
         Dim ColumnasGrilla As ListaColumnaGrilla
 
         ColumnasGrilla = New ListaColumnaGrilla
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.NumericoEntero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "NombreCliente", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipoDoc", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipoComp", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Costo", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Compra", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Costo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Compra", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridInforme.Columnas = ColumnasGrilla
         ' The sort names a field from the list above, so it comes after Columnas is assigned.
@@ -65,19 +65,19 @@ Public Class frmInformesComprasVentas
         Dim ColumnasGrilla As ListaColumnaGrilla
 
         ColumnasGrilla = New ListaColumnaGrilla
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.NumericoEntero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "NombreCliente", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipoComp", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Numero", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TotalMov", .Titulo = "Movs", .TipoDato = TipoDatoGrilla.NumericoEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TotalMov", .Titulo = "Movs", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipoDoc", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CodVendedor", .Titulo = "Cod Vend.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Vendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridInforme.Columnas = ColumnasGrilla
         gridInforme.grid.SortBy("TipoComp")
@@ -89,18 +89,18 @@ Public Class frmInformesComprasVentas
         Dim ColumnasGrilla As ListaColumnaGrilla
 
         ColumnasGrilla = New ListaColumnaGrilla
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.NumericoEntero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "NombreCliente", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipoComp", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Numero", .Titulo = "Factura", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TotalMov", .Titulo = "Movs", .TipoDato = TipoDatoGrilla.NumericoEntero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TotalMov", .Titulo = "Movs", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipoDoc", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "CodVendedor", .Titulo = "Cod Vend.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Vendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridInforme.Columnas = ColumnasGrilla
         ' This grid is sorted by invoice number, while the factura and compras grids sort by
@@ -119,14 +119,14 @@ Public Class frmInformesComprasVentas
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipodeIva", .Titulo = "Tipo de Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "PorcIva", .Titulo = "% Iva", .TipoDato = TipoDatoGrilla.NumericoEntero, .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "PorcIva", .Titulo = "% Iva", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TablaImp", .Titulo = "TablaIva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Cantidad, .AlineacionHeader = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "ValorIva", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorImp", .Titulo = "ValorIMP", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Descuento", .Titulo = "Descuento", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "ValorTotal", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorVenta", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "ValorIva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorImp", .Titulo = "ValorIMP", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Descuento", .Titulo = "Descuento", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "ValorTotal", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "TipoDoc", .Titulo = "Tipo Doc", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "NombreIva", .Titulo = "Nombre del Iva", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
 
@@ -147,7 +147,7 @@ Public Class frmInformesComprasVentas
         End If
 
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridFormasPago.Columnas = ColumnasGrilla
 
@@ -295,7 +295,7 @@ Public Class frmInformesComprasVentas
     ''' one triggered by the observer, sets the office back to 0 and drops the user's choice.
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim responseOficinas = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim responseOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If responseOficinas.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = responseOficinas.Item2
             Me.txbOficina.ValordelControl = 0

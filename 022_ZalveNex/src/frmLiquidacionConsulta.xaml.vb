@@ -26,7 +26,7 @@ Public Class frmLiquidacionConsulta
         With gridLiquidaciones
             .Columnas = New ListaColumnaGrilla() From {
                 New ColumnaGrilla With {.Dato = "Id", .Titulo = "Cod.", .AlineacionHeader = HorizontalAlignment.Left},
-                New ColumnaGrilla With {.Dato = "FechaGenera", .Titulo = "Fecha Generado", .TipoDato = TipoDatoGrilla.FechaTexto, .AlineacionHeader = HorizontalAlignment.Left},
+                New ColumnaGrilla With {.Dato = "FechaGenera", .Titulo = "Fecha Generado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left},
                 New ColumnaGrilla With {.Dato = "FechaTexto", .Titulo = "Fecha en Texto", .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
                 New ColumnaGrilla With {.Dato = "CantPeriodos", .Titulo = "Facturas", .AlineacionHeader = HorizontalAlignment.Center},
                 New ColumnaGrilla With {.Dato = "UsuarioGenera", .Titulo = "Responsable", .AlineacionHeader = HorizontalAlignment.Center},

@@ -39,9 +39,9 @@ Public Class frmLiquidacionReporte
              New ColumnaGrilla With {.Dato = "PlanNombre", .Titulo = "Plan", .AlineacionHeader = HorizontalAlignment.Center},
              New ColumnaGrilla With {.Dato = "FechaDesde", .Titulo = "Fecha Desde", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center},
              New ColumnaGrilla With {.Dato = "FechaHasta", .Titulo = "Fecha Hasta", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center},
-             New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.Decimal, .Alineacion = HorizontalAlignment.Right},
-             New ColumnaGrilla With {.Dato = "ValorImp", .Titulo = "Impuestos", .TipoDato = TipoDatoGrilla.Decimal, .Alineacion = HorizontalAlignment.Right},
-             New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Decimal, .Alineacion = HorizontalAlignment.Right},
+             New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right},
+             New ColumnaGrilla With {.Dato = "ValorImp", .Titulo = "Impuestos", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right},
+             New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right},
              New ColumnaGrilla With {.Dato = "TipoDocumentoFactura", .Titulo = "Tipo", .AlineacionHeader = HorizontalAlignment.Left},
              New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .AlineacionHeader = HorizontalAlignment.Left}
              }

@@ -56,8 +56,8 @@ Public Class frmListaPrecioFijaProductos
     Private Sub CrearGrillaListaProductos()
         Dim Columnas As New ListaColumnaGrilla
 
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
 
         gridListaProductos.Columnas = Columnas
     End Sub
@@ -65,13 +65,13 @@ Public Class frmListaPrecioFijaProductos
     Private Sub CrearGrillaListaPrecios()
         Dim Columnas As New ListaColumnaGrilla
 
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NumeroLista", .Titulo = "Numero Lista", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Lista", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NumeroLista", .Titulo = "Numero Lista", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Lista", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
 
         For Each Item In ListaPresentaciones
             ' Dato must match the DataTable column names built in
             ' CargarListaPreciosPresentaciones, or the cell binds to nothing.
-            Columnas.Add(New ColumnaGrilla With {.Dato = "presenta" & Item.CodigoPresentacion, .Titulo = Item.Descripcion, .TipoDato = TipoDatoGrilla.Monto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .Editable = True})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "presenta" & Item.CodigoPresentacion, .Titulo = Item.Descripcion, .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .Editable = True})
         Next
 
         gridListaPrecios.Columnas = Columnas
@@ -81,10 +81,10 @@ Public Class frmListaPrecioFijaProductos
         Dim Columnas As New ListaColumnaGrilla
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "FechaInicio", .Titulo = "Fecha Inicio", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMinimo", .Titulo = "Valor Minimo", .TipoDato = TipoDatoGrilla.Monto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMedio", .Titulo = "Valor Medio", .TipoDato = TipoDatoGrilla.Monto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMaximo", .Titulo = "Valor Maximo", .TipoDato = TipoDatoGrilla.Monto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMinimo", .Titulo = "Valor Minimo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMedio", .Titulo = "Valor Medio", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorMaximo", .Titulo = "Valor Maximo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center, .AutoAncho = True})
         Columnas.Add(New ColumnaGrilla With {.Dato = "FechaRegistro", .Titulo = "Fecha Reg.", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
 
         gridHistorico.Columnas = Columnas

@@ -58,7 +58,7 @@ Public Class frmListaPreciosCreacion
         ListaDeColumnas.Add(New ColumnaGrilla With {.Dato = "TextoFormaCalculo", .Titulo = "Forma de Calculo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaDeColumnas.Add(New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porc", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaDeColumnas.Add(New ColumnaGrilla With {.Dato = "TextoAplicaSobre", .Titulo = "Aplica Sobre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaDeColumnas.Add(New ColumnaGrilla With {.Dato = "Predeterminada", .Titulo = "Predeterminada", .TipoDato = TipoDatoGrilla.Bool, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaDeColumnas.Add(New ColumnaGrilla With {.Dato = "Predeterminada", .Titulo = "Predeterminada", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
         ListaDeColumnas.Add(New ColumnaGrilla With {.Dato = "OficinasAsignadas", .Titulo = "Oficinas", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ListaDeColumnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridListaPreciosExistentes.Columnas = ListaDeColumnas
@@ -471,7 +471,7 @@ Public Class frmListaPreciosCreacion
         Dim respRespuesta As ApiResponse
         Dim listaOficinasRemoto As List(Of Oficina)
 
-        Dim carga = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, Nothing))
+        Dim carga = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, Nothing))
         respRespuesta = carga.Item1
         listaOficinasRemoto = carga.Item2
 

@@ -109,13 +109,13 @@ Public Class frmMantenimientoDocumentos
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.NumeroSecuencial), .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Oficina), .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.FechaDocumento), .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Tercero), .Titulo = "Cedula", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Tercero), .Titulo = "Cedula", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Nombre), .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Valor), .Titulo = "Valor Documento", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.ValorIva), .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Anulado), .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.BoolCheck, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Actualizado), .Titulo = "Actualizado", .TipoDato = TipoDatoGrilla.BoolCheck, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Contabilizado), .Titulo = "Contabilizado", .TipoDato = TipoDatoGrilla.BoolCheck, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Valor), .Titulo = "Valor Documento", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.ValorIva), .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Anulado), .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Actualizado), .Titulo = "Actualizado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = NameOf(DocumentoInventarioConsulta.Contabilizado), .Titulo = "Contabilizado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas = ListaColumnas
         gridDocumentosSeleccionados.Columnas = Columnas
     End Sub
@@ -317,7 +317,7 @@ Public Class frmMantenimientoDocumentos
             If DocSelec.Secuencial > 0 Then
                 'el proceso de transacciones verifica aqui para que solo
                 'guarde y no entre al bucle de imprimir
-                GuardaCodTransaccion(DocSelec, DocumentoInventarioTran.CodTransaccion.Imprimir)
+                GuardaCodTransaccion(DocSelec, DocumentoInventarioTran.CodTransaccion.ImprimeDocumento)
                 Dim VentanaImprimir As New frmDocumentoPrint
                 VentanaImprimir.SecuencialDocumento = DocSelec.Secuencial
                 VentanaImprimir.BaseDatosDocumentos = DocSelec.BD
@@ -501,7 +501,7 @@ Public Class frmMantenimientoDocumentos
     End Sub
 
     ''' <summary>
-    ''' The new-method path uses the default ContabilizaDocTipo.Normal and needs no verification
+    ''' The new-method path uses the default ContabilizaDocTipo.SP_IN_ContabilizaDocCloud and needs no verification
     ''' code.
     ''' </summary>
     Private Sub btnRecontabDocNuevos_Click(sender As Object, e As RoutedEventArgs)
@@ -700,7 +700,7 @@ Public Class frmMantenimientoDocumentos
         End Try
     End Sub
 
-    Private Async Function Ejecutar(Optional recontabilizarOpcion As ContabilizaDocTipo = ContabilizaDocTipo.Normal) As Task(Of Boolean)
+    Private Async Function Ejecutar(Optional recontabilizarOpcion As ContabilizaDocTipo = ContabilizaDocTipo.SP_IN_ContabilizaDocCloud) As Task(Of Boolean)
         Dim listaProcesar As New List(Of DocumentoInventarioConsulta)
 
         If chbTodosEnLista.IsChecked Then
@@ -725,7 +725,7 @@ Public Class frmMantenimientoDocumentos
 
                     Select Case Accion
                         Case "CambiarFecha"
-                            codTransaccion = DocumentoInventarioTran.CodTransaccion.CambiarFecha
+                            codTransaccion = DocumentoInventarioTran.CodTransaccion.CambiaFechaDocumento
                             Dim fechaNueva As Date = Nothing
                             fechaNueva = CDate(txbFechaNueva.ValordelControl)
                             PeldenixCargando.SetCargando(Me, "Cambiando Fecha...")
@@ -734,21 +734,21 @@ Public Class frmMantenimientoDocumentos
                             If respuesta.Resultado = ApiEstado.Error Then listaErrores.Add(respuesta.DetalleTexto())
 
                         Case "Actualizar"
-                            codTransaccion = DocumentoInventarioTran.CodTransaccion.Actualizar
+                            codTransaccion = DocumentoInventarioTran.CodTransaccion.ModificaDocumento
                             PeldenixCargando.SetCargando(Me, "Actualizando...")
                             Dim respuesta = Await Task.Run(Function() ApiFacturacion.ActualizarDocumentoInventario(secuencial))
                             PeldenixCargando.RemoveCargando(Me)
                             If respuesta.Resultado = ApiEstado.Error Then listaErrores.Add(respuesta.DetalleTexto())
 
                         Case "Anular"
-                            codTransaccion = DocumentoInventarioTran.CodTransaccion.Anular
+                            codTransaccion = DocumentoInventarioTran.CodTransaccion.AnularDocumento
                             PeldenixCargando.SetCargando(Me, "Anulando...")
                             Dim respuesta = Await Task.Run(Function() ApiFacturacion.AnularDocumentoInventario(secuencial))
                             PeldenixCargando.RemoveCargando(Me)
                             If respuesta.Resultado = ApiEstado.Error Then listaErrores.Add(respuesta.DetalleTexto())
 
                         Case "RecuperarDocumento"
-                            codTransaccion = DocumentoInventarioTran.CodTransaccion.Recuperar
+                            codTransaccion = DocumentoInventarioTran.CodTransaccion.RecuperarDocumento
                             PeldenixCargando.SetCargando(Me, "Recuperando...")
                             Dim respuesta = Await Task.Run(Function() ApiFacturacion.RecuperarDocumentoInventario(secuencial))
                             PeldenixCargando.RemoveCargando(Me)
@@ -767,7 +767,7 @@ Public Class frmMantenimientoDocumentos
                             If respuesta.Resultado = ApiEstado.Error Then listaErrores.Add(respuesta.DetalleTexto())
 
                         Case "CambiarTercero"
-                            codTransaccion = DocumentoInventarioTran.CodTransaccion.CambiarTercero
+                            codTransaccion = DocumentoInventarioTran.CodTransaccion.CambiaTerceroDocumento
                             Dim terceroNuevo As Long = 0
                             ' An empty new third party leaves 0, and that 0 is passed to the API
                             ' as is.
@@ -825,9 +825,9 @@ Public Class frmMantenimientoDocumentos
     End Function
 
     ''' <summary>
-    ''' recontabilizarOpcion is Antiguo only when called after a verified code.
+    ''' recontabilizarOpcion is SP_DeterminaProcAlmacenado (old documents) only when called after a verified code.
     ''' </summary>
-    Private Async Sub btnEjecutarClic(Optional recontabilizarOpcion As ContabilizaDocTipo = ContabilizaDocTipo.Normal, Optional mensaje As String = "¿Seguro que desea Ejecutar esta accion?", Optional MessageBoxImage As MessageBoxImage = MessageBoxImage.Question)
+    Private Async Sub btnEjecutarClic(Optional recontabilizarOpcion As ContabilizaDocTipo = ContabilizaDocTipo.SP_IN_ContabilizaDocCloud, Optional mensaje As String = "¿Seguro que desea Ejecutar esta accion?", Optional MessageBoxImage As MessageBoxImage = MessageBoxImage.Question)
         Try
             Dim resultado As MessageBoxResult = PeldenixMensaje.Mostrar(mensaje, "Advertencia", MessageBoxButton.YesNo, MessageBoxImage)
             If resultado = MessageBoxResult.Yes Then
@@ -866,9 +866,9 @@ Public Class frmMantenimientoDocumentos
                 Dim codigoIngresado As Object = PeldenixVentana.Mostrar(ventanaCodigo, "Codigo Verficiacion", Me, 0, 0, False, False, 0, SizeToContent.Manual)
                 If Not IsNothing(codigoIngresado) Then
                     Dim textoCodigo As String = codigoIngresado.ToString()
-                    ' Only an exact numeric match starts the run with ContabilizaDocTipo.Antiguo.
+                    ' Only an exact numeric match starts the run with ContabilizaDocTipo.SP_DeterminaProcAlmacenado.
                     ' A different number ends here without running anything or showing a message.
-                    If CDbl(textoCodigo) = codigoVerificacion Then btnEjecutarClic(ContabilizaDocTipo.Antiguo)
+                    If CDbl(textoCodigo) = codigoVerificacion Then btnEjecutarClic(ContabilizaDocTipo.SP_DeterminaProcAlmacenado)
                 Else
                     PeldenixMensaje.Mostrar("No fue posible validar el codigo")
                 End If

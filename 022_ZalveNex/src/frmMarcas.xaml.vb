@@ -37,7 +37,7 @@ Partial Public Class frmMarcas
                           {
                               .Dato = NameOf(Marcas.NombreMarca),
                               .Titulo = "Descripción",
-                              .TipoDato = TipoDatoGrilla.normal,
+                              .TipoDato = TipoDatoGrilla.Texto,
                               .AlineacionHeader = HorizontalAlignment.Center,
                               .AutoAncho = True
                           })
@@ -45,7 +45,7 @@ Partial Public Class frmMarcas
                           {
                               .Dato = NameOf(Marcas.EstadoMarca),
                               .Titulo = "Estado",
-                              .TipoDato = TipoDatoGrilla.normal,
+                              .TipoDato = TipoDatoGrilla.Texto,
                               .AlineacionHeader = HorizontalAlignment.Center,
                               .Alineacion = HorizontalAlignment.Center
                           })

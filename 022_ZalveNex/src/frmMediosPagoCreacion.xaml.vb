@@ -27,12 +27,12 @@ Public Class frmMediosPagoCreacion
     End Sub
     Private Sub CrearGrillMediosPago()
         Dim Columnas = New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "CodMedio", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "CodMedio", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NomMedio", .Titulo = "Nombre Medio de Pago", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "FPago", .Titulo = "Forma Pago", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "NombreFormaPago", .Titulo = "Nombre Forma Pago", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "PideRef", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "PermiteCambio", .Titulo = "Cambio", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            New ColumnaGrilla With {.Dato = "PideRef", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "PermiteCambio", .Titulo = "Cambio", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
         }
         gridMediosPago.Columnas = Columnas
         gridMediosPago.Datos = New List(Of CajaMedioPagoRef)
@@ -41,7 +41,7 @@ Public Class frmMediosPagoCreacion
     Private Sub CrearGrillMediosPagoRefencia()
         Dim Columnas = New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "DatoSolicita", .Titulo = "Datos que se Solicita", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True, .Editable = True},
-            New ColumnaGrilla With {.Dato = "TipoDato", .Titulo = "Tipo Dato", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Editable = True},
+            New ColumnaGrilla With {.Dato = "TipoDato", .Titulo = "Tipo Dato", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Editable = True},
             New ColumnaGrilla With {.Dato = "MensajeACajero", .Titulo = "Nombre Forma Pago", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True, .Editable = True}
         }
         gridMediosPagoRef.Columnas = Columnas

@@ -43,18 +43,18 @@ Public Class frmMovimientosDocumentos
 
     Private Sub CrearGrillaDocumento()
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = "Doc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .CriterioFiltro = DevExpress.Data.Filtering.Helpers.ClauseType.Contains})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Prefijo", .Titulo = "Prefijo", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NumeroSecuencial", .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha Doc", .TipoDato = TipoDatoGrilla._Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Doc. Identidad", .TipoDato = TipoDatoGrilla._Numerico, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "TerEstab", .Titulo = "Estab", .TipoDato = TipoDatoGrilla._Numerico, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Doc", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .CriterioFiltro = DevExpress.Data.Filtering.Helpers.ClauseType.Contains})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Prefijo", .Titulo = "Prefijo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NumeroSecuencial", .Titulo = "Comprobante", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha Doc", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Doc. Identidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Left, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "TerEstab", .Titulo = "Estab", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         ' The document value shows on screen but is left out of the printed list.
-        columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor Doc.", .TipoDato = TipoDatoGrilla._Numerico_Decimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .VisibleEnReporte = False})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario Crea", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Terminal", .Titulo = "Terminal", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor Doc.", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right, .VisibleEnReporte = False})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario Crea", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Terminal", .Titulo = "Terminal", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         gridDocumentos.Columnas = columnas
         ' The document grid starts sorted by document date.
         gridDocumentos.grid.SortBy("FechaDocumento")
@@ -62,14 +62,14 @@ Public Class frmMovimientosDocumentos
 
     Private Sub CrearGrillaMovimientos()
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cant Pres", .TipoDato = TipoDatoGrilla._Numerico_Decimales_6, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla._Numerico_Decimales_6, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla._Numerico_Decimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla._Numerico_Decimales, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "DC", .Titulo = "DC", .TipoDato = TipoDatoGrilla._Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cant Pres", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Iva", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "DC", .Titulo = "DC", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         gridMovimientos.Columnas = columnas
     End Sub
 

@@ -71,7 +71,7 @@ Partial Public Class frmNotaProduccion
                New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center},
                New ColumnaGrilla With {.Dato = "ProductoDescripcion", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.texto,
                    .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-               New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.cantidades, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+               New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
                New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
                New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Impuestos", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
                New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
@@ -86,7 +86,7 @@ Partial Public Class frmNotaProduccion
                New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center},
                New ColumnaGrilla With {.Dato = "ProductoDescripcion", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.texto,
                    .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-               New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.cantidades, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+               New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
                New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
                New ColumnaGrilla With {.Dato = "Ajuste", .Titulo = "Ajuste", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
                New ColumnaGrilla With {.Dato = "CostoNotaProduccion", .Titulo = "Total", .TipoDato = TipoDatoGrilla.moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
@@ -700,10 +700,10 @@ Partial Public Class frmNotaProduccion
     Private Sub ValidarDecimalesProductoEntra(producto As Producto)
         If producto.PermiteCantDecimales = True Then
             txbCantidad.FormatoNumero = "#,##0.0000"
-            txbCantidad.TipodeDatos = TipodeDato.numerodecimal
+            txbCantidad.TipodeDatos = TipodeDato.NumerosCon_2_Decimales
         Else
             txbCantidad.FormatoNumero = "#,##0"
-            txbCantidad.TipodeDatos = TipodeDato.numero
+            txbCantidad.TipodeDatos = TipodeDato.Numeros
         End If
     End Sub
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)

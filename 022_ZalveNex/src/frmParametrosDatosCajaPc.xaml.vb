@@ -10,7 +10,7 @@ Public Class frmParametrosDatosCajaPc
     ''' Nothing, the text boxes stay empty and GetInformacionCaja creates a new instance on save.
     ''' </summary>
     Private Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
-        InformacionCajaActual = Helpers.ObtieneInformacionCajaJson(Parametros.UsuarioIngreso.Login)
+        InformacionCajaActual = HelpersFacturacion.ObtieneInformacionCajaJson(Parametros.UsuarioIngreso.Login)
         SetInformacionCaja(InformacionCajaActual)
     End Sub
 

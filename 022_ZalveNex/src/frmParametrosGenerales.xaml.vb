@@ -81,7 +81,7 @@ Public Class frmParametrosGenerales
         End Select
         Exit Sub
 ManejoError:
-        SamitMensaje.Mostrar($"{Err().Description}")
+        PeldenixMensaje.Mostrar($"{Err().Description}")
         Resume Next
     End Sub
 
@@ -173,7 +173,7 @@ ManejoError:
     End Function
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>
@@ -183,9 +183,9 @@ ManejoError:
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If Not cargoForm Then
             CargarImagenesFormulario()
-            SamitCargando.SetCargando(Me, "Cargando Parametros Generales...")
+            PeldenixCargando.SetCargando(Me, "Cargando Parametros Generales...")
             Await CargarParametrosChecked()
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             ' Without inventory in the licence, these sections are hidden, but their checkbox
             ' values are still saved.
@@ -216,7 +216,7 @@ ManejoError:
             Parametros.ParametrosInventario = ParametrosGenerales
             SetParametrosGenerales()
         Else
-            SamitMensaje.Mostrar(Respuesta.Item1.DetalleTexto())
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto())
         End If
         ' Returns True in both branches, so callers cannot use the result to detect a failed load.
         Return True
@@ -225,18 +225,18 @@ ManejoError:
     Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
         ' The form is read before the loading overlay is shown.
         Dim ParametrosGuardar As ParametrosGeneralesInv = GetParametrosGenerales()
-        SamitCargando.SetCargando(Me, "Guardando...")
+        PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim Respuesta As (ApiResponse, ParametrosGeneralesInv) = Await Task.Run(Function() ApiFacturacion.GuardarParametrosGenerales(ParametrosGuardar))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If Respuesta.Item1.Resultado = ApiEstado.Ok Then
             ' Reloads after a successful save so the form and the shared copy show what the
             ' service stored. On failure nothing is reloaded, and the in-memory object keeps the
             ' edited values.
             Await CargarParametrosChecked()
-            SamitMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Asterisk)
+            PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Asterisk)
         Else
-            SamitMensaje.Mostrar(Respuesta.Item1.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
     End Sub
 

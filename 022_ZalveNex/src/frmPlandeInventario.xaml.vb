@@ -27,12 +27,12 @@ Public Class frmPlandeInventario
 
     Private Sub CrearGrillaListaPlandeInventario()
         Dim lColsunas As New ListaColumnaGrilla
-        lColsunas.Add(New ColumnaGrilla() With {.Dato = "NumeroNivel", .Titulo = "Nivel", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Center})
+        lColsunas.Add(New ColumnaGrilla() With {.Dato = "NumeroNivel", .Titulo = "Nivel", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Center})
         lColsunas.Add(New ColumnaGrilla() With {.Dato = "NombreNivel", .Titulo = "Nombre de Nivel", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .AutoAncho = True})
         lColsunas.Add(New ColumnaGrilla() With {.Dato = "TipoDato", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Left})
         lColsunas.Add(New ColumnaGrilla() With {.Dato = "TamanoNivel", .Titulo = "Tamaño", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Center})
         lColsunas.Add(New ColumnaGrilla() With {.Dato = "Formato", .Titulo = "Formato", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Center})
-        lColsunas.Add(New ColumnaGrilla() With {.Dato = "Saltar", .Titulo = "Saltar", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Center})
+        lColsunas.Add(New ColumnaGrilla() With {.Dato = "Saltar", .Titulo = "Saltar", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = System.Windows.HorizontalAlignment.Center, .Alineacion = System.Windows.HorizontalAlignment.Center})
 
         gridPlandeInventario.Columnas = lColsunas
     End Sub

@@ -458,10 +458,10 @@ Public Class frmPopUpAgregarMultiplesCufe
                     If resultado.Item1.Resultado = ApiEstado.Ok Then
                         PeldenixVentana.Cerrar(Nothing, Me)
                     Else
-                        PeldenixNotificacion.Mostrar(String.Format("{0}", resultado.Item1.DetalleTexto()), "Error en actualización PELDENIX", 10, Nothing, Brushes.Red, TipoNotificacion.Normal, Nothing, True)
+                        PeldenixNotificacion.Mostrar(String.Format("{0}", resultado.Item1.DetalleTexto()), "Error en actualización PELDENIX", 10, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, True)
                     End If
                 Catch ex As Exception
-                    PeldenixNotificacion.Mostrar(String.Format("{0}", ex.Message), "Genero Error Mensaje Sistema", 10, Nothing, Brushes.Red, TipoNotificacion.Normal, Nothing, True)
+                    PeldenixNotificacion.Mostrar(String.Format("{0}", ex.Message), "Genero Error Mensaje Sistema", 10, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, True)
                 End Try
             End If
         Next

@@ -146,7 +146,7 @@ Public Class frmPopUpCambioDatosDocumento
 
     Private Sub btnGuardar_Click(sender As Object, e As RoutedEventArgs)
         Dim MsgAnuladoDocOrig As Object = IIf(cbxAnulaDocOriginal.ValordelControl Is "True", $"{vbNewLine} El documento Origen se anulará.", "")
-        If SamitMensaje.Mostrar($"¿Está seguro que desea hacer esta modificación al Documento?{vbNewLine}Al aceptar, se creará un nuevo documento con las modificaciones. {MsgAnuladoDocOrig} ", "Canfirmación", MessageBoxButton.OKCancel, MessageBoxImage.Question) = MessageBoxResult.OK Then
+        If PeldenixMensaje.Mostrar($"¿Está seguro que desea hacer esta modificación al Documento?{vbNewLine}Al aceptar, se creará un nuevo documento con las modificaciones. {MsgAnuladoDocOrig} ", "Canfirmación", MessageBoxButton.OKCancel, MessageBoxImage.Question) = MessageBoxResult.OK Then
             Dim valido As Boolean = True
             If String.IsNullOrWhiteSpace(txbOficinaNuevo.ValordelControl) Then
                 txbOficinaNuevo.ErrorControl("La oficina del documento nuevo es Obligatoria")
@@ -176,22 +176,22 @@ Public Class frmPopUpCambioDatosDocumento
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
 #End Region
 
 #Region "Metodos asincronos"
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
-        SamitCargando.SetCargando(Me, "Cargando Terceros...")
+        PeldenixCargando.SetCargando(Me, "Cargando Terceros...")
         Await CargarTerceros()
 
-        SamitCargando.SetText("Cargando Oficinas...", Me)
+        PeldenixCargando.SetText("Cargando Oficinas...", Me)
         Await CargarOficinas()
 
-        SamitCargando.SetText("Cargando Comprobantes...", Me)
+        PeldenixCargando.SetText("Cargando Comprobantes...", Me)
         Await CargarComprobantes()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         ' Set before SetDocumento so that electronic documents can still switch it off.
         cbxAnulaDocOriginal.ValordelControl = "True"
@@ -206,7 +206,7 @@ Public Class frmPopUpCambioDatosDocumento
             If DocumentoActual.Secuencial > 0 Then
                 SetDocumento()
             Else
-                SamitMensaje.Mostrar("Documento no pudo ser encontrado", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("Documento no pudo ser encontrado", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
         ' Set last so CambioValor filters vouchers from the already loaded list and the timer
@@ -216,29 +216,29 @@ Public Class frmPopUpCambioDatosDocumento
     End Sub
 
     Private Async Function ConsultarDocumento() As Task(Of Boolean)
-        SamitCargando.SetCargando(Me, "Consultando Documento...")
+        PeldenixCargando.SetCargando(Me, "Consultando Documento...")
         ' Always returns True; the caller only awaits it.
         Dim res = Await Task.Run(Function() ApiFacturacion.GetDocumentoPorSecuencial(DocumentoSecuencial, "", 0, Nothing))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If res.Item1.Resultado = ApiEstado.OK Then
             ' EsDocElectronico must be set before SetDocumento so that the void option is hidden.
             If Not IsNothing(res.Item2.ObjetoDocumentoDIAN) Then EsDocElectronico = True
             DocumentoActual = res.Item2
         Else
-            SamitMensaje.Mostrar(res.Item1.DetalleTexto, "Error Consultando Documento", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(res.Item1.DetalleTexto, "Error Consultando Documento", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
     End Function
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim res = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim res = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If res.Item1.Resultado = ApiEstado.OK Then
             txbOficinaOriginal.ListaDatos = res.Item2
             txbOficinaNuevo.ListaDatos = res.Item2
         Else
-            SamitMensaje.Mostrar(res.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(res.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -263,7 +263,7 @@ Public Class frmPopUpCambioDatosDocumento
             ListaComprobantes = res.Item2
             txbComprobanteDocOriginal.ListaDatos = ListaComprobantes
         Else
-            SamitMensaje.Mostrar(res.Item1.DetalleTexto, "Error consultando Comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(res.Item1.DetalleTexto, "Error consultando Comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -274,7 +274,7 @@ Public Class frmPopUpCambioDatosDocumento
         If res.Item1.Resultado = ApiEstado.OK Then
             ComprobanteActual.ListaComprobanteResDian = res.Item2
         Else
-            SamitMensaje.Mostrar(res.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(res.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -377,9 +377,9 @@ Public Class frmPopUpCambioDatosDocumento
         If String.IsNullOrWhiteSpace(MsgValidacion) Then
             Dim AnulaOri As Boolean = Convert.ToBoolean(cbxAnulaDocOriginal.ValordelControl)
 
-            SamitCargando.SetCargando(Me, "Guardando Documento Nuevo...")
+            PeldenixCargando.SetCargando(Me, "Guardando Documento Nuevo...")
             Dim Res = Await Task.Run(Function() ApiFacturacion.GuardarCambiosDocumentoNuevo(SecuencialDocumentoOrigen, AnulaOri, EsDocElectronico, DocNuevo))
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
             If Res.Item1.Resultado = ApiEstado.OK Then
                 DocNuevo = Res.Item2
@@ -387,9 +387,9 @@ Public Class frmPopUpCambioDatosDocumento
                     ' Only type 4 resolutions that have a ClaveTecnica are sent electronically.
                     If ResolucionActual.TipoFactura = 4 And Not String.IsNullOrWhiteSpace(ResolucionActual.ClaveTecnica) Then
                         Dim ResEnviar As New ApiResponse
-                        SamitCargando.SetCargando(Me, "Enviando documento electronico...")
+                        PeldenixCargando.SetCargando(Me, "Enviando documento electronico...")
                         ResEnviar = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(DocNuevo.Secuencial, Parametros.UsuarioIngreso.Login, Nothing))
-                        SamitCargando.RemoveCargando(Me)
+                        PeldenixCargando.RemoveCargando(Me)
 
                         If ResEnviar.Resultado = ApiEstado.OK Then 'Si se creo bien, envia el estado a la Cola Subir
                             ' Not awaited: the attachment upload runs in the background while the
@@ -397,9 +397,9 @@ Public Class frmPopUpCambioDatosDocumento
                             Task.Run(Function() ApiFacturacion.SubirAdjuntosFacturaElectronica(DocNuevo.Secuencial))
 
                             Dim img As New Imaging.BitmapImage(New Uri("/AlbeNor;component/Recursos/dian.png", UriKind.Relative))
-                            SamitNotificacion.Mostrar("Documento electronico enviado correctamente", "Facturacion Electronica", 3, img, Brushes.Green, Nothing, False, False)
+                            PeldenixNotificacion.Mostrar("Documento electronico enviado correctamente", "Facturacion Electronica", 3, img, Brushes.Green, Nothing, False, False)
                         Else
-                            SamitMensaje.Mostrar(ResEnviar.DetalleTexto, "Error Facturacion Electronica", MessageBoxButton.OK, MessageBoxImage.Error)
+                            PeldenixMensaje.Mostrar(ResEnviar.DetalleTexto, "Error Facturacion Electronica", MessageBoxButton.OK, MessageBoxImage.Error)
                             If Not IsNothing(ResEnviar.ObjetoRes) Then
                                 ' The file name uses 12-hour hh, so runs 12 hours apart at the
                                 ' same clock time produce the same name.
@@ -410,15 +410,15 @@ Public Class frmPopUpCambioDatosDocumento
                 End If
                 ' Reached even when the electronic send failed. The new document is already saved
                 ' at this point.
-                SamitVentana.Cerrar(Nothing, Me)
+                PeldenixVentana.Cerrar(Nothing, Me)
                 Dim framePrint = New frmDocumentoPrint
                 framePrint.SecuencialDocumento = DocNuevo.Secuencial
-                SamitVentana.Mostrar(framePrint, "Imprimir Documento", Me, 0, 0, False, False, 0D, SizeToContent.Manual)
+                PeldenixVentana.Mostrar(framePrint, "Imprimir Documento", Me, 0, 0, False, False, 0D, SizeToContent.Manual)
             Else
-                SamitMensaje.Mostrar(Res.Item1.DetalleTexto, "Error guardando", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(Res.Item1.DetalleTexto, "Error guardando", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Else
-            SamitMensaje.Mostrar(MsgValidacion, "Datos Documento no Valido", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(MsgValidacion, "Datos Documento no Valido", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 

@@ -40,14 +40,14 @@ Public Class frmPopUpCapturaComponentesItem
         ColumnasTmp.Add(New ColumnaGrilla With {
                             .Dato = "Bodega" _
                             , .Titulo = "Bodega" _
-                            , .TipoDato = TipoDatoGrilla.Integral _
+                            , .TipoDato = TipoDatoGrilla.Numero _
                             , .AlineacionHeader = HorizontalAlignment.Center _
                             , .Alineacion = HorizontalAlignment.Center
                             })
         ColumnasTmp.Add(New ColumnaGrilla With {
                             .Dato = "Cantidad" _
                             , .Titulo = "Cantidad" _
-                            , .TipoDato = TipoDatoGrilla.Control _
+                            , .TipoDato = TipoDatoGrilla.Texto _
                             , .AlineacionHeader = HorizontalAlignment.Center _
                             , .Alineacion = HorizontalAlignment.Center
                             })

@@ -195,7 +195,7 @@ Public Class frmPopUpCapturaOtrosDatos
         txbNombreProducto.ValordelControl = Me.Producto.Nombre
 
         If Tipo = "SERIAL" Then
-            txbNumero.TextoLabel = "Numero de Serie:"
+            txbNumero.Titulo = "Numero de Serie:"
             txbCantidadSeriales.ValordelControl = Me.Cantidad
             CrearGrillaSeriales()
             Dim RespuestaSeriales = Await Task.Run(Function() ApiFacturacion.GetSeriales(Nothing, Producto.Codigo, 0, Nothing))
@@ -232,7 +232,7 @@ Public Class frmPopUpCapturaOtrosDatos
         End If
 
         If Tipo = "LOTE" Then
-            txbNumero.TextoLabel = "Numero de Lote:"
+            txbNumero.Titulo = "Numero de Lote:"
             txbCantidadSeriales.Visibility = Visibility.Collapsed
             gridSeriales.Visibility = Visibility.Collapsed
             btnAgregar.Visibility = Visibility.Collapsed

@@ -30,9 +30,9 @@ Public Class frmPopUpCodigosBarras
     Private Sub CrearGrillaPresentaciones()
 
         Dim ListaColumnas As ListaColumnaGrilla = New ListaColumnaGrilla
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.TextoCentrado, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoPresentacion", .Titulo = "Presentación", .TipoDato = TipoDatoGrilla.NumeroCentrado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.TextoCentrado, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoPresentacion", .Titulo = "Presentación", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         gridPresentaciones.Columnas = ListaColumnas
 
     End Sub
@@ -40,9 +40,9 @@ Public Class frmPopUpCodigosBarras
     Private Sub CrearGrillaCodigosBarras()
 
         Dim ListaColumnas As ListaColumnaGrilla = New ListaColumnaGrilla
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Presentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.TextoCentrado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PresentacionNombre", .Titulo = "Descripción Presentación", .TipoDato = TipoDatoGrilla.TextoCentrado, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoBarras", .Titulo = "Codigo de Barras", .TipoDato = TipoDatoGrilla.TextoCentrado, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "Presentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "PresentacionNombre", .Titulo = "Descripción Presentación", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        ListaColumnas.Add(New ColumnaGrilla With {.Dato = "CodigoBarras", .Titulo = "Codigo de Barras", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         gridCodigosBarras.Columnas = ListaColumnas
 
     End Sub

@@ -24,7 +24,7 @@ Partial Public Class frmPopUpComentarioAuditoria
     Private ReadOnly Property ComentarioObligatorio As Boolean
         Get
             ' Only Conformidad makes the comment optional.
-            Return TipoAccion <> RevisionComentario.TipoComentario.Conformidad
+            Return TipoAccion <> RevisionComentario.TipoComentario.MarcaConforme
         End Get
     End Property
 
@@ -49,7 +49,7 @@ Partial Public Class frmPopUpComentarioAuditoria
         ' A TipoAccion outside these four cases leaves the title, button text and icons empty and
         ' the header unpainted.
         Select Case TipoAccion
-            Case RevisionComentario.TipoComentario.Conformidad
+            Case RevisionComentario.TipoComentario.MarcaConforme
                 lbTitulo.Text = "Marcar documento conforme"
                 lbExplicacion.Text = "El documento queda revisado y sin novedades. El comentario es opcional."
                 lbBotonGuardar.Text = "Marcar Conforme"
@@ -73,7 +73,7 @@ Partial Public Class frmPopUpComentarioAuditoria
                 icnGuardar.Kind = MaterialDesignThemes.Wpf.PackIconKind.ReplyCircle
                 PintarEncabezado("#E3EDFB", "#0D47A1")
 
-            Case RevisionComentario.TipoComentario.CierreObservacion
+            Case RevisionComentario.TipoComentario.Cierre
                 lbTitulo.Text = "Cerrar observacion"
                 lbExplicacion.Text = "Deje constancia de como quedo atendida la observacion. El documento pasa a Observacion Resuelta."
                 lbBotonGuardar.Text = "Cerrar Observacion"

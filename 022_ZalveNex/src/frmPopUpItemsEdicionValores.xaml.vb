@@ -118,7 +118,7 @@ Public Class frmPopUpItemsEdicionValores
             movimiento.PreciosConfig = preciosProducto.Item2
         End If
         Dim mensaje As String = ""
-        Dim valorImp As Decimal = Helpers.CalcularValorImpuestos(total, movimiento, DatosPresentacion, incluyeIva, cantidad, True, mensaje, False, True, Nothing, Nothing, "VE")
+        Dim valorImp As Decimal = HelpersFacturacion.CalcularValorImpuestos(total, movimiento, DatosPresentacion, incluyeIva, cantidad, True, mensaje, False, True, Nothing, Nothing, "VE")
         Return valorImp
     End Function
 

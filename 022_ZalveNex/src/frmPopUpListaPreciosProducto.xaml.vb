@@ -55,11 +55,11 @@ Partial Public Class frmPopUpListaPreciosProducto
     Private Sub CrearColumnasGrillaListaPrecios()
         Dim columnas As New ListaColumnaGrilla
 
-        columnas.Add(New ColumnaGrilla() With {.Dato = "NumeroLista", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.Link, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "NumeroLista", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre de la Lista", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla() With {.Dato = "TextoFormaCalculo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla() With {.Dato = "TextoAplicaSobre", .Titulo = "Aplica", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "PorcentajeMedio", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Editable = True})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "PorcentajeMedio", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Editable = True})
 
 
         gridListaPrecios.Columnas = columnas
@@ -67,9 +67,9 @@ Partial Public Class frmPopUpListaPreciosProducto
     Private Sub CrearGrillaListaPreciosHistorico()
         Dim columnas As New ListaColumnaGrilla
         columnas.Add(New ColumnaGrilla() With {.Dato = "FechaInicio", .Titulo = "Fecha Inicio", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorMinimo", .Titulo = "Valor Minimo", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorMedio", .Titulo = "Valor Medio", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorMaximo", .Titulo = "Valor Maximo", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorMinimo", .Titulo = "Valor Minimo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorMedio", .Titulo = "Valor Medio", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorMaximo", .Titulo = "Valor Maximo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         columnas.Add(New ColumnaGrilla() With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla() With {.Dato = "FechaRegistro", .Titulo = "Fecha Reg.", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridHistoricoPrecios.Columnas = columnas

@@ -28,19 +28,19 @@ Public Class frmPopUpPlantillaCliente
 
     Private Sub CrearGrillaPlanilla()
         Dim grilla = New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "PlantillaNombre", .Titulo = "Nombre Plan", .TipoDato = TipoDatoGrilla.TextoIzquierda, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .Ancho = 120, .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
+            New ColumnaGrilla With {.Dato = "PlantillaNombre", .Titulo = "Nombre Plan", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .Ancho = 120, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         }
         gridPlantillas.Columnas = grilla
     End Sub
 
     Private Sub CrearGridPeriodosAgrupados()
         Dim grilla = New ListaColumnaGrilla From {
-              New ColumnaGrilla With {.Dato = "FechaDesdeNombre", .Titulo = "FechaDesde", .TipoDato = TipoDatoGrilla.DateTime, .AlineacionHeader = HorizontalAlignment.Left, .AutoAncho = True},
-              New ColumnaGrilla With {.Dato = "FechaHastaNombre", .Titulo = "Fecha Hasta", .TipoDato = TipoDatoGrilla.DateTime, .AlineacionHeader = HorizontalAlignment.Left, .AutoAncho = True},
-              New ColumnaGrilla With {.Dato = "PeriodosAgrupados", .Titulo = "Periodos", .TipoDato = TipoDatoGrilla.TextoIzquierda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-              New ColumnaGrilla With {.Dato = "DiasFacturables", .Titulo = "Dias Facturables", .TipoDato = TipoDatoGrilla.TextoIzquierda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-              New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .Ancho = 120, .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
+              New ColumnaGrilla With {.Dato = "FechaDesdeNombre", .Titulo = "FechaDesde", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Left, .AutoAncho = True},
+              New ColumnaGrilla With {.Dato = "FechaHastaNombre", .Titulo = "Fecha Hasta", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Left, .AutoAncho = True},
+              New ColumnaGrilla With {.Dato = "PeriodosAgrupados", .Titulo = "Periodos", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+              New ColumnaGrilla With {.Dato = "DiasFacturables", .Titulo = "Dias Facturables", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+              New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .Ancho = 120, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
           }
 
         ' Captures the first and last of the grid's existing columns before replacing them, so
@@ -67,7 +67,7 @@ Public Class frmPopUpPlantillaCliente
             New ColumnaGrilla With {
                         .Dato = "PeriodoNombre",
                         .Titulo = "Periodo",
-                        .TipoDato = TipoDatoGrilla.TextoIzquierda,
+                        .TipoDato = TipoDatoGrilla.Texto,
                         .AlineacionHeader = HorizontalAlignment.Center,
                         .Alineacion = HorizontalAlignment.Left,
                         .AutoAncho = True
@@ -75,7 +75,7 @@ Public Class frmPopUpPlantillaCliente
                     New ColumnaGrilla With {
                         .Dato = "DiasFacturables",
                         .Titulo = "Dias Facturados",
-                        .TipoDato = TipoDatoGrilla.Entero,
+                        .TipoDato = TipoDatoGrilla.Numero,
                         .AlineacionHeader = HorizontalAlignment.Center,
                         .Alineacion = HorizontalAlignment.Center,
                         .Ancho = 100
@@ -83,7 +83,7 @@ Public Class frmPopUpPlantillaCliente
                     New ColumnaGrilla With {
                         .Dato = "Valor",
                         .Titulo = "Valor Unidad",
-                        .TipoDato = TipoDatoGrilla.Numerico,
+                        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                         .AlineacionHeader = HorizontalAlignment.Center,
                         .Alineacion = HorizontalAlignment.Right,
                         .Ancho = 100
@@ -91,7 +91,7 @@ Public Class frmPopUpPlantillaCliente
                     New ColumnaGrilla With {
                         .Dato = "ValorIva",
                         .Titulo = "Valor Impuestos",
-                        .TipoDato = TipoDatoGrilla.Numerico,
+                        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                         .AlineacionHeader = HorizontalAlignment.Center,
                         .Alineacion = HorizontalAlignment.Right,
                         .Ancho = 100
@@ -99,7 +99,7 @@ Public Class frmPopUpPlantillaCliente
                     New ColumnaGrilla With {
                         .Dato = "ValorTotal",
                         .Titulo = "Total",
-                        .TipoDato = TipoDatoGrilla.Numerico,
+                        .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                         .AlineacionHeader = HorizontalAlignment.Center,
                         .Alineacion = HorizontalAlignment.Right,
                         .Ancho = 80
@@ -173,7 +173,7 @@ Public Class frmPopUpPlantillaCliente
             .PeriodoActual = periodoFacturable
         }
 
-        PeldenixVentana.Mostrar(popFacturar, , Me, 300, 700)
+        PeldenixVentana.Mostrar(popFacturar, "", Me, 300, 700)
     End Sub
 
     Private Sub CheckBox_Checked_UnCheked(sender As Object, e As RoutedEventArgs)
@@ -253,7 +253,7 @@ Public Class frmPopUpPlantillaCliente
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        PeldenixVentana.Cerrar(, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
 

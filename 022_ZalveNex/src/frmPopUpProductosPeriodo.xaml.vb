@@ -23,13 +23,13 @@ Public Class frmPopUpProductosPeriodo
 
     Private Sub CrearGrillaPlanes()
         Dim lgColumnas As New ListaColumnaGrilla
-        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center})
-        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ProductoDescripcion", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ValUnidad", .Titulo = "Valor Unidad", .TipoDato = TipoDatoGrilla.Precio, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ValorIva", .Titulo = "Valor Impuestos", .TipoDato = TipoDatoGrilla.Precio, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Precio, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
+        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ProductoDescripcion", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "CantidadPresentacion", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ValUnidad", .Titulo = "Valor Unidad", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ValorIva", .Titulo = "Valor Impuestos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lgColumnas.Add(New ColumnaGrilla() With {.Dato = "ValorTotal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         gridProductos.Columnas = lgColumnas
     End Sub
 

@@ -23,9 +23,9 @@ Public Class frmPopUpRecalcularIvaVentas
             New ColumnaGrilla With {.Dato = "TipoDocumento", .Titulo = "Tipo Doc.", .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "FechaDocumento", .Titulo = "Fecha Doc.", .TipoDato = TipoDatoGrilla.Fecha},
-            New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Total Mov.", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor IVA", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
+            New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Total Mov.", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor IVA", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
                 }
 
         GridRegistroDocumentos.Columnas = columnas
@@ -240,7 +240,7 @@ Public Class frmPopUpRecalcularIvaVentas
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' The API call runs on a worker thread, and the Await resumes on the UI thread before the
         ' result is assigned to the control.
-        Dim RespuestaNeg As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim RespuestaNeg As (ApiResponse, List(Of Oficina)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
         If RespuestaNeg.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = RespuestaNeg.Item2

@@ -19,19 +19,19 @@ Public Class frmPopUpRecuperaOrdenes
         Dim cols As New ListaColumnaGrilla
         If TipoOrden = "Remision" Then
             cols.Add(New ColumnaGrilla With {.Dato = "Sec", .Titulo = "Sec Doc.", .Alineacion = HorizontalAlignment.Right})
-            cols.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            cols.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             cols.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             cols.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            cols.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-            cols.Add(New ColumnaGrilla With {.Dato = "Remisionado", .Titulo = "Remisionado", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            cols.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+            cols.Add(New ColumnaGrilla With {.Dato = "Remisionado", .Titulo = "Remisionado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             gridOrdenes.Titulo = "Remisiones en Negativo"
         Else
             cols.Add(New ColumnaGrilla With {.Dato = "documentoid", .Titulo = "Sec Doc.", .Alineacion = HorizontalAlignment.Right})
-            cols.Add(New ColumnaGrilla With {.Dato = "itemid", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            cols.Add(New ColumnaGrilla With {.Dato = "itemid", .Titulo = "Item", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             cols.Add(New ColumnaGrilla With {.Dato = "producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            cols.Add(New ColumnaGrilla With {.Dato = "nombre", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-            cols.Add(New ColumnaGrilla With {.Dato = "cantidad", .Titulo = "Despachado", .TipoDato = TipoDatoGrilla.Cantidad, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            cols.Add(New ColumnaGrilla With {.Dato = "CantDespGuardado", .Titulo = "Cant.Guardado", .TipoDato = TipoDatoGrilla.Cantidad, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            cols.Add(New ColumnaGrilla With {.Dato = "nombre", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+            cols.Add(New ColumnaGrilla With {.Dato = "cantidad", .Titulo = "Despachado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            cols.Add(New ColumnaGrilla With {.Dato = "CantDespGuardado", .Titulo = "Cant.Guardado", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             gridOrdenes.Titulo = "Despachos Inconsistentes"
         End If
 

@@ -4,17 +4,31 @@ Imports AlbeNor
 
 Partial Public Class frmPopUpResumenImpuestos
     Public ListaMovimientos As List(Of MovimientoInventario)
+    ''' <summary>
+    ''' With EsImpuestoXML set, the taxes of one supplier XML line are shown instead of those of
+    ''' ListaMovimientos.
+    ''' </summary>
+    Public listaImpuestosXML As List(Of ImpuestoDiamXml)
+    Public EsImpuestoXML As Boolean
     Dim listaImpuesto As New List(Of MovimientoInventarioImpuesto)
 
 
 
     ''' <summary>
-    ''' ListaMovimientos must be assigned before the control loads.
+    ''' ListaMovimientos, or listaImpuestosXML with EsImpuestoXML, must be assigned before the
+    ''' control loads.
     ''' </summary>
     Private Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
-        For Each movimiento In ListaMovimientos
-            listaImpuesto.AddRange(movimiento.ImpuestosMovimiento)
-        Next
+        If EsImpuestoXML Then
+            For Each imp In listaImpuestosXML
+                listaImpuesto.Add(New MovimientoInventarioImpuesto With {.CodigoImpuesto = imp.CodigoImpuesto, .Descripcion = imp.NombreImpuesto, .EsPorcentaje = True,
+                                  .FactorAplica = imp.Porcentaje, .Base = imp.BaseImponible, .Valor = imp.ValorImpuesto, .CodigoClaseImpuesto = If(imp.EsRetencion, 3, 0)})
+            Next
+        Else
+            For Each movimiento In ListaMovimientos
+                listaImpuesto.AddRange(movimiento.ImpuestosMovimiento)
+            Next
+        End If
         CrearGrillaImpuestos()
         ResumenImpuestos()
     End Sub
@@ -23,12 +37,12 @@ Partial Public Class frmPopUpResumenImpuestos
         Dim COL As New ListaColumnaGrilla
         COL.Add(New ColumnaGrilla With {.Dato = "CodigoImpuesto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         COL.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        COL.Add(New ColumnaGrilla With {.Dato = "FactorAplica", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.Porcentaje, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        COL.Add(New ColumnaGrilla With {.Dato = "ValorAplica", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Porcentaje, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        COL.Add(New ColumnaGrilla With {.Dato = "FactorAplica", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        COL.Add(New ColumnaGrilla With {.Dato = "ValorAplica", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
-        COL.Add(New ColumnaGrilla With {.Dato = "Base", .Titulo = "Base del Impuesto", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        COL.Add(New ColumnaGrilla With {.Dato = "Base", .Titulo = "Base del Impuesto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
-        COL.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor del Impuesto", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = Windows.HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
+        COL.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor del Impuesto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right})
 
         Me.GridImpuesto.Columnas = COL
     End Sub
@@ -36,7 +50,7 @@ Partial Public Class frmPopUpResumenImpuestos
     Private Sub ResumenImpuestos()
         Dim impuestoResumen As New List(Of MovimientoInventarioImpuesto)
         ' Withholding taxes are left out, and each remaining tax code becomes one row.
-        Dim agrupados = From objeto In listaImpuesto Where objeto.CodigoClaseImpuesto <> EnumClaseImpuesto.Retencion Group By objeto.CodigoImpuesto Into Grupo = Group Select ID = CodigoImpuesto, Objetos = Grupo.ToList()
+        Dim agrupados = From objeto In listaImpuesto Where objeto.CodigoClaseImpuesto <> 3 Group By objeto.CodigoImpuesto Into Grupo = Group Select ID = CodigoImpuesto, Objetos = Grupo.ToList()
 
         For Each grupo In agrupados
             Dim impuestoMovimiento As New MovimientoInventarioImpuesto

@@ -71,7 +71,7 @@ Public Class frmPopUpSerialesLotes
 
             listaColumnas.Add(New ColumnaGrilla() With {.Dato = "FechaVence", .Titulo = "Fecha Vence", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})
 
-            listaColumnas.Add(New ColumnaGrilla() With {.Dato = "CantidadFinal", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.Cantidad, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            listaColumnas.Add(New ColumnaGrilla() With {.Dato = "CantidadFinal", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         End If
 
         ' Both grids share the same column list, so they always show identical columns. A Tipo
@@ -123,7 +123,7 @@ Public Class frmPopUpSerialesLotes
             ' so it is never absent from both.
             gridNumerosSeleccionados.Datos.Add(item)
             gridListaNumeros.Datos.remove(item)
-            gridListaNumeros.SetItemEnfocado()
+            gridListaNumeros.SetItemEnfocado(0)
             Actualizar()
         End If
     End Sub
@@ -155,7 +155,7 @@ Public Class frmPopUpSerialesLotes
         Dim item As Object = gridNumerosSeleccionados.ItemSeleccionado
         gridListaNumeros.Datos.Add(item)
         gridNumerosSeleccionados.Datos.Remove(item)
-        gridNumerosSeleccionados.SetItemEnfocado()
+        gridNumerosSeleccionados.SetItemEnfocado(0)
         ' When a saved incoming document is being edited, removing a row immediately asks for its
         ' replacement.
         CambiarSerialLoteCompra()
@@ -338,7 +338,7 @@ Public Class frmPopUpSerialesLotes
             txbSeleccionar.ValordelControl = Cantidad
 
             If Tipo = "SERIAL" Then
-                txbSeleccionar.TextoLabel = "Seriales a Seleccionar:"
+                txbSeleccionar.Titulo = "Seriales a Seleccionar:"
                 gridNumerosSeleccionados.Titulo = "Seriales Seleccionados"
                 gridListaNumeros.Titulo = "Seriales a Seleccionar"
 
@@ -396,7 +396,7 @@ Public Class frmPopUpSerialesLotes
 
             If Tipo = "LOTE" Then
 
-                txbSeleccionar.TextoLabel = "Lotes a Seleccionar:"
+                txbSeleccionar.Titulo = "Lotes a Seleccionar:"
                 gridNumerosSeleccionados.Titulo = "Lotes Seleccionados"
                 gridListaNumeros.Titulo = "Lotes a Seleccionar"
                 gridNumerosSeleccionados.Datos = New List(Of ProductoBodegaLote)

@@ -45,10 +45,10 @@ Public Class frmPopUpSuscripcionPlantillaCrear
 
     Private Sub CrearGrillaDetalles()
         Me.gridPlantillaDetalles.Columnas = New ListaColumnaGrilla From {
-                New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.DatoNumero, .AlineacionHeader = HorizontalAlignment.Center},
+                New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center},
                 New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
                 New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-                New ColumnaGrilla With {.Dato = "CantPresenta", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DatoNumero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+                New ColumnaGrilla With {.Dato = "CantPresenta", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
             }
     End Sub
 
@@ -264,7 +264,7 @@ Public Class frmPopUpSuscripcionPlantillaCrear
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' The call runs off the UI thread, and the result is applied to the control after the
         ' Await returns.
-        Dim result = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, Nothing))
+        Dim result = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, Nothing))
         If result.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = result.Item2
         Else

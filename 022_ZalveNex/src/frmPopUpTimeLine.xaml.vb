@@ -80,7 +80,7 @@ Public Class frmPopUpTimeLine
         If (PeldenixMensaje.Mostrar($"Está seguro que desea enviar el evento {descripcion}?", "", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes) Then
             Call PeldenixCargando.SetCargando(Me, "Registrando Evento...")
             ' The call runs off the UI thread so the loading overlay can show while it waits.
-            Dim evento = Await Task.Run(Function() ApiFacturacion.EmitirRadian(Me.IdDocumento, codigoEvento, Parametros.UsuarioIngreso))
+            Dim evento = Await Task.Run(Function() ApiFacturacion.EmitirRadian(Me.IdDocumento, codigoEvento, Parametros.UsuarioIngreso.Identificacion))
             Call PeldenixCargando.RemoveCargando(Me)
             ' On failure the window stays open and the steps are unchanged.
             If evento.Resultado = ApiEstado.OK Then

@@ -33,7 +33,7 @@ Public Class frmPopUpValidarVendedor
 
             If huahlleVendedor.Count > 0 Then
                 Dim frmHuella As New frmHuella With {
-                    .Modo = frmHuella.ModoFuncionamiento.CompararHuellas,
+                    .Modo = frmHuella.ModoFuncionamiento.ValidacionMultiple,
                     .ListaHuellas = huahlleVendedor
                 }
 
@@ -54,7 +54,7 @@ Public Class frmPopUpValidarVendedor
                         ' and shown for 2 seconds; the Await resumes on the UI thread before
                         ' closing.
                         Await Task.Run(Sub()
-                                           Threading.Thread.Sleep(2000)
+                                           System.Threading.Thread.Sleep(2000)
                                        End Sub)
 
                         PeldenixVentana.Cerrar(VendedorEncontrado.CodVendedor, Me)
@@ -90,7 +90,7 @@ Public Class frmPopUpValidarVendedor
                         lbDatoVendedor.Text = "Vendedor : " + VendedorEncontrado.Nombre
 
                         Await Task.Run(Sub()
-                                           Threading.Thread.Sleep(2000)
+                                           System.Threading.Thread.Sleep(2000)
                                        End Sub)
 
                         PeldenixVentana.Cerrar(VendedorEncontrado.CodVendedor, Me)
@@ -102,7 +102,7 @@ Public Class frmPopUpValidarVendedor
                         ' After the 2-second notice, the entry panel returns with the field
                         ' cleared and focused, ready for another code.
                         Await Task.Run(Sub()
-                                           Threading.Thread.Sleep(2000)
+                                           System.Threading.Thread.Sleep(2000)
                                        End Sub)
                         lbDatoVendedor.Visibility = Visibility.Collapsed
                         pnlControlVendedor.Visibility = Visibility.Visible

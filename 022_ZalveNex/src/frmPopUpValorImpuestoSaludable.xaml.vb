@@ -35,11 +35,11 @@ Public Class frmPopUpValorImpuestoSaludable
                 valorDefault = Math.Round(precioUnitario * (impuesto.ValorAplica / 100), 2)
             End If
             Dim nvoPeldenixTexto = New PeldenixTexto With {
-                .TextoLabel = $"{impuesto.NombreImpuesto} :",
+                .Titulo = $"{impuesto.NombreImpuesto} :",
                 .ValordelControl = valorDefault,
                 .AnchoLabel = GridLength.Auto,
                 .Margin = New Thickness(2, 2, 2, 2),
-                .TipodeDatos = TipodeDato.Decimal,
+                .TipodeDatos = TipodeDato.NumerosCon_2_Decimales,
                 .AlineacionTexto = AlinearTexto.Derecha,
                 .AlineacionTitulo = AlinearTexto.Derecha,
                 .Tag = impuesto.CodTipoIva

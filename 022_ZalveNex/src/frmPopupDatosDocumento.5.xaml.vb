@@ -63,7 +63,7 @@ Partial Public Class frmPopupDatosDocumento
                 ' Only a concept with a positive code gets its ledger account looked up.
                 If conceptoSeleccionado.Codigo > 0 Then
 
-                    Dim cuentaContable = Await Task.Run(Function() ConsultarPlanDeCuentaPorCodigo(conceptoSeleccionado.CuentaPUC))
+                    Dim cuentaContable = Await Task.Run(Function() ApiContabilidad.GetCuentaPorCodigo(conceptoSeleccionado.Cuenta))
 
                     ' If the lookup fails, an empty PlanDeCuentas is passed instead of Nothing.
                     Dim cuentaEncontrada As New PlanDeCuentas

@@ -20,7 +20,7 @@ Partial Public Class frmPopupDatosDocumento
         ' Only "NA" documents ask for type "S" concepts; every other type uses "C".
         If DocumentoActual.TipoDocumento = "NA" Then TipoDoc = "S"
         Dim ListaCargoConcepto As (ApiResponse, List(Of CargoDeduccionesConcepto))
-        ListaCargoConcepto = Await Task.Run(Function() ApiFacturacion.GetCargoDeduccionesConceptos(tipo:=TipoDoc))
+        ListaCargoConcepto = Await Task.Run(Function() ApiFacturacion.GetCargosDeduccionesConcepto(Tipo:=TipoDoc))
 
         If ListaCargoConcepto.Item1.Resultado = 0 Then
             txbOtrosCargos.ListaDatos = ListaCargoConcepto.Item2
@@ -35,7 +35,7 @@ Partial Public Class frmPopupDatosDocumento
     Private Async Function CargarConceptosRetencion() As Task(Of Boolean)
 
         Dim ListaConceptosRTF As (ApiResponse, List(Of RetencionConceptos))
-        ListaConceptosRTF = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion(General:=True))
+        ListaConceptosRTF = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion())
 
         If ListaConceptosRTF.Item1.Resultado = 0 Then
             ListaRetencionConceptos = ListaConceptosRTF.Item2
@@ -74,7 +74,7 @@ Partial Public Class frmPopupDatosDocumento
             If Parametros.ModoOffline = False Then
                 PeldenixCargando.SetCargando(Me, "Cargando Cuenta Forma de Pago")
                 Dim respuesta As (ApiResponse, PlanDeCuentas)
-                respuesta = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(cuenta:=FPActual.Cuenta))
+                respuesta = Await Task.Run(Function() ApiContabilidad.GetCuentaPorCodigo(FPActual.Cuenta))
                 PeldenixCargando.RemoveCargando(Me)
                 txbNombreTercero.Enfocar()
                 Dim Cuenta As New PlanDeCuentas
@@ -128,7 +128,7 @@ Partial Public Class frmPopupDatosDocumento
         btnAgregarMedioPago.IsEnabled = False
         PeldenixCargando.SetCargando(Me, $"Cargando Cuentas por {CarteraDe}")
         Dim Respuesta As (ApiResponse, List(Of CuentasCP))
-        Respuesta = Await Task.Run(Function() ApiContabilidad.GetDatosCuentasCP(DocumentoActual.IdDocumento, DocumentoActual.TipoDocumento, CxC:=If(CuentaActual.Detalla = "C", True, False)))
+        Respuesta = Await Task.Run(Function() ApiContabilidad.GetCuentasCPBasico(DocumentoActual.Tercero, DocumentoActual.Oficina, CuentaActual.Detalla, DocumentoActual.TerceroEstablecimiento))
         PeldenixCargando.RemoveCargando(Me)
         If Respuesta.Item1.Resultado = 0 Then
             If Respuesta.Item2.Count > 0 Then
@@ -141,7 +141,7 @@ Partial Public Class frmPopupDatosDocumento
         If TerceroTieneCuentasPorCobrar Then
             Dim Titulo = $"Listado de Cuentas por {CarteraDe}"
             Titulo = Titulo + ", Ofi: " & DocumentoActual.Oficina & ", Tercero: " & DocumentoActual.Tercero
-            Dim frmLista As New frmCuentaCPLista
+            Dim frmLista As New ZentaVo.frmCuentaCPLista
             frmLista.Tercero = DocumentoActual.Tercero
             frmLista.Establecimiento = DocumentoActual.TerceroEstablecimiento
             frmLista.Oficina = DocumentoActual.Oficina

@@ -12,10 +12,6 @@ Imports AlbeNor
 Partial Public Class frmPopupDatosDocumento
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents tabControlFormasPago As DevExpress.Xpf.Core.DXTabControl
-    Friend WithEvents tabFormasPago As DevExpress.Xpf.Core.DXTabItem
-    Friend WithEvents cbxFormaPago As AlbeNor.PeldenixTexto
-    Friend WithEvents txbMedioPago As AlbeNor.PeldenixBusq
 
 
     ''' <summary>
@@ -30,12 +26,12 @@ Partial Public Class frmPopupDatosDocumento
                 'bucar la cuenta del asiento
 
                 Dim resplan As (respuesta As ApiResponse, cuenta As PlanDeCuentas) = Await _
-                    Task.Run(Function() FuncionPlanCuentas(otrosdoc.ctacargo))
+                    Task.Run(Function() ApiContabilidad.GetCuentaPorCodigo(otrosdoc.Cuenta))
 
                 ' This query runs for every concept with a positive code, even when the account
                 ' turns out not to be "R".
                 Dim respuestaRet As (respuesta As ApiResponse, cuentaDeRetenciones As List(Of CuentaRetencion)) = Await _
-                    Task.Run(Function() FuncionTraerRetencionesIVARenta(99, Nothing, DocumentoActual.FechaDocumento))
+                    Task.Run(Function() ApiContabilidad.GetCuentaRetencion(otrosdoc.Cuenta))
 
                 ' If the account lookup fails, the error is shown and this new PlanDeCuentas is
                 ' used for the "R" check.
@@ -45,11 +41,11 @@ Partial Public Class frmPopupDatosDocumento
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar(resplan.Item1.DetalleTexto(), "Error Consultando la Cuenta")
                 End If
-                ' For "R" accounts the tax types are limited to concepts with IndSwRta = 0 and
-                ' TipoDoc = 8, and the base defaults to the document value.
+                ' For "R" accounts the tax types are limited to concepts of the account's
+                ' withholding type, and the base defaults to the document value.
                 If cuentaRta.TerCuenta = "R" Then 'retencion
                     'cargo las retenciones que apliquen
-                    txbTipoImp.ListaDatos = ListaRetencionConceptos.Where(Function(x) x.IndSwRta = 0 AndAlso x.TipoDoc = 8).ToList
+                    txbTipoImp.ListaDatos = ListaRetencionConceptos.Where(Function(x) x.TipoR = cuentaRta.TipoRetefuente).ToList
                     txbBaseImp.ValordelControl = DocumentoActual.Valor
                     'habilito destonactivo
                     HabilitarControlesTabOtrosCargos(cuentaRta)
@@ -106,7 +102,7 @@ Partial Public Class frmPopupDatosDocumento
                 If otrosdoc.Codigo > 0 Then
                     'bucar la cuenta del asiento
                     Dim resplan As (respuesta As ApiResponse, cuenta As PlanDeCuentas) = Await _
-                        Task.Run(Function() FuncionPlanCuentas(otrosdoc.ctacargo))
+                        Task.Run(Function() ApiContabilidad.GetCuentaPorCodigo(otrosdoc.Cuenta))
                     ' If the account lookup fails, no message is shown and the discount controls
                     ' are set up from this new, unfilled PlanDeCuentas.
                     Dim cuentaRta As New PlanDeCuentas

@@ -13,6 +13,7 @@ Partial Public Class frmPopupDatosDocumento
     Property ValorTotalFactura As Decimal = 0
     Property SaldoCarteraTercero As Decimal = 0
     Property CupoCreditoTercero As Decimal = 0
+    Property TieneFacturasVencidas As Boolean
 
 
     ''' <summary>
@@ -75,7 +76,7 @@ Partial Public Class frmPopupDatosDocumento
     Private Sub CargarRetenciones()
 
         If Not IsNothing(DocumentoActual) Then
-            If Not IsNothing(DocumentoActual.Otros) Or DocumentoActual.Otros.Count > 0 Then
+            If Not IsNothing(DocumentoActual.Otros) AndAlso DocumentoActual.Otros.Count > 0 Then
                 ' Otros is split by Clase: "FP" for payment methods, "R" for discounts and
                 ' withholdings, "C" for other charges. Entries with any other Clase reach no grid.
                 Dim listaMedios = DocumentoActual.Otros.Where(Function(a) a.Clase = "FP").ToList

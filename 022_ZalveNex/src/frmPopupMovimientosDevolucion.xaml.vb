@@ -52,7 +52,7 @@ Public Class frmPopupMovimientosDevolucion
         Dim listaColumnas As New ListaColumnaGrilla
         ' This is the only editable column. Its Seleccionado value is what BtnContinuar_Click
         ' reads to build the result.
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "Agregar", .TipoDato = TipoDatoGrilla.Logico, .Editable = True})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "Agregar", .TipoDato = TipoDatoGrilla.Booleano, .Editable = True})
 
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "Tipo",
                                                     .Titulo = "Tipo",
@@ -90,7 +90,7 @@ Public Class frmPopupMovimientosDevolucion
                                                     .AlineacionHeader = HorizontalAlignment.Center})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion",
                                                     .Titulo = "Cant.",
-                                                    .TipoDato = TipoDatoGrilla.Entero,
+                                                    .TipoDato = TipoDatoGrilla.Numero,
                                                    .AlineacionHeader = HorizontalAlignment.Center,
                                                    .Alineacion = HorizontalAlignment.Right})
         listaColumnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal",

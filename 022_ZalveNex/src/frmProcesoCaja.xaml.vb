@@ -38,18 +38,18 @@ Public Class frmProcesoCaja
     Private Sub CrearGrillaProcesosCaja()
 
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla() With {.Dato = "OficinaProc", .Titulo = "Oficina", .TipoDato = AlbeNor.TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "NumCaja", .Titulo = "Caja", .TipoDato = AlbeNor.TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "Cajero", .Titulo = "Cajero", .TipoDato = AlbeNor.TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "OficinaProc", .Titulo = "Oficina", .TipoDato = AlbeNor.TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "NumCaja", .Titulo = "Caja", .TipoDato = AlbeNor.TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "Cajero", .Titulo = "Cajero", .TipoDato = AlbeNor.TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla() With {.Dato = "fecha", .Titulo = "Fecha", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "baseinicial", .Titulo = "Base", .TipoDato = AlbeNor.TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "valor", .Titulo = "Valor Total", .TipoDato = AlbeNor.TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "vrefectivo", .Titulo = "Valor Efectivo", .TipoDato = AlbeNor.TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "vrnoefectivo", .Titulo = "Valor no Efectivo", .TipoDato = AlbeNor.TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "Cambio", .Titulo = "Cambio", .TipoDato = AlbeNor.TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "TotalEfectivo", .Titulo = "Efectivo Final", .TipoDato = AlbeNor.TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "Cerrado", .Titulo = "Cerrado", .TipoDato = AlbeNor.TipoDatoGrilla.Boleano, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "TipoProceso", .Titulo = "Tipo", .TipoDato = AlbeNor.TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "baseinicial", .Titulo = "Base", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "valor", .Titulo = "Valor Total", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "vrefectivo", .Titulo = "Valor Efectivo", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "vrnoefectivo", .Titulo = "Valor no Efectivo", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "Cambio", .Titulo = "Cambio", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "TotalEfectivo", .Titulo = "Efectivo Final", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 160})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "Cerrado", .Titulo = "Cerrado", .TipoDato = AlbeNor.TipoDatoGrilla.Booleano, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "TipoProceso", .Titulo = "Tipo", .TipoDato = AlbeNor.TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .Alineacion = HorizontalAlignment.Center})
 
         gridProcesosCaja.Columnas = columnas
 
@@ -346,7 +346,7 @@ Public Class frmProcesoCaja
 #Region "Cargar"
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
 
-        Dim infoResultado = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
+        Dim infoResultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, Nothing))
         If infoResultado.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = infoResultado.Item2
         Else

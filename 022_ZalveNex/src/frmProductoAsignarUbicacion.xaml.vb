@@ -22,21 +22,21 @@ Public Class frmProductoAsignarUbicacion
 
     Private Sub CrearGrillaListaProducto()
         Dim FuenteConsultaColumnas As New ListaColumnaGrilla
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "NomCategoria", .Titulo = "Categoria del Producto", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "NomCategoria", .Titulo = "Categoria del Producto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         gridListaProducto.Columnas = FuenteConsultaColumnas
     End Sub
 
     Private Sub CrearGrillaUbicaciones()
         Dim FuenteConsultaColumnas As New ListaColumnaGrilla
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Ubicacion", .Titulo = "Ubic.", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "DescripcionUbicacion", .Titulo = "Ubicación General", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "UbicacionEsp", .Titulo = "Espec.", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center})
-        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "DescripcionUbicacionEsp", .Titulo = "Ubic. Específica", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bodega", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "Ubicacion", .Titulo = "Ubic.", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "DescripcionUbicacion", .Titulo = "Ubicación General", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "UbicacionEsp", .Titulo = "Espec.", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center})
+        FuenteConsultaColumnas.Add(New ColumnaGrilla With {.Dato = "DescripcionUbicacionEsp", .Titulo = "Ubic. Específica", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         gridProductoInventario.Columnas = FuenteConsultaColumnas
     End Sub
 
@@ -295,7 +295,7 @@ Public Class frmProductoAsignarUbicacion
     End Sub
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim WDatos = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim WDatos = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         Dim ResApi = WDatos.Item1
         Dim Datos = WDatos.Item2
         If ResApi.Resultado = ApiEstado.OK Then

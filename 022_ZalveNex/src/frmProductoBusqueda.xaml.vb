@@ -35,7 +35,7 @@ Public Class frmProductoBusqueda
         Listacolumnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         Listacolumnas.Add(New ColumnaGrilla With {.Dato = "NombreMarca", .Titulo = "Marca", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         Listacolumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Listacolumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMaximo", .Titulo = "Precio Ref", .TipoDato = TipoDatoGrilla.Decimal2Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Listacolumnas.Add(New ColumnaGrilla With {.Dato = "PrecioMaximo", .Titulo = "Precio Ref", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Listacolumnas.Add(New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         Listacolumnas.Add(New ColumnaGrilla With {.Dato = "CodigosdeBarras", .Titulo = "Codigo de Barras", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
 
@@ -46,11 +46,11 @@ Public Class frmProductoBusqueda
     Private Sub CrearGrillaBodegas()
         Dim columnasBodegas As New ListaColumnaGrilla
 
-        columnasBodegas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Ofi", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnasBodegas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bod", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnasBodegas.Add(New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Ofi", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnasBodegas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bod", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnasBodegas.Add(New ColumnaGrilla With {.Dato = "NomBodega", .Titulo = "Nombre Bodega", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         columnasBodegas.Add(New ColumnaGrilla With {.Dato = "SaldoFinal", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnasBodegas.Add(New ColumnaGrilla With {.Dato = "Remisionado", .Titulo = "Remisión", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnasBodegas.Add(New ColumnaGrilla With {.Dato = "Remisionado", .Titulo = "Remisión", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ' Location columns show only when the inventory parameter enables them.
         columnasBodegas.Add(New ColumnaGrilla With {.Dato = "Ubicacion", .Titulo = "Ubicación Principal", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Visible = Parametros.ParametrosInventario.MostrarUbicacionProducto})
         columnasBodegas.Add(New ColumnaGrilla With {.Dato = "UbicacionEsp", .Titulo = "Ubicación Específica", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Visible = Parametros.ParametrosInventario.MostrarUbicacionProducto})
@@ -180,7 +180,7 @@ Public Class frmProductoBusqueda
     ''' </summary>
     Private Async Sub BusquedaProductos_EnfocaItem(sender As Object, e As EventArgs)
         fechaInicio = DateTime.Now
-        Await Task.Run(Sub() Threading.Thread.Sleep(500))
+        Await Task.Run(Sub() System.Threading.Thread.Sleep(500))
 
         ' The 490 threshold sits just under the 500 ms wait, so a call whose own wait was not
         ' interrupted still passes.

@@ -30,29 +30,29 @@ Public Class frmProductoConsultaSaldo
     End Sub
     Private Sub CrearGrillaProductos()
         Dim Columnas As New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.STR,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto,
                                                .AlineacionHeader = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.STR,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre del Producto", .TipoDato = TipoDatoGrilla.Texto,
                                                .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         gridProductos.Columnas = Columnas
     End Sub
     Private Sub CrearGrillaSaldos()
         Dim Columnas As New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.STR, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center,
                               .AutoAncho = True, .Visible = False})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Mes", .Titulo = "Mes", .TipoDato = TipoDatoGrilla.STR, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Mes", .Titulo = "Mes", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center,
                               .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "UnidadEntra", .Titulo = "Uni. Entra", .TipoDato = TipoDatoGrilla.DEC0, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "UnidadEntra", .Titulo = "Uni. Entra", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center,
                               .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "UnidadSale", .Titulo = "Uni. Sale", .TipoDato = TipoDatoGrilla.DEC0, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "UnidadSale", .Titulo = "Uni. Sale", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center,
                               .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "ValorEntra", .Titulo = "Valor Entra", .TipoDato = TipoDatoGrilla.DECIMAL, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "ValorEntra", .Titulo = "Valor Entra", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center,
                               .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "ValorSale", .Titulo = "Valor Sale", .TipoDato = TipoDatoGrilla.DECIMAL, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "ValorSale", .Titulo = "Valor Sale", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center,
                               .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "SaldoUnidad", .Titulo = "Saldo Unidades", .TipoDato = TipoDatoGrilla.DEC0, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "SaldoUnidad", .Titulo = "Saldo Unidades", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center,
                               .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "SaldoValor", .Titulo = "Saldo Valores", .TipoDato = TipoDatoGrilla.DECIMAL, .AlineacionHeader = HorizontalAlignment.Center,
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "SaldoValor", .Titulo = "Saldo Valores", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center,
                               .Alineacion = HorizontalAlignment.Right})
 
         gridSaldos.Columnas = Columnas

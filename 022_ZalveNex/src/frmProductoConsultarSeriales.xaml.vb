@@ -38,7 +38,7 @@ Public Class frmProductoConsultarSeriales
         columnas.Add(New ColumnaGrilla With {.Dato = "Serial", .Titulo = "Numero Serial", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla With {.Dato = "DocEntra", .Titulo = "Doc Entra", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "FechaEntra", .Titulo = "Fecha Entra", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "DocSale", .Titulo = "Doc Sale", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "DocSale", .Titulo = "Doc Sale", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "FechaSale", .Titulo = "Fecha Sale", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "FechaVence", .Titulo = "Fecha Vence", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = "Usuario", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
@@ -305,7 +305,7 @@ Public Class frmProductoConsultarSeriales
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         'Llamar Api
-        Dim listaOficinas = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim listaOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If listaOficinas.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = listaOficinas.Item2
 

@@ -18,7 +18,7 @@ Partial Public Class frmProductoCrear
         ' The service call runs off the UI thread. The await resumes on the UI thread, so the grid
         ' and button updates below are allowed.
         dim ResConsultaPresentaciones = Await System.Threading.Tasks.Task.Run(Of (ApiResponse, List(Of Presentacion)))(
-            Function() ApiFacturacion.getPresentaciones(0,,,,,,, codProducto))
+            Function() ApiFacturacion.GetPresentaciones(codProducto:=codProducto))
         If ResConsultaPresentaciones.Item1.Resultado = ApiEstado.OK Then
             ProductoActual.Presentaciones = ResConsultaPresentaciones.Item2
             gridPresentaciones.Datos = ProductoActual.Presentaciones
@@ -33,8 +33,8 @@ Partial Public Class frmProductoCrear
             End If
         Else
             PeldenixMensaje.Mostrar(ResConsultaPresentaciones.Item1.DetalleTexto, "Error consultando Presentaciones",
-                                     sMessageBoxButton:=MessageBoxButton.OK,
-                                     sMessageBoxImage:=MessageBoxImage.Error)
+                                     button:=MessageBoxButton.OK,
+                                     icon:=MessageBoxImage.Error)
         End If
         ' This returns True even after an error message, so the result never signals failure.
         Return True
@@ -44,7 +44,7 @@ Partial Public Class frmProductoCrear
 
 
         Dim ResConsultaTallas = Await System.Threading.Tasks.Task.Run(Of (ApiResponse, List(Of ProductoTalla)))(
-            Function() ApiFacturacion.getProductoTallas(0,,,,,,, producto))
+            Function() ApiFacturacion.GetProductoTalla(producto))
         If ResConsultaTallas.Item1.Resultado = ApiEstado.OK Then
             ProductoActual.Tallas = ResConsultaTallas.Item2
             ' The sizes panel is only shown here, never hidden. An empty list clears the size
@@ -58,8 +58,8 @@ Partial Public Class frmProductoCrear
             End If
         Else
             PeldenixMensaje.Mostrar(ResConsultaTallas.Item1.DetalleTexto, "Error consultando Tallas del Producto",
-                                     sMessageBoxButton:=MessageBoxButton.OK,
-                                     sMessageBoxImage:=MessageBoxImage.Error)
+                                     button:=MessageBoxButton.OK,
+                                     icon:=MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -67,7 +67,7 @@ Partial Public Class frmProductoCrear
     Private Async Function CargarProductoPromociones(ByVal producto As String) As Task(Of Boolean)
 
         Dim ResConsulPromociones = Await System.Threading.Tasks.Task.Run(Of (ApiResponse, List(Of Promocion)))(
-            Function() ApiFacturacion.getPromociones(0,,,,,,, producto))
+            Function() ApiFacturacion.GetPromociones(producto))
         If ResConsulPromociones.Item1.Resultado = ApiEstado.OK Then
             ProductoActual.Promociones = ResConsulPromociones.Item2
             If ProductoActual.Promociones.Count > 0 Then
@@ -77,8 +77,8 @@ Partial Public Class frmProductoCrear
             End If
         Else
             PeldenixMensaje.Mostrar(ResConsulPromociones.Item1.DetalleTexto, "Error consultando Promociones del Producto",
-                                     sMessageBoxButton:=MessageBoxButton.OK,
-                                     sMessageBoxImage:=MessageBoxImage.Error)
+                                     button:=MessageBoxButton.OK,
+                                     icon:=MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -87,14 +87,14 @@ Partial Public Class frmProductoCrear
 
 
         Dim ResConsulCodBarras = Await System.Threading.Tasks.Task.Run(Of (ApiResponse, List(Of ProductoCodBarras)))(
-            Function() ApiFacturacion.getProductoCodigosBarras(0,,,,,,, CodigoProducto))
+            Function() ApiFacturacion.GetProductoCodBarras(codProducto:=CodigoProducto))
         If ResConsulCodBarras.Item1.Resultado = ApiEstado.OK Then
             ' On failure the previous barcode list is kept.
             ListadoCodigosBarras = ResConsulCodBarras.Item2
         Else
             PeldenixMensaje.Mostrar(ResConsulCodBarras.Item1.DetalleTexto, "Error consultando Codigos de Barras",
-                                     sMessageBoxButton:=MessageBoxButton.OK,
-                                     sMessageBoxImage:=MessageBoxImage.Error)
+                                     button:=MessageBoxButton.OK,
+                                     icon:=MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -103,7 +103,7 @@ Partial Public Class frmProductoCrear
         Dim Mov As Boolean
         ' Balances are queried for the current branch only, and only the first returned row is
         ' checked.
-        Dim ResObtenerSaldos = Await System.Threading.Tasks.Task.Run(Of (ApiResponse, List(Of InformeSaldoProductos)))(Function() ApiFacturacion.getSaldoProductos(,,,,,,, CodProducto, Sucursal:=ApiFacturacion.pSucursalID))
+        Dim ResObtenerSaldos = Await System.Threading.Tasks.Task.Run(Of (ApiResponse, List(Of InformeSaldoProductos)))(Function() ApiFacturacion.GetSaldosProductos(ProductoD:=CodProducto, ProductoH:=CodProducto, Oficina:=Parametros.OficinaIngreso.Codigo, TraeNumeroMovimientos:=True))
         Mov = False
         If ResObtenerSaldos.Item1.Resultado = ApiEstado.OK Then
             If ResObtenerSaldos.Item2.Count > 0 Then
@@ -113,8 +113,8 @@ Partial Public Class frmProductoCrear
             End If
         Else
             PeldenixMensaje.Mostrar(ResObtenerSaldos.Item1.DetalleTexto, "Error consultando Saldos de Producto",
-                                     sMessageBoxButton:=MessageBoxButton.OK,
-                                     sMessageBoxImage:=MessageBoxImage.Error)
+                                     button:=MessageBoxButton.OK,
+                                     icon:=MessageBoxImage.Error)
         End If
         ' False covers three cases: no movements, no rows, or a failed query.
         Return Mov

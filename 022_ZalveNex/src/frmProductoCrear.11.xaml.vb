@@ -104,7 +104,7 @@ Partial Public Class frmProductoCrear
             If IsNothing(codProduct) Then codProduct = txbProducto.ValordelControl
             ' Runs on a worker thread so the UI stays responsive during the API call.
             Dim getProductImp = Await Task.Run(Function()
-                                                   Return ProductoImpuestosConfig.GetProductByPerfil(codigoPerfil, codProduct)
+                                                   Return ApiFacturacion.ConsultaProductoImpuestoSaludable(codProduct)
                                                End Function)
             If getProductImp.Item1.Resultado = ApiEstado.OK Then
                 Dim productImp = getProductImp.Item2
@@ -144,7 +144,7 @@ Partial Public Class frmProductoCrear
         PeldenixCargando.SetCargando(Me, "Guardando...")
 
         Dim responseGuardar = Await Task.Run(Function()
-                                                 Return producto.Guardar()
+                                                 Return ApiFacturacion.GuardarProducto(producto)
                                              End Function)
 
         PeldenixCargando.RemoveCargando(Me)
@@ -192,7 +192,7 @@ Partial Public Class frmProductoCrear
     Private Async Function GuardarPresentacion(presenta As Presentacion) As Task(Of Boolean)
 
         Dim responseGuardar = Await Task.Run(Function()
-                                                 Return presenta.Guardar()
+                                                 Return ApiFacturacion.GuardarPresentacion(presenta)
                                              End Function)
 
         ' Only the success flag reaches the caller. The error detail is dropped.

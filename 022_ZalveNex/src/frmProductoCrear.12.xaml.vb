@@ -26,7 +26,7 @@ Partial Public Class frmProductoCrear
 ProcesarDatos:
         ' A presentation whose Codigo is already listed is not added again, but it is still saved
         ' below when the product exists.
-        If ProductoActual.Presentaciones.Where(Function(p) p.Codigo = objPresentacion.Codigo).Count = 0 Then
+        If ProductoActual.Presentaciones.Where(Function(p) p.CodigoPresentacion = objPresentacion.CodigoPresentacion).Count = 0 Then
             ProductoActual.Presentaciones.Add(objPresentacion)
         End If
         ' Only products that already have a Secuencial are persisted here; otherwise the
@@ -79,10 +79,10 @@ ProcesarDatos:
             End If
             txbNombreProducto.Enfocar()
         ElseIf codigoProductoinicial.Length < 6 Then
-            Dim codigoFinalizado As String = codigoProductoinicial.PadLeft(LargoCodigosProducto(), "0"c)
+            Dim codigoFinalizado As String = codigoProductoinicial.PadLeft(LargoCodigosProducto, "0"c)
             txbProducto.ValordelControl = codigoFinalizado
         ElseIf codigoProductoinicial.Length > 6 Then
-            Dim rst = Await Task.Run(Function() ApiFacturacion.BuscarProductosPorCodBarra(codigoProductoinicial))
+            Dim rst = Await Task.Run(Function() ApiFacturacion.GetProductoCodBarras(codBarras:=codigoProductoinicial))
             If rst.Item1.Resultado = ApiEstado.Error Then
                 PeldenixMensaje.Mostrar(rst.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             Else

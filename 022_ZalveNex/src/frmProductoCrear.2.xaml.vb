@@ -54,7 +54,7 @@ Partial Public Class frmProductoCrear
             New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
-            New ColumnaGrilla With {.Dato = "CantidadFinal", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "CantidadFinal", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NombreMarca", .Titulo = "Marca", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "NombreCategoria", .Titulo = "Categoria", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "CodBarras", .Titulo = "Codigos de Barras", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}
@@ -174,10 +174,10 @@ Partial Public Class frmProductoCrear
 
     Private Sub CrearGrillaPresentaciones()
         Dim listaColumnas As New ListaColumnaGrilla From {
-        New ColumnaGrilla With {.Dato = "CodigoPresentacion", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-         New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+        New ColumnaGrilla With {.Dato = "CodigoPresentacion", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+         New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cant.", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
         New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-        New ColumnaGrilla With {.Dato = "Peso", .Titulo = "Peso", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+        New ColumnaGrilla With {.Dato = "Peso", .Titulo = "Peso", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
         New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
         New ColumnaGrilla With {.Dato = "Predeterminado", .Titulo = "Pred.", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center},
         New ColumnaGrilla With {.Dato = "Activo", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center}
@@ -189,7 +189,7 @@ Partial Public Class frmProductoCrear
 
     Private Sub CrearGrillaTallasProducto()
         Dim listaColumnas As New ListaColumnaGrilla From {
-         New ColumnaGrilla With {.Dato = "Talla", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+         New ColumnaGrilla With {.Dato = "Talla", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
          New ColumnaGrilla With {.Dato = "TallaDescripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True}
         }
 
@@ -198,9 +198,9 @@ Partial Public Class frmProductoCrear
 
     Private Sub CrearGrillaSubProductos()
         Dim listaColumnas As New ListaColumnaGrilla From {
-         New ColumnaGrilla With {.Dato = "CodigoProducto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+         New ColumnaGrilla With {.Dato = "CodigoProducto", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
          New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-         New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+         New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
         }
 
         gridSubProductos.Columnas = listaColumnas
@@ -212,10 +212,10 @@ Partial Public Class frmProductoCrear
     ''' </summary>
     Private Sub CrearGrillaImpuestoNoBase()
         Dim listaColumnas As New ListaColumnaGrilla From {
-         New ColumnaGrilla With {.Dato = "CodTipoIva", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+         New ColumnaGrilla With {.Dato = "CodTipoIva", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
          New ColumnaGrilla With {.Dato = "NombreImpuesto", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
          New ColumnaGrilla With {.Dato = "TextoFomaAplica", .Titulo = "Forma Aplica", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center},
-         New ColumnaGrilla With {.Dato = "ValorAplica", .Titulo = "Valor Aplica", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Editable = True}
+         New ColumnaGrilla With {.Dato = "ValorAplica", .Titulo = "Valor Aplica", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Editable = True}
         }
 
         gridImpuestoNoBase.Columnas = listaColumnas

@@ -338,7 +338,7 @@ Partial Public Class frmProductoCrear
                 pnlDatosPersonalizacion.Visibility = Windows.Visibility.Collapsed
                 pnlSubProductos.Visibility = Windows.Visibility.Visible
                 lbTituloSubProductos.Text = "Productos de la Promoción"
-                txbCantidadSubProducto.TextoLabel = "Cantidad:"
+                txbCantidadSubProducto.Titulo = "Cantidad:"
                 ' Column 2 is the third grid column, the one holding Cantidad; it is retitled to
                 ' match the kind of sub-product.
                 gridSubProductos.grid.Columns(2).Header = "Cantidad"
@@ -348,7 +348,7 @@ Partial Public Class frmProductoCrear
                 pnlDatosPersonalizacion.Visibility = Windows.Visibility.Collapsed
                 pnlSubProductos.Visibility = Windows.Visibility.Visible
                 lbTituloSubProductos.Text = "Productos del Derivado"
-                txbCantidadSubProducto.TextoLabel = "Porcentaje:"
+                txbCantidadSubProducto.Titulo = "Porcentaje:"
                 gridSubProductos.grid.Columns(2).Header = "Porcentaje"
 
             Case "I"

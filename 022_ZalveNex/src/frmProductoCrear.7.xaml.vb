@@ -138,7 +138,7 @@ Partial Public Class frmProductoCrear
             ' The import goes ahead only when this returns False. A True result shows the
             ' format-error message instead.
             If Not validarFormatoAImportar(TablaAImportar) Then
-                Dim _productoFinal As New ProductosFinales With {.Producto = Me.ProductoSeleccionado, .Importaciones = TableToClass.ToLIst(Of Presentacion)(TablaAImportar)}
+                Dim _productoFinal As New ProductosFinales With {.Producto = Me.ProductoActual, .Importaciones = TableToClass.ToLIst(Of Presentacion)(TablaAImportar)}
                 If _productoFinal.Importaciones.Count > 0 Then
 
                     PeldenixCargando.SetCargando(frmImportar, "Importando listado de presentaciones")
@@ -196,14 +196,13 @@ Public Class ProductosFinales
         Respuesta.Detalle.Clear()
 
         For Each ImportProducto In Importaciones
-            ' The company and product ID in the table are always replaced by the session company
-            ' and the selected product.
-            ImportProducto.EmpresaID = Actual.Sesion.Empresa.ID
-            ImportProducto.ProductoID = Me.Producto.ID
-            Dim result As ApiResponse = ImportProducto.Guardar
+            ' The product code in the table is always replaced by the selected product; the
+            ' company is the session's.
+            ImportProducto.Producto = Me.Producto.ID
+            Dim result As ApiResponse = ApiFacturacion.GuardarPresentacion(ImportProducto).Item1
             If result.Resultado <> ApiEstado.OK Then
                 Respuesta.Resultado = ApiEstado.ERROR
-                Respuesta.Detalle.Add(String.Format("Error al guardar la presentacion Codigo: {0}", ImportProducto.Codigo))
+                Respuesta.Detalle.Add(String.Format("Error al guardar la presentacion Codigo: {0}", ImportProducto.CodigoPresentacion))
                 Dim detallesProducto As ApiResponse = result
                 For Each _Error In detallesProducto.Detalle
                     Respuesta.Detalle.Add(_Error)

@@ -67,7 +67,7 @@ Partial Public Class frmProductoCrear
     End Sub
 
     Private Async Function CargarTallas() As Task(Of Boolean)
-        Dim resultado = Await Task.Run(Function() ApiGeneral.GetCatalogo("cl_tallas", soloactivos:=True))
+        Dim resultado = Await Task.Run(Function() ApiGeneral.GetCatalogo("cl_tallas", vigente:=True))
         If resultado.Item1.Resultado = ApiEstado.Ok Then
             If resultado.Item2.Count > 0 Then
                 Me.ListaTallas = resultado.Item2

@@ -228,7 +228,7 @@ Public Class frmProductoEstadisticas
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         ' Runs the API call off the UI thread. The code after Await writes to the controls.
-        Dim Resultado = Await Task.Run(Function() GetOficinas(0, Nothing, 0, True))
+        Dim Resultado = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, Nothing, 0, True))
         If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
             If Resultado.Item2.Count > 0 Then
                 txbOficina.ListaDatos = Resultado.Item2

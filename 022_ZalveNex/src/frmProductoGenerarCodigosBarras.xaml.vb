@@ -38,15 +38,15 @@ Partial Public Class frmProductoGenerarCodigosBarras
     ''' </remarks>
     Private Sub CrearGrillaProducto()
         Dim ColumnasGrilla As New ListaColumnaGrilla
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Codigo), .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Codigo), .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Nombre), .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Referencia), .Titulo = "Referencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Categoria), .Titulo = "Categoria.", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Categoria), .Titulo = "Categoria.", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Marca), .Titulo = "Marca", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ' The barcode column is bound to whichever field CodigoActualizar names, so the grid must
         ' be rebuilt whenever that selection changes.
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = CodigoActualizar, .Titulo = "Codigo Barras", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Actualizar), .Titulo = "Act.", .TipoDato = TipoDatoGrilla.Check, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = NameOf(Producto.Actualizar), .Titulo = "Act.", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridProductos.Columnas = ColumnasGrilla
         gridProductos.grid.View.SearchPanelHorizontalAlignment = HorizontalAlignment.Stretch

@@ -174,13 +174,13 @@ Public Class frmProductoIndividualizadoBuscar
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case EventoListaProductos.Actualizar
+            Case TiposEventosObservables.ActualizarProductos
                 Await CargarListadoProductos()
-            Case EventoListaProductosConfiguracionIND.Actualizar
+            Case TiposEventosObservables.ActualizarProductosIndividualConfig
                 Await CargarConfiguraciones()
             ' Reloads ListaCampos only; ListaCamposFiltrada keeps the old fields until the product
             ' changes again.
-            Case EventoListaProductosConfiguracionIND.ActualizarCampos
+            Case TiposEventosObservables.ActualizarProductosIndividualCampos
                 Await CargarCamposConfiguraciones()
         End Select
     End Sub

@@ -55,7 +55,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
 #Region "Creacion de Grillas"
   Private Sub CrearGrillaConfiguraciones()
     Dim columnas As New ListaColumnaGrilla
-    columnas.Add(New ColumnaGrilla With {.Dato = "CodigoConfiguracion", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.CantidadDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+    columnas.Add(New ColumnaGrilla With {.Dato = "CodigoConfiguracion", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
     columnas.Add(New ColumnaGrilla With {.Dato = "NombreConfiguracion", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
     columnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
     gridConfiguraciones.Columnas = columnas
@@ -63,15 +63,15 @@ Public Class frmProductoIndividualizadoConfiguraciones
 
   Private Sub CrearGrillaCampos()
     Dim columnas As New ListaColumnaGrilla
-    columnas.Add(New ColumnaGrilla With {.Dato = "CodigoCampo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.CantidadDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+    columnas.Add(New ColumnaGrilla With {.Dato = "CodigoCampo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
     columnas.Add(New ColumnaGrilla With {.Dato = "NombreCampo", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
     columnas.Add(New ColumnaGrilla With {.Dato = "TipoDatoNombre", .Titulo = "Tipo Dato", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
     columnas.Add(New ColumnaGrilla With {.Dato = "Largo", .Titulo = "Largo", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-    columnas.Add(New ColumnaGrilla With {.Dato = "UsaCatalogo", .Titulo = "Catalogo", .TipoDato = TipoDatoGrilla.checkbox, .AlineacionHeader = HorizontalAlignment.Center})
+    columnas.Add(New ColumnaGrilla With {.Dato = "UsaCatalogo", .Titulo = "Catalogo", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
     columnas.Add(New ColumnaGrilla With {.Dato = "NombreTablaCatalogo", .Titulo = "Nombre Tabla", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = HorizontalAlignment.Center})
-    columnas.Add(New ColumnaGrilla With {.Dato = "Unico", .Titulo = "Es Unico", .TipoDato = TipoDatoGrilla.checkbox, .AlineacionHeader = HorizontalAlignment.Center})
-    columnas.Add(New ColumnaGrilla With {.Dato = "Imprime", .Titulo = "Imprime", .TipoDato = TipoDatoGrilla.checkbox, .AlineacionHeader = HorizontalAlignment.Center})
-    columnas.Add(New ColumnaGrilla With {.Dato = "Derecha", .Titulo = "A la Derecha", .TipoDato = TipoDatoGrilla.checkbox, .AlineacionHeader = HorizontalAlignment.Center})
+    columnas.Add(New ColumnaGrilla With {.Dato = "Unico", .Titulo = "Es Unico", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+    columnas.Add(New ColumnaGrilla With {.Dato = "Imprime", .Titulo = "Imprime", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
+    columnas.Add(New ColumnaGrilla With {.Dato = "Derecha", .Titulo = "A la Derecha", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
     gridCampos.Columnas = columnas
   End Sub
 

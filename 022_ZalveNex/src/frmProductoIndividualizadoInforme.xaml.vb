@@ -122,7 +122,7 @@ Public Class frmProductoIndividualizadoInforme
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub txbOficina_SaleControl(sender As Object, e As EventArgs)
@@ -171,7 +171,7 @@ Public Class frmProductoIndividualizadoInforme
                     .DevolverSeleccionado = False
                 }
 
-            SamitVentana.Mostrar(frmtope, "Consulta Movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual)
+            PeldenixVentana.Mostrar(frmtope, "Consulta Movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual)
 
         End If
 
@@ -206,16 +206,16 @@ Public Class frmProductoIndividualizadoInforme
 
         Dim rpt As DevExpress.XtraReports.UI.XtraReport
 
-        SamitCargando.SetCargando(Me, "Cargando Reporte...")
+        PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
 
         ' The report is built from ListaProductosInd, the rows of the last successful search, not
         ' from a new query with the current filters. Only estado and producto are read from the
         ' controls here.
         rpt = Await Task.Run(Function() ReportControllerFacturacion.GetRptInformeProductoIndividualizado(Parametros.GetReportSesion(), ListaProductosInd, estado, producto))
 
-        SamitRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
+        PeldenixRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
     End Sub
 
@@ -234,15 +234,15 @@ Public Class frmProductoIndividualizadoInforme
         CrearGrillaProductos()
 
         'obtener la lista de oficinas y productos
-        SamitCargando.SetCargando(Me, "Cargando Oficinas...")
+        PeldenixCargando.SetCargando(Me, "Cargando Oficinas...")
 
         Await CargarOficinas()
 
-        SamitCargando.SetText("Cargando Productos...", Me)
+        PeldenixCargando.SetText("Cargando Productos...", Me)
 
         Await CargarProductos()
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         ' Attached only after the first loads, so later Parametros or Productos events reload the
         ' lookup lists.
@@ -279,7 +279,7 @@ Public Class frmProductoIndividualizadoInforme
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim ofinfo = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, True))
+        Dim ofinfo = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, True))
 
         If ofinfo.Item1.Resultado = ApiEstado.OK Then
 
@@ -287,7 +287,7 @@ Public Class frmProductoIndividualizadoInforme
 
         Else
 
-            SamitMensaje.Mostrar(ofinfo.Item1.DetalleTexto(), "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ofinfo.Item1.DetalleTexto(), "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
 
@@ -311,7 +311,7 @@ Public Class frmProductoIndividualizadoInforme
 
         Else
 
-            SamitMensaje.Mostrar(prodinfo.Item1.DetalleTexto(), "Error Consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(prodinfo.Item1.DetalleTexto(), "Error Consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
 
@@ -344,11 +344,11 @@ Public Class frmProductoIndividualizadoInforme
             estado = "VigenteEnTransito"
         End If
 
-        SamitCargando.SetCargando(Me, "Consultando...")
+        PeldenixCargando.SetCargando(Me, "Consultando...")
 
         Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetInformeProductoIndividualizado(oficina, estado, producto))
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         ' On an API error the grid, ListaProductosInd and the button states keep what the previous
         ' search left.
@@ -374,7 +374,7 @@ Public Class frmProductoIndividualizadoInforme
             End If
 
         Else
-            SamitMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Productos Individualizados", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Productos Individualizados", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
 

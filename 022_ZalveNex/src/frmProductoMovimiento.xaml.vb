@@ -59,21 +59,21 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Codigo",
                     .Titulo = "Producto",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Nombre",
                     .Titulo = "Nombre Producto",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .AutoAncho = True
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Bodega",
                     .Titulo = "Bodega",
-                    .TipoDato = TipoDatoGrilla.Numerico,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -83,7 +83,7 @@ Public Class frmProductoMovimiento
             Cols.Add(New ColumnaGrilla With {
                     .Dato = "Talla",
                     .Titulo = "Talla",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -92,7 +92,7 @@ Public Class frmProductoMovimiento
             Cols.Add(New ColumnaGrilla With {
                     .Dato = "Lote",
                     .Titulo = "Lote",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -100,7 +100,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantidadAnterior",
                     .Titulo = "Cant Anterior",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -155,7 +155,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantidadEntra",
                     .Titulo = "Cant Entra",
-                    .TipoDato = TipoDatoGrilla.Decimales4,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center,
                     .Visible = visualesValores
@@ -163,7 +163,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantidadSale",
                     .Titulo = "Cant Sale",
-                    .TipoDato = TipoDatoGrilla.Decimales4,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center,
                     .Visible = visualesValores
@@ -172,7 +172,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantidadFinal",
                     .Titulo = "Cant Final",
-                    .TipoDato = TipoDatoGrilla.Decimales4,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -180,7 +180,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantidadMovimientos",
                     .Titulo = "# Mov",
-                    .TipoDato = TipoDatoGrilla.Numerico,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -196,27 +196,27 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Tipo",
                     .Titulo = "Tipo",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "DocumentoNombre",
                     .Titulo = "Documento",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "TerceroNombre",
                     .Titulo = "Tercero",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .AutoAncho = True
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "DC",
                     .Titulo = "DC",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -230,28 +230,28 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Bodega",
                     .Titulo = "Bodega",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantEntra",
                     .Titulo = "Cantidad Entra",
-                    .TipoDato = TipoDatoGrilla.Decimales4,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantSale",
                     .Titulo = "Cantidad Sale",
-                    .TipoDato = TipoDatoGrilla.Decimales4,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "ValEntra",
                     .Titulo = "Valor Entra",
-                    .TipoDato = TipoDatoGrilla.Pesos,
+                    .TipoDato = TipoDatoGrilla.Moneda,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
                     .Ancho = 120
@@ -259,7 +259,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "ValSale",
                     .Titulo = "Valor Sale",
-                    .TipoDato = TipoDatoGrilla.Pesos,
+                    .TipoDato = TipoDatoGrilla.Moneda,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
                     .Ancho = 120
@@ -267,21 +267,21 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Ajuste",
                     .Titulo = "Ajuste",
-                    .TipoDato = TipoDatoGrilla.Pesos,
+                    .TipoDato = TipoDatoGrilla.Moneda,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantidadFinal",
                     .Titulo = "Saldo Cantidad",
-                    .TipoDato = TipoDatoGrilla.Decimales4,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "ValorFinal",
                     .Titulo = "Saldo Valor",
-                    .TipoDato = TipoDatoGrilla.Pesos,
+                    .TipoDato = TipoDatoGrilla.Moneda,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Right,
                     .Ancho = 120
@@ -510,7 +510,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Producto",
                     .Titulo = "Producto",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -521,21 +521,21 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Tipo",
                     .Titulo = "Tipo",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "DocumentoNombre",
                     .Titulo = "Documento",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .AutoAncho = True
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "DC",
                     .Titulo = "DC",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -549,21 +549,21 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "Bodega",
                     .Titulo = "Bodega",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantEntra",
                     .Titulo = "Cantidad Entra",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantSale",
                     .Titulo = "Cantidad Sale",
-                    .TipoDato = TipoDatoGrilla.AlfaNumerico,
+                    .TipoDato = TipoDatoGrilla.Texto,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -591,7 +591,7 @@ Public Class frmProductoMovimiento
         Cols.Add(New ColumnaGrilla With {
                     .Dato = "CantidadFinal",
                     .Titulo = "Saldo Cantidad",
-                    .TipoDato = TipoDatoGrilla.Decimales4,
+                    .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                     .AlineacionHeader = HorizontalAlignment.Center,
                     .Alineacion = HorizontalAlignment.Center
                     })
@@ -754,7 +754,7 @@ Public Class frmProductoMovimiento
     ''' branch on the result.
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() GetOficinas(0, True))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True))
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             txbOficina.ListaDatos = respuesta.Item2
         Else
@@ -768,7 +768,7 @@ Public Class frmProductoMovimiento
     ''' it.
     ''' </summary>
     Private Async Function CargarBodegas() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() GetBodegas)
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetBodegas)
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             If respuesta.Item2.Count > 0 Then
                 ListadoBodegas = respuesta.Item2
@@ -785,7 +785,7 @@ Public Class frmProductoMovimiento
     ''' fall back on.
     ''' </summary>
     Private Async Function CargarProductos() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() GetProductos)
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetProductos)
 
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             ListaProductos = respuesta.Item2
@@ -806,7 +806,7 @@ Public Class frmProductoMovimiento
     ''' An empty category list leaves the previous lookup data in place.
     ''' </summary>
     Private Async Function CargarCategorias() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() GetCategorias)
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetCategorias)
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             If respuesta.Item2.Count > 0 Then
                 txbCategoriaDesde.ListaDatos = respuesta.Item2
@@ -824,7 +824,7 @@ Public Class frmProductoMovimiento
     ''' </summary>
     Private Async Function CargarTallas() As Task(Of Boolean)
         PeldenixCargando.SetCargando(Me, "Cargando Tallas...")
-        Dim respuesta = Await Task.Run(Function() GetProductoTalla(, True))
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetProductoTalla(, True))
         PeldenixCargando.RemoveCargando(Me)
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             If respuesta.Item2.Count > 0 Then
@@ -900,7 +900,7 @@ Public Class frmProductoMovimiento
         PeldenixCargando.SetCargando(Me, "Cargando Consulta de Inventario...")
         ' Only the month numbers go alongside the full dates. For a range from November to
         ' February they are 11 and 2, with no year, so the full dates are what carry the year.
-        Dim Respuesta = Await Task.Run(Function() GetBalanceInventario(oficina, fechaInicio.Month, fechaFin.Month,
+        Dim Respuesta = Await Task.Run(Function() ApiFacturacion.GetBalanceInventario(oficina, fechaInicio.Month, fechaFin.Month,
                                                                             bodegaDesde, bodegaHasta, productoDesde,
                                                                             productoHasta, categoriaDesde, categoriaHasta,
                                                                             0, 0, fechaInicio, fechaFin, True,

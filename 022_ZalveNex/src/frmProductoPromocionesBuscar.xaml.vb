@@ -40,23 +40,23 @@ Public Class frmProductoPromocionesBuscar
     Private Sub CrearGrillaListaVentas()
         'Create the Columns.
         Dim ColumnasGrilla As New ListaColumnaGrilla
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "TipoDoc", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.General, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.General, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "TipoDoc", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
 
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Presenta", .Titulo = "Presenta", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "ListaPrecio", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "PrecioUnidad", .Titulo = "Precio Unidad", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Promocion", .Titulo = "Promo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "PorcPromo", .Titulo = "% Promo", .TipoDato = TipoDatoGrilla.Entero, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Decimales4, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Presenta", .Titulo = "Presenta", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "ListaPrecio", .Titulo = "Lista", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "PrecioUnidad", .Titulo = "Precio Unidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Promocion", .Titulo = "Promo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "PorcPromo", .Titulo = "% Promo", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "VrVenta", .Titulo = "Valor Sin IVA", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "VrIva", .Titulo = "Valor IVA", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Vrtotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "PrecioSinPromo", .Titulo = "Precio Vendido", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "TotalDescuento", .Titulo = "Total Descto", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Cuantos", .Titulo = "#", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "VrVenta", .Titulo = "Valor Sin IVA", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "VrIva", .Titulo = "Valor IVA", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Vrtotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "PrecioSinPromo", .Titulo = "Precio Vendido", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "TotalDescuento", .Titulo = "Total Descto", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla() With {.Dato = "Cuantos", .Titulo = "#", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         'Añadimos Las Columnas a la Grilla.
         Me.gridListadeVentas.Columnas = ColumnasGrilla

@@ -13,51 +13,6 @@ Partial Public Class frmProductoPromocionesCrear
     Inherits UserControl
     Implements IObserver
 
-    Friend WithEvents txbNombrePromocion As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents txbOficina As Global.AlbeNor.PeldenixBusq
-    Friend WithEvents txbFechaVentas As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents pnlDatosClientes As Global.System.Windows.Controls.Grid
-    Friend WithEvents CbxTerceroI As Global.DevExpress.Xpf.Editors.ComboBoxEdit
-    Friend WithEvents CbxTerceroE As Global.DevExpress.Xpf.Editors.ComboBoxEdit
-    Friend WithEvents cbxFormaAplica As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents chbFacturaElectronica As Global.System.Windows.Controls.CheckBox
-    Friend WithEvents cbxEstadoPromocion As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents txbFechaInicio As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents txbFechaFin As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents chbIvaIncluido As Global.System.Windows.Controls.CheckBox
-    Friend WithEvents BtnAgregarPromocion As Global.System.Windows.Controls.Button
-    Friend WithEvents BtnEliminarPromocion As Global.System.Windows.Controls.Button
-    Friend WithEvents gridListaPromocion As Global.AlbeNor.PeldenixGrilla
-    Friend WithEvents lbProductos As Global.System.Windows.Controls.TextBlock
-    Friend WithEvents columnaTipo As Global.System.Windows.Controls.ColumnDefinition
-    Friend WithEvents columnaProducto As Global.System.Windows.Controls.ColumnDefinition
-    Friend WithEvents cbxTipo As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents txbSubProducto As Global.AlbeNor.PeldenixBusq
-    Friend WithEvents txbSubCategoria As Global.AlbeNor.PeldenixBusq
-    Friend WithEvents txbSubMarca As Global.AlbeNor.PeldenixBusq
-    Friend WithEvents bdgSeleccionados As Global.MaterialDesignThemes.Wpf.Badged
-    Friend WithEvents btnSeleccionar As Global.System.Windows.Controls.Button
-    Friend WithEvents btnImportarProductosPromo As Global.System.Windows.Controls.Button
-    Friend WithEvents columnaPresentacion As Global.System.Windows.Controls.ColumnDefinition
-    Friend WithEvents columnaDescuento As Global.System.Windows.Controls.ColumnDefinition
-    Friend WithEvents chbPresentacion As Global.System.Windows.Controls.CheckBox
-    Friend WithEvents cbxPresentacion As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents chbPromoXcantidad As Global.System.Windows.Controls.CheckBox
-    Friend WithEvents txbDesde As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents txbHasta As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents txbDescuento As Global.AlbeNor.PeldenixTexto
-    Friend WithEvents txbImpuestoAplica As Global.AlbeNor.PeldenixBusq
-    Friend WithEvents BtnAgregarProdPromo As Global.System.Windows.Controls.Button
-    Friend WithEvents BtnEliminarProdPromo As Global.System.Windows.Controls.Button
-    Friend WithEvents gridListaProductoPromocion As Global.AlbeNor.PeldenixGrilla
-    Friend WithEvents btnBuscar As Global.System.Windows.Controls.Button
-    Friend WithEvents ImgBtnActualizar As Global.System.Windows.Controls.Image
-    Friend WithEvents btnLimpiar As Global.System.Windows.Controls.Button
-    Friend WithEvents ImgBtnLimpiar As Global.System.Windows.Controls.Image
-    Friend WithEvents btnImprimir As Global.System.Windows.Controls.Button
-    Friend WithEvents ImgBtnImprimir As Global.System.Windows.Controls.Image
-    Friend WithEvents btnSalir As Global.System.Windows.Controls.Button
-    Friend WithEvents ImgBtnSalir As Global.System.Windows.Controls.Image
 
     ''' <summary>
     ''' The same screen also serves the tax-type setup. When TipoMenu is "impuesto", only the
@@ -141,19 +96,19 @@ Partial Public Class frmProductoPromocionesCrear
         ' the import. Presenta applies only to product and service lines. CantMin and CantMax
         ' matter only when PorCantidad is 1.
         FrmImportar.ListaColumnas = New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "TipoPromo", .Titulo = "Tipo Promocion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.LlenarConFormato, .ValidarDatoEnExcel = True,
+            New ColumnaGrilla With {.Dato = "TipoPromo", .Titulo = "Tipo Promocion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Texto, .ValidarDatoEnExcel = True,
             .Nota = $"Digitar el tipo de promoción en Mayúscula:{vbCrLf}P = Producto{vbCrLf}S = Servicio,{vbCrLf}C = Categoria,{vbCrLf}M = Marca"},
-           New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.LlenarConFormato,
+           New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Texto,
             .Nota = "Digite el Código del Tipo de promoción, Ejemplo, si selecciona Tipo Producto digite el codigo del producto '000001'"},
-           New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Cod. Presentacion", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.NumeroSinDecimales, .ValidarDatoEnExcel = True,
+           New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Cod. Presentacion", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Numero, .ValidarDatoEnExcel = True,
             .Nota = "Digite el Código de la Presentacin. Solo aplica para Promociones de Tipo Producto o Tipo Servicio"},
-           New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.NumeroSinDecimales, .ValidarDatoEnExcel = True,
+           New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Numero, .ValidarDatoEnExcel = True,
             .Nota = "Digite el Porcentaje de descuento que aplicara la Promoción"},
-           New ColumnaGrilla With {.Dato = "PorCantidad", .Titulo = "Por Cantidad", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Lógico, .ValidarDatoEnExcel = True,
+           New ColumnaGrilla With {.Dato = "PorCantidad", .Titulo = "Por Cantidad", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Booleano, .ValidarDatoEnExcel = True,
             .Nota = "Digite el 1 si la promoción se va aplicar por Cantidad sino digite 0 o deje vacio el campo"},
-           New ColumnaGrilla With {.Dato = "CantMin", .Titulo = "Desde", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.NumeroSinDecimales, .ValidarDatoEnExcel = True,
+           New ColumnaGrilla With {.Dato = "CantMin", .Titulo = "Desde", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Numero, .ValidarDatoEnExcel = True,
             .Nota = "Digite la cantidad mínima a partir de la cual aplica la promoción, solo si previamente marca que la promoción va aplicar por Cantidad"},
-           New ColumnaGrilla With {.Dato = "CantMax", .Titulo = "Hasta", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.NumeroSinDecimales, .ValidarDatoEnExcel = True,
+           New ColumnaGrilla With {.Dato = "CantMax", .Titulo = "Hasta", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Numero, .ValidarDatoEnExcel = True,
             .Nota = "Digite la cantidad Maxima hasta la cual aplica la promoción, solo si previamente marca que la promoción va aplicar por Cantidad"},
            New ColumnaGrilla With {.Dato = "ErrorValidacion", .Titulo = "Error", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Left, .VisibleExporta = False, .CongelarColumna = DevExpress.Xpf.Grid.FixedStyle.Right}
         }

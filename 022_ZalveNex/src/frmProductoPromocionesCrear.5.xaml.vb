@@ -56,7 +56,7 @@ Partial Public Class frmProductoPromocionesCrear
 
 #Region "Carga Listas"
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim result = Await Task.Run(Of (ApiResponse, List(Of Oficina)))(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0L, True))
+        Dim result = Await Task.Run(Of (ApiResponse, List(Of Oficina)))(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, True))
         If result.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos() = result.Item2
         Else

@@ -10,7 +10,6 @@ Imports System.Linq
 Partial Public Class frmProductoPromocionesCrear
     Inherits System.Windows.Controls.UserControl
     Implements IObserver
-    Implements IComponentConnector
 
     ''' <summary>
     ''' Returns True even when the query fails, so callers cannot tell failure from the result;
@@ -40,11 +39,11 @@ Partial Public Class frmProductoPromocionesCrear
 
     Private Async Function CargarListaPresentaciones(ByVal codigoProducto As String) As Task(Of Boolean)
 
-        ' The request is built here with the product code and then queried on the worker thread.
-        Dim rquest = New ConsultarPresentaciones(codigoProducto)
+        ' The presentations of the product are queried on the worker thread.
+        Dim rquest = codigoProducto
 
         Dim Accion = New Func(Of (ApiResponse, List(Of ZalvaBex.Presentacion)))(Function()
-                                                                                               Return rquest.Consultar()
+                                                                                               Return ApiFacturacion.GetPresentaciones(codProducto:=rquest)
                                                                                            End Function)
 
         Dim resultado = Await Task.Run(Accion)
@@ -89,10 +88,10 @@ Partial Public Class frmProductoPromocionesCrear
     End Function
 
     Private Async Function CargarProductosPorPromocion(ByVal SecuencialPromocion As Integer) As Task(Of Boolean)
-        Dim request = New ConsultarListaProductoPromociones(SecuencialPromocion)
+        Dim request = SecuencialPromocion
 
         Dim Accion = New Func(Of (ApiResponse, List(Of PrecioPromoConfig)))(Function()
-                                                                                Return request.ConsultarLista()
+                                                                                Return ApiFacturacion.GetListaProductosPromociones(codPromocion:=request)
                                                                             End Function)
 
         Dim resultado = Await Task.Run(Accion)

@@ -22,7 +22,7 @@ Partial Public Class frmProductoPromocionesCrear
     Private Async Function GuardarProducto() As Task(Of Boolean)
         Dim ProductoItem = Me.GetProductosPorPromocion()
         PeldenixCargando.SetCargando(Me, "Guardando...")
-        Dim respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GrabarProductoPromocionesItem(ProductoItem))
+        Dim respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GuardarProductoPromocion(ProductoItem))
         PeldenixCargando.RemoveCargando(Me)
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Producto guardado Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Asterisk)
@@ -46,7 +46,7 @@ Partial Public Class frmProductoPromocionesCrear
             ' One request per selected item, each awaited in turn, so the saves run one after
             ' another. Each response is discarded.
             Dim configuracion = GetConfiguracionTipoIva(item, tipoIva.Secuencial)
-            Dim respuesta = Await Task.Run(Function() ApiFacturacion.GrabarTipoIvaCondicionadoConfiguracion(configuracion))
+            Dim respuesta = Await Task.Run(Function() ApiFacturacion.GuardarTipoIvaCondicionadoConfiguracion(configuracion))
         Next
 
         ' Reloads all configurations first, then narrows the list to the selected tax type.
@@ -140,7 +140,7 @@ Partial Public Class frmProductoPromocionesCrear
             If PromocionActual.Secuencial > 0 Then
                 If PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar la Promoción?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                     PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                    respuesta = ApiFacturacion.EliminarPromocion(PromocionActual.Secuencial)
+                    respuesta = ApiFacturacion.EliminarPrecioPromocion(PromocionActual.Secuencial)
                     PeldenixCargando.RemoveCargando(Me)
                     If respuesta.Item1.Resultado = ApiEstado.OK Then
                         Await CargarListaPromociones()

@@ -71,13 +71,13 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
             })
             lc.Add(New ColumnaGrilla With {.Dato = "FechaDesde",
             .Titulo = "Fecha Inicio",
-            .TipoDato = TipoDatoGrilla.FechaDDMMYYYY,
+            .TipoDato = TipoDatoGrilla.Fecha,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
             lc.Add(New ColumnaGrilla With {.Dato = "FechaHasta",
             .Titulo = "Fecha Fin",
-            .TipoDato = TipoDatoGrilla.FechaDDMMYYYY,
+            .TipoDato = TipoDatoGrilla.Fecha,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
@@ -90,19 +90,19 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
             })
             lc.Add(New ColumnaGrilla With {.Dato = "FechaIni",
             .Titulo = "Fecha Inicio",
-            .TipoDato = TipoDatoGrilla.FechaDDMMYYYY,
+            .TipoDato = TipoDatoGrilla.Fecha,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
             lc.Add(New ColumnaGrilla With {.Dato = "FechaFin",
             .Titulo = "Fecha Fin",
-            .TipoDato = TipoDatoGrilla.FechaDDMMYYYY,
+            .TipoDato = TipoDatoGrilla.Fecha,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
             lc.Add(New ColumnaGrilla With {.Dato = "IncluyeIva",
             .Titulo = "Incluye IVA",
-            .TipoDato = TipoDatoGrilla.SiNo,
+            .TipoDato = TipoDatoGrilla.Booleano,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
@@ -112,7 +112,7 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
         ' exist in both row types.
         lc.Add(New ColumnaGrilla With {.Dato = "Vigente",
             .Titulo = "Vigente",
-            .TipoDato = TipoDatoGrilla.SiNo,
+            .TipoDato = TipoDatoGrilla.Booleano,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
@@ -155,7 +155,7 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
         If TipoMenu = "impuesto" Then
             lc.Add(New ColumnaGrilla With {.Dato = "TipoIvaCond",
             .Titulo = "Tipo",
-            .TipoDato = TipoDatoGrilla.Entero,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
@@ -175,7 +175,7 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
             })
         lc.Add(New ColumnaGrilla With {.Dato = "Codigo",
             .Titulo = "Codigo",
-            .TipoDato = TipoDatoGrilla.Entero,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
@@ -190,7 +190,7 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
         If TipoMenu = "impuesto" Then
             lc.Add(New ColumnaGrilla With {.Dato = "CodIva",
             .Titulo = "Cod.Iva",
-            .TipoDato = TipoDatoGrilla.Entero,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
@@ -203,21 +203,21 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
         Else
             lc.Add(New ColumnaGrilla With {.Dato = "Presenta",
             .Titulo = "Presenta",
-            .TipoDato = TipoDatoGrilla.Entero,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
 
             lc.Add(New ColumnaGrilla With {.Dato = "Porcentaje",
             .Titulo = "Porcentaje",
-            .TipoDato = TipoDatoGrilla.Entero,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center,
             .FormatoDato = "##,##0.00"
             })
             lc.Add(New ColumnaGrilla With {.Dato = "PorCantidad",
             .Titulo = "Por Cant.",
-            .TipoDato = TipoDatoGrilla.SiNo,
+            .TipoDato = TipoDatoGrilla.Booleano,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center
             })
@@ -226,14 +226,14 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
         ' CantMin and CantMax bound the quantity range shown as Desde and Hasta.
         lc.Add(New ColumnaGrilla With {.Dato = "CantMin",
             .Titulo = "Desde",
-            .TipoDato = TipoDatoGrilla.Entero,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center,
             .FormatoDato = "##,##0.00"
             })
         lc.Add(New ColumnaGrilla With {.Dato = "CantMax",
             .Titulo = "Hasta",
-            .TipoDato = TipoDatoGrilla.Entero,
+            .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Center,
             .FormatoDato = "##,##0.00"
@@ -249,7 +249,7 @@ Partial Public Class frmProductoPromocionesCrear : Inherits UserControl : Implem
     ''' </summary>
     Private Sub FiltrarConfiguracionesTipoIva(ByVal tipoIva As Integer)
         If ListaConfiguracionesTipoIva.Count > 0 Then
-            Dim lista = ListaConfiguracionesTipoIva.Where(Function(a) a.TipoIva = tipoIva).ToList
+            Dim lista = ListaConfiguracionesTipoIva.Where(Function(a) a.TipoIvaCond = tipoIva).ToList
             If lista.Count > 0 Then
                 ' The grid gets a new filtered list, so the master list itself is not modified.
                 gridListaProductoPromocion.Datos = lista

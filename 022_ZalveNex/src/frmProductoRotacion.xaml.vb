@@ -39,21 +39,21 @@ Public Class frmProductoRotacion
         ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Referencia", .Titulo = "Referencia", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = AlbeNor.TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CodBodega", .Titulo = "Bod", .TipoDato = AlbeNor.TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorInicial", .Titulo = "Valor Inicio ", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorFinal", .Titulo = "Valor Fin", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CostoVenta", .Titulo = "Costo Venta ", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorFinal", .Titulo = "Inventario Prom.", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Rotacion", .Titulo = "Rotacion", .TipoDato = AlbeNor.TipoDatoGrilla.Numerico, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "DiasAlmacen", .Titulo = "Días", .TipoDato = AlbeNor.TipoDatoGrilla.Numerico, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CodBodega", .Titulo = "Bod", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorInicial", .Titulo = "Valor Inicio ", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorFinal", .Titulo = "Valor Fin", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CostoVenta", .Titulo = "Costo Venta ", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ValorFinal", .Titulo = "Inventario Prom.", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Rotacion", .Titulo = "Rotacion", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "DiasAlmacen", .Titulo = "Días", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UltCompra", .Titulo = "Ult Fecha Compra", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UltVenta", .Titulo = "Ult Fecha Venta", .TipoDato = AlbeNor.TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UltValCompra", .Titulo = "Ult ValCompra", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UltValVenta", .Titulo = "Ult ValVenta", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CostoPromedio", .Titulo = "Saldo Valor", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CantidadFinal", .Titulo = "Saldo Cantidad", .TipoDato = AlbeNor.TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Categoria", .Titulo = "Categoria", .TipoDato = AlbeNor.TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Marca", .Titulo = "Marca", .TipoDato = AlbeNor.TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UltValCompra", .Titulo = "Ult ValCompra", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "UltValVenta", .Titulo = "Ult ValVenta", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CostoPromedio", .Titulo = "Saldo Valor", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CantidadFinal", .Titulo = "Saldo Cantidad", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Categoria", .Titulo = "Categoria", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        ListaColGridListado.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Marca", .Titulo = "Marca", .TipoDato = AlbeNor.TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         gridListaCategorias.Columnas = ListaColGridListado
     End Sub
 
@@ -182,7 +182,7 @@ Public Class frmProductoRotacion
     ''' continues.
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim RespServidor = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim RespServidor = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
         If RespServidor.Item1.Resultado = 0 Then
             txbOficina.ListaDatos = RespServidor.Item2
         Else

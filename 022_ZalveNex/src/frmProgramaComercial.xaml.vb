@@ -21,15 +21,15 @@ Public Class frmProgramaComercial
 
     Private Sub CrearGrillaProgramaComercial()
         Dim ListaColumnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "Secuencial", .Titulo = "Secuencial", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Secuencial", .Titulo = "Secuencial", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "DescPrograma", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "NombreTipo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "FechaInicio", .Titulo = "Fecha Inicio", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "FechaFin", .Titulo = "Fecha Fin", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "ValorInicio", .Titulo = "Val Inicio", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "ValorAumento", .Titulo = "Val Aumenta", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = "CantAumenta", .Titulo = "Cant Aumenta", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right}
+            New ColumnaGrilla With {.Dato = "ValorInicio", .Titulo = "Val Inicio", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "ValorAumento", .Titulo = "Val Aumenta", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right},
+            New ColumnaGrilla With {.Dato = "CantAumenta", .Titulo = "Cant Aumenta", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Right, .Alineacion = HorizontalAlignment.Right}
             }
         gridProgramasComerciales.Columnas = ListaColumnas
     End Sub
@@ -269,7 +269,7 @@ Public Class frmProgramaComercial
     ''' place.
     ''' </summary>
     Public Async Function CargarOficinas() As Task(Of Boolean)
-        Dim RespOfi = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim RespOfi = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
         If RespOfi.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = RespOfi.Item2
         Else

@@ -52,8 +52,8 @@ Public Class frmRangoComisiones
         ' Sales mode adds the Incluye Iva and Vigente columns; portfolio mode shows only code and
         ' name.
         If menuActual.Parametro = "venta" Then
-            lst.Add(New ColumnaGrilla With {.Dato = "LiqIvaIncluido", .Titulo = "Incluye Iva", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            lst.Add(New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center})
+            lst.Add(New ColumnaGrilla With {.Dato = "LiqIvaIncluido", .Titulo = "Incluye Iva", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            lst.Add(New ColumnaGrilla With {.Dato = "Vigente", .Titulo = "Vigente", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
         End If
         gridTipos.Columnas = lst
     End Sub
@@ -65,7 +65,7 @@ Public Class frmRangoComisiones
             lst.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             lst.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
             lst.Add(New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porcentaje", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "0.00", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            lst.Add(New ColumnaGrilla With {.Dato = "BaseMinima", .Titulo = "Base", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            lst.Add(New ColumnaGrilla With {.Dato = "BaseMinima", .Titulo = "Base", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Else
             lst.Add(New ColumnaGrilla With {.Dato = "CodRango", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
             lst.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})

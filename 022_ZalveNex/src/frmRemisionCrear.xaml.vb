@@ -177,7 +177,7 @@ Public Class frmRemisionCrear
                           {
                             .Dato = "CantPres",
                             .Titulo = "Cantidad",
-                            .TipoDato = TipoDatoGrilla.Entero,
+                            .TipoDato = TipoDatoGrilla.Numero,
                             .AlineacionHeader = Windows.HorizontalAlignment.Center,
                             .Alineacion = Windows.HorizontalAlignment.Center
                           })
@@ -185,7 +185,7 @@ Public Class frmRemisionCrear
                          {
                            .Dato = "ValorUnidad",
                            .Titulo = "Valor Unidad",
-                           .TipoDato = TipoDatoGrilla.Decimal,
+                           .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                            .AlineacionHeader = Windows.HorizontalAlignment.Center,
                            .Alineacion = Windows.HorizontalAlignment.Right
                          })
@@ -194,7 +194,7 @@ Public Class frmRemisionCrear
                           {
                             .Dato = "Descuento",
                             .Titulo = "Descuento",
-                            .TipoDato = TipoDatoGrilla.Decimal,
+                            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                             .AlineacionHeader = Windows.HorizontalAlignment.Center,
                             .Alineacion = Windows.HorizontalAlignment.Right
                           })
@@ -202,7 +202,7 @@ Public Class frmRemisionCrear
                          {
                            .Dato = "Valor",
                            .Titulo = "SubTotal",
-                           .TipoDato = TipoDatoGrilla.Decimal,
+                           .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                            .AlineacionHeader = Windows.HorizontalAlignment.Center,
                            .Alineacion = Windows.HorizontalAlignment.Right
                          })
@@ -210,7 +210,7 @@ Public Class frmRemisionCrear
                          {
                            .Dato = "ValIva",
                            .Titulo = "Valor Iva",
-                           .TipoDato = TipoDatoGrilla.Decimal,
+                           .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                            .AlineacionHeader = Windows.HorizontalAlignment.Center,
                            .Alineacion = Windows.HorizontalAlignment.Right
                          })
@@ -218,7 +218,7 @@ Public Class frmRemisionCrear
                          {
                            .Dato = "ValorTotalFinal",
                            .Titulo = "Valor Total",
-                           .TipoDato = TipoDatoGrilla.Decimal,
+                           .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                            .AlineacionHeader = Windows.HorizontalAlignment.Center,
                            .Alineacion = Windows.HorizontalAlignment.Right
                          })
@@ -226,7 +226,7 @@ Public Class frmRemisionCrear
                           {
                             .Dato = "Cantidad",
                             .Titulo = "Pendientes",
-                            .TipoDato = TipoDatoGrilla.Entero,
+                            .TipoDato = TipoDatoGrilla.Numero,
                             .AlineacionHeader = Windows.HorizontalAlignment.Center,
                             .Alineacion = Windows.HorizontalAlignment.Right
                           })
@@ -234,7 +234,7 @@ Public Class frmRemisionCrear
                           {
                             .Dato = "Facturado",
                             .Titulo = "Fact",
-                            .TipoDato = TipoDatoGrilla.CheckBox,
+                            .TipoDato = TipoDatoGrilla.Booleano,
                             .AlineacionHeader = Windows.HorizontalAlignment.Center,
                             .Alineacion = Windows.HorizontalAlignment.Right
                           })

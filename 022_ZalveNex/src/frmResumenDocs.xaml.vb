@@ -23,13 +23,13 @@ Public Class frmResumenDocs
 
         cla.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
-        cla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Total", .TipoDato = TipoDatoGrilla.DineroConDescimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        cla.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
-        cla.Add(New ColumnaGrilla With {.Dato = "CantAnulado", .Titulo = "Cantidad Anulado", .TipoDato = TipoDatoGrilla.EnteroSinDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        cla.Add(New ColumnaGrilla With {.Dato = "CantAnulado", .Titulo = "Cantidad Anulado", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
-        cla.Add(New ColumnaGrilla With {.Dato = "ValorAnulado", .Titulo = "Total Anulado", .TipoDato = TipoDatoGrilla.DineroConDescimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        cla.Add(New ColumnaGrilla With {.Dato = "ValorAnulado", .Titulo = "Total Anulado", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
-        cla.Add(New ColumnaGrilla With {.Dato = "Elect", .Titulo = "Cantidad Electronicas", .TipoDato = TipoDatoGrilla.EnteroSinDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        cla.Add(New ColumnaGrilla With {.Dato = "Elect", .Titulo = "Cantidad Electronicas", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridDocumentos.Columnas = (cla)
 

@@ -33,21 +33,21 @@ Public Class frmServicioIndividualizado
             Else
                 Dim u As New PeldenixTexto
                 u.Tag = Campo
-                u.TextoLabel = Campo.NombreCampo & ":"
+                u.Titulo = Campo.NombreCampo & ":"
                 u.AlineacionTitulo = AlinearTexto.Izquierda
                 ctl = u
                 ' Label width is 8 px per character, at least 80 and at most 200: "Número de
                 ' serie:" (16 chars) gives 128. Only text fields widen it.
-                If ctl.TextoLabel.Length * 8 > anchoLabel Then
-                    anchoLabel = ctl.TextoLabel.Length * 8
+                If ctl.Titulo.Length * 8 > anchoLabel Then
+                    anchoLabel = ctl.Titulo.Length * 8
                     If anchoLabel > 200 Then anchoLabel = 200
                 End If
                 If Campo.TipoDato = 1 Then
-                    ctl.TipodeDatos = AlbeNor.TipodeDato.Monto
+                    ctl.TipodeDatos = AlbeNor.TipodeDato.Moneda
                 ElseIf Campo.TipoDato = 2 Then
-                    ctl.TipodeDatos = AlbeNor.TipodeDato.Numero
+                    ctl.TipodeDatos = AlbeNor.TipodeDato.Numeros
                 Else
-                    ctl.TipodeDatos = AlbeNor.TipodeDato.Todo
+                    ctl.TipodeDatos = AlbeNor.TipodeDato.Cadena
                 End If
                 If Campo.Largo > 0 Then
                     ctl.MaximoAncho = Campo.Largo

@@ -25,9 +25,9 @@ Public Class frmServicioIndividualizadoBuscar
         Dim ListaColumnas = New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = Windows.HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.LongEntero, .AlineacionHeader = Windows.HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NombreTercero", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "CodConfigInd", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.LongEntero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "CodConfigInd", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NombreConfiguracion", .Titulo = "Configuración", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center}
         }
 

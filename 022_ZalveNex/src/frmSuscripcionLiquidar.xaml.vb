@@ -18,11 +18,11 @@ Public Class frmSuscripcionLiquidar
     Private Sub CrearGrillaLiquidaciones()
 
         Dim ColumnasGrilla As New ListaColumnaGrilla
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "Liquidar", .TipoDato = TipoDatoGrilla.Check, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Editable = True})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Seleccionado", .Titulo = "Liquidar", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Editable = True})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "Cliente", .Titulo = "Cliente", .AlineacionHeader = Windows.HorizontalAlignment.Left})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ClienteEstab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Texto, .Alineacion = Windows.HorizontalAlignment.Center})
         ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ClienteNombre", .Titulo = "Cliente Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
-        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Numero_2_Dec, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
+        ColumnasGrilla.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Right})
 
         gridSuscripciones.Columnas = ColumnasGrilla
 

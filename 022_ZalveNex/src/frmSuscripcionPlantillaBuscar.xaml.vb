@@ -32,10 +32,10 @@ Public Class frmSuscripcionPlantillaBuscar
 
         ' Each Dato must match a property name of the loaded items, or the column shows nothing.
         _columnas = New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "Id", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Letras, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Letras, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "TipoPeriocidad", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Letras, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "DiaCorte", .Titulo = "Dia Corte", .TipoDato = TipoDatoGrilla.Letras, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            New ColumnaGrilla With {.Dato = "Id", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = "TipoPeriocidad", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "DiaCorte", .Titulo = "Dia Corte", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
         }
 
         gridPlantillas.Columnas = _columnas

@@ -49,20 +49,20 @@ Public Class frmTipoIva
         Dim columnas As New ListaColumnaGrilla
         ' Dato is matched by name against IvaTipo properties. Spellings such as "TextoFomaAplica"
         ' must match the property exactly.
-        columnas.Add(New ColumnaGrilla With {.Dato = "CodIva", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NomIva", .Titulo = "Nombre Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "TextoFomaAplica", .Titulo = "Forma Aplica", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CodIva", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NomIva", .Titulo = "Nombre Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "TextoFomaAplica", .Titulo = "Forma Aplica", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
         ' PorceIva holds the purchase rate, as GetTipoIva maps txbPorcCompras into it.
-        columnas.Add(New ColumnaGrilla With {.Dato = "PorceIva", .Titulo = "Compras", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.UnDecimal, .FormatoDato = "0"})
-        columnas.Add(New ColumnaGrilla With {.Dato = "PorceVentas", .Titulo = "% Ventas", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.UnDecimal, .FormatoDato = "0"})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaCompras", .Titulo = "Cta Compras", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaDevCompras", .Titulo = "Cta DevCompras", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaVentas", .Titulo = "Cta Ventas", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CtaDevVentas", .Titulo = "Cta Dev Ventas", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
-        columnas.Add(New ColumnaGrilla With {.Dato = "CantProductos", .Titulo = "Cant Productos", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
-        columnas.Add(New ColumnaGrilla With {.Dato = "EstadoIva", .Titulo = "Estado", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto})
-        columnas.Add(New ColumnaGrilla With {.Dato = "ClaseDIAN", .Titulo = "Codigo DIAN", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.TextoCorto, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "PorceIva", .Titulo = "Compras", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0"})
+        columnas.Add(New ColumnaGrilla With {.Dato = "PorceVentas", .Titulo = "% Ventas", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.DecimalCondicionado, .FormatoDato = "0"})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaCompras", .Titulo = "Cta Compras", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaDevCompras", .Titulo = "Cta DevCompras", .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaVentas", .Titulo = "Cta Ventas", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CtaDevVentas", .Titulo = "Cta Dev Ventas", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CantProductos", .Titulo = "Cant Productos", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "EstadoIva", .Titulo = "Estado", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+        columnas.Add(New ColumnaGrilla With {.Dato = "ClaseDIAN", .Titulo = "Codigo DIAN", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
         gridTipoIva.Columnas = columnas
     End Sub
     ''' <summary>
@@ -440,7 +440,7 @@ Public Class frmTipoIva
         cbxFormaAplica.ValordelControl = 0
         cbxTipoImpuesto.ValordelControl = 0
         cbxEstado.ValordelControl = "V"
-        cbxDocAplica.SetValorControl("T")
+        cbxDocAplica.ValordelControl = "T"
         cbxClaseTributo.ValordelControl = "01"
         txbCodigo.Focus()
         ' Permissions are applied last, after every control is set up.

@@ -59,15 +59,15 @@ Public Class frmTrasladoConsultar
 
     Private Sub CrearGrillaTraslados()
         Dim Lista As New ListaColumnaGrilla
-        Lista.Add(New ColumnaGrilla With {.Dato = "CodTraslado", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Lista.Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        Lista.Add(New ColumnaGrilla With {.Dato = "CodTraslado", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Lista.Add(New ColumnaGrilla With {.Dato = "Tr_NomTipo", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Lista.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         Lista.Add(New ColumnaGrilla With {.Dato = "FechaTras", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Lista.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Lista.Add(New ColumnaGrilla With {.Dato = "OfiOrigen", .Titulo = "Ofi Origen", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "OfiOrigen", .Titulo = "Ofi Origen", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Lista.Add(New ColumnaGrilla With {.Dato = "TxtDocOrigen", .Titulo = "Doc Origen", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        Lista.Add(New ColumnaGrilla With {.Dato = "OfiDestino", .Titulo = "Ofi Destino", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "OfiDestino", .Titulo = "Ofi Destino", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Lista.Add(New ColumnaGrilla With {.Dato = "TxtDocDestino", .Titulo = "Doc Destino", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Lista.Add(New ColumnaGrilla With {.Dato = "EstadoT", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Lista.Add(New ColumnaGrilla With {.Dato = "UsrRecibe", .Titulo = "Usuario Recibe", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
@@ -169,7 +169,7 @@ Public Class frmTrasladoConsultar
 #Region "Metodos Utilidad"
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim Resp = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, Nothing))
+        Dim Resp = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, Nothing))
         ListaOficinas = Resp.Item2
         ' When the reply is empty, the search boxes keep their previous list, though ListaOficinas
         ' itself is replaced.

@@ -226,10 +226,10 @@ Partial Public Class frmTrasladoGenerar
                     AddHandler frmImportar.ConfirmaImportacion, AddressOf FrmImportar_ConfirmaImportacion
                     frmImportar.ListaColumnas = New ListaColumnaGrilla From
                                 {
-                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoProducto), .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.NumeroGeneral, .AutoAncho = True}},
-                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoPresentacion), .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Logico, .Alineacion = HorizontalAlignment.Center}},
-                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.Cantidad), .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numerico, .Alineacion = HorizontalAlignment.Center}},
-                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.ValorTotal), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimales, .Alineacion = HorizontalAlignment.Right}},
+                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoProducto), .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.Numero, .AutoAncho = True}},
+                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoPresentacion), .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Booleano, .Alineacion = HorizontalAlignment.Center}},
+                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.Cantidad), .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Center}},
+                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.ValorTotal), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right}},
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.ErrorValidacion), .Titulo = "Error", .TipoDato = TipoDatoGrilla.Texto, .VisibleExporta = False, .CongelarColumna = DevExpress.Xpf.Grid.FixedStyle.Right, .Ancho = 300}}
                                 }
                     PeldenixVentana.Mostrar(frmImportar, "Importar Movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual)
@@ -255,7 +255,7 @@ Partial Public Class frmTrasladoGenerar
             ' A missing presentation (zero or less) takes the product's principal presentation. It
             ' stays unchanged if the product has none.
             If registroImportado.CodigoPresentacion <= 0 Then
-                Dim presentacion = ApiFacturacion.ListaPresentaciones.Where(Function(p) p.CodigoProducto = registroImportado.CodigoProducto And p.Principal = True).FirstOrDefault
+                Dim presentacion = ApiFacturacion.ListaPresentaciones.Where(Function(p) p.Producto = registroImportado.CodigoProducto And p.Predeterminado = True).FirstOrDefault
                 If Not IsNothing(presentacion) Then
                     registroImportado.CodigoPresentacion = presentacion.CodigoPresentacion
                 End If

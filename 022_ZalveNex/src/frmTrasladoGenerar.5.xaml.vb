@@ -112,7 +112,7 @@ Partial Public Class frmTrasladoGenerar
         End If
     End Sub
     Private Async Function ConsultaNumeroSiguiente(Comprobante As Comprobante) As Task(Of Integer)
-        Dim apiResp = Await Task.Run(Function() ApiContabilidad.Post_generar_numero(Comprobante))
+        Dim apiResp = Await Task.Run(Function() ApiContabilidad.GetComprobanteNumSiguiente(Comprobante.TipoComprobante, Comprobante.IdComprobante))
         Return apiResp.Item2
     End Function
 

@@ -26,7 +26,7 @@ Partial Public Class frmTrasladoGenerar
     End Function
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0L, False))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             If respuesta.Item2.Count > 0 Then
                 ' Both office pickers get the same list instance.

@@ -40,7 +40,7 @@ Partial Public Class frmTrasladoGenerar
                 If respuestaUsuarioGuardar = MessageBoxResult.OK Then
                     PeldenixCargando.SetCargando(Me, "Guardando Documento...")
                     Dim respuestaDocumento = Await Task.Run(Function()
-                                                                Return ApiContabilidad.GuardarTraslado(DocumentoActualOrigen, DocumentoActualDestino, GetTraslado)
+                                                                Return ApiFacturacion.GuardarTrasladoInventarioDocumentos(GetTraslado, DocumentoActualOrigen, DocumentoActualDestino)
                                                             End Function)
                     PeldenixCargando.RemoveCargando(Me)
                     ' Item1 carries the status and Item2 the document to print; Item2 may be
@@ -84,7 +84,7 @@ Partial Public Class frmTrasladoGenerar
         If Not IsNothing(movimientoEditar) Then
             PeldenixCargando.SetCargando(Me, "Cargando Documento...")
             Dim resultadoTraslado = Await Task.Run(Function()
-                                                       Return ApiContabilidad.GetTraslado(movimientoEditar.SecTrasladoOrigen)
+                                                       Return ApiContabilidad.GetTrasladoPorCodigo(docOrigen:=movimientoEditar.Secuencial)
                                                    End Function)
 
             PeldenixCargando.RemoveCargando(Me)
@@ -102,7 +102,7 @@ Partial Public Class frmTrasladoGenerar
                         If movimientoEditar.SecTrasladoDestino <> 0 Then
 
                             Dim resultadoDocDestino = Await Task.Run(Function()
-                                                                         Return ApiFacturacion.GetDocumento(Me, movimientoEditar.SecTrasladoDestino)
+                                                                         Return ApiFacturacion.GetDocumentoPorSecuencial(movimientoEditar.SecTrasladoDestino)
                                                                      End Function)
                             ' If the destination document cannot be read, no message is shown and
                             ' the form is not filled.
@@ -145,15 +145,15 @@ Partial Public Class frmTrasladoGenerar
                         If PeldenixMensaje.Mostrar("Esta Seguro de Anular el traslado seleccionado", "Mensaje", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                             PeldenixCargando.SetCargando(Me, "Anulando Traslado Actual")
                             Dim resultado = Await Task.Run(Function()
-                                                               Return ApiContabilidad.AnularTraslados(TrasladoActual)
+                                                               Return ApiContabilidad.AnulaTraslado(TrasladoActual)
                                                            End Function)
 
                             PeldenixCargando.RemoveCargando(Me)
-                            If resultado.Resultado = ApiEstado.Ok Then
+                            If resultado.Item1.Resultado = ApiEstado.Ok Then
                                 LimpiarFormulario()
                                 PeldenixMensaje.Mostrar("Traslado Anulado Correctamente", "Datos Guardados")
                             Else
-                                PeldenixMensaje.Mostrar(resultado.DetalleTexto(), "Error")
+                                PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error")
                             End If
                         End If
                     Else

@@ -14,48 +14,6 @@ Partial Public Class frmTrasladoGenerar
     Inherits System.Windows.Controls.UserControl
     Implements IObserver
 
-    Friend WithEvents txbTipoTraslado As PeldenixBusq
-    Friend WithEvents txbCuenta As PeldenixBusq
-    Friend WithEvents dtpFechaDocumento As PeldenixTexto
-    Friend WithEvents txbDescripcion As PeldenixTexto
-    Friend WithEvents txbOficinaOrigen As PeldenixBusq
-    Friend WithEvents txbBodegaOrigen As PeldenixBusq
-    Friend WithEvents txbDocumentoOrigen As PeldenixBusq
-    Friend WithEvents txbDocOrigen As PeldenixTexto
-    Friend WithEvents txbOficinaDestino As PeldenixBusq
-    Friend WithEvents txbBodegaDestino As PeldenixBusq
-    Friend WithEvents txbDocumentoDestino As PeldenixBusq
-    Friend WithEvents txbDocDestino As PeldenixTexto
-    Friend WithEvents pnlDatosMovimiento As System.Windows.Controls.StackPanel
-    Friend WithEvents pnlMovimiento As ctrlMovimientoItem
-    Friend WithEvents txbExistenciaOrigen As PeldenixTexto
-    Friend WithEvents txbCostoOrigen As PeldenixTexto
-    Friend WithEvents txbAjusteOrigen As PeldenixTexto
-    Friend WithEvents txbTotalOrigen As PeldenixTexto
-    Friend WithEvents txbExistenciaDestino As PeldenixTexto
-    Friend WithEvents txbCostoDestino As PeldenixTexto
-    Friend WithEvents txbAjusteDestino As PeldenixTexto
-    Friend WithEvents txbTotalDestino As PeldenixTexto
-    Friend WithEvents gridMovimientos As PeldenixGrilla
-    Friend WithEvents lbCantidad As System.Windows.Controls.TextBlock
-    Friend WithEvents lbValorAjuste As System.Windows.Controls.TextBlock
-    Friend WithEvents lbValorTotal As System.Windows.Controls.TextBlock
-    Friend WithEvents btnCompras As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnCompras As System.Windows.Controls.Image
-    Friend WithEvents btnImportar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnImportar As System.Windows.Controls.Image
-    Friend WithEvents btnLimpiar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnLimpiar As System.Windows.Controls.Image
-    Friend WithEvents btnAnular As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnAnular As System.Windows.Controls.Image
-    Friend WithEvents btnImprimir As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnImprimir As System.Windows.Controls.Image
-    Friend WithEvents btnBuscar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnBuscar As System.Windows.Controls.Image
-    Friend WithEvents btnGuardar As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnGuardar As System.Windows.Controls.Image
-    Friend WithEvents btnSalir As System.Windows.Controls.Button
-    Friend WithEvents ImgBtnSalir As System.Windows.Controls.Image
 
     ''' <summary>
     ''' These start as empty instances so that they are never Nothing before a transfer is loaded.
@@ -162,13 +120,13 @@ Partial Public Class frmTrasladoGenerar
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
              New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.NombreProducto), .Titulo = "Nombre del " & NameOf(MovimientoInventario.Producto), .TipoDato = TipoDatoGrilla.Texto,
                                     .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.Cantidad), .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.NumeroDecimales,
+            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.Cantidad), .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.Ajuste), .Titulo = NameOf(MovimientoInventario.Ajuste), .TipoDato = TipoDatoGrilla.Valor,
+            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.Ajuste), .Titulo = NameOf(MovimientoInventario.Ajuste), .TipoDato = TipoDatoGrilla.Moneda,
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.ValorTotal), .Titulo = "Valor Traslado", .TipoDato = TipoDatoGrilla.Valor,
+            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.ValorTotal), .Titulo = "Valor Traslado", .TipoDato = TipoDatoGrilla.Moneda,
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right},
-             New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.CantidadPresentacion), .Titulo = "Cantidad Pres", .TipoDato = TipoDatoGrilla.NumeroDecimales,
+             New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.CantidadPresentacion), .Titulo = "Cantidad Pres", .TipoDato = TipoDatoGrilla.DecimalCondicionado,
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.Presenta), .Titulo = "Presentación", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.TextoSeriales), .Titulo = "Serial", .TipoDato = TipoDatoGrilla.Texto,
@@ -179,7 +137,7 @@ Partial Public Class frmTrasladoGenerar
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.FechaVence), .Titulo = "Vence", .TipoDato = TipoDatoGrilla.Fecha,
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.Individualizado), .Titulo = "Indiv.", .TipoDato = TipoDatoGrilla.Boleano,
+            New ColumnaGrilla With {.Dato = NameOf(MovimientoInventario.Individualizado), .Titulo = "Indiv.", .TipoDato = TipoDatoGrilla.Booleano,
                                     .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}}
         ' This replaces any columns already defined on the grid.
         gridMovimientos.Columnas = columnas
@@ -197,7 +155,7 @@ Partial Public Class frmTrasladoGenerar
                 .Columnas = New ListaColumnaGrilla From {
                 New ColumnaGrilla With {.Dato = NameOf(TrasladosTipo.Tipo), .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left},
                 New ColumnaGrilla With {.Dato = NameOf(TrasladosTipo.NombreTipo), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True}},
-                 .Datos = ListaTiposTraslados.Where(Function(a) a.Clase = TrasladoClase.Traslados).ToList},
+                 .Datos = ListaTiposTraslados.Where(Function(a) a.Clase = 2).ToList},
                 "Tipo de Traslados", Me, 400, 600)
 
 

@@ -28,7 +28,7 @@ Public Class frmUltimaCompraProducto
         columnasReportes.Add(New ColumnaGrilla With {
             .Dato = "ValorCompra",
             .Titulo = "Valor",
-            .TipoDato = TipoDatoGrilla.NumeroDecimal,
+            .TipoDato = TipoDatoGrilla.DecimalCondicionado,
             .AlineacionHeader = HorizontalAlignment.Center,
             .Alineacion = HorizontalAlignment.Right
         })

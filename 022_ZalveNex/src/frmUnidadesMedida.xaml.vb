@@ -36,7 +36,7 @@ Public Class frmUnidadesMedida
 
     Private Sub CrearGrillaUnidadesMedida()
         Dim _columnas As New ListaColumnaGrilla
-        _columnas.Add(New ColumnaGrilla With {.Dato = "CodigoUnidadMedida", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        _columnas.Add(New ColumnaGrilla With {.Dato = "CodigoUnidadMedida", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         _columnas.Add(New ColumnaGrilla With {.Dato = "NombreUnidadMedida", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         _columnas.Add(New ColumnaGrilla With {.Dato = "SiglaUnidadMedida", .Titulo = "Sigla", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         _columnas.Add(New ColumnaGrilla With {.Dato = "EstadoUnidadMedida", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})

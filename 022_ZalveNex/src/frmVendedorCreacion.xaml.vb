@@ -67,10 +67,10 @@ Public Class frmVendedorCreacion
 
         Columnas.Add(New ColumnaGrilla With {.Dato = "CodVendedor", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.TEXTO, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificación", .TipoDato = TipoDatoGrilla.TEXTO, .AlineacionHeader = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.CADENA, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Zona", .Titulo = "Zona", .TipoDato = TipoDatoGrilla.CADENA, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ZonaNombre", .Titulo = "Nombre de Zona", .TipoDato = TipoDatoGrilla.CADENA, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.CADENA, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Zona", .Titulo = "Zona", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ZonaNombre", .Titulo = "Nombre de Zona", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridVendedores.Columnas = Columnas
 
@@ -281,7 +281,7 @@ Public Class frmVendedorCreacion
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim meResult As (meApiResponse As ApiResponse, Listaoficinas As List(Of Oficina)) = Await Task.Run(Function() Seguridad.Seguridad.GetOficinas(0, True, 0, False))
+        Dim meResult As (meApiResponse As ApiResponse, Listaoficinas As List(Of Oficina)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
 
         If meResult.meApiResponse.Resultado = ApiEstado.Ok Then
 

@@ -56,56 +56,56 @@ Public Class frmVentasProductosFactura
             New ColumnaGrilla With {
                 .Dato = "Vendedor",
                 .Titulo = "Vend",
-                .TipoDato = TipoDatoGrilla.Entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "NitVendedor",
                 .Titulo = "Nit Vendedor",
-                .TipoDato = TipoDatoGrilla.Entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "NomVendedor",
                 .Titulo = "Nombre del Vendedor",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .AutoAncho = True
             },
             New ColumnaGrilla With {
                 .Dato = "Producto",
                 .Titulo = "Producto",
-                .TipoDato = TipoDatoGrilla.Entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "NombreProducto",
                 .Titulo = "Descripcion Producto",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Cliente",
                 .Titulo = "Cliente",
-                .TipoDato = TipoDatoGrilla.Entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "NombreTercero",
                 .Titulo = "Nombre del Cliente",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Direccion",
                 .Titulo = "Direccion Cliente",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Municipio",
                 .Titulo = "Municipio",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
@@ -117,112 +117,112 @@ Public Class frmVentasProductosFactura
             New ColumnaGrilla With {
                 .Dato = "Hora",
                 .Titulo = "Hora",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Oficina",
                 .Titulo = "Ofi",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Bodega",
                 .Titulo = "Bod",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Comprobante",
                 .Titulo = "Comprobante",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Factura",
                 .Titulo = "Factura",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "PrecioVenta",
                 .Titulo = "Precio",
-                .TipoDato = TipoDatoGrilla.Dinero,
+                .TipoDato = TipoDatoGrilla.Moneda,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             },
             New ColumnaGrilla With {
                 .Dato = "Descuento",
                 .Titulo = "Descto",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "ValorUnidad",
                 .Titulo = "Val Unidad",
-                .TipoDato = TipoDatoGrilla.Dinero,
+                .TipoDato = TipoDatoGrilla.Moneda,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             },
             New ColumnaGrilla With {
                 .Dato = "CantPres",
                 .Titulo = "Cant",
-                .TipoDato = TipoDatoGrilla.Logico,
+                .TipoDato = TipoDatoGrilla.Booleano,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Presenta",
                 .Titulo = "Presenta",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "UnidPres",
                 .Titulo = "Unid Pres",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Cantidad",
                 .Titulo = "Cant Total",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "ValorTotal",
                 .Titulo = "Val Total",
-                .TipoDato = TipoDatoGrilla.Dinero,
+                .TipoDato = TipoDatoGrilla.Moneda,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             },
             New ColumnaGrilla With {
                 .Dato = "Promocion",
                 .Titulo = "Promocion",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "PorcPromo",
                 .Titulo = "%Promo",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Costo",
                 .Titulo = "Costo",
-                .TipoDato = TipoDatoGrilla.Dinero,
+                .TipoDato = TipoDatoGrilla.Moneda,
                 .AlineacionHeader = HorizontalAlignment.Center,
                 .Alineacion = HorizontalAlignment.Right
             },
             New ColumnaGrilla With {
                 .Dato = "TipoDoc",
                 .Titulo = "Tipo",
-                .TipoDato = TipoDatoGrilla.Cadena,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AlineacionHeader = HorizontalAlignment.Center
             }
         }
@@ -349,7 +349,7 @@ Public Class frmVentasProductosFactura
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
 
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
 
     End Sub
 
@@ -366,7 +366,7 @@ Public Class frmVentasProductosFactura
                 txbCategoriaHasta.ListaDatos = ResultadoAPI.Item2
             End If
         Else
-            SamitMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error consultando Categorias", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error consultando Categorias", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ' True is returned even when the query failed, so callers cannot tell success from failure
@@ -386,7 +386,7 @@ Public Class frmVentasProductosFactura
                 txbMarca.ListaDatos = ResultadoAPI.Item2
             End If
         Else
-            SamitMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error consultando Marcas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error consultando Marcas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -445,13 +445,13 @@ Public Class frmVentasProductosFactura
         End If
 
         '-- Hay que Cargar los datos
-        SamitCargando.SetCargando(Me, "Cargando Ventas de Productos...")
+        PeldenixCargando.SetCargando(Me, "Cargando Ventas de Productos...")
 
         Dim ResultadoAPI = Await Task.Run(Function() ApiFacturacion.GetVentasProductosFactura(OficinaID, _FechaDesde, _FechaHasta, AgregaVentas, AgregaDevoluciones, ProductoDesde, ProductoHasta, CategoriaDesdeID, CategoriaHastaID, MarcaID))
 
         ' The overlay is removed before the result is checked, so it goes away on both success and
         ' error.
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If ResultadoAPI.Item1.Resultado = ApiEstado.Ok Then
             If ResultadoAPI.Item2.Count > 0 Then
@@ -462,7 +462,7 @@ Public Class frmVentasProductosFactura
                 gridVentas.Datos = Nothing
             End If
         Else
-            SamitMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error cargando Ventas de Productos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error cargando Ventas de Productos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
     End Sub
@@ -473,26 +473,26 @@ Public Class frmVentasProductosFactura
         Dim DocumentoSeleccionado As VentasProductosFactura = gridVentas.ItemSeleccionado
         If Not IsNothing(DocumentoSeleccionado) Then
             '-- Hay que agarrar el encabezado del pedido para generar al Reporte
-            SamitCargando.SetCargando(Me, "Consultando Documento...")
+            PeldenixCargando.SetCargando(Me, "Consultando Documento...")
 
             ' The invoice header is fetched by its sequential so the printable document can be
             ' built from it.
             Dim ResultadoApiDocumento = Await Task.Run(Function() ApiFacturacion.GetDocumentoPorSecuencial(DocumentoSeleccionado.Secuencial, "", 0, Nothing))
 
             '-- Validar Resultado
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             If ResultadoApiDocumento.Item1.Resultado = ApiEstado.Ok Then
-                SamitCargando.SetCargando(Me, "Generando Reporte...")
+                PeldenixCargando.SetCargando(Me, "Generando Reporte...")
 
                 ' The report is built off the UI thread under its own overlay. The overlay is
                 ' removed before the preview opens.
                 Dim RptDocumento As XtraReport = Await Task.Run(Function() ReportControllerFacturacion.GetRptFacturaDeVentas(ResultadoApiDocumento.Item2, Parametros.GetReportSesion, False))
 
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
 
-                Call SamitRptVisualizar.PrevisualizarReporte(RptDocumento, "Documento " & DocumentoSeleccionado.Factura, True)
+                Call PeldenixRptVisualizar.PrevisualizarReporte(RptDocumento, "Documento " & DocumentoSeleccionado.Factura, True)
             Else
-                SamitMensaje.Mostrar(ResultadoApiDocumento.Item1.DetalleTexto, "Error Generando Reporte", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(ResultadoApiDocumento.Item1.DetalleTexto, "Error Generando Reporte", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
 
         End If
@@ -517,7 +517,7 @@ Public Class frmVentasProductosFactura
             txbFechaHasta.ValordelControl = FechaHasta
 
             '-- Cargar las Oficinas de la Empresa
-            SamitCargando.SetCargando(Me, "Cargando Oficinas...")
+            PeldenixCargando.SetCargando(Me, "Cargando Oficinas...")
 
             Await CargarOficinas()
 
@@ -526,19 +526,19 @@ Public Class frmVentasProductosFactura
 
             ' SetText reuses the overlay opened for offices, so one overlay spans all four loads
             ' until RemoveCargando.
-            SamitCargando.SetText("Cargando Productos...", Me)
+            PeldenixCargando.SetText("Cargando Productos...", Me)
 
             Await CargarProductos()
 
-            SamitCargando.SetText("Cargando Categorias...", Me)
+            PeldenixCargando.SetText("Cargando Categorias...", Me)
 
             Await CargarCategorias()
 
-            SamitCargando.SetText("Cargando Marcas...", Me)
+            PeldenixCargando.SetText("Cargando Marcas...", Me)
 
             Await CargarMarcas()
 
-            SamitCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
             ' The screen subscribes to list refresh events only after its own first load is done.
             Observable.Attach(Me)
 
@@ -577,14 +577,14 @@ Public Class frmVentasProductosFactura
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim ResultadoAPI = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.GetOficinas(0, True, 0, True))
+        Dim ResultadoAPI = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
         '-- Validar la Consulta
         If ResultadoAPI.Item1.Resultado = ApiEstado.Ok Then
             ' Unlike the other loaders, the office list is assigned even when it is empty.
             txbOficina.ListaDatos = ResultadoAPI.Item2
         Else
-            SamitMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -603,7 +603,7 @@ Public Class frmVentasProductosFactura
                 txbProductoHasta.ListaDatos = ResultadoAPI.Item2
             End If
         Else
-            SamitMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ResultadoAPI.Item1.DetalleTexto, "Error consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True

@@ -41,13 +41,13 @@ Public Class frmZonasVentas
 
     Private Sub CrearGrillaZonas()
         Dim ListaColumnas As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "NombrePais", .Titulo = "Pais", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "NombreDepartamento", .Titulo = "Departamento", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "NombreMunicipio", .Titulo = "Municipio", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
+            New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Numero", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = "NombrePais", .Titulo = "Pais", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "NombreDepartamento", .Titulo = "Departamento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "NombreMunicipio", .Titulo = "Municipio", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center}
         }
         gridZonas.Columnas = ListaColumnas
     End Sub

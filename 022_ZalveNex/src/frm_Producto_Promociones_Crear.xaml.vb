@@ -91,7 +91,7 @@ Partial Public Class frmProductoPromocionesCrear
 
         Dim promocion = Me.GetPromocion()
         Dim bloqueAccion = Function()
-                               Return ApiFacturacion.GuardarActualizarPromo(promocion)
+                               Return ApiFacturacion.GuardarPromocion(promocion)
                            End Function
 
         Dim resultado As (Resultado As VelraRo.ApiResponse, errorTexto As String)
@@ -123,7 +123,7 @@ Partial Public Class frmProductoPromocionesCrear
     Private Async Sub AgregarTipoIvaCondicionado()
         Dim tipoIvaCondicionado = Me.GetTipoIvaCondicionado()
         Dim bloqueAccion = Function()
-                               Return ApiFacturacion.GuardarActualizarTipoIvaCondicionado(tipoIvaCondicionado)
+                               Return ApiFacturacion.GuardarTipoIvaCondicionado(tipoIvaCondicionado)
                            End Function
 
         Dim resultado As (Resultado As VelraRo.ApiResponse, iva As ZalvaBex.TipoIvaCondicionado)

@@ -25,8 +25,8 @@ Public Class frmPopUpProductoProveedor
         With Columnas
             .Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo Producto", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "ProductoNombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.texto, .Ancho = 400, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "Presentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Numerica, .AlineacionHeader = Windows.HorizontalAlignment.Center})
-            .Add(New ColumnaGrilla With {.Dato = "PresentaDescripcion", .Titulo = "Presenta. Nombre", .TipoDato = TipoDatoGrilla.Numerica, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "Presentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+            .Add(New ColumnaGrilla With {.Dato = "PresentaDescripcion", .Titulo = "Presenta. Nombre", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "Proveedor", .Titulo = "Proveedor", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "ProveedorNombre", .Titulo = "Proveedor Nombre", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "ListaCodigo", .Titulo = "Codigo Nuevo", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
@@ -43,10 +43,10 @@ Public Class frmPopUpProductoProveedor
 
         Dim columnasUsuario As New ListaColumnaGrilla
         With columnasUsuario
-            .Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo Producto", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center, .Nota = "Codigo del Producto ya existente en la base de datos", .FormatoEnExcel = FormatoColumna.Text, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
-            .Add(New ColumnaGrilla With {.Dato = "Presentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Numerica, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Nota = "Presentacion del producto ya existente en la base de datos", .FormatoEnExcel = FormatoColumna.Text, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
-            .Add(New ColumnaGrilla With {.Dato = "Proveedor", .Titulo = "Proveedor", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Nota = "Codigo del Proveedor ya existente en la base de datos", .FormatoEnExcel = FormatoColumna.Text, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
-            .Add(New ColumnaGrilla With {.Dato = "ListaCodigo", .Titulo = "Codigo Nuevo", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Nota = "Codigo nuevo del producto proveedor", .FormatoEnExcel = FormatoColumna.Text, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
+            .Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Codigo Producto", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center, .Nota = "Codigo del Producto ya existente en la base de datos", .FormatoEnExcel = FormatoColumna.Texto, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
+            .Add(New ColumnaGrilla With {.Dato = "Presentacion", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Nota = "Presentacion del producto ya existente en la base de datos", .FormatoEnExcel = FormatoColumna.Texto, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
+            .Add(New ColumnaGrilla With {.Dato = "Proveedor", .Titulo = "Proveedor", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Nota = "Codigo del Proveedor ya existente en la base de datos", .FormatoEnExcel = FormatoColumna.Texto, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
+            .Add(New ColumnaGrilla With {.Dato = "ListaCodigo", .Titulo = "Codigo Nuevo", .TipoDato = TipoDatoGrilla.texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Nota = "Codigo nuevo del producto proveedor", .FormatoEnExcel = FormatoColumna.Texto, .ValidarDatoEnExcel = True, .CampoObligatorio = True})
 
 
             ' The Dato must stay "ErrorValidacion", because validarFormatoAImportar reads that

@@ -92,3 +92,57 @@ Namespace DevExpress.XtraRichEdit
     End Enum
 
 End Namespace
+
+' DevExpress.Compression (called members only): a zip archive read through System.IO.Compression.
+Namespace DevExpress.Compression
+
+    ''' <summary>A zip file opened for reading; its entries are enumerated as ZipItem.</summary>
+    Public Class ZipArchive
+        Implements IDisposable, IEnumerable(Of ZipItem)
+
+        Private ReadOnly archivo As System.IO.Compression.ZipArchive
+
+        Private Sub New(archivo As System.IO.Compression.ZipArchive)
+            Me.archivo = archivo
+        End Sub
+
+        Public Shared Function Read(fileName As String) As ZipArchive
+            Return New ZipArchive(System.IO.Compression.ZipFile.OpenRead(fileName))
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator(Of ZipItem) Implements IEnumerable(Of ZipItem).GetEnumerator
+            Return archivo.Entries.Select(Function(e) New ZipItem(e)).GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            archivo.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>One entry of a ZipArchive.</summary>
+    Public Class ZipItem
+        Private ReadOnly entrada As System.IO.Compression.ZipArchiveEntry
+
+        Friend Sub New(entrada As System.IO.Compression.ZipArchiveEntry)
+            Me.entrada = entrada
+        End Sub
+
+        Public ReadOnly Property Name As String
+            Get
+                Return entrada.FullName
+            End Get
+        End Property
+
+        ''' <summary>Writes the entry under path, keeping its name; an existing file is replaced.</summary>
+        Public Sub Extract(path As String)
+            Dim destino = System.IO.Path.Combine(path, entrada.FullName)
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(destino))
+            System.IO.Compression.ZipFileExtensions.ExtractToFile(entrada, destino, True)
+        End Sub
+    End Class
+
+End Namespace
