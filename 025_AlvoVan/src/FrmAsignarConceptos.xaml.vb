@@ -15,8 +15,8 @@ Public Class frmAsignarConceptos
     Private cargoForm As Boolean
     Private Sub CrearGrillaConceptos()
         Dim listacolumnas As New ListaColumnaGrilla
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.CodigoConceptoPersonalizado), .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.NombreConceptoPersonalizado), .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .AnchoMinimo = 200})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoLiquidacion.CodigoConceptoPersonalizado), .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoLiquidacion.NombreConceptoPersonalizado), .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .AnchoMinimo = 200})
         listacolumnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.TipoConcepto), .Titulo = "Tipo Concepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
 
         gridConceptos.Columnas = listacolumnas

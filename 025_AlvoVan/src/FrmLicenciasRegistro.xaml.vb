@@ -24,8 +24,8 @@ Public Class frmLicenciasRegistro
         columnas.Add(New ColumnaGrilla() With {.Dato = "TipoNombre", .Titulo = "Tipo de Licencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla() With {.Dato = "FechaInicio", .Titulo = "Desde", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 90})
         columnas.Add(New ColumnaGrilla() With {.Dato = "FechaFin", .Titulo = "Hasta", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 90})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "CantidadDias", .Titulo = "Días", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
-        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorPago", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 130})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "CantidadDias", .Titulo = "Días", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
+        columnas.Add(New ColumnaGrilla() With {.Dato = "ValorPago", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 130})
         gridLicencias.Columnas = columnas
     End Sub
 
@@ -216,7 +216,7 @@ Public Class frmLicenciasRegistro
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(Nothing, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
 #Region "Inicializar Componentes"
@@ -232,9 +232,9 @@ Public Class frmLicenciasRegistro
         txbFechaFin.ValorMaximo = PeriodoActual.FechaHasta
         txbFechaFin.ValorMinimo = PeriodoActual.FechaDesde
 
-        SamitCargando.SetCargando(Me, "Cargando Licencias...")
+        PeldenixCargando.SetCargando(Me, "Cargando Licencias...")
         Await CargarLicencias()
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         ' The form is reset after the date bounds are set, so the default dates fall inside them.
         LimpiarFormulario()
@@ -255,7 +255,7 @@ Public Class frmLicenciasRegistro
                 gridLicencias.Datos = ListaLicencias
             End If
         Else
-            SamitMensaje.Mostrar(resultado.response.DetalleTexto, "Error Consultando Licencias", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.response.DetalleTexto, "Error Consultando Licencias", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         MostrarResumen()
         Return True
@@ -270,16 +270,16 @@ Public Class frmLicenciasRegistro
 
         Dim erroresDias As String = ValidarContraLasYaRegistradas(LicenciaActual)
         If Not String.IsNullOrWhiteSpace(erroresDias) Then
-            SamitMensaje.Mostrar(erroresDias, "Revise los días", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar(erroresDias, "Revise los días", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return False
         End If
 
         Dim resultado As ApiResponse
-        SamitCargando.SetCargando(Me, "Guardando...")
+        PeldenixCargando.SetCargando(Me, "Guardando...")
         resultado = Await Task.Run(Function() ApiNomina.GuardarLicencia(LicenciaActual))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If resultado.Resultado = ApiEstado.OK Then
-            SamitNotificacion.Mostrar("Licencia guardada correctamente", "Notificacion de SAMIT")
+            PeldenixNotificacion.Mostrar("Licencia guardada correctamente", "Notificacion de SAMIT")
             ' The payroll is recalculated only after the save succeeds, and listeners are notified
             ' after that recalculation finishes. The list is then reloaded so the summary includes
             ' the new leave.
@@ -288,19 +288,19 @@ Public Class frmLicenciasRegistro
             Await CargarLicencias()
             LimpiarFormulario()
         Else
-            SamitMensaje.Mostrar(resultado.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
 
     Public Async Function CalcularNomina(liquidacionActual As NominaLiquidacion) As Task(Of Boolean)
         Dim resultado As ApiResponse
-        SamitCargando.SetCargando(Me, "Calculando Liquidacion Empleado...")
+        PeldenixCargando.SetCargando(Me, "Calculando Liquidacion Empleado...")
         resultado = Await Task.Run(Function() ApiNomina.CalcularNomina(liquidacionActual))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If resultado.Resultado = ApiEstado.OK Then
         Else
-            SamitMensaje.Mostrar(resultado.DetalleTexto, "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.DetalleTexto, "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -311,21 +311,21 @@ Public Class frmLicenciasRegistro
         ' A row with no positive Id has never been saved, so it is treated as if nothing were
         ' selected.
         If IsNothing(licencia) OrElse licencia.Id <= 0 Then
-            SamitNotificacion.Mostrar("Seleccione la fila que desea quitar.", "Notificacion de SAMIT", 3, Nothing, Media.Brushes.Gray)
+            PeldenixNotificacion.Mostrar("Seleccione la fila que desea quitar.", "Notificacion de SAMIT", 3, Nothing, Media.Brushes.Gray)
             Return
         End If
 
         Dim resultado As (response As ApiResponse, errorTexto As String)
 
-        SamitCargando.SetCargando(Me, "Eliminando...")
+        PeldenixCargando.SetCargando(Me, "Eliminando...")
         resultado = Await Task.Run(Function() ApiNomina.EliminarNominaLicencia(licencia))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         If resultado.response.Resultado <> ApiEstado.OK Then
-            SamitMensaje.Mostrar(resultado.errorTexto, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.errorTexto, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
             Return
         End If
 
-        SamitNotificacion.Mostrar("Licencia eliminada correctamente", "Notificacion de SAMIT")
+        PeldenixNotificacion.Mostrar("Licencia eliminada correctamente", "Notificacion de SAMIT")
         Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         Await CargarLicencias()
         LimpiarFormulario()

@@ -34,18 +34,18 @@ Public Class frmCalculoNomina
     ''' </summary>
     Private Sub CrearGrillaNominaBasico()
         Dim lc As New ListaColumnaGrilla
-        lc.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = HorizontalAlignment.Center})
-        lc.Add(New ColumnaGrilla With {.Dato = "PrimerNombre", .Titulo = "PrimerNombre", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        lc.Add(New ColumnaGrilla With {.Dato = "PrimerApellido", .Titulo = "PrimerApellido", .TipoDato = TipoDatoGrilla.Caracter, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        lc.Add(New ColumnaGrilla With {.Dato = "ValorBase", .Titulo = "Valor Base", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "DiasLaborados", .Titulo = "Dias Laborados", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoDato = "#,##0"})
-        lc.Add(New ColumnaGrilla With {.Dato = "ValorDias", .Titulo = "Valor Dias", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "ValorIncrementos", .Titulo = "Incrementos", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "ValorDeducciones", .Titulo = "Deducciones", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "SaludValor", .Titulo = "Salud", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "PensionValor", .Titulo = "Pension", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "TransporteValor", .Titulo = "Transporte", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        lc.Add(New ColumnaGrilla With {.Dato = "ValorPagar", .Titulo = "Total a Pagar", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        lc.Add(New ColumnaGrilla With {.Dato = "PrimerNombre", .Titulo = "PrimerNombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        lc.Add(New ColumnaGrilla With {.Dato = "PrimerApellido", .Titulo = "PrimerApellido", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        lc.Add(New ColumnaGrilla With {.Dato = "ValorBase", .Titulo = "Valor Base", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "DiasLaborados", .Titulo = "Dias Laborados", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .FormatoDato = "#,##0"})
+        lc.Add(New ColumnaGrilla With {.Dato = "ValorDias", .Titulo = "Valor Dias", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "ValorIncrementos", .Titulo = "Incrementos", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "ValorDeducciones", .Titulo = "Deducciones", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "SaludValor", .Titulo = "Salud", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "PensionValor", .Titulo = "Pension", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "TransporteValor", .Titulo = "Transporte", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc.Add(New ColumnaGrilla With {.Dato = "ValorPagar", .Titulo = "Total a Pagar", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         gridNominaBasico.Columnas = lc
     End Sub
 #End Region 'Configuracion Formulario

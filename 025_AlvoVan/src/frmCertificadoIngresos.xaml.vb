@@ -108,8 +108,8 @@ Public Class frmCertificadoIngresos
     Private Shared Function ArmarColumnas(certificados As List(Of CertificadoIngresosRetenciones)) As ListaColumnaGrilla
         Dim columnas As New ListaColumnaGrilla
         columnas.Add(New ColumnaGrilla With {.Dato = "EmpleadoIdentificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 100, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombreEmpleado", .Titulo = "Empleado", .TipoDato = TipoDatoGrilla.Cadena, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "PeriodoTexto", .Titulo = "Periodo certificado", .TipoDato = TipoDatoGrilla.Cadena, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombreEmpleado", .Titulo = "Empleado", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "PeriodoTexto", .Titulo = "Periodo certificado", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         For Each casilla In CertificadoIngresosRetenciones.CasillasEditables
             ' La casilla 52 (Total ingresos brutos) se pinta como columna calculada y
@@ -123,7 +123,7 @@ Public Class frmCertificadoIngresos
             columnas.Add(New ColumnaGrilla With {
                 .Dato = casilla.Propiedad,
                 .Titulo = $"{casilla.Numero} {TituloCorto(casilla)}",
-                .TipoDato = TipoDatoGrilla.Precio,
+                .TipoDato = TipoDatoGrilla.Moneda,
                 .Ancho = 120,
                 .Alineacion = HorizontalAlignment.Right,
                 .EncabezadoTooltip = $"Casilla {casilla.Numero}: {casilla.Descripcion}",
@@ -134,14 +134,14 @@ Public Class frmCertificadoIngresos
 
         ' Las deducciones que el 220 no certifica: libranzas, anticipos, cuentas en cooperativa.
         ' Columna informativa (no editable).
-        columnas.Add(New ColumnaGrilla With {.Dato = "DeduccionesNoCertificadas", .Titulo = "Deducc. no certificadas", .TipoDato = TipoDatoGrilla.Precio, .Ancho = 145, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "DeduccionesNoCertificadas", .Titulo = "Deducc. no certificadas", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 145, .Alineacion = HorizontalAlignment.Right})
 
         ' Origen del certificado y quién lo ajustó.
-        columnas.Add(New ColumnaGrilla With {.Dato = "OrigenTexto", .Titulo = "Origen", .TipoDato = TipoDatoGrilla.Cadena, .Ancho = 135, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "AjustePorTexto", .Titulo = "Ajustado por", .TipoDato = TipoDatoGrilla.Cadena, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "OrigenTexto", .Titulo = "Origen", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 135, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "AjustePorTexto", .Titulo = "Ajustado por", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150, .AlineacionHeader = HorizontalAlignment.Center})
 
         ' A dónde irá el certificado cuando se envíe por correo.
-        columnas.Add(New ColumnaGrilla With {.Dato = "CorreoMostrar", .Titulo = "Correo", .TipoDato = TipoDatoGrilla.Cadena, .Ancho = 180, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CorreoMostrar", .Titulo = "Correo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 180, .AlineacionHeader = HorizontalAlignment.Center})
         Return columnas
     End Function
 
@@ -160,7 +160,7 @@ Public Class frmCertificadoIngresos
         Return New ColumnaGrilla With {
             .Dato = "TotalIngresosBrutos",
             .Titulo = "52 Total ingresos",
-            .TipoDato = TipoDatoGrilla.Precio,
+            .TipoDato = TipoDatoGrilla.Moneda,
             .Ancho = 130,
             .Alineacion = HorizontalAlignment.Right,
             .EncabezadoTooltip = "Casilla 52: total de ingresos brutos. Es la suma de las casillas 36 a 51 y no se puede editar.",
@@ -314,12 +314,12 @@ Public Class frmCertificadoIngresos
     Private Shared Function ColumnasExcel() As ListaColumnaGrilla
         Dim columnas As New ListaColumnaGrilla
         ' Identificación se escribe como texto: es un número de cédula y Excel le cortaría los ceros.
-        columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Cadena, .CampoObligatorio = True, .Ancho = 120, .FormatoEnExcel = FormatoColumna.Texto, .Nota = "Cédula del empleado. No la cambie: es la que amarra la fila con el certificado."})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Empleado", .Titulo = "Empleado", .TipoDato = TipoDatoGrilla.Cadena, .Ancho = 220, .FormatoEnExcel = FormatoColumna.Cadena, .Nota = "Informativo. Lo que se escriba aquí no se importa."})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Texto, .CampoObligatorio = True, .Ancho = 120, .FormatoEnExcel = FormatoColumna.Texto, .Nota = "Cédula del empleado. No la cambie: es la que amarra la fila con el certificado."})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Empleado", .Titulo = "Empleado", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 220, .FormatoEnExcel = FormatoColumna.Texto, .Nota = "Informativo. Lo que se escriba aquí no se importa."})
         For Each casilla In CertificadoIngresosRetenciones.CasillasEditables
             ' The Excel header is NombreColumna, not Propiedad. AplicarCasillas looks columns up
             ' by this same name, so renaming one side breaks the import.
-            columnas.Add(New ColumnaGrilla With {.Dato = casilla.NombreColumna, .Titulo = casilla.NombreColumna, .TipoDato = TipoDatoGrilla.Cadena, .Ancho = 110, .FormatoEnExcel = FormatoColumna.NumeroEntero, .Nota = $"Casilla {casilla.Numero}: {casilla.Descripcion}. Déjela VACÍA para no tocar esta casilla (queda el valor calculado); escriba 0 para ponerla en cero."})
+            columnas.Add(New ColumnaGrilla With {.Dato = casilla.NombreColumna, .Titulo = casilla.NombreColumna, .TipoDato = TipoDatoGrilla.Texto, .Ancho = 110, .FormatoEnExcel = FormatoColumna.Numero, .Nota = $"Casilla {casilla.Numero}: {casilla.Descripcion}. Déjela VACÍA para no tocar esta casilla (queda el valor calculado); escriba 0 para ponerla en cero."})
         Next
         Return columnas
     End Function

@@ -172,14 +172,14 @@ Public Class frmCesantiasRegistro
             PeldenixCargando.RemoveCargando(Me)
 
             If resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
-                PeldenixNotificacion.Mostrar("Cesantia Eliminada Correctamente", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.Normal, Nothing, False)
+                PeldenixNotificacion.Mostrar("Cesantia Eliminada Correctamente", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             Else
                 PeldenixMensaje.Mostrar(resultado.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
                 ' A failed delete leaves the form as it is, without reloading.
                 Exit Sub
             End If
         Else
-            PeldenixNotificacion.Mostrar("No habia cesantia registrada. Formulario en cero.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Gray, TipoNotificacion.Normal, Nothing, False)
+            PeldenixNotificacion.Mostrar("No habia cesantia registrada. Formulario en cero.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Gray, TipoNotificacion.NoAplica, Nothing, False)
         End If
 
         ' Also runs when nothing was stored, so the form is reset to defaults.

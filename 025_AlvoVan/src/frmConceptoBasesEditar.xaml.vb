@@ -87,7 +87,7 @@ Public Class frmConceptoBasesEditar
             ' bases.
             Observable.Notify(TiposEventosObservables.ActualizarNominaConceptoBases)
 
-            PeldenixNotificacion.Mostrar("Configuracion guardada", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.Exito, Nothing, False)
+            PeldenixNotificacion.Mostrar("Configuracion guardada", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
             PeldenixVentana.Cerrar(Nothing, Me)
         Else
             PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -45,7 +45,7 @@ Partial Public Class frmDeducciones
         ' Dato names must match the Descripcion and ValorDescuento properties present on both
         ' NominaAnticipo and NominaLibranza, since the same columns serve both types.
         listacolumnas.Add(New ColumnaGrilla() With {.Dato = "Descripcion", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        listacolumnas.Add(New ColumnaGrilla() With {.Dato = "ValorDescuento", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimales, .AlineacionHeader = HorizontalAlignment.Center})
+        listacolumnas.Add(New ColumnaGrilla() With {.Dato = "ValorDescuento", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center})
 
         If Tipo = "ANTICIPO" Then
             gridDeducciones.Titulo = "Lista de Anticipos"

@@ -373,7 +373,7 @@ Public Class frmEmpleadoRegistro
         txbTercero.AnchoTxt = New GridLength(90)
         cbxEstado.Width = 160
         cbxEstado.AnchoLabel = New GridLength(60)
-        cbxEstado.TextoLabel = "Estado"
+        cbxEstado.Titulo = "Estado"
         ' The load order matters. Concepts resize the window before the employee is shown, and the
         ' geographic lists must be present before SetEmpleado sets the country and department,
         ' because those changes read ListaDepartamentos and listaMunicipios.

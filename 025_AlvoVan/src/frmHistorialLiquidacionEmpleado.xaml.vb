@@ -49,13 +49,13 @@ Public Class frmHistorialLiquidacionEmpleado
         Dim listaColumnas As ListaColumnaGrilla = New ListaColumnaGrilla()
         ' NameOf keeps each column bound to the NominaLiquidacion property, so renaming a property
         ' also updates the column.
-        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoAño), .Titulo = "Año", .TipoDato = TipoDatoGrilla.EsTexto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoMes), .Titulo = "Mes", .TipoDato = TipoDatoGrilla.EsTexto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoIntervalo), .Titulo = "Periodo", .TipoDato = TipoDatoGrilla.EsTexto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoFechaDesdeTexto), .Titulo = "Periodo Desde", .TipoDato = TipoDatoGrilla.EsTexto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoFechaHastaTexto), .Titulo = "Periodo Hasta", .TipoDato = TipoDatoGrilla.EsTexto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
-        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.LiquidadoLetras), .Titulo = "Liquidado", .TipoDato = TipoDatoGrilla.EsTexto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.FechaGenerado), .Titulo = "Fecha Generado", .TipoDato = TipoDatoGrilla.EsTexto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoAño), .Titulo = "Año", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoMes), .Titulo = "Mes", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoIntervalo), .Titulo = "Periodo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoFechaDesdeTexto), .Titulo = "Periodo Desde", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.PeriodoFechaHastaTexto), .Titulo = "Periodo Hasta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
+        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.LiquidadoLetras), .Titulo = "Liquidado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Alineacion = Windows.HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla() With {.Dato = NameOf(NominaLiquidacion.FechaGenerado), .Titulo = "Fecha Generado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
         Me.gridLiquidaciones.Columnas = listaColumnas
     End Sub
 
@@ -88,10 +88,10 @@ Public Class frmHistorialLiquidacionEmpleado
         ' A trigger that arrives while a query is in flight is dropped, not queued.
         If Not ocupado Then
             ocupado = True
-            Dim codigoEmpleado As Integer = 0
+            Dim codigoEmpleado As Long = 0
             Dim año As Integer = 0
             ' TryParse leaves 0 when the text is not a number, so 0 means nothing is chosen.
-            Integer.TryParse(txbEmpleado.ValordelControl, codigoEmpleado)
+            Long.TryParse(txbEmpleado.ValordelControl, codigoEmpleado)
             Integer.TryParse(cbxAño.ValordelControl, año)
             If codigoEmpleado = 0 Then
                 hayError = True

@@ -25,7 +25,7 @@ Public Class frmHorasExtraRegistro
         Columnas.Add(New ColumnaGrilla() With {.Dato = "TipoHoraNombre", .Titulo = "Tipo Hora", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         Columnas.Add(New ColumnaGrilla() With {.Dato = "HoraInicio", .Titulo = "Hora Inicio", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla() With {.Dato = "HoraFin", .Titulo = "Hora Fin", .TipoDato = TipoDatoGrilla.FechaHora, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla() With {.Dato = "Cantidad", .Titulo = "Horas", .TipoDato = TipoDatoGrilla.Numeros, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla() With {.Dato = "Cantidad", .Titulo = "Horas", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridHorasExtra.Columnas = Columnas
     End Sub

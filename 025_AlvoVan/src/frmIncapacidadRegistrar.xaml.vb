@@ -27,10 +27,10 @@ Public Class frmIncapacidadRegistrar
     Private Sub CrearGrillaIncapacidades()
 
         Dim listaColumnas As New ListaColumnaGrilla
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "TipoIncapacidadNombre", .Titulo = "Tipo Incapacidad", .TipoDato = TipoDatoGrilla.LETRAS, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .AnchoMinimo = 200})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaInicio", .Titulo = "Fecha Inicio", .TipoDato = TipoDatoGrilla.FECHA, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaFin", .Titulo = "Fecha Fin", .TipoDato = TipoDatoGrilla.FECHA, .AlineacionHeader = HorizontalAlignment.Center})
-        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Dias", .TipoDato = TipoDatoGrilla.NUMERO, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "TipoIncapacidadNombre", .Titulo = "Tipo Incapacidad", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .AnchoMinimo = 200})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaInicio", .Titulo = "Fecha Inicio", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "FechaFin", .Titulo = "Fecha Fin", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})
+        listaColumnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Dias", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridIncapacidades.Columnas = listaColumnas
     End Sub

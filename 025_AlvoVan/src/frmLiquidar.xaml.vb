@@ -29,7 +29,7 @@ Public Class frmLiquidar
     ''' True once the first Loaded has finished. Until then, filter and toggle events are ignored.
     ''' </summary>
     Private cargoForm As Boolean
-    Dim MenuActual As New SamitMenu
+    Dim MenuActual As New PeldenixMenu
     Dim PeriodoActual As NominaPeriodo
     ''' <summary>
     ''' Rows bound to the grid, replaced on every reload.
@@ -150,17 +150,17 @@ Public Class frmLiquidar
 
         ' New segments can only be added to active employees.
         If Not empleado.Vigente Then
-            SamitMensaje.Mostrar("El empleado esta inactivo; no se le pueden agregar tramos.", "Empleado inactivo", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("El empleado esta inactivo; no se le pueden agregar tramos.", "Empleado inactivo", MessageBoxButton.OK, MessageBoxImage.Information)
             Exit Sub
         End If
 
         If IsNothing(PeriodoActual) Then
-            SamitMensaje.Mostrar("Seleccione un periodo primero.", "Mensaje")
+            PeldenixMensaje.Mostrar("Seleccione un periodo primero.", "Mensaje")
             Exit Sub
         End If
 
         Dim Formulario As New frmTramoRegistro With {.EmpleadoActual = empleado, .PeriodoActual = PeriodoActual}
-        SamitVentana.Mostrar(Formulario, "Agregar Tramo de Contrato", Me)
+        PeldenixVentana.Mostrar(Formulario, "Agregar Tramo de Contrato", Me)
     End Sub
 
     Private Sub MenuEditarTramo_ItemClick(sender As Object, e As ItemClickEventArgs)
@@ -170,28 +170,28 @@ Public Class frmLiquidar
         ' Only segment rows can be edited or deleted. An employee with a single liquidation in the
         ' period has no segment to change.
         If Not empleado.EsTramo Then
-            SamitMensaje.Mostrar("Solo se pueden editar tramos. Este empleado tiene una sola nomina en el periodo.", "No es un tramo", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("Solo se pueden editar tramos. Este empleado tiene una sola nomina en el periodo.", "No es un tramo", MessageBoxButton.OK, MessageBoxImage.Information)
             Exit Sub
         End If
 
         If IsNothing(empleado.LiquidacionActual) Then
-            SamitMensaje.Mostrar("El tramo seleccionado no tiene liquidacion registrada.", "Mensaje Samit")
+            PeldenixMensaje.Mostrar("El tramo seleccionado no tiene liquidacion registrada.", "Mensaje Samit")
             Exit Sub
         End If
 
         ' A segment already sent to DIAN cannot be edited until its electronic payroll is deleted.
         If empleado.LiquidacionActual.EstadoDian = "ENVIADA" Then
-            SamitMensaje.Mostrar("No se puede editar un tramo que ya fue enviado a la DIAN. Primero elimine la nomina electronica.", "Tramo enviado", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("No se puede editar un tramo que ya fue enviado a la DIAN. Primero elimine la nomina electronica.", "Tramo enviado", MessageBoxButton.OK, MessageBoxImage.Warning)
             Exit Sub
         End If
 
         If IsNothing(PeriodoActual) Then
-            SamitMensaje.Mostrar("Seleccione un periodo primero.", "Mensaje")
+            PeldenixMensaje.Mostrar("Seleccione un periodo primero.", "Mensaje")
             Exit Sub
         End If
 
         Dim Formulario As New frmTramoRegistro With {.EmpleadoActual = empleado, .PeriodoActual = PeriodoActual, .TramoEditar = empleado.LiquidacionActual}
-        SamitVentana.Mostrar(Formulario, "Editar Tramo de Contrato", Me)
+        PeldenixVentana.Mostrar(Formulario, "Editar Tramo de Contrato", Me)
     End Sub
 
     Private Sub CargarImagenesFormulario()
@@ -205,18 +205,18 @@ Public Class frmLiquidar
 
     Private Sub btnImportarHorasExtra_Click(sender As Object, e As RoutedEventArgs)
         If IsNothing(PeriodoActual) Then
-            SamitMensaje.Mostrar("Seleccione un periodo primero.", "Mensaje")
+            PeldenixMensaje.Mostrar("Seleccione un periodo primero.", "Mensaje")
             Exit Sub
         End If
 
         ' The import form receives the rows currently shown, with segment rows included.
         If IsNothing(listaEmpleadosPeriodo) OrElse listaEmpleadosPeriodo.Count = 0 Then
-            SamitMensaje.Mostrar("No hay empleados cargados en el periodo.", "Mensaje")
+            PeldenixMensaje.Mostrar("No hay empleados cargados en el periodo.", "Mensaje")
             Exit Sub
         End If
 
         Dim Formulario As New frmHorasExtraImportar With {.PeriodoActual = PeriodoActual, .ListaEmpleados = listaEmpleadosPeriodo}
-        SamitVentana.Mostrar(Formulario, "Importar Horas Extra", Me)
+        PeldenixVentana.Mostrar(Formulario, "Importar Horas Extra", Me)
     End Sub
 
     Private Sub CrearGrillaNomina()
@@ -226,14 +226,14 @@ Public Class frmLiquidar
         Columnas.Add(New ColumnaGrilla With {.Dato = "NombreCompleto", .Titulo = "Nombre Empleado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         Columnas.Add(New ColumnaGrilla With {.Dato = "TipoTermino", .Titulo = "Contrato", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Columnas.Add(New ColumnaGrilla With {.Dato = "AuxTransporteLetras", .Titulo = "Auxilio", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorAsignado", .Titulo = "Salario", .TipoDato = TipoDatoGrilla.Valor, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorAsignado", .Titulo = "Salario", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Columnas.Add(New ColumnaGrilla With {.Dato = "DiasTramo", .Titulo = "Dias", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "EstadoLetras", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "CuneDian", .Titulo = "Cune Dian", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Visible = False})
         ' The DIAN state column appears only in sending mode, and the posted flag only in
         ' settlement mode.
         Columnas.Add(New ColumnaGrilla With {.Dato = "EstadoDian", .Titulo = "Estado Dian", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Visible = IIf(MenuActual.Parametro = "nominaEnvia", True, False)})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NominaContabilizada", .Titulo = "Contabilizada", .TipoDato = TipoDatoGrilla.Logico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = IIf(MenuActual.Parametro = "nominaEnvia", False, True)})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NominaContabilizada", .Titulo = "Contabilizada", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = IIf(MenuActual.Parametro = "nominaEnvia", False, True)})
 
         ' Template columns declared in XAML are appended after the data columns. In sending mode,
         ' every template column except Novedades is made visible, including Nomina Electronica. In
@@ -325,7 +325,7 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmHorasExtraRegistro With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
-        SamitVentana.Mostrar(Formulario, "Registrar Horas Extra", Me)
+        PeldenixVentana.Mostrar(Formulario, "Registrar Horas Extra", Me)
     End Sub
 
     Private Sub BtnVacaciones_Click(sender As Object, e As RoutedEventArgs)
@@ -337,7 +337,7 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmVacacionesRegistro With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
-        SamitVentana.Mostrar(Formulario, "Registrar Vacaciones", Me)
+        PeldenixVentana.Mostrar(Formulario, "Registrar Vacaciones", Me)
     End Sub
 
     Private Sub BtnCesantias_Click(sender As Object, e As RoutedEventArgs)
@@ -349,7 +349,7 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmCesantiasRegistro With {.EmpleadoActual = EmpleadoID}
-        SamitVentana.Mostrar(Formulario, "Registrar Cesantías", Me)
+        PeldenixVentana.Mostrar(Formulario, "Registrar Cesantías", Me)
     End Sub
 
     Private Sub BtnPrima_Click(sender As Object, e As RoutedEventArgs)
@@ -361,7 +361,7 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmPrimasRegistrar With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
-        SamitVentana.Mostrar(Formulario, "Registrar Prima", Me)
+        PeldenixVentana.Mostrar(Formulario, "Registrar Prima", Me)
     End Sub
 
     Private Sub BtnIncapacidad_Click(sender As Object, e As RoutedEventArgs)
@@ -373,15 +373,15 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmIncapacidadRegistrar With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
-        SamitVentana.Mostrar(Formulario, "Registrar Incapac", Me)
+        PeldenixVentana.Mostrar(Formulario, "Registrar Incapac", Me)
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Cerrar(, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub btnNumeracionDian_Click(sender As Object, e As RoutedEventArgs)
-        SamitVentana.Mostrar(New frmNumeracionDian, "Numeracion de nomina electronica", Me)
+        PeldenixVentana.Mostrar(New frmNumeracionDian, "Numeracion de nomina electronica", Me)
     End Sub
 
     Private Sub BtnAnticipos_Click(sender As Object, e As RoutedEventArgs)
@@ -393,7 +393,7 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmDeducciones With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID, .Tipo = "ANTICIPO"}
-        SamitVentana.Mostrar(Formulario, "Anticipos", Me)
+        PeldenixVentana.Mostrar(Formulario, "Anticipos", Me)
     End Sub
 
     Private Sub BtnLibranzas_Click(sender As Object, e As RoutedEventArgs)
@@ -405,7 +405,7 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmDeducciones With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID, .Tipo = "LIBRANZA"}
-        SamitVentana.Mostrar(Formulario, "Libranzas", Me)
+        PeldenixVentana.Mostrar(Formulario, "Libranzas", Me)
     End Sub
 
     ''' <summary>
@@ -487,9 +487,9 @@ Public Class frmLiquidar
         ' first.
         If Not IsNothing(EmpleadoID.LiquidacionActual) Then
             Dim Formulario As New frmNominaBonificacion With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
-            SamitVentana.Mostrar(Formulario, "Bonificacion", Me)
+            PeldenixVentana.Mostrar(Formulario, "Bonificacion", Me)
         Else
-            SamitMensaje.Mostrar("Para registrar esta novedad debe de preliquidar el empleado.")
+            PeldenixMensaje.Mostrar("Para registrar esta novedad debe de preliquidar el empleado.")
         End If
     End Sub
 
@@ -499,9 +499,9 @@ Public Class frmLiquidar
 
         If Not IsNothing(EmpleadoID.LiquidacionActual) Then
             Dim Formulario As New frmAsignarConceptos With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
-            SamitVentana.Mostrar(Formulario, "Otros Conceptos", Me)
+            PeldenixVentana.Mostrar(Formulario, "Otros Conceptos", Me)
         Else
-            SamitMensaje.Mostrar("Para registrar esta novedad debe de preliquidar el empleado.")
+            PeldenixMensaje.Mostrar("Para registrar esta novedad debe de preliquidar el empleado.")
         End If
     End Sub
 
@@ -519,12 +519,12 @@ Public Class frmLiquidar
                     .Empleado = Empleado,
                     .listaEmpleadosPeriodo = listaEmpleadosPeriodo.Where(Function(e) e.PuedeOperar).ToList}
 
-                SamitVentana.Mostrar(frmContabiliza, "Contabilizar Nomina", Me)
+                PeldenixVentana.Mostrar(frmContabiliza, "Contabilizar Nomina", Me)
             Else
-                SamitMensaje.Mostrar("Debe Seleccionar un periodo", "Mensaje")
+                PeldenixMensaje.Mostrar("Debe Seleccionar un periodo", "Mensaje")
             End If
         Else
-            SamitMensaje.Mostrar("Debe Seleccionar un periodo", "Mensaje")
+            PeldenixMensaje.Mostrar("Debe Seleccionar un periodo", "Mensaje")
         End If
 
     End Sub
@@ -538,7 +538,7 @@ Public Class frmLiquidar
         End If
 
         Dim Formulario As New frmLicenciasRegistro With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
-        SamitVentana.Mostrar(Formulario, "Registrar Licencia", Me)
+        PeldenixVentana.Mostrar(Formulario, "Registrar Licencia", Me)
     End Sub
 
     Private Sub TxbOficina_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)
@@ -552,35 +552,35 @@ Public Class frmLiquidar
         If IsNothing(empleado) Then Exit Sub
 
         If Not empleado.EsTramo Then
-            SamitMensaje.Mostrar("Solo se pueden eliminar tramos. Este empleado tiene una sola nomina en el periodo.", "No es un tramo", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixMensaje.Mostrar("Solo se pueden eliminar tramos. Este empleado tiene una sola nomina en el periodo.", "No es un tramo", MessageBoxButton.OK, MessageBoxImage.Information)
             Exit Sub
         End If
 
         If IsNothing(empleado.LiquidacionActual) Then
-            SamitMensaje.Mostrar("El tramo seleccionado no tiene liquidacion registrada.", "Mensaje Samit")
+            PeldenixMensaje.Mostrar("El tramo seleccionado no tiene liquidacion registrada.", "Mensaje Samit")
             Exit Sub
         End If
 
         ' Same rule as editing: a sent segment must have its electronic payroll deleted first.
         If empleado.LiquidacionActual.EstadoDian = "ENVIADA" Then
-            SamitMensaje.Mostrar("No se puede eliminar un tramo que ya fue enviado a la DIAN. Primero elimine la nomina electronica.", "Tramo enviado", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("No se puede eliminar un tramo que ya fue enviado a la DIAN. Primero elimine la nomina electronica.", "Tramo enviado", MessageBoxButton.OK, MessageBoxImage.Warning)
             Exit Sub
         End If
 
-        Dim Respuesta As MessageBoxResult = SamitMensaje.Mostrar($"¿Esta seguro de eliminar este tramo de {empleado.NombreCompleto}?" & vbNewLine &
+        Dim Respuesta As MessageBoxResult = PeldenixMensaje.Mostrar($"¿Esta seguro de eliminar este tramo de {empleado.NombreCompleto}?" & vbNewLine &
                                                                  "Se borraran sus novedades y los dias volveran al tramo principal.",
                                                                  "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question)
         If Respuesta <> MessageBoxResult.Yes Then Exit Sub
 
-        SamitCargando.SetCargando(Me, "Eliminando tramo...")
+        PeldenixCargando.SetCargando(Me, "Eliminando tramo...")
         ' The segment is deleted before anything is recalculated. On failure, the API message is
         ' shown and the grid is left as it was.
         Dim Resultado = ApiNomina.EliminarLiquidacion(empleado.LiquidacionActual.Id)
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If Resultado.Item1.Resultado = ApiEstado.OK Then
             If Not IsNothing(PeriodoActual) Then
-                SamitCargando.SetCargando(Me, "Recalculando...")
+                PeldenixCargando.SetCargando(Me, "Recalculando...")
                 ' The remaining liquidations of the employee are recalculated in the background
                 ' because the deleted segment's days return to the main segment. The grid is then
                 ' reloaded from the server.
@@ -592,12 +592,12 @@ Public Class frmLiquidar
                                        Next
                                    End If
                                End Sub)
-                SamitCargando.RemoveCargando(Me)
+                PeldenixCargando.RemoveCargando(Me)
                 Await CargarPeriodosEmpleados(PeriodoActual.Id)
             End If
-            SamitMensaje.Mostrar("Tramo eliminado correctamente.", "Mensaje Samit")
+            PeldenixMensaje.Mostrar("Tramo eliminado correctamente.", "Mensaje Samit")
         Else
-            SamitMensaje.Mostrar(Resultado.Item2, "Error eliminando el tramo", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Resultado.Item2, "Error eliminando el tramo", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 
@@ -612,18 +612,18 @@ Public Class frmLiquidar
 
         If IsNothing(Documento) OrElse Documento.Anulado Then Exit Sub
 
-        SamitCargando.SetCargando(Me, "Consultando Documento...")
+        PeldenixCargando.SetCargando(Me, "Consultando Documento...")
         ' The document is read again with its movements before the voucher screen opens. A failed
         ' query shows its own error.
         Dim ResultadoDoc As Documento = Await ConsultarDocumento(Documento.Secuencial, True)
         Documento = ResultadoDoc
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         Dim frmComprobante As New frmComprobanteIngreso
         frmComprobante.DocumentoActual = Documento
 
         ' A random instance code keeps the new tab distinct from other voucher tabs.
-        Dim Menu As New SamitMenu With {.CodInstanciaActual = New Random().NextDouble.ToString}
+        Dim Menu As New PeldenixMenu With {.CodInstanciaActual = New Random().NextDouble.ToString}
 
 
         Dim Imagen As New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/IngresoComprobante_20x20.png", UriKind.Relative))
@@ -642,22 +642,22 @@ Public Class frmLiquidar
             If resultado.ListaPeriodos.Count > 0 Then
                 txbPeriodo.ItemsSource = resultado.ListaPeriodos
             Else
-                Dim result = SamitMensaje.Mostrar("No existen periodos para el año actual" & vbNewLine & "¿Desea generar los periodos para el año actual?", "Datos Invalidos", MessageBoxButton.YesNo, MessageBoxImage.Question)
+                Dim result = PeldenixMensaje.Mostrar("No existen periodos para el año actual" & vbNewLine & "¿Desea generar los periodos para el año actual?", "Datos Invalidos", MessageBoxButton.YesNo, MessageBoxImage.Question)
                 If result = MessageBoxResult.Yes Then
                     Dim Result2 = ApiNomina.GenerarPeriodosAño(Parametros.FechaTrabajo.Year)
                     If Result2.Resultado = ApiEstado.OK Then
                         Await CargarPeriodos()
                     Else
-                        SamitMensaje.Mostrar(Result2.DetalleTexto, "Error generando periodos", MessageBoxButton.OK, MessageBoxImage.Error)
-                        SamitVentana.Cerrar(, Me)
+                        PeldenixMensaje.Mostrar(Result2.DetalleTexto, "Error generando periodos", MessageBoxButton.OK, MessageBoxImage.Error)
+                        PeldenixVentana.Cerrar(Nothing, Me)
                     End If
                 Else
-                    SamitVentana.Cerrar(, Me)
+                    PeldenixVentana.Cerrar(Nothing, Me)
                 End If
 
             End If
         Else
-            SamitMensaje.Mostrar(resultado.Resultado.DetalleTexto, "Error Consultando Periodos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Resultado.DetalleTexto, "Error Consultando Periodos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -670,10 +670,10 @@ Public Class frmLiquidar
 
     Public Async Function CargarPeriodosEmpleados(periodoActual As Integer) As Task(Of Boolean)
 
-        SamitCargando.SetCargando(Me, "Cargando Periodos con Empleados...")
+        PeldenixCargando.SetCargando(Me, "Cargando Periodos con Empleados...")
         ' A null or missing inactive check box is sent to the server as False.
         Dim resultado As (Resultado As ApiResponse, PeriodoEmpleados As NominaPeriodo) = Await Task.Run(Function() ApiNomina.GetPeriodoConEmpleados(periodoActual, If(chkVerInactivos IsNot Nothing, chkVerInactivos.IsChecked, False)))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If resultado.Resultado.Resultado = ApiEstado.OK Then
             ' The grid is emptied before the new list is bound. An empty result leaves the grid
@@ -697,7 +697,7 @@ Public Class frmLiquidar
             End If
 
         Else
-            SamitMensaje.Mostrar(resultado.Resultado.DetalleTexto, "Error Consultando Periodos con Empleados", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Resultado.DetalleTexto, "Error Consultando Periodos con Empleados", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -707,15 +707,15 @@ Public Class frmLiquidar
     ''' </summary>
     Public Async Function GenerarLiquidacion(liquidacionActual As NominaLiquidacion) As Task(Of Boolean)
 
-        SamitCargando.SetCargando(Me, "Guardando Liquidacion Empleado...")
+        PeldenixCargando.SetCargando(Me, "Guardando Liquidacion Empleado...")
         Dim resultadoLiquidacion As ApiResponse = Await Task.Run(Function() ApiNomina.SetLiquidacion(liquidacionActual))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If resultadoLiquidacion.Resultado = ApiEstado.OK Then
             Await CargarPeriodosEmpleados(PeriodoActual.Id)
-            SamitNotificacion.Mostrar("Liquidacion Generada Correctamente", "Notificacion de SAMIT", 3, Nothing, Brushes.Green)
+            PeldenixNotificacion.Mostrar("Liquidacion Generada Correctamente", "Notificacion de SAMIT", 3, Nothing, Brushes.Green)
         Else
-            SamitMensaje.Mostrar(resultadoLiquidacion.DetalleTexto, "Error Guardando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultadoLiquidacion.DetalleTexto, "Error Guardando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -756,7 +756,7 @@ Public Class frmLiquidar
                 Await CalcularNomina(EmpleadoID.LiquidacionActual, False)
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "Error Liquidando Empleado", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(ex.Message, "Error Liquidando Empleado", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
@@ -765,15 +765,15 @@ Public Class frmLiquidar
     ''' mostrarMensaje False because it shows its own result.
     ''' </summary>
     Public Async Function CalcularNomina(liquidacionActual As NominaLiquidacion, Optional mostrarMensaje As Boolean = True) As Task(Of Boolean)
-        SamitCargando.SetCargando(Me, "Calculando Liquidacion Empleado...")
+        PeldenixCargando.SetCargando(Me, "Calculando Liquidacion Empleado...")
         Dim resultadoCalculo As ApiResponse = Await Task.Run(Function() ApiNomina.CalcularNomina(liquidacionActual))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         If resultadoCalculo.Resultado = ApiEstado.OK Then
             Await CargarPeriodosEmpleados(PeriodoActual.Id)
-            If mostrarMensaje Then SamitNotificacion.Mostrar("Liquidacion Calculada Correctamente", "Notificacion de SAMIT", 3, Nothing, Brushes.Green)
+            If mostrarMensaje Then PeldenixNotificacion.Mostrar("Liquidacion Calculada Correctamente", "Notificacion de SAMIT", 3, Nothing, Brushes.Green)
         Else
-            SamitMensaje.Mostrar(resultadoCalculo.DetalleTexto, "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultadoCalculo.DetalleTexto, "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
@@ -784,17 +784,17 @@ Public Class frmLiquidar
     ''' </summary>
     Public Async Function EnviarNominaElectronica(liquidacionActual As NominaLiquidacion) As Task(Of ApiResponse)
 
-        SamitCargando.SetCargando(Me, "Enviando Nomina...")
+        PeldenixCargando.SetCargando(Me, "Enviando Nomina...")
         Dim resultadoLiquidacion As ApiResponse = Await Task.Run(Function() ApiNomina.EnviarNominaElectronica(liquidacionActual.Id))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         Return resultadoLiquidacion
     End Function
     Public Async Function EliminarNominaEnviada(liquidacionActual As NominaLiquidacion) As Task(Of ApiResponse)
 
-        SamitCargando.SetCargando(Me, "Eliminando Nomina Empleado...")
+        PeldenixCargando.SetCargando(Me, "Eliminando Nomina Empleado...")
         Dim resultadoLiquidacion As ApiResponse = Await Task.Run(Function() ApiNomina.EliminarNominaElectronica(liquidacionActual.Id))
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
 
         Return resultadoLiquidacion
     End Function
@@ -804,11 +804,11 @@ Public Class frmLiquidar
 
         If Not IsNothing(EmpleadoID.LiquidacionActual) Then
             If EmpleadoID.LiquidacionActual.EstadoDian = "ENVIADA" Then
-                SamitMensaje.Mostrar("La nomina ya fue enviada anteriormente", "Mensaje Samit")
+                PeldenixMensaje.Mostrar("La nomina ya fue enviada anteriormente", "Mensaje Samit")
                 Exit Sub
             End If
 
-            If SamitMensaje.Mostrar("Desea Enviar la Nomina Electronica?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
+            If PeldenixMensaje.Mostrar("Desea Enviar la Nomina Electronica?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
 
                 ' The liquidation is recalculated before sending so the electronic document
                 ' reflects the latest novelties. CalcularNomina reports its own errors and reloads
@@ -819,10 +819,10 @@ Public Class frmLiquidar
                 Dim ResultadoAPI As ApiResponse = Await EnviarNominaElectronica(EmpleadoID.LiquidacionActual)
 
                 If ResultadoAPI.Resultado = ApiEstado.OK Then
-                    SamitNotificacion.Mostrar("Nomina Enviada Correctamente", "Notificacion de SAMIT")
+                    PeldenixNotificacion.Mostrar("Nomina Enviada Correctamente", "Notificacion de SAMIT")
                     Await CargarPeriodosEmpleados(PeriodoActual.Id)
                 Else
-                    SamitMensaje.Mostrar(ResultadoAPI.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(ResultadoAPI.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     ' The API response object is saved to disk so the rejected document can be
                     ' inspected later.
                     CrearErrorNominaTxt(EmpleadoID, ResultadoAPI.ObjetoRes)
@@ -830,7 +830,7 @@ Public Class frmLiquidar
 
             End If
         Else
-            SamitMensaje.Mostrar("El empleado no tiene la liquidacion registrada.", "Mensaje Samit")
+            PeldenixMensaje.Mostrar("El empleado no tiene la liquidacion registrada.", "Mensaje Samit")
         End If
     End Sub
 
@@ -846,22 +846,22 @@ Public Class frmLiquidar
                 Dim ResultadoAPI As ApiResponse = Await EliminarNominaEnviada(EmpleadoID.LiquidacionActual)
 
                 If ResultadoAPI.Resultado = ApiEstado.OK Then
-                    SamitNotificacion.Mostrar("Nomina Eliminada Correctamente", "Notificacion de SAMIT")
+                    PeldenixNotificacion.Mostrar("Nomina Eliminada Correctamente", "Notificacion de SAMIT")
                     Await CargarPeriodosEmpleados(PeriodoActual.Id)
                 Else
-                    SamitMensaje.Mostrar(ResultadoAPI.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(ResultadoAPI.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
             Else
-                SamitMensaje.Mostrar("Solo se puede eliminar la nomina si ya fue enviada", "Mensaje Samit")
+                PeldenixMensaje.Mostrar("Solo se puede eliminar la nomina si ya fue enviada", "Mensaje Samit")
             End If
         Else
-            SamitMensaje.Mostrar("El empleado no tiene la liquidacion registrada.", "Mensaje Samit")
+            PeldenixMensaje.Mostrar("El empleado no tiene la liquidacion registrada.", "Mensaje Samit")
         End If
     End Sub
 
     Private Async Sub btnEnviarNominaMultiple_Click(sender As Object, e As RoutedEventArgs)
         Try
-            If SamitMensaje.Mostrar("Esta seguro de enviar toda la nomina?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
+            If PeldenixMensaje.Mostrar("Esta seguro de enviar toda la nomina?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                 Dim Lista As New List(Of String)
                 Dim Mensjae As String = ""
                 ' Pending rows are read from the list shown when the button was pressed. Each
@@ -888,21 +888,21 @@ Public Class frmLiquidar
                     Next
 
                     If Not String.IsNullOrWhiteSpace(Mensjae) Then
-                        SamitMensaje.Mostrar(Mensjae, "Mensaje")
+                        PeldenixMensaje.Mostrar(Mensjae, "Mensaje")
                     Else
-                        SamitMensaje.Mostrar("Todas las nominas fueron enviadas correctamente", "Mensaje")
+                        PeldenixMensaje.Mostrar("Todas las nominas fueron enviadas correctamente", "Mensaje")
                     End If
 
                     ' A single reload runs after the whole batch, whether or not there were
                     ' errors.
                     Await CargarPeriodosEmpleados(PeriodoActual.Id)
                 Else
-                    SamitMensaje.Mostrar("No hay Nominas para enviar", "Error")
+                    PeldenixMensaje.Mostrar("No hay Nominas para enviar", "Error")
                 End If
 
             End If
         Catch ex As Exception
-            SamitMensaje.Mostrar(ex.Message, "Error")
+            PeldenixMensaje.Mostrar(ex.Message, "Error")
         End Try
     End Sub
 
@@ -910,7 +910,7 @@ Public Class frmLiquidar
         If Not IsNothing(Me.PeriodoActual) AndAlso Me.PeriodoActual.Id > 0 Then
             Await CargarPeriodosEmpleados(Me.PeriodoActual.Id)
         Else
-            SamitMensaje.Mostrar("No ha seleccionado ningun periodo")
+            PeldenixMensaje.Mostrar("No ha seleccionado ningun periodo")
         End If
     End Sub
 
@@ -921,20 +921,20 @@ Public Class frmLiquidar
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If cargoForm Then Return
-        MenuActual = Helpers.GetTagSamitMenu(Me)
+        MenuActual = Helpers.GetTagPeldenixMenu(Me)
         CargarImagenesFormulario()
         CrearGrillaNomina()
         CrearCondicionesGrilla()
-        SamitCargando.SetCargando(Me, "Cargando Periodos...")
+        PeldenixCargando.SetCargando(Me, "Cargando Periodos...")
         Await CargarPeriodos()
 
-        SamitCargando.SetText("Cargando Oficinas...", Me)
+        PeldenixCargando.SetText("Cargando Oficinas...", Me)
         Await CargarOficinas()
 
-        SamitCargando.RemoveCargando(Me)
+        PeldenixCargando.RemoveCargando(Me)
         ' The observer is attached once, so liquidation events from other screens reload this
         ' grid.
-        ApiClient.Observable.Attach(Me)
+        Observable.Attach(Me)
         ' 0 means no office filter, matching the TryParse default in FiltarListaEmpleados.
         txbOficina.ValordelControl = 0
         ' Set last so that the filter and inactive handlers ignore events raised during setup.
@@ -962,7 +962,7 @@ Public Class frmLiquidar
             ' The first matching document is used, or Nothing when the list is empty.
             documento = Resultado.ListaDocumentos.FirstOrDefault()
         Else
-            SamitMensaje.Mostrar(Resultado.Resultado.DetalleTexto(), "Error consultando documento", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Resultado.Resultado.DetalleTexto(), "Error consultando documento", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return documento
@@ -974,7 +974,7 @@ Public Class frmLiquidar
         If resultado.Resultado.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = resultado.ListaBalances
         Else
-            SamitMensaje.Mostrar(resultado.Resultado.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resultado.Resultado.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function

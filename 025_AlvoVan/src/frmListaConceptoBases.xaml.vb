@@ -78,7 +78,7 @@ Public Class frmListaConceptoBases
             PeldenixNotificacion.Mostrar("Seleccione un concepto para editar",
                                       "Notificacion de PELDENIX",
                                       3,
-                                      Nothing, Brushes.OrangeRed, TipoNotificacion.Advertencia)
+                                      Nothing, Brushes.OrangeRed, TipoNotificacion.NoAplica)
             Return
         End If
         PeldenixVentana.Mostrar(New frmConceptoBasesEditar With {.ConceptoActual = conceptoActual}, "Editar bases del concepto", Me)
@@ -98,7 +98,7 @@ Public Class frmListaConceptoBases
             PeldenixNotificacion.Mostrar("Seleccione un concepto para restaurar",
                                       "Notificacion de PELDENIX",
                                       3,
-                                      Nothing, Brushes.OrangeRed, TipoNotificacion.Advertencia)
+                                      Nothing, Brushes.OrangeRed, TipoNotificacion.NoAplica)
             Return
         End If
         ' A concept already on its default, or one with no positive Id, has no stored override to
@@ -107,7 +107,7 @@ Public Class frmListaConceptoBases
             PeldenixNotificacion.Mostrar("Este concepto ya calcula de fabrica",
                                       "Notificacion de PELDENIX",
                                       3,
-                                      Nothing, Brushes.Gray, TipoNotificacion.Advertencia)
+                                      Nothing, Brushes.Gray, TipoNotificacion.NoAplica)
             Return
         End If
         If PeldenixMensaje.Mostrar($"El concepto '{conceptoActual.Nombre}' volvera a calcular segun la norma. ¿Continuar?",
@@ -129,7 +129,7 @@ Public Class frmListaConceptoBases
         PeldenixNotificacion.Mostrar("Concepto restaurado de fabrica",
                                   "Notificacion de PELDENIX",
                                   3,
-                                  Nothing, Brushes.Green, TipoNotificacion.Advertencia)
+                                  Nothing, Brushes.Green, TipoNotificacion.NoAplica)
         ' The list is reloaded so the Origen column and the base flags show the restored default.
         Await CargarConceptoBases()
     End Sub

@@ -37,7 +37,7 @@ Public Class frmListaConceptosNomina
             New ColumnaGrilla With {.Dato = "CodigoDian", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .AnchoMinimo = 200},
             New ColumnaGrilla With {.Dato = "TipoConcepto", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "Activo", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Boolean, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Activo", .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "CuentaDebito", .Titulo = "Cuenta Debito", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "CuentaCredito", .Titulo = "Cuenta Credito", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center}
         }
@@ -124,7 +124,7 @@ Public Class frmListaConceptosNomina
                     PeldenixNotificacion.Mostrar("Concepto Eliminado Correctamente", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green)
                     Await CargarConceptosNomina()
                 Else
-                    PeldenixMensaje.Mostrar(resp.Item2, "Error al guardar", , MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(resp.Item2, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
             End If
         End If
@@ -140,7 +140,7 @@ Public Class frmListaConceptosNomina
             gridConceptos.Datos = Nothing
             gridConceptos.Datos = listaConceptos
         Else
-            PeldenixMensaje.Mostrar(respMetodo.Item1.DetalleTexto(), "Error Consultando Conceptos Personalizados", , MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respMetodo.Item1.DetalleTexto(), "Error Consultando Conceptos Personalizados", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         ' Returns True on failure as well, so callers cannot use the result to detect an error.
         Return True

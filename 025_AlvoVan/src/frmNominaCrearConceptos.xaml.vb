@@ -34,7 +34,7 @@ Public Class frmNominaCrearConceptos
         columnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.CodigoDian), .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.Nombre), .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True, .AnchoMinimo = 200})
         columnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.TipoConcepto), .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.Activo), .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Boolean, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(NominaConceptoPersonalizado.Activo), .Titulo = "Activo", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center})
         gridConceptos.Columnas = columnas
     End Sub
     Private Sub MenuQuitarConcepto_ItemClick(sender As Object, e As ItemClickEventArgs)
@@ -134,7 +134,7 @@ Public Class frmNominaCrearConceptos
                 Dim Respuesta = Await Task.Run(Function() ApiNomina.EliminarConceptoPersonalizado(concepto.Id))
                 PeldenixCargando.RemoveCargando(Me)
                 If Respuesta.Item1.Resultado = ApiEstado.ok Then
-                    PeldenixNotificacion.Mostrar("Concepto Eliminado Correctamente", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.mas, Nothing, False)
+                    PeldenixNotificacion.Mostrar("Concepto Eliminado Correctamente", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
                     Await CargarConceptosPersonalizados()
                     Limpiar()
                 Else

@@ -33,13 +33,13 @@ Partial Public Class frmNominaInformacion
 
         ' Both PeriodoPago and NombreEmpleado are grouped, giving groups by period and then by
         ' employee.
-        columnas.Add(New ColumnaGrilla With {.Dato = "PeriodoPago", .Titulo = "Periodo", .TipoDato = TipoDatoGrilla.Text, .Agrupar = True, .AlineacionHeader = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Numerico, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        columnas.Add(New ColumnaGrilla With {.Dato = "NombreEmpleado", .Titulo = "Nombre Empleado", .Agrupar = True, .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "DescripcionConcepto", .Titulo = "DecripcionConcepto", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Text, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        columnas.Add(New ColumnaGrilla With {.Dato = "ValorDeduccion", .Titulo = "Descuento", .TipoDato = TipoDatoGrilla.PesosDosDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        columnas.Add(New ColumnaGrilla With {.Dato = "ValorDevengado", .Titulo = "Incremento", .TipoDato = TipoDatoGrilla.PesosDosDecimales, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "PeriodoPago", .Titulo = "Periodo", .TipoDato = TipoDatoGrilla.Texto, .Agrupar = True, .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombreEmpleado", .Titulo = "Nombre Empleado", .Agrupar = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "DescripcionConcepto", .Titulo = "DecripcionConcepto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Dato = "ValorDeduccion", .Titulo = "Descuento", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        columnas.Add(New ColumnaGrilla With {.Dato = "ValorDevengado", .Titulo = "Incremento", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Me.gridNominaInformacion.Columnas = columnas
         AgregarTotalesGrid()
     End Sub

@@ -11,8 +11,8 @@ Public Class frmNominaLista
 
     Private Sub CargarImagenesFormulario()
 
-        ' The pack URIs load the icons from the AlbeNor assembly's resources.
-        ImgBtnAgregar.Source = New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/Agregar_32x32.png", UriKind.Relative))
+        ' The pack URIs load the icons from the AlbeNor assembly's resources (the Agregar icon is set in the XAML:
+        ' it sits inside the grid's ControlesAdicionales, where elements cannot be named).
         ImgBtnSalir.Source = New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/Cerrar_32x32.png", UriKind.Relative))
 
     End Sub

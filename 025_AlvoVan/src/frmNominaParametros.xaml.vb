@@ -173,7 +173,7 @@ Public Class frmNominaParametros
 
 
     Async Function CargarAños() As Task(Of Boolean)
-        Dim resultado As (ApiResponse, List(Of EmpresaAñoDatabase)) = Await Task.Run(Function() GetAñosEmpresa(Parametros.EmpresaIngreso.Codigo))
+        Dim resultado As (ApiResponse, List(Of EmpresaAñoDatabase)) = Await Task.Run(Function() ApiGeneral.GetAñosEmpresa(Parametros.EmpresaIngreso.Codigo))
         If resultado.Item1.Resultado = ApiEstado.Ok Then
             ' An empty list leaves the previous items in place.
             If resultado.Item2.Count > 0 Then
@@ -188,13 +188,13 @@ Public Class frmNominaParametros
     End Function
 
     Async Function CargarMonedas() As Task(Of Boolean)
-        Dim resultado As (ApiResponse, List(Of Divisa)) = Await Task.Run(Function() GetDivisas(0, Nothing, True))
+        Dim resultado As (ApiResponse, List(Of Divisa)) = Await Task.Run(Function() ApiGeneral.GetDivisas(0, Nothing, True))
         If resultado.Item1.Resultado = ApiEstado.Ok Then
             If resultado.Item2.Count > 0 Then
                 Me.cbxTipoMoneda.ItemsSource = resultado.Item2
             End If
         Else
-            Call AlbeNor.PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Consultando Años Disponibles", MessageBoxButton.OK, MessageBoxImage.Error)
+            Call AlbeNor.PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Consultando Monedas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
 
@@ -222,7 +222,7 @@ Public Class frmNominaParametros
     End Function
 
     Async Function ConsultarPeriodos(añoActual As Integer) As Task(Of Boolean)
-        Dim resultado As (ApiResponse, List(Of NominaPeriodo)) = Await Task.Run(Function() GetPeriodo(añoActual, 0))
+        Dim resultado As (ApiResponse, List(Of NominaPeriodo)) = Await Task.Run(Function() ApiNomina.GetPeriodo(añoActual, 0))
 
         If resultado.Item1.Resultado = ApiEstado.Ok Then
             If resultado.Item2.Count > 0 Then

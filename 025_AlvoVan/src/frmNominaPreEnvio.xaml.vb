@@ -64,12 +64,12 @@ Public Class frmNominaPreEnvio
     Private Sub CrearGrillaEmpleados()
         ' Una fila por empleado con los totales consolidados
         Dim Columnas As New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Numerico, .Ancho = 100, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Identificacion", .Titulo = "Identificacion", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 100, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Columnas.Add(New ColumnaGrilla With {.Dato = "NombreEmpleado", .Titulo = "Empleado", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "PeriodoNombre", .Titulo = "Periodo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 110, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "TipoContrato", .Titulo = "Contrato", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 90, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Sueldo", .Titulo = "Salario", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 110, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Dias", .Titulo = "Dias", .TipoDato = TipoDatoGrilla.Numerico, .Ancho = 60, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Dias", .Titulo = "Dias", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 60, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "TotalDevengado", .Titulo = "Devengado", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 110, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#eaf6ee")})
         Columnas.Add(New ColumnaGrilla With {.Dato = "TotalDeducido", .Titulo = "Deducido", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 110, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#fbeaea")})
         Columnas.Add(New ColumnaGrilla With {.Dato = "NetoPagar", .Titulo = "Neto", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 110, .Alineacion = HorizontalAlignment.Right, .ColorFondo = New BrushConverter().ConvertFrom("#e8eef3")})
@@ -105,7 +105,7 @@ Public Class frmNominaPreEnvio
         Columnas.Add(New ColumnaGrilla With {.Dato = "Concepto", .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 110, .AlineacionHeader = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "DescripcionConcepto", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 90, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numerico, .Ancho = 80, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 80, .Alineacion = HorizontalAlignment.Right})
         Columnas.Add(New ColumnaGrilla With {.Dato = "ValorDevengado", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120, .Alineacion = HorizontalAlignment.Right})
         gridDevengados.Columnas = Columnas
     End Sub
@@ -115,7 +115,7 @@ Public Class frmNominaPreEnvio
         Columnas.Add(New ColumnaGrilla With {.Dato = "Concepto", .Titulo = "Concepto", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 110, .AlineacionHeader = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "DescripcionConcepto", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Tipo", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 90, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numerico, .Ancho = 80, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 80, .Alineacion = HorizontalAlignment.Right})
         Columnas.Add(New ColumnaGrilla With {.Dato = "ValorDeduccion", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120, .Alineacion = HorizontalAlignment.Right})
         gridDeducciones.Columnas = Columnas
     End Sub
@@ -499,7 +499,7 @@ Public Class frmNominaPreEnvio
             If col.DataType Is GetType(Decimal) Then
                 tipo = TipoDatoGrilla.Moneda
             ElseIf col.DataType Is GetType(Long) OrElse col.DataType Is GetType(Integer) Then
-                tipo = TipoDatoGrilla.Numerico
+                tipo = TipoDatoGrilla.Numero
             End If
 
             ' DataColumn.Caption falls back to the column name, so the readable caption set by the

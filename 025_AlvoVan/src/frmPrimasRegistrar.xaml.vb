@@ -33,7 +33,7 @@ Public Class frmPrimasRegistrar
     End Function
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs) Handles btnSalir.Click
-        PeldenixVentana.Cerrar(, Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Public Sub limpiarFormulario()

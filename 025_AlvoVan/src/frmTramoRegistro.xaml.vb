@@ -292,7 +292,7 @@ Public Class frmTramoRegistro
         End If
 
         PeldenixCargando.RemoveCargando(Me)
-        PeldenixNotificacion.Mostrar($"Tramo agregado. El contrato principal quedo en {diasRestantes} dias.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
+        PeldenixNotificacion.Mostrar($"Tramo agregado. El contrato principal quedo en {diasRestantes} dias.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
         Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
@@ -383,7 +383,7 @@ Public Class frmTramoRegistro
         End If
 
         PeldenixCargando.RemoveCargando(Me)
-        PeldenixNotificacion.Mostrar("Tramo actualizado correctamente.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.Informacion, Nothing, False)
+        PeldenixNotificacion.Mostrar("Tramo actualizado correctamente.", "Notificacion de PELDENIX", 3, Nothing, Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
         Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         PeldenixVentana.Cerrar(Nothing, Me)
     End Function

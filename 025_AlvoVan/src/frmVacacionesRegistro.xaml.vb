@@ -29,7 +29,7 @@ Public Class frmVacacionesRegistro
         cc.Add(New ColumnaGrilla With {.Dato = "TipoNombre", .Titulo = "Tipo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         cc.Add(New ColumnaGrilla With {.Dato = "FechaInicio", .Titulo = "Desde", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 90})
         cc.Add(New ColumnaGrilla With {.Dato = "FechaFin", .Titulo = "Hasta", .TipoDato = TipoDatoGrilla.Fecha, .FormatoDato = "dd/MM/yyyy", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 90})
-        cc.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Días", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
+        cc.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Días", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 60})
         cc.Add(New ColumnaGrilla With {.Dato = "ValorPago", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 130})
         gridVacaciones.Columnas = cc
     End Sub
@@ -342,7 +342,7 @@ Public Class frmVacacionesRegistro
         Dim respuesta = Await Task.Run(Function() ApiNomina.GuardarVacacion(VacacionActual))
         PeldenixCargando.RemoveCargando(Me)
         If respuesta.Resultado = 0 Then
-            PeldenixNotificacion.Mostrar("Vacaciones guardadas correctamente", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Green, TipoNotificacion.Normal, Nothing, False)
+            PeldenixNotificacion.Mostrar("Vacaciones guardadas correctamente", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             ' This publishes the vacation-registry event so other subscribers can refresh their
             ' data.
             VelraRo.Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
@@ -366,7 +366,7 @@ Public Class frmVacacionesRegistro
         ' Only rows with a positive Id are sent for deletion. Anything else gets a gentle notice
         ' instead of a service call.
         If IsNothing(vacacion) OrElse vacacion.Id <= 0 Then
-            PeldenixNotificacion.Mostrar("Seleccione la fila que desea quitar.", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Gray, TipoNotificacion.Normal, Nothing, False)
+            PeldenixNotificacion.Mostrar("Seleccione la fila que desea quitar.", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Gray, TipoNotificacion.NoAplica, Nothing, False)
             Exit Sub
         End If
         PeldenixCargando.SetCargando(Me, "Eliminando...")
@@ -376,7 +376,7 @@ Public Class frmVacacionesRegistro
             PeldenixMensaje.Mostrar(respuesta.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Sub
         End If
-        PeldenixNotificacion.Mostrar("Vacaciones eliminadas correctamente", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Green, TipoNotificacion.Normal, Nothing, False)
+        PeldenixNotificacion.Mostrar("Vacaciones eliminadas correctamente", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
         VelraRo.Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
         ' The list is reloaded and the form cleared, so a deleted row that was loaded in the form
         ' cannot be saved again by mistake.

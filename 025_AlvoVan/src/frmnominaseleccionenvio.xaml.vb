@@ -28,17 +28,17 @@ Partial Public Class frmNominaSeleccionEnvio
             .Dato = "Identificacion", .Titulo = "Cédula", .TipoDato = TipoDatoGrilla.Texto,
             .Ancho = 100, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Cols.Add(New ColumnaGrilla With {
-            .Dato = "NombreEmpleado", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Letra,
+            .Dato = "NombreEmpleado", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto,
             .Ancho = 160, .AlineacionHeader = HorizontalAlignment.Center})
         Cols.Add(New ColumnaGrilla With {
-            .Dato = "PeriodoNombre", .Titulo = "Período", .TipoDato = TipoDatoGrilla.Letra,
+            .Dato = "PeriodoNombre", .Titulo = "Período", .TipoDato = TipoDatoGrilla.Texto,
             .Ancho = 100, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Cols.Add(New ColumnaGrilla With {
-            .Dato = "CorreoMostrar", .Titulo = "Correo destino", .TipoDato = TipoDatoGrilla.Letra,
+            .Dato = "CorreoMostrar", .Titulo = "Correo destino", .TipoDato = TipoDatoGrilla.Texto,
             .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center})
         ' The only editable column; ticks are kept in each item's Enviar.
         Cols.Add(New ColumnaGrilla With {
-            .Dato = "Enviar", .Titulo = "Enviar", .Editable = True, .TipoDato = TipoDatoGrilla.CheckBox,
+            .Dato = "Enviar", .Titulo = "Enviar", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano,
             .Ancho = 65, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         gridEnvio.Columnas = Cols

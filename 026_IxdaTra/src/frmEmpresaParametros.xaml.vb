@@ -26,7 +26,7 @@ Public Class frmEmpresaParametros
 			New ColumnaGrilla With {
 				.Dato = "Umbral",
 				.Titulo = "Umbral",
-				.TipoDato = TipoDatoGrilla.cTDDecimal,
+				.TipoDato = TipoDatoGrilla.Moneda,
 				.AlineacionHeader = HorizontalAlignment.Center,
 				.Alineacion = HorizontalAlignment.Right,
 				.AutoAncho = True,
@@ -34,7 +34,7 @@ Public Class frmEmpresaParametros
 			New ColumnaGrilla With {
 				.Dato = "ValorEnvio",
 				.Titulo = "Valor Envio",
-				.TipoDato = TipoDatoGrilla.cTDDecimal,
+				.TipoDato = TipoDatoGrilla.Moneda,
 				.AlineacionHeader = HorizontalAlignment.Center,
 				.Alineacion = HorizontalAlignment.Right,
 				.AutoAncho = True,
@@ -157,7 +157,7 @@ Public Class frmEmpresaParametros
 	End Sub
 
 	Private Sub BtnEliminar_Click(sender As Object, e As RoutedEventArgs)
-		' Tag holds the row object bound in PlantillaEliminar. A row not found in ListaUmbral
+		' Tag holds the row object bound in the ColumnaAcciones template. A row not found in ListaUmbral
 		' gives -1 and nothing is removed.
 		Dim index = ListaUmbral.IndexOf(sender.Tag)
 		If index < 0 Then Return

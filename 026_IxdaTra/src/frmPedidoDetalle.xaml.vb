@@ -56,13 +56,13 @@ Public Class frmPedidoDetalle
         Dim Lista As New ListaColumnaGrilla
         ' Each Dato must match a PedidoDetalle property name, or that column stays empty. Cantidad
         ' and Existencia use the Cadena type even though they hold numbers.
-        Lista.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center})
-        Lista.Add(New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Lista.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Lista.Add(New ColumnaGrilla With {.Dato = "Existencia", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.Cadena, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Lista.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.Precio, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Lista.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Iva", .TipoDato = TipoDatoGrilla.Precio, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Lista.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Precio, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Lista.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        Lista.Add(New ColumnaGrilla With {.Dato = "NombreProducto", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Lista.Add(New ColumnaGrilla With {.Dato = "Cantidad", .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Lista.Add(New ColumnaGrilla With {.Dato = "Existencia", .Titulo = "Existencia", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Lista.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Subtotal", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Lista.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Iva", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Lista.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         Me.gridPedidoDetalle.Columnas = Lista
         Me.gridPedidoDetalle.grid.View.SearchPanelHorizontalAlignment = HorizontalAlignment.Stretch
@@ -422,8 +422,8 @@ Public Class frmPedidoDetalle
             ' Crear Tercero
             Dim RespuestaTercero As ApiResponse = Await Task.Run(Function() ApiGeneral.GuardarCliente(NewTercero))
 
-            ' Only Estado = 1 stops the flow. Any other value goes on to add the lines.
-            If RespuestaTercero.Estado = 1 Then
+            ' Only an ERROR result stops the flow. Any other value goes on to add the lines.
+            If RespuestaTercero.Resultado = ApiEstado.ERROR Then
                 PeldenixMensaje.Mostrar(RespuestaTercero.DetalleTexto, "Error al Guardar Tercero", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return Nothing
             End If
@@ -488,7 +488,7 @@ Public Class frmPedidoDetalle
         End If
 
         'Calcular precios con IVA y formatear
-        MovInventario = Helpers.CalcularPreciosBacked(MovInventario, Parametros.EmpresaIngreso, Presentacion, Parametros.ParametrosInventario, detalle.Cantidad,
+        MovInventario = HelpersFacturacion.CalcularPreciosBacked(MovInventario, Parametros.EmpresaIngreso, Presentacion, Parametros.ParametrosInventario, detalle.Cantidad,
                                                       0, 0, 0, 0, detalle.ValorTotal,
                                                       "TOTAL", "VE", False, tercero)
 
@@ -536,7 +536,7 @@ Public Class frmPedidoDetalle
         End If
 
         'Calcular precios con IVA y formatear
-        MovDomicilio = Helpers.CalcularPreciosBacked(MovDomicilio, Parametros.EmpresaIngreso, Presentacion, Parametros.ParametrosInventario, 1,
+        MovDomicilio = HelpersFacturacion.CalcularPreciosBacked(MovDomicilio, Parametros.EmpresaIngreso, Presentacion, Parametros.ParametrosInventario, 1,
                                                     0, 0, 0, 0, MovDomicilio.ValorVenta,
                                                     "TOTAL", "VE", False, tercero)
 

@@ -8,8 +8,8 @@ Public Class frmPopUpPedidoEstado
     Private Sub CrearGrillaPedidos()
         Dim lst As New ListaColumnaGrilla
         lst.Add(New ColumnaGrilla With {.Dato = "Hora", .Titulo = "Hora", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center})
-        lst.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.STexto, .AlineacionHeader = HorizontalAlignment.Center})
-        lst.Add(New ColumnaGrilla With {.Dato = "Observaciones", .Titulo = "Observaciones", .TipoDato = TipoDatoGrilla.STexto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        lst.Add(New ColumnaGrilla With {.Dato = "Estado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
+        lst.Add(New ColumnaGrilla With {.Dato = "Observaciones", .Titulo = "Observaciones", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
         gridPedidoEstado.Columnas = lst
     End Sub
 

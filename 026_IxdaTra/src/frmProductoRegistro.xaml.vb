@@ -24,7 +24,7 @@ Public Class frmProductoRegistro
 
     Private Sub CrearGrillaPresentaciones()
         Dim ColsHermana As New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Pres", .TipoDato = TipoDatoGrilla.Entero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Pres", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "DescCorta", .Titulo = "Descripción Corta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "DescLarga", .Titulo = "Descripción Larga", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "Imagen1", .Titulo = "Imagen 1", .TipoDato = TipoDatoGrilla.Imagen, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Stretch, .Ancho = 100},

@@ -303,7 +303,7 @@ Public Module Helper
 
         For Each mov As EjecucionPresupuestalMovimiento In movimientos
             Dim EtapaMovimiento As EtapaEjecucion = EtapaEjecucionHelper.EtapaDe(mov.IDSysTipo)
-            If EtapaMovimiento = EtapaEjecucion.Ninguna Then Continue For
+            If EtapaMovimiento = EtapaEjecucion.NoEjecuta Then Continue For
 
             Dim CodCuenta As String = NormalizarCodigo(mov.CtaPto)
             Dim cuenta As CuentaPto = Nothing
@@ -372,7 +372,7 @@ Public Module Helper
     Private Sub AcumularEtapa(fila As EjecucionPresupuestalReporte,
                               etapa As EtapaEjecucion,
                               valor As Decimal)
-        ' A stage not listed here, such as Ninguna, adds nothing.
+        ' A stage not listed here, such as NoEjecuta, adds nothing.
         Select Case etapa
             Case EtapaEjecucion.Inicial : fila.Inicial += valor
             Case EtapaEjecucion.Adiciones : fila.Adiciones += valor

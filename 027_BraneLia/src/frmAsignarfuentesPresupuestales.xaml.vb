@@ -31,7 +31,7 @@ Public Class frmAsignarfuentesPresupuestales
         Lc.Add(New ColumnaGrilla() With {.Dato = "CodFuenteF", .Titulo = "Código", .Editable = False, .TipoDato = TipoDatoGrilla.Texto})
         Lc.Add(New ColumnaGrilla() With {.Dato = "NomFuente", .Titulo = "Nombre", .Editable = False, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
         ' This is the only editable column, and its tick drives the filter on confirm.
-        Lc.Add(New ColumnaGrilla() With {.Dato = "Habilitado", .Titulo = "Habilitar", .Editable = True, .TipoDato = TipoDatoGrilla.Logico, .ColorFondo = Brushes.AliceBlue})
+        Lc.Add(New ColumnaGrilla() With {.Dato = "Habilitado", .Titulo = "Habilitar", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano, .ColorFondo = Brushes.AliceBlue})
 
         gridFuentePresupuestal.Columnas = Lc
     End Sub

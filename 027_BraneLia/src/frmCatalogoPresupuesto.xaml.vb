@@ -33,7 +33,7 @@ Public Class frmCatalogoPresupuesto
            New ColumnaGrilla With {
                .Dato = "Seleccion",
                .Titulo = $"{ChrW(&H3164)}",
-               .TipoDato = TipoDatoGrilla.Bool,
+               .TipoDato = TipoDatoGrilla.Booleano,
                .Ancho = 30,
                .Editable = True,
                .AlineacionHeader = HorizontalAlignment.Center
@@ -141,7 +141,7 @@ Public Class frmCatalogoPresupuesto
             .VisibleExporta = False,
             .VisibleExcel = False,
              .Titulo = $"{ChrW(&H3164)}",
-             .TipoDato = TipoDatoGrilla.Bool,
+             .TipoDato = TipoDatoGrilla.Booleano,
              .Ancho = 30,
              .AlineacionHeader = HorizontalAlignment.Center,
              .Editable = True

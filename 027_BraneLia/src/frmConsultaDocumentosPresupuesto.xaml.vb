@@ -49,7 +49,7 @@ Public Class frmConsultaDocumentosPresupuesto
         Dim Grilla = New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "FechaDoc", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .Ancho = 90, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NombreTipoDocumento", .Titulo = "Tipo de Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "NumeroDocumentoVigencia", .Titulo = "Número", .TipoDato = TipoDatoGrilla.Entero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "NumeroDocumentoVigencia", .Titulo = "Número", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "SituacionFondos", .Titulo = "Sit. Fondos", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 80, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center},
@@ -72,7 +72,7 @@ Public Class frmConsultaDocumentosPresupuesto
         ' -------------------------
         '   Estructura de la Grilla
         Dim Grilla = New ListaColumnaGrilla From {
-            New ColumnaGrilla With {.Dato = "Item", .Titulo = "Ítem", .TipoDato = TipoDatoGrilla.Entero, .Ancho = 50, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = "Item", .Titulo = "Ítem", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 50, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "CtaPto", .Titulo = "Rubro", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "NombreCuenta", .Titulo = "Nombre del Rubro", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = "NombreFuente", .Titulo = "Nombre Fuente", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Left},

@@ -50,7 +50,7 @@ Public Class frmConsultaModificacionesPresupuestales
             New ColumnaGrilla With {.Dato = NameOf(DocumentoPresupuesto.NombreTipoDocumento), .Titulo = "Tipo de Documento", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 220, .AlineacionHeader = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = NameOf(DocumentoPresupuesto.Detalle), .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = HorizontalAlignment.Left},
             New ColumnaGrilla With {.Dato = NameOf(DocumentoPresupuesto.SituacionFondos), .Titulo = "Sit. Fondos", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 80, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = NameOf(DocumentoPresupuesto.Valor), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimales, .Ancho = 140, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center},
+            New ColumnaGrilla With {.Dato = NameOf(DocumentoPresupuesto.Valor), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 140, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = NameOf(DocumentoPresupuesto.EstadoDocumento), .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 90, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center}
        }
         grillaDocumentos.Columnas = columnas

@@ -57,7 +57,7 @@ Public Class frmImportarCuentasPt
         AddHandler frmImportar.ConfirmaImportacion, AddressOf FrmImportar_ConfirmaImportacion
 
         Dim columnas As New ListaColumnaGrilla
-        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(CuentaPto.CodCtaPto), .Titulo = "Codigo Cuenta", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.textoForzado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Ancho = 100, .CampoObligatorio = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = NameOf(CuentaPto.CodCtaPto), .Titulo = "Codigo Cuenta", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Ancho = 100, .CampoObligatorio = True})
 
         frmImportar.ListaColumnas = columnas
         PeldenixVentana.Mostrar(frmImportar, "Importar Cuentas Presupuestales", Me, 0, 0, False, False)

@@ -60,9 +60,9 @@ Public Class frmImportarMovimientosPt
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         ' ValorD is shown as income and ValorC as expense. AgregarTotalesGrid sums each one
         ' separately.
-        col.Add(New ColumnaGrilla With {.Dato = "ValorD", .Titulo = "Valor Ingresos", .TipoDato = TipoDatoGrilla.Valor,
+        col.Add(New ColumnaGrilla With {.Dato = "ValorD", .Titulo = "Valor Ingresos", .TipoDato = TipoDatoGrilla.Moneda,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
-        col.Add(New ColumnaGrilla With {.Dato = "ValorC", .Titulo = "Valor Gastos", .TipoDato = TipoDatoGrilla.Valor,
+        col.Add(New ColumnaGrilla With {.Dato = "ValorC", .Titulo = "Valor Gastos", .TipoDato = TipoDatoGrilla.Moneda,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
         GridMovimientos.Columnas = col
     End Sub
@@ -115,18 +115,18 @@ Public Class frmImportarMovimientosPt
         Dim col As New ListaColumnaGrilla
         ' The account, source and area columns are required in the file. The two value columns are
         ' optional.
-        col.Add(New ColumnaGrilla With {.Dato = "CtaPto", .Titulo = "CtaPto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.ColumnaTexto,
+        col.Add(New ColumnaGrilla With {.Dato = "CtaPto", .Titulo = "CtaPto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.Texto,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Ancho = 110,
                                       .CampoObligatorio = True})
-        col.Add(New ColumnaGrilla With {.Dato = "FuentePto", .Titulo = "FuentePto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.ColumnaTexto,
+        col.Add(New ColumnaGrilla With {.Dato = "FuentePto", .Titulo = "FuentePto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.Texto,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .Ancho = 90,
                                       .CampoObligatorio = True})
         col.Add(New ColumnaGrilla With {.Dato = "Area", .Titulo = "Area", .TipoDato = TipoDatoGrilla.Numero,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Ancho = 80,
                                       .CampoObligatorio = True})
-        col.Add(New ColumnaGrilla With {.Dato = "ValorD", .Titulo = "ValorD", .TipoDato = TipoDatoGrilla.Valor,
+        col.Add(New ColumnaGrilla With {.Dato = "ValorD", .Titulo = "ValorD", .TipoDato = TipoDatoGrilla.Moneda,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
-        col.Add(New ColumnaGrilla With {.Dato = "ValorC", .Titulo = "ValorC", .TipoDato = TipoDatoGrilla.Valor,
+        col.Add(New ColumnaGrilla With {.Dato = "ValorC", .Titulo = "ValorC", .TipoDato = TipoDatoGrilla.Moneda,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
         msg.ListaColumnas = col
         PeldenixVentana.Mostrar(msg, "Importar Movimientos Presupuestales", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)

@@ -109,7 +109,7 @@ Public Class frmInformeEjecucionPresupuestal
         Return New ColumnaGrilla With {
             .Dato = dato,
             .Titulo = titulo,
-            .TipoDato = TipoDatoGrilla.TEXTO,
+            .TipoDato = TipoDatoGrilla.Texto,
             .Ancho = ancho,
             .Alineacion = If(centrado, HorizontalAlignment.Center, HorizontalAlignment.Left),
             .AlineacionHeader = HorizontalAlignment.Center,
@@ -127,11 +127,11 @@ Public Class frmInformeEjecucionPresupuestal
         Return New ColumnaGrilla With {
             .Dato = dato,
             .Titulo = titulo,
-            .TipoDato = TipoDatoGrilla.[DECIMAL],
+            .TipoDato = TipoDatoGrilla.Moneda,
             .Ancho = 140,
             .Alineacion = HorizontalAlignment.Right,
             .AlineacionHeader = HorizontalAlignment.Center,
-            .FormatoEnExcel = FormatoColumna.Numero2Decimales,
+            .FormatoEnExcel = FormatoColumna._decimal,
             .FormatoDatoEnExcel = FormatoMoneda,
             .Nota = nota
         }
@@ -208,7 +208,7 @@ Public Class frmInformeEjecucionPresupuestal
 
             Dim etapa As EtapaEjecucion = EtapaEjecucionHelper.EtapaDesdeColumna(e.HitInfo.Column.FieldName)
             ' Only columns that map to an execution stage open the detail window.
-            If etapa = EtapaEjecucion.Ninguna Then Exit Sub
+            If etapa = EtapaEjecucion.NoEjecuta Then Exit Sub
 
             ' Uses the selected row, which relies on the double-click having selected the clicked
             ' row.

@@ -54,7 +54,7 @@ Public Class frmInformePresupuestoInicial
             New ColumnaGrilla With {
                 .Dato = "TipoPresupuesto",
                 .Titulo = "Tipo",
-                .TipoDato = TipoDatoGrilla.texto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .Ancho = 90,
                 .Alineacion = HorizontalAlignment.Center,
                 .AlineacionHeader = HorizontalAlignment.Center
@@ -62,28 +62,28 @@ Public Class frmInformePresupuestoInicial
             New ColumnaGrilla With {
                 .Dato = "CtaPto",
                 .Titulo = "Rubro",
-                .TipoDato = TipoDatoGrilla.texto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .Ancho = 130,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "NombreCuenta",
                 .Titulo = "Nombre del Rubro",
-                .TipoDato = TipoDatoGrilla.texto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .AutoAncho = True,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "NombreArea",
                 .Titulo = "Área",
-                .TipoDato = TipoDatoGrilla.texto,
+                .TipoDato = TipoDatoGrilla.Texto,
                 .Ancho = 180,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {
                 .Dato = "Valor",
                 .Titulo = "Valor",
-                .TipoDato = TipoDatoGrilla.valor,
+                .TipoDato = TipoDatoGrilla.Moneda,
                 .Ancho = 140,
                 .Alineacion = HorizontalAlignment.Right,
                 .AlineacionHeader = HorizontalAlignment.Center

@@ -70,11 +70,11 @@ Public Class frmInformeTraslados
             New ColumnaGrilla With {
                 .Dato = "Par",
                 .Titulo = "Linea",
-                .TipoDato = TipoDatoGrilla.Entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .Ancho = 55,
                 .Alineacion = HorizontalAlignment.Center,
                 .AlineacionHeader = HorizontalAlignment.Center,
-                .FormatoEnExcel = FormatoColumna.Entero,
+                .FormatoEnExcel = FormatoColumna.Numero,
                 .Nota = "Consecutivo del traslado dentro de su documento."
             },
             ColumnaTexto("CtaPtoOrigen", "Rubro Origen", 130,
@@ -105,7 +105,7 @@ Public Class frmInformeTraslados
                 .Ancho = 150,
                 .Alineacion = HorizontalAlignment.Right,
                 .AlineacionHeader = HorizontalAlignment.Center,
-                .FormatoEnExcel = FormatoColumna.Monetario,
+                .FormatoEnExcel = FormatoColumna._decimal,
                 .FormatoDatoEnExcel = "$ #,##0.00",
                 .Nota = "Apropiación que se mueve del rubro origen al rubro destino."
             },

@@ -276,7 +276,7 @@ Public Class frmModificacionesPresupuestales
             New ColumnaGrilla With {
                 .Dato = "Area",
                 .Titulo = "Area",
-                .TipoDato = TipoDatoGrilla.Entero,
+                .TipoDato = TipoDatoGrilla.Numero,
                 .AlineacionHeader = HorizontalAlignment.Center
             },
             New ColumnaGrilla With {

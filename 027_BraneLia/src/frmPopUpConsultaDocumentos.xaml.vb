@@ -107,7 +107,7 @@ Public Class frmPopUpConsultaDocumentos
         LC.Add(New ColumnaGrilla() With {
                .Dato = "NumeroDocumentoVigencia",
                .Titulo = "Numero Documento",
-               .TipoDato = TipoDatoGrilla.Cadena,
+               .TipoDato = TipoDatoGrilla.Texto,
                .Ancho = 80,
                .Alineacion = HorizontalAlignment.Center,
                .AlineacionHeader = HorizontalAlignment.Center
@@ -123,21 +123,21 @@ Public Class frmPopUpConsultaDocumentos
         LC.Add(New ColumnaGrilla() With {
                .Dato = "Detalle",
                .Titulo = "Detalle",
-               .TipoDato = TipoDatoGrilla.Cadena,
+               .TipoDato = TipoDatoGrilla.Texto,
                .AutoAncho = True,
                .AlineacionHeader = HorizontalAlignment.Center
                })
         LC.Add(New ColumnaGrilla() With {
                .Dato = "NombreTercero",
                .Titulo = "Tercero",
-               .TipoDato = TipoDatoGrilla.Cadena,
+               .TipoDato = TipoDatoGrilla.Texto,
                .Ancho = 200,
                .AlineacionHeader = HorizontalAlignment.Center
                })
         LC.Add(New ColumnaGrilla() With {
                .Dato = "SituacionFondos",
                .Titulo = "Sit. Fondos",
-               .TipoDato = TipoDatoGrilla.Cadena,
+               .TipoDato = TipoDatoGrilla.Texto,
                .Ancho = 80,
                .Alineacion = HorizontalAlignment.Center,
                .AlineacionHeader = HorizontalAlignment.Center
@@ -145,7 +145,7 @@ Public Class frmPopUpConsultaDocumentos
         LC.Add(New ColumnaGrilla() With {
                .Dato = "Valor",
                .Titulo = "Valor",
-               .TipoDato = TipoDatoGrilla.Moneda2,
+               .TipoDato = TipoDatoGrilla.Moneda,
                .Ancho = 140,
                .Alineacion = HorizontalAlignment.Right,
                .AlineacionHeader = HorizontalAlignment.Center
@@ -153,7 +153,7 @@ Public Class frmPopUpConsultaDocumentos
         LC.Add(New ColumnaGrilla() With {
                .Dato = "ValorAfectado",
                .Titulo = "Afectado",
-               .TipoDato = TipoDatoGrilla.Moneda2,
+               .TipoDato = TipoDatoGrilla.Moneda,
                .Ancho = 140,
                .Alineacion = HorizontalAlignment.Right,
                .AlineacionHeader = HorizontalAlignment.Center
@@ -161,7 +161,7 @@ Public Class frmPopUpConsultaDocumentos
         LC.Add(New ColumnaGrilla() With {
                .Dato = "SaldoDisponible",
                .Titulo = "Saldo",
-               .TipoDato = TipoDatoGrilla.Moneda2,
+               .TipoDato = TipoDatoGrilla.Moneda,
                .Ancho = 140,
                .Alineacion = HorizontalAlignment.Right,
                .AlineacionHeader = HorizontalAlignment.Center,
@@ -170,7 +170,7 @@ Public Class frmPopUpConsultaDocumentos
         LC.Add(New ColumnaGrilla() With {
                .Dato = "EstadoDocumento",
                .Titulo = "Estado",
-               .TipoDato = TipoDatoGrilla.Cadena,
+               .TipoDato = TipoDatoGrilla.Texto,
                .Ancho = 90,
                .Alineacion = HorizontalAlignment.Center,
                .AlineacionHeader = HorizontalAlignment.Center

@@ -64,7 +64,7 @@ Public Class frmPopUpDetalleEjecucion
         colums.Add(New ColumnaGrilla With {.Dato = "NombreArea", .Titulo = "Área", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 150, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         colums.Add(New ColumnaGrilla With {.Dato = "Detalle", .Titulo = "Detalle", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         ' .Valor es el valor de la columna que se pulsó (ya resuelto en ResolverValores).
-        colums.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimales, .Ancho = 140, .Alineacion = Windows.HorizontalAlignment.Right, .AlineacionHeader = Windows.HorizontalAlignment.Center})
+        colums.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 140, .Alineacion = Windows.HorizontalAlignment.Right, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         grillaDetalle.Columnas = colums
         ' Footer total under the Valor column, shown as currency with two decimals in the current
         ' culture's format.
@@ -83,10 +83,9 @@ Public Class frmPopUpDetalleEjecucion
             Dim vIng As Decimal = If(EsIngreso, dt.ValorD, dt.ValorC)
             Dim vGas As Decimal = If(EsIngreso, dt.ValorC, dt.ValorD)
             If EtapaEjecucionHelper.EsTraslado(dt.IDSysTipo) Then
-                ' Para un traslado, el valor de la columna es positivo en el destino
-                ' (la columna Rubro desde el crédito, la Fuente desde el contracrédito)
-                ' y negativo en el origen.
-                dt.Valor = If(Etapa = EtapaEjecucion.Rubro, vGas, vIng)
+                ' Para un traslado, la columna Créditos toma el lado del valor (vIng) y la de
+                ' Contracréditos el lado opuesto (vGas), igual que Helper.ArmarFilasEjecucion.
+                dt.Valor = If(Etapa = EtapaEjecucion.Contracreditos, vGas, vIng)
             Else
                 ' Non-transfer rows take vIng times the type's sign; for example vIng 1,000 with a
                 ' sign of -1 gives Valor -1,000.

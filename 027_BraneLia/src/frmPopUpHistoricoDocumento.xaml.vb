@@ -180,7 +180,7 @@ Public Class frmPopUpHistoricoDocumento
         colsVersiones.Add(New ColumnaGrilla With {.Dato = "TotalMovimientos", .Titulo = "Movs.", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 60, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
         colsVersiones.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 140, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center})
         colsVersiones.Add(New ColumnaGrilla With {.Dato = "EstadoDocumento", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 90, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center})
-        colsVersiones.Add(New ColumnaGrilla With {.TipoDato = TipoDatoGrilla.BotonIcono, .Titulo = "Cambios", .Ancho = 80, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .IconoBoton = PackIconKind.Information, .ClickEvento = AddressOf MostrarCambiosVersion})
+        colsVersiones.Add(New ColumnaGrilla With {.TipoDato = TipoDatoGrilla.Boton, .Titulo = "Cambios", .Ancho = 80, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .IconoBoton = PackIconKind.Information, .ClickEvento = AddressOf MostrarCambiosVersion})
         grillaVersiones.Columnas = colsVersiones
     End Sub
 

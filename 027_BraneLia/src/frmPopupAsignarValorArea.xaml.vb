@@ -49,7 +49,7 @@ Partial Public Class frmPopUpAsignarValorArea
         Dim Columnas As New ListaColumnaGrilla
         Columnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Área", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Area", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .Ancho = 120, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 120, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center})
         GridAreas.Columnas = Columnas
     End Sub
 
@@ -58,7 +58,7 @@ Partial Public Class frmPopUpAsignarValorArea
         Dim Columnas As New ListaColumnaGrilla
         Columnas.Add(New ColumnaGrilla With {.Dato = "CodFuenteF", .Titulo = "Fuente", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Columnas.Add(New ColumnaGrilla With {.Dato = "NomFuente", .Titulo = "Nombre Fuente", .AutoAncho = True, .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Decimal, .Editable = True, .Ancho = 120, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Editable = True, .Ancho = 120, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center})
         GridFuente.Columnas = Columnas
 
     End Sub
@@ -82,7 +82,7 @@ Partial Public Class frmPopUpAsignarValorArea
 
         For Each area As Area In ListaAreas
             Dim paraSumar = DocumentoCopy.Movimientos.Where(Function(x) x.CtaPto = MovimientoAtual.CtaPto AndAlso x.Area = area.Id)
-            If TipoMovimiento = TipoMovimiento.Debito Then area.Valor = paraSumar.Sum(Function(x) x.ValorD) Else area.Valor = paraSumar.Sum(Function(x) x.ValorC)
+            If TipoMovimiento = TipoMovimiento.Ingreso Then area.Valor = paraSumar.Sum(Function(x) x.ValorD) Else area.Valor = paraSumar.Sum(Function(x) x.ValorC)
         Next
         GridAreas.Datos = ListaAreas
     End Sub
@@ -138,7 +138,7 @@ Partial Public Class frmPopUpAsignarValorArea
         For Each fuente In ListaFuentes
 
             Dim fuentesParaSumar = DocumentoCopy.Movimientos.Where(Function(x) x.CtaPto = MovimientoAtual.CtaPto AndAlso x.Area = movArea.Id AndAlso x.FuentePto = fuente.CodFuenteF).ToList
-            If TipoMovimiento = TipoMovimiento.Debito Then
+            If TipoMovimiento = TipoMovimiento.Ingreso Then
                 fuente.Valor = fuentesParaSumar.Sum(Function(x) x.ValorD)
             Else
                 fuente.Valor = fuentesParaSumar.Sum(Function(x) x.ValorC)
@@ -155,7 +155,7 @@ Partial Public Class frmPopUpAsignarValorArea
             Dim movExistente = DocumentoCopy.Movimientos.FirstOrDefault(Function(x) x.CtaPto = MovimientoAtual.CtaPto AndAlso x.Area = area.Id AndAlso x.FuentePto = fuente.CodFuenteF)
             If Not IsNothing(movExistente) Then
                 'Existe, modifico el valor
-                If TipoMovimiento = TipoMovimiento.Credito Then
+                If TipoMovimiento = TipoMovimiento.Gasto Then
                     movExistente.ValorC = fuente.Valor
                 Else
                     movExistente.ValorD = fuente.Valor
@@ -179,7 +179,7 @@ Partial Public Class frmPopUpAsignarValorArea
             .Area = area.Id,
             .CtaPto = MovimientoAtual.CtaPto
             }
-        If TipoMovimiento = TipoMovimiento.Credito Then
+        If TipoMovimiento = TipoMovimiento.Gasto Then
             newMov.ValorC = datosFuente.Valor
         Else
             newMov.ValorD = datosFuente.Valor
@@ -193,7 +193,7 @@ Partial Public Class frmPopUpAsignarValorArea
     ''' Changes the area passed in and returns that same instance.
     ''' </summary>
     Private Function CalcularValorTotalDelArea(area As Area) As Area
-        If TipoMovimiento = TipoMovimiento.Credito Then
+        If TipoMovimiento = TipoMovimiento.Gasto Then
             area.Valor = DocumentoCopy.Movimientos.Where(Function(x) x.CtaPto = MovimientoAtual.CtaPto And x.Area = area.Id).Sum(Function(x) x.ValorC)
         Else
             area.Valor = DocumentoCopy.Movimientos.Where(Function(x) x.CtaPto = MovimientoAtual.CtaPto And x.Area = area.Id).Sum(Function(x) x.ValorD)

@@ -32,7 +32,7 @@ Public Class frmSeccionPresupuestal
             New ColumnaGrilla With {.Dato = "CodSeccion", .Titulo = "Código", .Editable = False, .TipoDato = TipoDatoGrilla.Texto},
             New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Nombre", .Editable = False, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "DescripcionSeccion", .Titulo = "Descripción Sección", .Editable = True, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True},
-            New ColumnaGrilla With {.Dato = "Habilitado", .Titulo = "Habilitar", .Editable = True, .TipoDato = TipoDatoGrilla.Logico, .ColorFondo = System.Windows.Media.Brushes.AliceBlue}
+            New ColumnaGrilla With {.Dato = "Habilitado", .Titulo = "Habilitar", .Editable = True, .TipoDato = TipoDatoGrilla.Booleano, .ColorFondo = System.Windows.Media.Brushes.AliceBlue}
             }
         ' Highlights the whole row only while DescripcionSeccion is Nothing. An empty or
         ' whitespace description is not highlighted, yet it is still replaced on accept.

@@ -179,7 +179,7 @@ Public Class frmTrasladoPresupuestal
         Dim vBrochaDestinoFondo As Brush = Resources("brochaDestinoFondo")
 
         Dim vListaColumnas As ListaColumnaGrilla = New ListaColumnaGrilla
-        vListaColumnas.Add(New ColumnaGrilla With {.Dato = "Par", .Titulo = "Linea", .TipoDato = TipoDatoGrilla.Entero, .Ancho = 60, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Numero, .Nota = "Consecutivo del traslado dentro del documento."})
+        vListaColumnas.Add(New ColumnaGrilla With {.Dato = "Par", .Titulo = "Linea", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 60, .Alineacion = HorizontalAlignment.Center, .AlineacionHeader = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Numero, .Nota = "Consecutivo del traslado dentro del documento."})
         vListaColumnas.Add(ColumnaLado("CtaPtoOrigen", "Rubro Origen", 130, vBrochaOrigenTexto, vBrochaOrigenFondo, "Rubro del que sale la apropiación (contracrédito)."))
         vListaColumnas.Add(ColumnaLado("NombreCuentaOrigen", "Nombre Rubro Origen", 0, vBrochaOrigenTexto, vBrochaOrigenFondo, "Nombre del rubro que cede la apropiación."))
         vListaColumnas.Add(ColumnaLado("AreaOrigenTexto", "Area Origen", 170, vBrochaOrigenTexto, vBrochaOrigenFondo, "Área o dependencia que cede la apropiación."))
@@ -187,7 +187,7 @@ Public Class frmTrasladoPresupuestal
         vListaColumnas.Add(ColumnaLado("NombreCuentaDestino", "Nombre Rubro Destino", 0, vBrochaDestinoTexto, vBrochaDestinoFondo, "Nombre del rubro que recibe la apropiación."))
         vListaColumnas.Add(ColumnaLado("AreaDestinoTexto", "Area Destino", 170, vBrochaDestinoTexto, vBrochaDestinoFondo, "Área o dependencia que recibe la apropiación."))
         vListaColumnas.Add(New ColumnaGrilla With {.Dato = "FuenteTexto", .Titulo = "Fuente", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 180, .AlineacionHeader = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Texto, .Nota = "Fuente de financiación, la misma para el origen y el destino."})
-        vListaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Dinero, .Ancho = 150, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna.Dinero, .FormatoDatoEnExcel = "$ #,##0.00", .Nota = "Valor que se mueve del rubro origen al rubro destino."})
+        vListaColumnas.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .Ancho = 150, .Alineacion = HorizontalAlignment.Right, .AlineacionHeader = HorizontalAlignment.Center, .FormatoEnExcel = FormatoColumna._decimal, .FormatoDatoEnExcel = "$ #,##0.00", .Nota = "Valor que se mueve del rubro origen al rubro destino."})
         grillaTraslado.Columnas = vListaColumnas
     End Sub
 

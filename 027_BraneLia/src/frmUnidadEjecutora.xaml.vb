@@ -62,7 +62,7 @@ Public Class frmUnidadEjecutora
         lc.Add(New ColumnaGrilla With {.Dato = "CodSeccion", .Titulo = "Codigo Seccion", .TipoDato = TipoDatoGrilla.Texto})
         lc.Add(New ColumnaGrilla With {.Dato = "CodigoUnidad", .Titulo = "Codigo Unidad", .TipoDato = TipoDatoGrilla.Texto})
         lc.Add(New ColumnaGrilla With {.Dato = "NombreUnidad", .Titulo = "Nombre Unidad", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
-        lc.Add(New ColumnaGrilla With {.Dato = "Responsable", .Titulo = "Responsable", .TipoDato = TipoDatoGrilla.Objeto})
+        lc.Add(New ColumnaGrilla With {.Dato = "Responsable", .Titulo = "Responsable", .TipoDato = TipoDatoGrilla.Texto})
 
         GridUnidadEjecutora.Columnas = lc
     End Sub

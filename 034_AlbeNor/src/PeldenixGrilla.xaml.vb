@@ -291,6 +291,16 @@ Public Class PeldenixGrilla
             End If
         End Set
     End Property
+    ''' <summary>Controls shown in the header bar, before the grid's own buttons (e.g. an "Agregar" button).</summary>
+    <Category("PeldenixPropiedades")>
+    Public Property ControlesAdicionales As Object
+        Get
+            Return pnlControlesAdicionales.Content
+        End Get
+        Set(value As Object)
+            pnlControlesAdicionales.Content = value
+        End Set
+    End Property
     <Category("PeldenixPropiedades")>
     Public Property SubTituloColorLetra As Media.Brush
         Get
@@ -1515,8 +1525,14 @@ Public Class PeldenixGrilla
         End Try
         Return resultado
     End Function
+    ''' <summary>Resource key of a DataTemplate that the grid shows as a last column of row buttons (bind to RowData.Row).</summary>
+    Public Shared ReadOnly ColumnaAcciones As String = "ColumnaAcciones"
     Private Sub CambioListaColumnas(sender As Object, e As EventArgs)
         ActualizarGrid(grid, _Columnas, view)
+        If Resources.Contains(ColumnaAcciones) Then
+            Dim acciones As New ColumnaGrilla With {.Dato = ColumnaAcciones, .Titulo = "", .PlantillaContenido = CType(Resources(ColumnaAcciones), DataTemplate)}
+            acciones.GenerarColumna(grid)
+        End If
     End Sub
     ''' <summary>
     ''' Every column is removed and rebuilt from the list. Settings made straight on grid
