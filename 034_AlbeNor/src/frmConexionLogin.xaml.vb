@@ -125,6 +125,7 @@ Public Class frmConexionLogin
                     RegistroWindows.Inicio.Servidor = instancia
                 End If
                 RegistroWindows.Inicio.UsuarioIngresa = usuario
+                SocketSolicitaTransaccion.UsuarioIngresa = usuario
                 PeldenixVentana.Cerrar(JsonConvert.SerializeObject(New With {.parametros = respuestas.Item2, .servidor = domain, .instancia = server, .usuario = usuario, .clave = contraseña}), Me)
             Else
                 Dim mensaje = respuestas.Item1.DetalleTexto()

@@ -241,6 +241,7 @@ Public Class frmIngresoAutomatico
             ' value is written back to the registry and used to authenticate.
             Usuario = respParametros.Item2.Login
             RegistroWindows.Inicio.UsuarioIngresa = Usuario
+            SocketSolicitaTransaccion.UsuarioIngresa = Usuario
             RegistroWindows.IngresoAutomatico.Usuario = Usuario
 
             ' Cloud mode sends the company's Numero, otherwise its Codigo. Both go through CInt.
