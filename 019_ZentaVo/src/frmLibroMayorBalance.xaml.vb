@@ -172,7 +172,7 @@ Public Class frmLibroMayorBalance
             Dim NumeroInicial As Integer = CInt(txbNumeroInicial.ValordelControl)
 
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
-            Dim Reporte As XtraReport = Await Task.Run(Function() ReportControllerContabilidad.GetRptLibroMayorBalance(CType(Parametros.GetReportSesion(), ReportSesionInfo), ListaLibroMayorBalance, ImprimeNomEmpresa, ImprimeNitEmp, ImprimeTituloInforme, ImprimeNPagina, NumeroInicial))
+            Dim Reporte As XtraReport = Await Task.Run(Function() ReportControllerContabilidad.GetRptLibroMayorBalance(CType(Parametros.GetReportSesion(), ReportSesionInfo), ListaLibroMayorBalance, ImprimeNomEmpresa, ImprimeTituloInforme, ImprimeNitEmp, ImprimeNPagina, NumeroInicial))
             PeldenixCargando.RemoveCargando(Me)
 
             PeldenixRptVisualizar.PrevisualizarReporte(Reporte, Nothing, True)

@@ -252,9 +252,7 @@ Partial Public Class PeldenixModulo
     ''' <summary>
     ''' Converts a server deletion record (server table name plus IDTabla) into the local cache's
     ''' table name and Id. The result is filled in only when the table name is one of those below
-    ''' and the Id is found in the matching in-memory list. Otherwise NombreTabla and Id keep the
-    ''' defaults of a new DatosTablaLocal, so callers should check NombreTabla before acting on the
-    ''' result.
+    ''' and the Id is found in the matching in-memory list. Otherwise the result is Nothing.
     ''' </summary>
     Private Shared Function SeleccionarDatosTabla(itemEliminado As DatosEliminados) As DatosTablaLocal
         ' The local names set here are the same strings that ObtenerNumeroTablaLocal numbers. No

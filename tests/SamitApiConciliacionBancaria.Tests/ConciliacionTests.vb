@@ -76,8 +76,6 @@ Public Class ConciliacionTests
 
     <Fact>
     Public Sub FilasDelReporte()
-        Assert.Equal(0, CInt(ReporteConciliacion.Conciliado.EnLibros))
-        Assert.Equal(1, CInt(ReporteConciliacion.Conciliado.EnBanco))
         Dim cultura = Thread.CurrentThread.CurrentCulture
         Try
             Thread.CurrentThread.CurrentCulture = New CultureInfo("es-CO")

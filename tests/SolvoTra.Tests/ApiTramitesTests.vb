@@ -139,6 +139,17 @@ Public Class ApiTramitesTests
         Assert.Equal("ERROR", ApiTramites.GetHistorialDeAccionesDetalladas("{}").Item1.Estado)
     End Sub
 
+    <Fact> ' 016-09 (unused members)
+    Public Sub PasoSueltoYAsignados()
+        Srv.FijarRespuestaOk(Set_ & "GuardarPasoFlujo", Nothing)
+        Assert.Equal("OK", ApiTramites.SetPasoFlujo(New PasosFlujos With {.Id = "A"}, "[]").Estado)
+        Dim c = Cuerpo(Set_ & "GuardarPasoFlujo")
+        Assert.Equal("A", CStr(c("pasoFlujo")("Id")))
+        Assert.Equal("[]", CStr(c("acciones")))
+        Srv.FijarRespuesta(Get_ & "GetAsignados", Fallo)
+        Assert.Empty(ApiTramites.GetAsignados().Item2)
+    End Sub
+
     <Fact> ' 016-08
     Public Sub RegistroDeErroresEnElServidor()
         Dim log As IAppLogWriter = New ApiAppLogWriter(Set_ & "GuardarLog")

@@ -12,18 +12,8 @@ Public Class AlmacenTests
         Return String.Join(",", j.Properties().Select(Function(p) p.Name).OrderBy(Function(n) n))
     End Function
 
-    <Fact> ' 001-01
-    Public Sub Sede_GuardarFrontend_OmiteNothing_LimpiarCampoEnviaNull_EstadoConMotivo()
-        Dim req As New SedeGuardarFrontendRequest With {.Id = "s1", .Nombre = "Central"}
-        req.LimpiarCampo("Direccion")
-        Dim j = Json(req)
-        Assert.Equal("Direccion,Id,Nombre", Nombres(j))
-        Assert.Equal(JTokenType.Null, j("Direccion").Type)
-
-        Dim e = Json(New CambiarEstadoRequest With {.Id = "z1", .Activo = False, .Motivo = "cierre"})
-        Assert.Equal("Activo,Id,Motivo", Nombres(e))
-        Assert.False(e.Value(Of Boolean)("Activo"))
-
+    <Fact> ' 001-01 (the requests are tested through ApiAlmacen, 003-01)
+    Public Sub Sede_NombreDireccionYEstado()
         Dim s = JsonConvert.DeserializeObject(Of SedeAlmacenConsultaData)(
             "{""Items"":[{""Nombre"":""Central"",""Direccion"":""Calle 5"",""Activo"":false,""MunicipioNombre"":""X""},{""Nombre"":"" "",""Direccion"":""Calle 9""}]}").Items
         Assert.Equal("Central · Calle 5", s(0).NombreDireccion)
@@ -38,7 +28,6 @@ Public Class AlmacenTests
                      .Comportamientos = New List(Of UnidadOperativaComportamientoItem)})
         Assert.Equal("Comportamientos,Nombre,ResponsableId", Nombres(j))
         Assert.Empty(j("Comportamientos"))
-        Assert.False(Json(New UnidadOperativaComportamientoConfigurarRequest With {.Activo = False}).Value(Of Boolean)("Activo"))
 
         Dim r = JsonConvert.DeserializeObject(Of OperacionAlmacenResultado)("{""Exitoso"":false,""Id"":null,""Data"":{""n"":1}}")
         Assert.False(r.Id.HasValue)

@@ -19,7 +19,7 @@ Public Class ApiAlmacenTests
         Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
     End Function
 
-    <Fact> ' 003-01 sites and zones
+    <Fact> ' 003-01 sites and zones, 001-01
     Public Sub Sedes_ConsultaYGuardadoConCampoLimpiado()
         Srv.FijarRespuestaOk(Get_ & "ConsultarSedes", New With {.TotalRegistros = 1, .Items = {New With {.Nombre = "Central", .Activo = True}}})
         Dim res = ApiAlmacen.ConsultarSedes(New SedeConsultaRequest With {.Estado = "Activo"})
@@ -30,14 +30,16 @@ Public Class ApiAlmacenTests
         Dim req As New SedeGuardarFrontendRequest With {.Id = "s1"}
         req.LimpiarCampo("Direccion")
         ApiAlmacen.GuardarSede(req)
-        Assert.Equal(JTokenType.Null, Cuerpo(Set_ & "GuardarSede")("Direccion").Type)
+        Dim c = Cuerpo(Set_ & "GuardarSede")
+        Assert.Equal({"Direccion", "Id"}, c.Properties().Select(Function(x) x.Name).OrderBy(Function(n) n)) ' a member left as Nothing is omitted
+        Assert.Equal(JTokenType.Null, c("Direccion").Type)
 
         Srv.FijarRespuestaOk(Set_ & "CambiarEstadoZona", Nothing)
         Assert.Equal(ApiEstado.OK, ApiAlmacen.CambiarEstadoZona(New CambiarEstadoRequest With {.Id = "z1", .Activo = False, .Motivo = "cierre"}).Resultado)
         Assert.Equal("cierre", Cuerpo(Set_ & "CambiarEstadoZona")("Motivo").ToString())
     End Sub
 
-    <Fact> ' 003-02 operating units
+    <Fact> ' 003-02 operating units, 001-02
     Public Sub UnidadOperativa_GuardarDevuelveId_YConfiguraComportamiento()
         Dim id = Guid.NewGuid()
         Srv.FijarRespuestaOk(Set_ & "GuardarUnidadOperativa", New With {.Exitoso = True, .Id = id})
