@@ -1,3 +1,5 @@
+' Stand-in for FontAwesome.Sharp (not served by the package registry): IconImage with the icons the XAML of
+' 025_AlvoVan uses, called members only. It draws nothing.
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Markup
