@@ -304,24 +304,8 @@ Public NotInheritable Class AppLogger
 End Class
 
 
-Public Class CarteraPeldenix
-    Property Cuenta As String
-    Property Valor As Decimal
-    Property Tercero As String
-    Property NombreTercero As String
-    Property Telefono1 As String
-    Property Telefono2 As String
-    Property Correo As String
-    Property Direccion As String
-    Property CodDep As String
-    Property CodMun As String
-    Property FechaDoc As Date
-    Property FechaVence As Date
-    Property Cuotas As DataTable
-    Property CantCuotas As Integer
-End Class
 Public Class CarteraResultado
-    Property CarteraVencida As List(Of CarteraPeldenix)
-    Property CarteraPorVencer As List(Of CarteraPeldenix)
+    Property CarteraVencida As List(Of BelveRo.CarteraPeldenix)
+    Property CarteraPorVencer As List(Of BelveRo.CarteraPeldenix)
 
 End Class

@@ -5,8 +5,13 @@ Public Class SaldosTerceros
     Public Property Cuenta As String
     Public Property NomCuenta As String
 
-    Public Property Tercero As String
+    ''' <summary>
+    ''' Long, so identifiers beyond the Integer range fit.
+    ''' </summary>
+    Public Property Tercero As Long
+    Public Property Establecimiento As Integer
     Public Property Nombre As String
+    Public Property EstablecimientoNombre As String
 
     Public Property SA As Decimal
     Public Property DB As Decimal

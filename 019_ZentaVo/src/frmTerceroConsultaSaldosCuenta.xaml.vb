@@ -25,7 +25,7 @@ Public Class frmTerceroConsultaSaldosCuenta
     ''' <summary>
     ''' This stays Nothing until the first successful query.
     ''' </summary>
-    Private ListaTerceroConsultaSaldosCuenta As List(Of ElreNor.SaldosTerceros)
+    Private ListaTerceroConsultaSaldosCuenta As List(Of SaldosTerceros)
 
     <PermisoSistema(2280)>
     Private ModificarOficina As Boolean = True
@@ -193,7 +193,7 @@ Public Class frmTerceroConsultaSaldosCuenta
     End Sub
 
     Private Sub GrillaSaldosTercerosCuenta_SeleccionaItem(sender As Object, e As EventArgs)
-        Dim saldoCuenta As ElreNor.SaldosTerceros = grillaSaldosTercerosCuenta.ItemSeleccionado
+        Dim saldoCuenta As SaldosTerceros = grillaSaldosTercerosCuenta.ItemSeleccionado
         If IsNothing(saldoCuenta) Then Return
 
         Dim oficina As Integer

@@ -9,6 +9,8 @@ Public Class CarteraPeldenix
     Property Direccion As String
     Property CodDep As String
     Property CodMun As String
+    Property FechaDoc As Date
+    Property FechaVence As Date
     Property Cuotas As DataTable
     Property CantCuotas As Integer
     Shared Function GetCarteraPorDocumento(ByVal empresa As String, ByVal año As String, ByVal tercero As Long) As WebRespuesta

@@ -1208,7 +1208,7 @@ Public Class ReportControllerContabilidad
     End Function
 
     Public Shared Function GetRptSaldoTerceroPorCuenta(
-        listaSaldos As List(Of SaldosTerceros),
+        listaSaldos As List(Of BelneLio.SaldosTerceros),
         esTerceroEstab As Boolean,
         reportSesion As ReportSesionInfo) As DevExpress.XtraReports.UI.XtraReport
 

@@ -22,7 +22,7 @@ Public Class frmPlanPeldenixDetalles
             If Resp.Estado = "OK" AndAlso Not IsNothing(Resp.ObjetoRes) Then
                 ' Only the first debt entry is shown. An empty list yields Nothing and hides the
                 ' panel.
-                Dim ldeuda = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of VelraRo.CarteraPeldenix))(Resp.ObjetoRes.ToString()).FirstOrDefault
+                Dim ldeuda = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of CarteraPeldenix))(Resp.ObjetoRes.ToString()).FirstOrDefault
 
                 pnlCarteraPeldenix.Visibility = If(Not IsNothing(ldeuda), Visibility.Visible, Visibility.Collapsed)
                 If Not IsNothing(ldeuda) Then

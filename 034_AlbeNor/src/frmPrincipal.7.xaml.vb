@@ -206,13 +206,13 @@ Partial Public Class frmPrincipal
         Dim carteras = Await ConsultarCarteraSiEsNecesario()
         If Not IsNothing(carteras) Then
             'Muestra solo la primera de cada lista
-            Dim carteraPorVencer As CarteraPeldenix = carteras.CarteraPorVencer.FirstOrDefault()
+            Dim carteraPorVencer As BelveRo.CarteraPeldenix = carteras.CarteraPorVencer.FirstOrDefault()
             Dim vencido As Boolean = MostrarNotificacionCarteraPorVencer(carteraPorVencer)
 
             ' The overdue notice is considered only when the upcoming-balance notice returns
             ' False.
             If Not vencido Then
-                Dim carteraVencida As CarteraPeldenix = carteras.CarteraVencida.FirstOrDefault()
+                Dim carteraVencida As BelveRo.CarteraPeldenix = carteras.CarteraVencida.FirstOrDefault()
                 MostrarNotificacionCarteraVencida(carteraVencida)
             End If
         End If

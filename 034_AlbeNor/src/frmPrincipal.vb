@@ -278,7 +278,7 @@ Partial Public Class frmPrincipal
     ''' </summary>
     ''' <param name="carteraVencida"></param>
     ''' <returns>Devuelve True si se mostró la notificación y False si no lo hizo</returns>
-    Private Function MostrarNotificacionCarteraVencida(carteraVencida As CarteraPeldenix) As Boolean
+    Private Function MostrarNotificacionCarteraVencida(carteraVencida As BelveRo.CarteraPeldenix) As Boolean
         ' A null cartera returns False before the interval is checked, so the last-shown time
         ' stays as it was.
         If IsNothing(carteraVencida) Then Return False
@@ -326,7 +326,7 @@ Partial Public Class frmPrincipal
     ''' </summary>
     Private ReadOnly frecuenciaMinutosCarteraPorVencer = 45
     Private ultimaVezMostroCarteraPorVencer As DateTime = Nothing
-    Private Function MostrarNotificacionCarteraPorVencer(carteraPorVencer As CarteraPeldenix) As Boolean
+    Private Function MostrarNotificacionCarteraPorVencer(carteraPorVencer As BelveRo.CarteraPeldenix) As Boolean
         If IsNothing(carteraPorVencer) Then Return False
         'Debo mostrar una notificación cada -n- segundos parámetro
         If Not DeboMostrarNotificacionPorVencer() Then Return False
