@@ -6,6 +6,7 @@ Public Class Cliente
     Public Property Codigo As Integer
     Public Property TipoIdentificacion As String
     Public Property Identificacion As Long
+    Public Property Establecimiento As Integer
     Public Property DigitoVerificacion As String
     Public Property PrimerApellido As String
     Public Property SegundoApellido As String
