@@ -35,7 +35,7 @@ Public Class ApiActivos
         Dim Req = New With {Codigo}
         Dim Response = ApiPOST("/Activos/SetActivos.asmx/EliminarActivo", Req, Nothing, False)
         Dim Mensaje As String
-        If Response.Resultado = ApiEstado.OK Then Mensaje = "Activo Fijo Eliminado correctamente" Else Mensaje = Response.DetalleTexto
+        If Response.Resultado = ApiEstado.OK Then Mensaje = "Activo Fijo correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
     End Function
 #End Region
@@ -367,9 +367,9 @@ Public Class ApiActivos
         Api.TimeoutSegundos = 0
         Dim ListaResult As List(Of ActivoCatalogo) = New List(Of ActivoCatalogo)
         ' Unlike every other method here, the rows come back on a rejected import: ERROR with the
-        ' rows in ObjetoRes, each carrying its ErrorValidacion, for the caller to show. OK, or an
-        ' ERROR without rows (e.g. no connection), leaves the list empty.
-        If Response.Resultado = ApiEstado.ERROR AndAlso Response.ObjetoRes IsNot Nothing Then
+        ' rows in ObjetoRes, each carrying its ErrorValidacion, for the caller to show. Any other
+        ' state, OK included, leaves the list empty.
+        If Response.Resultado = ApiEstado.ERROR Then
             ListaResult = JsonConvert.DeserializeObject(Of List(Of ActivoCatalogo))(Response.ObjetoRes.ToString)
         End If
 

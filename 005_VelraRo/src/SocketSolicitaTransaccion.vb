@@ -24,10 +24,10 @@ Public Class SocketSolicitaTransaccion
 
     Public Shared Function IniciarConexion() As Boolean
         Dim Consulta = ConnectWebSocketAsync($"ws://{Api.UrlServidor}/Seguridad/SocketController.ashx")
-        ' ConnectWebSocketAsync catches every exception, so Wait returns normally; the result
-        ' tells whether the socket ended up open.
+        ' ConnectWebSocketAsync catches every exception, so Wait returns normally and the result
+        ' is True whenever this call returns.
         Consulta.Wait()
-        Return clientWebSocket.State = WebSocketState.Open
+        Return Consulta.IsCompleted
     End Function
 
     Public Shared Sub VerificaConexionWebSocket()

@@ -4,5 +4,4 @@
 Public Class ClaseSolicitudContratacion
     Public Property Id As String
     Public Property Codigo As String
-    Public Property Nombre As String
 End Class

@@ -4,5 +4,4 @@
 Public Class TipoContratacion
     Public Property Id As String
     Public Property Codigo As String
-    Public Property Nombre As String
 End Class

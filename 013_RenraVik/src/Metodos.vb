@@ -29,8 +29,8 @@ Public Property Detalles As New List(Of PedidoDetalle)
 Public Property Estados As New List(Of PedidoEstado)
 End Class
 ''' <summary>
-''' Line item of an order. The read-only properties below that read PresentacionDatos fall back to an
-''' empty string or zero when it is Nothing.
+''' Line item of an order. The read-only properties below fall back to an empty string or zero when
+''' PresentacionDatos is Nothing.
 ''' </summary>
 Public Class PedidoDetalle
 Public Property Id As Integer
@@ -93,7 +93,9 @@ End Property
 
 Public ReadOnly Property ValorTotal As Decimal
 Get
-' Adds this line's own Valor and ValorIva, e.g. 1000 + 190 = 1190, with or without PresentacionDatos.
+If IsNothing(PresentacionDatos) Then Return 0
+' Adds this line's own Valor and ValorIva, e.g. 1000 + 190 = 1190. The check above still returns 0
+' when PresentacionDatos is Nothing, so the total depends on the package data being loaded.
 Return System.Decimal.Add(Valor, ValorIva)
 End Get
 End Property

@@ -9,9 +9,9 @@ Public Class ValidadorAccionesSinDestino
             If paso.Acciones Is Nothing Then Continue For
 
             For Each accion In paso.Acciones
-                ' An action that does not require a destination passes only if its target is its
-                ' own step, compared ignoring case. Any other value is reported.
-                If Not accion.RequierePasoHacia AndAlso Not String.Equals(accion.IdPasoHacia, paso.Id, StringComparison.OrdinalIgnoreCase) Then
+                ' An action that does not require a destination passes if its target is blank (the
+                ' flow's end) or its own step, compared ignoring case. Any other value is reported.
+                If Not accion.RequierePasoHacia AndAlso Not String.IsNullOrWhiteSpace(accion.IdPasoHacia) AndAlso Not String.Equals(accion.IdPasoHacia, paso.Id, StringComparison.OrdinalIgnoreCase) Then
                     resultado.Errores.Add(New ErrorValidacionFlujo With {
                         .NombrePaso = paso.NombrePaso,
                         .IdPaso = paso.Id,

@@ -15,9 +15,10 @@
 '   End Using
 ' Envelope (parsed by VelraRo.ApiResponse): {"Resultado":0|1,"Estado":"OK"|"ERROR","Detalle":[...],
 ' "ObjetoRes":...,"ObjetoValidacion":...}. A reply set by a test wins over a file. A path with no reply
-' gets Resultado ERROR with a detail. Licence calls (any path containing "Licencia": Seguridad
-' GetLicenciaConsulta, GetCantidadEmpresasPorLicencia, GuardarLicenciaPeldenix; BelveRo
-' /Licencia/SetServidorLicencia.ashx, /GetData.asmx/GetConsultaLicencia) are always refused.
+' gets Resultado ERROR with a detail. The vendor-licence calls (RutasLicencia: Seguridad
+' GetLicenciaConsulta, GetCantidadEmpresasPorLicencia, SetLicenciaPeldenix; BelveRo
+' /Licencia/SetServidorLicencia.ashx, /GetData.asmx/GetConsultaLicencia) are always refused; the payroll
+' leave-of-absence paths (Nomina GetLicencia, SetLicencia, EliminarNominaLicencia) answer like any other.
 Imports System.Collections.Concurrent
 Imports System.Collections.Specialized
 Imports System.IO
@@ -135,9 +136,13 @@ Public Class Servidor
         End Try
     End Sub
 
+    Private Shared ReadOnly RutasLicencia As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+        "/Seguridad/ApiSeguridad.asmx/GetLicenciaConsulta", "/Seguridad/ApiSeguridad.asmx/GetCantidadEmpresasPorLicencia",
+        "/Seguridad/ApiSeguridad.asmx/SetLicenciaPeldenix", "/Licencia/SetServidorLicencia.ashx", "/GetData.asmx/GetConsultaLicencia"}
+
     Private Function Responder(ruta As String) As String
         ' Detalle as one string here: BelveRo's licence client reads Detalle as a String, VelraRo takes it as one line.
-        If ruta.IndexOf("Licencia", StringComparison.OrdinalIgnoreCase) >= 0 Then Return Sobre("ERROR", "Licencia no válida: el servidor de prueba no concede licencias", Nothing)
+        If RutasLicencia.Contains(ruta) Then Return Sobre("ERROR", "Licencia no válida: el servidor de prueba no concede licencias", Nothing)
         Dim respuesta As String = Nothing
         If _respuestas.TryGetValue(ruta, respuesta) Then Return respuesta
         If _carpeta IsNot Nothing Then

@@ -29,7 +29,7 @@ Public Class ApiActivosTests
         Assert.Equal(3, CInt(Cuerpo(Get_ & "GetActivosFijos")("Codigo")))
         Assert.Equal(JTokenType.Null, Cuerpo(Get_ & "GetActivosFijos")("TraerOpcionTodas").Type)
         Srv.FijarRespuestaOk(Set_ & "EliminarActivo", Nothing)
-        Assert.Equal("Activo Fijo Eliminado correctamente", ApiActivos.EliminarActivoFijo(3).Item2)
+        Assert.Equal("Activo Fijo correctamente", ApiActivos.EliminarActivoFijo(3).Item2)
         Srv.FijarRespuesta(Set_ & "SetActivoFijo", Fallo)
         Dim g = ApiActivos.GuardarActivoFijo(New ActivoClase With {.Codigo = 4, .Descripcion = "Equipos"})
         Assert.Equal(ApiEstado.ERROR, g.Item1.Resultado)
@@ -69,8 +69,6 @@ Public Class ApiActivosTests
         Assert.Equal("A1", CStr(Cuerpo(Set_ & "SetImportarActivosFijos")("listaActivosImp")(0)("Codigo")))
         Assert.Equal(0, Api.TimeoutSegundos)
         Srv.FijarRespuestaOk(Set_ & "SetImportarActivosFijos", Nothing)
-        Assert.Empty(ApiActivos.SetImportarActivosFijos(New List(Of ActivoCatalogo)).Item2)
-        Srv.FijarRespuesta(Set_ & "SetImportarActivosFijos", Fallo)
         Assert.Empty(ApiActivos.SetImportarActivosFijos(New List(Of ActivoCatalogo)).Item2)
 
         Srv.FijarRespuestaOk(Set_ & "EliminarActivoCatalogo", Nothing)

@@ -71,6 +71,11 @@ Public Class ApiNominaTests
         Srv.FijarRespuestaOk(GetN & "GetPrimaPorLiquidacion", Nothing)
         Assert.Null(ApiNomina.GetPrimaPorLiquidacion(5).Item2)
         Assert.Equal(5, CInt(Cuerpo(GetN & "GetPrimaPorLiquidacion")("Liquidacion")))
+        ' Leaves of absence answer like any other path: only the vendor-licence paths are refused.
+        Srv.FijarRespuestaOk(GetN & "GetLicencia", {New With {.Id = 7, .Liquidacion = 5, .CantidadDias = 3}})
+        Assert.Equal(3, ApiNomina.GetLicencia(5).Item2.Single.CantidadDias)
+        Srv.FijarRespuestaOk(SetN & "SetLicencia", Nothing)
+        Assert.Equal(ApiEstado.OK, ApiNomina.GuardarLicencia(New NominaLicencia With {.Liquidacion = 5}).Resultado)
     End Sub
 
     <Fact> ' 012-05

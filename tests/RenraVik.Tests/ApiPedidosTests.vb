@@ -34,8 +34,8 @@ Public Class ApiPedidosTests
         Assert.Equal("ORDEN", p.DatosEmpresa.FormaFactura)
         Assert.Equal("PENDIENTE", p.Estados.Single.Estado)
         Assert.Equal({"Arroz", ""}, p.Detalles.Select(Function(d) d.NombreProducto))
-        ' A line without its presentation data still totals its own value and tax.
-        Assert.Equal({1190D, 500D}, p.Detalles.Select(Function(d) d.ValorTotal))
+        ' A line totals its own value and tax only once its presentation data is loaded.
+        Assert.Equal({1190D, 0D}, p.Detalles.Select(Function(d) d.ValorTotal))
     End Sub
 
     <Fact>

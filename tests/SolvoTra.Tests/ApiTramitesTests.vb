@@ -93,6 +93,11 @@ Public Class ApiTramitesTests
         Dim errores = New ValidadorFlujo().Validar(pasos).Errores.Select(Function(e) e.Mensaje).ToList()
         Assert.Contains("El paso final 'Cerrar' no puede transicionar al paso 'A'. Solo puede apuntarse a sí mismo.", errores)
         Assert.Contains("El flujo debe tener exactamente un paso inicial.", errores)
+        ' An action that needs no destination may end the flow with a blank target; another step is reported.
+        pasos(2).Acciones.Add(New PasosFlujosAcciones With {.Nombre = "ARCHIVAR", .IdPasoHacia = ""})
+        Assert.Empty(New ValidadorFlujo().Validar(pasos).Errores.Where(Function(e) e.Mensaje.Contains("'ARCHIVAR'")))
+        pasos(2).Acciones(0).IdPasoHacia = "A"
+        Assert.Contains(New ValidadorFlujo().Validar(pasos).Errores, Function(e) e.Mensaje.Contains("'ARCHIVAR'") AndAlso e.Mensaje.EndsWith("tiene uno configurado."))
     End Sub
 
     <Fact> ' 016-04

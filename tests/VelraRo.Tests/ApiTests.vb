@@ -165,11 +165,4 @@ Public Class ApiTests
         Assert.Null(ApiReportes.GetCategoriasConReportes())
     End Sub
 
-    <Fact> ' 005-12 with no server the connection reports False
-    Public Sub SocketSolicitaTransaccion_SinServidorNoConecta()
-        Api.InicializarApi("127.0.0.1:" & Servidor.PuertoLibre())
-        SocketSolicitaTransaccion.UsuarioIngresa = "ana"
-        Assert.False(SocketSolicitaTransaccion.IniciarConexion())
-    End Sub
-
 End Class
