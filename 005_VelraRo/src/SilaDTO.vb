@@ -4,8 +4,8 @@
 Public Class EntidadBancaria
     ''' <summary>
     ''' Codigo is a String, so these numeric codes are stored as text such as "1059"; look banks up
-    ''' by that text. This shared list is one instance for every caller, so any change to it is seen
-    ''' everywhere.
+    ''' by that text. Two names end with a space, so compare names after trimming. This shared list
+    ''' is one instance for every caller, so any change to it is seen everywhere.
     ''' </summary>
     Public Shared ListaBancos As New List(Of EntidadBancaria) From {
         New EntidadBancaria() With {.Codigo = 1059, .Nombre = "BANCAMIA S.A."},
@@ -18,7 +18,7 @@ Public Class EntidadBancaria
         New EntidadBancaria() With {.Codigo = 1051, .Nombre = "BANCO DAVIVIENDA"},
         New EntidadBancaria() With {.Codigo = 1001, .Nombre = "BANCO DE BOGOTA"},
         New EntidadBancaria() With {.Codigo = 1023, .Nombre = "BANCO DE OCCIDENTE"},
-        New EntidadBancaria() With {.Codigo = 1062, .Nombre = "BANCO FALABELLA"},
+        New EntidadBancaria() With {.Codigo = 1062, .Nombre = "BANCO FALABELLA "},
         New EntidadBancaria() With {.Codigo = 1012, .Nombre = "BANCO GNB SUDAMERIS"},
         New EntidadBancaria() With {.Codigo = 1006, .Nombre = "BANCO ITAU"},
         New EntidadBancaria() With {.Codigo = 1060, .Nombre = "BANCO PICHINCHA S.A."},
@@ -28,7 +28,7 @@ Public Class EntidadBancaria
         New EntidadBancaria() With {.Codigo = 1007, .Nombre = "BANCOLOMBIA"},
         New EntidadBancaria() With {.Codigo = 1061, .Nombre = "BANCOOMEVA S.A."},
         New EntidadBancaria() With {.Codigo = 1283, .Nombre = "CFA COOPERATIVA FINANCIERA"},
-        New EntidadBancaria() With {.Codigo = 1009, .Nombre = "CITIBANK"},
+        New EntidadBancaria() With {.Codigo = 1009, .Nombre = "CITIBANK "},
         New EntidadBancaria() With {.Codigo = 1370, .Nombre = "COLTEFINANCIERA"},
         New EntidadBancaria() With {.Codigo = 1292, .Nombre = "CONFIAR COOPERATIVA FINANCIERA"},
         New EntidadBancaria() With {.Codigo = 1289, .Nombre = "COTRAFA"},
