@@ -5,8 +5,8 @@ Imports DevExpress.Xpf.Editors
 ''' <summary>
 ''' Input of a text, number, date, yes/no or list value with its title: the sibling of PeldenixBusq
 ''' for values that need no search. TipodeDatos picks the editor (Fecha a date picker, SiNo a check
-''' box, the others a text box that formats numbers on leaving); ModoComboBox shows a list taken from
-''' ItemsSource or OpcionesCombo. ValordelControl holds the typed value and can be bound.
+''' box, the others a text box that formats numbers on leaving); a list (ModoComboBox) is shown as soon as
+''' items are given through ItemsSource, OpcionesCombo or ValoresCombo. ValordelControl holds the typed value and can be bound.
 ''' </summary>
 Public Class PeldenixTexto
 
@@ -14,6 +14,10 @@ Public Class PeldenixTexto
         DependencyProperty.Register("ValordelControl", GetType(Object), GetType(PeldenixTexto),
                                     New FrameworkPropertyMetadata(Nothing, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault,
                                                                   AddressOf ValordelControl_Cambiado, AddressOf ValordelControl_Ajustar))
+
+    Public Shared ReadOnly ItemsSourceProperty As DependencyProperty =
+        DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(PeldenixTexto),
+                                    New PropertyMetadata(Nothing, AddressOf ItemsSource_Cambiado))
 
     Private _TipodeDatos As TipodeDato = TipodeDato.Cadena
     Private _ModoComboBox As Boolean
@@ -24,6 +28,8 @@ Public Class PeldenixTexto
     Private _MensajedeAyuda As Object
     Private _OpcionesCombo As String
     Private _ValoresCombo As String
+    Private _ValorRequerido As String
+    Private _ValorOpcional As String
     Private _AlineacionTitulo As AlinearTexto
     ' True while the editor itself writes ValordelControl, so the editor is not rewritten under the caret.
     Private _desdeEditor As Boolean
@@ -170,7 +176,7 @@ Public Class PeldenixTexto
         End Set
     End Property
 
-    ''' <summary>Shows a drop-down list instead of the editor of TipodeDatos.</summary>
+    ''' <summary>Shows a drop-down list instead of the editor of TipodeDatos; set by itself when items are given.</summary>
     Public Property ModoComboBox As Boolean
         Get
             Return _ModoComboBox
@@ -237,14 +243,23 @@ Public Class PeldenixTexto
 #End Region
 
 #Region "Lista"
+    ''' <summary>Items of the list; giving items shows the list.</summary>
     Public Property ItemsSource As IEnumerable
         Get
-            Return cbxValor.ItemsSource
+            Return DirectCast(GetValue(ItemsSourceProperty), IEnumerable)
         End Get
         Set(value As IEnumerable)
-            cbxValor.ItemsSource = value
+            SetValue(ItemsSourceProperty, value)
         End Set
     End Property
+
+    Private Shared Sub ItemsSource_Cambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+        Dim ctrl = DirectCast(d, PeldenixTexto)
+        ctrl.cbxValor.ItemsSource = DirectCast(e.NewValue, IEnumerable)
+        If e.NewValue IsNot Nothing AndAlso Not ctrl._ModoComboBox Then ctrl.ModoComboBox = True
+        ' A value given before the items is selected now.
+        If ctrl._ModoComboBox Then ctrl.MostrarValor()
+    End Sub
 
     ''' <summary>Fixed list items written as text separated by commas ("Barras 2D,Barras 3D"): the value is the item's position.</summary>
     Public Property OpcionesCombo As String
@@ -253,22 +268,32 @@ Public Class PeldenixTexto
         End Get
         Set(value As String)
             _OpcionesCombo = value
-            cbxValor.ItemsSource = If(value, "").Split(","c).Select(Function(t, i) New KeyValuePair(Of Integer, String)(i, t.Trim())).ToList()
             cbxValor.SelectedValuePath = "Key"
             cbxValor.DisplayMemberPath = "Value"
+            SetCurrentValue(ItemsSourceProperty, If(value, "").Split(","c).Select(Function(t, i) New KeyValuePair(Of Integer, String)(i, t.Trim())).ToList())
         End Set
     End Property
 
-    ''' <summary>Fixed list items written as text separated by commas ("Ninguno,COTIZACION"): the value is the item's text.</summary>
+    ''' <summary>
+    ''' Fixed list items written as text separated by commas ("Ninguno,COTIZACION"): the value is the item's text;
+    ''' or as value=text pairs separated by semicolons ("V=Vigente;A=Anulado"): the list shows the text, the value is the value.
+    ''' </summary>
     Public Property ValoresCombo As String
         Get
             Return _ValoresCombo
         End Get
         Set(value As String)
             _ValoresCombo = value
-            cbxValor.ItemsSource = If(value, "").Split(","c).Select(Function(t) t.Trim()).ToList()
-            cbxValor.SelectedValuePath = ""
-            cbxValor.DisplayMemberPath = ""
+            If If(value, "").Contains("="c) Then
+                cbxValor.SelectedValuePath = "Key"
+                cbxValor.DisplayMemberPath = "Value"
+                SetCurrentValue(ItemsSourceProperty, value.Split(";"c).Select(Function(t) t.Split(New Char() {"="c}, 2)).
+                                    Select(Function(p) New KeyValuePair(Of String, String)(p(0).Trim(), If(p.Length > 1, p(1).Trim(), p(0).Trim()))).ToList())
+            Else
+                cbxValor.SelectedValuePath = ""
+                cbxValor.DisplayMemberPath = ""
+                SetCurrentValue(ItemsSourceProperty, If(value, "").Split(","c).Select(Function(t) t.Trim()).ToList())
+            End If
         End Set
     End Property
 
@@ -342,6 +367,38 @@ Public Class PeldenixTexto
             chkValor.IsEnabled = Not value
         End Set
     End Property
+
+    ''' <summary>Makes the value required; a type name (Cadena, Entero, Dinero, SiNo) also sets TipodeDatos.</summary>
+    Public Property ValorRequerido As String
+        Get
+            Return _ValorRequerido
+        End Get
+        Set(value As String)
+            _ValorRequerido = value
+            EsObligatorio = Not String.IsNullOrEmpty(value)
+            TipoDeValor(value)
+        End Set
+    End Property
+
+    ''' <summary>Type of a value that is not required (Cadena, Entero, Dinero, SiNo): sets TipodeDatos only.</summary>
+    Public Property ValorOpcional As String
+        Get
+            Return _ValorOpcional
+        End Get
+        Set(value As String)
+            _ValorOpcional = value
+            TipoDeValor(value)
+        End Set
+    End Property
+
+    Private Sub TipoDeValor(nombre As String)
+        Select Case nombre
+            Case "Cadena" : TipodeDatos = TipodeDato.Cadena
+            Case "Entero" : TipodeDatos = TipodeDato.Numeros
+            Case "Dinero" : TipodeDatos = TipodeDato.Moneda
+            Case "SiNo" : TipodeDatos = TipodeDato.SiNo
+        End Select
+    End Sub
 
     ''' <summary>Marks the title with a red asterisk; an empty value is an error on leaving.</summary>
     Public Property EsObligatorio As Boolean
@@ -593,6 +650,9 @@ Public Class PeldenixTexto
 
     Private Sub ChkValor_Changed(sender As Object, e As RoutedEventArgs)
         If Not _desdeEditor Then ValorDesdeEditor(chkValor.IsChecked = True)
+        ' A yes/no box reports its change as the list does (callers wire ComboSelectionChanged on it).
+        RaiseEvent ComboSelectionChanged(Me, New SelectionChangedEventArgs(Primitives.Selector.SelectionChangedEvent,
+                                                                            New Object() {chkValor.IsChecked <> True}, New Object() {chkValor.IsChecked = True}))
     End Sub
 
     Private Sub CbxValor_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
