@@ -307,7 +307,8 @@ Partial Public Class frmFacturacionVentas
         ' Only VE documents need the customer email. A customer missing from the local list is
         ' accepted as is.
         If TipoDoc = "VE" Then
-            Dim ClienteActual = ApiGeneral.ListaTerceros.Where(Function(T) T.Identificacion = seleccionaTercero.Identificacion).ToList
+            Dim ClienteActual = ApiGeneral.ListaTerceros.Where(Function(T) T.Identificacion = seleccionaTercero.Identificacion And
+                                                                   T.Establecimiento = seleccionaTercero.Establecimiento).ToList
             If ClienteActual.Count > 0 Then
                 If Not String.IsNullOrWhiteSpace(ClienteActual(0).Email) Then
                     Return True
