@@ -282,7 +282,7 @@ Partial Public Class frmAforoConsultar
             Case TiposEventosObservables.ActualizarTerceros
                 Await Me.CargarClientes()
 
-            Case TiposEventosObservables.ActualizarTransportadoras
+            Case TiposEventosObservables.ActualizarOficinas
                 Await Me.CargarTransportadoras()
 
         End Select

@@ -359,7 +359,7 @@ Partial Public Class frmCajerosCreacion
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarVendedores
+            Case TiposEventosObservables.ActualizarCajeros
                 Await CargarListaVendedores()
                 Exit Select
             Case TiposEventosObservables.ActualizarUsuarios

@@ -528,7 +528,7 @@ Public Class frmEnsambleAsignarProductos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarProductos
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaProductos()
             Case TiposEventosObservables.ActualizarBodegas
                 Await CargarListaBodegas()

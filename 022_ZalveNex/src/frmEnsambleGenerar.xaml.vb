@@ -393,7 +393,7 @@ Public Class frmEnsambleGenerar
     ''' </summary>
     Private Async Function SeleccionarComprobante() As Task(Of Boolean)
         PeldenixCargando.SetCargando(Me, "Cargando...")
-        Dim resp = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True, 17, False, False))
+        Dim resp = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, Parametros.OficinaIngreso.Codigo, True, TipoDocumento.EnsambleSK, False, False))
         PeldenixCargando.RemoveCargando(Me)
 
         Dim lstComprobantes = resp.Item2
@@ -753,5 +753,15 @@ Public Class frmEnsambleGenerar
         End Select
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' Number formats of the vouchers this screen offers (the numeroFormato filter of
+    ''' ApiContabilidad.GetComprobante; codes as in ComprobanteTipo.ListaNumerosFormato). Declared
+    ''' here, not in the namespace, so it does not hide ElreNor.TipoDocumento. EnsambleSK is 17, the
+    ''' production notes format.
+    ''' </summary>
+    Private Enum TipoDocumento
+        EnsambleSK = 17
+    End Enum
 
 End Class

@@ -19,7 +19,7 @@ Partial Public Class frmFacturacionVentas
     ''' </summary>
     Private Async Function ValidarResolucionPosElectronica() As Task(Of Boolean)
       Dim validacionOk = True
-      If ResolucionActual.TipoFactura = 7 Then
+      If ResolucionActual.TipoFactura = FactElect_TipoRes.PosElectronica Then
         SetCargando(Me, "Validando Cajas asignadas")
         Dim resultadoCajas = Await Task.Run(Function() ApiPos.GetCajas(0, 0, ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
         RemoveCargando(Me)

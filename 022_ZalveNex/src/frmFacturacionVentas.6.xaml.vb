@@ -26,7 +26,7 @@ Partial Public Class frmFacturacionVentas
             ' The query runs off the UI thread. After the Await, execution resumes on the UI
             ' context, so the labels below can be set directly.
             Dim vencidasCliente = Await Task.Run(Function()
-                                                     Return ApiFacturacion.ValidarFacturasVencidasTercero(Tercero, TipoCategoria, Establecimiento)
+                                                     Return ApiFacturacion.ValidarFacturasVencidasTercero(Tercero, TipoCategoria)
                                                  End Function)
 
             'LISTA TODAS LAS FACTURAS VCENIDAS PARA SUMAR EL TOTAL

@@ -301,7 +301,7 @@ Public Class frmInformePreciosProductos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarTerceros
+            Case TiposEventosObservables.ActualizarTodos
                 Await CargarTerceros()
             Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()

@@ -22,7 +22,7 @@ Partial Public Class frmPopUpResumenImpuestos
         If EsImpuestoXML Then
             For Each imp In listaImpuestosXML
                 listaImpuesto.Add(New MovimientoInventarioImpuesto With {.CodigoImpuesto = imp.CodigoImpuesto, .Descripcion = imp.NombreImpuesto, .EsPorcentaje = True,
-                                  .FactorAplica = imp.Porcentaje, .Base = imp.BaseImponible, .Valor = imp.ValorImpuesto, .CodigoClaseImpuesto = If(imp.EsRetencion, 3, 0)})
+                                  .FactorAplica = imp.Porcentaje, .Base = imp.BaseImponible, .Valor = imp.ValorImpuesto, .CodigoClaseImpuesto = If(imp.EsRetencion, EnumClaseImpuesto.Retencion, 0)})
             Next
         Else
             For Each movimiento In ListaMovimientos
@@ -50,7 +50,7 @@ Partial Public Class frmPopUpResumenImpuestos
     Private Sub ResumenImpuestos()
         Dim impuestoResumen As New List(Of MovimientoInventarioImpuesto)
         ' Withholding taxes are left out, and each remaining tax code becomes one row.
-        Dim agrupados = From objeto In listaImpuesto Where objeto.CodigoClaseImpuesto <> 3 Group By objeto.CodigoImpuesto Into Grupo = Group Select ID = CodigoImpuesto, Objetos = Grupo.ToList()
+        Dim agrupados = From objeto In listaImpuesto Where objeto.CodigoClaseImpuesto <> EnumClaseImpuesto.Retencion Group By objeto.CodigoImpuesto Into Grupo = Group Select ID = CodigoImpuesto, Objetos = Grupo.ToList()
 
         For Each grupo In agrupados
             Dim impuestoMovimiento As New MovimientoInventarioImpuesto

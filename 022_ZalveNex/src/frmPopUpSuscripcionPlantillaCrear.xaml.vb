@@ -449,7 +449,7 @@ Public Class frmPopUpSuscripcionPlantillaCrear
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         ' Only these two events trigger a reload, and any other event type is ignored.
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarProductos
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarListaProductos()
             Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()

@@ -190,7 +190,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
             PeldenixCargando.SetCargando(Me, "Cargando Productos...")
             Await Me.CargarProductos()
             PeldenixCargando.RemoveCargando(Me)
-            ' Attach runs only after the first product load, so ActualizarProductos is
+            ' Attach runs only after the first product load, so ActualizarListasPrecios is
             ' not handled before the lookup list exists.
             Observable.Attach(Me)
             Me.rbtTodos.IsChecked = True
@@ -213,7 +213,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.ActualizarProductos
+            Case TiposEventosObservables.ActualizarListasPrecios
                 Await Me.CargarProductos()
 
         End Select

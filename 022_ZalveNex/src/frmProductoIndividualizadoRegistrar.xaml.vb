@@ -199,7 +199,7 @@ Public Class frmProductoIndividualizadoRegistrar
         Select Case tipoEvento
             Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
-            Case TiposEventosObservables.ActualizarBodegas
+            Case TiposEventosObservables.ActualizarOficinas
                 Await CargarBodegas()
         End Select
     End Sub

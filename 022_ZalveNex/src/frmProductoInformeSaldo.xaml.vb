@@ -515,7 +515,7 @@ Public Class frmProductoInformeSaldo
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarProductos
+            Case TiposEventosObservables.ActualizarTerceros
                 Await CargarProductos()
             Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
@@ -528,7 +528,7 @@ Public Class frmProductoInformeSaldo
                 End If
             Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()
-            Case TiposEventosObservables.ActualizarMarcas
+            Case TiposEventosObservables.ActualizarEmpresas
                 Await CargarMarcas()
         End Select
     End Sub

@@ -377,12 +377,12 @@ Public Class frmProductoRotacion
     End Sub
 
     ''' <summary>
-    ''' Each notification reloads only its matching list, and ActualizarProductos reloads products. No
+    ''' Each notification reloads only its matching list, and ActualizarUnidadesMedida reloads products. No
     ''' loading overlay is shown for these reloads.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarProductos
+            Case TiposEventosObservables.ActualizarUnidadesMedida
                 Await CargarProductos()
             Case TiposEventosObservables.ActualizarCategorias
                 Await CargarCategorias()

@@ -85,7 +85,7 @@ Partial Public Class frmTrasladoGenerar
                 Await Me.CargarOficinas()
             Case TiposEventosObservables.ActualizarBodegas
                 Await Me.CargarBodegas()
-            Case TiposEventosObservables.ActualizarComprobantes
+            Case TiposEventosObservables.ActualizarTrasladoTipo
                 Await Me.CargarComprobantes()
         End Select
     End Sub

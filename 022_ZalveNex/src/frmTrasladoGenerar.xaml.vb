@@ -155,7 +155,7 @@ Partial Public Class frmTrasladoGenerar
                 .Columnas = New ListaColumnaGrilla From {
                 New ColumnaGrilla With {.Dato = NameOf(TrasladosTipo.Tipo), .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left},
                 New ColumnaGrilla With {.Dato = NameOf(TrasladosTipo.NombreTipo), .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Left, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True}},
-                 .Datos = ListaTiposTraslados.Where(Function(a) a.Clase = 2).ToList},
+                 .Datos = ListaTiposTraslados.Where(Function(a) a.Clase = TrasladoClase.Traslados).ToList},
                 "Tipo de Traslados", Me, 400, 600)
 
 
