@@ -18,8 +18,7 @@ Partial Public Class frmCuentaCPEstadoCartera
 #Region " Formatos "
     ''' <summary>
     ''' The columns depend on TipoForm ("vendedor", "general", "municipio", "estado"). Visibility of
-    ''' the Estab, Cuota and contact columns is read from the checkboxes only when this runs.
-    ''' Toggling a checkbox later has no effect until the columns are rebuilt.
+    ''' the Estab, Cuota and contact columns starts from the checkboxes.
     ''' </summary>
     Private Sub CrearColumnasGrilla()
         Dim Columnas As New ListaColumnaGrilla
@@ -234,6 +233,8 @@ Partial Public Class frmCuentaCPEstadoCartera
     End Sub
 
     Private Sub RbnSoloPorVencer_Checked(sender As Object, e As RoutedEventArgs)
+        ' The XAML checks this option while the screen is being built, before the date boxes exist.
+        If Not cargoForm Then Exit Sub
         txbFechaDesde.IsEnabled = False
         txbFechaHasta.IsEnabled = False
         ActualizarGrilla()

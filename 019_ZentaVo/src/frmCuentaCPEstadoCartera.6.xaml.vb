@@ -313,6 +313,8 @@ Partial Public Class frmCuentaCPEstadoCartera
     ''' options.
     ''' </summary>
     Private Async Sub rbtVendedorTercero_Checked(sender As Object, e As RoutedEventArgs)
+        ' The XAML checks this option while the screen is being built, before Loaded has run.
+        If Not cargoForm Then Exit Sub
         If IsNothing(OpcionesConsulta) Then
             Await Consultar()
         End If
