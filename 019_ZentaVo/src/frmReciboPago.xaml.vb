@@ -38,7 +38,11 @@ Public Class frmReciboPago : Implements IObserver
     Private EditandoMovimiento As Boolean
     Private DebitosActual As Decimal
     Private CreditosActual As Decimal
-    Private MenuActual As PeldenixMenu
+    Public MenuActual As PeldenixMenu
+    ''' <summary>
+    ''' The control that hosts this screen, when another screen embeds it (031_LanroRio's frmReciboPago).
+    ''' </summary>
+    Public FormularioPadre As UserControl
     ''' <summary>
     ''' "C" for the "cobrar" menu parameter and "P" for "pagar". Any other parameter leaves it
     ''' Nothing.
@@ -843,7 +847,8 @@ Public Class frmReciboPago : Implements IObserver
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If Not CargoForm Then
-            MenuActual = GetTagPeldenixMenu(Me)
+            ' A host that embeds this screen hands its menu over before this runs.
+            If IsNothing(MenuActual) Then MenuActual = GetTagPeldenixMenu(Me)
             If MenuActual.Parametro = "cobrar" Or MenuActual.Parametro = "cobrar" Then
                 Detalla = "C"
             ElseIf MenuActual.Parametro = "pagar" Or MenuActual.Parametro = "pagar" Then

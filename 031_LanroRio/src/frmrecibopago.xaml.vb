@@ -8,10 +8,11 @@ Public Class frmReciboPago
 
    Private Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
       If CargoForm = False Then
-         ' The embedded receipt screen reads its menu from its own tag, so this control's menu is
-         ' passed on there.
+         ' The embedded receipt screen gets the menu from this control's tag, and this control as
+         ' its parent window.
          MenuActual = DirectCast(Helpers.GetTagPeldenixMenu(Me), PeldenixMenu)
-         reciboPago.Tag = MenuActual
+         reciboPago.MenuActual = MenuActual
+         reciboPago.FormularioPadre = Me
       End If
    End Sub
 End Class
