@@ -1,5 +1,5 @@
-' Stand-in for the other DevExpress WPF controls the XAML and code use (called members only): charts, docking,
-' layout control, document preview, PDF viewer, property grid, diagram, dashboard and flip view. Each keeps the
+' Stand-in for the other DevExpress WPF controls the XAML and code use (called members only): charts, layout
+' control, document preview, PDF viewer, property grid, diagram, dashboard and flip view. Each keeps the
 ' values set on it; none draws, loads, prints or closes anything.
 Imports System.Collections.ObjectModel
 Imports System.Windows
@@ -126,100 +126,6 @@ Namespace DevExpress.Xpf.Charts
         Public Property MarkerVisible As Boolean
         Public Property MarkerSize As Integer
         Public Property MarkerModel As CircleMarker2DModel
-    End Class
-
-End Namespace
-
-Namespace DevExpress.Xpf.Docking
-
-    Public Enum ClosingBehavior
-        ImmediatelyRemove
-    End Enum
-
-    Public Enum DockHint
-        CenterTop
-        CenterBottom
-        SideTop
-        SideBottom
-    End Enum
-
-    Public Class BaseLayoutItem
-        Inherits ContentControl
-        Public Property Caption As Object
-        Public Property CaptionImage As Media.ImageSource
-        Public Property IsActive As Boolean
-        Public Property ClosingBehavior As ClosingBehavior
-    End Class
-
-    Public Class DocumentPanel
-        Inherits BaseLayoutItem
-    End Class
-
-    <ContentProperty("Items")>
-    Public Class LayoutGroup
-        Inherits BaseLayoutItem
-        Public ReadOnly Property Items As New ObservableCollection(Of BaseLayoutItem)
-        Public Property ItemHeight As GridLength
-        Public Property AllowSplitterResize As Boolean = True
-        Public Function GetChildrenCount() As Integer
-            Return Items.Count
-        End Function
-    End Class
-
-    Public Class DocumentGroup
-        Inherits LayoutGroup
-        Public Event SelectedItemChanged As DevExpress.Xpf.Docking.Base.SelectedItemChangedEventHandler
-    End Class
-
-    ''' <summary>Docks, floats and closes the items of a manager; the stand-in only lets the calls be made.</summary>
-    Public Class DockControllerBase
-        Public Function Close(item As BaseLayoutItem) As Boolean
-            Return True
-        End Function
-    End Class
-
-    <ContentProperty("LayoutRoot")>
-    Public Class DockLayoutManager
-        Inherits Control
-        Public Property LayoutRoot As LayoutGroup
-        Public Property AllowCustomization As Boolean = True
-        Public ReadOnly Property DockController As New DockControllerBase
-        Public Event DockItemClosing As DevExpress.Xpf.Docking.Base.DockItemCancelEventHandler
-        Public Event DockItemClosed As DevExpress.Xpf.Docking.Base.DockItemClosedEventHandler
-        Public Event ShowingDockHints As DevExpress.Xpf.Docking.Base.ShowingDockHintsEventHandler
-    End Class
-
-End Namespace
-
-Namespace DevExpress.Xpf.Docking.Base
-
-    Public Delegate Sub DockItemCancelEventHandler(sender As Object, e As ItemCancelEventArgs)
-    Public Delegate Sub DockItemClosedEventHandler(sender As Object, e As DockItemClosedEventArgs)
-    Public Delegate Sub ShowingDockHintsEventHandler(sender As Object, e As ShowingDockHintsEventArgs)
-    Public Delegate Sub SelectedItemChangedEventHandler(sender As Object, e As SelectedItemChangedEventArgs)
-
-    Public Class ItemEventArgs
-        Inherits RoutedEventArgs
-        Public Property Item As BaseLayoutItem
-    End Class
-
-    Public Class ItemCancelEventArgs
-        Inherits ItemEventArgs
-    End Class
-
-    Public Class DockItemClosedEventArgs
-        Inherits ItemEventArgs
-    End Class
-
-    Public Class ShowingDockHintsEventArgs
-        Inherits RoutedEventArgs
-        Public Sub Hide(hint As DockHint)
-        End Sub
-    End Class
-
-    Public Class SelectedItemChangedEventArgs
-        Inherits ItemEventArgs
-        Public Property OldItem As BaseLayoutItem
     End Class
 
 End Namespace
