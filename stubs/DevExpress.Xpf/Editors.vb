@@ -1,8 +1,11 @@
 ' Stand-in for DevExpress.Xpf.Editors (called members only): the editors the XAML and code use, with EditValue,
-' the properties they set and the events they wire. Values are stored; no text is parsed, masked or validated.
+' the properties they set and the events they wire. A TextEdit (and every editor built on it) is a plain TextBox the
+' user types in, kept in step with Text and EditValue; the other editors draw nothing. Values are stored; no text is
+' parsed, masked or formatted, and no popup opens.
 Imports System.Collections.ObjectModel
 Imports System.Windows
 Imports System.Windows.Controls
+Imports System.Windows.Input
 Imports System.Windows.Media
 
 Namespace DevExpress.Xpf.Editors
@@ -56,11 +59,30 @@ Namespace DevExpress.Xpf.Editors
             DirectCast(d, BaseEdit).AlCambiarEditValue()
         End Sub
         Private Sub AlCambiarEditValue()
+            MostrarValor()
             RaiseEvent EditValueChanged(Me, New EditValueChangedEventArgs())
+        End Sub
+        ''' <summary>Shows a new EditValue (before EditValueChanged is raised).</summary>
+        Friend Overridable Sub MostrarValor()
+        End Sub
+        ''' <summary>Raises Validate (ValidationEventArgs.Value stays Nothing).</summary>
+        Friend Sub Validar()
+            RaiseEvent Validate(Me, New ValidationEventArgs())
         End Sub
         Public Event EditValueChanged As EditValueChangedEventHandler
         Public Event Validate As ValidationEventHandler
+        Private _IsReadOnly As Boolean
         Public Property IsReadOnly As Boolean
+            Get
+                Return _IsReadOnly
+            End Get
+            Set(value As Boolean)
+                _IsReadOnly = value
+                AplicarSoloLectura()
+            End Set
+        End Property
+        Friend Overridable Sub AplicarSoloLectura()
+        End Sub
         Public Property ShowBorder As Boolean = True
         Public Property ShowError As Boolean = True
         Public Property EditValueType As Type
@@ -68,24 +90,131 @@ Namespace DevExpress.Xpf.Editors
         Public Sub Clear()
             EditValue = Nothing
         End Sub
-        Public Sub SelectAll()
+        Public Overridable Sub SelectAll()
         End Sub
     End Class
 
+    ''' <summary>A TextBox, its only visual child, that the user types in. Text is the box's text; a change of it
+    ''' (typed or set) sets EditValue to that text, and a new EditValue is shown as its ToString(). Typing also raises
+    ''' Validate. Focus() and the Tab key go to the box, whose focus and key events reach the editor's handlers.</summary>
     Public Class TextEdit
         Inherits BaseEdit
+        Private ReadOnly _caja As New TextBox
+        ''' <summary>True while the box and EditValue are put in step, so that neither sets the other back.</summary>
+        Private _sincronizando As Boolean
+        Shared Sub New()
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(TextEdit), New FrameworkPropertyMetadata(GetType(TextEdit)))
+            IsTabStopProperty.OverrideMetadata(GetType(TextEdit), New FrameworkPropertyMetadata(False))
+            BorderThicknessProperty.OverrideMetadata(GetType(TextEdit), New FrameworkPropertyMetadata(New Thickness(1)))
+            BorderBrushProperty.OverrideMetadata(GetType(TextEdit), New FrameworkPropertyMetadata(Brushes.Gray))
+            VerticalContentAlignmentProperty.OverrideMetadata(GetType(TextEdit), New FrameworkPropertyMetadata(VerticalAlignment.Center))
+        End Sub
+        Public Sub New()
+            AddVisualChild(_caja)
+            ' The box is drawn with the editor's own colours, border, alignment and focusability.
+            For Each propiedad In {BackgroundProperty, BorderBrushProperty, BorderThicknessProperty, PaddingProperty,
+                                   HorizontalContentAlignmentProperty, VerticalContentAlignmentProperty, FocusableProperty}
+                _caja.SetBinding(propiedad, New System.Windows.Data.Binding With {.Source = Me, .Path = New PropertyPath(propiedad)})
+            Next
+            AddHandler _caja.TextChanged, AddressOf AlCambiarTexto
+        End Sub
+        Private Sub AlCambiarTexto(sender As Object, e As TextChangedEventArgs)
+            If _sincronizando Then Return
+            _sincronizando = True
+            Try
+                EditValue = _caja.Text
+            Finally
+                _sincronizando = False
+            End Try
+            If _caja.IsKeyboardFocused Then Validar()
+        End Sub
+        Friend Overrides Sub MostrarValor()
+            If _sincronizando Then Return
+            _sincronizando = True
+            Try
+                _caja.Text = If(EditValue?.ToString(), "")
+            Finally
+                _sincronizando = False
+            End Try
+        End Sub
+        Friend Overrides Sub AplicarSoloLectura()
+            _caja.IsReadOnly = IsReadOnly
+        End Sub
         Public Property Text As String
+            Get
+                Return _caja.Text
+            End Get
+            Set(value As String)
+                _caja.Text = value
+            End Set
+        End Property
         Public Property MaxLength As Integer
+            Get
+                Return _caja.MaxLength
+            End Get
+            Set(value As Integer)
+                _caja.MaxLength = value
+            End Set
+        End Property
         Public Property TextWrapping As TextWrapping
+            Get
+                Return _caja.TextWrapping
+            End Get
+            Set(value As TextWrapping)
+                _caja.TextWrapping = value
+            End Set
+        End Property
         Public Property CharacterCasing As CharacterCasing
+            Get
+                Return _caja.CharacterCasing
+            End Get
+            Set(value As CharacterCasing)
+                _caja.CharacterCasing = value
+            End Set
+        End Property
         Public Property AllowNullInput As Boolean
         Public Property Mask As String
         Public Property MaskType As MaskType
         Public Property MaskShowPlaceHolders As Boolean
         Public Property MaskUseAsDisplayFormat As Boolean
         Public Property NullValueButtonPlacement As EditorPlacement
+        ''' <summary>The caret's place in the box.</summary>
         Public Property SelectionStart As Integer
+            Get
+                Return _caja.SelectionStart
+            End Get
+            Set(value As Integer)
+                _caja.SelectionStart = value
+            End Set
+        End Property
         Public Event Spin As SpinEventHandler
+        Public Overrides Sub SelectAll()
+            _caja.SelectAll()
+        End Sub
+        ''' <summary>Focus given to the editor itself is handed on to the box.</summary>
+        Protected Overrides Sub OnPreviewGotKeyboardFocus(e As KeyboardFocusChangedEventArgs)
+            MyBase.OnPreviewGotKeyboardFocus(e)
+            If e.NewFocus Is Me AndAlso _caja.Focusable Then
+                e.Handled = True
+                _caja.Focus()
+            End If
+        End Sub
+        Protected Overrides ReadOnly Property VisualChildrenCount As Integer
+            Get
+                Return 1
+            End Get
+        End Property
+        Protected Overrides Function GetVisualChild(index As Integer) As Visual
+            Return _caja
+        End Function
+        Protected Overrides Function MeasureOverride(constraint As Size) As Size
+            _caja.Measure(constraint)
+            Return _caja.DesiredSize
+        End Function
+        Protected Overrides Function ArrangeOverride(arrangeBounds As Size) As Size
+            _caja.Arrange(New Rect(arrangeBounds))
+            Return arrangeBounds
+        End Function
     End Class
 
     Public Class PopupBaseEdit
