@@ -1,6 +1,8 @@
 ' Stand-in for DevExpress.Xpf.Grid (called members only): GridControl, its TableView, columns, summaries, format
-' conditions and the event arguments the code reads. Properties and collections store values; the stand-in does not
-' sort, filter, group, draw or export.
+' conditions and the event arguments the code reads. A GridControl shows a plain read-only DataGrid of its ItemsSource
+' rows, one column per visible GridColumn; picking, double-clicking and the selection calls set SelectedItem,
+' SelectedItems and the view's FocusedRowHandle and raise the grid's and the view's events. Other properties and
+' collections only store values; the stand-in does not edit, sort, filter, group, summarize or export.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 Imports System.Windows
@@ -79,6 +81,12 @@ Namespace DevExpress.Xpf.Grid
 
     Public Class RowDoubleClickEventArgs
         Inherits RoutedEventArgs
+        Public Sub New()
+        End Sub
+        ''' <summary>Source: the view whose row was double-clicked.</summary>
+        Friend Sub New(vista As DataViewBase)
+            MyBase.New(Nothing, vista)
+        End Sub
         Public Property HitInfo As TableViewHitInfo
     End Class
 
@@ -143,7 +151,8 @@ Namespace DevExpress.Xpf.Grid
     Public Class DataControlBase
         Inherits Control
         Public Shared ReadOnly ItemsSourceProperty As DependencyProperty =
-            DependencyProperty.Register("ItemsSource", GetType(Object), GetType(DataControlBase))
+            DependencyProperty.Register("ItemsSource", GetType(Object), GetType(DataControlBase),
+                                        New PropertyMetadata(Nothing, AddressOf ItemsSourceCambiado))
         Public Property ItemsSource As Object
             Get
                 Return GetValue(ItemsSourceProperty)
@@ -153,7 +162,8 @@ Namespace DevExpress.Xpf.Grid
             End Set
         End Property
         Public Shared ReadOnly SelectedItemProperty As DependencyProperty =
-            DependencyProperty.Register("SelectedItem", GetType(Object), GetType(DataControlBase))
+            DependencyProperty.Register("SelectedItem", GetType(Object), GetType(DataControlBase),
+                                        New PropertyMetadata(Nothing, AddressOf SelectedItemCambiado))
         Public Property SelectedItem As Object
             Get
                 Return GetValue(SelectedItemProperty)
@@ -178,25 +188,76 @@ Namespace DevExpress.Xpf.Grid
         Public Event CustomColumnSort As CustomColumnSortEventHandler
         Public Event CustomRowFilter As RowFilterEventHandler
         Public Event FilterChanged As RoutedEventHandler
-        Public Sub SelectAll()
+        Private Shared Sub ItemsSourceCambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            DirectCast(d, DataControlBase).AlCambiarItemsSource()
         End Sub
-        Public Sub UnselectAll()
+        Private Sub AlCambiarItemsSource()
+            MostrarFilas()
+            RaiseEvent ItemsSourceChanged(Me, New ItemsSourceChangedEventArgs())
         End Sub
-        Public Sub SelectRange(startRowHandle As Integer, endRowHandle As Integer)
+        Private Shared Sub SelectedItemCambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            DirectCast(d, DataControlBase).AlCambiarSelectedItem()
         End Sub
-        Public Sub RefreshData()
+        Private Sub AlCambiarSelectedItem()
+            MostrarSeleccion()
+            RaiseEvent SelectedItemChanged(Me, New SelectedItemChangedEventArgs())
+        End Sub
+        ''' <summary>Shows a new ItemsSource (before ItemsSourceChanged is raised).</summary>
+        Friend Overridable Sub MostrarFilas()
+        End Sub
+        ''' <summary>Shows a new SelectedItem (before SelectedItemChanged is raised).</summary>
+        Friend Overridable Sub MostrarSeleccion()
+        End Sub
+        Public Overridable Sub SelectAll()
+        End Sub
+        Public Overridable Sub UnselectAll()
+        End Sub
+        Public Overridable Sub SelectRange(startRowHandle As Integer, endRowHandle As Integer)
+        End Sub
+        Public Overridable Sub RefreshData()
         End Sub
     End Class
 
     ''' <summary>The grid. Rows are the items of ItemsSource in their order: the stand-in neither filters nor sorts,
-    ''' so a row handle, a visible index and a list index are the same number.</summary>
+    ''' so a row handle, a visible index and a list index are the same number. What the user sees is a DataGrid, the
+    ''' grid's only visual child: a column per visible GridColumn (its CellTemplate over the row as Row and RowData.Row,
+    ''' a check box for CheckEditSettings, else the text of its Binding or FieldName in the DisplayFormat), headed by
+    ''' Header. Picking rows sets SelectedItem, SelectedItems and the view's FocusedRowHandle; a double click on a row
+    ''' raises the view's RowDoubleClick.</summary>
     Public Class GridControl
         Inherits DataControlBase
         Public ReadOnly Property Columns As New GridColumnCollection
         Public ReadOnly Property Bands As New ObservableCollection(Of GridControlBand)
         Public ReadOnly Property GroupSummary As New GridSummaryItemCollection
         Public ReadOnly Property TotalSummary As New GridSummaryItemCollection
+        Private ReadOnly _tabla As New DataGrid With {
+            .AutoGenerateColumns = False, .IsReadOnly = True, .CanUserAddRows = False, .CanUserDeleteRows = False,
+            .CanUserSortColumns = False, .SelectionMode = DataGridSelectionMode.Extended,
+            .SelectionUnit = DataGridSelectionUnit.FullRow, .HeadersVisibility = DataGridHeadersVisibility.Column}
+        ''' <summary>The GridColumn each shown column stands for.</summary>
+        Private ReadOnly _columnas As New Dictionary(Of DataGridColumn, GridColumn)
+        ''' <summary>True while SelectedItem is set from the DataGrid, so it is not set back.</summary>
+        Private _sincronizando As Boolean
+        Shared Sub New()
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(GridControl), New FrameworkPropertyMetadata(GetType(GridControl)))
+        End Sub
+        Public Sub New()
+            AddVisualChild(_tabla)
+            AddHandler Columns.CollectionChanged, Sub(s, e) ArmarColumnas()
+            AddHandler _tabla.SelectionChanged, AddressOf AlSeleccionarFilas
+            AddHandler _tabla.MouseDoubleClick, AddressOf AlDobleClic
+        End Sub
+        Private _View As DataViewBase
+        ''' <summary>The view; it belongs to the first grid it is given to (its DataControl).</summary>
         Public Property View As DataViewBase
+            Get
+                Return _View
+            End Get
+            Set(value As DataViewBase)
+                _View = value
+                If value IsNot Nothing AndAlso value.DataControl Is Nothing Then value.AsignarControl(Me)
+            End Set
+        End Property
         Public Property AutoExpandAllGroups As Boolean
         Public ReadOnly Property ActiveFilterInfo As Object
         Public Event MasterRowExpanded As RowEventHandler
@@ -251,6 +312,139 @@ Namespace DevExpress.Xpf.Grid
         End Function
         Public Sub ExpandMasterRow(rowHandle As Integer, Optional descriptor As DetailDescriptorBase = Nothing)
         End Sub
+        ''' <summary>Rows come from a list, or from the list of a DataTable (IListSource); with no GridColumn and
+        ''' AutoGenerateColumns AddNew, a column per property.</summary>
+        Friend Overrides Sub MostrarFilas()
+            Dim fuente = TryCast(ItemsSource, IListSource)
+            _tabla.ItemsSource = If(fuente IsNot Nothing, fuente.GetList(), TryCast(ItemsSource, IEnumerable))
+            _tabla.AutoGenerateColumns = AutoGenerateColumns = AutoGenerateColumnsMode.AddNew AndAlso Columns.Count = 0
+        End Sub
+        Friend Overrides Sub MostrarSeleccion()
+            If Not _sincronizando Then _tabla.SelectedItem = SelectedItem
+        End Sub
+        Private Sub ArmarColumnas()
+            _tabla.AutoGenerateColumns = False
+            _tabla.Columns.Clear()
+            _columnas.Clear()
+            For Each columna In Columns.Where(Function(c) c.Visible)
+                Dim mostrada As DataGridColumn
+                If columna.CellTemplate IsNot Nothing Then
+                    mostrada = New DataGridTemplateColumn With {.CellTemplate = PlantillaCelda(columna.CellTemplate)}
+                ElseIf TypeOf columna.EditSettings Is DevExpress.Xpf.Editors.Settings.CheckEditSettings Then
+                    mostrada = New DataGridCheckBoxColumn With {.Binding = Enlace(columna)}
+                Else
+                    mostrada = New DataGridTextColumn With {.Binding = Enlace(columna)}
+                End If
+                mostrada.Header = If(columna.Header, If(columna.HeaderCaption, columna.FieldName))
+                mostrada.HeaderTemplate = columna.HeaderTemplate
+                mostrada.Width = Ancho(columna.Width)
+                _tabla.Columns.Add(mostrada)
+                _columnas(mostrada) = columna
+            Next
+            _tabla.AutoGenerateColumns = AutoGenerateColumns = AutoGenerateColumnsMode.AddNew AndAlso Columns.Count = 0
+        End Sub
+        Private Shared Function Enlace(columna As GridColumn) As System.Windows.Data.BindingBase
+            If columna.Binding IsNot Nothing OrElse String.IsNullOrEmpty(columna.FieldName) Then Return columna.Binding
+            Dim formato = columna.EditSettings?.DisplayFormat
+            Return New System.Windows.Data.Binding(columna.FieldName) With {
+                .Mode = System.Windows.Data.BindingMode.OneWay,
+                .StringFormat = If(String.IsNullOrWhiteSpace(formato), Nothing, formato)}
+        End Function
+        Private Shared Function Ancho(valor As GridColumnWidth) As DataGridLength
+            If valor.UnitType = GridColumnUnitType.Star Then Return New DataGridLength(valor.Value, DataGridLengthUnitType.Star)
+            If valor.UnitType = GridColumnUnitType.Pixel AndAlso valor.Value > 0 Then Return New DataGridLength(valor.Value)
+            Return DataGridLength.Auto
+        End Function
+        Private Shared Function PlantillaCelda(plantilla As DataTemplate) As DataTemplate
+            Dim presentador As New FrameworkElementFactory(GetType(ContentPresenter))
+            presentador.SetValue(ContentPresenter.ContentTemplateProperty, plantilla)
+            presentador.SetBinding(ContentPresenter.ContentProperty, New System.Windows.Data.Binding With {.Converter = New ConvertidorCelda()})
+            Return New DataTemplate With {.VisualTree = presentador}
+        End Function
+        Private Sub AlSeleccionarFilas(sender As Object, e As SelectionChangedEventArgs)
+            If e.OriginalSource IsNot _tabla Then Return ' a list inside a cell
+            _sincronizando = True
+            Try
+                SelectedItems.Clear()
+                For Each fila In _tabla.SelectedItems
+                    SelectedItems.Add(fila)
+                Next
+                SelectedItem = _tabla.SelectedItem
+            Finally
+                _sincronizando = False
+            End Try
+            ' Clearing the selection leaves the focused row where it was.
+            If _tabla.SelectedIndex >= 0 AndAlso View IsNot Nothing Then View.FocusedRowHandle = _tabla.SelectedIndex
+        End Sub
+        Private Sub AlDobleClic(sender As Object, e As Input.MouseButtonEventArgs)
+            Dim celda As DataGridCell = Nothing
+            Dim elemento = TryCast(e.OriginalSource, DependencyObject)
+            Do While elemento IsNot Nothing AndAlso Not TypeOf elemento Is DataGridRow
+                If celda Is Nothing Then celda = TryCast(elemento, DataGridCell)
+                elemento = If(TypeOf elemento Is Media.Visual, Media.VisualTreeHelper.GetParent(elemento), LogicalTreeHelper.GetParent(elemento))
+            Loop
+            If elemento Is Nothing Then Return ' a header or the empty area
+            Dim columna As GridColumn = Nothing
+            If celda IsNot Nothing Then _columnas.TryGetValue(celda.Column, columna)
+            TryCast(View, TableView)?.DobleClicFila(columna)
+        End Sub
+        ''' <summary>Adds the rows from startRowHandle to endRowHandle to the selection and brings the first into view.</summary>
+        Public Overrides Sub SelectRange(startRowHandle As Integer, endRowHandle As Integer)
+            Dim desde = Math.Max(0, Math.Min(startRowHandle, endRowHandle))
+            Dim hasta = Math.Min(_tabla.Items.Count - 1, Math.Max(startRowHandle, endRowHandle))
+            For i = desde To hasta
+                If Not _tabla.SelectedItems.Contains(_tabla.Items(i)) Then _tabla.SelectedItems.Add(_tabla.Items(i))
+            Next
+            If desde <= hasta Then _tabla.ScrollIntoView(_tabla.Items(desde))
+        End Sub
+        Public Overrides Sub SelectAll()
+            _tabla.SelectAll()
+        End Sub
+        Public Overrides Sub UnselectAll()
+            _tabla.UnselectAll()
+        End Sub
+        Public Overrides Sub RefreshData()
+            _tabla.Items.Refresh()
+        End Sub
+        Protected Overrides ReadOnly Property VisualChildrenCount As Integer
+            Get
+                Return 1
+            End Get
+        End Property
+        Protected Overrides Function GetVisualChild(index As Integer) As Media.Visual
+            Return _tabla
+        End Function
+        Protected Overrides Function MeasureOverride(constraint As Size) As Size
+            _tabla.Measure(constraint)
+            Return _tabla.DesiredSize
+        End Function
+        Protected Overrides Function ArrangeOverride(arrangeBounds As Size) As Size
+            _tabla.Arrange(New Rect(arrangeBounds))
+            Return arrangeBounds
+        End Function
+    End Class
+
+    ''' <summary>What a cell template of the stand-in is bound to: the row, as Row and as RowData.Row.</summary>
+    Friend Class DatosCelda
+        Public Sub New(fila As Object)
+            Row = fila
+        End Sub
+        Public ReadOnly Property Row As Object
+        Public ReadOnly Property RowData As DatosCelda
+            Get
+                Return Me
+            End Get
+        End Property
+    End Class
+
+    Friend Class ConvertidorCelda
+        Implements System.Windows.Data.IValueConverter
+        Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
+            Return New DatosCelda(value)
+        End Function
+        Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.ConvertBack
+            Throw New NotSupportedException()
+        End Function
     End Class
 
     ''' <summary>Rows as the grid shows them: here, all the items in their order.</summary>
@@ -448,7 +642,25 @@ Namespace DevExpress.Xpf.Grid
     ''' <summary>Base of the grid's views: what every view offers.</summary>
     Public Class DataViewBase
         Inherits Control
+        ''' <summary>The grid the view belongs to.</summary>
+        Public ReadOnly Property DataControl As DataControlBase
+        Friend Sub AsignarControl(control As DataControlBase)
+            _DataControl = control
+        End Sub
+        Private _FocusedRowHandle As Integer
+        ''' <summary>A change raises the view's FocusedRowChanged.</summary>
         Public Property FocusedRowHandle As Integer
+            Get
+                Return _FocusedRowHandle
+            End Get
+            Set(value As Integer)
+                If value = _FocusedRowHandle Then Return
+                _FocusedRowHandle = value
+                AlEnfocarFila()
+            End Set
+        End Property
+        Friend Overridable Sub AlEnfocarFila()
+        End Sub
         Public Property SearchString As String
         Public Property ShowSearchPanelMode As ShowSearchPanelMode
         Public Property SearchPanelNullText As String
@@ -478,11 +690,13 @@ Namespace DevExpress.Xpf.Grid
         Public Sub MoveFirstRow()
             FocusedRowHandle = 0
         End Sub
+        ''' <summary>On the last row (the grid's) focus stays.</summary>
         Public Sub MoveNextRow()
-            FocusedRowHandle += 1
+            If FocusedRowHandle < If(TryCast(DataControl, GridControl)?.VisibleRowCount, Integer.MaxValue) - 1 Then FocusedRowHandle += 1
         End Sub
+        ''' <summary>On the first row focus stays.</summary>
         Public Sub MovePrevRow()
-            FocusedRowHandle -= 1
+            If FocusedRowHandle > 0 Then FocusedRowHandle -= 1
         End Sub
         Public Sub CopySelectedCellsToClipboard()
         End Sub
@@ -548,9 +762,19 @@ Namespace DevExpress.Xpf.Grid
         Public Property CellStyle As Style
         Public Property ColumnHeaderStyle As Style
         Public ReadOnly Property FormatConditions As New FormatConditionCollection
+        ''' <summary>The grid's selected rows with their handles.</summary>
         Public Function GetSelectedRows() As List(Of GridRowInfo)
-            Return New List(Of GridRowInfo)
+            Dim grilla = TryCast(DataControl, GridControl)
+            If grilla Is Nothing Then Return New List(Of GridRowInfo)
+            Return grilla.SelectedItems.Select(Function(fila) New GridRowInfo With {.Row = fila, .RowHandle = grilla.VisibleItems.IndexOf(fila)}).ToList()
         End Function
+        Friend Overrides Sub AlEnfocarFila()
+            RaiseEvent FocusedRowChanged(Me, New FocusedRowChangedEventArgs())
+        End Sub
+        ''' <summary>Raises RowDoubleClick, with the view as Source and the clicked cell's column (if any) in HitInfo.</summary>
+        Friend Sub DobleClicFila(columna As GridColumn)
+            RaiseEvent RowDoubleClick(Me, New RowDoubleClickEventArgs(Me) With {.HitInfo = New TableViewHitInfo With {.Column = columna}})
+        End Sub
         Public Event AddingNewRow As AddingNewEventHandler
         Public Event CellValueChanged As CellValueChangedEventHandler
         Public Event CompleteRecordDragDrop As DevExpress.Xpf.Core.CompleteRecordDragDropEventHandler
