@@ -194,7 +194,7 @@ Public Class frmNominaParametros
                 Me.cbxTipoMoneda.ItemsSource = resultado.Item2
             End If
         Else
-            Call AlbeNor.PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Consultando Monedas", MessageBoxButton.OK, MessageBoxImage.Error)
+            Call AlbeNor.PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error Consultando Años Disponibles", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
 
