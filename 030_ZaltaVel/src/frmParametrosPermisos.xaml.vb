@@ -104,7 +104,7 @@ Public Class frmParametrosPermisos
         ' Loaded can fire again when the control re-enters the visual tree, so setup runs only
         ' once.
         If Not cargoForm Then
-            PeldenixCargando.SetCargando(Me, "Cargando Productos")
+            PeldenixCargando.SetText("Cargando Productos", Me)
             Await CargarProductoControl()
             PeldenixCargando.RemoveCargando(Me)
             CrearGrilla()

@@ -58,7 +58,7 @@ Public Class frmPopUpParametrizaTransaccion
             ListaUsuariosAsignados.Clear()
             For Each s In usu
                 Dim rol = ListaRoles.FirstOrDefault(Function(o) o.Codigo = s)
-                If rol IsNot Nothing Then ListaUsuariosAsignados.Add(rol)
+                ListaUsuariosAsignados.Add(rol)
             Next
             ' The same list object is assigned each time, so Datos is cleared before it is set
             ' again.
