@@ -457,6 +457,23 @@ Public Class PeldenixBusq
         End Set
     End Property
 
+    ''' <summary>ValordelControl as a bindable property; it follows the editor's value.</summary>
+    Public Shared ReadOnly ValordelControlProperty As DependencyProperty =
+        DependencyProperty.Register("ValordelControl", GetType(String), GetType(PeldenixBusq),
+                                    New FrameworkPropertyMetadata(Nothing, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, AddressOf ValordelControl_Cambiado))
+    ' True while the setter writes the editor, so its passing values are not sent to a binding.
+    Private _escribiendoValor As Boolean
+
+    ''' <summary>A value from a binding (or XAML) goes into the editor as the setter does.</summary>
+    Private Shared Sub ValordelControl_Cambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+        Dim ctrl = DirectCast(d, PeldenixBusq)
+        If Not Object.Equals(CType(ctrl.Texto.EditValue, String), e.NewValue) Then ctrl.ValordelControl = CStr(e.NewValue)
+    End Sub
+
+    Private Sub SincronizarValor()
+        If Not _escribiendoValor Then SetCurrentValue(ValordelControlProperty, CType(Texto.EditValue, String))
+    End Sub
+
     <Category("PeldenixPropiedades")>
     <Description("Establece y Devuelve el Valor del Texto Digitado")>
     Public Property ValordelControl() As String
@@ -465,10 +482,17 @@ Public Class PeldenixBusq
             Return _ValordelControl
         End Get
         Set(ByVal value As String)
-            Texto.Text = ""
-            _ValordelControl = value
+            Dim escribiendo = _escribiendoValor
+            _escribiendoValor = True
+            Try
+                Texto.Text = ""
+                _ValordelControl = value
 
-            Texto.EditValue = _ValordelControl
+                Texto.EditValue = _ValordelControl
+            Finally
+                _escribiendoValor = escribiendo
+            End Try
+            SincronizarValor()
         End Set
     End Property
 
@@ -1148,6 +1172,7 @@ Public Class PeldenixBusq
     End Function
 
     Private Sub Texto_EditValueChanged(sender As Object, e As EditValueChangedEventArgs) Handles Texto.EditValueChanged
+        SincronizarValor()
 
         Dim v As Boolean
         v = True

@@ -523,6 +523,14 @@ Public Class PeldenixGrilla
             view.SearchPanelHorizontalAlignment = _AlineacionPanelBusquedaGrilla
         End Set
     End Property
+    ''' <summary>Datos as a bindable property (the grid's ItemsSource).</summary>
+    Public Shared ReadOnly DatosProperty As DependencyProperty =
+        DependencyProperty.Register("Datos", GetType(Object), GetType(PeldenixGrilla), New PropertyMetadata(Nothing, AddressOf Datos_Cambiado))
+
+    Private Shared Sub Datos_Cambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+        DirectCast(d, PeldenixGrilla).Datos = e.NewValue
+    End Sub
+
     <Category("PeldenixPropiedades")>
     Public Property Datos As Object
         Get
