@@ -31,6 +31,12 @@ namespace PeldenixApiConciliacionBancaria
         /// </summary>
         private string _ErrorValidacion;
 
+        private string _Comprobante;
+        private int _CodigoMes;
+        private int _OrdenGrupo;
+        private int _CodigoInternoAuxiliar;
+        private int _CodigoInternobanco;
+
 
         public ListaConciliacionBancaria()
         {
@@ -49,6 +55,12 @@ namespace PeldenixApiConciliacionBancaria
         public byte MesAnterior { get => _MesAnterior; set => _MesAnterior = value; }
 
         public string ErrorValidacion { get => _ErrorValidacion; set => _ErrorValidacion = value; }
+
+        public string Comprobante { get => _Comprobante; set => _Comprobante = value; }
+        public int CodigoMes { get => _CodigoMes; set => _CodigoMes = value; }
+        public int OrdenGrupo { get => _OrdenGrupo; set => _OrdenGrupo = value; }
+        public int CodigoInternoAuxiliar { get => _CodigoInternoAuxiliar; set => _CodigoInternoAuxiliar = value; }
+        public int CodigoInternobanco { get => _CodigoInternobanco; set => _CodigoInternobanco = value; }
     }
 
 }

@@ -25,9 +25,9 @@ Partial Public Class frmCrearConciliacionBancaria
                 ' The first row double-clicked while no direction is set fixes it: "E" if it has
                 ' an incoming value, otherwise "S".
                 If _SumaTipo = "" Then
-                    ' Looks up the list entry by SecuencialIngreso. First throws if none matches, and
-                    ' with duplicate SecuencialIngreso values only the first match is toggled.
-                    If ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).ValorEntra > 0 Then
+                    ' Looks up the list entry by Comprobante. First throws if none matches, and
+                    ' with duplicate Comprobante values only the first match is toggled.
+                    If ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).ValorEntra > 0 Then
                         _SumaTipo = "E"
                     Else
                         _SumaTipo = "S"
@@ -35,25 +35,25 @@ Partial Public Class frmCrearConciliacionBancaria
                 End If
                 ' Rows of the other direction are ignored until both totals drop back to zero.
                 If _SumaTipo = "E" Then
-                    If ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).ValorEntra > 0 Then
-                        If ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).Seleccionado Then
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).Seleccionado = False
+                    If ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).ValorEntra > 0 Then
+                        If ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).Seleccionado Then
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).Seleccionado = False
                             ' Selecting a row tags it with the current reconciliation number;
                             ' deselecting clears the tag, so each double-click toggles.
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).NumeroConciliacion = Nothing
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).NumeroConciliacion = Nothing
                         Else
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).Seleccionado = True
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).NumeroConciliacion = _NumConcilia
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).Seleccionado = True
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).NumeroConciliacion = _NumConcilia
                         End If
                     End If
                 Else
-                    If ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).ValorSale > 0 Then
-                        If ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).Seleccionado Then
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).Seleccionado = False
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).NumeroConciliacion = Nothing
+                    If ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).ValorSale > 0 Then
+                        If ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).Seleccionado Then
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).Seleccionado = False
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).NumeroConciliacion = Nothing
                         Else
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).Seleccionado = True
-                            ListaNoConciliadasCuentas.First(Function(x) x.SecuencialIngreso = RegistroSelecCta.SecuencialIngreso).NumeroConciliacion = _NumConcilia
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).Seleccionado = True
+                            ListaNoConciliadasCuentas.First(Function(x) x.Comprobante = RegistroSelecCta.Comprobante).NumeroConciliacion = _NumConcilia
                         End If
                     End If
                 End If
@@ -210,7 +210,7 @@ Partial Public Class frmCrearConciliacionBancaria
             Dim ListaSelecCta As IList(Of GridRowInfo) = gridNoConciliadasBancos.GetItemsSeleccionados()
             For Each cta As GridRowInfo In ListaSelecCta
                 ' Unlike the ledger grid, this edits the row object returned by the grid directly
-                ' rather than looking it up by SecuencialIngreso.
+                ' rather than looking it up by Comprobante.
                 Dim RegistroSelecCta As ListaConciliacionBancaria = cta.Row
 
                 If _SumaTipo = "" Then

@@ -98,9 +98,7 @@ Partial Public Class frmCrearConciliacionBancaria
             ' ListaNoConciliadasBancos is read again on each pass because btnConciliar_Click runs
             ' between passes.
             cuentasNoConciliadas = ListaNoConciliadasBancos
-            ' EncontrarCombinaciones has no combination limit (it stops at the first one); its 4th
-            ' parameter is the date window in days, so it keeps its default.
-            Dim grupos As List(Of List(Of ListaConciliacionBancaria)) = Combinada.EncontrarCombinaciones(cuentasNoConciliadas, Banco, apnTolerancia)
+            Dim grupos As List(Of List(Of ListaConciliacionBancaria)) = Combinada.EncontrarCombinaciones(cuentasNoConciliadas, Banco, apnTolerancia, MaxNumerosCombinaciones)
             For Each grupo In grupos
                 ' A group of one or no lines ends the search for this ledger entry, so only
                 ' combinations of two or more bank lines are paired here.
@@ -108,14 +106,14 @@ Partial Public Class frmCrearConciliacionBancaria
                     Exit For
                 End If
                 CociliacinesCombiandas.Add(New ConciliacionCombinadaResult With {.MovimientoContable = Banco, .MovimientosBancarios = grupo, .DiferenciaMonto = Math.Abs(grupo.Sum(Function(m) m.ValorEntra) - Banco.ValorEntra)})
-                ' The row is matched on its SecuencialIngreso.
-                Dim entidadConciliadaBanco = bancoNoConciliadas.FirstOrDefault(Function(m) m.SecuencialIngreso = Banco.SecuencialIngreso)
+                ' The row is matched on both internal codes together, not on either code alone.
+                Dim entidadConciliadaBanco = bancoNoConciliadas.FirstOrDefault(Function(m) m.CodigoInternoAuxiliar = Banco.CodigoInternoAuxiliar And m.CodigoInternobanco = Banco.CodigoInternobanco)
                 entidadConciliadaBanco.Seleccionado = True
                 ' The ledger entry and every line of its group share the current _NumConcilia,
                 ' which marks them as one pairing.
                 entidadConciliadaBanco.NumeroConciliacion = _NumConcilia
                 For Each fila In grupo
-                    Dim entidadConciliada = cuentasNoConciliadas.First(Function(m) m.SecuencialIngreso = fila.SecuencialIngreso)
+                    Dim entidadConciliada = cuentasNoConciliadas.First(Function(m) m.CodigoInternoAuxiliar = fila.CodigoInternoAuxiliar And m.CodigoInternobanco = fila.CodigoInternobanco)
                     entidadConciliada.Seleccionado = True
                     entidadConciliada.NumeroConciliacion = _NumConcilia
                 Next

@@ -122,9 +122,9 @@ Partial Public Class frmCrearConciliacionBancaria
                         Dim conciliabanco = JsonConvert.DeserializeObject(Of ConciliacionBancaria)(datosBase.JsonConcilia)
                         Me.AuditoriaConciliacion = JsonConvert.DeserializeObject(Of List(Of ConciliacionAuditoria))(datosBase.JsonAuditoria)
 
-                        ' Only entries of the previous month itself (MesAnterior 0) are taken; older
+                        ' Only entries whose CodigoMes equals the previous month are taken; older
                         ' entries carried inside that reconciliation are skipped.
-                        Dim noConciliados = conciliabanco.ListaNoConciliaCuenta.Where(Function(c) c.MesAnterior = 0).ToList()
+                        Dim noConciliados = conciliabanco.ListaNoConciliaCuenta.Where(Function(c) c.CodigoMes = codigoMesAnterior).ToList()
                         Dim cantidad = noConciliados.Count
                         If cantidad > 0 Then
                             Me.ConciliacionActual.ListaNoConciliaCuenta.AddRange(noConciliados)

@@ -31,8 +31,9 @@ Partial Public Class frmCrearConciliacionBancaria
                         ' This replaces the current audit trail with the previous month's.
                         AuditoriaConciliacion = JsonConvert.DeserializeObject(Of List(Of ConciliacionAuditoria))(datosConciliaciones.JsonAuditoria)
 
-                        ' Null rows are not carried over.
-                        Dim filasSinConciliar = Figma.ListaNoConciliaBancos.Where(Function(n) n IsNot Nothing).ToList()
+                        ' Null rows and rows with OrdenGrupo 2 are not carried over.
+                        Dim filasSinConciliar = Figma.ListaNoConciliaBancos.Where(Function(n) n IsNot Nothing AndAlso
+                                                                                  n.OrdenGrupo <> 2).ToList()
 
                         Dim lstFiltrados = filasSinConciliar
 
