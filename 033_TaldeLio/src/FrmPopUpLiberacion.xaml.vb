@@ -22,8 +22,6 @@ Public Class FrmPopUpLiberacion
             PeldenixMensaje.Mostrar("Debe ingresar la observación.", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
             Exit Sub
         End If
-        ' Both values go back to the opener as (number, observation).
-        PeldenixVentana.Cerrar((txtNumeroDocumento.ValordelControl, txtObservacion.ValordelControl), Me)
     End Sub
 
     Private Sub btnCancelar_Click(sender As Object, e As System.Windows.RoutedEventArgs)

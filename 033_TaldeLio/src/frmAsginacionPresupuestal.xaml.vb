@@ -138,7 +138,7 @@ Public Class frmAsginacionPresupuestal
                     .ValorMovimiento = itm.ValorAsignar,
                     .Observacion = "",
                     .VigenciaFutura = itm.VigenciaFutura,
-                    .TipoMovimientoEnum = VelraRo.TipoMovimientoPresupuestal.Asignacion,
+                    .TipoMovimientoEnum = VelraRo.TipoMovimientoPresupuestal.Reserva,
                     .NaturalezaEnum = VelraRo.TipoMovimientoSaldo.Entrada}
 
                 Lista.Add(nuev)
@@ -201,7 +201,7 @@ Public Class frmAsginacionPresupuestal
     End Function
     Private Async Function CargarAreasPresupuestales() As Task
 
-        Dim resp As (ApiResponse, List(Of Area)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetAreas(0, 0, False, True))
+        Dim resp As (ApiResponse, List(Of Area)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetAreas(EstadoAreaEnum.Todos, 0, False, True))
 
         If resp.Item1.Resultado = 0 Then
 
