@@ -100,7 +100,7 @@ Partial Public Class frmSolicitudContratacion
 
             Case 1
                 Me.SolicitudActual.ListaSolicitudItem = Me.formItems.ObtenerDatos(False)
-                Dim valor = Me.SolicitudActual.ListaSolicitudItem.Sum(Function(s) s.ValorTotal)
+                Me.SolicitudActual.ValorEstimado = Me.SolicitudActual.ListaSolicitudItem.Sum(Function(s) s.ValorTotal)
         End Select
     End Sub
 
