@@ -152,7 +152,7 @@ Public Class frmDespachoGenerar
         If Not IsNothing(GridItems.ItemSeleccionado) Then
             Dim prod As ProductoConsultarFacturas = GridItems.ItemSeleccionado
             ' Items with more than one unit pending go through the quantity dialog. Items with one
-            ' or less are added straight away, and IngresarProd then dispatches all that is pending.
+            ' or less are added straight away, and IngresarProd then sets their quantity to 1.
             If prod.cantdis > 1 Then
                 txbInfoProducto.ValordelControl = prod.Producto
                 txbCantidad.IsEnabled = True
@@ -247,8 +247,8 @@ Public Class frmDespachoGenerar
                 producto.Res = Convert.ToDouble(producto.cantdis) - cantidad
                 producto.Cantidad = cantidad
             Else
-                ' With one or less pending all of it is dispatched (e.g. 0.5) and Res is left as it was.
-                producto.Cantidad = producto.cantdis
+                ' With one or less pending the quantity is forced to 1 and Res is left as it was.
+                producto.Cantidad = 1
             End If
             ListaProductosDespachar.Add(producto)
             GridProductos.Datos = Nothing
