@@ -212,7 +212,7 @@ Partial Public Class frmAdjuntarEmbargo
             PeldenixNotificacion.Mostrar("Documento guardado correctamente", titulo:="Obligaciones extrajudiciales", duracionSegundos:=3, colorFondo:=Brushes.Green, TipoNotificacion:=TipoNotificacion.NoAplica)
             PeldenixVentana.Cerrar(True, Me)
         Else
-            AlbeNor.PeldenixMensaje.Mostrar(apiResult.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(apiResult.Detalle.Item(1), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
     Private Sub btnCancelar_Click(sender As Object, e As RoutedEventArgs)
