@@ -4,19 +4,14 @@ Imports AlbeNor
 Imports SolvoTra
 
 ''' <summary>
-''' Validation step whose members have empty bodies: EsValido returns False and ObtenerDatos
-''' Nothing (their type's default). It raises FormularioCargado once loaded, and Guardar has
-''' nothing to save, so it completes with True.
+''' Validation step whose members all have empty bodies. EsValido returns False, and ObtenerDatos
+''' and Guardar return Nothing, because empty VB functions yield their type's default.
 ''' </summary>
 Public Class frmValidacion
     Inherits UserControl
     Implements IFormularioDinamico
 
     Public Event FormularioCargado As EventHandler Implements SolvoTra.IFormularioDinamico.FormularioCargado
-
-    Private Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
-        RaiseEvent FormularioCargado(Me, EventArgs.Empty)
-    End Sub
 
     Public Sub Inicializar(contexto As Object, NombrePaso As String) Implements IFormularioDinamico.Inicializar
     End Sub
@@ -53,6 +48,6 @@ Public Class frmValidacion
     End Function
 
     Public Function Guardar() As Task(Of Boolean) Implements IFormularioDinamico.Guardar
-        Return Task.FromResult(True)
+
     End Function
 End Class
