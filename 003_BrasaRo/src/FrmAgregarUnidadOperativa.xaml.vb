@@ -89,7 +89,7 @@ Public Class frmAgregarUnidadOperativa
         Else
             If identificacionSeleccionada <> "" Then
                 cmbResponsable.ValordelControl = Nothing
-                PeldenixMensaje.Mostrar("El responsable seleccionado no es válido para el tipo de unidad operativa elegido; se ha despejado el campo.", "Responsable", MessageBoxButton.OK, MessageBoxImage.Warning)
+                PeldenixMensaje.Mostrar("El responsable seleccionado no es válido para el tipo de unidad operativa elegido; se ha despejado el campo.", "Responsable", MessageBoxImage.Warning)
             Else
                 cmbResponsable.ValordelControl = Nothing
             End If
@@ -160,7 +160,7 @@ Public Class frmAgregarUnidadOperativa
             Await CargarCentrosCostoAsync()
 
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible cargar los datos necesarios para crear la unidad operativa.", "Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cargar los datos necesarios para crear la unidad operativa.", "Unidad Operativa", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
@@ -202,7 +202,7 @@ Public Class frmAgregarUnidadOperativa
             End If
 
             If response Is Nothing OrElse response.Estado <> "OK" OrElse response.ObjetoRes Is Nothing Then
-                PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()), "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()), "Zonas", MessageBoxImage.Error)
                 Return
             End If
 
@@ -216,7 +216,7 @@ Public Class frmAgregarUnidadOperativa
                 cmbZona.ValordelControl = zonaId.Value.ToString()
             End If
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible cargar las zonas de la sede.", "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cargar las zonas de la sede.", "Zonas", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
@@ -263,7 +263,7 @@ Public Class frmAgregarUnidadOperativa
         ' The responsable value must parse as a Long, matching the BigInt Identificacion column.
         ' Any other text counts as missing.
         If codigo = "" OrElse nombre = "" OrElse Convert.ToString(cmbSede.ValordelControl) = "" OrElse zonaId = "" OrElse tipoId = "" OrElse Not Long.TryParse(responsable, responsableId) Then
-            PeldenixMensaje.Mostrar("Código, nombre, sede, zona, tipo y responsable son obligatorios.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Código, nombre, sede, zona, tipo y responsable son obligatorios.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -273,12 +273,12 @@ Public Class frmAgregarUnidadOperativa
         ' The office and cost centre values must parse as Integer. A value that does not parse is
         ' reported as missing.
         If String.IsNullOrWhiteSpace(oficinaTxt) OrElse Not Integer.TryParse(oficinaTxt, oficinaId) Then
-            PeldenixMensaje.Mostrar("La oficina es obligatoria.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("La oficina es obligatoria.", "Validación", MessageBoxImage.Warning)
             Return
         End If
         Dim centroCostoId As Integer
         If String.IsNullOrWhiteSpace(centroCostoTxt) OrElse Not Integer.TryParse(centroCostoTxt, centroCostoId) Then
-            PeldenixMensaje.Mostrar("El centro de costo es obligatorio.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El centro de costo es obligatorio.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -289,11 +289,11 @@ Public Class frmAgregarUnidadOperativa
         ' Latitude and longitude are optional. Blank leaves the request fields unset. Otherwise
         ' the text must parse with the current culture's decimal separator.
         If latitudTxt <> "" AndAlso Not Decimal.TryParse(latitudTxt, latitud) Then
-            PeldenixMensaje.Mostrar("La latitud no tiene un formato válido.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("La latitud no tiene un formato válido.", "Validación", MessageBoxImage.Warning)
             Return
         End If
         If longitudTxt <> "" AndAlso Not Decimal.TryParse(longitudTxt, longitud) Then
-            PeldenixMensaje.Mostrar("La longitud no tiene un formato válido.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("La longitud no tiene un formato válido.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -328,7 +328,7 @@ Public Class frmAgregarUnidadOperativa
                                                                   Return ApiAlmacen.GuardarUnidadOperativa(request)
                                                               End Function)
                 If respuesta Is Nothing OrElse respuesta.Estado <> "OK" OrElse respuesta.ObjetoRes Is Nothing Then
-                    PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Unidad Operativa", MessageBoxImage.Error)
                     Return
                 End If
                 mensajeResultado = respuesta.DetalleTexto()
@@ -336,7 +336,7 @@ Public Class frmAgregarUnidadOperativa
                 ' The save answered OK but returned no Id. The persisted flag stays False, so the
                 ' next press would save the unit again; the message asks the user to check first.
                 If resultado Is Nothing OrElse Not resultado.Id.HasValue Then
-                    PeldenixMensaje.Mostrar("La unidad operativa fue procesada, pero no se recibió su identificador. Consulte antes de reintentar.", "Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar("La unidad operativa fue procesada, pero no se recibió su identificador. Consulte antes de reintentar.", "Unidad Operativa", MessageBoxImage.Error)
                     Return
                 End If
                 unidadOperativaCreadaId = resultado.Id.Value
@@ -357,7 +357,7 @@ Public Class frmAgregarUnidadOperativa
                 If respuestaAsociacion Is Nothing OrElse respuestaAsociacion.Estado <> "OK" Then
                     ' Returning here keeps the screen open with the persisted flag already True.
                     ' The next Guardar press goes straight to this loop.
-                    PeldenixMensaje.Mostrar("La unidad operativa quedó guardada, pero no fue posible completar todas sus asociaciones. Vuelva a presionar Guardar para reintentar solo las asociaciones; la operación es idempotente.", "Asociaciones", MessageBoxButton.OK, MessageBoxImage.Warning)
+                    PeldenixMensaje.Mostrar("La unidad operativa quedó guardada, pero no fue posible completar todas sus asociaciones. Vuelva a presionar Guardar para reintentar solo las asociaciones; la operación es idempotente.", "Asociaciones", MessageBoxImage.Warning)
                     Return
                 End If
             Next
@@ -369,7 +369,7 @@ Public Class frmAgregarUnidadOperativa
         Catch ex As Exception
             ' An exception after the save leaves the persisted flag True. A retry then only
             ' resends the links.
-            PeldenixMensaje.Mostrar("No fue posible completar el guardado de la unidad operativa. Consulte su estado antes de reintentar.", "Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible completar el guardado de la unidad operativa. Consulte su estado antes de reintentar.", "Unidad Operativa", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -29,7 +29,7 @@ Partial Public Class frmAgregarComportamientoUnidadOperativa
         If codigo = "" OrElse nombre = "" Then
             PeldenixMensaje.Mostrar("Código y nombre son obligatorios.",
                                  "Validación",
-                                 MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
+                                 System.Windows.MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -49,7 +49,7 @@ Partial Public Class frmAgregarComportamientoUnidadOperativa
             If response Is Nothing OrElse response.Estado <> "OK" Then
                 PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()),
                                      "Comportamiento",
-                                     MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
+                                     System.Windows.MessageBoxImage.Error)
                 ' Exiting here still runs Finally, so the form is usable again for a retry.
                 Exit Sub
             End If
@@ -60,7 +60,7 @@ Partial Public Class frmAgregarComportamientoUnidadOperativa
         Catch
             PeldenixMensaje.Mostrar("No fue posible guardar el comportamiento. Intente nuevamente.",
                                  "Comportamiento",
-                                 MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
+                                 System.Windows.MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -127,7 +127,7 @@ Public Class frmAgregarConsecutivo
                 Await Task.Run(Function() ApiAlmacen.GuardarConsecutivo(Request))
 
             If Response Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -137,12 +137,12 @@ Public Class frmAgregarConsecutivo
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(Response.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(Response.DetalleTexto, "Error", MessageBoxImage.Error)
                 Return False
             End If
 
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible guardar el consecutivo. Intente nuevamente.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar el consecutivo. Intente nuevamente.", "Error", MessageBoxImage.Error)
             Return False
 
         Finally

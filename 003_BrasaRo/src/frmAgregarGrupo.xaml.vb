@@ -88,7 +88,7 @@ Public Class frmAgregarGrupo
             Dim respuesta As ApiResponse = response
             If respuesta Is Nothing Then
                 AlbeNor.PeldenixMensaje.Mostrar("No se recibió respuesta del servidor",
-                                                    "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                                                    "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -101,7 +101,7 @@ Public Class frmAgregarGrupo
                 Return True
             Else
                 AlbeNor.PeldenixMensaje.Mostrar(respuesta.DetalleTexto(),
-                                                    "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                                                    "Error", MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception

@@ -37,7 +37,7 @@ Public Class frmAgregarSede
             }
             cmbMunicipio.ListaDatos = resp.Item2
         Catch
-            PeldenixMensaje.Mostrar("No fue posible cargar los municipios. Intente nuevamente.", "Municipios", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cargar los municipios. Intente nuevamente.", "Municipios", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
@@ -54,7 +54,7 @@ Public Class frmAgregarSede
         Dim municipio As String = Convert.ToString(cmbMunicipio.ValordelControl)
 
         If codigo = "" OrElse nombre = "" OrElse direccion = "" OrElse municipio = "" Then
-            PeldenixMensaje.Mostrar("Código, nombre, municipio y dirección son obligatorios.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Código, nombre, municipio y dirección son obligatorios.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -80,7 +80,7 @@ Public Class frmAgregarSede
             Dim resp = Await Task.Run(Function() ApiAlmacen.GuardarSede(request))
 
             If resp Is Nothing OrElse resp.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto()), "Sede", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto()), "Sede", MessageBoxImage.Error)
                 Return
             End If
 
@@ -88,7 +88,7 @@ Public Class frmAgregarSede
             ' True tells the caller a site was saved, and Cancelar passes Nothing.
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible guardar la sede. Intente nuevamente.", "Sede", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar la sede. Intente nuevamente.", "Sede", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

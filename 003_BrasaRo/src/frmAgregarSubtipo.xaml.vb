@@ -70,7 +70,7 @@ Public Class frmAgregarSubtipo
         ' Checked first, because with no Tipo, txbTipo stays empty and would only show as a
         ' generic missing field.
         If Tipo Is Nothing Then
-            AlbeNor.PeldenixMensaje.Mostrar("Debe seleccionar un tipo de movimiento activo en el maestro.", "Tipos de Movimiento", MessageBoxButton.OK, MessageBoxImage.Warning)
+            AlbeNor.PeldenixMensaje.Mostrar("Debe seleccionar un tipo de movimiento activo en el maestro.", "Tipos de Movimiento", MessageBoxImage.Warning)
             Return
         End If
         If Not ValidarControles(gridInfo) Then
@@ -97,7 +97,7 @@ Public Class frmAgregarSubtipo
             AlbeNor.PeldenixCargando.SetCargando(Me, "Guardando subtipo de movimiento...")
             Dim res = Await Task.Run(Function() TordeVan.ApiAlmacen.GuardarSubtipoMovimiento(req))
             If res Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
             If res.Estado = "OK" Then
@@ -107,7 +107,7 @@ Public Class frmAgregarSubtipo
                 AlbeNor.PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(res.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(res.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception

@@ -115,7 +115,7 @@ Public Class frmAgregarTipo
             ' loading indicator shows.
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarTipoMovimiento(request))
             If respuesta Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -126,7 +126,7 @@ Public Class frmAgregarTipo
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(respuesta.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(respuesta.DetalleTexto, "Error", MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception

@@ -19,7 +19,7 @@ Public Class frmAgregarTipoUnidadOperativa
         Dim nombre As String = Convert.ToString(txtNombre.ValordelControl).Trim()
 
         If codigo = "" OrElse nombre = "" Then
-            PeldenixMensaje.Mostrar("Código y nombre son obligatorios.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Código y nombre son obligatorios.", "Validación", MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -40,7 +40,7 @@ Public Class frmAgregarTipoUnidadOperativa
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarTipoUnidadOperativa(request))
 
             If respuesta Is Nothing OrElse respuesta.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Tipo de Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Tipo de Unidad Operativa", MessageBoxImage.Error)
                 ' Exit Try still runs Finally, which re-enables Guardar so the user can correct
                 ' and retry.
                 Exit Try
@@ -50,7 +50,7 @@ Public Class frmAgregarTipoUnidadOperativa
             ' Closes with True, unlike Cancelar, which closes with Nothing.
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible guardar el tipo de unidad operativa. Intente nuevamente.", "Tipo de Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar el tipo de unidad operativa. Intente nuevamente.", "Tipo de Unidad Operativa", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -10,12 +10,12 @@ Public Class frmAgregarZona
     Private ocupado As Boolean
     Private Sub Init(sender As Object, e As EventArgs) Handles Me.Loaded
         If Sede Is Nothing Then
-            PeldenixMensaje.Mostrar("No se recibió la sede para crear la zona.", "Zona", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No se recibió la sede para crear la zona.", "Zona", MessageBoxImage.Error)
             PeldenixVentana.Cerrar(Nothing, Me)
             Exit Sub
         End If
         If Not Sede.Activo Then
-            PeldenixMensaje.Mostrar("No es posible crear una zona en una sede inactiva.", "Zona", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("No es posible crear una zona en una sede inactiva.", "Zona", MessageBoxImage.Warning)
             PeldenixVentana.Cerrar(Nothing, Me)
             Exit Sub
         End If
@@ -39,7 +39,7 @@ Public Class frmAgregarZona
         Dim codigo As String = Convert.ToString(txtCodigo.ValordelControl).Trim()
         Dim nombre As String = Convert.ToString(txtNombre.ValordelControl).Trim()
         If codigo = "" OrElse nombre = "" Then
-            PeldenixMensaje.Mostrar("Código y nombre son obligatorios.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Código y nombre son obligatorios.", "Validación", MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -63,7 +63,7 @@ Public Class frmAgregarZona
             ' afterwards.
             Dim r = Await Task.Run(Function() ApiAlmacen.GuardarZona(request))
             If r Is Nothing OrElse r.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(r Is Nothing, "No hubo respuesta del servicio.", r.DetalleTexto()), "Zona", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(r Is Nothing, "No hubo respuesta del servicio.", r.DetalleTexto()), "Zona", MessageBoxImage.Error)
                 ' Exit Sub still runs Finally, which re-enables Guardar so the user can retry.
                 Exit Sub
             End If
@@ -73,7 +73,7 @@ Public Class frmAgregarZona
             PeldenixVentana.Cerrar(True, Me)
 
         Catch
-            PeldenixMensaje.Mostrar("No fue posible guardar la zona. Intente nuevamente.", "Zona", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar la zona. Intente nuevamente.", "Zona", MessageBoxImage.Error)
         Finally
 
             PeldenixCargando.RemoveCargando(Me)

@@ -36,7 +36,7 @@ Partial Public Class frmCambiarEstadoComportamientoUnidadOperativa
         If Comportamiento Is Nothing Then Exit Sub
 
         If Comportamiento.EsSistema Then
-            PeldenixMensaje.Mostrar("Los comportamientos de sistema no permiten cambio de estado.", "Validación", MessageBoxButton.OK, Windows.MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Los comportamientos de sistema no permiten cambio de estado.", "Validación", Windows.MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -44,7 +44,7 @@ Partial Public Class frmCambiarEstadoComportamientoUnidadOperativa
         ' field is empty.
         Dim motivo As String = Convert.ToString(txtMotivo.ValordelControl).Trim()
         If motivo = "" Then
-            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxButton.OK, Windows.MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", Windows.MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -68,7 +68,7 @@ Partial Public Class frmCambiarEstadoComportamientoUnidadOperativa
             ' Only the exact status "OK" counts as success. Otherwise the dialog stays open so the
             ' user can retry.
             If resp Is Nothing OrElse resp.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto), "Estado", MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto), "Estado", Windows.MessageBoxImage.Error)
                 Exit Sub
             End If
 
@@ -76,7 +76,7 @@ Partial Public Class frmCambiarEstadoComportamientoUnidadOperativa
             ' Closes with True only after a successful change. Cancel closes with Nothing.
             PeldenixVentana.Cerrar(True, Me)
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", Windows.MessageBoxImage.Error)
         Finally
             ' This also runs after the early Exit Sub and after exceptions, so the spinner and
             ' button are always restored.

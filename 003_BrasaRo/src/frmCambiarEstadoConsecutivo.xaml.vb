@@ -95,7 +95,7 @@ Public Class frmCambiarEstadoConsecutivo
             Dim resp = Await Task.Run(Function() ApiAlmacen.CambiarEstadoConsecutivo(request))
 
             If resp Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -106,10 +106,10 @@ Public Class frmCambiarEstadoConsecutivo
                 Return True
             End If
 
-            PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error", MessageBoxImage.Error)
             Return False
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible cambiar el estado. Intente nuevamente.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cambiar el estado. Intente nuevamente.", "Error", MessageBoxImage.Error)
             Return False
         Finally
             ' Runs on every path, including errors, so the overlay never stays on screen.

@@ -106,7 +106,7 @@ Public Class frmCambiarEstadoMovimiento
             Dim Respuesta As VelraRo.ApiResponse = Await Task.Run(Function() ApiAlmacen.CambiarEstadoTipoMovimiento(Request))
 
             If Respuesta Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -116,7 +116,7 @@ Public Class frmCambiarEstadoMovimiento
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(Respuesta.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(Respuesta.DetalleTexto, "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -141,7 +141,7 @@ Public Class frmCambiarEstadoMovimiento
             Dim Respuesta As VelraRo.ApiResponse = Await Task.Run(Function() ApiAlmacen.CambiarEstadoSubtipoMovimiento(Request))
 
             If Respuesta Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -150,7 +150,7 @@ Public Class frmCambiarEstadoMovimiento
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(Respuesta.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(Respuesta.DetalleTexto, "Error", MessageBoxImage.Error)
                 Return False
             End If
 

@@ -30,13 +30,13 @@ Partial Public Class frmCambiarEstadoTipoUnidadOperativa
         If ocupado OrElse Tipo Is Nothing Then Return
 
         If Tipo.EsSistema Then
-            PeldenixMensaje.Mostrar("Los tipos de sistema no permiten cambio de estado.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Los tipos de sistema no permiten cambio de estado.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
         Dim motivo = Convert.ToString(txtMotivo.ValordelControl).Trim()
         If motivo = "" Then
-            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -56,14 +56,14 @@ Partial Public Class frmCambiarEstadoTipoUnidadOperativa
             ' resumes on the UI thread, so controls can be touched again.
             Dim res = Await System.Threading.Tasks.Task.Run(Function() ApiAlmacen.CambiarEstadoTipoUnidadOperativa(request))
             If res Is Nothing OrElse res.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(res Is Nothing, "No hubo respuesta del servicio.", res.DetalleTexto()), "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(res Is Nothing, "No hubo respuesta del servicio.", res.DetalleTexto()), "Estado", MessageBoxImage.Error)
                 Return
             End If
 
             PeldenixNotificacion.Mostrar(res.DetalleTexto(), "Estado", 3, Nothing, Brushes.Green)
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxImage.Error)
         Finally
             ' Finally also runs after the early Return on a failed response and after closing, so
             ' the form is always unlocked.

@@ -30,7 +30,7 @@ Public Class frmCambiarEstadoUbicacion
         ' A reason made only of whitespace counts as missing.
         Dim motivo As String = Convert.ToString(txtMotivo.ValordelControl).Trim()
         If motivo = "" Then
-            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -57,7 +57,7 @@ Public Class frmCambiarEstadoUbicacion
             End If
 
             If respuesta Is Nothing OrElse respuesta.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Estado", MessageBoxImage.Error)
                 ' Finally still runs, re-enabling Confirmar and keeping the typed reason for a
                 ' retry.
                 Return
@@ -66,7 +66,7 @@ Public Class frmCambiarEstadoUbicacion
             PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Estado", 3, Nothing, Brushes.Green)
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -32,7 +32,7 @@ Partial Public Class frmCambiarEstadoUnidadOperativa
         ' An empty or whitespace-only reason is rejected.
         Dim motivo = Convert.ToString(txtMotivo.ValordelControl).Trim()
         If motivo = "" Then
-            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El motivo es obligatorio.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -51,14 +51,14 @@ Partial Public Class frmCambiarEstadoUnidadOperativa
             Dim resp As ApiResponse = Await Task.Run(Function() ApiAlmacen.CambiarEstadoUnidadOperativa(request))
             ' Any status other than OK counts as failure; the Return still runs Finally.
             If resp Is Nothing OrElse resp.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto()), "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto()), "Estado", MessageBoxImage.Error)
                 Return
             End If
             PeldenixNotificacion.Mostrar(resp.DetalleTexto(), "Estado", 3, Nothing, Brushes.Green)
             ' True tells the caller the change succeeded; Cancelar closes with Nothing.
             PeldenixVentana.Cerrar(True, Me)
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible actualizar el estado. Intente nuevamente.", "Estado", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

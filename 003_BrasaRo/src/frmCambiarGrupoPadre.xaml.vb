@@ -78,7 +78,7 @@ Public Class frmCambiarGrupoPadre
             Dim resValidacion As ApiResponse = Await Task.Run(Function() ApiAlmacen.ValidarUsoClasificacion(requestValidacion))
 
             If resValidacion Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -98,12 +98,12 @@ Public Class frmCambiarGrupoPadre
                     ' nothing is shown.
                     Dim mensajes = joValidar("Mensajes").ToObject(Of List(Of String))
                     If mensajes IsNot Nothing AndAlso mensajes.Count > 0 Then
-                        PeldenixMensaje.Mostrar(String.Join(vbCrLf, mensajes), "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+                        PeldenixMensaje.Mostrar(String.Join(vbCrLf, mensajes), "Validación", MessageBoxImage.Warning)
                     End If
                     Return False
                 End If
             Else
-                PeldenixMensaje.Mostrar(resValidacion.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(resValidacion.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception
@@ -133,7 +133,7 @@ Public Class frmCambiarGrupoPadre
             PeldenixCargando.SetCargando(Me, "Guardando cambios...")
             Dim res As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarSubgrupoClasificacion(req))
             If res Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             ElseIf res.Estado = "OK" Then
                 PeldenixNotificacion.Mostrar(res.DetalleTexto(), "Catálogo de clasificación", 3, Nothing, Brushes.Green)
@@ -142,7 +142,7 @@ Public Class frmCambiarGrupoPadre
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(res.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(res.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception
@@ -198,7 +198,7 @@ Public Class frmCambiarGrupoPadre
             PeldenixCargando.SetCargando(Me, "Consultando grupos activos...")
             Dim res As ApiResponse = Await Task.Run(Function() ApiAlmacen.ConsultarClasificacion(req))
             If res Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             ElseIf res.Estado = "OK" Then
                 Dim jo As JObject = res.ObjetoRes
@@ -206,7 +206,7 @@ Public Class frmCambiarGrupoPadre
                 listaGrupos = data.Items
                 Return True
             Else
-                PeldenixMensaje.Mostrar(res.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(res.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception

@@ -38,7 +38,7 @@ Partial Public Class frmEditarComportamientoUnidadOperativa
         If codigo = "" Then
             PeldenixMensaje.Mostrar("El código es obligatorio.",
                                  "Validación",
-                                 MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
+                                 System.Windows.MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -47,7 +47,7 @@ Partial Public Class frmEditarComportamientoUnidadOperativa
         If nombre = "" Then
             PeldenixMensaje.Mostrar("El nombre es obligatorio.",
                                  "Validación",
-                                 MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
+                                 System.Windows.MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -78,7 +78,7 @@ Partial Public Class frmEditarComportamientoUnidadOperativa
             If response Is Nothing OrElse response.Estado <> "OK" Then
                 PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()),
                                      "Comportamiento",
-                                     MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
+                                     System.Windows.MessageBoxImage.Error)
                 ' Exiting here still runs Finally, which removes the loading indicator and enables
                 ' Guardar again.
                 Exit Sub
@@ -89,7 +89,7 @@ Partial Public Class frmEditarComportamientoUnidadOperativa
         Catch
             PeldenixMensaje.Mostrar("No fue posible guardar el comportamiento. Intente nuevamente.",
                                  "Comportamiento",
-                                 MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
+                                 System.Windows.MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -266,7 +266,7 @@ Public Class frmEditarConsecutivo
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarConsecutivo(request))
 
             If respuesta Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -277,12 +277,12 @@ Public Class frmEditarConsecutivo
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
 
         Catch ex As Exception
-            PeldenixMensaje.Mostrar("No fue posible guardar el consecutivo. Intente nuevamente.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar el consecutivo. Intente nuevamente.", "Error", MessageBoxImage.Error)
             Return False
         Finally
             PeldenixCargando.RemoveCargando(Me)

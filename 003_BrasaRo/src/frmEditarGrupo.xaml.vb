@@ -119,7 +119,7 @@ Public Class frmEditarGrupo
             Dim resp = Await Task.Run(Function() ApiAlmacen.GuardarGrupoClasificacion(request))
 
             If resp Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -128,7 +128,7 @@ Public Class frmEditarGrupo
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error", MessageBoxImage.Error)
                 Return False
             End If
         Catch ex As Exception

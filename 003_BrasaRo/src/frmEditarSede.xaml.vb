@@ -96,7 +96,7 @@ Public Class frmEditarSede
             txtCodigoExterno1.ValordelControl = Sede.CodigoExterno1
             txtCodigoExterno2.ValordelControl = Sede.CodigoExterno2
         Catch
-            PeldenixMensaje.Mostrar("No fue posible inicializar la edición de la sede.", "Sede", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible inicializar la edición de la sede.", "Sede", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
@@ -111,7 +111,7 @@ Public Class frmEditarSede
         Dim municipio = Convert.ToString(cmbMunicipio.ValordelControl)
 
         If nombre = "" OrElse direccion = "" OrElse municipio = "" Then
-            PeldenixMensaje.Mostrar("Nombre, municipio y dirección son obligatorios.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Nombre, municipio y dirección son obligatorios.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -139,7 +139,7 @@ Public Class frmEditarSede
 
             ' On a non-OK reply the window stays open, and Finally still unlocks the form.
             If resp Is Nothing OrElse resp.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto()), "Sede", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(resp Is Nothing, "No hubo respuesta del servicio.", resp.DetalleTexto()), "Sede", MessageBoxImage.Error)
                 Return
             End If
 
@@ -147,7 +147,7 @@ Public Class frmEditarSede
             ' True tells the caller the save succeeded. Cancel closes with Nothing instead.
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible guardar la sede. Intente nuevamente.", "Sede", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar la sede. Intente nuevamente.", "Sede", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

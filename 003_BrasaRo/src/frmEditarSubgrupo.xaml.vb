@@ -116,7 +116,7 @@ Public Class frmEditarSubgrupo
             Dim r As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarSubgrupoClasificacion(entidadSubgrupo))
 
             If r Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -126,7 +126,7 @@ Public Class frmEditarSubgrupo
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(r.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(r.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
 

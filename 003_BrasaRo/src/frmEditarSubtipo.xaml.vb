@@ -133,7 +133,7 @@ Public Class frmEditarSubtipo
             Dim Response = Await Task.Run(Function() ApiAlmacen.GuardarSubtipoMovimiento(Request))
 
             If Response Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -144,7 +144,7 @@ Public Class frmEditarSubtipo
                 Return True
             End If
 
-            PeldenixMensaje.Mostrar(Response.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Response.DetalleTexto(), "Error", MessageBoxImage.Error)
             Return False
         Catch ex As Exception
             PeldenixMensaje.Mostrar(ex.Message, "Error guardando subtipo", MessageBoxButton.OK, MessageBoxImage.Error)

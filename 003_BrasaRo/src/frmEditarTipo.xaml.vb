@@ -191,7 +191,7 @@ Partial Public Class frmEditarTipo
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarTipoMovimiento(info))
 
             If respuesta Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -202,7 +202,7 @@ Partial Public Class frmEditarTipo
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
 

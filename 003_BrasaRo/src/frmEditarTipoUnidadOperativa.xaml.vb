@@ -28,7 +28,7 @@ Public Class frmEditarTipoUnidadOperativa
         If ocupado OrElse Tipo Is Nothing Then Exit Sub
         Dim nombre As String = Convert.ToString(txtNombre.ValordelControl).Trim()
         If nombre = "" Then
-            PeldenixMensaje.Mostrar("El nombre es obligatorio.", "Validación", MessageBoxButton.OK, Windows.MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El nombre es obligatorio.", "Validación", Windows.MessageBoxImage.Warning)
             Exit Sub
         End If
 
@@ -60,7 +60,7 @@ Public Class frmEditarTipoUnidadOperativa
                 ' Any failed answer from either lookup stops the save, because outside managers
                 ' cannot be ruled out.
                 If responseUnidades Is Nothing OrElse responseUnidades.Estado <> "OK" OrElse responseUnidades.ObjetoRes Is Nothing OrElse terceros.Item1 Is Nothing OrElse terceros.Item1.Estado <> "OK" Then
-                    PeldenixMensaje.Mostrar("No fue posible validar los responsables actuales del tipo.", "Tipo de Unidad Operativa", MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar("No fue posible validar los responsables actuales del tipo.", "Tipo de Unidad Operativa", Windows.MessageBoxImage.Error)
                     Exit Sub
                 End If
 
@@ -82,7 +82,7 @@ Public Class frmEditarTipoUnidadOperativa
                     ' employee Identificacion. Example: employees 10 and 20, a unit with 30
                     ' blocks, a unit with 0 does not.
                     If unidades.Any(Function(x) x.ResponsableId > 0 AndAlso Not idsEmpleados.Contains(x.ResponsableId)) Then
-                        PeldenixMensaje.Mostrar("No puede retirar el permiso externo mientras existan unidades operativas activas del tipo con responsable externo.", "Validación", MessageBoxButton.OK, Windows.MessageBoxImage.Warning)
+                        PeldenixMensaje.Mostrar("No puede retirar el permiso externo mientras existan unidades operativas activas del tipo con responsable externo.", "Validación", Windows.MessageBoxImage.Warning)
                         Exit Sub
                     End If
                 End If
@@ -90,14 +90,14 @@ Public Class frmEditarTipoUnidadOperativa
 
             Dim response = Await Task.Run(Function() ApiAlmacen.GuardarTipoUnidadOperativa(request))
             If response Is Nothing OrElse response.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()), "Tipo de Unidad Operativa", MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()), "Tipo de Unidad Operativa", Windows.MessageBoxImage.Error)
                 Exit Sub
             End If
 
             PeldenixNotificacion.Mostrar(response.DetalleTexto(), "Tipos de Unidad Operativa", 3, Nothing, Windows.Media.Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible guardar el tipo de unidad operativa. Intente nuevamente.", "Tipo de Unidad Operativa", MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar el tipo de unidad operativa. Intente nuevamente.", "Tipo de Unidad Operativa", Windows.MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -135,7 +135,7 @@ Public Class frmEditarUnidadOperativa
             cmbResponsable.ValordelControl = actual
         ElseIf actual <> "" Then
             cmbResponsable.ValordelControl = Nothing
-            PeldenixMensaje.Mostrar("El responsable seleccionado no es válido para el tipo de unidad operativa elegido; se ha despejado el campo.", "Responsable", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El responsable seleccionado no es válido para el tipo de unidad operativa elegido; se ha despejado el campo.", "Responsable", MessageBoxImage.Warning)
         Else
             cmbResponsable.ValordelControl = Nothing
         End If
@@ -262,14 +262,14 @@ Public Class frmEditarUnidadOperativa
             Else
                 Dim tipo = TryCast(cmbTipo.SelectedItem, TipoUnidadOperativaAlmacen)
                 If tipo IsNot Nothing AndAlso Not tipo.PermiteResponsableExterno Then
-                    PeldenixMensaje.Mostrar("El responsable actual de la unidad operativa no es válido para el tipo de unidad operativa seleccionado; seleccione uno nuevo antes de guardar.", "Responsable", MessageBoxButton.OK, MessageBoxImage.Warning)
+                    PeldenixMensaje.Mostrar("El responsable actual de la unidad operativa no es válido para el tipo de unidad operativa seleccionado; seleccione uno nuevo antes de guardar.", "Responsable", MessageBoxImage.Warning)
                     cmbResponsable.ValordelControl = Nothing
                 Else
                     cmbResponsable.ValordelControl = UnidadOperativa.ResponsableId.ToString()
                 End If
             End If
         Catch
-            PeldenixMensaje.Mostrar("No fue posible cargar la información completa de la unidad operativa.", "Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cargar la información completa de la unidad operativa.", "Unidad Operativa", MessageBoxImage.Error)
         Finally
             inicializando = False
             PeldenixCargando.RemoveCargando(Me)
@@ -301,7 +301,7 @@ Public Class frmEditarUnidadOperativa
             ' is dropped so it cannot overwrite the newer list.
             If Convert.ToString(cmbSede.ValordelControl) <> sedeId Then Return
             If result Is Nothing OrElse result.Estado <> "OK" OrElse result.ObjetoRes Is Nothing Then
-                PeldenixMensaje.Mostrar(If(result Is Nothing, "No hubo respuesta del servicio.", result.DetalleTexto()), "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(result Is Nothing, "No hubo respuesta del servicio.", result.DetalleTexto()), "Zonas", MessageBoxImage.Error)
                 Return
             End If
 
@@ -314,7 +314,7 @@ Public Class frmEditarUnidadOperativa
             ' manual sede change leaves the zone unselected.
             If zonaId.HasValue Then cmbZona.ValordelControl = zonaId.Value.ToString()
         Catch
-            PeldenixMensaje.Mostrar("No fue posible cargar las zonas de la sede.", "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cargar las zonas de la sede.", "Zonas", MessageBoxImage.Error)
         Finally
             If mostrarLoading Then PeldenixCargando.RemoveCargando(Me)
         End Try
@@ -352,7 +352,7 @@ Public Class frmEditarUnidadOperativa
         ' Only the name is trimmed. The responsable must parse as a Long, so any value not in
         ' identification form is rejected.
         If nombre = "" OrElse Convert.ToString(cmbSede.ValordelControl) = "" OrElse zonaId = "" OrElse tipoId = "" OrElse Not Long.TryParse(responsableTexto, responsableId) Then
-            PeldenixMensaje.Mostrar("Nombre, sede, zona, tipo y responsable son obligatorios.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Nombre, sede, zona, tipo y responsable son obligatorios.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -360,13 +360,13 @@ Public Class frmEditarUnidadOperativa
         Dim centroCostoTexto = Convert.ToString(cmbCentroCosto.ValordelControl)
         Dim oficinaId As Integer
         If String.IsNullOrWhiteSpace(oficinaTexto) OrElse Not Integer.TryParse(oficinaTexto, oficinaId) Then
-            PeldenixMensaje.Mostrar("La oficina es obligatoria.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("La oficina es obligatoria.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
         Dim centroCostoId As Integer
         If String.IsNullOrWhiteSpace(centroCostoTexto) OrElse Not Integer.TryParse(centroCostoTexto, centroCostoId) Then
-            PeldenixMensaje.Mostrar("El centro de costo es obligatorio.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El centro de costo es obligatorio.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -400,7 +400,7 @@ Public Class frmEditarUnidadOperativa
         ElseIf Decimal.TryParse(latitudTexto, latitud) Then
             req.Latitud = New Decimal?(latitud)
         Else
-            PeldenixMensaje.Mostrar("La latitud no tiene un formato válido.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("La latitud no tiene un formato válido.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -409,7 +409,7 @@ Public Class frmEditarUnidadOperativa
         ElseIf Decimal.TryParse(longitudTexto, longitud) Then
             req.Longitud = New Decimal?(longitud)
         Else
-            PeldenixMensaje.Mostrar("La longitud no tiene un formato válido.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("La longitud no tiene un formato válido.", "Validación", MessageBoxImage.Warning)
             Return
         End If
         ' The busy flag and the disabled button are set only after validation, so a validation
@@ -421,7 +421,7 @@ Public Class frmEditarUnidadOperativa
             Dim res = Await Task.Run(Function() ApiAlmacen.GuardarUnidadOperativa(req))
 
             If res Is Nothing OrElse res.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(res Is Nothing, "No hubo respuesta del servicio.", res.DetalleTexto()), "Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(res Is Nothing, "No hubo respuesta del servicio.", res.DetalleTexto()), "Unidad Operativa", MessageBoxImage.Error)
                 Return
             End If
 
@@ -435,7 +435,7 @@ Public Class frmEditarUnidadOperativa
                 Dim assocReq As New UnidadOperativaComportamientoConfigurarRequest() With {.UnidadOperativaId = UnidadOperativa.Id.ToString(), .ComportamientoUnidadOperativaId = idComportamiento.ToString(), .Activo = nuevoEstado}
                 Dim assocRes = Await Task.Run(Function() ApiAlmacen.ConfigurarComportamientoUnidadOperativa(assocReq))
                 If assocRes Is Nothing OrElse assocRes.Estado <> "OK" Then
-                    PeldenixMensaje.Mostrar("La unidad operativa quedó guardada, pero no fue posible completar todas sus asociaciones. Reabra la edición y reintente; la operación es idempotente.", "Asociaciones", MessageBoxButton.OK, MessageBoxImage.Warning)
+                    PeldenixMensaje.Mostrar("La unidad operativa quedó guardada, pero no fue posible completar todas sus asociaciones. Reabra la edición y reintente; la operación es idempotente.", "Asociaciones", MessageBoxImage.Warning)
                     Return
                 End If
             Next
@@ -447,7 +447,7 @@ Public Class frmEditarUnidadOperativa
         Catch
             ' An exception can occur after the unit or some associations were already saved. That
             ' is why the message asks the user to check the state before retrying.
-            PeldenixMensaje.Mostrar("No fue posible completar el guardado de la unidad operativa. Consulte su estado antes de reintentar.", "Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible completar el guardado de la unidad operativa. Consulte su estado antes de reintentar.", "Unidad Operativa", MessageBoxImage.Error)
         Finally
             ' The finally block always runs, including on the early Return statements inside the
             ' Try, so the busy state is always released.

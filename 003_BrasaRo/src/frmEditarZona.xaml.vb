@@ -58,7 +58,7 @@ Public Class frmEditarZona
         ' Convert.ToString returns "" for Nothing, so Trim does not throw on an empty control.
         Dim nombre As String = Convert.ToString(txtNombre.ValordelControl).Trim()
         If nombre = "" Then
-            PeldenixMensaje.Mostrar("El nombre es obligatorio.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("El nombre es obligatorio.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -85,7 +85,7 @@ Public Class frmEditarZona
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.GuardarZona(req))
 
             If respuesta Is Nothing OrElse respuesta.Estado <> "OK" Then
-                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Zona", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Zona", MessageBoxImage.Error)
                 ' Returning still runs Finally, which re-enables Guardar and leaves the form open
                 ' for another attempt.
                 Return
@@ -94,7 +94,7 @@ Public Class frmEditarZona
             PeldenixNotificacion.Mostrar(respuesta.DetalleTexto(), "Zonas", 3, Nothing, Brushes.Green)
             PeldenixVentana.Cerrar(True, Me)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible guardar la zona. Intente nuevamente.", "Zona", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible guardar la zona. Intente nuevamente.", "Zona", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -87,7 +87,7 @@ Partial Public Class frmGestionarComportamientosUnidadOperativa
         If comportamiento Is Nothing Then Return
 
         If comportamiento.EsSistema Then
-            PeldenixMensaje.Mostrar("Los registros de sistema están protegidos frente al cambio de estado.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Los registros de sistema están protegidos frente al cambio de estado.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -141,7 +141,7 @@ Partial Public Class frmGestionarComportamientosUnidadOperativa
             ' The grid is cleared on failure so rows from earlier filters are not shown.
             If respuesta Is Nothing OrElse respuesta.Estado <> "OK" OrElse respuesta.ObjetoRes Is Nothing Then
                 gridDatos.Datos = Nothing
-                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Comportamientos", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Comportamientos", MessageBoxImage.Error)
                 Return
             End If
 
@@ -150,7 +150,7 @@ Partial Public Class frmGestionarComportamientosUnidadOperativa
             gridDatos.Datos = UnidadesOperativasConversiones.ToAdapterItems(data.Items)
         Catch
             gridDatos.Datos = Nothing
-            PeldenixMensaje.Mostrar("No fue posible consultar los comportamientos. Intente nuevamente.", "Comportamientos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible consultar los comportamientos. Intente nuevamente.", "Comportamientos", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             ' This is always reset, so a failed query does not block later ones.

@@ -87,7 +87,7 @@ Partial Public Class frmGestionarTiposUnidadOperativa
 
         ' System types are rejected here, before the dialog opens.
         If adapter.EsSistema Then
-            PeldenixMensaje.Mostrar("Los registros de sistema están protegidos frente al cambio de estado.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Los registros de sistema están protegidos frente al cambio de estado.", "Validación", MessageBoxImage.Warning)
             Return
         End If
 
@@ -144,7 +144,7 @@ Partial Public Class frmGestionarTiposUnidadOperativa
             ' from an earlier query are not left showing.
             If response Is Nothing OrElse response.Estado <> "OK" OrElse response.ObjetoRes Is Nothing Then
                 gridDatos.Datos = Nothing
-                PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()), "Tipos de Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(response Is Nothing, "No hubo respuesta del servicio.", response.DetalleTexto()), "Tipos de Unidad Operativa", MessageBoxImage.Error)
                 Return
             End If
 
@@ -154,7 +154,7 @@ Partial Public Class frmGestionarTiposUnidadOperativa
             gridDatos.Datos = UnidadesOperativasConversiones.ToAdapterItems(data.Items)
         Catch
             gridDatos.Datos = Nothing
-            PeldenixMensaje.Mostrar("No fue posible consultar los tipos de unidad operativa. Intente nuevamente.", "Tipos de Unidad Operativa", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible consultar los tipos de unidad operativa. Intente nuevamente.", "Tipos de Unidad Operativa", MessageBoxImage.Error)
         Finally
             ' This also runs after the early Return, so the overlay and the flag are always
             ' released.

@@ -71,7 +71,7 @@ Partial Public Class frmGestionarUbicacion
         Catch
             ' After a failure, municipios keeps its previous value, so municipality names may stay
             ' unfilled in the sede grid.
-            PeldenixMensaje.Mostrar("No fue posible cargar el catálogo de municipios.", "Ubicaciones", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cargar el catálogo de municipios.", "Ubicaciones", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
@@ -106,7 +106,7 @@ Partial Public Class frmGestionarUbicacion
             Dim requestZonas As New ZonaConsultaRequest() With {.Estado = "Todos"}
             Dim resultadoSedes = Await Task.Run(Function() TordeVan.ApiAlmacen.ConsultarSedes(requestSedes))
             If resultadoSedes Is Nothing OrElse resultadoSedes.Estado <> "OK" OrElse resultadoSedes.ObjetoRes Is Nothing Then
-                PeldenixMensaje.Mostrar(If(resultadoSedes Is Nothing, "No hubo respuesta del servicio.", resultadoSedes.DetalleTexto), "Ubicaciones", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(resultadoSedes Is Nothing, "No hubo respuesta del servicio.", resultadoSedes.DetalleTexto), "Ubicaciones", MessageBoxImage.Error)
                 sedes = New List(Of SedeAlmacen)()
             Else
                 Dim dataSedes = TryCast(resultadoSedes.ObjetoRes, Newtonsoft.Json.Linq.JObject)?.ToObject(Of SedeAlmacenConsultaData)()
@@ -161,7 +161,7 @@ Partial Public Class frmGestionarUbicacion
             gridSedes.Datos = sedes
             gridZonas.Datos = Nothing
             btnAgregarZona.IsEnabled = False
-            PeldenixMensaje.Mostrar("No fue posible consultar las ubicaciones. Intente nuevamente.", "Ubicaciones", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible consultar las ubicaciones. Intente nuevamente.", "Ubicaciones", MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             consultando = False
@@ -198,7 +198,7 @@ Partial Public Class frmGestionarUbicacion
             End If
             If resultado Is Nothing OrElse resultado.Estado <> "OK" OrElse resultado.ObjetoRes Is Nothing Then
                 gridZonas.Datos = Nothing
-                PeldenixMensaje.Mostrar(If(resultado Is Nothing, "No hubo respuesta del servicio.", resultado.DetalleTexto), "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(resultado Is Nothing, "No hubo respuesta del servicio.", resultado.DetalleTexto), "Zonas", MessageBoxImage.Error)
                 Exit Function
             End If
             ' A strict cast here, unlike the TryCast used for the sede list, so a non-JObject
@@ -215,7 +215,7 @@ Partial Public Class frmGestionarUbicacion
             Dim sedeActual As SedeAlmacen = TryCast(gridSedes.ItemSeleccionado, SedeAlmacen)
             If versionActual = versionZonas AndAlso sedeActual IsNot Nothing AndAlso sedeActual.Id = sedeIdActual Then
                 gridZonas.Datos = Nothing
-                PeldenixMensaje.Mostrar("No fue posible consultar las zonas de la sede.", "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No fue posible consultar las zonas de la sede.", "Zonas", MessageBoxImage.Error)
             End If
         Finally
             Dim sedeActual As SedeAlmacen = TryCast(gridSedes.ItemSeleccionado, SedeAlmacen)
@@ -295,7 +295,7 @@ Partial Public Class frmGestionarUbicacion
     Private Async Sub ConsultarZonasFiltro_Click(sender As Object, e As RoutedEventArgs)
         Dim sede = TryCast(gridSedes.ItemSeleccionado, SedeAlmacen)
         If sede Is Nothing Then
-            PeldenixMensaje.Mostrar("Seleccione una sede para filtrar sus zonas.", "Zonas", MessageBoxButton.OK, MessageBoxImage.Warning)
+            PeldenixMensaje.Mostrar("Seleccione una sede para filtrar sus zonas.", "Zonas", MessageBoxImage.Warning)
             Exit Sub
         End If
         Await ConsultarZonasAsync(sede)

@@ -77,7 +77,7 @@ Partial Public Class frmGestionarUnidadesOperativas
             ' must not manage it.
             Await ConsultarAsync(False)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible inicializar la gestión de unidades operativas. Intente nuevamente.", "Unidades Operativas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible inicializar la gestión de unidades operativas. Intente nuevamente.", "Unidades Operativas", PeldenixMostrarMensajeBoton.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
             inicializandoFiltros = False
@@ -165,7 +165,7 @@ Partial Public Class frmGestionarUnidadesOperativas
             If mostrarLoading Then PeldenixCargando.SetCargando(Me, "Cargando zonas...")
             Dim respuesta As ApiResponse = Await Task.Run(Function() ApiAlmacen.ConsultarZonas(request))
             If respuesta Is Nothing OrElse respuesta.Estado <> "OK" OrElse respuesta.ObjetoRes Is Nothing Then
-                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Zonas", PeldenixMostrarMensajeBoton.Error)
                 Return
             End If
 
@@ -178,7 +178,7 @@ Partial Public Class frmGestionarUnidadesOperativas
             ' A sede without active zones leaves the zone combo disabled.
             cmbZona.IsEnabled = zonasFiltro.Any()
         Catch
-            PeldenixMensaje.Mostrar("No fue posible cargar las zonas de la sede.", "Zonas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible cargar las zonas de la sede.", "Zonas", PeldenixMostrarMensajeBoton.Error)
         Finally
             If mostrarLoading Then PeldenixCargando.RemoveCargando(Me)
         End Try
@@ -227,7 +227,7 @@ Partial Public Class frmGestionarUnidadesOperativas
                 ' The grid is emptied on failure so earlier results are not taken for the current
                 ' filter.
                 gridDatos.Datos = Nothing
-                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Unidades Operativas", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(If(respuesta Is Nothing, "No hubo respuesta del servicio.", respuesta.DetalleTexto()), "Unidades Operativas", PeldenixMostrarMensajeBoton.Error)
                 Return
             End If
 
@@ -242,7 +242,7 @@ Partial Public Class frmGestionarUnidadesOperativas
             gridDatos.Datos = resultado
         Catch
             gridDatos.Datos = Nothing
-            PeldenixMensaje.Mostrar("No fue posible consultar las unidades operativas. Intente nuevamente.", "Unidades Operativas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible consultar las unidades operativas. Intente nuevamente.", "Unidades Operativas", PeldenixMostrarMensajeBoton.Error)
         Finally
             If manejarLoading Then PeldenixCargando.RemoveCargando(Me)
             ocupado = False

@@ -136,7 +136,7 @@ Public Class frmInactivar
                 Await Task.Run(Function() ApiAlmacen.CambiarEstadoClasificacion(req))
 
             If resp Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -147,7 +147,7 @@ Public Class frmInactivar
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -193,12 +193,12 @@ Public Class frmInactivar
                 Await Task.Run(Function() ApiAlmacen.ValidarUsoClasificacion(req))
 
             If resp Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
             If Not resp.Estado = "OK" Then
-                PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -217,7 +217,7 @@ Public Class frmInactivar
                 ' When the server refuses but sends no messages, the refusal is silent and the
                 ' dialog stays open.
                 If mensajes IsNot Nothing AndAlso mensajes.Count > 0 Then
-                    PeldenixMensaje.Mostrar(String.Join(vbCrLf, mensajes), "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+                    PeldenixMensaje.Mostrar(String.Join(vbCrLf, mensajes), "Validación", MessageBoxImage.Warning)
                 End If
 
                 Return False
@@ -250,7 +250,7 @@ Public Class frmInactivar
                 Await Task.Run(Function() ApiAlmacen.CambiarEstadoClasificacion(req))
 
             If resp Is Nothing Then
-                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No se recibió respuesta del servidor", "Error", MessageBoxImage.Error)
                 Return False
             End If
 
@@ -259,7 +259,7 @@ Public Class frmInactivar
                 PeldenixVentana.Cerrar(True, Me)
                 Return True
             Else
-                PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error", MessageBoxImage.Error)
                 Return False
             End If
 

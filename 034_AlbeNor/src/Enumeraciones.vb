@@ -92,3 +92,8 @@ Public Enum MarcaDispositivoHuella
     DigitalPersona
     SecuGen
 End Enum
+
+''' <summary>Icon of a PeldenixMensaje shown with OK alone (its values are those of MessageBoxImage).</summary>
+Public Enum PeldenixMostrarMensajeBoton
+    [Error] = MessageBoxImage.Error
+End Enum

@@ -64,6 +64,17 @@ Public Class PeldenixMensaje
     End Function
 
     ''' <summary>
+    ''' An icon without a button shows OK alone.
+    ''' </summary>
+    Public Shared Function Mostrar(messageBoxText As String, caption As String, icon As MessageBoxImage) As MessageBoxResult
+        Return PeldenixMensaje.Mostrar(messageBoxText, caption, MessageBoxButton.OK, icon)
+    End Function
+
+    Public Shared Function Mostrar(messageBoxText As String, caption As String, icon As PeldenixMostrarMensajeBoton) As MessageBoxResult
+        Return PeldenixMensaje.Mostrar(messageBoxText, caption, MessageBoxButton.OK, CType(icon, MessageBoxImage))
+    End Function
+
+    ''' <summary>
     ''' Every text overload funnels through here, so logging happens once per message and before the
     ''' dialog opens. MostrarGrid does not log.
     ''' </summary>
