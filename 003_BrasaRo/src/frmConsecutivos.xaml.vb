@@ -262,7 +262,7 @@ Public Class frmConsecutivos
             Me.inicializandoFiltros = False
             Await ConsultarTiposAsync(True)
         Catch
-            PeldenixMensaje.Mostrar("No fue posible inicializar la gestión de consecutivos. Intente nuevamente.", "Consecutivos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible inicializar la gestión de consecutivos. Intente nuevamente.", "Consecutivos", MessageBoxImage.Error)
         Finally
             Me.inicializandoFiltros = False
             Me.cargandoInicial = False
@@ -287,14 +287,14 @@ Public Class frmConsecutivos
                                                Return ApiAlmacen.ConsultarTiposMovimiento(requestTipos)
                                            End Function)
 
-            If respuesta Is Nothing OrElse respuesta.Resultado <> ApiEstado.OK Then
+            If respuesta Is Nothing OrElse Not respuesta.Ok Then
                 Me.gridTipos.Datos = Nothing
                 LimpiarDetalle()
-                PeldenixMensaje.Mostrar("No fue posible consultar los Tipos de Movimiento.", "Consecutivos", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No fue posible consultar los Tipos de Movimiento.", "Consecutivos", MessageBoxImage.Error)
                 Exit Function
             End If
 
-            Dim lista = CType(respuesta.ObjetoRes, Newtonsoft.Json.Linq.JArray).ToObject(Of List(Of TipoMovimientoAlmacen))()
+            Dim lista = respuesta.ObtenerLista(Of TipoMovimientoAlmacen)()
             Me.gridTipos.Datos = lista
 
             If lista.Count = 0 Then
@@ -308,7 +308,7 @@ Public Class frmConsecutivos
         Catch
             Me.gridTipos.Datos = Nothing
             LimpiarDetalle()
-            PeldenixMensaje.Mostrar("No fue posible consultar los Tipos de Movimiento.", "Consecutivos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible consultar los Tipos de Movimiento.", "Consecutivos", MessageBoxImage.Error)
         Finally
             Me.consultandoTipos = False
         End Try
@@ -332,14 +332,14 @@ Public Class frmConsecutivos
                                                      Return ApiAlmacen.ConsultarConsecutivos(requestConteo)
                                                  End Function)
 
-            If respuestaConteo Is Nothing OrElse respuestaConteo.Resultado <> ApiEstado.OK Then
+            If respuestaConteo Is Nothing OrElse Not respuestaConteo.Ok Then
                 MarcarConteoDegradado()
                 Exit Function
             End If
 
             ' Agrupa consecutivos por TipoMovimientoId para conocer cuántas configuraciones existen
             ' por Tipo, haya o no uno activo vigente.
-            _conteoConsecutivos = CType(respuestaConteo.ObjetoRes, Newtonsoft.Json.Linq.JArray).ToObject(Of List(Of ConsecutivoAlmacen))().
+            _conteoConsecutivos = respuestaConteo.ObtenerLista(Of ConsecutivoAlmacen)().
                 GroupBy(Function(c) c.TipoMovimientoId).
                 ToDictionary(Function(g) g.Key, Function(g) g.Count())
 
@@ -439,13 +439,13 @@ Public Class frmConsecutivos
 
         ' A failed reply keeps the previous contents. When called from SeleccionarTipoAsync that
         ' is an empty list, so no active configuration is assumed and "Nuevo" may become enabled.
-        If respuestaCompleta Is Nothing OrElse respuestaCompleta.Resultado <> ApiEstado.OK Then : Exit Function : End If
+        If respuestaCompleta Is Nothing OrElse Not respuestaCompleta.Ok Then : Exit Function : End If
         If tipoActual Is Nothing OrElse tipoActual.Id <> tipoConsultadoId Then : Exit Function : End If
 
         ' This list holds every configuration of the type, whatever the state filter.
         ' ExisteActivaParaTipo reads it, so the "one active configuration per type" rule holds
         ' even when the grid shows only inactive ones.
-        configuracionesTipoCompletas = CType(respuestaCompleta.ObjetoRes, Newtonsoft.Json.Linq.JArray).ToObject(Of List(Of ConsecutivoAlmacen))()
+        configuracionesTipoCompletas = respuestaCompleta.ObtenerLista(Of ConsecutivoAlmacen)()
     End Function
 
     Private Async Function ConsultarConfiguracionesAsync(Optional preservarConsecutivo As Boolean = True) As Task
@@ -474,15 +474,15 @@ Public Class frmConsecutivos
             ' obsoleto para no pisar el grid ni la card con configuraciones de otro Tipo.
             If tipoActual Is Nothing OrElse tipoActual.Id <> tipoConsultadoId Then : Exit Function : End If
 
-            If respuesta Is Nothing OrElse respuesta.Resultado <> ApiEstado.OK Then
+            If respuesta Is Nothing OrElse Not respuesta.Ok Then
                 Me.gridConsecutivos.Datos = Nothing
                 LimpiarCard()
                 Me.txtContextoConsecutivo.Text = $"Detalle del Tipo {tipoActual?.Codigo} - {tipoActual?.Nombre}"
-                PeldenixMensaje.Mostrar("No fue posible consultar las configuraciones del Tipo seleccionado.", "Consecutivos", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar("No fue posible consultar las configuraciones del Tipo seleccionado.", "Consecutivos", MessageBoxImage.Error)
                 Exit Function
             End If
 
-            Dim lista = CType(respuesta.ObjetoRes, Newtonsoft.Json.Linq.JArray).ToObject(Of List(Of ConsecutivoAlmacen))()
+            Dim lista = respuesta.ObtenerLista(Of ConsecutivoAlmacen)()
             Me.gridConsecutivos.Datos = lista
 
             If lista.Count = 0 Then
@@ -497,7 +497,7 @@ Public Class frmConsecutivos
             Me.gridConsecutivos.Datos = Nothing
             LimpiarCard()
             Me.txtContextoConsecutivo.Text = $"Detalle del Tipo {tipoActual?.Codigo} - {tipoActual?.Nombre}"
-            PeldenixMensaje.Mostrar("No fue posible consultar las configuraciones del Tipo seleccionado.", "Consecutivos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("No fue posible consultar las configuraciones del Tipo seleccionado.", "Consecutivos", MessageBoxImage.Error)
         Finally
             Me.consultandoConfiguraciones = False
         End Try

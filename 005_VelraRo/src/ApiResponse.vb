@@ -36,6 +36,23 @@ Public Class ApiResponse
 
     Public Property ObjetoRes As Object
 
+    ''' <summary>
+    ''' True when Resultado is OK.
+    ''' </summary>
+    Public ReadOnly Property Ok As Boolean
+        Get
+            Return Resultado = ApiEstado.OK
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' ObjetoRes read as a list of T; an empty list when ObjetoRes is Nothing.
+    ''' </summary>
+    Public Function ObtenerLista(Of T)() As List(Of T)
+        If ObjetoRes Is Nothing Then Return New List(Of T)
+        Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of T))(ObjetoRes.ToString())
+    End Function
+
     Public Property ObjetoValidacion As Object
 
     Public Shared Function CreateErrorResponse(mensaje As String) As ApiResponse
