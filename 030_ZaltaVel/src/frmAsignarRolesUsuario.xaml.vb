@@ -240,7 +240,7 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
 
     Private Async Function CargarOficinas(empresa As Integer) As Task(Of Boolean)
 
-        Dim resListaOficinas = Await Task.Run(Function() GetOficinasPorEmpresa(empresa, Nothing))
+        Dim resListaOficinas = Await Task.Run(Function() GetOficinasPorEmpresa(empresa))
 
         ' An office typed earlier survives only if its Codigo exists for the new company.
         ' Otherwise it is blanked, so an office from another company is never saved.

@@ -86,7 +86,7 @@ Public Class frmPopUpInvitacionUsuario
 
 
     Private Async Function CargarListaOficinas() As Task(Of Boolean)
-        Dim t As Task(Of (ApiResponse, List(Of Oficina))) = Task.Run(Function() GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo, Nothing))
+        Dim t As Task(Of (ApiResponse, List(Of Oficina))) = Task.Run(Function() GetOficinasPorEmpresa(Parametros.EmpresaIngreso.Codigo))
         Await t
         Dim datos As (ApiResponse, List(Of Oficina)) = t.Result
         If datos.Item1.Resultado = ApiEstado.OK Then

@@ -187,7 +187,7 @@ Public Class frmUsuarioRolClienteEmpresa
 
     Private Async Function CargarListadoOficinas(NumEmpresa As Integer) As Task(Of Boolean)
 
-        Dim funcion = Await Task.Run(Function() GetOficinasPorEmpresa(NumEmpresa, Nothing))
+        Dim funcion = Await Task.Run(Function() GetOficinasPorEmpresa(NumEmpresa))
 
         If funcion.Item1.Resultado = ApiEstado.Ok Then
             ' Offices are filled only through the company field's exit event. They are not loaded

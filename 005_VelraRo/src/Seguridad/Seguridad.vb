@@ -270,7 +270,7 @@ Public Class Seguridad
         Return (ResApi, RequestEmpresa)
     End Function
 
-    Public Shared Function GetOficinasPorEmpresa(codEmpresa As Integer, guidEmpresa As String) As (ApiResponse, List(Of Oficina))
+    Public Shared Function GetOficinasPorEmpresa(codEmpresa As Integer, Optional guidEmpresa As String = Nothing) As (ApiResponse, List(Of Oficina))
         ' Both the numeric code and the GUID are sent; neither is checked on the client.
         Dim req = New With {.NumEmpresa = codEmpresa, .GuidEmpresa = guidEmpresa}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetOficinasPorEmpresa", req, Nothing, False)
