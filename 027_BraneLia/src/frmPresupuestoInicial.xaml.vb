@@ -244,7 +244,7 @@ Partial Public Class frmPresupuestoInicial
     Private Sub RefrescarValoresEnGrillas()
         Dim ListadoIngresosAgrid As List(Of MovimientoPresupuesto) = GridIngresos.GetDatosFiltrados(Of MovimientoPresupuesto)()
         Dim ListadoGastoAgrid As List(Of MovimientoPresupuesto) = GridGastos.GetDatosFiltrados(Of MovimientoPresupuesto)()
-        Dim ListaMovimientosCopy As List(Of MovimientoPresupuesto) = Helpers.ToCopy(DocumentoActual.Movimientos)
+        Dim ListaMovimientosCopy As List(Of MovimientoPresupuesto) = DocumentoActual.Movimientos.ToCopy()
 
         For Each Item In ListadoIngresosAgrid
             Item.ValorD = ListaMovimientosCopy.Where(Function(x) x.CtaPto = Item.CtaPto).Sum(Function(x) x.ValorD)
@@ -316,7 +316,7 @@ Partial Public Class frmPresupuestoInicial
 
         ' A Nothing result leaves DocumentoActual untouched. Otherwise the returned document
         ' replaces it whole, and the selected row's total is recomputed from it.
-        Dim NuevoDocumento = PeldenixVentana.Mostrar(New frmPopUpAsignarValorArea With {.TipoMovimiento = TipoMovimiento.Ingreso, .DocumentoActual = Helpers.ToCopy(DocumentoActual), .MovimientoAtual = Movimiento, .ListaAreas = Helpers.ToCopy(ListaAreas), .ListaFuentes = Helpers.ToCopy(ListaFuentes)}, $"Asignar Valores de Ingresos al Área - Rubro Presupuestal '{Movimiento.CtaPto}'", Me, 600, 1100, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
+        Dim NuevoDocumento = PeldenixVentana.Mostrar(New frmPopUpAsignarValorArea With {.TipoMovimiento = TipoMovimiento.Ingreso, .DocumentoActual = DocumentoActual.ToCopy, .MovimientoAtual = Movimiento, .ListaAreas = ListaAreas.ToCopy, .ListaFuentes = ListaFuentes.ToCopy}, $"Asignar Valores de Ingresos al Área - Rubro Presupuestal '{Movimiento.CtaPto}'", Me, 600, 1100, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
         If Not IsNothing(NuevoDocumento) Then
             DocumentoActual = NuevoDocumento
             ' The row shows the sum for the account over all areas and sources, not only the value
@@ -339,7 +339,7 @@ Partial Public Class frmPresupuestoInicial
 
         If IsNothing(Movimiento) Then Exit Sub
 
-        Dim NuevoDocumento = PeldenixVentana.Mostrar(New frmPopUpAsignarValorArea With {.TipoMovimiento = TipoMovimiento.Gasto, .DocumentoActual = Helpers.ToCopy(DocumentoActual), .MovimientoAtual = Movimiento, .ListaAreas = Helpers.ToCopy(ListaAreas), .ListaFuentes = Helpers.ToCopy(ListaFuentes)}, $"Asignar Valores de Gastos al Área - Rubro Presupuestal '{Movimiento.CtaPto}'", Me, 600, 1100, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
+        Dim NuevoDocumento = PeldenixVentana.Mostrar(New frmPopUpAsignarValorArea With {.TipoMovimiento = TipoMovimiento.Gasto, .DocumentoActual = DocumentoActual.ToCopy, .MovimientoAtual = Movimiento, .ListaAreas = ListaAreas.ToCopy, .ListaFuentes = ListaFuentes.ToCopy}, $"Asignar Valores de Gastos al Área - Rubro Presupuestal '{Movimiento.CtaPto}'", Me, 600, 1100, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
 
         If Not IsNothing(NuevoDocumento) Then
             DocumentoActual = NuevoDocumento
@@ -386,7 +386,7 @@ Partial Public Class frmPresupuestoInicial
             Exit Sub
         End If
 
-        Dim Retorno = PeldenixVentana.Mostrar(New frmImportarMovimientosPt With {.ListaCuentasPresupuestales = Helpers.ToCopy(ListaCuentasPresupuestales), .ListaFuentes = Helpers.ToCopy(ListaFuentes), .ListaAreas = Helpers.ToCopy(ListaAreas)}, $"Importar Movimientos Presupuestales", Me, 0, 0, False, False, 0, SizeToContent.Manual, 70D, 0D, 0D)
+        Dim Retorno = PeldenixVentana.Mostrar(New frmImportarMovimientosPt With {.ListaCuentasPresupuestales = ListaCuentasPresupuestales.ToCopy, .ListaFuentes = ListaFuentes.ToCopy, .ListaAreas = ListaAreas.ToCopy}, $"Importar Movimientos Presupuestales", Me, 0, 0, False, False, 0, SizeToContent.Manual, 70D, 0D, 0D)
         If IsNothing(Retorno) Then
             Exit Sub
         End If
@@ -397,7 +397,7 @@ Partial Public Class frmPresupuestoInicial
     End Sub
 
     Private Sub btnVerTotalFuentes_Click(sender As Object, e As Windows.RoutedEventArgs)
-        PeldenixVentana.Mostrar(New frmPopUpTotalesFuentes With {.ListaMovimientosPresupuestales = Helpers.ToCopy(DocumentoActual.Movimientos)}, $"Valor total por Fuente", Me, 0, 0, False, False, 0, SizeToContent.Manual, 50D, 0D, 0D)
+        PeldenixVentana.Mostrar(New frmPopUpTotalesFuentes With {.ListaMovimientosPresupuestales = DocumentoActual.Movimientos.ToCopy}, $"Valor total por Fuente", Me, 0, 0, False, False, 0, SizeToContent.Manual, 50D, 0D, 0D)
     End Sub
 
 #Region "Implementacion IObserver"

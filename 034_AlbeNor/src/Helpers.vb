@@ -50,6 +50,7 @@ Public Module Helpers
 
         Return CType(copyMethod.Invoke(obj, Nothing), T)
     End Function
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToCopy(Of T)(obj As T) As T
         Return CType(CloneObject(obj), T)
     End Function
