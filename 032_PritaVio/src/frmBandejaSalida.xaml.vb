@@ -84,7 +84,7 @@ Public Class frmBandejaSalida
     Private Sub VerHistorialAcciones_Click(sender As Object, e As RoutedEventArgs)
         ' Takes the grid's selected item, not the row that owns the clicked button.
         tramiteActual = gridBandejaSalida.ItemSeleccionado
-        PeldenixVentana.Mostrar(New frmHistorialAcciones With {.TramiteActual = tramiteActual}, "Detalle del trámite", Me, 0, 0, False, False, 0, SizeToContent.Manual, 90, 0, 0)
+        PeldenixVentana.Mostrar(New frmHistorialAcciones With {.TramiteActual = tramiteActual}, "Detalle del trámite", Me, EstadoInicialVentana.Predeterminado, AccionesVentana.Todas, False, False, 0, SizeToContent.Manual, 90, 0, 0)
     End Sub
 
 #End Region

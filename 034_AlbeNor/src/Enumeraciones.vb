@@ -97,3 +97,13 @@ End Enum
 Public Enum PeldenixMostrarMensajeBoton
     [Error] = MessageBoxImage.Error
 End Enum
+
+''' <summary>State a PeldenixVentana opens in (PeldenixVentana.Mostrar).</summary>
+Public Enum EstadoInicialVentana
+    Predeterminado = 0
+End Enum
+
+''' <summary>Title-bar actions a PeldenixVentana offers (PeldenixVentana.Mostrar).</summary>
+Public Enum AccionesVentana
+    Todas = 0
+End Enum

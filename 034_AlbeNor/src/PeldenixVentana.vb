@@ -90,6 +90,18 @@ Public NotInheritable Class PeldenixVentana
         Return resultado
     End Function
 
+    ''' <summary>
+    ''' Mostrar with the window's initial state and its title-bar actions in place of a height and a
+    ''' width; the window is sized by the other arguments. Predeterminado and Todas are the window
+    ''' Mostrar always opens.
+    ''' </summary>
+    Public Shared Function Mostrar(ControlAMostrar As FrameworkElement, Titulo As String, PadreDeLaVentana As Object,
+                                   EstadoInicial As EstadoInicialVentana, Acciones As AccionesVentana,
+                                   SinBordes As Boolean, Maximizada As Boolean, Margen As Double, Ajuste As SizeToContent,
+                                   PorcentajePantalla As Double, PorcentajeAlto As Double, PorcentajeAncho As Double) As Object
+        Return Mostrar(ControlAMostrar, Titulo, PadreDeLaVentana, 0D, 0D, SinBordes, Maximizada, Margen, Ajuste, PorcentajePantalla, PorcentajeAlto, PorcentajeAncho)
+    End Function
+
     ''' <summary>Closes the window that shows Control; its Mostrar returns Resultado.</summary>
     Public Shared Sub Cerrar(Resultado As Object, Control As Object)
         Dim ventana = VentanaAbierta(Control)
