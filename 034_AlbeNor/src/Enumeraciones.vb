@@ -92,3 +92,18 @@ Public Enum MarcaDispositivoHuella
     DigitalPersona
     SecuGen
 End Enum
+
+''' <summary>Icon of a PeldenixMensaje shown with OK alone (its values are those of MessageBoxImage).</summary>
+Public Enum PeldenixMostrarMensajeBoton
+    [Error] = MessageBoxImage.Error
+End Enum
+
+''' <summary>State a PeldenixVentana opens in (PeldenixVentana.Mostrar).</summary>
+Public Enum EstadoInicialVentana
+    Predeterminado = 0
+End Enum
+
+''' <summary>Title-bar actions a PeldenixVentana offers (PeldenixVentana.Mostrar).</summary>
+Public Enum AccionesVentana
+    Todas = 0
+End Enum
