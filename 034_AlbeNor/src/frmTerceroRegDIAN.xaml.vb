@@ -52,7 +52,7 @@ Public Class frmTerceroRegDIAN
     End Sub
 
     ' 🔄 Manejo de RadioButtons (Evento único)
-    Private Sub RbnTipoPersona_Checked(sender As Object, e As RoutedEventArgs) Handles rbnNatural.Checked, rbnNatural.Unchecked, rbnJuridica.Checked, rbnJuridica.Unchecked
+    Private Sub RbnTipoPersona_Checked(sender As Object, e As RoutedEventArgs)
         Try
             ValidarPestañaTipoPersona()
         Catch ex As Exception
@@ -111,7 +111,7 @@ Public Class frmTerceroRegDIAN
         End Try
     End Sub
 
-    Private Sub BtnLimpiar_Click(sender As Object, e As RoutedEventArgs) Handles btnLimpiar.Click
+    Private Sub BtnLimpiar_Click(sender As Object, e As RoutedEventArgs)
         Try
             LimpiarFormulario()
         Catch ex As Exception
@@ -119,7 +119,7 @@ Public Class frmTerceroRegDIAN
         End Try
     End Sub
 
-    Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs) Handles btnSalir.Click
+    Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
         Try
             PeldenixVentana.Cerrar(Nothing, Me)
         Catch ex As Exception
@@ -285,7 +285,7 @@ Public Class frmTerceroRegDIAN
         End Try
     End Sub
 
-    Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         ' WPF raises Loaded each time the control re-enters the visual tree. cargoForm is set only
         ' after a complete load, so a failed load is retried on the next Loaded.
         If cargoForm Then Exit Sub
@@ -405,7 +405,7 @@ Public Class frmTerceroRegDIAN
         Return True
     End Function
 
-    Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs) Handles btnGuardar.Click
+    Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
         If ocupado Then Exit Sub
 
         ocupado = True
