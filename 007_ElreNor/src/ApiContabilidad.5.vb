@@ -368,6 +368,42 @@ Partial Public Class ApiContabilidad
         Return (apiResp, res)
     End Function
 
+    ''' <summary>
+    ''' The voucher of an uploaded offline sale, by its sale code and internal number; Nothing when
+    ''' the call fails or finds none.
+    ''' </summary>
+    Public Shared Function ComprobantesGetByCodigoYSecVenta(codVenta As Integer, numeroInterno As Integer) As (ApiResponse, Comprobante)
+        Dim requestBody = New With {Key .CodVenta = codVenta, Key .NumeroInterno = numeroInterno}
+        Dim apiResp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/ComprobantesGetByCodigoYSecVenta", requestBody, Nothing, False)
+        Dim res As Comprobante = Nothing
+        If apiResp.Resultado = ApiEstado.OK AndAlso Not IsNothing(apiResp.ObjetoRes) Then
+            res = JsonConvert.DeserializeObject(Of Comprobante)(apiResp.ObjetoRes.ToString())
+        End If
+        Return (apiResp, res)
+    End Function
+
+    ''' <summary>
+    ''' The DIAN resolution of a voucher, by invoice type and voucher number; Nothing when the call
+    ''' fails or finds none.
+    ''' </summary>
+    Public Shared Function ComprobantesDianGetByCodigoAndSecComprobante(tipoFactura As Integer, secComprobante As Integer) As (ApiResponse, ComprobantesResDian)
+        Dim requestBody = New With {Key .TipoFactura = tipoFactura, Key .SecComprobante = secComprobante}
+        Dim apiResp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/ComprobantesDianGetByCodigoAndSecComprobante", requestBody, Nothing, False)
+        Dim res As ComprobantesResDian = Nothing
+        If apiResp.Resultado = ApiEstado.OK AndAlso Not IsNothing(apiResp.ObjetoRes) Then
+            res = JsonConvert.DeserializeObject(Of ComprobantesResDian)(apiResp.ObjetoRes.ToString())
+        End If
+        Return (apiResp, res)
+    End Function
+
+    ''' <summary>
+    ''' Advances the DIAN resolution counter of the given document type and voucher number.
+    ''' </summary>
+    Public Shared Function ComprobantesDianUpdateByKey(tipoDocumento As String, secComprobante As Integer) As ApiResponse
+        Dim requestBody = New With {Key .TipoDocumento = tipoDocumento, Key .SecComprobante = secComprobante}
+        Return Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/ComprobantesDianUpdateByKey", requestBody, Nothing, False)
+    End Function
+
     Public Shared Function EliminarComprobante(comprobanteActual As Comprobante) As (ApiResponse, String)
         Dim apiResp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/EliminarComprobante", comprobanteActual, Nothing, False)
         Dim msg As String = ""

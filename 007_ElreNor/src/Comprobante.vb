@@ -49,6 +49,7 @@ Public Class Comprobante
     Property UsuarioModifica As String
     Property FechaModifica As Date
     Property TipoFactura As Byte
+    Property SecComprobante As Integer
     Property RellenaZeros As Boolean
     Property RedondeaIVA As Boolean
     Property FormatoMensaje As String

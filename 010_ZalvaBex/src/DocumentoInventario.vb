@@ -23,6 +23,9 @@ Public Class DocumentoInventario
     Public Property Secuencial As Integer
     Public Property Oficina As Byte
     Public Property SecComprobante As Integer
+    Public Property IdDocVenta As Integer
+    Public Property CodVenta As Integer
+    Public Property NumeroInterno As Integer
     Public Property TipoDocumento As String
     Public Property Prefijo As String
     Public Property NumComprobante As String

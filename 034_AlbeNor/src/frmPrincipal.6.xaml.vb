@@ -21,12 +21,12 @@ Partial Public Class frmPrincipal
     Private Async Function SubirDocumento(Documento As ZalvaBex.DocumentoInventario) As Task(Of List(Of ZalvaBex.DocumentoInventario))
         If Parametros.ModoOffline = False Then
 
-            Dim ResComprobante = Await Task.Run(Function() ApiContabilidad.GetComprobantePorCodigo(Documento.TipoComprobante, Documento.IdTipoComprobante))
+            Dim ResComprobante = Await Task.Run(Function() ApiContabilidad.ComprobantesGetByCodigoYSecVenta(Documento.CodVenta, Documento.NumeroInterno))
 
             ' With no voucher or tax voucher found, nothing is uploaded and the document stays
             ' in the local table unchanged.
             If Not IsNothing(ResComprobante.Item2) Then
-                Dim ResComprob = (Await Task.Run(Function() ApiContabilidad.GetComprobanteResDianPorCodigo(ResComprobante.Item2.Codigo, Documento.ResolucionSecuencial)))
+                Dim ResComprob = (Await Task.Run(Function() ApiContabilidad.ComprobantesDianGetByCodigoAndSecComprobante(ResComprobante.Item2.TipoFactura, ResComprobante.Item2.SecComprobante)))
 
                 If Not IsNothing(ResComprob.Item2) Then
 
@@ -49,10 +49,10 @@ Partial Public Class frmPrincipal
                         ' confirmation.
                         If (Comprobante.TipoFactura = 4 Or Comprobante.TipoFactura = 6) And Not String.IsNullOrWhiteSpace(Comprobante.ClaveTecnica) Then
 
-                            Dim Res3 As ApiResponse = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(ven.Secuencial, Parametros.UsuarioIngreso.Login))
+                            Dim Res3 As ApiResponse = Await Task.Run(Function() ApiContabilidad.ComprobantesDianUpdateByKey(ven.TipoDocumento, ven.SecComprobante))
                             If Res3.Resultado = ApiEstado.Ok Then
 
-                                Task.Run(Function() ApiFacturacion.PedidoLiberarByDocId(ven.Secuencial))
+                                Task.Run(Function() ApiFacturacion.PedidoLiberarByDocId(ven.IdDocVenta))
                             ElseIf Not IsNothing(Res3.ObjetoRes) Then ' si tiene error lo guardamos en archivo
                                 ' The file name carries the time down to seconds, so each
                                 ' failure gets its own file.

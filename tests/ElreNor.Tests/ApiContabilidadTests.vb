@@ -111,6 +111,12 @@ Public Class ApiContabilidadTests
         ' An error text in Detalle means "not in force", not an exception.
         Srv.FijarRespuesta(GetC & "GetExisteComprobanteTipoVigente", Fallo)
         Assert.False(ApiContabilidad.GetExisteComprobanteTipoVigente(4).Item2)
+        ' The DIAN resolution counter update posts the document's type and voucher number.
+        Srv.FijarRespuestaOk(SetC & "ComprobantesDianUpdateByKey", Nothing)
+        Assert.Equal(ApiEstado.OK, ApiContabilidad.ComprobantesDianUpdateByKey("FV", 120).Resultado)
+        Dim enviado = Cuerpo(SetC & "ComprobantesDianUpdateByKey")
+        Assert.Equal("FV", CStr(enviado("TipoDocumento")))
+        Assert.Equal(120, CInt(enviado("SecComprobante")))
     End Sub
 
     <Fact> ' 007-05
