@@ -244,6 +244,14 @@ Partial Public Class ApiFacturacion
         Return Api.ApiPOST("/Facturacion/SetFacturacion.asmx/CambiarFechaDocumentoInventario", req)
     End Function
 
+    ''' <summary>
+    ''' Has the server set the sales date of the office (0 for the whole company) from its own clock.
+    ''' </summary>
+    Public Shared Function ValidarFechaServidor(idOficina As Integer) As ApiResponse
+        Dim req = New With {.IdOficina = idOficina}
+        Return Api.ApiPOST("/Facturacion/SetFacturacion.asmx/ValidarFechaServidor", req)
+    End Function
+
     Public Shared Function GetSuscripcionesLiquidaciones(Optional codigo As Integer = Nothing) As (res As ApiResponse, lista As List(Of SuscripcionLiquidacion))
         Dim req = New With {.Codigo = codigo}
         Dim res As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetSuscripcionesLiquidaciones", req)

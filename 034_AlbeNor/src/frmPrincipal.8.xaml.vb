@@ -44,7 +44,7 @@ Partial Public Class frmPrincipal
                 If Parametros.EmpresaIngreso.EmpresaParametrosGenerales.CtrlFecVentasEmpresa = False Then
                     idOficina = Parametros.OficinaIngreso.Codigo
                 End If
-                Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaVentasOficina(Date.Now, Parametros.EmpresaIngreso.Codigo, idOficina))
+                Await Task.Run(Function() ApiFacturacion.ValidarFechaServidor(idOficina))
                 Await RenovarToken()
             End If
         End If
