@@ -284,6 +284,15 @@ Partial Public Class ApiContabilidad
         Return (res, msg)
     End Function
 
+    ''' <summary>
+    ''' Removes a rule of the withholding matrix, recording the reason given.
+    ''' </summary>
+    Public Shared Function QuitarMatrizRetencion(cod As Integer, motivo As String) As (response As ApiResponse, msgRes As String)
+        Dim request = New With {.CodMatrizRetencion = cod, .Motivo = motivo}
+        Dim res = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/QuitarMatrizRetencion", request)
+        Return (res, res.DetalleTexto)
+    End Function
+
     Public Shared Function EliminarPerfilRetencionConfig(codPerfilRetencionConfig As Integer) As (response As ApiResponse, msgRes As String)
         Dim request = New With {.CodPerfilRetencionConfig = codPerfilRetencionConfig}
         Dim res = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/EliminarPerfilRetencionConfig", request)

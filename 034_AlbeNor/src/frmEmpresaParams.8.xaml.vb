@@ -64,7 +64,7 @@ Partial Public Class frmEmpresaParams
         Dim r As MessageBoxResult = PeldenixMensaje.Mostrar("¿Desea quitar la regla de la matriz de retenciones?", "Mensaje", MessageBoxButton.YesNo)
         If r <> MessageBoxResult.Yes Then Return
 
-        Dim res = Await Task.Run(Function() ApiContabilidad.EliminarMatrizRetencion(MatrizRetencionActual.Codigo))
+        Dim res = Await Task.Run(Function() ApiContabilidad.QuitarMatrizRetencion(MatrizRetencionActual.Codigo, "Eliminado desde Formulario"))
         If res.Item1.Resultado = ApiEstado.OK Then
             LimpiarMatrizRetencion()
             Await CargarMatrizRetencion()
