@@ -376,6 +376,7 @@ Public Class ApiGeneral
                 lstTerceros = lstTerceros.Where(Function(c) c.empleado = firmaBusca.SoloEmpleado).ToList
             End If
             If TipoPersona <> TipoPersona.Todos Then
+                ' ClienteBanco keeps the legal persons, as Juridica does: no field of Cliente marks a bank.
                 lstTerceros = lstTerceros.Where(Function(c) c.TipoPersona = If(firmaBusca.TipoPersona = TipoPersona.Natural, "N", "J")).ToList
             End If
         Catch ex As Exception

@@ -2,6 +2,7 @@ Public Enum TipoPersona
     Todos
     Natural
     Juridica
+    ClienteBanco
 End Enum
 
 Public Class Telefonos

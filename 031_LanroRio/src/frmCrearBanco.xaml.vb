@@ -256,7 +256,7 @@ Public Class frmCrearBanco
     End Function
     'Cargar los clientes Especificos
     Private Async Function GetClientesEspecificos() As Task(Of Boolean)
-        Dim resultado = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.Juridica))
+        Dim resultado = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.ClienteBanco))
         If resultado.Item1.Resultado = ApiEstado.OK Then
             Dim Lista = resultado.Item2
             If Lista IsNot Nothing AndAlso Lista.Count > 0 Then

@@ -79,9 +79,11 @@ Public Class ApiGeneralTests
     <Fact> ' 011-02
     Public Sub Terceros()
         ApiGeneral.ListaTerceros = New List(Of Cliente)
-        FijarSincronizacion(Get_ & "GetTercerosFecha", #6/1/2024#, {New With {.Identificacion = 900, .proveedor = True}, New With {.Identificacion = 800}})
+        FijarSincronizacion(Get_ & "GetTercerosFecha", #6/1/2024#, {New With {.Identificacion = 900, .proveedor = True, .TipoPersona = "J"}, New With {.Identificacion = 800, .TipoPersona = "N"}})
         Assert.Equal(900L, ApiGeneral.GetTercero(0, True).Item2.Single.Identificacion)
         Assert.Equal(#6/1/2024#, SelloLeido(0))
+        ' The bank picker (031 frmCrearBanco) keeps the legal persons, as Juridica does.
+        Assert.Equal(900L, ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.ClienteBanco).Item2.Single.Identificacion)
         Srv.FijarRespuesta(Set_ & "SetCliente", Fallo)
         Assert.Equal(ApiEstado.ERROR, ApiGeneral.GuardarCliente(New Cliente With {.Identificacion = 700}).Resultado)
         Assert.Equal(700, CLng(Cuerpo(Set_ & "SetCliente")("Identificacion")))
