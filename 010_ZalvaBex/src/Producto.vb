@@ -208,6 +208,12 @@ Public Class Producto
         End Get
     End Property
 
+    Public ReadOnly Property CodigoNombreProducto As String
+        Get
+            Return Codigo & " - " & Nombre
+        End Get
+    End Property
+
 #End Region
 
 #Region "Funciones"
