@@ -1,5 +1,5 @@
 ''' <summary>
-''' Numbered 0 to 5 by position; Reserva is the default value.
+''' Numbered 0 to 6 by position; Reserva is the default value.
 ''' </summary>
 Public Enum TipoMovimientoPresupuestal
     Reserva
@@ -8,4 +8,5 @@ Public Enum TipoMovimientoPresupuestal
     Liberacion_Asignacion
     Anulacion
     Ajuste
+    CuentasPresupuestales
 End Enum

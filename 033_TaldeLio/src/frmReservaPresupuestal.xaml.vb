@@ -269,8 +269,8 @@ Public Class frmReservaPresupuestal
         MovimientoActual.NombreRubroSnapshot = RubroSelect.NomCtaPto
         ' Guid.Parse throws a FormatException when the rubro Id is not a GUID string.
         MovimientoActual.IdRubroPresupuestoActual = Guid.Parse(RubroSelect.Id)
-        ' Every reservation line is a Reserva movement entering the future-year balance.
-        MovimientoActual.TipoMovimientoEnum = TipoMovimientoPresupuestal.Reserva
+        ' Every reservation line is a movement against budget accounts entering the future-year balance.
+        MovimientoActual.TipoMovimientoEnum = TipoMovimientoPresupuestal.CuentasPresupuestales
         MovimientoActual.NaturalezaEnum = TipoMovimientoSaldo.Entrada
 
         ' While editing, the line at the stored position is replaced; otherwise the line is
