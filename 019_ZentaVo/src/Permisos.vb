@@ -13,14 +13,22 @@ Public Enum PERM
     Comprob_CambiarFecha = 9292
 End Enum
 
-Public Enum PermisosSistema
-    CuentasImportarExcel = 9293
-    RevalidarCampos = 9294
-End Enum
+''' <summary>
+''' A class rather than an enum, because the screens name the receipt permissions under it
+''' (PermisosSistema.RecibosPago.GuardarDoc).
+''' </summary>
+Public Class PermisosSistema
+    Public Const CuentasImportarExcel As Integer = 9293
+    Public Const RevalidarCampos As Integer = 9294
 
-Public Enum RecibosPago
-    GuardarDoc = 9295
-    ModificarDoc = 9296
+    Public Enum RecibosPago
+        GuardarDoc = 9295
+        ModificarDoc = 9296
+    End Enum
+End Class
+
+Public Enum PermisosVistas
+    frmBalancePruebaTercero_txbOficina = 9319
 End Enum
 
 Public Enum Permiso

@@ -23,7 +23,7 @@ Public Class frmBalancePruebaTercero : Implements IObserver
     ''' <summary>
     ''' This defaults to True. Loaded reads it to decide whether the office field is editable.
     ''' </summary>
-    <PermisoSistema(2280)>
+    <PermisoSistema(PermisosVistas.frmBalancePruebaTercero_txbOficina)>
     Private ModificarOficina As Boolean = True
 
     Private cargoForm As Boolean

@@ -50,9 +50,9 @@ Public Class frmReciboPago : Implements IObserver
     Private Detalla As String
     Private listaCuentas As List(Of PlanDeCuentas)
     Private listaComprobantes As List(Of Comprobante)
-    <PermisoSistema(RecibosPago.GuardarDoc)>
+    <PermisoSistema(PermisosSistema.RecibosPago.GuardarDoc)>
     Private PuedeGuardar As Boolean = True
-    <PermisoSistema(RecibosPago.ModificarDoc)>
+    <PermisoSistema(PermisosSistema.RecibosPago.ModificarDoc)>
     Private PuedeModificar As Boolean = True
     Private TimerActualizaNumSiguiente As DispatcherTimer
     ''' <summary>
