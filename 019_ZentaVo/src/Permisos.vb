@@ -19,7 +19,6 @@ End Enum
 ''' </summary>
 Public Class PermisosSistema
     Public Const CuentasImportarExcel As Integer = 9293
-    Public Const RevalidarCampos As Integer = 9294
 
     Public Enum RecibosPago
         GuardarDoc = 9295

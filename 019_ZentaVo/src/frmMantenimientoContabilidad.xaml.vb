@@ -14,14 +14,14 @@ Public Class frmMantenimientoContabilidad
     '===================================================================================
     ' PERMISOS SISTEMA 
     '===================================================================================
-    <PermisoSistema(2807)>
+    <PermisoSistema(PermisoSistema.RecalcularContabilidad)>
     Private PuedeRecalcularContabilidad As Boolean = True
 
     ''' <summary>
     ''' Both permission fields start True, and Loaded copies them into the button states. Any change
     ''' to them must happen before Loaded fires, or the buttons keep their old state.
     ''' </summary>
-    <PermisoSistema(PermisosSistema.RevalidarCampos)>
+    <PermisoSistema(PermisoSistema.RevalidarCampos)>
     Private PuedeRevalidarCampos As Boolean = True
     Private Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         ' Only these two buttons are gated by permissions. The other four are never disabled by

@@ -15,7 +15,7 @@ Public Class frmPerfilRetencion
 
     Private PerfilRetencionActual As PerfilRetencion = New PerfilRetencion
     Private PerfilConfigActual As PerfilRetencionConfiguracion = New PerfilRetencionConfiguracion
-    <PermisoSistema(2816)>
+    <PermisoSistema(PermisoSistema.CONT_PERF_RET_ELIMINAR)>
     Private PuedeEliminar As Boolean = True
     ''' <summary>
     ''' Set once the first Loaded run finishes. WPF raises Loaded again each time the control

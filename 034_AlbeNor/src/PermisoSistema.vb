@@ -93,6 +93,15 @@ Public Class PermisoSistema
             _Parametros = value
         End Set
     End Property
+    ''' <summary>
+    ''' Permission numbers the accounting screens name through this class in their attributes: the
+    ''' numbers their own messages and the maintenance tile use, and a placeholder from the 9000 range
+    ''' of Permisos.json for revalidating fields, which no source numbers.
+    ''' </summary>
+    Public Const RecalcularContabilidad As Integer = 2807
+    Public Const RevalidarCampos As Integer = 9294
+    Public Const CONT_PERF_RET_ELIMINAR As Integer = 2816
+
     Public Sub New()
     End Sub
     ''' <summary>
