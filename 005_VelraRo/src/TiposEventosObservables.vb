@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Event kinds passed to IObserver.UpdateFromObservable. ActualizarTodos is 0 and every later
-''' member counts up by one from its position, ending with ActualizarUnidadEjecutora at 69.
+''' member counts up by one from its position, ending with FacturacionElectronicaCambio at 90.
 ''' Inserting a member in the middle shifts the number of every member after it, so existing numbers
 ''' hold only when new kinds go at the end.
 ''' </summary>
@@ -75,4 +75,25 @@ Public Enum TiposEventosObservables
     ActualizarCuentasPresupuestales
     ActualizarSolicitudesContratacion
     ActualizarUnidadEjecutora
+    DocumentoCreado
+    CantidadTotalMovimientos
+    ActualizaConfigFacturacion
+    NuevoPeriodo
+    CargarProductosRelacionados
+    ActualizaTotales
+    CAMBIO_DE_TEMA
+    CambioHost
+    CambioParametro
+    Temporada
+    Parametros
+    BD
+    FechaCierreMensualModificada
+    RefrescarListaCondominios
+    ContabilidadSolicitaGuardar
+    RemisionActualizado
+    DocumentoInventario
+    FrmTrasladosEspera
+    ActualizarListaEventRadian
+    RefrescaDocumentosRadian
+    FacturacionElectronicaCambio
 End Enum

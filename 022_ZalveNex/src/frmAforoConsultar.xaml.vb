@@ -279,7 +279,7 @@ Partial Public Class frmAforoConsultar
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.ActualizarTerceros
+            Case TiposEventosObservables.Temporada
                 Await Me.CargarClientes()
 
             Case TiposEventosObservables.ActualizarOficinas

@@ -171,7 +171,7 @@ Public Class frmAforoDatosPaquete
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarDatosCatalogo
+            Case TiposEventosObservables.CAMBIO_DE_TEMA
                 Await CargarEmpaques()
         End Select
     End Sub

@@ -510,11 +510,11 @@ Public Class frmCategorias
             Dim ResultadoCategoria = Await Task.Run(Function() ApiFacturacion.GuardarCategoria(CategSave))
             PeldenixCargando.RemoveCargando(Me)
             If ResultadoCategoria.Item1.Resultado = 0 Then
-                ' On success the form is cleared, the list reloaded and ActualizarCategorias raised
+                ' On success the form is cleared, the list reloaded and ActualizaTotales raised
                 ' for other observers before the message is shown.
                 Limpiar()
                 Await CargarCategorias()
-                Observable.Notify(TiposEventosObservables.ActualizarCategorias)
+                Observable.Notify(TiposEventosObservables.ActualizaTotales)
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
                 PeldenixMensaje.Mostrar(ResultadoCategoria.Item1.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -535,7 +535,7 @@ Public Class frmCategorias
                     Limpiar()
                     btnEliminar.IsEnabled = False
                     Await CargarCategorias()
-                    Observable.Notify(TiposEventosObservables.ActualizarCategorias)
+                    Observable.Notify(TiposEventosObservables.ActualizaTotales)
                     ' On success the text returned by the API is shown as the message.
                     PeldenixMensaje.Mostrar(Resultado.Item2, "Eliminado Correctamente")
                 Else

@@ -18,11 +18,11 @@ Public Class frmDocumentoRadian
     Private cargoForm As Boolean
 
     ''' <summary>
-    ''' Other windows raise ActualizarTodos through Observable to make this grid reload.
+    ''' Other windows raise RefrescaDocumentosRadian through Observable to make this grid reload.
     ''' </summary>
     Public Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarTodos
+            Case TiposEventosObservables.RefrescaDocumentosRadian
                 CargarDocumentosEnGrid()
         End Select
     End Sub

@@ -368,7 +368,7 @@ Public Class frmDocumentosPorAprobar
             End If
 
             ' Sent only after the server reports the approval succeeded.
-            Observable.Notify(TiposEventosObservables.ActualizarProductos)
+            Observable.Notify(TiposEventosObservables.DocumentoInventario)
 
             PeldenixCargando.SetCargando(Me, "Actualizando documento...")
             ' Reloaded to show the number and date the server assigned. If this fails, the earlier

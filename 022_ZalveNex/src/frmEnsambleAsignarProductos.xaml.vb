@@ -532,9 +532,9 @@ Public Class frmEnsambleAsignarProductos
                 Await CargarListaProductos()
             Case TiposEventosObservables.ActualizarBodegas
                 Await CargarListaBodegas()
-            Case TiposEventosObservables.ActualizarConversiones
+            Case TiposEventosObservables.NuevoPeriodo
                 Await CargarConversiones()
-            Case TiposEventosObservables.ActualizarCargosDeducciones
+            Case TiposEventosObservables.ActualizaConfigFacturacion
                 Await CargarConceptosInterviene()
         End Select
     End Sub

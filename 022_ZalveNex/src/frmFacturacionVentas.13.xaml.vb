@@ -77,7 +77,7 @@ Partial Public Class frmFacturacionVentas
           If ConfiguracionLicencia.ManejaDivisas And ParametrosInventario.ManejaOtrasMonedas Then
             Await CargarListaDivisas()
           End If
-        Case TiposEventosObservables.ActualizarDocumentosOffline
+        Case TiposEventosObservables.CantidadTotalMovimientos
           CantidadMovimientosLocal()
       End Select
     End Sub

@@ -148,7 +148,7 @@ Partial Public Class frmFacturacionVentas
                             ApiFacturacion.ListaSeriales = New List(Of Seriales)
                             ApiFacturacion.ListaProductos = New List(Of Producto)
 
-                            Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
+                            Observable.Notify(TiposEventosObservables.DocumentoCreado)
                             Dim respuestaCotizacion As ApiResponse
 
                             If Me.CotizacionFacturar.Secuencial > 0 Then

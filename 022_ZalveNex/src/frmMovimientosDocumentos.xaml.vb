@@ -509,7 +509,7 @@ Public Class frmMovimientosDocumentos
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarTerceros
+            Case TiposEventosObservables.BD
                 Await CargarTerceros()
             Case TiposEventosObservables.ActualizarProductos
                 Await CargarProductos()

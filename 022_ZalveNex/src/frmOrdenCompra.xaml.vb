@@ -882,7 +882,7 @@ Public Class frmOrdenCompra
                 ' and number fields.
                 ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
                 Await MostrarDatosComp(True)
-                Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
+                Observable.Notify(TiposEventosObservables.ContabilidadSolicitaGuardar)
             Else
                 PeldenixMensaje.Mostrar("La orden no tiene items, agregue alguno para continuar", "Datos Invalidos", MessageBoxButton.OK, MessageBoxImage.Error)
                 pnlMovimiento.EnfocarControlProducto()

@@ -284,7 +284,7 @@ Class frmPopUpAgregarRadian
         If resp.Item1.Resultado = ApiEstado.OK Then
             ' Lists are notified before the popup closes, so they can refresh with the saved
             ' record.
-            Observable.Notify(TiposEventosObservables.ActualizarTodos)
+            Observable.Notify(TiposEventosObservables.ActualizarListaEventRadian)
             PeldenixVentana.Cerrar(Nothing, Me)
         Else
             PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)

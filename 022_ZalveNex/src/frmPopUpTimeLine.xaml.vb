@@ -84,7 +84,7 @@ Public Class frmPopUpTimeLine
             Call PeldenixCargando.RemoveCargando(Me)
             ' On failure the window stays open and the steps are unchanged.
             If evento.Resultado = ApiEstado.OK Then
-                Call Observable.Notify(TiposEventosObservables.ActualizarTodos)
+                Call Observable.Notify(TiposEventosObservables.FacturacionElectronicaCambio)
                 Call PeldenixMensaje.Mostrar("Evento Generado Correctamente", "OK")
                 'cerrar ventana
                 Call PeldenixVentana.Cerrar(Nothing, Me)

@@ -282,12 +282,12 @@ Public Class frmProductoAsignarUbicacion
     End Sub
 
     ''' <summary>
-    ''' Only ActualizarOficinas is handled. Reloading offices resets the selection to the
+    ''' Only RefrescarListaCondominios is handled. Reloading offices resets the selection to the
     ''' login office, replacing whatever office the user had picked.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarOficinas
+            Case TiposEventosObservables.RefrescarListaCondominios
                 Await CargarOficinas()
             Case Else
                 Return

@@ -24,7 +24,7 @@ Partial Public Class frmProductoCrear
             Case TiposEventosObservables.ActualizarProductos
                 Await CargarListaProductos()
 
-            Case TiposEventosObservables.ActualizarDatosCatalogo
+            Case TiposEventosObservables.CambioParametro
                 Await CargarTallas()
 
             Case TiposEventosObservables.ActualizarCategorias

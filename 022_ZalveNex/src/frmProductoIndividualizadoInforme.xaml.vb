@@ -265,7 +265,7 @@ Public Class frmProductoIndividualizadoInforme
 
         Select Case tipoEvento
 
-            Case TiposEventosObservables.ActualizarOficinas
+            Case TiposEventosObservables.Parametros
 
                 Await CargarOficinas()
 

@@ -197,7 +197,7 @@ Public Class frmProductoIndividualizadoRegistrar
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarProductos
+            Case TiposEventosObservables.FechaCierreMensualModificada
                 Await CargarListaProductos()
             Case TiposEventosObservables.ActualizarOficinas
                 Await CargarBodegas()

@@ -24,7 +24,7 @@ Partial Public Class frmProductoPromocionesCrear
                 Await CargarListaCategorias()
             Case TiposEventosObservables.ActualizarMarcas
                 Await CargarListaMarcas()
-            Case TiposEventosObservables.ActualizarTiposIva
+            Case TiposEventosObservables.CargarProductosRelacionados
                 ' Related products trigger a VAT-type reload only on the "impuesto" menu.
                 If TipoMenu = "impuesto" Then
                     Await CargarTiposIva()

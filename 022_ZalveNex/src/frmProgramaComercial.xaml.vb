@@ -258,7 +258,7 @@ Public Class frmProgramaComercial
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarOficinas
+            Case TiposEventosObservables.CambioHost
                 Await CargarOficinas()
             Case Else
         End Select

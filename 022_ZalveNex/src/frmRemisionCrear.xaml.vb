@@ -763,7 +763,7 @@ Public Class frmRemisionCrear
                     ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
                     Await MostrarDatosComp(True)
 
-                    Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
+                    Observable.Notify(TiposEventosObservables.RemisionActualizado)
                     txbTercero.Enfocar()
                     PeldenixMensaje.Mostrar("Remision Guardada Correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                 Else

@@ -451,7 +451,7 @@ Public Class frmTrasladoConsultar
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Dim TipoEventoA = tipoEvento
         Select Case TipoEventoA
-            Case TiposEventosObservables.ActualizarTrasladoTipo
+            Case TiposEventosObservables.FrmTrasladosEspera
                 Await CargarTrasladosTipo()
             Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
