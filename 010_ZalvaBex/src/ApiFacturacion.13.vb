@@ -46,7 +46,7 @@ Partial Public Class ApiFacturacion
 
         Return ApiRespGuardar
     End Function
-    Public Shared Function GetDocConDevolucion(Documento As Integer, TipoDoc As String) As (ApiResponse, List(Of DocumentoInventario))
+    Public Shared Function GetDocConDevolucion(Documento As Integer, Optional TipoDoc As String = Nothing) As (ApiResponse, List(Of DocumentoInventario))
         Dim objEnvio = New With {.Documento = Documento, .TipoDoc = TipoDoc}
         Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetDocConDevolucion", objEnvio)
         Dim listDocs As New List(Of DocumentoInventario)
@@ -108,6 +108,12 @@ Partial Public Class ApiFacturacion
     Public Shared Function ExistePrefijoYNumero(Prefijo As String, NumeroComprobante As String) As ApiResponse
         Dim objEnvio = New With {.Prefijo = Prefijo, .NumeroComprobante = NumeroComprobante}
         Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ExistePrefijoYNumero", objEnvio)
+        Return Api_Resp
+    End Function
+
+    Public Shared Function ValidarNumeroDocumento(TipoDoc As String, Datos As DatosNumeroComprobante) As ApiResponse
+        Dim objEnvio = New With {.TipoDoc = TipoDoc, .Secuencial = Datos.Secuencial, .Comprobante = Datos.Comprobante, .Prefijo = Datos.Prefijo}
+        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidarNumeroDocumento", objEnvio)
         Return Api_Resp
     End Function
 

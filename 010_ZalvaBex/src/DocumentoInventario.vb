@@ -30,6 +30,7 @@ Public Class DocumentoInventario
     Public Property FechaFactura As Date
     Public Property Bodega As Integer
     Public Property Anulado As Boolean
+    Public Property Inactivo As Integer
     Public Property Actualizado As Boolean
     Public Property Contabilizado As Boolean
     Public Property DocContable As Integer
@@ -48,6 +49,7 @@ Public Class DocumentoInventario
     Public Property IdTipoComprobante As Short
     Public Property BodegaOrigen As Short
     Public Property BodegaDestino As Short
+    Public Property SecTrasladoOrigen As Integer
     Public Property SecTrasladoDestino As Integer
     Public Property BdDevolucion As String
     Public Property DocumentoDevolucion As Long

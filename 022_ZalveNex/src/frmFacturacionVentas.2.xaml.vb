@@ -438,7 +438,7 @@ Partial Public Class frmFacturacionVentas
             Dim decValorADevolver = DocumentoActual.ValorTotal
 
             'info de las devoluciones hechas
-            Dim v = ApiFacturacion.GetDocConDevolucion(DocumentoDevolver.Secuencial, TipoDoc)
+            Dim v = ApiFacturacion.GetDocConDevolucion(DocumentoDevolver.Secuencial)
             ListaDocDevueltos = v.Item2
 
             'validar la cantidad de devoluciones anteriores que se han hecho de este doc
@@ -446,7 +446,7 @@ Partial Public Class frmFacturacionVentas
                 btnVerDevolucionesAnt.Visibility = Windows.Visibility.Visible
                 ' Only earlier returns whose Inactivo is not 1 reduce the available balance. The
                 ' count shown in the message below includes every earlier return.
-                Dim VlrDocDevueltos = ListaDocDevueltos.Where(Function(D) Not D.Anulado).ToList.Sum(Function(S) S.ValorTotal)
+                Dim VlrDocDevueltos = ListaDocDevueltos.Where(Function(D) D.Inactivo <> 1).ToList.Sum(Function(S) S.ValorTotal)
                 ' Example: a document total of 1,000,000 with active returns of 300,000 leaves
                 ' 700,000. A return of 700,000 passes, and one of 700,001 disables saving.
                 decValorPosible -= VlrDocDevueltos

@@ -194,7 +194,7 @@ Partial Public Class frmFacturacionVentas
                                         'si nos retorna informacion, deberiamos verificar la factura en el servidor para ver si es aprobada la electronica o no.
                                         If Me.TipoDoc = "VE" Or Me.TipoDoc = "DV" Then
                                             'verifica el documento que se envia a la dian.
-                                            Task.Run(Function() ApiFacturacion.SubirAdjuntosFacturaElectronica(Me.DocumentoActual.Secuencial))
+                                            Task.Run(Function() Me.VerificarFacturaDian())
                                         End If
 
                                         Dim bitmapImage1 = New BitmapImage(New Uri("/AlbeNor;component/Recursos/dian.png", UriKind.Relative))
@@ -229,7 +229,7 @@ Partial Public Class frmFacturacionVentas
                                     'si nos retorna informacion, deberiamos verificar la nota en el servidor para ver si es aprobada la electronica o no.
                                     If (TipoDoc = "VE" Or TipoDoc = "DV") Then
                                         'verifica el documento que se envia a la dian.
-                                        Task.Run(Function() ApiFacturacion.SubirAdjuntosFacturaElectronica(Me.DocumentoActual.Secuencial))
+                                        Task.Run(Function() Me.VerificarNotaDianLogistica())
                                     End If
 
                                     Dim bitmapImage1 = New BitmapImage(New Uri("/AlbeNor;component/Recursos/dian.png", UriKind.Relative))
@@ -287,4 +287,18 @@ Partial Public Class frmFacturacionVentas
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Asks the server whether the electronic invoice just sent was approved.
+    ''' </summary>
+    Private Function VerificarFacturaDian() As ApiResponse
+        Return ApiFacturacion.VerificarFacturaElectronica(Me.DocumentoActual.Secuencial)
+    End Function
+
+    ''' <summary>
+    ''' Asks the server whether the logistics return note just sent was approved.
+    ''' </summary>
+    Private Function VerificarNotaDianLogistica() As ApiResponse
+        Return ApiFacturacion.VerificarFacturaElectronica(Me.DocumentoActual.Secuencial)
+    End Function
 End Class

@@ -31,7 +31,8 @@ Partial Public Class frmFacturacionVentas
         ' Zero, negative or unparsable input never reaches the server and is rejected here.
         If int > 0 Then
 
-            Dim resp As ApiResponse = Await Task.Run(Function() ApiFacturacion.ExistePrefijoYNumero(txbPrefijo.ValordelControl, secComp))
+            Dim resp As ApiResponse = Await Task.Run(Function() ApiFacturacion.ValidarNumeroDocumento(TipoDoc,
+                                                                                            New DatosNumeroComprobante(secComp, txbComp.ValordelControl, txbPrefijo.ValordelControl)))
 
             If resp.Resultado = ApiEstado.OK Then
                 removerError = True

@@ -84,7 +84,7 @@ Partial Public Class frmTrasladoGenerar
         If Not IsNothing(movimientoEditar) Then
             PeldenixCargando.SetCargando(Me, "Cargando Documento...")
             Dim resultadoTraslado = Await Task.Run(Function()
-                                                       Return ApiContabilidad.GetTrasladoPorCodigo(docOrigen:=movimientoEditar.Secuencial)
+                                                       Return ApiContabilidad.GetTrasladoPorCodigo(docOrigen:=movimientoEditar.SecTrasladoOrigen)
                                                    End Function)
 
             PeldenixCargando.RemoveCargando(Me)

@@ -176,6 +176,11 @@ Public Class ApiFacturacionTests
         Dim enviado = Cuerpo(SetF & "EnviarFacturaElectronica")
         Assert.Equal({"12", "VE", "False"}, {CStr(enviado("SecuencialDocumento")), CStr(enviado("TipoDocumento")), CStr(enviado("SubirAdjuntos"))})
         Assert.Equal(0, Api.TimeoutSegundos)
+        ' The approval check that follows the send posts the same sequence.
+        Srv.FijarRespuesta(SetF & "VerificarFacturaElectronica", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.VerificarFacturaElectronica(12).DetalleTexto)
+        Assert.Equal(12, CInt(Cuerpo(SetF & "VerificarFacturaElectronica")("SecuencialDocumento")))
+        Assert.Equal(0, Api.TimeoutSegundos)
         Const Cbc = "urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2"
         Const Cac = "urn:oasis:names:specification:ubl:schema:xsd:CommonAggregateComponents-2"
         Dim xml = $"<Invoice xmlns:cbc='{Cbc}' xmlns:cac='{Cac}'><cbc:ID>FE-9</cbc:ID><cbc:IssueDate>2024-05-01</cbc:IssueDate>" &

@@ -1,0 +1,15 @@
+''' <summary>
+''' The number a document is to be saved under: its sequence, voucher and prefix, as the screen
+''' holds them.
+''' </summary>
+Public Class DatosNumeroComprobante
+    Public Property Secuencial As String
+    Public Property Comprobante As String
+    Public Property Prefijo As String
+
+    Public Sub New(secuencial As String, comprobante As String, prefijo As String)
+        Me.Secuencial = secuencial
+        Me.Comprobante = comprobante
+        Me.Prefijo = prefijo
+    End Sub
+End Class
