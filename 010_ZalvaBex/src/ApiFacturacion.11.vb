@@ -243,6 +243,18 @@ Partial Public Class ApiFacturacion
         End If
     End Function
 
+    Public Shared Function GetPrecioProductoEnPromocion(producto As String, presentacion As Integer, factor As Decimal, cantidad As Decimal,
+                                                        fecha As Date, oficina As Integer, codPromo As Integer) As (r As ApiResponse, res As PrecioPromocion)
+        Dim parameterBoveda = New With {.Producto = producto, .Presentacion = presentacion, .Factor = factor, .Cantidad = cantidad,
+                                        .Fecha = fecha, .Oficina = oficina, .CodPromo = codPromo}
+        Dim response = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetPrecioProductoEnPromocion", parameterBoveda, Nothing, False)
+        Dim resultado As PrecioPromocion = Nothing
+        If response.Resultado = ApiEstado.OK And Not IsNothing(response.ObjetoRes) Then
+            resultado = JsonConvert.DeserializeObject(Of PrecioPromocion)(response.ObjetoRes.ToString)
+        End If
+        Return (response, resultado)
+    End Function
+
     ''' <summary>
     ''' Picks the best matching promotion from ListaPromociones without any server call. Returns
     ''' Nothing when none applies.

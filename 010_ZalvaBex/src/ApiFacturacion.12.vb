@@ -266,6 +266,18 @@ Partial Public Class ApiFacturacion
         Return (resp, Data)
     End Function
 
+    Public Shared Function ObtenerImpuestoCondicionadoporProductoCliFech(producto As String, nit As Long, fecha As DateTime) As (ApiResponse, List(Of ImpuestoCondicionado))
+        Dim obj = New With {.Producto = producto, .Nit = nit, .Fecha = fecha}
+        Dim resp = Api.ApiPOST("/Inventario/GetInventario.asmx/ObtenerImpuestoCondicionadoporProductoCliFech", obj)
+        Dim Data As New List(Of ImpuestoCondicionado)
+
+        If resp.Resultado = ApiEstado.OK Then
+            Data = JsonConvert.DeserializeObject(Of List(Of ImpuestoCondicionado))(resp.ObjetoRes.ToString)
+        End If
+
+        Return (resp, Data)
+    End Function
+
     ''' <summary>
     ''' Both dates are posted as full DateTime values, so any time part on them is sent as well.
     ''' </summary>

@@ -152,6 +152,16 @@ Partial Public Class ApiFacturacion
         Return (ApiResponse, Promociones)
     End Function
 
+    Public Shared Function ObtenerPromocionxCodProdxCodTercero(Producto As String, Tercero As Long?) As (Response As ApiResponse, Promociones As List(Of Promocion))
+        Dim arguments As New With {Producto, Tercero}
+        Dim ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/ObtenerPromocionxCodProdxCodTercero", arguments)
+        Dim Promociones = New List(Of Promocion)
+        If ApiResponse.Resultado = ApiEstado.OK Then
+            Promociones = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of Promocion))(ApiResponse.ObjetoRes.ToString())
+        End If
+        Return (ApiResponse, Promociones)
+    End Function
+
     Public Shared Function EliminarPromocion(CodigoProductoPromocion As String, CodigoSubProductoPromocion As String) As (Response As ApiResponse, ResMensaje As String)
         ' Renamed to the keys the service expects. The method's own parameter names are not what
         ' is sent.

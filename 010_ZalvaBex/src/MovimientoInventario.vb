@@ -54,6 +54,7 @@ Public Class MovimientoInventario
     Public Property Promocion As Decimal
     Public Property PorcPromo As Decimal
     Public Property PrecioSinPromo As Decimal
+    Public Property ProductoPadre As String
     Public Property OrdenCompra As Integer
     Public Property ItemOrden As Integer
     Public Property CC As Integer

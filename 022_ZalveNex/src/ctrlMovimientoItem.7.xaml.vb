@@ -144,7 +144,7 @@ Partial Public Class ctrlMovimientoItem
             ' empty list, so promotions from a previous product do not carry over. A failed call
             ' leaves the previous list in place.
             If (prod.TipoProducto = "R" Or prod.TipoProducto = "D") And TipoDoc = "VE" Then
-                Dim ResPro As (ApiResponse, List(Of Promocion)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetPromociones(codigo))
+                Dim ResPro As (ApiResponse, List(Of Promocion)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.ObtenerPromocionxCodProdxCodTercero(codigo, Tercero?.Identificacion))
                 If ResPro.Item1.Resultado = ApiEstado.OK Then
                     MovimientoActual.Promociones = ResPro.Item2
                 End If
@@ -237,7 +237,7 @@ Partial Public Class ctrlMovimientoItem
                         ' Tabla Impuesto condicionado
                         If Not IsNothing(pres) Then
 
-                            Dim ResImpuesto As (ApiResponse, List(Of ImpuestoCondicionado)) = Await Task.Run(Function() ApiFacturacion.ValidarImpuestoCondicionado(prod.Codigo, FechaFiltro))
+                            Dim ResImpuesto As (ApiResponse, List(Of ImpuestoCondicionado)) = Await Task.Run(Function() ApiFacturacion.ObtenerImpuestoCondicionadoporProductoCliFech(prod.Codigo, nit, FechaFiltro))
                             If ResImpuesto.Item1.Resultado = ApiEstado.OK Then
                                 If ResImpuesto.Item2.Count > 0 Then
                                     ImgDian.Visibility = Windows.Visibility.Visible

@@ -234,7 +234,7 @@ Partial Public Class ctrlMovimientoItem
                     If Not IsNothing(ListaMovFacturado) AndAlso SumaItemsPedidos = 0 Then
                         'Habilitado Para Promociones que manejan la suma total de los hijos asi no tengan pedidos
                         If IsNothing(productoHijoPromo) Then
-                            SumaItemsPedidos = ListaMovFacturado.Where(Function(c) c.Producto = productoHijoPromo).Sum(Function(c) c.CantidadPresentacion)
+                            SumaItemsPedidos = ListaMovFacturado.Where(Function(c) c.ProductoPadre = productoHijoPromo).Sum(Function(c) c.CantidadPresentacion)
                             existenciaEnBodega = existenciaEnBodega + SumaItemsPedidos
                         Else
                             SumaItemsPedidos = CantPres

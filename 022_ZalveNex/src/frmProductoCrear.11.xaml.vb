@@ -104,7 +104,7 @@ Partial Public Class frmProductoCrear
             If IsNothing(codProduct) Then codProduct = txbProducto.ValordelControl
             ' Runs on a worker thread so the UI stays responsive during the API call.
             Dim getProductImp = Await Task.Run(Function()
-                                                   Return ApiFacturacion.ConsultaProductoImpuestoSaludable(codProduct)
+                                                   Return ProductoImpuestosConfig.GetProductByPerfil(codigoPerfil, codProduct)
                                                End Function)
             If getProductImp.Item1.Resultado = ApiEstado.OK Then
                 Dim productImp = getProductImp.Item2

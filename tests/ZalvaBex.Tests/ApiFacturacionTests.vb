@@ -109,6 +109,10 @@ Public Class ApiFacturacionTests
         Dim excluido = ApiFacturacion.ConsultarPrecioPromocion(1, 1, hoy, prod, pres, 15, True)
         Assert.Null(excluido.res)
         Assert.Equal(15L, CLng(Cuerpo(GetF & "ConsultarPrecioPromocion")("Tercero")))
+        ' The sales line asks for the price of a promotion already applied by its code.
+        Srv.FijarRespuestaOk(GetF & "GetPrecioProductoEnPromocion", New With {.codPromoConfg = 3, .Porcentaje = 10})
+        Assert.Equal(3, ApiFacturacion.GetPrecioProductoEnPromocion("A1", 2, 6, 1, hoy, 1, 3).res.codPromoConfg)
+        Assert.Equal(3, CInt(Cuerpo(GetF & "GetPrecioProductoEnPromocion")("CodPromo")))
     End Sub
 
     <Fact> ' 010-06
