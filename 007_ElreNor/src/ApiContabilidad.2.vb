@@ -302,6 +302,19 @@ Partial Public Class ApiContabilidad
         Return (respuesta, lista)
     End Function
 
+    ''' <summary>
+    ''' The withholding accounts of the given type in force on fecha. A failed call gives an empty list.
+    ''' </summary>
+    Public Shared Function FuncionTraerRetencionesIVARenta(tipoRetencion As Integer, cuenta As String, fecha As Date) As (ApiResponse, List(Of CuentaRetencion))
+        Dim obj = New With {.TipoRetencion = tipoRetencion, .Cuenta = cuenta, .Fecha = fecha}
+        Dim respuesta As ApiResponse = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/FuncionTraerRetencionesIVARenta", obj)
+        Dim lista As New List(Of CuentaRetencion)
+        If respuesta.Resultado = ApiEstado.OK Then
+            lista = JsonConvert.DeserializeObject(Of List(Of CuentaRetencion))(respuesta.ObjetoRes.ToString)
+        End If
+        Return (respuesta, lista)
+    End Function
+
     Public Shared Function GuardarCuentaRetencion(ByVal cuentaRetencionActual As CuentaRetencion) As (ApiResponse, CuentaRetencion)
         Dim respuesta As ApiResponse = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/SetCuentaRetencion", cuentaRetencionActual)
         Dim CuentaRetencion As New CuentaRetencion

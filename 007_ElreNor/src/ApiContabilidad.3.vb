@@ -181,14 +181,18 @@ Partial Public Class ApiContabilidad
                                                          Optional codConcepto As integer = 0,
                                                          Optional soloVigenteEstado as boolean? = nothing,
                                                          Optional cuenta as string = Nothing,
-                                                         Optional soloDisponibles As boolean? = nothing) As (ApiResponse, List(Of RetencionConceptos))
+                                                         Optional soloDisponibles As boolean? = nothing,
+                                                         Optional NomTipoRet As String = Nothing,
+                                                         Optional General As Boolean = False) As (ApiResponse, List(Of RetencionConceptos))
         Dim param = New With {
             .Secuencial = secuencialConcepto,
             .TipoRetencion = codTipoRetencion,
             .CodigoConcepto = codConcepto,
             .SoloVigente = soloVigenteEstado,
             .Cuenta = cuenta,
-            .SoloDisponibles = soloDisponibles
+            .SoloDisponibles = soloDisponibles,
+            .NomTipoRet = NomTipoRet,
+            .General = General
         }
 
         Dim resp As ApiResponse = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetConceptosRetencion", param, Nothing, False)

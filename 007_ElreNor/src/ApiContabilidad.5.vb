@@ -157,6 +157,19 @@ Partial Public Class ApiContabilidad
     End Function
 
     ''' <summary>
+    ''' The receivable (CxC True) or payable accounts for a document.
+    ''' </summary>
+    Public Shared Function GetDatosCuentasCP(idDocumento As Integer, tipoDocumento As String, CxC As Boolean) As (ApiResponse, List(Of CuentasCP))
+        Dim requestBody As New With {Key .IdDocumento = idDocumento, Key .TipoDocumento = tipoDocumento, Key .CxC = CxC}
+        Dim apiResp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetDatosCuentasCP", requestBody, Nothing, False)
+        Dim res As New List(Of CuentasCP)
+        If apiResp.Resultado = ApiEstado.OK Then
+            res = JsonConvert.DeserializeObject(Of List(Of CuentasCP))(apiResp.ObjetoRes.ToString())
+        End If
+        Return (apiResp, res)
+    End Function
+
+    ''' <summary>
     ''' codOficina is a Byte, so office codes above 255 cannot be passed through this method.
     ''' </summary>
     Public Shared Function GetResultadoPyG(MesDeCorte As Integer, Optional codOficina As Byte = 0) As (ApiResponse, Decimal)

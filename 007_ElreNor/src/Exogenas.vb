@@ -33,6 +33,12 @@ Public Class RetencionConceptos
 
     Property TipoPersona As String
 
+    Property IndSwRta As Short
+
+    Property TipoDoc As Short
+
+    Property Comprobante As Integer
+
     ''' <summary>
     ''' Returns 0 when rounding is off, when the unit is 0, or when the unit is above 3, so callers
     ''' must treat 0 as "do not round". For example, unit 2 gives 100.

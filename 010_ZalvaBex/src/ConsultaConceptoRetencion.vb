@@ -16,6 +16,7 @@ Public Class ConsultaConceptoRetencion
     Property Aplica As Short
     Property ObligadoDeclarar As String
     Property TipoPersona As String
+    Property Grupo As Integer
 
     ''' <summary>
     ''' Both lists start empty, so a newly built instance never holds Nothing for them.

@@ -12,6 +12,8 @@ Public Class ClientesRetencion
     Public Property NombreConceptoServicios As String
 
     Public Property Aplica As Boolean
+    Public Property Tipo As Short
+    Public Property Concepto As Short
 
     Public ReadOnly Property TipoImpuestoTexto As String
         Get

@@ -38,8 +38,8 @@ Partial Public Class frmPopupDatosDocumento
             Dim retencionesClienteLista = Await Task.Run(Function() ApiGeneral.GetRetencionCliente(DocumentoActual.Tercero, 0))
             If retencionesClienteLista.Item1.Resultado = ApiEstado.OK Then
                 Dim retenClientes = retencionesClienteLista.Item2
-                For Each reteC In retenClientes.Where(Function(x) x.Aplica = (tipoCargoDescuento = 1)).ToList
-                    For Each concepto In ConceptosRetencion.Item2.Where(Function(x) x.Concepto = reteC.ConceptoProductos).ToList
+                For Each reteC In retenClientes.Where(Function(x) x.Tipo = tipoCargoDescuento).ToList
+                    For Each concepto In ConceptosRetencion.Item2.Where(Function(x) x.Grupo = reteC.Concepto).ToList
                         Dim valorBase As Decimal = 0D
                         Dim valorRetencion As Decimal = 0D
                         Dim vlrIVA As Decimal = DocumentoActual.ValorIva

@@ -388,9 +388,9 @@ Partial Public Class frmPopupDatosDocumento
         OtrosCargos = txbOtrosCargos.ItemSeleccionado
         If Not IsNothing(OtrosCargos) Then
             If OtrosCargos.Codigo > 0 Then
-                ' Tax types are limited to those whose withholding type matches the concept
-                ' account's.
-                txbTipoImp.ListaDatos = (From p In ListaRetencionConceptos Where p.TipoR = OtrosCargos.DatosCuenta.TipoRetefuente).ToList()
+                ' Tax types are limited to those whose voucher matches the concept account's
+                ' voucher.
+                txbTipoImp.ListaDatos = (From p In ListaRetencionConceptos Where p.Comprobante = OtrosCargos.DatosCuenta.Comprobante).ToList()
             End If
             ' A due date only applies to receivable or payable accounts.
             If OtrosCargos.DatosCuenta.Detalla = "C" Or OtrosCargos.DatosCuenta.Detalla = "P" Then
@@ -420,7 +420,7 @@ Partial Public Class frmPopupDatosDocumento
         CargosDescuentos = txbConceptoDescuento.ItemSeleccionado
         If Not IsNothing(CargosDescuentos) Then
             If CargosDescuentos.Codigo > 0 Then
-                txbConceptoRetencion.ListaDatos = (From p In ListaRetencionConceptos Where p.TipoR = CargosDescuentos.DatosCuenta.TipoRetefuente).ToList()
+                txbConceptoRetencion.ListaDatos = (From p In ListaRetencionConceptos Where p.Comprobante = CargosDescuentos.DatosCuenta.Comprobante).ToList()
             End If
             If CargosDescuentos.DatosCuenta.Detalla = "C" Or CargosDescuentos.DatosCuenta.Detalla = "P" Then
                 dtpFechaVenceDescto.SoloLectura = False

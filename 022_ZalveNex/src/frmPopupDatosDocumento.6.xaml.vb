@@ -35,7 +35,7 @@ Partial Public Class frmPopupDatosDocumento
     Private Async Function CargarConceptosRetencion() As Task(Of Boolean)
 
         Dim ListaConceptosRTF As (ApiResponse, List(Of RetencionConceptos))
-        ListaConceptosRTF = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion())
+        ListaConceptosRTF = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion(General:=True))
 
         If ListaConceptosRTF.Item1.Resultado = 0 Then
             ListaRetencionConceptos = ListaConceptosRTF.Item2
@@ -128,7 +128,7 @@ Partial Public Class frmPopupDatosDocumento
         btnAgregarMedioPago.IsEnabled = False
         PeldenixCargando.SetCargando(Me, $"Cargando Cuentas por {CarteraDe}")
         Dim Respuesta As (ApiResponse, List(Of CuentasCP))
-        Respuesta = Await Task.Run(Function() ApiContabilidad.GetCuentasCPBasico(DocumentoActual.Tercero, DocumentoActual.Oficina, CuentaActual.Detalla, DocumentoActual.TerceroEstablecimiento))
+        Respuesta = Await Task.Run(Function() ApiContabilidad.GetDatosCuentasCP(DocumentoActual.Secuencial, DocumentoActual.TipoDocumento, CxC:=If(CuentaActual.Detalla = "C", True, False)))
         PeldenixCargando.RemoveCargando(Me)
         If Respuesta.Item1.Resultado = 0 Then
             If Respuesta.Item2.Count > 0 Then

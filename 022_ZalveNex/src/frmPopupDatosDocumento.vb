@@ -31,7 +31,7 @@ Partial Public Class frmPopupDatosDocumento
                 ' This query runs for every concept with a positive code, even when the account
                 ' turns out not to be "R".
                 Dim respuestaRet As (respuesta As ApiResponse, cuentaDeRetenciones As List(Of CuentaRetencion)) = Await _
-                    Task.Run(Function() ApiContabilidad.GetCuentaRetencion(otrosdoc.Cuenta))
+                    Task.Run(Function() FuncionTraerRetencionesIVARenta(99, Nothing, DocumentoActual.FechaDocumento))
 
                 ' If the account lookup fails, the error is shown and this new PlanDeCuentas is
                 ' used for the "R" check.
@@ -41,11 +41,11 @@ Partial Public Class frmPopupDatosDocumento
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar(resplan.Item1.DetalleTexto(), "Error Consultando la Cuenta")
                 End If
-                ' For "R" accounts the tax types are limited to concepts of the account's
-                ' withholding type, and the base defaults to the document value.
+                ' For "R" accounts the tax types are limited to concepts with IndSwRta = 0 and
+                ' TipoDoc = 8, and the base defaults to the document value.
                 If cuentaRta.TerCuenta = "R" Then 'retencion
                     'cargo las retenciones que apliquen
-                    txbTipoImp.ListaDatos = ListaRetencionConceptos.Where(Function(x) x.TipoR = cuentaRta.TipoRetefuente).ToList
+                    txbTipoImp.ListaDatos = ListaRetencionConceptos.Where(Function(x) x.IndSwRta = 0 AndAlso x.TipoDoc = 8).ToList
                     txbBaseImp.ValordelControl = DocumentoActual.Valor
                     'habilito destonactivo
                     HabilitarControlesTabOtrosCargos(cuentaRta)

@@ -175,6 +175,10 @@ Public Class ApiContabilidadTests
         Srv.FijarRespuesta(SetC & "EliminarMatrizRetencion", Fallo)
         Assert.Equal("fallo", ApiContabilidad.EliminarMatrizRetencion(9).msgRes)
         Assert.Equal(9, CInt(Cuerpo(SetC & "EliminarMatrizRetencion")("CodMatrizRetencion")))
+        ' The sales popup asks for the withholding accounts in force on the document date.
+        Srv.FijarRespuestaOk(GetC & "FuncionTraerRetencionesIVARenta", {New With {.Cuenta = "2365", .Concepto = 4}})
+        Assert.Equal(4S, ApiContabilidad.FuncionTraerRetencionesIVARenta(99, Nothing, New Date(2024, 3, 5)).Item2.Single.Concepto)
+        Assert.Equal(99, CInt(Cuerpo(GetC & "FuncionTraerRetencionesIVARenta")("TipoRetencion")))
     End Sub
 
     <Fact> ' 007-09
@@ -208,6 +212,9 @@ Public Class ApiContabilidadTests
         Assert.Equal("terceros", CStr(Cuerpo(GetC & "GetSaldosDetallesAcumulados")("TipoAcumulado")))
         Assert.Equal("VENCIDA", saldo.TextoVencido)
         Assert.Equal("Dirección: Cra 1 Barr: Centro Tel: 111  Cel: 300", saldo.TxtDirecionCompleta)
+        Srv.FijarRespuestaOk(GetC & "GetDatosCuentasCP", {New With {.NumDoc = "F2"}})
+        Assert.Equal("F2", ApiContabilidad.GetDatosCuentasCP(12, "VE", True).Item2.Single.NumDoc)
+        Assert.True(CBool(Cuerpo(GetC & "GetDatosCuentasCP")("CxC")))
     End Sub
 
     <Fact> ' 007-12
