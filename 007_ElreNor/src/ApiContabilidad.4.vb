@@ -310,6 +310,20 @@ Partial Public Class ApiContabilidad
         Return (apiOp, listaBal)
     End Function
 
+    Public Shared Function GetBalancePruebaMesAcumulado(codNivel As Integer, codOficina As Integer, CuentaDesde As String, CuentaHasta As String) As (ApiResponse, List(Of BalanceAcumulado))
+        Dim apiOp As ApiResponse
+        Dim objeto = New With {.Nivel = codNivel, .Oficina = codOficina, .CuentaDesde = CuentaDesde, .CuentaHasta = CuentaHasta}
+        apiOp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetBalancePruebaMesAcumulado", objeto)
+        Dim listaBal As New List(Of BalanceAcumulado)
+        If apiOp.Resultado = ApiEstado.OK Then
+
+            listaBal = JsonConvert.DeserializeObject(Of List(Of BalanceAcumulado))(apiOp.ObjetoRes.ToString())
+
+        End If
+
+        Return (apiOp, listaBal)
+    End Function
+
     Public Shared Function GetBalancePruebaPorCentroCostos(CtaDesde As String, CtaHasta As String, mDesde As Integer, mHasta As Integer, CcDesde As Integer, CcHasta As Integer, codOficina As Integer) As (ApiResponse, List(Of BalancesPrueba))
         Dim apiOp As ApiResponse
         Dim objeto = New With {.CuentaDesde = CtaDesde, .CuentaHasta = CtaHasta, .MesDesde = mDesde, .MesHasta = mHasta, .CentroCostoDesde = CcDesde, .CentroCostoHasta = CcHasta, .Oficina = codOficina}
@@ -418,6 +432,21 @@ Partial Public Class ApiContabilidad
 
     End Function
 
+    ''' <summary>
+    ''' The control types of a chart of accounts plan. The code is a Short, as CodTipo is, so a
+    ''' call with Nothing as the second argument still goes to the overload above.
+    ''' </summary>
+    Public Shared Function GetControlPersonalizadoTipo(codigoControl As Short, codPlan As Integer) As (ApiResponse, List(Of ControlPersonalizadoTipo))
+        Dim apiOp As ApiResponse
+        Dim objeto = New With {.Codigo = codigoControl, .CodPlan = codPlan}
+        apiOp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetTipoControlesPersonalizados", objeto)
+        Dim resultado As New List(Of ControlPersonalizadoTipo)
+        If apiOp.Resultado = ApiEstado.OK Then
+            resultado = JsonConvert.DeserializeObject(Of List(Of ControlPersonalizadoTipo))(apiOp.ObjetoRes.ToString())
+        End If
+        Return (apiOp, resultado)
+    End Function
+
     Public Shared Function GetNumSiguienteControlPersonalizadoTipo() As (ApiResponse, Integer)
         Dim apiOp As ApiResponse
 
@@ -445,6 +474,20 @@ Partial Public Class ApiContabilidad
             resultado = JsonConvert.DeserializeObject(Of List(Of ControlPersonalizado))(apiOp.ObjetoRes.ToString())
         End If
 
+        Return (apiOp, resultado)
+    End Function
+
+    ''' <summary>
+    ''' The controls of a plan's control grouping.
+    ''' </summary>
+    Public Shared Function GetControlPersonalizado(CodTipoControl As Integer, codPlan As Integer, codAgrupacion As Integer) As (ApiResponse, List(Of ControlPersonalizado))
+        Dim apiOp As ApiResponse
+        Dim objeto = New With {.TipoControl = CodTipoControl, .CodPlan = codPlan, .CodAgrupacion = codAgrupacion}
+        apiOp = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetControlPersonalizado", objeto)
+        Dim resultado As New List(Of ControlPersonalizado)
+        If apiOp.Resultado = ApiEstado.OK AndAlso Not IsNothing(apiOp.ObjetoRes) Then
+            resultado = JsonConvert.DeserializeObject(Of List(Of ControlPersonalizado))(apiOp.ObjetoRes.ToString())
+        End If
         Return (apiOp, resultado)
     End Function
 

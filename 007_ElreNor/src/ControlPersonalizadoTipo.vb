@@ -9,4 +9,5 @@ Public Class ControlPersonalizadoTipo
     Public Property ControlxTercero As Boolean
     Public Property solonumeros As Boolean
     Public Property Estado As String
+    Public Property CodAgrupacion As Integer
 End Class

@@ -38,6 +38,7 @@ Public Class PlanDeCuentas
     Public Property CodigoCuentaNIIF As String
     Public Property UtilizaCP As Boolean
     Public Property TipoCP As Integer
+    Public Property CodPlan As Integer
     Public Property Comprobante As Integer
     Public Property CodFEDB As Integer
     Public Property CodFECR As Integer

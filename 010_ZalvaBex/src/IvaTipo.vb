@@ -13,6 +13,7 @@ Public Class IvaTipo
     Public Property FormaAplica As Byte    'forma de aplicar el imp, 0 = Porcentaje, 1 = Valor
     Public Property CantProductos As Integer
     Public Property ClaseDIAN As String
+    Public Property TipoLinea As String
 #Region "Propiedades NO USADAS"
     Public Property Seleccionado As Boolean
     Public Property AplicaDocumentos As String

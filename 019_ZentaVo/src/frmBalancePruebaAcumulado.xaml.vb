@@ -283,7 +283,7 @@ Public Class frmBalancePruebaAcumulado
 
         PeldenixCargando.SetCargando(Me, "Consultando Balance...")
 
-        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetBalanceGeneralMes(contable, oficina, ctadesde, ctahasta, Nothing))
+        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaMesAcumulado(contable, oficina, ctadesde, ctahasta))
         PeldenixCargando.RemoveCargando(Me)
         If respuesta.Item1.Resultado = ApiEstado.Ok Then
             ListaBalanceAcumulado = respuesta.Item2

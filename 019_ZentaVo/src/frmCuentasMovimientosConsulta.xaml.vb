@@ -29,7 +29,7 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
     Private filtroGrupo = False
 
     'VARIABLES DE CONSULTA DE CUENTAS
-    Private TipoConsulta As CaracteristicasCuentas = CaracteristicasCuentas.TodasLasCaracteristicas
+    Private TipoConsulta As CaracteristicasCuentas = CaracteristicasCuentas.DeMovimiento
 
     'VARIABLES DE CONSULTA DE SALDOS
     Private listaSaldosAuxiliares As New List(Of SaldosAuxiliares)
@@ -701,9 +701,9 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
         Dim soloCuentasNiff As Boolean? = Nothing
 
 
-        ' Tercero mode matches no branch, so it keeps the TodasLasCaracteristicas default and queries the plan
-        ' of accounts with no type, active or NIIF filter. General also sends no filter, but
-        ' switches to DeMovimiento.
+        ' Tercero mode matches no branch, so it keeps the DeMovimiento default and queries the plan
+        ' of accounts with no type, active or NIIF filter. General also sends no filter and sets
+        ' DeMovimiento too.
         If MenuActual.Parametro = "General" Then
             TipoConsulta = CaracteristicasCuentas.DeMovimiento
         ElseIf MenuActual.Parametro = "Bancos" Then

@@ -106,12 +106,12 @@ Partial Public Class frmComprobanteIngreso
         'CONROL PERSONALIZADO---SE DEBERA ELEGIR EN BASE A LO SELECIONADO EN CONTROL
         If cuenta.UtilizaCP Then
             txbControlP.IsEnabled = True
-            Dim cpt = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizadoTipo(cuenta.TipoCP))
+            Dim cpt = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizadoTipo(0, cuenta.CodPlan))
             ' Only the first grouping returned is used for the label and the list.
             If cpt.Item1.Resultado = 0 AndAlso cpt.Item2.Count > 0 Then
                 Dim _agr = cpt.Item2.First
                 txbControlP.TextoLabel = _agr.NomDatoSolicitado & ":"
-                Dim cp = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizado(_agr.CodTipo))
+                Dim cp = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizado(0, cuenta.CodPlan, _agr.CodAgrupacion))
                 If cp.Item1.Resultado = 0 Then
                     txbControlP.ListaDatos = cp.Item2
                 End If
@@ -135,8 +135,8 @@ Partial Public Class frmComprobanteIngreso
                                  New ColumnaGrilla() With {.Dato = "NombreConcepto", .Titulo = "Descripcion", .TipoDato = 0, .AutoAncho = True,
                                                                    .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}}, Nothing)
             txbConcepto.ColumnasBusqueda = ColConcepto
-            ' The service filters by numeric type code only, so every withholding concept is listed.
-            Dim Conceptos = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion(0, 0))
+            ' Only withholding concepts of type "IR" are listed.
+            Dim Conceptos = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion(0, 0, NomTipoRet:="IR"))
             If Conceptos.Item1.Resultado = 0 Then
                 txbConcepto.ListaDatos = Conceptos.Item2
             End If
@@ -158,9 +158,9 @@ Partial Public Class frmComprobanteIngreso
             Dim _iv = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, True))
             If _iv.Item1.Resultado = 0 Then
                 Dim IvasCuenta As List(Of IvaTipo)
-                ' For TerCuenta "C", tax types with ClaseImp 1 or 3 are offered. For "I", only ClaseImp
-                ' 0.
-                IvasCuenta = (From _a In _iv.Item2 Where If(cuenta.TerCuenta = "C", _a.ClaseImp = 1 Or _a.ClaseImp = 3, _a.ClaseImp = 0)).ToList
+                ' Only VAT types whose TipoLinea equals the account's TerCuenta, "I" or "C", are
+                ' offered.
+                IvasCuenta = (From _a In _iv.Item2 Where _a.TipoLinea = cuenta.TerCuenta).ToList
                 txbConcepto.ListaDatos = IvasCuenta
             End If
             txbConcepto.IsEnabled = True

@@ -52,7 +52,7 @@ Public Class frmPopUpConsultaNotaEstadoFinanciero
         PeldenixCargando.SetCargando(Me, "Cargando Notas Financieras de la Cuenta")
         ' The query runs on a worker thread so the window stays responsive, and the Await brings
         ' execution back to the UI thread before the grid is touched.
-        Dim DatosApi = Await Task.Run(Function() ApiContabilidad.ConsultaNotasEstados(MesNota, Estado, Cuenta))
+        Dim DatosApi = Await Task.Run(Function() ApiContabilidad.ConsultaNotasEstados(TipoEstadoFinanciero.NIF, Estado, Cuenta))
         PeldenixCargando.RemoveCargando(Me)
         If DatosApi.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaNotas = DatosApi.Item2

@@ -188,6 +188,9 @@ Public Class ApiContabilidadTests
         Dim enviado = Cuerpo(GetC & "GetBalancePruebaStandar")
         Assert.Equal(3, CInt(enviado("MesDesde")))
         Assert.Equal(3, CInt(enviado("MesHasta")))
+        Srv.FijarRespuestaOk(GetC & "GetBalancePruebaMesAcumulado", {New With {.Cuenta = "1105"}})
+        Assert.Equal("1105", ApiContabilidad.GetBalancePruebaMesAcumulado(4, 1, "1", "9").Item2.Single.Cuenta)
+        Assert.Equal("9", CStr(Cuerpo(GetC & "GetBalancePruebaMesAcumulado")("CuentaHasta")))
         ' A reply that does not parse is caught and reported under the call's own name.
         Srv.FijarRespuestaOk(GetC & "GetInformeResumenIva", "no es json")
         Dim iva = ApiContabilidad.GetInformeResumenIva(Date.Today, Date.Today, "1", "9", 0)
