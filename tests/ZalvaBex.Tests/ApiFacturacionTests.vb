@@ -109,6 +109,10 @@ Public Class ApiFacturacionTests
         Dim excluido = ApiFacturacion.ConsultarPrecioPromocion(1, 1, hoy, prod, pres, 15, True)
         Assert.Null(excluido.res)
         Assert.Equal(15L, CLng(Cuerpo(GetF & "ConsultarPrecioPromocion")("Tercero")))
+        ' The sales line asks for the price of a promotion already applied by its code.
+        Srv.FijarRespuestaOk(GetF & "GetPrecioProductoEnPromocion", New With {.codPromoConfg = 3, .Porcentaje = 10})
+        Assert.Equal(3, ApiFacturacion.GetPrecioProductoEnPromocion("A1", 2, 6, 1, hoy, 1, 3).res.codPromoConfg)
+        Assert.Equal(3, CInt(Cuerpo(GetF & "GetPrecioProductoEnPromocion")("CodPromo")))
     End Sub
 
     <Fact> ' 010-06
@@ -175,6 +179,11 @@ Public Class ApiFacturacionTests
         Assert.Equal(ApiEstado.OK, ApiFacturacion.EnviarFacturaElectronica(12, "nadie", "VE").Resultado)
         Dim enviado = Cuerpo(SetF & "EnviarFacturaElectronica")
         Assert.Equal({"12", "VE", "False"}, {CStr(enviado("SecuencialDocumento")), CStr(enviado("TipoDocumento")), CStr(enviado("SubirAdjuntos"))})
+        Assert.Equal(0, Api.TimeoutSegundos)
+        ' The approval check that follows the send posts the same sequence.
+        Srv.FijarRespuesta(SetF & "VerificarFacturaElectronica", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.VerificarFacturaElectronica(12).DetalleTexto)
+        Assert.Equal(12, CInt(Cuerpo(SetF & "VerificarFacturaElectronica")("SecuencialDocumento")))
         Assert.Equal(0, Api.TimeoutSegundos)
         Const Cbc = "urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2"
         Const Cac = "urn:oasis:names:specification:ubl:schema:xsd:CommonAggregateComponents-2"
