@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Event kinds passed to IObserver.UpdateFromObservable. ActualizarTodos is 0 and every later
-''' member counts up by one from its position, ending with FacturacionElectronicaCambio at 90.
+''' member counts up by one from its position, ending with VerOpcionesHomeDesdeFrmPrincipal at 93.
 ''' Inserting a member in the middle shifts the number of every member after it, so existing numbers
 ''' hold only when new kinds go at the end.
 ''' </summary>
@@ -96,4 +96,7 @@ Public Enum TiposEventosObservables
     ActualizarListaEventRadian
     RefrescaDocumentosRadian
     FacturacionElectronicaCambio
+    ActualizarIconoSincronizacion
+    CargarReportesRelacionados
+    VerOpcionesHomeDesdeFrmPrincipal
 End Enum

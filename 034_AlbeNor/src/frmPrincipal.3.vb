@@ -47,7 +47,7 @@ Partial Public Class frmPrincipal
                     End If
                     ' This runs after every successful date change, whether or not the year
                     ' changed.
-                    Observable.Notify(TiposEventosObservables.ActualizarTodos)
+                    Observable.Notify(TiposEventosObservables.CargarReportesRelacionados)
                 Else
                     PeldenixMensaje.Mostrar(resp.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 End If

@@ -433,7 +433,7 @@ Partial Public Class frmPrincipal
             pnlFormularios.Visibility = Visibility.Hidden
             pnlImagen.Visibility = Visibility.Visible
             sliderContent.SelectedIndex = 0
-            Observable.Notify(TiposEventosObservables.ActualizarTodos)
+            Observable.Notify(TiposEventosObservables.VerOpcionesHomeDesdeFrmPrincipal)
         End If
 
         Dim childPanel = TryCast(e.Item, DevExpress.Xpf.Docking.DocumentPanel)

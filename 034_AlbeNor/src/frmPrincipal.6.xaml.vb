@@ -65,7 +65,7 @@ Partial Public Class frmPrincipal
 
                         ' Borramos de la tabla local
                         PeldenixModulo.BorrasDatosDocumentoPorId(Documento.Id)
-                        Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
+                        Observable.Notify(TiposEventosObservables.ActualizarIconoSincronizacion)
 
                     Else ' Guardar en la tablaDocumentos offLine con error
                         ' The failed document is saved back locally with the server's message
@@ -73,7 +73,7 @@ Partial Public Class frmPrincipal
                         Documento.TieneError = True
                         Documento.MensajeError = resp.Respuesta.DetalleTexto
                         Await PeldenixModulo.GuardarDocumentoEnTabla(Of ZalvaBex.DocumentoInventario)(Documento)
-                        Observable.Notify(TiposEventosObservables.ActualizarDocumentosOffline)
+                        Observable.Notify(TiposEventosObservables.ActualizarIconoSincronizacion)
                         ' Guardar logs Doc con Error
                         Helper.StringToFileTxt(JsonConvert.SerializeObject(resp.Respuesta), $"{Documento.TipoDocumento}-{Documento.SecComprobante}_{Date.Now:dd-MM-yyyy}", $"{AppDomain.CurrentDomain.BaseDirectory}LogsJsonDocOffline")
                     End If
