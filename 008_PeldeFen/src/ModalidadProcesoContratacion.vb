@@ -1,7 +1,8 @@
 ''' <summary>
-''' Procurement process modality (catalogue row of GetModalidadProcesoContratacion), picked in a TalriZo lookup: the request keeps its Id and its Codigo.
+''' Procurement process modality (catalogue row of GetModalidadProcesoContratacion), picked in a TalriZo lookup: the lookup shows its Nombre; the request keeps its Id and its Codigo.
 ''' </summary>
 Public Class ModalidadProcesoContratacion
     Public Property Id As String
     Public Property Codigo As String
+    Public Property Nombre As String
 End Class

@@ -1,7 +1,8 @@
 ''' <summary>
-''' Contracting type (catalogue row of GetTiposContratacion), picked in a TalriZo lookup: the request keeps its Id and its Codigo.
+''' Contracting type (catalogue row of GetTiposContratacion), picked in a TalriZo lookup: the lookup shows its Nombre; the request keeps its Id and its Codigo.
 ''' </summary>
 Public Class TipoContratacion
     Public Property Id As String
     Public Property Codigo As String
+    Public Property Nombre As String
 End Class
