@@ -84,9 +84,7 @@ Partial Public Class ctrlMovimientoItem
                                                                ' The search fills the list through an argument, so
                                                                ' the list travels back in the tuple with the
                                                                ' response.
-                                                               Dim resBusqueda = ApiFacturacion.GetProductos(parametroBusqueda:=tCodigo)
-                                                               Dim busqueda = resBusqueda.Item1
-                                                               productosEncontrados = resBusqueda.Item2
+                                                               Dim busqueda = buscarProductoPorCodigoODescripcion(tCodigo, productosEncontrados)
                                                                Return (busqueda, productosEncontrados)
                                                            End Function)
 
@@ -147,6 +145,16 @@ Partial Public Class ctrlMovimientoItem
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Searches the products whose code or description matches the text. The matches come back
+    ''' in productosEncontrados.
+    ''' </summary>
+    Private Function buscarProductoPorCodigoODescripcion(texto As String, ByRef productosEncontrados As List(Of Producto)) As ApiResponse
+        Dim busqueda = ApiFacturacion.GetProductos(parametroBusqueda:=texto)
+        productosEncontrados = busqueda.ListaProductos
+        Return busqueda.ApiResponse
+    End Function
 #End Region
 #End Region
 
@@ -166,9 +174,7 @@ Partial Public Class ctrlMovimientoItem
             If Not FechaConsulta.HasValue Then FechaConsulta = FechaTrabajo
             Dim respuesta = Await Task.Run(Function()
                                                Dim existenciaProducto As List(Of InformeSaldoProductos) = Nothing
-                                               Dim saldos = ApiFacturacion.GetSaldosProductos(ProductoD:=productoActual, ProductoH:=productoActual, ConsultaPorTalla:=consultaSaldoPorTalla, BodegaDesde:=bodega, Bodegahasta:=bodega, talla:=codigoTalla)
-                                               Dim apiResp As ApiResponse = saldos.res
-                                               existenciaProducto = saldos.listSaldos
+                                               Dim apiResp As ApiResponse = saberSiHayExistenciasDeProducto(productoActual, existenciaProducto, productoHijoPromo, consultaSaldoPorTalla, codigoTalla)
 
                                                Return (apiResp, existenciaProducto)
                                            End Function)
@@ -265,6 +271,19 @@ Partial Public Class ctrlMovimientoItem
         Else
             Return (False, existenciaEnBodega)
         End If
+    End Function
+
+    ''' <summary>
+    ''' Reads the stock of the product in the warehouse chosen on the line, by size when asked. For
+    ''' a promotion child the child's own stock is read. The rows come back in existenciaProducto.
+    ''' It runs off the UI thread, so the warehouse box is read through the dispatcher.
+    ''' </summary>
+    Private Function saberSiHayExistenciasDeProducto(producto As String, ByRef existenciaProducto As List(Of InformeSaldoProductos), productoHijoPromo As String, consultaSaldoPorTalla As Boolean, codigoTalla As String) As ApiResponse
+        Dim codigoProducto = If(String.IsNullOrEmpty(productoHijoPromo), producto, productoHijoPromo)
+        Dim codigoBodega = Dispatcher.Invoke(Function() txbBodega.ValordelControl)
+        Dim saldos = ApiFacturacion.GetSaldosProductos(ProductoD:=codigoProducto, ProductoH:=codigoProducto, ConsultaPorTalla:=consultaSaldoPorTalla, BodegaDesde:=codigoBodega, Bodegahasta:=codigoBodega, talla:=codigoTalla)
+        existenciaProducto = saldos.listSaldos
+        Return saldos.res
     End Function
 #End Region
 
