@@ -352,6 +352,14 @@ Partial Public Class ApiFacturacion
 		Return (oRes, OLista)
 	End Function
 
+	''' <summary>
+	''' The inventory document with that sequence number, for the form that asks. The form is not
+	''' sent: the document is read as GetDocumentoPorSecuencial reads it.
+	''' </summary>
+	Public Shared Function GetDocumento(formulario As Object, Secuencial As Integer) As (ApiResponse, DocumentoInventarioConsulta)
+		Return GetDocumentoPorSecuencial(Secuencial)
+	End Function
+
 	Public Shared Function GetParametrosGenerales(Optional secuencial As Integer = 0) As (ApiResponse, ParametrosGeneralesInv)
 		Dim oCuerpo = New With {.Secuencial = secuencial}
 		Dim oRes = Api.ApiPOST("/Inventario/GetInventario.asmx/GetParametrosGenerales", oCuerpo)

@@ -102,7 +102,7 @@ Partial Public Class frmTrasladoGenerar
                         If movimientoEditar.SecTrasladoDestino <> 0 Then
 
                             Dim resultadoDocDestino = Await Task.Run(Function()
-                                                                         Return ApiFacturacion.GetDocumentoPorSecuencial(movimientoEditar.SecTrasladoDestino)
+                                                                         Return ApiFacturacion.GetDocumento(Me, movimientoEditar.SecTrasladoDestino)
                                                                      End Function)
                             ' If the destination document cannot be read, no message is shown and
                             ' the form is not filled.

@@ -50,6 +50,7 @@ Public Class ApiFacturacionTests
         Srv.FijarRespuestaOk(GetF & "GetDocumentoPorSecuencial", New With {.Secuencial = 55, .NombreTercero = "ANA"})
         Assert.Equal("ANA", ApiFacturacion.GetDocumentoPorSecuencial(55, "VE").Item2.NombreTercero)
         Assert.Equal("VE", CStr(Cuerpo(GetF & "GetDocumentoPorSecuencial")("TipoDoc")))
+        Assert.Equal("ANA", ApiFacturacion.GetDocumento(Nothing, 55).Item2.NombreTercero)
         Srv.FijarRespuesta(SetF & "AnularDocumentoInventario", Fallo)
         Assert.Equal("fallo", ApiFacturacion.AnularDocumentoInventario(55).DetalleTexto)
         Assert.Equal(55, CInt(Cuerpo(SetF & "AnularDocumentoInventario")("SecuencialDocumento")))
