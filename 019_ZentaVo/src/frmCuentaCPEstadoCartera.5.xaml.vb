@@ -42,8 +42,9 @@ Partial Public Class frmCuentaCPEstadoCartera
             resultadofiltrado = "P"
         End If
 
-        ' resultadofiltrado stays an empty string when TipoCP is neither "cobrar" nor "pagar".
-        Dim salidalca = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, resultadofiltrado, True, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
+        ' resultadofiltrado stays an empty string when TipoCP is neither "cobrar" nor "pagar". The
+        ' same letter is passed in both the third and fifth positions.
+        Dim salidalca = Await Task.Run(Function() BuscarCuentasCPCartera(FiltroActivas, 0, resultadofiltrado, 0, resultadofiltrado))
 
         mensaje = salidalca.Item1
 
@@ -62,6 +63,16 @@ Partial Public Class frmCuentaCPEstadoCartera
         End If
 
         Return True
+    End Function
+
+    ''' <summary>
+    ''' The chart accounts for the portfolio pickers: those that detail the portfolio letter ("C"
+    ''' receivable, "P" payable; an empty letter is any), only the vigent ones when soloActivas, of
+    ''' one level (0 is any). The caller gives the level and the letter a second time; the chart
+    ''' query takes them once.
+    ''' </summary>
+    Private Function BuscarCuentasCPCartera(soloActivas As Boolean, nivel As Integer, detalla As String, nivelCartera As Integer, detallaCartera As String) As (ApiResponse, List(Of PlanDeCuentas))
+        Return ApiContabilidad.GetPlanDeCuentas(detallaCuenta:=detalla, Vigente:=soloActivas, codNivel:=nivel)
     End Function
 
     Private Async Function CargarTerceros() As Task(Of Boolean)

@@ -28,6 +28,10 @@ Partial Public Class frmCuentaCPEstadoCartera
     Private Shared fechaUltDocumento As DateTime = Nothing
     Private ListaSaldos As New List(Of SaldosDetalles)
     Private ListaCuentas As New List(Of PlanDeCuentas)
+    ''' <summary>
+    ''' The account pickers list only the vigent accounts.
+    ''' </summary>
+    Private Const FiltroActivas As Boolean = True
     <PermisoSistema(2129)> Private PermiteVerMovimientosCuentasCobrar As Boolean = True
     <PermisoSistema(2135)> Private PermiteVerMovimientosCuentasPagar As Boolean = True
     <PermisoSistema(2280)> Private ModificarOficina As Boolean = True
