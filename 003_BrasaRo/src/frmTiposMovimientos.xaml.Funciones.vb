@@ -11,7 +11,7 @@ Partial Public Class frmTiposMovimientos
     ''' </summary>
     Private Async Function ConsultarTiposAsync() As Task
 
-        Dim request As TipoMovimientoConsultaRequest = New TipoMovimientoConsultaRequest()
+        Dim request As TipoMovimientoConsultaRequest = New TipoMovimientoConsultaRequest With {.Estado = ObtenerEstadoTipo(), .TextoBusqueda = txbBuscar.ValordelControl}
         Dim res As ApiResponse = Await ApiAlmacen.EjecutarPostAsync(Function()
                                                                         Return ApiAlmacen.ConsultarTiposMovimiento(request)
                                                                     End Function)
@@ -63,8 +63,8 @@ Partial Public Class frmTiposMovimientos
         If TipoSeleccionado IsNot Nothing Then tipoId = TipoSeleccionado.Id
 
         Dim request As SubtipoMovimientoConsultaRequest = New SubtipoMovimientoConsultaRequest With {
-            .Estado = "TODOS",
-            .TextoBusqueda = "",
+            .Estado = ObtenerEstadoSubtipo(),
+            .TextoBusqueda = txbBuscarSub.ValordelControl,
             .TipoMovimientoId = tipoId
             }
         Dim res As ApiResponse = Await ApiAlmacen.EjecutarPostAsync(Function()
