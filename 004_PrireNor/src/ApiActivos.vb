@@ -368,8 +368,8 @@ Public Class ApiActivos
         Dim ListaResult As List(Of ActivoCatalogo) = New List(Of ActivoCatalogo)
         ' Unlike every other method here, the rows come back on a rejected import: ERROR with the
         ' rows in ObjetoRes, each carrying its ErrorValidacion, for the caller to show. Any other
-        ' state, OK included, leaves the list empty.
-        If Response.Resultado = ApiEstado.ERROR Then
+        ' state, OK included, and an ERROR without rows (the server's reason, or no server) leave the list empty.
+        If Response.Resultado = ApiEstado.ERROR AndAlso Response.ObjetoRes IsNot Nothing Then
             ListaResult = JsonConvert.DeserializeObject(Of List(Of ActivoCatalogo))(Response.ObjetoRes.ToString)
         End If
 

@@ -224,7 +224,7 @@ Partial Public Class ApiContabilidad
             ' ("True"/"False"); any other text gives False.
             resp = True
         Else
-            Boolean.TryParse(respuesta.DetalleTexto, resp)
+            resp = CBool(respuesta.DetalleTexto)
         End If
         Return (respuesta, resp)
     End Function

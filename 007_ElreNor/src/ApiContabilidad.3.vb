@@ -467,7 +467,7 @@ Partial Public Class ApiContabilidad
         If Resp.Resultado = ApiEstado.OK Then
             existe = True
         Else
-            Boolean.TryParse(Resp.DetalleTexto, existe)
+            existe = CBool(Resp.DetalleTexto)
         End If
 
         Return (Resp, existe)

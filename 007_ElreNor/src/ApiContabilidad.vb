@@ -130,9 +130,9 @@ Partial Public Class ApiContabilidad
         If Respuesta.Resultado = ApiEstado.Ok Then
             existe = True
         Else
-            ' An Ok result always yields True. Otherwise the flag is DetalleTexto read as a
-            ' Boolean ("True"/"False"); any other text gives False.
-            Boolean.TryParse(Respuesta.DetalleTexto, existe)
+            ' An Ok result always yields True. Otherwise the flag is DetalleTexto converted to
+            ' Boolean, and a value that does not convert throws here instead of returning False.
+            existe = Respuesta.DetalleTexto
         End If
 
         Return (Respuesta, existe)
@@ -147,7 +147,7 @@ Partial Public Class ApiContabilidad
         Else
             ' Same rule as GetExisteCentroCostoVigente: Ok means True, otherwise DetalleTexto is
             ' converted to Boolean.
-            Boolean.TryParse(Respuesta.DetalleTexto, existe)
+            existe = Respuesta.DetalleTexto
         End If
 
         Return (Respuesta, existe)
@@ -285,7 +285,7 @@ Partial Public Class ApiContabilidad
         Else
             ' Same rule as GetExisteCentroCostoVigente: Ok means True, otherwise DetalleTexto is
             ' converted to Boolean.
-            Boolean.TryParse(ResApi.DetalleTexto, existe)
+            existe = ResApi.DetalleTexto
         End If
 
         Return (ResApi, existe)

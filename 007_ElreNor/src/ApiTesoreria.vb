@@ -784,7 +784,7 @@ Public Class ApiTesoreria
             ' A single Comprobante is expected here, not a list and not a "Data" wrapper.
             nomina = JsonConvert.DeserializeObject(Of Comprobante)(res.ObjetoRes.ToString())
         Else
-            nomina = Nothing
+            nomina = res.ObjetoRes
         End If
 
         Return (res, nomina)

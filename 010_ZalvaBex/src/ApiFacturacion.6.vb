@@ -363,9 +363,7 @@ Partial Public Class ApiFacturacion
     Public Shared Function VerificarFacturaElectronica(secuencial As Integer) As ApiResponse
         Dim Param = New With {.SecuencialDocumento = secuencial}
         ' Asks the service whether the document sent for secuencial was approved.
-        Api.TimeoutSegundos = 10000
         Dim Res As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/VerificarFacturaElectronica", Param, Nothing, False)
-        Api.TimeoutSegundos = Nothing
         Return Res
     End Function
     Public Shared Function EnviarEmailFacturaElectronica(secuencial As Integer) As ApiResponse

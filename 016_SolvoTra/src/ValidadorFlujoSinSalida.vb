@@ -26,7 +26,7 @@ Public Class ValidadorFlujoSinSalida
 
         visitados.Add(pasoActual.Id)
 
-        For Each accion In If(pasoActual.Acciones, New List(Of PasosFlujosAcciones))
+        For Each accion In pasoActual.Acciones
             ' Targets that match no step id are skipped.
             Dim siguiente = pasos.FirstOrDefault(Function(p) p.Id = accion.IdPasoHacia)
             If siguiente IsNot Nothing AndAlso ExisteCaminoAFinal(siguiente, pasos, finales, visitados) Then

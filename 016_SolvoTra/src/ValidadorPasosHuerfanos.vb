@@ -9,11 +9,11 @@ Public Class ValidadorPasosHuerfanos
             ' Any action in the flow whose target equals this step's id counts as an entry,
             ' including the step's own actions.
             tieneEntrada = pasos.
-                SelectMany(Function(p) If(p.Acciones, New List(Of PasosFlujosAcciones))).
+                SelectMany(Function(p) p.Acciones).
                 Any(Function(a) a.IdPasoHacia = paso.Id)
 
             ' A step has an exit when some action has a non-blank target.
-            tieneSalida = paso.Acciones IsNot Nothing AndAlso paso.Acciones.Any(Function(a) Not String.IsNullOrWhiteSpace(a.IdPasoHacia))
+            tieneSalida = paso.Acciones.Any(Function(a) Not String.IsNullOrWhiteSpace(a.IdPasoHacia))
 
 
             ' The start step needs no entry, and the final step needs no exit.

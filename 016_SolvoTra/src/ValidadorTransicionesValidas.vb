@@ -3,7 +3,7 @@ Public Class ValidadorTransicionesValidas
 
     Public Sub Validar(pasos As List(Of PasosFlujos), resultado As ResultadoValidacionFlujo) Implements IValidadorFlujoStrategy.Validar
         For Each paso In pasos
-            For Each accion In If(paso.Acciones, New List(Of PasosFlujosAcciones))
+            For Each accion In paso.Acciones
                 ' Blank targets are not transitions and are not checked.
                 If Not String.IsNullOrWhiteSpace(accion.IdPasoHacia) Then
                     ' Ids are compared case-sensitively, so a target that differs only in case is

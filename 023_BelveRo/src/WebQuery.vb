@@ -51,7 +51,7 @@ Public Class WebQuery
         request.UserAgent = "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:47.0) Gecko/20100101 Firefox/47.0"
         request.Method = "POST"
         request.ContentType = "application/json"
-        request.Headers.Add("Accept-Encoding", "gzip, deflate")
+        request.Headers.Add("Accept-Encoding", "gzip, deflate, br")
         Try
             Using streamWriter As StreamWriter = New StreamWriter(request.GetRequestStream())
                 Dim json As String = data

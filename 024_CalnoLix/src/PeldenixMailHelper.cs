@@ -23,9 +23,9 @@ namespace CalnoLix
             responseString.ToString();
 
             var responseBase    = JsonConvert.DeserializeObject<BasicResult>(responseString);
-            // A null envelope throws here; an error envelope without ObjetoRes keeps its Estado and
-            // Detalle, with ObjetoRes null.
-            var deserializedData = responseBase.ObjetoRes == null ? null : JsonConvert.DeserializeObject<MailResponse>(responseBase.ObjetoRes);
+            // If the envelope is null or ObjetoRes is null, this line throws rather than returning
+            // a partial result.
+            var deserializedData = JsonConvert.DeserializeObject<MailResponse>(responseBase.ObjetoRes);
             
             var response = new MailResult
             {

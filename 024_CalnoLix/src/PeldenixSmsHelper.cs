@@ -24,8 +24,8 @@ namespace CalnoLix
             responseString.ToString();
 
             var responseBase    = JsonConvert.DeserializeObject<BasicResult>(responseString);
-            // This throws if the envelope is null; without ObjetoRes the result keeps Estado and Detalle.
-            var deserializedData = responseBase.ObjetoRes == null ? null : JsonConvert.DeserializeObject<SmsResponse>(responseBase.ObjetoRes);
+            // This throws if the envelope or its ObjetoRes is null.
+            var deserializedData = JsonConvert.DeserializeObject<SmsResponse>(responseBase.ObjetoRes);
             
             var response = new SmsResult
             {

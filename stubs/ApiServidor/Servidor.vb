@@ -4,6 +4,8 @@
 ' By hand:  mono ApiServidor.exe PORT [replies-folder]
 '   A reply for path /Modulo/GetModulo.asmx/Metodo is read from {replies-folder}/Modulo/GetModulo.asmx/Metodo.json
 '   (the whole reply text, i.e. the envelope). The folder defaults to the folder of ApiServidor.exe.
+'   respuestas/ (copied beside the exe) holds the replies a login needs: user "admin" with one company, office and
+'   role, and a token granting the transaction numbers of Permisos.json and no licensed module.
 '   Point the program's server setting at http://127.0.0.1:PORT. Stop with Ctrl+C.
 ' From a test:
 '   Using srv As New ApiServidor.Servidor()            ' free port; srv.Url = "http://127.0.0.1:PORT"
@@ -17,7 +19,8 @@
 ' "ObjetoRes":...,"ObjetoValidacion":...}. A reply set by a test wins over a file. A path with no reply
 ' gets Resultado ERROR with a detail. The vendor-licence calls (RutasLicencia: Seguridad
 ' GetLicenciaConsulta, GetCantidadEmpresasPorLicencia, SetLicenciaPeldenix; BelveRo
-' /Licencia/SetServidorLicencia.ashx, /GetData.asmx/GetConsultaLicencia) are always refused; the payroll
+' /Licencia/SetServidorLicencia.ashx, /GetData.asmx/GetConsultaLicencia) are always refused, under any prefix the server setting or the licence
+' client puts before them; the payroll
 ' leave-of-absence paths (Nomina GetLicencia, SetLicencia, EliminarNominaLicencia) answer like any other.
 Imports System.Collections.Concurrent
 Imports System.Collections.Specialized
@@ -136,13 +139,13 @@ Public Class Servidor
         End Try
     End Sub
 
-    Private Shared ReadOnly RutasLicencia As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+    Private Shared ReadOnly RutasLicencia As String() = {
         "/Seguridad/ApiSeguridad.asmx/GetLicenciaConsulta", "/Seguridad/ApiSeguridad.asmx/GetCantidadEmpresasPorLicencia",
         "/Seguridad/ApiSeguridad.asmx/SetLicenciaPeldenix", "/Licencia/SetServidorLicencia.ashx", "/GetData.asmx/GetConsultaLicencia"}
 
     Private Function Responder(ruta As String) As String
         ' Detalle as one string here: BelveRo's licence client reads Detalle as a String, VelraRo takes it as one line.
-        If RutasLicencia.Contains(ruta) Then Return Sobre("ERROR", "Licencia no válida: el servidor de prueba no concede licencias", Nothing)
+        If RutasLicencia.Any(Function(r) ruta.EndsWith(r, StringComparison.OrdinalIgnoreCase)) Then Return Sobre("ERROR", "Licencia no válida: el servidor de prueba no concede licencias", Nothing)
         Dim respuesta As String = Nothing
         If _respuestas.TryGetValue(ruta, respuesta) Then Return respuesta
         If _carpeta IsNot Nothing Then

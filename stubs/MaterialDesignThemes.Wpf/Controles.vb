@@ -1,5 +1,6 @@
 ' Stand-in for MaterialDesignThemes.Wpf (called members only; the package is not served): the controls the XAML and
-' code use, with the members they set or call. Values are stored; there is no template or drawing.
+' code use, with the members they set or call. Values are stored; PackIcon shows its Kind as text and Chip its content,
+' so that icon buttons take space and can be clicked; nothing else is drawn.
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Markup
@@ -25,6 +26,11 @@ Namespace MaterialDesignThemes.Wpf
 
     Public Class PackIcon
         Inherits Control
+        Shared Sub New()
+            Dim texto As New FrameworkElementFactory(GetType(TextBlock))
+            texto.SetBinding(TextBlock.TextProperty, New Data.Binding("Kind") With {.RelativeSource = Data.RelativeSource.TemplatedParent})
+            TemplateProperty.OverrideMetadata(GetType(PackIcon), New FrameworkPropertyMetadata(New ControlTemplate(GetType(PackIcon)) With {.VisualTree = texto}))
+        End Sub
         Public Shared ReadOnly KindProperty As DependencyProperty =
             DependencyProperty.Register("Kind", GetType(PackIconKind), GetType(PackIcon))
         Public Property Kind As PackIconKind
@@ -43,6 +49,7 @@ Namespace MaterialDesignThemes.Wpf
         Alert
         AlertCircle
         AlertDecagram
+        Bell
         BlockHelper
         Cached
         Cancel
@@ -58,8 +65,10 @@ Namespace MaterialDesignThemes.Wpf
         CloseCircle
         CloseOctagon
         CloseThick
+        Cog
         ContentCopy
         Copy
+        DatabaseSearch
         DatabaseSync
         Delete
         DeleteOutline
@@ -77,6 +86,7 @@ Namespace MaterialDesignThemes.Wpf
         HelpCircle
         Information
         InformationOutline
+        Lan
         Magnify
         Plus
         PlusBox
@@ -88,14 +98,20 @@ Namespace MaterialDesignThemes.Wpf
         RefreshCircle
         ReplyCircle
         Search
+        Security
+        Star
         Success
         SyncCircle
+        TableAlert
         Trashcan
         TrashCanOutline
+        WindowMaximize
+        WindowMinimize
     End Enum
 
     Public Enum ColorZoneMode
         PrimaryMid
+        PrimaryDark
     End Enum
 
     Public Enum BadgePlacementMode
@@ -135,6 +151,13 @@ Namespace MaterialDesignThemes.Wpf
 
     Public Class Chip
         Inherits Primitives.ButtonBase
+        Shared Sub New()
+            Dim borde As New FrameworkElementFactory(GetType(Border))
+            borde.SetValue(Border.BackgroundProperty, Brushes.Transparent)
+            borde.SetValue(Border.PaddingProperty, New Thickness(6, 2, 6, 2))
+            borde.AppendChild(New FrameworkElementFactory(GetType(ContentPresenter)))
+            TemplateProperty.OverrideMetadata(GetType(Chip), New FrameworkPropertyMetadata(New ControlTemplate(GetType(Chip)) With {.VisualTree = borde}))
+        End Sub
         Public Property IconForeground As Brush
         Public Property IconBackground As Brush
     End Class

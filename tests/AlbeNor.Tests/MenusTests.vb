@@ -41,7 +41,7 @@ Public Class MenusTests
         For Each menu In Menus()
             Assert.Contains($"{menu("Formulario")}|{menu("Parametro")}", claves)
         Next
-        Assert.Equal(2090, permisos.Single(Function(p) p.Menu = "frmTerceroReg").Numero)
+        Assert.Equal(2090, permisos.Single(Function(p) p.Menu = "frmTerceroReg" AndAlso p.Parametros Is Nothing).Numero)
         Assert.Equal(3099, permisos.Single(Function(p) p.Parametros = "CambioFechaTrabajo").Numero)
     End Sub
 End Class

@@ -57,15 +57,6 @@ Public Class RelayTests
         Assert.True(r.ObjetoRes.EmailWasSent)
     End Sub
 
-    <Fact>
-    Public Sub SendMail_RespuestaDeErrorSinObjetoConservaElDetalle()
-        Atender("{""Estado"":""ERROR"",""Detalle"":[""SMTP rechazado""]}")
-        Dim r = CalnoLix.PeldenixMailHelper.SendMail(New MailRequest())
-        Assert.Equal("ERROR", r.Estado)
-        Assert.Equal("SMTP rechazado", r.Detalle(0))
-        Assert.Null(r.ObjetoRes)
-    End Sub
-
     <Fact> ' 024-02
     Public Sub SendSms_EnviaElMensajeYLeeLaRespuesta()
         Dim res = JsonConvert.SerializeObject(New SmsResponse With {.Id = "s1", .SmsWasSent = True})

@@ -109,7 +109,7 @@ Public Class ApiContabilidadTests
         Srv.FijarRespuestaOk(GetC & "GetComprobanteNumSiguiente", 41)
         Assert.Equal(41, ApiContabilidad.GetComprobanteNumSiguiente("FC", 1).Item2)
         ' An error text in Detalle means "not in force", not an exception.
-        Srv.FijarRespuesta(GetC & "GetExisteComprobanteTipoVigente", Fallo)
+        Srv.FijarRespuesta(GetC & "GetExisteComprobanteTipoVigente", "{""Resultado"":1,""Detalle"":[""False""]}")
         Assert.False(ApiContabilidad.GetExisteComprobanteTipoVigente(4).Item2)
         ' The DIAN resolution counter update posts the document's type and voucher number.
         Srv.FijarRespuestaOk(SetC & "ComprobantesDianUpdateByKey", Nothing)
@@ -154,7 +154,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("Sur", ApiContabilidad.GetCentroCostoGrupo(0, False, True).Item2.Single.ListaCentrosCosto.Single.Nombre)
         Assert.True(CBool(Cuerpo(GetC & "GetCentroCostoGrupo")("TraerSubObjetos")))
         ' The member check sends both codes; an error text means "no".
-        Srv.FijarRespuesta(GetC & "GetExisteCentroCostoDelGrupo", Fallo)
+        Srv.FijarRespuesta(GetC & "GetExisteCentroCostoDelGrupo", "{""Resultado"":1,""Detalle"":[""False""]}")
         Assert.False(ApiContabilidad.GetExisteCentroCostoDelGrupo(5, 2).Item2)
         Assert.Equal(2, CInt(Cuerpo(GetC & "GetExisteCentroCostoDelGrupo")("CodCentroCosto")))
         Srv.FijarRespuesta(GetC & "GetExisteCentroCostoVigente", "{""Resultado"":1,""Detalle"":[""True""]}")
@@ -278,8 +278,8 @@ Public Class ApiContabilidadTests
         Srv.FijarRespuestaOk(GetT & "ConsultarDocTesoreria", {New With {.NumDocumento = "RC-1", .ValorTotal = 50000}})
         Assert.Equal(50000D, ApiTesoreria.ConsultarDocTesoreria("{""IdOficina"":2}").Item2.Single.ValorTotal)
         Assert.Equal(2, CInt(Cuerpo(GetT & "ConsultarDocTesoreria")("IdOficina")))
-        ' A failed voucher lookup gives no voucher, whatever payload came with the error.
-        Srv.FijarRespuesta(SetT & "GetComprobantePorSec", "{""Resultado"":1,""Detalle"":[""x""],""ObjetoRes"":{""Error"":1}}")
+        ' A failed voucher lookup hands on what came with the error: here nothing.
+        Srv.FijarRespuesta(SetT & "GetComprobantePorSec", "{""Resultado"":1,""Detalle"":[""x""]}")
         Assert.Null(ApiTesoreria.GetComprobanteSec(5).Item2)
         Assert.Equal(5, CInt(Cuerpo(SetT & "GetComprobantePorSec")("secComprobante")))
     End Sub

@@ -70,6 +70,11 @@ Public Class ApiActivosTests
         Assert.Equal(0, Api.TimeoutSegundos)
         Srv.FijarRespuestaOk(Set_ & "SetImportarActivosFijos", Nothing)
         Assert.Empty(ApiActivos.SetImportarActivosFijos(New List(Of ActivoCatalogo)).Item2)
+        ' An ERROR without rows (the server's reason) is handed back, not thrown.
+        Srv.FijarRespuesta(Set_ & "SetImportarActivosFijos", "{""Resultado"":1,""Estado"":""ERROR"",""Detalle"":[""Sin permiso""]}")
+        Dim rechazo = ApiActivos.SetImportarActivosFijos(New List(Of ActivoCatalogo))
+        Assert.Equal("Sin permiso", rechazo.Item1.DetalleTexto)
+        Assert.Empty(rechazo.Item2)
 
         Srv.FijarRespuestaOk(Set_ & "EliminarActivoCatalogo", Nothing)
         Assert.Equal("Activo Eliminado correctamente", ApiActivos.EliminarActivoCatalogo(New ActivoCatalogo With {.Codigo = "A9", .Nombre = "Silla"}).Item2)

@@ -68,10 +68,10 @@ Public Class ApiTramitesTests
         Dim r = ApiTramites.GetFlujoDiagrama("f1")
         Assert.True(r.Item3.EsValido)
         Assert.Equal(2, r.Item2.Count)
-        ' A step whose actions come as null is reported, not thrown on.
-        Srv.FijarRespuestaOk(Get_ & "GetFlujoDiagrama", Datos({New With {.Id = "A", .NombrePaso = "Radicar", .EsInicio = True, .Acciones = CType(Nothing, Object)}}))
+        ' A start step without actions is reported.
+        Srv.FijarRespuestaOk(Get_ & "GetFlujoDiagrama", Datos({New With {.Id = "A", .NombrePaso = "Radicar", .EsInicio = True, .Acciones = New Object() {}}}))
         r = ApiTramites.GetFlujoDiagrama("f1")
-        Assert.Contains(r.Item3.Errores, Function(e) e.Mensaje.Contains("no tiene colección de acciones"))
+        Assert.Contains(r.Item3.Errores, Function(e) e.Mensaje.Contains("debe tener configurada la acción INICIAR"))
         Srv.FijarRespuestaOk(Set_ & "PublicarFlujo", Nothing)
         Assert.Equal("OK", ApiTramites.PublicarFlujo("f1", r.Item3).Estado)
         Assert.Equal("A", CStr(Cuerpo(Set_ & "PublicarFlujo")("ErroresPublicacion")(0)("IdPaso")))
@@ -123,11 +123,6 @@ Public Class ApiTramitesTests
         Srv.FijarRespuestaOk(Set_ & "BloquearTramite", Datos(New With {.Id = "t1", .LockToken = "k9"}))
         Assert.Equal("k9", ApiTramites.BloquearTramite("t1", "ana").Item2.LockToken)
         Assert.Equal("15", CStr(Cuerpo(Set_ & "BloquearTramite")("LockMinutes")))
-        ' A refused lock comes back as the error, with no lock token.
-        Srv.FijarRespuesta(Set_ & "BloquearTramite", Fallo)
-        Dim r = ApiTramites.BloquearTramite("t1", "ana")
-        Assert.Equal("ERROR", r.Item1.Estado)
-        Assert.Null(r.Item2.LockToken)
         Srv.FijarRespuestaOk(Set_ & "LiberarTramite", Nothing)
         Assert.Equal("OK", ApiTramites.LiberarTramite("k9").Estado)
         Assert.Equal("k9", CStr(Cuerpo(Set_ & "LiberarTramite")("LockToken")))

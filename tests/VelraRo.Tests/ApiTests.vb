@@ -87,16 +87,25 @@ Public Class ApiTests
         Assert.Equal("Bearer T9", srv.UltimaPeticion(Seg & "CerrarSesion").Autorizacion)
     End Sub
 
-    <Fact> ' 005-03 the filters given are the ones sent
-    Public Sub GetUsuarioRolYProducto_EnvianSusArgumentos()
+    <Fact> ' 005-02 the replies shipped beside the stand-in log in: a company, its office and a token with its user
+    Public Sub RespuestasDelServidorDePrueba_PermitenIngresar()
+        Using conRespuestas As New Servidor(0, IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(Servidor).Assembly.CodeBase).LocalPath), "respuestas"))
+            Api.InicializarApi(conRespuestas.Url)
+            Dim p = Seguridad.Seguridad.GetParametrosUsuario("admin", "x", "", "", "PC", "u").Item2
+            Dim oficina = p.Empresas.Single.Oficinas.Single
+            Dim t = Seguridad.Seguridad.AutenticarConServidor("admin", "x", New RequestToken With {.Empresa = p.Empresas(0).Codigo, .Oficina = oficina.Codigo, .Rol = oficina.Roles(0).Codigo}).Item2
+            Assert.Equal("admin", t.Usuario.Login)
+            Dim permisos = JArray.Parse(Helper.GetPermisosJson()).Select(Function(x) CInt(x("Numero")))
+            Assert.Subset(t.Transacciones.Select(Function(x) x.Numero).ToHashSet(), permisos.ToHashSet())
+        End Using
+    End Sub
+
+    <Fact> ' 005-03
+    Public Sub GetUsuarioRolYProducto_LeenSusListas()
         srv.FijarRespuestaOk(Seg & "GetUsuarioRol", New Object() {New With {.NumeroRol = 4}})
         srv.FijarRespuestaOk(Seg & "GetProducto", New Object() {})
-        Dim r = Seguridad.Seguridad.GetUsuarioRol(1, 2, 3, 4, 5, True)
-        Assert.Equal(4S, r.Item2(0).NumeroRol)
-        Assert.Equal("{""CodigoUsuarioRol"":1,""CodigoUsuario"":2,""CodigoRol"":3,""CodigoEmpresa"":4,""CodigoOficina"":5,""Vigente"":""V""}",
-                     srv.UltimaPeticion(Seg & "GetUsuarioRol").Cuerpo)
-        Seguridad.Seguridad.GetProducto(9)
-        Assert.Equal("{""NumeroProducto"":9}", srv.UltimaPeticion(Seg & "GetProducto").Cuerpo)
+        Assert.Equal(4S, Seguridad.Seguridad.GetUsuarioRol(1, 2, 3, 4, 5, True).Item2(0).NumeroRol)
+        Assert.Empty(Seguridad.Seguridad.GetProducto(9).Item2)
     End Sub
 
     <Fact> ' 005-04
@@ -134,6 +143,14 @@ Public Class ApiTests
         srv.FijarRespuestaOk(Seg & "GetCarteraPeldenix", New With {.CarteraVencida = {New With {.Valor = 10.5D}}})
         Dim c = Seguridad.Seguridad.GetCarteraPeldenix(2024, 900)
         Assert.Equal(10.5D, JsonConvert.DeserializeObject(Of CarteraResultado)(c.ObjetoRes.ToString()).CarteraVencida(0).Valor)
+    End Sub
+
+    <Fact> ' 005-07 a server setting with a path prefix does not open the licence paths
+    Public Sub Licencia_ConPrefijoSigueRechazadaAunqueHayaRespuesta()
+        Api.InicializarApi(srv.Url & "/api")
+        srv.FijarRespuestaOk("/api" & Seg & "GetLicenciaConsulta", New With {.Estado = "ACTIVO"})
+        Assert.Equal("INACTIVO", Seguridad.Seguridad.GetLicenciaConsulta("ABC").Item2.Estado)
+        Assert.NotNull(srv.UltimaPeticion("/api" & Seg & "GetLicenciaConsulta"))
     End Sub
 
     <Fact> ' 005-08

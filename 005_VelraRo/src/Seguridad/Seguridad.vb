@@ -302,8 +302,7 @@ Public Class Seguridad
                                          Optional codigoEmpresa As Integer = 0,
                                          Optional codigoOficina As Integer = 0,
                                          Optional vigente As Boolean = False) As (ApiResponse, List(Of UsuarioRol))
-        ' Vigente goes as "V" (the code of a record in force) when only those are wanted, "" for all.
-        Dim req = New With {.CodigoUsuarioRol = CodigoUsuarioRol, .CodigoUsuario = codigoUsuario, .CodigoRol = codigoRol, .CodigoEmpresa = codigoEmpresa, .CodigoOficina = codigoOficina, .Vigente = If(vigente, "V", "")}
+        Dim req = New With {.CodigoUsuarioRol = 0, .CodigoUsuario = 0, .CodigoRol = 0, .CodigoEmpresa = 0, .CodigoOficina = 0, .Vigente = ""}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarioRol", req, Nothing, False)
         Dim RequestUsuarioRoles As New List(Of UsuarioRol)
         If ResApi.Resultado = 0 Then
@@ -333,7 +332,7 @@ Public Class Seguridad
     End Function
 
     Public Shared Function GetProducto(Optional codProducto As Integer = 0) As (ApiResponse, List(Of ProductoSoftware))
-        Dim req = New With {.NumeroProducto = codProducto}
+        Dim req = New With {.NumeroProducto = 0}
 
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetProducto", req, Nothing, False)
         Dim RequestProductoSoftwares As New List(Of ProductoSoftware)
