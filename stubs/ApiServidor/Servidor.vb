@@ -4,7 +4,7 @@
 ' By hand:  mono ApiServidor.exe PORT [replies-folder]
 '   A reply for path /Modulo/GetModulo.asmx/Metodo is read from {replies-folder}/Modulo/GetModulo.asmx/Metodo.json
 '   (the whole reply text, i.e. the envelope). The folder defaults to the folder of ApiServidor.exe.
-'   respuestas/ (copied beside the exe) holds the replies a login needs: user "admin" with one company, office and
+'   respuestas/ (copied into the exe's folder) holds the replies a login needs: user "admin" with one company, office and
 '   role, and a token granting the transaction numbers of Permisos.json and no licensed module.
 '   Point the program's server setting at http://127.0.0.1:PORT. Stop with Ctrl+C.
 ' From a test:

@@ -89,7 +89,7 @@ Public Class ApiTests
 
     <Fact> ' 005-02 the replies shipped beside the stand-in log in: a company, its office and a token with its user
     Public Sub RespuestasDelServidorDePrueba_PermitenIngresar()
-        Using conRespuestas As New Servidor(0, IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(Servidor).Assembly.CodeBase).LocalPath), "respuestas"))
+        Using conRespuestas As New Servidor(0, IO.Path.GetDirectoryName(New Uri(GetType(Servidor).Assembly.CodeBase).LocalPath))
             Api.InicializarApi(conRespuestas.Url)
             Dim p = Seguridad.Seguridad.GetParametrosUsuario("admin", "x", "", "", "PC", "u").Item2
             Dim oficina = p.Empresas.Single.Oficinas.Single
