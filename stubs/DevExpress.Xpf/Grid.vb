@@ -1,8 +1,14 @@
 ' Stand-in for DevExpress.Xpf.Grid (called members only): GridControl, its TableView, columns, summaries, format
-' conditions and the event arguments the code reads. A GridControl shows a plain read-only DataGrid of its ItemsSource
-' rows, one column per visible GridColumn; picking, double-clicking and the selection calls set SelectedItem,
-' SelectedItems and the view's FocusedRowHandle and raise the grid's and the view's events. Other properties and
-' collections only store values; the stand-in does not edit, sort, filter, group, summarize or export.
+' conditions and the event arguments the code reads. A GridControl shows a plain DataGrid of its ItemsSource rows,
+' one column per visible GridColumn, with its total summaries (Sum, Count, Average) in a line under it when the view's
+' ShowTotalSummary is set. Picking, double-clicking and the selection calls set SelectedItem, SelectedItems and the
+' view's FocusedRowHandle and raise the grid's and the view's events. Cells of editable columns take typed values and
+' ticks into the row (ShowingEditor, CellValueChanged, RowUpdated; a new-item row with AddingNewRow/InitNewRow when
+' NewItemRowPosition is set). FilterString (the comparison/And/Or/Not forms the screens build), SearchString and
+' CustomRowFilter hide rows, and what the grid reports as visible follows. A right click shows the view's
+' RowCellMenuCustomizations as a context menu and raises the items' ItemClick. ExportToXlsx writes the visible
+' columns and rows with EPPlus. Other properties and collections only store values; the stand-in does not sort,
+' group or show detail rows.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 Imports System.Windows
@@ -44,9 +50,7 @@ Namespace DevExpress.Xpf.Grid
 
     Public Class CustomGroupDisplayTextEventArgs
         Inherits EventArgs
-        Public Property Column As GridColumn
         Public Property Row As Object
-        Public Property Value As Object
         Public Property DisplayText As String
     End Class
 
@@ -98,7 +102,6 @@ Namespace DevExpress.Xpf.Grid
         Inherits RoutedEventArgs
         Public Property Column As GridColumn
         Public Property RowHandle As Integer
-        Public Property Value As Object
         Public Property Cancel As Boolean
     End Class
 
@@ -177,7 +180,17 @@ Namespace DevExpress.Xpf.Grid
         Public Property SelectionMode As MultiSelectMode
         Public Property AutoGenerateColumns As AutoGenerateColumnsMode
         Public Property EnableSmartColumnsGeneration As Boolean
+        Private _FilterString As String
+        ''' <summary>Setting it filters the rows again and raises FilterChanged.</summary>
         Public Property FilterString As String
+            Get
+                Return _FilterString
+            End Get
+            Set(value As String)
+                _FilterString = value
+                AplicarFiltro(True)
+            End Set
+        End Property
         Public Property FilterCriteria As DevExpress.Data.Filtering.CriteriaOperator
         Public Property DetailDescriptor As DetailDescriptorBase
         Public Shared Property AllowInfiniteGridSize As Boolean
@@ -208,6 +221,19 @@ Namespace DevExpress.Xpf.Grid
         ''' <summary>Shows a new SelectedItem (before SelectedItemChanged is raised).</summary>
         Friend Overridable Sub MostrarSeleccion()
         End Sub
+        ''' <summary>Filters the rows again by FilterString, the view's SearchString and CustomRowFilter; with avisar,
+        ''' FilterChanged is raised after.</summary>
+        Friend Overridable Sub AplicarFiltro(avisar As Boolean)
+        End Sub
+        ''' <summary>Raises CustomRowFilter for a row; Visible comes in as the grid's own filter decides.</summary>
+        Friend Function FilaVisible(indice As Integer, visible As Boolean) As Boolean
+            Dim e As New RowFilterEventArgs With {.ListSourceRowIndex = indice, .Visible = visible}
+            RaiseEvent CustomRowFilter(Me, e)
+            Return e.Visible
+        End Function
+        Friend Sub AvisarFiltro()
+            RaiseEvent FilterChanged(Me, New RoutedEventArgs())
+        End Sub
         Public Overridable Sub SelectAll()
         End Sub
         Public Overridable Sub UnselectAll()
@@ -218,12 +244,13 @@ Namespace DevExpress.Xpf.Grid
         End Sub
     End Class
 
-    ''' <summary>The grid. Rows are the items of ItemsSource in their order: the stand-in neither filters nor sorts,
-    ''' so a row handle, a visible index and a list index are the same number. What the user sees is a DataGrid, the
-    ''' grid's only visual child: a column per visible GridColumn (its CellTemplate over the row as Row and RowData.Row,
+    ''' <summary>The grid. Rows are the items of ItemsSource in their order, less those the filter hides: the stand-in
+    ''' does not sort, so a row handle and a visible index are the same number. What the user sees is a DataGrid with a
+    ''' line of totals under it: a column per visible GridColumn (its CellTemplate over the row as Row and RowData.Row,
     ''' a check box for CheckEditSettings, else the text of its Binding or FieldName in the DisplayFormat), headed by
     ''' Header. Picking rows sets SelectedItem, SelectedItems and the view's FocusedRowHandle; a double click on a row
-    ''' raises the view's RowDoubleClick.</summary>
+    ''' raises the view's RowDoubleClick. A cell can be edited when the TableView allows editing, its column's
+    ''' AllowEditing is not False and its property can be written.</summary>
     Public Class GridControl
         Inherits DataControlBase
         Public ReadOnly Property Columns As New GridColumnCollection
@@ -231,21 +258,58 @@ Namespace DevExpress.Xpf.Grid
         Public ReadOnly Property GroupSummary As New GridSummaryItemCollection
         Public ReadOnly Property TotalSummary As New GridSummaryItemCollection
         Private ReadOnly _tabla As New DataGrid With {
-            .AutoGenerateColumns = False, .IsReadOnly = True, .CanUserAddRows = False, .CanUserDeleteRows = False,
+            .AutoGenerateColumns = False, .CanUserAddRows = False, .CanUserDeleteRows = False,
             .CanUserSortColumns = False, .SelectionMode = DataGridSelectionMode.Extended,
-            .SelectionUnit = DataGridSelectionUnit.FullRow, .HeadersVisibility = DataGridHeadersVisibility.Column}
+            .SelectionUnit = DataGridSelectionUnit.FullRow, .HeadersVisibility = DataGridHeadersVisibility.Column,
+            .ContextMenu = New ContextMenu}
+        Private ReadOnly _totales As New TextBlock With {.Margin = New Thickness(4), .Visibility = Visibility.Collapsed}
+        Private ReadOnly _raiz As New DockPanel With {.LastChildFill = True}
         ''' <summary>The GridColumn each shown column stands for.</summary>
         Private ReadOnly _columnas As New Dictionary(Of DataGridColumn, GridColumn)
         ''' <summary>True while SelectedItem is set from the DataGrid, so it is not set back.</summary>
         Private _sincronizando As Boolean
+        ''' <summary>Rows the filter hides; the rows shown, worked out again when the DataGrid's items change.</summary>
+        Private _ocultas As New HashSet(Of Object)
+        Private _visibles As List(Of Object)
+        ''' <summary>True while CustomRowFilter is raised: then a row handle is an index of the whole list.</summary>
+        Private _filtrando As Boolean
+        ''' <summary>Value of the cell being edited before the edit; the row whose cell values changed since its
+        ''' edit began.</summary>
+        Private _anterior As Object
+        Private _filaCambiada As Object
+        Private _totalesPendientes As Boolean
         Shared Sub New()
             DefaultStyleKeyProperty.OverrideMetadata(GetType(GridControl), New FrameworkPropertyMetadata(GetType(GridControl)))
         End Sub
         Public Sub New()
-            AddVisualChild(_tabla)
+            DockPanel.SetDock(_totales, Dock.Bottom)
+            _raiz.Children.Add(_totales)
+            _raiz.Children.Add(_tabla)
+            AddVisualChild(_raiz)
             AddHandler Columns.CollectionChanged, Sub(s, e) ArmarColumnas()
+            AddHandler TotalSummary.CollectionChanged, Sub(s, e) PedirTotales()
+            AddHandler CType(_tabla.Items, Specialized.INotifyCollectionChanged).CollectionChanged,
+                Sub(s, e)
+                    _visibles = Nothing
+                    PedirTotales()
+                End Sub
             AddHandler _tabla.SelectionChanged, AddressOf AlSeleccionarFilas
             AddHandler _tabla.MouseDoubleClick, AddressOf AlDobleClic
+            AddHandler _tabla.BeginningEdit, AddressOf AlIniciarEdicion
+            AddHandler _tabla.PreparingCellForEdit, AddressOf AlPrepararEdicion
+            AddHandler _tabla.CellEditEnding, AddressOf AlTerminarCelda
+            AddHandler _tabla.RowEditEnding, AddressOf AlTerminarFila
+            AddHandler _tabla.AddingNewItem, Sub(s, e)
+                                                 Dim nueva As New AddingNewEventArgs()
+                                                 TryCast(View, TableView)?.AgregandoFila(nueva)
+                                                 If nueva.NewObject IsNot Nothing Then e.NewItem = nueva.NewObject
+                                             End Sub
+            AddHandler _tabla.InitializingNewItem, Sub(s, e) TryCast(View, TableView)?.IniciandoFila()
+            AddHandler _tabla.ContextMenuOpening, AddressOf AlAbrirMenu
+            ' Focus leaving the grid (a button of the screen) posts the row being edited.
+            AddHandler _tabla.LostKeyboardFocus, Sub(s, e)
+                                                     If Not _tabla.IsKeyboardFocusWithin Then _tabla.CommitEdit(DataGridEditingUnit.Row, True)
+                                                 End Sub
         End Sub
         Private _View As DataViewBase
         ''' <summary>The view; it belongs to the first grid it is given to (its DataControl).</summary>
@@ -256,6 +320,7 @@ Namespace DevExpress.Xpf.Grid
             Set(value As DataViewBase)
                 _View = value
                 If value IsNot Nothing AndAlso value.DataControl Is Nothing Then value.AsignarControl(Me)
+                AplicarVista()
             End Set
         End Property
         Public Property AutoExpandAllGroups As Boolean
@@ -266,23 +331,28 @@ Namespace DevExpress.Xpf.Grid
                 Return New GridDataController(Me)
             End Get
         End Property
+        ''' <summary>All the rows: the list of ItemsSource, or of the DataTable it is (IListSource).</summary>
         Private ReadOnly Property Filas As IList
             Get
-                Return If(TryCast(ItemsSource, IList), New ArrayList())
+                Dim fuente = TryCast(ItemsSource, IListSource)
+                Return If(If(fuente?.GetList(), TryCast(ItemsSource, IList)), New ArrayList())
             End Get
         End Property
         Public ReadOnly Property VisibleRowCount As Integer
             Get
-                Return Filas.Count
+                Return VisibleItems.Count
             End Get
         End Property
+        ''' <summary>The rows shown, in their order (not the new-item row).</summary>
         Public ReadOnly Property VisibleItems As IList
             Get
-                Return Filas
+                If _visibles Is Nothing Then _visibles = _tabla.Items.Cast(Of Object).Where(Function(f) f IsNot System.Windows.Data.CollectionView.NewItemPlaceholder).ToList()
+                Return _visibles
             End Get
         End Property
         Public Function GetRow(rowHandle As Integer) As Object
-            Return If(rowHandle >= 0 AndAlso rowHandle < Filas.Count, Filas(rowHandle), Nothing)
+            Dim lista = If(_filtrando, Filas, VisibleItems)
+            Return If(rowHandle >= 0 AndAlso rowHandle < lista.Count, lista(rowHandle), Nothing)
         End Function
         Public Function GetRowHandleByVisibleIndex(visibleIndex As Integer) As Integer
             Return visibleIndex
@@ -313,14 +383,82 @@ Namespace DevExpress.Xpf.Grid
         Public Sub ExpandMasterRow(rowHandle As Integer, Optional descriptor As DetailDescriptorBase = Nothing)
         End Sub
         ''' <summary>Rows come from a list, or from the list of a DataTable (IListSource); with no GridColumn and
-        ''' AutoGenerateColumns AddNew, a column per property.</summary>
+        ''' AutoGenerateColumns AddNew, a column per property. The filter is applied to the new rows.</summary>
         Friend Overrides Sub MostrarFilas()
-            Dim fuente = TryCast(ItemsSource, IListSource)
-            _tabla.ItemsSource = If(fuente IsNot Nothing, fuente.GetList(), TryCast(ItemsSource, IEnumerable))
+            _tabla.ItemsSource = If(TryCast(ItemsSource, IListSource)?.GetList(), TryCast(ItemsSource, IEnumerable))
             _tabla.AutoGenerateColumns = AutoGenerateColumns = AutoGenerateColumnsMode.AddNew AndAlso Columns.Count = 0
+            AplicarFiltro(False)
         End Sub
         Friend Overrides Sub MostrarSeleccion()
             If Not _sincronizando Then _tabla.SelectedItem = SelectedItem
+        End Sub
+        ''' <summary>A row is shown when it meets FilterString and has every word of SearchString in one of the
+        ''' SearchColumns (else the visible columns), unless a CustomRowFilter handler decides otherwise. A DataTable's
+        ''' rows (no CollectionView filter) are not filtered.</summary>
+        Friend Overrides Sub AplicarFiltro(avisar As Boolean)
+            _tabla.CommitEdit(DataGridEditingUnit.Row, True)
+            Dim prueba = If(String.IsNullOrWhiteSpace(FilterString), Nothing, FiltroGrilla.Leer(FilterString))
+            Dim palabras = If(View?.SearchString, "").Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim campos = If(String.IsNullOrWhiteSpace(View?.SearchColumns),
+                            Columns.Where(Function(c) c.Visible).Select(Function(c) c.FieldName).ToArray(),
+                            View.SearchColumns.Split(";"c))
+            Dim lista = Filas
+            _ocultas = New HashSet(Of Object)
+            _filtrando = True
+            For i = 0 To lista.Count - 1
+                Dim fila = lista(i)
+                Dim visible = (prueba Is Nothing OrElse prueba(fila)) AndAlso
+                    palabras.All(Function(p) campos.Any(Function(c) Convert.ToString(ValorCampo(fila, c)).IndexOf(p, StringComparison.OrdinalIgnoreCase) >= 0))
+                If Not FilaVisible(i, visible) Then _ocultas.Add(fila)
+            Next
+            _filtrando = False
+            If _tabla.Items.CanFilter Then _tabla.Items.Filter = If(_ocultas.Count = 0, Nothing, New Predicate(Of Object)(Function(f) Not _ocultas.Contains(f)))
+            If avisar Then AvisarFiltro()
+        End Sub
+        ''' <summary>The value of a row's field (a property, or a DataRowView column).</summary>
+        Friend Shared Function ValorCampo(fila As Object, campo As String) As Object
+            If fila Is Nothing OrElse String.IsNullOrEmpty(campo) Then Return Nothing
+            Dim valor = TypeDescriptor.GetProperties(fila)(campo)?.GetValue(fila)
+            Return If(TypeOf valor Is DBNull, Nothing, valor)
+        End Function
+        ''' <summary>Follows the view's AllowEditing and NewItemRowPosition (a new-item row at the bottom) and
+        ''' ShowTotalSummary.</summary>
+        Friend Sub AplicarVista()
+            Dim vista = TryCast(View, TableView)
+            _tabla.CanUserAddRows = vista IsNot Nothing AndAlso vista.AllowEditing AndAlso vista.NewItemRowPosition <> NewItemRowPosition.None
+            PedirTotales()
+        End Sub
+        Private Sub PedirTotales()
+            If _totalesPendientes Then Return
+            _totalesPendientes = True
+            Dispatcher.BeginInvoke(Sub()
+                                       _totalesPendientes = False
+                                       MostrarTotales()
+                                   End Sub)
+        End Sub
+        ''' <summary>One text per total summary over the rows shown: Sum, Count or Average in its DisplayFormat, after
+        ''' the header of its column when the format has no text of its own.</summary>
+        Private Sub MostrarTotales()
+            Dim textos As New List(Of String)
+            If View IsNot Nothing AndAlso View.ShowTotalSummary Then
+                For Each total In TotalSummary
+                    Dim valores = VisibleItems.Cast(Of Object).Select(Function(f) ValorCampo(f, total.FieldName)).Where(Function(v) v IsNot Nothing).Select(Function(v) Convert.ToDecimal(v, Globalization.CultureInfo.CurrentCulture))
+                    Dim valor As Object
+                    Select Case total.SummaryType
+                        Case DevExpress.Data.SummaryItemType.Count
+                            valor = VisibleItems.Count
+                        Case DevExpress.Data.SummaryItemType.Average
+                            valor = If(valores.Any(), valores.Average(), 0D)
+                        Case Else
+                            valor = valores.Sum()
+                    End Select
+                    Dim formato = If(String.IsNullOrEmpty(total.DisplayFormat), "{0}", total.DisplayFormat)
+                    Dim encabezado = If(Columns(If(total.ShowInColumn, total.FieldName))?.Header, total.FieldName)
+                    textos.Add(If(formato.StartsWith("{"), Convert.ToString(encabezado) & ": ", "") & String.Format(formato, valor))
+                Next
+            End If
+            _totales.Text = String.Join("     ", textos)
+            _totales.Visibility = If(textos.Count = 0, Visibility.Collapsed, Visibility.Visible)
         End Sub
         Private Sub ArmarColumnas()
             _tabla.AutoGenerateColumns = False
@@ -343,6 +481,7 @@ Namespace DevExpress.Xpf.Grid
             Next
             _tabla.AutoGenerateColumns = AutoGenerateColumns = AutoGenerateColumnsMode.AddNew AndAlso Columns.Count = 0
         End Sub
+        ''' <summary>How a cell shows its value; the editor of a cell is bound two-way when its edit starts.</summary>
         Private Shared Function Enlace(columna As GridColumn) As System.Windows.Data.BindingBase
             If columna.Binding IsNot Nothing OrElse String.IsNullOrEmpty(columna.FieldName) Then Return columna.Binding
             Dim formato = columna.EditSettings?.DisplayFormat
@@ -361,6 +500,78 @@ Namespace DevExpress.Xpf.Grid
             presentador.SetBinding(ContentPresenter.ContentProperty, New System.Windows.Data.Binding With {.Converter = New ConvertidorCelda()})
             Return New DataTemplate With {.VisualTree = presentador}
         End Function
+        ''' <summary>An edit starts when the view allows editing, the column's AllowEditing is not False, the row's
+        ''' property can be written and no ShowingEditor handler cancels it.</summary>
+        Private Sub AlIniciarEdicion(sender As Object, e As DataGridBeginningEditEventArgs)
+            Dim vista = TryCast(View, TableView)
+            Dim columna As GridColumn = Nothing
+            _columnas.TryGetValue(e.Column, columna)
+            Dim fila = e.Row.Item
+            Dim propiedad = If(columna Is Nothing OrElse String.IsNullOrEmpty(columna.FieldName), Nothing, TypeDescriptor.GetProperties(fila)(columna.FieldName))
+            e.Cancel = (vista IsNot Nothing AndAlso Not vista.AllowEditing) OrElse
+                (columna IsNot Nothing AndAlso columna.AllowEditing = DevExpress.Utils.DefaultBoolean.False) OrElse
+                (propiedad IsNot Nothing AndAlso propiedad.IsReadOnly)
+            If e.Cancel OrElse vista Is Nothing OrElse columna Is Nothing Then Return
+            Dim mostrar As New ShowingEditorEventArgs With {.Column = columna, .RowHandle = VisibleItems.IndexOf(fila)}
+            vista.MostrandoEditor(mostrar)
+            e.Cancel = mostrar.Cancel
+            _anterior = ValorCampo(fila, columna.FieldName)
+        End Sub
+        ''' <summary>The editor takes the raw value two-way (a text box without the display format); a tick goes into
+        ''' the row at once and ends the cell's edit.</summary>
+        Private Sub AlPrepararEdicion(sender As Object, e As DataGridPreparingCellForEditEventArgs)
+            Dim columna As GridColumn = Nothing
+            If Not _columnas.TryGetValue(e.Column, columna) OrElse columna.Binding IsNot Nothing OrElse String.IsNullOrEmpty(columna.FieldName) Then Return
+            Dim enlace As New System.Windows.Data.Binding(columna.FieldName) With {.Mode = System.Windows.Data.BindingMode.TwoWay}
+            Dim caja = TryCast(e.EditingElement, TextBox)
+            If caja IsNot Nothing Then
+                caja.SetBinding(TextBox.TextProperty, enlace)
+                caja.SelectAll()
+            End If
+            Dim marca = TryCast(e.EditingElement, CheckBox)
+            If marca IsNot Nothing Then
+                Dim marcado = marca.IsChecked
+                enlace.UpdateSourceTrigger = System.Windows.Data.UpdateSourceTrigger.PropertyChanged
+                marca.SetBinding(Primitives.ToggleButton.IsCheckedProperty, enlace)
+                marca.SetCurrentValue(Primitives.ToggleButton.IsCheckedProperty, marcado)
+                Dispatcher.BeginInvoke(Sub() _tabla.CommitEdit(DataGridEditingUnit.Cell, True))
+            End If
+        End Sub
+        ''' <summary>Once the value is in the row, raises the view's CellValueChanged if it changed.</summary>
+        Private Sub AlTerminarCelda(sender As Object, e As DataGridCellEditEndingEventArgs)
+            Dim columna As GridColumn = Nothing
+            If e.EditAction <> DataGridEditAction.Commit OrElse Not _columnas.TryGetValue(e.Column, columna) Then Return
+            Dim fila = e.Row.Item
+            Dim anterior = _anterior
+            Dispatcher.BeginInvoke(Sub()
+                                       Dim valor = ValorCampo(fila, columna.FieldName)
+                                       If Equals(valor, anterior) Then Return
+                                       _filaCambiada = fila
+                                       TryCast(View, TableView)?.CambioCelda(New CellValueChangedEventArgs With {
+                                           .Row = fila, .RowHandle = VisibleItems.IndexOf(fila), .Column = columna, .Value = valor, .OldValue = anterior})
+                                       PedirTotales()
+                                   End Sub)
+        End Sub
+        ''' <summary>Once a row with changed values is posted (a new row too), raises the view's RowUpdated.</summary>
+        Private Sub AlTerminarFila(sender As Object, e As DataGridRowEditEndingEventArgs)
+            If e.EditAction <> DataGridEditAction.Commit Then Return
+            Dim fila = e.Row.Item
+            Dispatcher.BeginInvoke(Sub()
+                                       If _filaCambiada IsNot fila Then Return
+                                       _filaCambiada = Nothing
+                                       TryCast(View, TableView)?.FilaActualizada(New RowEventArgs With {.Row = fila, .RowHandle = VisibleItems.IndexOf(fila)})
+                                   End Sub)
+        End Sub
+        ''' <summary>The context menu: a menu item per bar item of the view's RowCellMenuCustomizations; none, no menu.</summary>
+        Private Sub AlAbrirMenu(sender As Object, e As ContextMenuEventArgs)
+            _tabla.ContextMenu.Items.Clear()
+            If View IsNot Nothing Then
+                For Each item In View.RowCellMenuCustomizations.OfType(Of DevExpress.Xpf.Bars.BarItem)
+                    _tabla.ContextMenu.Items.Add(item.ElementoMenu())
+                Next
+            End If
+            e.Handled = _tabla.ContextMenu.Items.Count = 0
+        End Sub
         Private Sub AlSeleccionarFilas(sender As Object, e As SelectionChangedEventArgs)
             If e.OriginalSource IsNot _tabla Then Return ' a list inside a cell
             _sincronizando = True
@@ -388,14 +599,25 @@ Namespace DevExpress.Xpf.Grid
             If celda IsNot Nothing Then _columnas.TryGetValue(celda.Column, columna)
             TryCast(View, TableView)?.DobleClicFila(columna)
         End Sub
+        ''' <summary>Focus given to the grid goes to the selected row (else the first), so the arrow keys move.</summary>
+        Protected Overrides Sub OnGotKeyboardFocus(e As Input.KeyboardFocusChangedEventArgs)
+            MyBase.OnGotKeyboardFocus(e)
+            If e.NewFocus IsNot Me Then Return
+            Dim fila = TryCast(_tabla.ItemContainerGenerator.ContainerFromIndex(Math.Max(_tabla.SelectedIndex, 0)), DataGridRow)
+            If fila Is Nothing Then
+                _tabla.Focus()
+            Else
+                fila.MoveFocus(New Input.TraversalRequest(Input.FocusNavigationDirection.Next))
+            End If
+        End Sub
         ''' <summary>Adds the rows from startRowHandle to endRowHandle to the selection and brings the first into view.</summary>
         Public Overrides Sub SelectRange(startRowHandle As Integer, endRowHandle As Integer)
             Dim desde = Math.Max(0, Math.Min(startRowHandle, endRowHandle))
-            Dim hasta = Math.Min(_tabla.Items.Count - 1, Math.Max(startRowHandle, endRowHandle))
+            Dim hasta = Math.Min(VisibleItems.Count - 1, Math.Max(startRowHandle, endRowHandle))
             For i = desde To hasta
-                If Not _tabla.SelectedItems.Contains(_tabla.Items(i)) Then _tabla.SelectedItems.Add(_tabla.Items(i))
+                If Not _tabla.SelectedItems.Contains(VisibleItems(i)) Then _tabla.SelectedItems.Add(VisibleItems(i))
             Next
-            If desde <= hasta Then _tabla.ScrollIntoView(_tabla.Items(desde))
+            If desde <= hasta Then _tabla.ScrollIntoView(VisibleItems(desde))
         End Sub
         Public Overrides Sub SelectAll()
             _tabla.SelectAll()
@@ -403,7 +625,9 @@ Namespace DevExpress.Xpf.Grid
         Public Overrides Sub UnselectAll()
             _tabla.UnselectAll()
         End Sub
+        ''' <summary>Posts the row being edited and shows the rows' values again.</summary>
         Public Overrides Sub RefreshData()
+            _tabla.CommitEdit(DataGridEditingUnit.Row, True)
             _tabla.Items.Refresh()
         End Sub
         Protected Overrides ReadOnly Property VisualChildrenCount As Integer
@@ -412,14 +636,14 @@ Namespace DevExpress.Xpf.Grid
             End Get
         End Property
         Protected Overrides Function GetVisualChild(index As Integer) As Media.Visual
-            Return _tabla
+            Return _raiz
         End Function
         Protected Overrides Function MeasureOverride(constraint As Size) As Size
-            _tabla.Measure(constraint)
-            Return _tabla.DesiredSize
+            _raiz.Measure(constraint)
+            Return _raiz.DesiredSize
         End Function
         Protected Overrides Function ArrangeOverride(arrangeBounds As Size) As Size
-            _tabla.Arrange(New Rect(arrangeBounds))
+            _raiz.Arrange(New Rect(arrangeBounds))
             Return arrangeBounds
         End Function
     End Class
@@ -447,7 +671,7 @@ Namespace DevExpress.Xpf.Grid
         End Function
     End Class
 
-    ''' <summary>Rows as the grid shows them: here, all the items in their order.</summary>
+    ''' <summary>Rows as the grid shows them: the items the filter leaves, in their order.</summary>
     Public Class GridDataController
         Private ReadOnly _grid As GridControl
         Public Sub New(grid As GridControl)
@@ -661,7 +885,17 @@ Namespace DevExpress.Xpf.Grid
         End Property
         Friend Overridable Sub AlEnfocarFila()
         End Sub
+        Private _SearchString As String
+        ''' <summary>Setting it filters the grid's rows again and raises its FilterChanged.</summary>
         Public Property SearchString As String
+            Get
+                Return _SearchString
+            End Get
+            Set(value As String)
+                _SearchString = value
+                DataControl?.AplicarFiltro(True)
+            End Set
+        End Property
         Public Property ShowSearchPanelMode As ShowSearchPanelMode
         Public Property SearchPanelNullText As String
         Public Property SearchPanelHighlightResults As Boolean
@@ -675,7 +909,18 @@ Namespace DevExpress.Xpf.Grid
         Public Property ClipboardCopyOptions As ClipboardCopyOptions
         Public Property ClipboardMode As ClipboardMode
         Public Property NavigationStyle As GridViewNavigationStyle
+        Private _ShowTotalSummary As Boolean
         Public Property ShowTotalSummary As Boolean
+            Get
+                Return _ShowTotalSummary
+            End Get
+            Set(value As Boolean)
+                _ShowTotalSummary = value
+                TryCast(DataControl, GridControl)?.AplicarVista()
+            End Set
+        End Property
+        ''' <summary>Fields searched by SearchString, separated by ";" (empty: the visible columns).</summary>
+        Public Property SearchColumns As String
         Public Property ShowEmptyText As Boolean
         Public Property ShowColumnHeaders As Boolean = True
         Public ReadOnly Property ActiveEditor As DevExpress.Xpf.Editors.BaseEdit
@@ -706,8 +951,24 @@ Namespace DevExpress.Xpf.Grid
         Public Sub HideColumnChooser()
             _IsColumnChooserVisible = False
         End Sub
-        ''' <summary>The stand-in writes no file.</summary>
+        ''' <summary>Writes a new workbook with one sheet (options' SheetName, else "Hoja1"): the headers of the grid's
+        ''' visible columns, then the value of each shown row under them (dates as dd/MM/yyyy).</summary>
         Public Sub ExportToXlsx(filePath As String, Optional options As DevExpress.XtraPrinting.XlsxExportOptionsEx = Nothing)
+            Dim grilla = DirectCast(DataControl, GridControl)
+            Dim columnas = grilla.Columns.Where(Function(c) c.Visible).ToList()
+            IO.File.Delete(filePath)
+            Using libro As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(filePath))
+                Dim hoja = libro.Workbook.Worksheets.Add(If(String.IsNullOrEmpty(options?.SheetName), "Hoja1", options.SheetName))
+                For c = 0 To columnas.Count - 1
+                    hoja.Cells(1, c + 1).Value = Convert.ToString(If(columnas(c).Header, columnas(c).FieldName))
+                    For f = 0 To grilla.VisibleItems.Count - 1
+                        Dim valor = GridControl.ValorCampo(grilla.VisibleItems(f), columnas(c).FieldName)
+                        hoja.Cells(f + 2, c + 1).Value = valor
+                        If TypeOf valor Is Date Then hoja.Cells(f + 2, c + 1).Style.Numberformat.Format = "dd/MM/yyyy"
+                    Next
+                Next
+                libro.Save()
+            End Using
         End Sub
         Public Function GetRowElementByRowHandle(rowHandle As Integer) As FrameworkElement
             Return Nothing
@@ -726,7 +987,16 @@ Namespace DevExpress.Xpf.Grid
 
     Public Class TableView
         Inherits DataViewBase
-        Public Property AllowEditing As Boolean = True
+        Private _AllowEditing As Boolean = True
+        Public Property AllowEditing As Boolean
+            Get
+                Return _AllowEditing
+            End Get
+            Set(value As Boolean)
+                _AllowEditing = value
+                TryCast(DataControl, GridControl)?.AplicarVista()
+            End Set
+        End Property
         Public Property AutoWidth As Boolean
         Public Property ShowGroupPanel As Boolean = True
         Public Property ShowGroupedColumns As Boolean
@@ -734,7 +1004,6 @@ Namespace DevExpress.Xpf.Grid
         Public Property GroupSummaryDisplayMode As GroupSummaryDisplayMode
         Public Property EditFormShowMode As EditFormShowMode
         Public Property PasteMode As PasteMode
-        Public Property AllowPerPixelScrolling As Boolean
         Public Property AllowGrouping As Boolean = True
         Public Property AllowSorting As Boolean = True
         Public Property AllowResizing As Boolean = True
@@ -742,25 +1011,21 @@ Namespace DevExpress.Xpf.Grid
         Public Property AllowMasterDetail As Boolean = True
         Public Property AllowColumnFiltering As Boolean = True
         Public Property AllowColumnMoving As Boolean = True
-        Public Property AllowColumnResizing As Boolean = True
-        Public Property AllowBandColumnsMove As Boolean
-        Public Property AllowBandMoving As Boolean
-        Public Property AllowBandResizing As Boolean
-        Public Property AllowCascadeUpdate As Boolean
-        Public Property AllowScrollAnimation As Boolean
         Public Property ShowAutoFilterRow As Boolean
         Public Property ShowCriteriaInAutoFilterRow As Boolean
-        Public Property ShowCheckBoxSelectorColumn As Boolean
-        Public Property SearchColumns As String
-        Public Property AddNewRowPosition As NewItemRowPosition
+        Private _NewItemRowPosition As NewItemRowPosition
+        ''' <summary>Bottom gives the grid a new-item row while editing is allowed.</summary>
         Public Property NewItemRowPosition As NewItemRowPosition
-        Public Property TotalSummaryPosition As TotalSummaryPosition
+            Get
+                Return _NewItemRowPosition
+            End Get
+            Set(value As NewItemRowPosition)
+                _NewItemRowPosition = value
+                TryCast(DataControl, GridControl)?.AplicarVista()
+            End Set
+        End Property
         Public Property AlternateRowBackground As Media.Brush
-        Public Property GroupRowTemplate As DataTemplate
-        Public Property Theme As Object
         Public Property RowStyle As Style
-        Public Property CellStyle As Style
-        Public Property ColumnHeaderStyle As Style
         Public ReadOnly Property FormatConditions As New FormatConditionCollection
         ''' <summary>The grid's selected rows with their handles.</summary>
         Public Function GetSelectedRows() As List(Of GridRowInfo)
@@ -774,6 +1039,21 @@ Namespace DevExpress.Xpf.Grid
         ''' <summary>Raises RowDoubleClick, with the view as Source and the clicked cell's column (if any) in HitInfo.</summary>
         Friend Sub DobleClicFila(columna As GridColumn)
             RaiseEvent RowDoubleClick(Me, New RowDoubleClickEventArgs(Me) With {.HitInfo = New TableViewHitInfo With {.Column = columna}})
+        End Sub
+        Friend Sub MostrandoEditor(e As ShowingEditorEventArgs)
+            RaiseEvent ShowingEditor(Me, e)
+        End Sub
+        Friend Sub CambioCelda(e As CellValueChangedEventArgs)
+            RaiseEvent CellValueChanged(Me, e)
+        End Sub
+        Friend Sub FilaActualizada(e As RowEventArgs)
+            RaiseEvent RowUpdated(Me, e)
+        End Sub
+        Friend Sub AgregandoFila(e As AddingNewEventArgs)
+            RaiseEvent AddingNewRow(Me, e)
+        End Sub
+        Friend Sub IniciandoFila()
+            RaiseEvent InitNewRow(Me, New InitNewRowEventArgs())
         End Sub
         Public Event AddingNewRow As AddingNewEventHandler
         Public Event CellValueChanged As CellValueChangedEventHandler
@@ -795,10 +1075,6 @@ Namespace DevExpress.Xpf.Grid
     Public Enum NewItemRowPosition
         None
         Bottom
-    End Enum
-
-    Public Enum TotalSummaryPosition
-        Top
     End Enum
 
     Public Class FormatConditionBase
@@ -827,6 +1103,110 @@ Namespace DevExpress.Xpf.Grid
         Inherits ObservableCollection(Of FormatConditionBase)
     End Class
 
+    ''' <summary>Reads the filter strings the screens build: comparisons (=, ==, &lt;&gt;, &lt;, &lt;=, &gt;, &gt;=) of a
+    ''' field ([Campo] or Campo) with a text ('x'), a number or True/False, IsNullOrEmpty([Campo]), Not, And, Or and
+    ''' brackets, e.g. "([Estado] = 'V' OR [Estado] = 'T')" or "(False)".</summary>
+    Friend Class FiltroGrilla
+        Private ReadOnly _partes As List(Of String)
+        Private _posicion As Integer
+        Private Sub New(texto As String)
+            _partes = Text.RegularExpressions.Regex.Matches(texto, "\[[^\]]*\]|'(?:[^']|'')*'|<>|>=|<=|==|[=<>()]|[^\s()=<>']+").
+                Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Value).ToList()
+        End Sub
+        ''' <summary>The filter as a test of a row.</summary>
+        Public Shared Function Leer(texto As String) As Func(Of Object, Boolean)
+            Dim prueba = New FiltroGrilla(texto).LeerO()
+            Return Function(fila) CBool(prueba(fila))
+        End Function
+        Private Function Siguiente() As String
+            Return If(_posicion < _partes.Count, _partes(_posicion), "")
+        End Function
+        ''' <summary>Takes the next part when it is this word (any case).</summary>
+        Private Function Toma(palabra As String) As Boolean
+            If Not Siguiente().Equals(palabra, StringComparison.OrdinalIgnoreCase) Then Return False
+            _posicion += 1
+            Return True
+        End Function
+        Private Function LeerO() As Func(Of Object, Object)
+            Dim izquierda = LeerY()
+            Do While Toma("Or")
+                Dim a = izquierda, b = LeerY()
+                izquierda = Function(f) CBool(a(f)) OrElse CBool(b(f))
+            Loop
+            Return izquierda
+        End Function
+        Private Function LeerY() As Func(Of Object, Object)
+            Dim izquierda = LeerNo()
+            Do While Toma("And")
+                Dim a = izquierda, b = LeerNo()
+                izquierda = Function(f) CBool(a(f)) AndAlso CBool(b(f))
+            Loop
+            Return izquierda
+        End Function
+        Private Function LeerNo() As Func(Of Object, Object)
+            If Not Toma("Not") Then Return LeerComparacion()
+            Dim a = LeerNo()
+            Return Function(f) Not CBool(a(f))
+        End Function
+        Private Function LeerComparacion() As Func(Of Object, Object)
+            Dim izquierda = LeerValor()
+            Dim operador = Siguiente()
+            If Not {"=", "==", "<>", "<", "<=", ">", ">="}.Contains(operador) Then Return izquierda
+            _posicion += 1
+            Dim derecha = LeerValor()
+            Return Function(f) Comparar(izquierda(f), operador, derecha(f))
+        End Function
+        Private Function LeerValor() As Func(Of Object, Object)
+            Dim parte = Siguiente()
+            _posicion += 1
+            If parte = "(" Then
+                Dim dentro = LeerO()
+                Toma(")")
+                Return dentro
+            ElseIf parte.Equals("IsNullOrEmpty", StringComparison.OrdinalIgnoreCase) Then
+                Toma("(")
+                Dim valor = LeerO()
+                Toma(")")
+                Return Function(f) String.IsNullOrEmpty(Convert.ToString(valor(f)))
+            ElseIf parte.StartsWith("'") Then
+                Dim texto = parte.Substring(1, parte.Length - 2).Replace("''", "'")
+                Return Function(f) texto
+            End If
+            Dim logico As Boolean, numero As Decimal
+            If Boolean.TryParse(parte, logico) Then Return Function(f) logico
+            If Decimal.TryParse(parte, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, numero) Then Return Function(f) numero
+            Dim campo = parte.Trim("["c, "]"c)
+            Return Function(f) GridControl.ValorCampo(f, campo)
+        End Function
+        ''' <summary>Numbers compare as numbers, True/False as such, the rest as text (case counts); a missing value
+        ''' equals only a missing value.</summary>
+        Private Shared Function Comparar(a As Object, operador As String, b As Object) As Boolean
+            Dim orden As Integer
+            If a Is Nothing OrElse b Is Nothing Then
+                If operador = "<>" Then Return a IsNot b
+                Return operador.Contains("=") AndAlso a Is b
+            ElseIf TypeOf a Is Boolean OrElse TypeOf b Is Boolean Then
+                orden = Convert.ToBoolean(a).CompareTo(Convert.ToBoolean(b))
+            ElseIf EsNumero(a) AndAlso EsNumero(b) Then
+                orden = Convert.ToDecimal(a).CompareTo(Convert.ToDecimal(b))
+            Else
+                orden = String.CompareOrdinal(Convert.ToString(a), Convert.ToString(b))
+            End If
+            Select Case operador
+                Case "<>" : Return orden <> 0
+                Case "<" : Return orden < 0
+                Case "<=" : Return orden <= 0
+                Case ">" : Return orden > 0
+                Case ">=" : Return orden >= 0
+                Case Else : Return orden = 0
+            End Select
+        End Function
+        Private Shared Function EsNumero(valor As Object) As Boolean
+            Dim codigo = Type.GetTypeCode(valor.GetType())
+            Return codigo >= TypeCode.SByte AndAlso codigo <= TypeCode.Decimal AndAlso Not TypeOf valor Is [Enum]
+        End Function
+    End Class
+
     ''' <summary>Elements of the grid that the XAML styles.</summary>
     Public Class RowControl
         Inherits Control
@@ -841,10 +1221,6 @@ Namespace DevExpress.Xpf.Grid
     End Class
 
     Public Class BaseGridHeader
-        Inherits Control
-    End Class
-
-    Public Class HeaderControl
         Inherits Control
     End Class
 
