@@ -31,13 +31,13 @@ Namespace DevExpress.Xpf.Bars
         Inherits ContentControl
         Public ReadOnly Property Bars As New ObservableCollection(Of Bar)
         Public ReadOnly Property Items As New ObservableCollection(Of BarItem)
-        ''' <summary>The menu drawn above the content, rebuilt when a bar or its links change.</summary>
-        Private ReadOnly _menu As New Menu
+        ''' <summary>Items of the menu drawn above the content, rebuilt when a bar or its links change.</summary>
+        Private ReadOnly _menu As New ObservableCollection(Of MenuItem)
         Public Sub New()
             Dim panel As New FrameworkElementFactory(GetType(DockPanel))
-            Dim menu As New FrameworkElementFactory(GetType(ContentPresenter))
+            Dim menu As New FrameworkElementFactory(GetType(Menu))
             menu.SetValue(DockPanel.DockProperty, Dock.Top)
-            menu.SetValue(ContentPresenter.ContentProperty, _menu)
+            menu.SetValue(ItemsControl.ItemsSourceProperty, _menu)
             panel.AppendChild(menu)
             panel.AppendChild(New FrameworkElementFactory(GetType(ContentPresenter)))
             Template = New ControlTemplate(GetType(BarManager)) With {.VisualTree = panel}
@@ -50,11 +50,11 @@ Namespace DevExpress.Xpf.Bars
         End Sub
         ''' <summary>A menu item per item of every bar; a link stands for the item of Items named BarItemName.</summary>
         Private Sub ArmarMenu()
-            _menu.Items.Clear()
+            _menu.Clear()
             For Each elemento In Bars.SelectMany(Function(b) b.ItemLinks)
                 Dim vinculo = TryCast(elemento, BarItemLink)
                 Dim item = If(vinculo Is Nothing, TryCast(elemento, BarItem), Items.FirstOrDefault(Function(i) i.Name = vinculo.BarItemName))
-                If item?.Content IsNot Nothing OrElse item?.Glyph IsNot Nothing Then _menu.Items.Add(item.ElementoMenu())
+                If item?.Content IsNot Nothing OrElse item?.Glyph IsNot Nothing Then _menu.Add(item.ElementoMenu())
             Next
         End Sub
         Public ReadOnly Property MainMenu As Bar

@@ -286,6 +286,7 @@ Namespace DevExpress.Xpf.Grid
             _raiz.Children.Add(_totales)
             _raiz.Children.Add(_tabla)
             AddVisualChild(_raiz)
+            IsTabStop = False ' Tab goes straight to the rows (see OnGotKeyboardFocus)
             AddHandler Columns.CollectionChanged, Sub(s, e) ArmarColumnas()
             AddHandler TotalSummary.CollectionChanged, Sub(s, e) PedirTotales()
             AddHandler CType(_tabla.Items, Specialized.INotifyCollectionChanged).CollectionChanged,
@@ -576,11 +577,12 @@ Namespace DevExpress.Xpf.Grid
             If e.OriginalSource IsNot _tabla Then Return ' a list inside a cell
             _sincronizando = True
             Try
+                ' The new-item row is not a row of the data.
                 SelectedItems.Clear()
                 For Each fila In _tabla.SelectedItems
-                    SelectedItems.Add(fila)
+                    If fila IsNot System.Windows.Data.CollectionView.NewItemPlaceholder Then SelectedItems.Add(fila)
                 Next
-                SelectedItem = _tabla.SelectedItem
+                SelectedItem = If(_tabla.SelectedItem Is System.Windows.Data.CollectionView.NewItemPlaceholder, Nothing, _tabla.SelectedItem)
             Finally
                 _sincronizando = False
             End Try
@@ -624,6 +626,10 @@ Namespace DevExpress.Xpf.Grid
         End Sub
         Public Overrides Sub UnselectAll()
             _tabla.UnselectAll()
+        End Sub
+        ''' <summary>Copies the selected rows' cells (DataGrid's Copy).</summary>
+        Friend Sub CopiarSeleccion()
+            Input.ApplicationCommands.Copy.Execute(Nothing, _tabla)
         End Sub
         ''' <summary>Posts the row being edited and shows the rows' values again.</summary>
         Public Overrides Sub RefreshData()
@@ -944,6 +950,7 @@ Namespace DevExpress.Xpf.Grid
             If FocusedRowHandle > 0 Then FocusedRowHandle -= 1
         End Sub
         Public Sub CopySelectedCellsToClipboard()
+            TryCast(DataControl, GridControl)?.CopiarSeleccion()
         End Sub
         Public Sub ShowColumnChooser()
             _IsColumnChooserVisible = True
