@@ -16,6 +16,8 @@ Imports System.Threading.Tasks
 Public Class frmPopUpRecalcularIvaVentas
     Private ListaDocumentos As New List(Of DocumentoInventario)
     Private ListaTipoIva As New List(Of IvaTipo)
+    ''' <summary>Header of the filter group boxes, bound in the XAML (EncabezadoFilVen: filtros de ventas).</summary>
+    Public ReadOnly Property EncabezadoFilVen As String = "Filtros Ventas"
 
     Private Sub CrearGridDocumentos()
         Dim columnas As New ListaColumnaGrilla From {
@@ -211,6 +213,7 @@ Public Class frmPopUpRecalcularIvaVentas
     End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
+        DataContext = Me
         CrearGridDocumentos()
 
         ' The default office is assigned only after the office list is loaded into the lookup.
