@@ -1,6 +1,7 @@
 ' Stand-in for DevExpress.Xpf.RichEdit and the document API of DevExpress.XtraRichEdit (called members only): the
-' rich-text control keeps its document as plain objects (text, RTF text, sections, header shapes, character
-' properties); nothing is laid out, rendered or converted between text and RTF.
+' rich-text control is a WPF RichTextBox the user types in; its document's Text and RtfText read and write that box
+' (RTF through TextRange and DataFormats.Rtf) and text is inserted at the caret. Sections, header shapes and
+' character properties are kept as plain objects and not drawn.
 Imports System.Collections.ObjectModel
 Imports System.Windows
 Imports System.Windows.Controls
@@ -11,11 +12,27 @@ Namespace DevExpress.Xpf.RichEdit
         Public Property Visibility As DevExpress.XtraRichEdit.RichEditRulerVisibility
     End Class
 
+    ''' <summary>A RichTextBox, its only visual child, holding the document.</summary>
     Public Class RichEditControl
         Inherits Control
+        Private ReadOnly _caja As New RichTextBox With {.VerticalScrollBarVisibility = ScrollBarVisibility.Auto, .AcceptsTab = True}
+        Shared Sub New()
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(RichEditControl), New FrameworkPropertyMetadata(GetType(RichEditControl)))
+        End Sub
+        Public Sub New()
+            Document.Caja = _caja
+            AddVisualChild(_caja)
+        End Sub
         Public Property ShowHorizontalRuler As Boolean = True
         Public Property ShowVerticalRuler As Boolean = True
         Public Property [ReadOnly] As Boolean
+            Get
+                Return _caja.IsReadOnly
+            End Get
+            Set(value As Boolean)
+                _caja.IsReadOnly = value
+            End Set
+        End Property
         Public ReadOnly Property Document As New DevExpress.XtraRichEdit.API.Native.Document
         Public ReadOnly Property HorizontalRulerOptions As New RulerOptions
         Public ReadOnly Property VerticalRulerOptions As New RulerOptions
@@ -31,6 +48,22 @@ Namespace DevExpress.Xpf.RichEdit
         End Property
         Public Sub Refresh()
         End Sub
+        Protected Overrides ReadOnly Property VisualChildrenCount As Integer
+            Get
+                Return 1
+            End Get
+        End Property
+        Protected Overrides Function GetVisualChild(index As Integer) As Media.Visual
+            Return _caja
+        End Function
+        Protected Overrides Function MeasureOverride(constraint As Size) As Size
+            _caja.Measure(constraint)
+            Return _caja.DesiredSize
+        End Function
+        Protected Overrides Function ArrangeOverride(arrangeBounds As Size) As Size
+            _caja.Arrange(New Rect(arrangeBounds))
+            Return arrangeBounds
+        End Function
     End Class
 
     Public Class FontNameEditSettings
@@ -138,14 +171,14 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Public Sub New()
             Range = New DocumentRange(Me)
         End Sub
-        Public Property Text As String = ""
+        Public Overridable Property Text As String = ""
         Public ReadOnly Property Range As DocumentRange
         Public ReadOnly Property Shapes As New ShapeCollection
         Public Sub AppendText(text As String)
             Me.Text &= text
         End Sub
         ''' <summary>Positions are not kept, so the text is added at the end.</summary>
-        Public Sub InsertText(pos As DocumentPosition, text As String)
+        Public Overridable Sub InsertText(pos As DocumentPosition, text As String)
             AppendText(text)
         End Sub
         Public Sub Delete(range As DocumentRange)
@@ -182,9 +215,40 @@ Namespace DevExpress.XtraRichEdit.API.Native
         End Sub
     End Class
 
+    ''' <summary>The body of a rich-text control: its text is the control's RichTextBox.</summary>
     Public Class Document
         Inherits SubDocument
+        Friend Caja As System.Windows.Controls.RichTextBox
+        Private ReadOnly Property Todo As System.Windows.Documents.TextRange
+            Get
+                Return New System.Windows.Documents.TextRange(Caja.Document.ContentStart, Caja.Document.ContentEnd)
+            End Get
+        End Property
+        Public Overrides Property Text As String
+            Get
+                Return Todo.Text
+            End Get
+            Set(value As String)
+                Todo.Text = value
+            End Set
+        End Property
         Public Property RtfText As String
+            Get
+                Using flujo As New IO.MemoryStream
+                    Todo.Save(flujo, DataFormats.Rtf)
+                    Return System.Text.Encoding.Default.GetString(flujo.ToArray())
+                End Using
+            End Get
+            Set(value As String)
+                Using flujo As New IO.MemoryStream(System.Text.Encoding.Default.GetBytes(value))
+                    Todo.Load(flujo, DataFormats.Rtf)
+                End Using
+            End Set
+        End Property
+        ''' <summary>Inserted at the box's caret.</summary>
+        Public Overrides Sub InsertText(pos As DocumentPosition, text As String)
+            Caja.CaretPosition.InsertTextInRun(text)
+        End Sub
         Public ReadOnly Property CaretPosition As DocumentPosition
             Get
                 Return Range.Start
