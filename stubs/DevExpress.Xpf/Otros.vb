@@ -1,6 +1,7 @@
 ' Stand-in for the other DevExpress WPF controls the XAML and code use (called members only): charts, layout
-' control, document preview, PDF viewer, property grid, diagram, dashboard and flip view. Each keeps the
-' values set on it; none draws, loads, prints or closes anything.
+' control, document preview, PDF viewer, property grid, diagram, dashboard and flip view. The property grid draws
+' its object's properties as editable rows; the others keep the values set on them and draw, load, print or close
+' nothing.
 Imports System.Collections.ObjectModel
 Imports System.Windows
 Imports System.Windows.Controls
@@ -203,10 +204,91 @@ Namespace DevExpress.Xpf.PropertyGrid
         Public Property EditSettings As DevExpress.Xpf.Editors.Settings.BaseEditSettings
     End Class
 
+    ''' <summary>One row per PropertyDefinition (or, with none, per public property of SelectedObject): the property's
+    ''' name beside an editor bound two-way to SelectedObject's property of that Path: a check box for
+    ''' CheckEditSettings, a drop-down list for ComboBox/LookUp settings, a text box otherwise (with a "..." button
+    ''' raising DefaultButtonClick for ButtonEditSettings). Rows are built again when SelectedObject or the
+    ''' definitions change.</summary>
     Public Class PropertyGridControl
         Inherits Control
+        Private ReadOnly _filas As New System.Windows.Controls.Grid
+        Private ReadOnly _vista As New ScrollViewer With {.Content = _filas, .VerticalScrollBarVisibility = ScrollBarVisibility.Auto}
+        Private _SelectedObject As Object
+        Shared Sub New()
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(PropertyGridControl), New FrameworkPropertyMetadata(GetType(PropertyGridControl)))
+        End Sub
+        Public Sub New()
+            _filas.ColumnDefinitions.Add(New ColumnDefinition With {.Width = GridLength.Auto})
+            _filas.ColumnDefinitions.Add(New ColumnDefinition)
+            AddVisualChild(_vista)
+            AddHandler PropertyDefinitions.CollectionChanged, Sub() ConstruirFilas()
+        End Sub
         Public Property SelectedObject As Object
+            Get
+                Return _SelectedObject
+            End Get
+            Set(value As Object)
+                _SelectedObject = value
+                ConstruirFilas()
+            End Set
+        End Property
         Public ReadOnly Property PropertyDefinitions As New ObservableCollection(Of PropertyDefinition)
+        Private Sub ConstruirFilas()
+            _filas.Children.Clear()
+            _filas.RowDefinitions.Clear()
+            If SelectedObject Is Nothing Then Return
+            Dim definiciones = If(PropertyDefinitions.Count > 0, PropertyDefinitions.ToList(),
+                ComponentModel.TypeDescriptor.GetProperties(SelectedObject).Cast(Of ComponentModel.PropertyDescriptor)().Select(Function(p) New PropertyDefinition With {.Path = p.Name}).ToList())
+            For Each definicion In definiciones
+                Dim enlace As New System.Windows.Data.Binding(definicion.Path) With {.Source = SelectedObject, .Mode = System.Windows.Data.BindingMode.TwoWay, .UpdateSourceTrigger = System.Windows.Data.UpdateSourceTrigger.PropertyChanged}
+                Dim editor As FrameworkElement
+                Dim ajustes = definicion.EditSettings
+                If TypeOf ajustes Is DevExpress.Xpf.Editors.Settings.CheckEditSettings Then
+                    editor = New CheckBox
+                    editor.SetBinding(CheckBox.IsCheckedProperty, enlace)
+                ElseIf TypeOf ajustes Is DevExpress.Xpf.Editors.Settings.LookUpEditSettingsBase Then
+                    Dim lista = DirectCast(ajustes, DevExpress.Xpf.Editors.Settings.LookUpEditSettingsBase)
+                    editor = New ComboBox With {.ItemsSource = TryCast(lista.ItemsSource, IEnumerable), .DisplayMemberPath = lista.DisplayMember, .SelectedValuePath = lista.ValueMember}
+                    editor.SetBinding(ComboBox.SelectedValueProperty, enlace)
+                Else
+                    editor = New TextBox
+                    editor.SetBinding(TextBox.TextProperty, enlace)
+                    If TypeOf ajustes Is DevExpress.Xpf.Editors.Settings.ButtonEditSettings Then
+                        Dim boton As New Button With {.Content = "...", .Padding = New Thickness(6, 0, 6, 0)}
+                        AddHandler boton.Click, Sub() DirectCast(ajustes, DevExpress.Xpf.Editors.Settings.ButtonEditSettings).PulsarBoton()
+                        DockPanel.SetDock(boton, Dock.Right)
+                        Dim panel As New DockPanel
+                        panel.Children.Add(boton)
+                        panel.Children.Add(editor)
+                        editor = panel
+                    End If
+                End If
+                editor.Margin = New Thickness(2)
+                Dim nombre As New TextBlock With {.Text = definicion.Path, .Margin = New Thickness(4, 2, 8, 2), .VerticalAlignment = VerticalAlignment.Center}
+                _filas.RowDefinitions.Add(New RowDefinition With {.Height = GridLength.Auto})
+                System.Windows.Controls.Grid.SetRow(nombre, _filas.RowDefinitions.Count - 1)
+                System.Windows.Controls.Grid.SetRow(editor, _filas.RowDefinitions.Count - 1)
+                System.Windows.Controls.Grid.SetColumn(editor, 1)
+                _filas.Children.Add(nombre)
+                _filas.Children.Add(editor)
+            Next
+        End Sub
+        Protected Overrides ReadOnly Property VisualChildrenCount As Integer
+            Get
+                Return 1
+            End Get
+        End Property
+        Protected Overrides Function GetVisualChild(index As Integer) As Media.Visual
+            Return _vista
+        End Function
+        Protected Overrides Function MeasureOverride(constraint As Size) As Size
+            _vista.Measure(constraint)
+            Return _vista.DesiredSize
+        End Function
+        Protected Overrides Function ArrangeOverride(arrangeBounds As Size) As Size
+            _vista.Arrange(New Rect(arrangeBounds))
+            Return arrangeBounds
+        End Function
     End Class
 
     ''' <summary>A row of the property grid; styles name its state properties.</summary>
