@@ -81,11 +81,15 @@ Namespace DevExpress.Xpf.Core
             MyBase.OnItemsChanged(e)
             _cabeceras.Children.Clear()
             For Each item In Items
-                Dim boton As New Primitives.ToggleButton With {.Padding = New Thickness(8, 3, 8, 3), .Content = If(TryCast(item, DXTabItem)?.Header, item)}
+                Dim boton As New Primitives.ToggleButton With {.Padding = New Thickness(8, 3, 8, 3)}
                 If TypeOf item Is DXTabItem Then
+                    ' Bound, because the XAML adds a tab before it sets the tab's Header.
+                    boton.SetBinding(ContentControl.ContentProperty, New Binding("Header") With {.Source = item})
                     For Each propiedad In {FontSizeProperty, FontWeightProperty, ToolTipProperty, VisibilityProperty, IsEnabledProperty}
                         boton.SetBinding(propiedad, New Binding With {.Source = item, .Path = New PropertyPath(propiedad)})
                     Next
+                Else
+                    boton.Content = item
                 End If
                 Dim tab = item
                 AddHandler boton.Click, Sub() SelectedItem = tab
