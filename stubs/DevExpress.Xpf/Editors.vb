@@ -274,7 +274,7 @@ Namespace DevExpress.Xpf.Editors
     ''' shows the picked items' display texts; typed text picks the item it names.</summary>
     Public Class LookUpEditBase
         Inherits PopupBaseEdit
-        Friend ReadOnly _lista As New ListBox
+        Friend ReadOnly _lista As New ListBox With {.MaxHeight = 400}
         ''' <summary>True while the list and EditValue are put in step, so that neither sets the other back.</summary>
         Private _sincronizandoLista As Boolean
         Public Shared ReadOnly ItemsSourceProperty As DependencyProperty =
@@ -680,7 +680,7 @@ Namespace DevExpress.Xpf.Editors.Flyout
                 _IsOpen = value
                 If value Then
                     _ventana.PlacementTarget = If(PlacementTarget, Me)
-                    _ventana.Placement = If(Settings?.Placement = FlyoutPlacement.Left, Primitives.PlacementMode.Left, Primitives.PlacementMode.Bottom)
+                    _ventana.Placement = If(Settings IsNot Nothing AndAlso Settings.Placement = FlyoutPlacement.Left, Primitives.PlacementMode.Left, Primitives.PlacementMode.Bottom)
                     _ventana.HorizontalOffset = HorizontalOffset
                     _ventana.VerticalOffset = VerticalOffset
                 End If
