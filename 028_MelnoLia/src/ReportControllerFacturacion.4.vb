@@ -95,9 +95,9 @@ Partial Public Class ReportControllerFacturacion
             Dim rptFormasPago As RptFacturaPos8FormasPago
             ' The XtraReport return value is narrowed to RptFacturaPos8FormasPago. This works
             ' because GetRptFacturaFormasPagoPos5 always builds that type.
-            rptFormasPago = ReportControllerFacturacion.GetRptFacturaFormasPagoPos5(CType(documento, DocumentoInventario).Otros.Where(Function(F) F.Clase = "FP").ToList)
-            ' Both the subreport and the subtotal take only rows with Clase "FP". The format uses
-            ' current-culture separators. For example, 12500.5 gives
+            rptFormasPago = ReportControllerFacturacion.GetRptFacturaFormasPagoPos5(CType(documento, DocumentoInventario).Otros)
+            ' The subtotal counts only rows with Clase "FP", while the subreport lists every Otros
+            ' row. The format uses current-culture separators. For example, 12500.5 gives
             ' "12,500.5" and 1234 gives "1,234" in en-US.
             Dim sumTotal = CType(documento, DocumentoInventario).Otros.Where(Function(F) F.Clase = "FP").Sum(Function(f) f.Valor).ToString("#,##0.##")
             DirectCast(rptFormasPago.TxtSubTotal, XRLabel).Text = sumTotal
@@ -200,7 +200,7 @@ Partial Public Class ReportControllerFacturacion
             DirectCast(frm.DetalleFormasPago, XRControl).Visible = False
         Else
             Dim rptFormasPago As RptFacturaPos8FormasPago
-            rptFormasPago = ReportControllerFacturacion.GetRptFacturaFormasPagoPos5(CType(documento, DocumentoInventario).Otros.Where(Function(F) F.Clase = "FP").ToList)
+            rptFormasPago = ReportControllerFacturacion.GetRptFacturaFormasPagoPos5(CType(documento, DocumentoInventario).Otros)
             Dim sumTotal = CType(documento, DocumentoInventario).Otros.Where(Function(F) F.Clase = "FP").Sum(Function(f) f.Valor).ToString("#,##0.##")
             DirectCast(rptFormasPago.TxtSubTotal, XRLabel).Text = sumTotal
             frm.subFormasPago.ReportSource = rptFormasPago

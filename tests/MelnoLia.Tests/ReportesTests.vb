@@ -62,15 +62,15 @@ Public Class ReportesTests
         Assert.Contains("[Lote]", Enlaces(rpt))
     End Sub
 
-    ''' <summary>The POS receipt lists and adds up only the payment methods (Clase FP) of the invoice.</summary>
+    ''' <summary>The POS receipt's payment subreport lists every Otros row; its subtotal adds up only the payment methods (Clase FP).</summary>
     <Fact>
-    Public Sub Documentos_ReciboPosSoloFormasDePago()
+    Public Sub Documentos_ReciboPosFormasDePago()
         Dim doc As New ZalvaBex.DocumentoInventarioConsulta With {.ObjetoComprobante = New ElreNor.Comprobante With {.DescripcionComprobante = "Factura"}}
         doc.Otros.Add(New ZalvaBex.DocumentoOtros With {.Clase = "FP", .Nombre = "Efectivo", .Valor = 1000})
         doc.Otros.Add(New ZalvaBex.DocumentoOtros With {.Clase = "R", .Nombre = "Retefuente", .Valor = 25})
         Dim rpt = ReportControllerFacturacion.GetRptFacturaPos8(doc, Sesion())
         Dim pagos = DirectCast(Control(Of XRSubreport)(rpt, "subFormasPago").ReportSource, RptFacturaPos8FormasPago)
-        Assert.Equal("Efectivo", DirectCast(pagos.DataSource, List(Of ZalvaBex.DocumentoOtros)).Single.Nombre)
+        Assert.Equal("Efectivo|Retefuente", String.Join("|", DirectCast(pagos.DataSource, List(Of ZalvaBex.DocumentoOtros)).Select(Function(o) o.Nombre)))
         Assert.Equal("1000", pagos.TxtSubTotal.Text.Replace(",", "").Replace(".", ""))
     End Sub
 
