@@ -671,7 +671,7 @@ Public Class ReportControllerContabilidad
         listaRetencionCertificados As List(Of RetencionCertificados),
         reportSesion As ReportSesionInfo) As DevExpress.XtraReports.UI.XtraReport
 
-        Dim documentacion As New rtpRetencionCertificados
+        Dim documentacion As New rtpRetencionCertificados2
 
         documentacion.subHeader.ReportSource = ReportController.GetReporteCabecera(
             "Certificado de Retenciones Año " & reportSesion.FechaTrabajo.Year.ToString,
@@ -698,7 +698,7 @@ Public Class ReportControllerContabilidad
         Optional ParametrosTxt As String = "") _
     As DevExpress.XtraReports.UI.XtraReport
 
-        Dim documentacion As New rtpRetencionCertificados
+        Dim documentacion As New rtpRetencionCertificados2
 
         documentacion.subHeader.ReportSource = ReportController.GetReporteCabecera(
             "Certificado de Retenciones Año " & reportSesion.FechaTrabajo.Year.ToString,
