@@ -89,6 +89,10 @@ namespace PeldenixApiConciliacionBancaria
         /// </summary>
         public ConciliacionDatos DatosConciliacion { get => _DatosConciliacion; set => _DatosConciliacion = value; }
         /// <summary>
+        /// The year, month and account a search for a saved reconciliation asks for.
+        /// </summary>
+        public ConfigConcilia ConfigConcilia { get; set; } = new ConfigConcilia();
+        /// <summary>
         /// The lists are never created here and stay null unless they are set or filled from JSON.
         /// </summary>
         public List<ListaConciliacionBancaria> ListaNoConciliaCuenta { get => _ListaNoConciliaCuenta; set => _ListaNoConciliaCuenta = value; }

@@ -32,10 +32,14 @@ Partial Public Class frmCrearConciliacionBancaria
         End If
         Try
             Dim Resultado = Await Task.Run(Function()
+                                               Dim busquedaClass As New ConciliacionBancaria
+                                               busquedaClass.ConfigConcilia.Anio = Parametros.FechaTrabajo.Year
                                                ' DirectCast needs Mes to be a boxed Integer. Any
                                                ' other type throws, and the Catch turns that into a
                                                ' message and a False result.
-                                               Return ApiConciliacion.GetConciliados(0, Cta, DirectCast(Mes, Integer?), True)
+                                               busquedaClass.ConfigConcilia.Mes = DirectCast(Mes, Integer?)
+                                               busquedaClass.ConfigConcilia.CodCuenta = Cta
+                                               Return TesoreriaApiClient.ApiBuscarConciliacionBancaria(busquedaClass)
                                            End Function)
             ' A failed call or an empty result returns False with no message. Only the first saved
             ' reconciliation found is restored.

@@ -52,6 +52,21 @@ Public Class ConciliacionTests
         Assert.Empty(e.ConciliacionBancos)
     End Sub
 
+    ''' <summary>The search for a saved reconciliation asks for its year, month and account.</summary>
+    <Fact>
+    Public Sub BuscaConciliacionPorAnioMesYCuenta()
+        Const ruta = "/Conciliacion/GetConciliacion.asmx/BuscarConciliacionBancaria"
+        Srv.FijarRespuestaOk(ruta, {New With {.NumConcilia = 5, .Cuenta = "11100501", .Mes = 4}})
+        Dim busqueda As New ConciliacionBancaria
+        busqueda.ConfigConcilia.Anio = 2024
+        busqueda.ConfigConcilia.Mes = 4
+        busqueda.ConfigConcilia.CodCuenta = "11100501"
+        Dim r = TesoreriaApiClient.ApiBuscarConciliacionBancaria(busqueda)
+        Assert.Equal(5, r.ConciliacionBancos.Single.NumConcilia)
+        Dim cuerpo = JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
+        Assert.Equal("2024|4|11100501", String.Join("|", CInt(cuerpo("Anio")), CInt(cuerpo("Mes")), CStr(cuerpo("CodCuenta"))))
+    End Sub
+
     <Fact>
     Public Sub MovimientosDesdeExtractoImportado()
         Dim t As New DataTable
