@@ -38,4 +38,7 @@ Public Enum EtapaEjecucion As Integer
 
     ''' <summary>(11) Valores entregados a terceros, por devolución de pago.</summary>
     Devoluciones = 11
+
+    ''' <summary>(12) Columna Rubro del detalle: en un traslado toma el valor desde el crédito.</summary>
+    Rubro = 12
 End Enum

@@ -83,9 +83,10 @@ Public Class frmPopUpDetalleEjecucion
             Dim vIng As Decimal = If(EsIngreso, dt.ValorD, dt.ValorC)
             Dim vGas As Decimal = If(EsIngreso, dt.ValorC, dt.ValorD)
             If EtapaEjecucionHelper.EsTraslado(dt.IDSysTipo) Then
-                ' Para un traslado, la columna Créditos toma el lado del valor (vIng) y la de
-                ' Contracréditos el lado opuesto (vGas), igual que Helper.ArmarFilasEjecucion.
-                dt.Valor = If(Etapa = EtapaEjecucion.Contracreditos, vGas, vIng)
+                ' Para un traslado, el valor de la columna es positivo en el destino
+                ' (la columna Rubro desde el crédito, la Fuente desde el contracrédito)
+                ' y negativo en el origen.
+                dt.Valor = If(Etapa = EtapaEjecucion.Rubro, vGas, vIng)
             Else
                 ' Non-transfer rows take vIng times the type's sign; for example vIng 1,000 with a
                 ' sign of -1 gives Valor -1,000.
