@@ -99,4 +99,6 @@ Public Enum TiposEventosObservables
     ActualizarIconoSincronizacion
     CargarReportesRelacionados
     VerOpcionesHomeDesdeFrmPrincipal
+    NuevoEmpleado
+    CerrarCentroCostoCreado
 End Enum

@@ -212,9 +212,9 @@ Public Class frmMesaCrear
                 Limpiar()
                 txbOficina.ValordelControl = CStr(ultimaOficina)
                 Await Me.CargarMesas()
-                ' Other observers learn of the change through ActualizarMesas. This screen is
+                ' Other observers learn of the change through NuevoEmpleado. This screen is
                 ' attached too, so UpdateFromObservable reloads the tables once more.
-                Observable.Notify(TiposEventosObservables.ActualizarMesas)
+                Observable.Notify(TiposEventosObservables.NuevoEmpleado)
                 txbDescripcion.Enfocar()
             Else
                 PeldenixMensaje.Mostrar(respuestaApi.ApiResponse.DetalleTexto, "Error al guardar la Mesa", MessageBoxButton.OK, MessageBoxImage.Hand)
@@ -232,7 +232,7 @@ Public Class frmMesaCrear
                 If respuestaApi.ApiResponse.Resultado = ApiEstado.OK Then
                     Limpiar()
                     Await Me.CargarMesas()
-                    Observable.Notify(TiposEventosObservables.ActualizarMesas)
+                    Observable.Notify(TiposEventosObservables.NuevoEmpleado)
                 Else
                     PeldenixMensaje.Mostrar(respuestaApi.ApiResponse.DetalleTexto, "Error")
                 End If
@@ -275,7 +275,7 @@ Public Class frmMesaCrear
         Select Case tipoEvento
             Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
-            Case TiposEventosObservables.ActualizarMesas
+            Case TiposEventosObservables.NuevoEmpleado
                 Await CargarMesas()
         End Select
     End Sub

@@ -394,11 +394,11 @@ Public Class frmChequera
 
 #Region "Observable"
     ''' <summary>
-    ''' Only ActualizarCuentaBancaria is handled, and it only reloads the account search list.
+    ''' Only CerrarCentroCostoCreado is handled, and it only reloads the account search list.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select tipoEvento
-            Case TiposEventosObservables.ActualizarCuentaBancaria
+            Case TiposEventosObservables.CerrarCentroCostoCreado
 
                 Await CargarCuentasBancarias()
 
