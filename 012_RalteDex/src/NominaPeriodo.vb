@@ -27,6 +27,13 @@ Public Class NominaPrima
     Public Property Cantidad As Integer
     Public Property ValorPago As Decimal
     Public Property ValorPagoNoSalarial As Decimal
+    ''' <summary>The days of the bonus, as frmPrimasRegistrar shows them (the same value as Cantidad; not sent).</summary>
+    <Newtonsoft.Json.JsonIgnore>
+    Public ReadOnly Property CantidadDias As Integer
+        Get
+            Return Cantidad
+        End Get
+    End Property
 End Class
 
 Public Class NominaVacacion

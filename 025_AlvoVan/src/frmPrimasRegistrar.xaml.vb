@@ -47,6 +47,7 @@ Public Class frmPrimasRegistrar
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
+        Me.DataContext = Me
         PeldenixCargando.SetCargando(Me, "Cargando Prima...")
 
         Await CargarPrima()
