@@ -121,11 +121,11 @@ Public Class frmAgregarUnidadOperativa
 
             Dim resultadoEmpleados As (ApiResponse As ApiResponse, Terceros As List(Of BelneLio.Cliente)) =
                 Await Task.Run(Function()
-                    Return ApiGeneral.GetTercero(0, Nothing, True, TipoPersona.Todos)
+                    Return ApiGeneral.GetTercero(0, Nothing, True, TipoPersona.Persona)
                 End Function)
             Dim resultadoTerceros As (ApiResponse As ApiResponse, Terceros As List(Of BelneLio.Cliente)) =
                 Await Task.Run(Function()
-                    Return ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.Todos)
+                    Return ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.Persona)
                 End Function)
 
             ' An empty or missing Estado counts as success. Only a non-empty value other than

@@ -3,6 +3,7 @@ Public Enum TipoPersona
     Natural
     Juridica
     ClienteBanco
+    Persona
 End Enum
 
 Public Class Telefonos

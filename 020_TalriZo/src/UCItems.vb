@@ -394,12 +394,11 @@ Public Class UCItems
 
     ''' <summary>
     ''' Renumbers from 1 with no gaps and keeps the existing relative order. OrderBy is stable, so
-    ''' equal values keep list order. For example, 1, 3, 4 after a removal become 1, 2, 3; a new
-    ''' item (Orden 0) goes last.
+    ''' equal values keep list order. For example, 1, 3, 4 after a removal become 1, 2, 3.
     ''' </summary>
     Private Sub ReordenarItems()
         Dim orden As Integer = 1
-        For Each item In ListaItems.OrderBy(Function(x) If(x.Orden = 0, Integer.MaxValue, x.Orden))
+        For Each item In ListaItems.OrderBy(Function(x) x.Orden)
             item.Orden = orden
             orden += 1
         Next

@@ -147,7 +147,7 @@ Public Class frmDespachosConsultaPendientes
                 PeldenixVentana.Mostrar(New frmDespachoConsultar With {.CodFacturaSelect = dc.Documento, .ListaFacturas = ListaFacturas},
                                      "Consultar Despacho | Despachos del Documento : " & dc.Documento, Me, 550, 900, False, False, 0, SizeToContent.Manual)
             Else
-                PeldenixVentana.Mostrar(New frmDespachoVerDetalles With {.Producto = dc.Producto, .IncluyeOficinas = (con = "0"), .ListaFacturas = ListaFacturas},
+                PeldenixVentana.Mostrar(New frmDespachoVerDetalles With {.Producto = dc.Producto, .IncluyeOficinas = con, .ListaFacturas = ListaFacturas},
                                    "Detalles Documentos por Producto | Documentos Del producto : " & dc.Producto, Me, 540, 900, False, False, 0, SizeToContent.Manual)
             End If
         End If

@@ -157,7 +157,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
                 For Each Transaccion In res.Item2
 
                     Dim RolTran As RolTransaccion
-                    If ret.Item2 IsNot Nothing Then
+                    If ret.Item2.Count > 0 Then
                         ' Matches on both the transaction number and the selected role, so rows
                         ' for other roles are ignored.
                         RolTran = ret.Item2.FirstOrDefault(Function(a) a.Numtransaccion = Transaccion.Numero And a.NumeroRol = rol)
