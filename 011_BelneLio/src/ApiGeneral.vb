@@ -377,8 +377,7 @@ Public Class ApiGeneral
             End If
             If TipoPersona <> TipoPersona.Todos Then
                 ' ClienteBanco keeps the legal persons, as Juridica does: no field of Cliente marks a bank.
-                ' Persona (003 unit responsables) keeps the natural persons, as Natural does.
-                lstTerceros = lstTerceros.Where(Function(c) c.TipoPersona = If(firmaBusca.TipoPersona = TipoPersona.Natural OrElse firmaBusca.TipoPersona = TipoPersona.Persona, "N", "J")).ToList
+                lstTerceros = lstTerceros.Where(Function(c) c.TipoPersona = If(firmaBusca.TipoPersona = TipoPersona.Natural, "N", "J")).ToList
             End If
         Catch ex As Exception
 

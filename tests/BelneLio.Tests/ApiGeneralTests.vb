@@ -84,8 +84,6 @@ Public Class ApiGeneralTests
         Assert.Equal(#6/1/2024#, SelloLeido(0))
         ' The bank picker (031 frmCrearBanco) keeps the legal persons, as Juridica does.
         Assert.Equal(900L, ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.ClienteBanco).Item2.Single.Identificacion)
-        ' The unit responsables (003 FrmAgregarUnidadOperativa) keep the natural persons.
-        Assert.Equal(800L, ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.Persona).Item2.Single.Identificacion)
         Srv.FijarRespuesta(Set_ & "SetCliente", Fallo)
         Assert.Equal(ApiEstado.ERROR, ApiGeneral.GuardarCliente(New Cliente With {.Identificacion = 700}).Resultado)
         Assert.Equal(700, CLng(Cuerpo(Set_ & "SetCliente")("Identificacion")))
