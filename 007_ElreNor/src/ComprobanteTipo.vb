@@ -103,4 +103,10 @@ End Class
 Public Class NumeroFormato
     Public Property Codigo As Integer
     Public Property Nombre As String
+    ''' <summary>Text shown for the format in lists (frmComprobanteTipos cbxFormatoAsignado).</summary>
+    Public ReadOnly Property Texto As String
+        Get
+            Return Nombre
+        End Get
+    End Property
 End Class
