@@ -1,5 +1,5 @@
 ''' <summary>
-''' Values run from 1 to 14; zero is not a member.
+''' Values run from 1 to 15; zero is not a member.
 ''' </summary>
 Public Enum CaracteristicasCuentas
     PorCobrar = 1
@@ -16,4 +16,5 @@ Public Enum CaracteristicasCuentas
     DeManejoCentroCOSTOS = 12
     DeIVA = 13
     DeManejoControlPersonalizado = 14
+    CuentasAuxiliarBancos = 15
 End Enum

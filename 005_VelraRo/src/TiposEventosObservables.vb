@@ -99,4 +99,5 @@ Public Enum TiposEventosObservables
     ActualizarIconoSincronizacion
     CargarReportesRelacionados
     VerOpcionesHomeDesdeFrmPrincipal
+    PermisosSistemaActualizado
 End Enum

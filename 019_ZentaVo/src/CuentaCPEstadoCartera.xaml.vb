@@ -30,9 +30,7 @@ Partial Public Class frmCuentaCPEstadoCartera
             Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Texto, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
             Columnas.Add(New ColumnaGrilla With {.Dato = "NombreTer", .Titulo = "Nombre del Tercero", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
         End If
-        If TipoForm <> "municipio" Then ' municipio mode adds its own Estab column below
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked.Value})
-        End If
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Estab", .Titulo = "Estab.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = chbMostrarCuotaYEstab.IsChecked.Value})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Sucursal", .Titulo = "Ofi", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         Columnas.Add(New ColumnaGrilla With {.Dato = "Cuenta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Columnas.Add(New ColumnaGrilla With {.Dato = "NomCuenta", .Titulo = "Nombre de la Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})

@@ -702,10 +702,10 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
 
         ' Tercero mode matches no branch, so it keeps the DeMovimiento default and queries the plan
-        ' of accounts with no type, active or NIIF filter. General also sends no filter and sets
-        ' DeMovimiento too.
+        ' of accounts with no type, active or NIIF filter. General also sends no filter, but
+        ' switches to CuentasAuxiliarBancos.
         If MenuActual.Parametro = "General" Then
-            TipoConsulta = CaracteristicasCuentas.DeMovimiento
+            TipoConsulta = CaracteristicasCuentas.CuentasAuxiliarBancos
         ElseIf MenuActual.Parametro = "Bancos" Then
             cuentaActiva = True
             TipoConsulta = CaracteristicasCuentas.DeBancos

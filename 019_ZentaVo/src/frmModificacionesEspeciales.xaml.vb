@@ -177,7 +177,7 @@ Public Class frmModificacionesEspeciales
     ''' </summary>
     Private Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
-            Case TiposEventosObservables.ActualizarTerceros
+            Case TiposEventosObservables.PermisosSistemaActualizado
                 Await CargarListaTerceros()
             Case TiposEventosObservables.ActualizarOficinas
                 Await CargarListaOficinas()
