@@ -264,7 +264,11 @@ Partial Public Class frmCuentaCPEstadoCartera
 
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
-                                     Return MelnoLia.ReportControllerContabilidad.GetRptCarteraVendedor(Parametros.GetReportSesion(), ListaSaldos, CuentaDesde, CuentaHasta, ConObservaciones, agruparPor, informesSeparados, oficinaNula)
+                                     Return MelnoLia.ReportesDocumentos.CarteraVendedores(Tercero, informesSeparados, TipoCorte,
+                                                                                                   NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
+                                                                                                   PorVencer, EntreFechas, FechaDesde,
+                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                    agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
 
@@ -272,7 +276,10 @@ Partial Public Class frmCuentaCPEstadoCartera
         ElseIf TipoForm = "municipio" Then
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
-                                     Return MelnoLia.ReportControllerContabilidad.GetRptCarteraMunicipio(Parametros.GetReportSesion(), ListaSaldos, CuentaDesde, CuentaHasta, ConObservaciones, agruparPor, oficinaNula)
+                                     Return MelnoLia.ReportesDocumentos.CreaDocumentoCarteraMunicipios(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
+                                                                                                   TipoCorte, PorVencer, EntreFechas, FechaDesde,
+                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                    agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
             PeldenixRptVisualizar.PrevisualizarReporte(doc)
