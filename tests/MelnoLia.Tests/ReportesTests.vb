@@ -165,4 +165,18 @@ Public Class ReportesTests
         Assert.Contains("[NombrePaso]", Enlaces(rpt))
     End Sub
 
+    <Fact>
+    Public Sub Contabilidad_CarteraVendedoresSoloVencidas()
+        Dim lista As New List(Of ElreNor.SaldosDetalles) From {
+            New ElreNor.SaldosDetalles With {.Cuenta = "1305", .DiasMora = 10},
+            New ElreNor.SaldosDetalles With {.Cuenta = "1305", .DiasMora = 0}}
+        Dim rpt = DirectCast(ReportesDocumentos.CarteraVendedores("", False, "P", "1", "99", "1305", "1305", False, False, True, False, False, Nothing, Nothing,
+                                                                 False, False, True, True, "Cuenta", lista, Sesion()), rptCarteraVendedor)
+        Assert.Equal(10, DirectCast(rpt.DataSource, List(Of ElreNor.SaldosDetalles)).Single.DiasMora)
+        Assert.Equal("Total cuentas por pagar:", rpt.lbTipoCPTotal.Text)
+        Assert.False(rpt.lbDireccionTercero.Visible)
+        Assert.Contains("SOLO LOS VENCIDOS", Cabecera(rpt.subHeader))
+        Assert.Contains("Nit Desde:  1  Nit Hasta:  99", Cabecera(rpt.subHeader))
+    End Sub
+
 End Class
