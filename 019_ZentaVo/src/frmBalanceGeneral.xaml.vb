@@ -20,9 +20,9 @@ Public Class frmBalanceGeneral
 
     ''' <summary>
     ''' Never Nothing, because every assignment in this class is a new list or a result checked for
-    ''' Nothing.
+    ''' Nothing. Public, as the grid's DataContext binds it.
     ''' </summary>
-    Dim listaBalanceGeneral As New List(Of BalanceGeneral)
+    Public Property ListaBalanceGeneral As New List(Of BalanceGeneral)
     Dim cargoForm As Boolean
     Private Sub CrearCondicionesGrilla()
         ' Whole rows are coloured by Nivel: 0 and 1 blue, 2 orange, 3 green, all bold.
@@ -311,7 +311,7 @@ Public Class frmBalanceGeneral
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If cargoForm = False Then
-
+            Me.DataContext = Me
             CargarImagenesBotones()
             CrearGrillaBalanceGeneral()
             cbxMesCorte.ItemsSource = Parametros.ListaMeses

@@ -26,6 +26,9 @@ Public Class frmBalanceMesaMes
     ''' replaces it, and that result may be Nothing.
     ''' </summary>
     Public Property ListaBalancedePrueba() As New List(Of BalancesPrueba)
+    ''' <summary>The level and movements choice the XAML binds cbxNivel and chbIncluirMovimientos to.</summary>
+    Public Property Nivel As Object
+    Public Property IncluirMovimientos As Boolean
     <PermisoSistema(2280)> Private ModificarOficina As Boolean = True
     Private cargoForm As Boolean
     Private ListaCuentas As New List(Of PlanDeCuentas)
@@ -318,6 +321,7 @@ Public Class frmBalanceMesaMes
             ' Loaded can fire again when the control re-enters the visual tree. cargoForm keeps
             ' this setup to one successful run.
             If Not cargoForm Then
+                Me.DataContext = Me
                 CargarImagenesFormulario()
                 CrearGrillaBalancePrueba()
                 cbxNivel.ValordelControl = 6
