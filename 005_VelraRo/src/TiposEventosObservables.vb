@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Event kinds passed to IObserver.UpdateFromObservable. ActualizarTodos is 0 and every later
-''' member counts up by one from its position, ending with VerOpcionesHomeDesdeFrmPrincipal at 93.
+''' member counts up by one from its position, ending with PermisosSistemaActualizado at 96.
 ''' Inserting a member in the middle shifts the number of every member after it, so existing numbers
 ''' hold only when new kinds go at the end.
 ''' </summary>
@@ -101,4 +101,5 @@ Public Enum TiposEventosObservables
     VerOpcionesHomeDesdeFrmPrincipal
     NuevoEmpleado
     CerrarCentroCostoCreado
+    PermisosSistemaActualizado
 End Enum
