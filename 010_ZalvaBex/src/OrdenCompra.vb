@@ -153,6 +153,13 @@ Public Class OrdenDetalle
 
 	Public Property CantDesp As Decimal
 
+	''' <summary>The line itself, as the selection popup's Editar trigger (DetalleADestinoConverter) reads it; not sent to the API.</summary>
+	<Newtonsoft.Json.JsonIgnore> Public ReadOnly Property DatoAnalisar As Object
+		Get
+			Return Me
+		End Get
+	End Property
+
 	Private _ValorTotal As Decimal
 
 	Public Property ValorTotalFinal As Decimal

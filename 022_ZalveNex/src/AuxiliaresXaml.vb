@@ -39,3 +39,24 @@ Public NotInheritable Class PeldenixGeneral
     Public Shared ReadOnly Property ScreenScaleX As Double = 1.0
     Public Shared ReadOnly Property ScreenScaleY As Double = 1.0
 End Class
+
+''' <summary>
+''' Tells whether a line moved to the destination grid can be edited there (frmPopUpItemsSeleccionar's
+''' Editar button): True for an order line (OrdenDetalle), the only line the edit window takes.
+''' </summary>
+Public Class DetalleADestinoConverter
+    Inherits Markup.MarkupExtension
+    Implements IValueConverter
+
+    Public Overrides Function ProvideValue(serviceProvider As IServiceProvider) As Object
+        Return Me
+    End Function
+
+    Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.Convert
+        Return TypeOf value Is ZalvaBex.OrdenDetalle
+    End Function
+
+    Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
+        Throw New NotSupportedException()
+    End Function
+End Class

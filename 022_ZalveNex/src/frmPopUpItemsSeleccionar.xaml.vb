@@ -300,7 +300,7 @@ Public Class frmPopUpItemsSeleccionar
     End Sub
 
     ''' <summary>
-    ''' Only order lines get the Editar button (the grid's XAML Editar column is kept for orders), so Tag is cast to
+    ''' Only order lines get the Editar button, through the converter in the XAML, so Tag is cast to
     ''' OrdenDetalle. If the edit window returns Nothing, the row is left as it was.
     ''' </summary>
     Private Sub BtnEditar_Click(sender As Object, e As RoutedEventArgs)
