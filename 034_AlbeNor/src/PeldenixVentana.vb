@@ -102,10 +102,16 @@ Public NotInheritable Class PeldenixVentana
         Return Mostrar(ControlAMostrar, Titulo, PadreDeLaVentana, 0D, 0D, SinBordes, Maximizada, Margen, Ajuste, PorcentajePantalla, PorcentajeAlto, PorcentajeAncho)
     End Function
 
-    ''' <summary>Closes the window that shows Control; its Mostrar returns Resultado.</summary>
+    ''' <summary>
+    ''' Closes the window that shows Control; its Mostrar returns Resultado. A control that no window
+    ''' shows is a screen in a tab of the shell: its tab is closed.
+    ''' </summary>
     Public Shared Sub Cerrar(Resultado As Object, Control As Object)
         Dim ventana = VentanaAbierta(Control)
-        If ventana Is Nothing Then Return
+        If ventana Is Nothing Then
+            frmPrincipal.MenuPrincipalActual.CerrarTab(GetTagPeldenixMenu(Control))
+            Return
+        End If
         _resultados(ventana) = Resultado
         _sinCerrar.Remove(ventana)
         ventana.Close()
