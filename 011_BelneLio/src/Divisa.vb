@@ -14,6 +14,8 @@ Public Class Divisa
     Public Property CentavosLetras As Boolean
     Public Property Formato As String
     Public Property ComplementoMoneda As String
+    ''' <summary>Exchange rate of the currency, shown in the currencies grid of the company screen.</summary>
+    Public Property CambioMoneda As Decimal
 
 
     Public ReadOnly Property Id As String

@@ -457,6 +457,31 @@ Public Class PeldenixBusq
         End Set
     End Property
 
+    ''' <summary>False makes the control read-only (SoloLectura); True leaves SoloLectura as it is.</summary>
+    Public Shared ReadOnly EscribirProperty As DependencyProperty =
+        DependencyProperty.Register("Escribir", GetType(Boolean), GetType(PeldenixBusq),
+                                    New PropertyMetadata(True, Sub(d, e) If Not CBool(e.NewValue) Then DirectCast(d, PeldenixBusq).SoloLectura = True))
+    Public Property Escribir As Boolean
+        Get
+            Return CBool(GetValue(EscribirProperty))
+        End Get
+        Set(value As Boolean)
+            SetValue(EscribirProperty, value)
+        End Set
+    End Property
+
+    ''' <summary>False keeps the search window from opening (AbriendoBusqueda starts cancelled).</summary>
+    Public Shared ReadOnly BuscarProperty As DependencyProperty =
+        DependencyProperty.Register("Buscar", GetType(Boolean), GetType(PeldenixBusq), New PropertyMetadata(True))
+    Public Property Buscar As Boolean
+        Get
+            Return CBool(GetValue(BuscarProperty))
+        End Get
+        Set(value As Boolean)
+            SetValue(BuscarProperty, value)
+        End Set
+    End Property
+
     ''' <summary>ValordelControl as a bindable property; it follows the editor's value.</summary>
     Public Shared ReadOnly ValordelControlProperty As DependencyProperty =
         DependencyProperty.Register("ValordelControl", GetType(String), GetType(PeldenixBusq),
@@ -671,9 +696,10 @@ Public Class PeldenixBusq
         Dim eventArgs As New CancelEventArgs
         eventArgs.Cancel = False
 
-        ' Read-only controls start with Cancel already True. AbriendoBusqueda subscribers see that
+        ' Read-only controls and those with Buscar False start with Cancel already True. AbriendoBusqueda subscribers see that
         ' and may still change it.
         If _SoloLectura Then eventArgs.Cancel = True
+        If Not Buscar Then eventArgs.Cancel = True
 
         RaiseEvent AbriendoBusqueda(Me, eventArgs)
         If Not eventArgs.Cancel Then

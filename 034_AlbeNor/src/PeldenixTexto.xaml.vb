@@ -19,6 +19,32 @@ Public Class PeldenixTexto
         DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(PeldenixTexto),
                                     New PropertyMetadata(Nothing, AddressOf ItemsSource_Cambiado))
 
+    ''' <summary>False makes the control read-only (SoloLectura); True leaves SoloLectura as it is.</summary>
+    Public Shared ReadOnly EscribirProperty As DependencyProperty =
+        DependencyProperty.Register("Escribir", GetType(Boolean), GetType(PeldenixTexto),
+                                    New PropertyMetadata(True, Sub(d, e) If Not CBool(e.NewValue) Then DirectCast(d, PeldenixTexto).SoloLectura = True))
+    Public Property Escribir As Boolean
+        Get
+            Return CBool(GetValue(EscribirProperty))
+        End Get
+        Set(value As Boolean)
+            SetValue(EscribirProperty, value)
+        End Set
+    End Property
+
+    ''' <summary>In a list, whether typing finds the item that starts with the typed text.</summary>
+    Public Shared ReadOnly BuscarProperty As DependencyProperty =
+        DependencyProperty.Register("Buscar", GetType(Boolean), GetType(PeldenixTexto),
+                                    New PropertyMetadata(True, Sub(d, e) DirectCast(d, PeldenixTexto).cbxValor.IsTextSearchEnabled = CBool(e.NewValue)))
+    Public Property Buscar As Boolean
+        Get
+            Return CBool(GetValue(BuscarProperty))
+        End Get
+        Set(value As Boolean)
+            SetValue(BuscarProperty, value)
+        End Set
+    End Property
+
     Private _TipodeDatos As TipodeDato = TipodeDato.Cadena
     Private _ModoComboBox As Boolean
     Private _EsPassword As Boolean

@@ -24,6 +24,38 @@ Partial Public Class frmEmpresaParams
     Private cargoForm As Boolean = False
     Private MatrizRetencionActual As New ElreNor.MatrizRetencion
 
+    ''' <summary>
+    ''' The screen is the DataContext of its currency fields (set in UserControl_Loaded): these hold what
+    ''' the bound fields show, the grid's list of currencies, and whether the fields may be written
+    ''' (_Actualizar) and searched (_AccionNuevo), both under permission 2004 like saving.
+    ''' </summary>
+    Public Property NumeroMoneda As Object
+    Public Property NombreMoneda As String
+    Public Property SimboloMoneda As String
+    Public Property CodigoMoneda As String
+    Public Property CuentaIngresosMoneda As String
+    Public Property CuentaEgresosMoneda As String
+    Public Property NombreLocalMoneda As Object
+    Public Property NombreCentavosMoneda As Object
+    Public Property FormatoMoneda As Object
+    Public Property ComplementoMoneda As Object
+    Public Property CentavosEscrito As Object
+    Public ReadOnly Property _LstDivisas As List(Of BelneLio.Divisa)
+        Get
+            Return listaDivisas
+        End Get
+    End Property
+    Public ReadOnly Property _Actualizar As Boolean
+        Get
+            Return PuedeModificar
+        End Get
+    End Property
+    Public ReadOnly Property _AccionNuevo As Boolean
+        Get
+            Return PuedeModificar
+        End Get
+    End Property
+
 
     ''' <summary>
     ''' The XAML-named controls, including the tabs and buttons used by CargarImagenesFormulario and
