@@ -24,8 +24,20 @@ Public Class DocumentoInventario
     Public Property Oficina As Byte
     Public Property SecComprobante As Integer
     Public Property IdDocVenta As Integer
-    Public Property CodVenta As Integer
-    Public Property NumeroInterno As Integer
+    ''' <summary>
+    ''' The sale's voucher code and internal number, by which the offline upload finds its voucher: the
+    ''' sales form sets them as IdTipoComprobante and SecComprobante.
+    ''' </summary>
+    Public ReadOnly Property CodVenta As Integer
+        Get
+            Return IdTipoComprobante
+        End Get
+    End Property
+    Public ReadOnly Property NumeroInterno As Integer
+        Get
+            Return SecComprobante
+        End Get
+    End Property
     Public Property TipoDocumento As String
     Public Property Prefijo As String
     Public Property NumComprobante As String

@@ -2,6 +2,7 @@ Imports ApiServidor
 Imports Xunit
 
 ' Rules under the screens: the DIAN check digit, and the audit call of the shell's pending-audit button.
+<Collection("ApiServidor")>
 Public Class HelpersTests
 
     <Fact> ' 034-10, 034-27
