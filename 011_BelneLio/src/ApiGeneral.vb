@@ -1764,6 +1764,19 @@ Public Class ApiGeneral
         Return (resp, msgTerceros)
     End Function
 
+    ''' <summary>Deletes the given third parties.</summary>
+    Public Shared Function EliminarCliente(listaTerceros As List(Of Cliente)) As (ApiResponse, String)
+        Dim FirmaBusca = New With {.ListaTerceros = listaTerceros}
+        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarCliente", FirmaBusca)
+        Dim msgTerceros As String = ""
+        If resp.Resultado = ApiEstado.OK Then
+            msgTerceros = "Terceros eliminados correctamente"
+        Else
+            msgTerceros = resp.DetalleTexto
+        End If
+        Return (resp, msgTerceros)
+    End Function
+
     Public Shared Function ActualizarColumnaConNumerosConsecutivos(nombreTabla As String, columnaTabla As String, Optional columnaOrderBy As String = Nothing) As ApiResponse
         Dim firmaBusca = New With {.NombreTabla = nombreTabla, .NombreColumna = columnaTabla, .ColumnaOrderBy = columnaOrderBy}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizarColumnaConNumerosConsecutivos", firmaBusca)
@@ -1812,6 +1825,28 @@ Public Class ApiGeneral
     Public Shared Function EliminarClienteRetencion(Tercero As Long, TipoRetencion As Integer, Aplica As Boolean) As (ApiResponse, String)
         Dim FirmaBusca = New With {.Tercero = Tercero, .TipoRetencion = TipoRetencion, .Aplica = Aplica}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarRetencionCliente", FirmaBusca)
+        Dim msg As String = ""
+        If resp.Resultado = ApiEstado.OK Then
+            msg = "Retencion eliminada correctamente del tercero."
+        Else
+            msg = resp.DetalleTexto
+        End If
+        Return (resp, msg)
+    End Function
+    ''' <summary>Withholding rows of a third party (by its Secuencial); Secuencial 0 gives all its rows.</summary>
+    Public Shared Function GetClientesRetencion(Secuencial As Integer, SecuencialTercero As Integer) As (ApiResponse, List(Of ClientesRetencion))
+        Dim FirmaBusca = New With {.Secuencial = Secuencial, .SecuencialTercero = SecuencialTercero}
+        Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetClientesRetencion", FirmaBusca)
+        Dim lstRetenCLiente = New List(Of ClientesRetencion)
+        If resp.Resultado = ApiEstado.OK Then
+            lstRetenCLiente = JsonConvert.DeserializeObject(Of List(Of ClientesRetencion))(resp.ObjetoRes.ToString)
+        End If
+        Return (resp, lstRetenCLiente)
+    End Function
+    ''' <summary>Deletes one withholding row of a third party by its Secuencial.</summary>
+    Public Shared Function EliminarClientesRetencion(Secuencial As Integer) As (ApiResponse, String)
+        Dim FirmaBusca = New With {.Secuencial = Secuencial}
+        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarClientesRetencion", FirmaBusca)
         Dim msg As String = ""
         If resp.Resultado = ApiEstado.OK Then
             msg = "Retencion eliminada correctamente del tercero."

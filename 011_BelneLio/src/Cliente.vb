@@ -121,6 +121,14 @@ Public Class Cliente
     End Property
 
 
+    ''' <summary>The record number of the third party (Codigo), by which its withholding rows are asked for.</summary>
+    <Newtonsoft.Json.JsonIgnore>
+    Public ReadOnly Property Secuencial As Integer
+        Get
+            Return Codigo
+        End Get
+    End Property
+
     Public ReadOnly Property ID As String
         Get
 

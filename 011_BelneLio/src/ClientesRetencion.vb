@@ -2,6 +2,7 @@
 ''' Withholding setup for one third party and tax type, naming the product and service concepts.
 ''' </summary>
 Public Class ClientesRetencion
+    Public Property Secuencial As Integer
     Public Property Tercero As Int64
     Public Property TipoImpuesto As Byte
     Public Property ConceptoProductos As Int16

@@ -27,7 +27,7 @@ Partial Public Class PeldenixModulo
                     ' example, a last Codigo of 41 gives 42.
                     Dim codigoUnidad = ApiGeneral.ListaTablas(ApiGeneral.ListaTablas.Count - 1).Codigo + 1
                     resultado = True
-                    Await Task.Run(Function() ZalvaBex.ApiFacturacion.SetDatosTablaFacturaLatam(codigoUnidad))
+                    Await Task.Run(Function() ZalvaBex.ApiFacturador.GuardarEditarUnidadesLatam(New UnidadMedidaFl With {.idFl = codigoUnidad}, 0))
 
                 End If
             End If

@@ -513,9 +513,8 @@ Partial Public Class frmPrincipal
             .Where(Function(m) m.CodigoEmpresa = Parametros.EmpresaIngreso.Codigo) _
             .ToList()
 
-        ' An entry of the same screen (Formulario and Parametro) is removed first so it is not listed
-        ' twice; NombreCompilado is the module DLL, shared by all its screens.
-        RecientesEmpresas.RemoveAll(Function(m) m.Formulario = menuActual.Formulario AndAlso m.Parametro = menuActual.Parametro)
+        ' An entry with the same NombreCompilado is removed first so it is not listed twice.
+        RecientesEmpresas.RemoveAll(Function(m) m.NombreCompilado = menuActual.NombreCompilado)
 
         ' Index 0 is the oldest, so at most three entries per company remain. Example: [A,B,C]
         ' plus D gives [B,C,D], and [A,B,C] plus B gives [A,C,B].

@@ -25,7 +25,7 @@ Partial Public Class frmTerceroReg
 
         Dim resp As (ApiResponse, String)
 
-        resp = Await Task.Run(Function() ApiGeneral.EliminarClienteRetencion(retencionTercero.Tercero, retencionTercero.TipoImpuesto, retencionTercero.Aplica))
+        resp = Await Task.Run(Function() ApiGeneral.EliminarClientesRetencion(retencionTercero.Secuencial))
 
         If resp.Item1.Resultado = ApiEstado.OK Then
 
@@ -41,7 +41,7 @@ Partial Public Class frmTerceroReg
         ' With no current tercero the grid is left untouched.
         If IsNothing(TerceroActual) Then Return True
 
-        Dim resp = Await Task.Run(Of (ApiResponse, List(Of ClientesRetencion)))(Function() ApiGeneral.GetRetencionCliente(TerceroActual.Identificacion))
+        Dim resp = Await Task.Run(Of (ApiResponse, List(Of ClientesRetencion)))(Function() ApiGeneral.GetClientesRetencion(0, TerceroActual.Secuencial))
 
         If resp.Item1.Resultado = ApiEstado.OK Then
             Me.gridRetencionesCliente.Datos = Nothing
@@ -106,7 +106,7 @@ Partial Public Class frmTerceroReg
 
         PeldenixCargando.SetCargando(Me, "Eliminando Tercero...")
 
-        Dim resp = Await Task.Run(Of (ApiResponse, String))(Function() ApiGeneral.EliminarTerceroSinMovimiento(Terceros))
+        Dim resp = Await Task.Run(Of (ApiResponse, String))(Function() ApiGeneral.EliminarCliente(Terceros))
 
         ' The overlay is removed before the result is checked, so it is gone on both success and
         ' error.

@@ -58,7 +58,7 @@ Partial Public Class frmTerceroReg
 
         If IsNothing(frmHuella) Then Exit Sub
 
-        Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.GuardarHuellaTercero(TerceroActual.Identificacion, Convert.ToBase64String(Text.Encoding.ASCII.GetBytes(frmHuella))))
+        Dim Respuesta = Await Task.Run(Function() GuardarHuellaTercero(frmHuella.Huella.VerificationView))
         If Respuesta.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Huella guardada correctamente.", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
@@ -69,6 +69,11 @@ Partial Public Class frmTerceroReg
 #End Region
 
 #Region "FUNCIONES PRIVADAS"
+    ''' <summary>Stores the enrolled fingerprint template (XML) of the current third party, in base 64 as the server keeps it.</summary>
+    Private Function GuardarHuellaTercero(huella As String) As ApiResponse
+        Return Seguridad.Seguridad.GuardarHuellaTercero(TerceroActual.Identificacion, Convert.ToBase64String(Text.Encoding.ASCII.GetBytes(huella)))
+    End Function
+
     ''' <summary>
     ''' An Async Sub has no Task to carry exceptions, so load errors are caught here and shown
     ''' instead.

@@ -107,6 +107,22 @@ Public Class ApiGeneralTests
         Assert.Equal(800, CLng(Cuerpo(Set_ & "EliminarRelacionTercero")("IdentificacionRelaciona")))
     End Sub
 
+    <Fact> ' 034-10 (frmTerceroReg: withholding rows by Secuencial, deleting the party)
+    Public Sub RetencionesPorSecuencialYBorradoDelTercero()
+        Srv.FijarRespuestaOk(Get_ & "GetClientesRetencion", {New With {.Secuencial = 5, .Tercero = 900, .TipoImpuesto = 1}})
+        Assert.Equal(5, ApiGeneral.GetClientesRetencion(0, New Cliente With {.Codigo = 12}.Secuencial).Item2.Single.Secuencial)
+        Assert.Equal(0, CInt(Cuerpo(Get_ & "GetClientesRetencion")("Secuencial")))
+        Assert.Equal(12, CInt(Cuerpo(Get_ & "GetClientesRetencion")("SecuencialTercero")))
+        Srv.FijarRespuesta(Get_ & "GetClientesRetencion", Fallo)
+        Assert.Empty(ApiGeneral.GetClientesRetencion(0, 12).Item2)
+        Srv.FijarRespuesta(Set_ & "EliminarClientesRetencion", Fallo)
+        Assert.Equal("fallo", ApiGeneral.EliminarClientesRetencion(5).Item2)
+        Assert.Equal(5, CInt(Cuerpo(Set_ & "EliminarClientesRetencion")("Secuencial")))
+        Srv.FijarRespuestaOk(Set_ & "EliminarCliente", Nothing)
+        Assert.Equal(ApiEstado.OK, ApiGeneral.EliminarCliente(New List(Of Cliente) From {New Cliente With {.Identificacion = 700}}).Item1.Resultado)
+        Assert.Equal(700, CLng(Cuerpo(Set_ & "EliminarCliente")("ListaTerceros")(0)("Identificacion")))
+    End Sub
+
     <Fact> ' 011-04
     Public Sub CatalogosYTablas()
         ApiGeneral.ListaCatalogo = New List(Of Catalogo)

@@ -274,4 +274,13 @@ Public Class ApiFacturacionTests
         Assert.True(pc Is Nothing OrElse pc.Nombre = Environment.MachineName)
     End Sub
 
+    <Fact> ' 034 (PeldenixModulo: FacturaLatam unit of measure created with its table entry)
+    Public Sub UnidadDeMedidaLatamSeGuardaConSuCodigo()
+        Srv.FijarRespuestaOk(SetF & "GuardarEditarUnidadesLatam", Nothing)
+        Assert.Equal(ApiEstado.OK, ApiFacturador.GuardarEditarUnidadesLatam(New UnidadMedidaFl With {.idFl = 42}, 0).Resultado)
+        Dim enviado = Cuerpo(SetF & "GuardarEditarUnidadesLatam")
+        Assert.Equal(42, CInt(enviado("Unidad")("idFl")))
+        Assert.Equal(0, CInt(enviado("Accion")))
+    End Sub
+
 End Class
