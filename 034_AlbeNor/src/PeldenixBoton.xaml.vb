@@ -55,6 +55,16 @@ Public Class PeldenixBoton
         GetType(PeldenixBoton),
         New PropertyMetadata(12.0R)) ' Valor por defecto
 
+    ''' <summary>True: Esc in the window clicks the button (the inner Button's IsCancel).</summary>
+    Public Property EsCancelar As Boolean
+        Get
+            Return BotonRaiz.IsCancel
+        End Get
+        Set(value As Boolean)
+            BotonRaiz.IsCancel = value
+        End Set
+    End Property
+
     Public Property Texto1 As String
         Get
             Return CType(GetValue(Texto1Property), String)

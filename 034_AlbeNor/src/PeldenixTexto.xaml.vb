@@ -77,6 +77,8 @@ Public Class PeldenixTexto
     Public Property ValorMaximo As Object
     ''' <summary>While True (a dialog opened from EntraControl is showing), the focus leaving and coming back raises no event.</summary>
     Public Property cancelaFocus As Boolean
+    ''' <summary>True: the space key types nothing (names that may not hold spaces).</summary>
+    Public Property TextoNoEspacio As Boolean
     ''' <summary>True when the last visit to the control changed its value.</summary>
     Public ReadOnly Property ControlCambioValor As Boolean
 
@@ -705,6 +707,7 @@ Public Class PeldenixTexto
 
     Private Sub Editor_PreviewKeyDown(sender As Object, e As KeyEventArgs)
         RaiseEvent PresionaTecla(Me, e)
+        If TextoNoEspacio AndAlso e.Key = Key.Space AndAlso sender Is txtValor Then e.Handled = True
         If e.Handled OrElse Not DesencadenaPresionaTeclaConEnter Then Return
         If e.Key = Key.Enter AndAlso Not (Multiline AndAlso sender Is txtValor) Then
             If ControlDestinoFoco IsNot Nothing Then
