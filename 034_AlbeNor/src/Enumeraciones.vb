@@ -38,11 +38,23 @@ Public Enum TipodeDato
     SiNo
 End Enum
 
+''' <summary>What an empty PeldenixTexto gives on leaving (FormaTextoVacio); unset, neither.</summary>
+Public Enum FormaTextoVacio
+    ''' <summary>Its value is Nothing.</summary>
+    DevolverNull = 1
+    ''' <summary>It stands in error and shows MensajedeError.</summary>
+    MensajeError
+End Enum
+
 ''' <summary>Horizontal alignment of a control's text or title.</summary>
 Public Enum AlinearTexto
     Izquierda
     Centro
     Derecha
+    ''' <summary>The same alignments under their English names, as older screens write them.</summary>
+    Left = Izquierda
+    Center = Centro
+    Right = Derecha
 End Enum
 
 ''' <summary>Kind of search of PeldenixBusq; its name is shown next to "No Encontrado" (0 shows nothing).</summary>

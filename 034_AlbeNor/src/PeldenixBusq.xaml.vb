@@ -55,6 +55,48 @@ Public Class PeldenixBusq
     Private _BusquedaSobreValores As Boolean = False
     Public Property ControlDestinoFoco As UIElement
 
+    ''' <summary>
+    ''' ListaDatos, TextoLabel, TextodelControl and AnchoCamposBusqueda as bindable properties: a
+    ''' value from a binding goes through the property as code setting it does.
+    ''' </summary>
+    Public Shared ReadOnly ListaDatosProperty As DependencyProperty =
+        DependencyProperty.Register("ListaDatos", GetType(Object), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).ListaDatos = e.NewValue))
+    Public Shared ReadOnly TextoLabelProperty As DependencyProperty =
+        DependencyProperty.Register("TextoLabel", GetType(String), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).TextoLabel = CStr(e.NewValue)))
+    Public Shared ReadOnly TextodelControlProperty As DependencyProperty =
+        DependencyProperty.Register("TextodelControl", GetType(String), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).TextodelControl = CStr(e.NewValue)))
+    ''' <summary>Width of each field (column) of the search window; 0 leaves the columns as they are.</summary>
+    Public Shared ReadOnly AnchoCamposBusquedaProperty As DependencyProperty =
+        DependencyProperty.Register("AnchoCamposBusqueda", GetType(Double), GetType(PeldenixBusq), New PropertyMetadata(0.0))
+    Public Property AnchoCamposBusqueda As Double
+        Get
+            Return CDbl(GetValue(AnchoCamposBusquedaProperty))
+        End Get
+        Set(value As Double)
+            SetValue(AnchoCamposBusquedaProperty, value)
+        End Set
+    End Property
+
+    ''' <summary>Most characters the code box takes (0: no limit).</summary>
+    Public Property MaxLength As Integer
+        Get
+            Return Texto.MaxLength
+        End Get
+        Set(value As Integer)
+            Texto.MaxLength = value
+        End Set
+    End Property
+
+    ''' <summary>"CODIGO": a typed entry is searched among the rows' values (PropiedadValor), as BusquedaSobreValores.</summary>
+    Public Property BusquedaBy As String
+        Get
+            Return If(BusquedaSobreValores, "CODIGO", Nothing)
+        End Get
+        Set(value As String)
+            BusquedaSobreValores = String.Equals(value, "CODIGO", StringComparison.OrdinalIgnoreCase)
+        End Set
+    End Property
+
     Public Property ListaDatos As Object
         Get
             Return _ListaDatos
@@ -733,6 +775,7 @@ Public Class PeldenixBusq
                 busqObject.ColumnaValor = _PropiedadValor
                 busqObject.BusquedaSobreValores = _BusquedaSobreValores
                 busqObject.ModoBusqueda = _ModoBusqueda
+                busqObject.AnchoColumnas = AnchoCamposBusqueda
 
                 Dim valor As Object = PeldenixVentana.Mostrar(busqObject, TituloVentana, Me, 0, 0, False, False, 0, SizeToContent.Manual, 60, 0, 0)
                 'Establecemos La descripcion

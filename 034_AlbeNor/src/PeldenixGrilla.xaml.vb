@@ -553,6 +553,15 @@ Public Class PeldenixGrilla
             Return grid.VisibleItems
         End Get
     End Property
+    ''' <summary>Columnas as a bindable property (a Binding or a Style Setter gives the grid its list).</summary>
+    Public Shared ReadOnly ColumnasProperty As DependencyProperty =
+        DependencyProperty.Register("Columnas", GetType(ListaColumnaGrilla), GetType(PeldenixGrilla), New PropertyMetadata(Nothing, AddressOf Columnas_Cambiado))
+
+    Private Shared Sub Columnas_Cambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+        Dim grilla = DirectCast(d, PeldenixGrilla)
+        If e.NewValue IsNot Nothing AndAlso e.NewValue IsNot grilla._Columnas Then grilla.Columnas = e.NewValue
+    End Sub
+
     <Category("PeldenixPropiedades")>
     Public Property Columnas As ListaColumnaGrilla
         Get
@@ -626,6 +635,7 @@ Public Class PeldenixGrilla
         End Set
     End Property
     <Category("PeldenixPropiedades")>
+    <TypeConverter(GetType(ConvertidorGenerarColumnas))>
     Public Property AutoGenerarColumnas As AutoGenerateColumnsMode
         Get
             Return grid.AutoGenerateColumns
@@ -662,6 +672,7 @@ Public Class PeldenixGrilla
         End Set
     End Property
     <Category("PeldenixPropiedades")>
+    <TypeConverter(GetType(ConvertidorPosicionFilaNueva))>
     Public Property PermiteAgregarFilas As NewItemRowPosition
         Get
             Return view.NewItemRowPosition
@@ -1001,6 +1012,8 @@ Public Class PeldenixGrilla
         End If
         '   Se establece que la grilla debe actualizarse cada vez que se actualiza el objeto Columnas
         AddHandler _Columnas.CambioLista, AddressOf CambioListaColumnas
+        ' The XAML's column elements are added to this same list.
+        SetCurrentValue(ColumnasProperty, _Columnas)
     End Sub
     ''' <summary>
     ''' Loaded can fire each time the control re-enters the visual tree. cargoControl keeps the

@@ -57,6 +57,7 @@ Public Class PeldenixTexto
     Private _ValorRequerido As String
     Private _ValorOpcional As String
     Private _AlineacionTitulo As AlinearTexto
+    Private _Titulo As String
     ' True while the editor itself writes ValordelControl, so the editor is not rewritten under the caret.
     Private _desdeEditor As Boolean
     Private _valorAlEntrar As Object
@@ -79,11 +80,48 @@ Public Class PeldenixTexto
     Public Property cancelaFocus As Boolean
     ''' <summary>True: the space key types nothing (names that may not hold spaces).</summary>
     Public Property TextoNoEspacio As Boolean
+    ''' <summary>A pattern the text must match on leaving; otherwise the field is in error.</summary>
+    Public Property ExpresionRegular As String
+    ''' <summary>Text shown (as the tooltip) while the field is in error.</summary>
+    Public Property MensajedeError As String
+    ''' <summary>Title shown while the field is in error; the normal title comes back when it is not.</summary>
+    Public Property TituloConError As String
+    ''' <summary>What the field does when left empty: give Nothing, or stand in error.</summary>
+    Public Property FormaTextoVacio As FormaTextoVacio
+    ''' <summary>True: pasted text goes through the checks of typed text (digits only in numbers, upper case).</summary>
+    Public Property ManejarPegado As Boolean
+    ''' <summary>The value a number field takes when it is left empty.</summary>
+    Public Property ValorAsignadoEnCero As Decimal
+    ''' <summary>Raised on leaving a list whose value is none of its items.</summary>
+    Public Event EstadoInvalido(sender As Object, e As EventArgs)
+
+    ''' <summary>Attached: True makes Enter in the element move the focus to the next control, as Tab does.</summary>
+    Public Shared ReadOnly IsTabProperty As DependencyProperty =
+        DependencyProperty.RegisterAttached("IsTab", GetType(Boolean), GetType(PeldenixTexto), New PropertyMetadata(False, AddressOf IsTab_Cambiado))
+    Public Shared Function GetIsTab(elemento As DependencyObject) As Boolean
+        Return CBool(elemento.GetValue(IsTabProperty))
+    End Function
+    Public Shared Sub SetIsTab(elemento As DependencyObject, valor As Boolean)
+        elemento.SetValue(IsTabProperty, valor)
+    End Sub
+    Private Shared Sub IsTab_Cambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+        Dim elemento = TryCast(d, UIElement)
+        If elemento Is Nothing Then Return
+        RemoveHandler elemento.KeyDown, AddressOf EnterComoTab
+        If CBool(e.NewValue) Then AddHandler elemento.KeyDown, AddressOf EnterComoTab
+    End Sub
+    ''' <summary>Enter that nothing inside handled moves the focus on.</summary>
+    Private Shared Sub EnterComoTab(sender As Object, e As KeyEventArgs)
+        If e.Key <> Key.Enter Then Return
+        Dim enfocado = TryCast(Keyboard.FocusedElement, UIElement)
+        If enfocado IsNot Nothing AndAlso enfocado.MoveFocus(New TraversalRequest(FocusNavigationDirection.Next)) Then e.Handled = True
+    End Sub
     ''' <summary>True when the last visit to the control changed its value.</summary>
     Public ReadOnly Property ControlCambioValor As Boolean
 
     Public Sub New()
         InitializeComponent()
+        DataObject.AddPastingHandler(txtValor, AddressOf TxtValor_Pegando)
         MostrarEditor()
         ' The empty value of the default type ("" for text) from the start.
         CoerceValue(ValordelControlProperty)
@@ -96,6 +134,7 @@ Public Class PeldenixTexto
         End Get
         Set(value As String)
             lbTitulo.Text = value
+            _Titulo = value
         End Set
     End Property
 
@@ -446,9 +485,11 @@ Public Class PeldenixTexto
         End Get
         Set(value As Boolean)
             _TieneError = value
+            If Not String.IsNullOrEmpty(TituloConError) Then lbTitulo.Text = If(value, TituloConError, _Titulo)
             Dim editor = EditorActual()
             If value Then
                 editor.BorderBrush = Brushes.Red
+                If Not String.IsNullOrEmpty(MensajedeError) Then Me.ToolTip = MensajedeError
             Else
                 editor.ClearValue(Control.BorderBrushProperty)
                 Me.ToolTip = _MensajedeAyuda
@@ -555,6 +596,8 @@ Public Class PeldenixTexto
     Private Shared Function ValordelControl_Ajustar(d As DependencyObject, valor As Object) As Object
         Dim ctrl = DirectCast(d, PeldenixTexto)
         If ctrl._ModoComboBox Then Return valor
+        If ctrl.FormaTextoVacio = FormaTextoVacio.DevolverNull AndAlso Not ctrl.EsNumero() AndAlso
+           (valor Is Nothing OrElse (TypeOf valor Is String AndAlso String.IsNullOrWhiteSpace(CStr(valor)))) Then Return Nothing
         If ctrl.EsNumero() Then
             Dim numero As Decimal
             If TypeOf valor Is String Then
@@ -642,7 +685,11 @@ Public Class PeldenixTexto
             If ValorMinimo IsNot Nothing AndAlso comparable.CompareTo(Convert.ChangeType(ValorMinimo, valor.GetType())) < 0 Then fuera = True
             If ValorMaximo IsNot Nothing AndAlso comparable.CompareTo(Convert.ChangeType(ValorMaximo, valor.GetType())) > 0 Then fuera = True
         End If
-        TieneErrorControl = (vacio AndAlso _EsObligatorio) OrElse fuera
+        If Not vacio AndAlso Not _ModoComboBox AndAlso Not String.IsNullOrEmpty(ExpresionRegular) AndAlso
+           Not Text.RegularExpressions.Regex.IsMatch(valor.ToString(), ExpresionRegular) Then fuera = True
+        If _ModoComboBox AndAlso valor IsNot Nothing AndAlso valor.ToString() <> "" AndAlso cbxValor.SelectedItem Is Nothing Then RaiseEvent EstadoInvalido(Me, EventArgs.Empty)
+        If EsNumero() AndAlso Not _ModoComboBox AndAlso txtValor.Text.Trim() = "" Then SetCurrentValue(ValordelControlProperty, ValorAsignadoEnCero)
+        TieneErrorControl = (vacio AndAlso (_EsObligatorio OrElse FormaTextoVacio = FormaTextoVacio.MensajeError)) OrElse fuera
         If EsNumero() AndAlso Not _ModoComboBox Then MostrarValor()
     End Sub
 #End Region
@@ -664,6 +711,19 @@ Public Class PeldenixTexto
             Dim formato = CultureInfo.CurrentCulture.NumberFormat
             e.Handled = Not e.Text.All(Function(c) Char.IsDigit(c) OrElse formato.NumberDecimalSeparator.Contains(c) OrElse
                                                      formato.NumberGroupSeparator.Contains(c) OrElse c = "-"c)
+        End If
+    End Sub
+
+    ''' <summary>With ManejarPegado, a paste into a number field takes digits, separators and a sign only, and upper case fields paste in upper case.</summary>
+    Private Sub TxtValor_Pegando(sender As Object, e As DataObjectPastingEventArgs)
+        If Not ManejarPegado OrElse Not e.DataObject.GetDataPresent(DataFormats.UnicodeText) Then Return
+        Dim texto = CStr(e.DataObject.GetData(DataFormats.UnicodeText))
+        If EsNumero() Then
+            Dim formato = CultureInfo.CurrentCulture.NumberFormat
+            If Not texto.All(Function(c) Char.IsDigit(c) OrElse formato.NumberDecimalSeparator.Contains(c) OrElse
+                                          formato.NumberGroupSeparator.Contains(c) OrElse c = "-"c) Then e.CancelCommand()
+        ElseIf txtValor.CharacterCasing = CharacterCasing.Upper OrElse _TipodeDatos = TipodeDato.CadenaMayuscula Then
+            e.DataObject = New DataObject(DataFormats.UnicodeText, texto.ToUpper())
         End If
     End Sub
 
