@@ -55,6 +55,48 @@ Public Class PeldenixBusq
     Private _BusquedaSobreValores As Boolean = False
     Public Property ControlDestinoFoco As UIElement
 
+    ''' <summary>
+    ''' ListaDatos, TextoLabel, TextodelControl and AnchoCamposBusqueda as bindable properties: a
+    ''' value from a binding goes through the property as code setting it does.
+    ''' </summary>
+    Public Shared ReadOnly ListaDatosProperty As DependencyProperty =
+        DependencyProperty.Register("ListaDatos", GetType(Object), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).ListaDatos = e.NewValue))
+    Public Shared ReadOnly TextoLabelProperty As DependencyProperty =
+        DependencyProperty.Register("TextoLabel", GetType(String), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).TextoLabel = CStr(e.NewValue)))
+    Public Shared ReadOnly TextodelControlProperty As DependencyProperty =
+        DependencyProperty.Register("TextodelControl", GetType(String), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).TextodelControl = CStr(e.NewValue)))
+    ''' <summary>Width of each field (column) of the search window; 0 leaves the columns as they are.</summary>
+    Public Shared ReadOnly AnchoCamposBusquedaProperty As DependencyProperty =
+        DependencyProperty.Register("AnchoCamposBusqueda", GetType(Double), GetType(PeldenixBusq), New PropertyMetadata(0.0))
+    Public Property AnchoCamposBusqueda As Double
+        Get
+            Return CDbl(GetValue(AnchoCamposBusquedaProperty))
+        End Get
+        Set(value As Double)
+            SetValue(AnchoCamposBusquedaProperty, value)
+        End Set
+    End Property
+
+    ''' <summary>Most characters the code box takes (0: no limit).</summary>
+    Public Property MaxLength As Integer
+        Get
+            Return Texto.MaxLength
+        End Get
+        Set(value As Integer)
+            Texto.MaxLength = value
+        End Set
+    End Property
+
+    ''' <summary>"CODIGO": a typed entry is searched among the rows' values (PropiedadValor), as BusquedaSobreValores.</summary>
+    Public Property BusquedaBy As String
+        Get
+            Return If(BusquedaSobreValores, "CODIGO", Nothing)
+        End Get
+        Set(value As String)
+            BusquedaSobreValores = String.Equals(value, "CODIGO", StringComparison.OrdinalIgnoreCase)
+        End Set
+    End Property
+
     Public Property ListaDatos As Object
         Get
             Return _ListaDatos
@@ -457,6 +499,31 @@ Public Class PeldenixBusq
         End Set
     End Property
 
+    ''' <summary>False makes the control read-only (SoloLectura); True leaves SoloLectura as it is.</summary>
+    Public Shared ReadOnly EscribirProperty As DependencyProperty =
+        DependencyProperty.Register("Escribir", GetType(Boolean), GetType(PeldenixBusq),
+                                    New PropertyMetadata(True, Sub(d, e) If Not CBool(e.NewValue) Then DirectCast(d, PeldenixBusq).SoloLectura = True))
+    Public Property Escribir As Boolean
+        Get
+            Return CBool(GetValue(EscribirProperty))
+        End Get
+        Set(value As Boolean)
+            SetValue(EscribirProperty, value)
+        End Set
+    End Property
+
+    ''' <summary>False keeps the search window from opening (AbriendoBusqueda starts cancelled).</summary>
+    Public Shared ReadOnly BuscarProperty As DependencyProperty =
+        DependencyProperty.Register("Buscar", GetType(Boolean), GetType(PeldenixBusq), New PropertyMetadata(True))
+    Public Property Buscar As Boolean
+        Get
+            Return CBool(GetValue(BuscarProperty))
+        End Get
+        Set(value As Boolean)
+            SetValue(BuscarProperty, value)
+        End Set
+    End Property
+
     ''' <summary>ValordelControl as a bindable property; it follows the editor's value.</summary>
     Public Shared ReadOnly ValordelControlProperty As DependencyProperty =
         DependencyProperty.Register("ValordelControl", GetType(String), GetType(PeldenixBusq),
@@ -671,9 +738,10 @@ Public Class PeldenixBusq
         Dim eventArgs As New CancelEventArgs
         eventArgs.Cancel = False
 
-        ' Read-only controls start with Cancel already True. AbriendoBusqueda subscribers see that
+        ' Read-only controls and those with Buscar False start with Cancel already True. AbriendoBusqueda subscribers see that
         ' and may still change it.
         If _SoloLectura Then eventArgs.Cancel = True
+        If Not Buscar Then eventArgs.Cancel = True
 
         RaiseEvent AbriendoBusqueda(Me, eventArgs)
         If Not eventArgs.Cancel Then
@@ -707,6 +775,7 @@ Public Class PeldenixBusq
                 busqObject.ColumnaValor = _PropiedadValor
                 busqObject.BusquedaSobreValores = _BusquedaSobreValores
                 busqObject.ModoBusqueda = _ModoBusqueda
+                busqObject.AnchoColumnas = AnchoCamposBusqueda
 
                 Dim valor As Object = PeldenixVentana.Mostrar(busqObject, TituloVentana, Me, 0, 0, False, False, 0, SizeToContent.Manual, 60, 0, 0)
                 'Establecemos La descripcion
