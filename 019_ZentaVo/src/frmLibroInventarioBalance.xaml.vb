@@ -101,6 +101,7 @@ Public Class frmLibroInventarioBalance
         ' Loaded can fire again when the control is re-shown; this flag keeps images, columns,
         ' lists and the observer subscription from being set up twice.
         If cargoForm Then Exit Sub
+        Me.DataContext = Me
         CargarImagenesFormulario()
         CrearGrillaLibroInventarioBalance()
         MesTrabajo = Parametros.FechaTrabajo.ToString("MMMM")
