@@ -104,12 +104,16 @@ Public NotInheritable Class PeldenixVentana
 
     ''' <summary>
     ''' Closes the window that shows Control; its Mostrar returns Resultado. A control that no window
-    ''' shows is a screen in a tab of the shell: its tab is closed.
+    ''' shows is a screen in a tab of the shell (or inside one): the tab that holds it is closed.
     ''' </summary>
     Public Shared Sub Cerrar(Resultado As Object, Control As Object)
         Dim ventana = VentanaAbierta(Control)
         If ventana Is Nothing Then
-            frmPrincipal.MenuPrincipalActual.CerrarTab(GetTagPeldenixMenu(Control))
+            Dim pestana = TryCast(Control, DependencyObject)
+            While pestana IsNot Nothing AndAlso Not TypeOf pestana Is DevExpress.Xpf.Docking.DocumentPanel
+                pestana = LogicalTreeHelper.GetParent(pestana)
+            End While
+            If pestana IsNot Nothing Then frmPrincipal.MenuPrincipalActual.CerrarTab(CType(pestana, DevExpress.Xpf.Docking.DocumentPanel).Tag)
             Return
         End If
         _resultados(ventana) = Resultado
