@@ -32,6 +32,11 @@ Public Class Presentacion
         End Set
     End Property
 
+    ''' <summary>
+    ''' Company the presentation is saved for (the import stamps the session company on each row).
+    ''' </summary>
+    Public Property EmpresaID As Integer
+
     Public Property CodigoPresentacion() As Integer
         Get
             Return _CodigoPresentacion

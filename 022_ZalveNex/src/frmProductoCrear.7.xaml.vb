@@ -196,8 +196,9 @@ Public Class ProductosFinales
         Respuesta.Detalle.Clear()
 
         For Each ImportProducto In Importaciones
-            ' The product code in the table is always replaced by the selected product; the
-            ' company is the session's.
+            ' The company and product ID in the table are always replaced by the session company
+            ' and the selected product.
+            ImportProducto.EmpresaID = Actual.Sesion.Empresa.ID
             ImportProducto.Producto = Me.Producto.ID
             Dim result As ApiResponse = ApiFacturacion.GuardarPresentacion(ImportProducto).Item1
             If result.Resultado <> ApiEstado.OK Then
@@ -215,5 +216,21 @@ Public Class ProductosFinales
         Return (Respuesta, Correctos)
     End Function
 
+End Class
+
+''' <summary>
+''' The open session as the import reads it: Sesion.Empresa.ID is the code of the company the user
+''' entered with.
+''' </summary>
+Public Class Actual
+    Public Class Sesion
+        Public Class Empresa
+            Public Shared ReadOnly Property ID As Integer
+                Get
+                    Return Parametros.EmpresaIngreso.Codigo
+                End Get
+            End Property
+        End Class
+    End Class
 End Class
 #End Region

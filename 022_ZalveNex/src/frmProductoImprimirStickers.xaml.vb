@@ -179,6 +179,8 @@ Public Class frmProductoImprimirStickers
         Dim Puerto As String
         Puerto = RegistroWindows.Inventario.PuertoImpEtiquetas
         If Trim(Puerto) = "" Then Puerto = "LPT4"
+        'Solo para Pruebas
+        Puerto = "C:\Zebra.txt"
         ' An empty list returns before FileOpen, so the output file is left untouched and nothing
         ' is sent.
         If RcsEtq.Count = 0 Then
@@ -236,6 +238,8 @@ Err_ImprimirZebra:
         Dim Puerto As String
         Puerto = RegistroWindows.Inventario.PuertoImpEtiquetas
         If Trim(Puerto) = "" Then Puerto = "LPT4"
+        'Solo para Pruebas
+        Puerto = "C:\Zebra.txt"
         If RcsEtq.Count = 0 Then
             Exit Sub
         End If

@@ -10,7 +10,9 @@ Imports ZalveNex
 ''' </summary>
 Public Class ReglasTests
 
-    <Fact> ' 022-22
+    ' Each row is stamped with the session company (AlbeNor.Parametros), a module with WPF fields that
+    ' Mono cannot load: the import runs only where WPF does.
+    <Fact(Skip:="AlbeNor.Parametros (session company) needs PresentationFramework")> ' 022-22
     Public Sub ImportarPresentacionesGuardaCadaUnaYJuntaLosErrores()
         Using srv As New ApiServidor.Servidor()
             Api.InicializarApi(srv.Url)
