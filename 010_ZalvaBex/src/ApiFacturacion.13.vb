@@ -117,6 +117,32 @@ Partial Public Class ApiFacturacion
         Return Api_Resp
     End Function
 
+    ''' <summary>
+    ''' Next number of the voucher and prefix for this document type in the session's company; 0 on
+    ''' a failed call.
+    ''' </summary>
+    Public Shared Function GetSecuencial(TipoDoc As String, Comprobante As String, Prefijo As String, Sesion As SesionFacturacion) As (ApiResponse, Integer)
+        Dim objEnvio = New With {.TipoDoc = TipoDoc, .Comprobante = Comprobante, .Prefijo = Prefijo, .cKeyEmpresa = Sesion.cKeyEmpresa}
+        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetSecuencial", objEnvio)
+        Dim secuencial As Integer
+        If Api_Resp.Resultado = ApiEstado.OK Then
+            secuencial = JsonConvert.DeserializeObject(Of Integer)(Api_Resp.ObjetoRes.ToString)
+        End If
+        Return (Api_Resp, secuencial)
+    End Function
+
+    Public Shared Function ValidaNumeroUnicoTercero(Tercero As Long, NumeroComprobante As String, TipoDoc As String, Sesion As SesionFacturacion) As ApiResponse
+        Dim objEnvio = New With {.Tercero = Tercero, .NumComprobante = NumeroComprobante, .TipoDoc = TipoDoc, .cKeyEmpresa = Sesion.cKeyEmpresa}
+        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidaNumeroUnicoTercero", objEnvio)
+        Return Api_Resp
+    End Function
+
+    Public Shared Function ValidaPrefijoNumeroUnicoTercero(Prefijo As String, NumeroComprobante As String, TipoDoc As String, cKeyEmpresa As String) As ApiResponse
+        Dim objEnvio = New With {.Prefijo = Prefijo, .NumeroComprobante = NumeroComprobante, .TipoDoc = TipoDoc, .cKeyEmpresa = cKeyEmpresa}
+        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidaPrefijoNumeroUnicoTercero", objEnvio)
+        Return Api_Resp
+    End Function
+
     Public Shared Function GetDocumentoRadian(Optional idRadian As Integer = 0, Optional emisor As Long = 0, Optional fechaDesde As Date? = Nothing,
                                               Optional fechaHasta As Date? = Nothing, Optional traerEventos As Boolean = False) As (ApiResponse, List(Of DocumentoRadian))
         Dim objEnvio = New With {.IdRadian = idRadian, .Emisor = emisor, .FechaDesde = fechaDesde, .FechaHasta = fechaHasta, .TraerEventos = traerEventos}

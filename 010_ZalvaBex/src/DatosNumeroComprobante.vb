@@ -13,3 +13,10 @@ Public Class DatosNumeroComprobante
         Me.Prefijo = prefijo
     End Sub
 End Class
+
+''' <summary>
+''' The login a document number is checked for: cKeyEmpresa is the key (Guid) of its company.
+''' </summary>
+Public Class SesionFacturacion
+    Public Property cKeyEmpresa As String
+End Class

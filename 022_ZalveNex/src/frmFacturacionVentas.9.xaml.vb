@@ -10,6 +10,9 @@ Partial Public Class frmFacturacionVentas
     Inherits UserControl
     Implements IObserver
 
+    ' Client of the document-number checks.
+    Private ReadOnly lCliente As New ApiFacturacion
+
     ''' <summary>
     ''' When the number is invalid, focus returns to it so the user must correct it.
     ''' </summary>
@@ -50,7 +53,7 @@ Partial Public Class frmFacturacionVentas
         ' Clearing editoSecDocumento skips later checks until the user edits the number again.
         If removerError = False Then
 
-            Dim resSecuencial = Await Task.Run(Function() ElreNor.ApiContabilidad.GetComprobanteNumSiguiente(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
+            Dim resSecuencial = Await Task.Run(Function() lCliente.GetSecuencial(TipoDoc, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion))
 
             If resSecuencial.Item1.Resultado = ApiEstado.OK Then
                 txbNumero.ValordelControl = resSecuencial.Item2
@@ -65,7 +68,7 @@ Partial Public Class frmFacturacionVentas
 
     Private Async Sub ValidaNumeroUnico(tercero As Long, numComprobante As String)
 
-        Dim resValidacion As ApiResponse = Await Task.Run(Function() ApiFacturacion.ExisteNumeroCompraParaTercero(tercero, numComprobante))
+        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaNumeroUnicoTercero(tercero, numComprobante, TipoDoc, sfd.Sesion))
 
         If resValidacion.Resultado = ApiEstado.ERROR Then
 
@@ -86,7 +89,7 @@ Partial Public Class frmFacturacionVentas
         ' An empty prefix or number fails without a message.
         If String.IsNullOrEmpty(prefijo) Or String.IsNullOrEmpty(numComprobante) Then Return False
 
-        Dim resValidacion As ApiResponse = Await Task.Run(Function() ApiFacturacion.ExistePrefijoYNumero(prefijo, numComprobante))
+        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaPrefijoNumeroUnicoTercero(prefijo, numComprobante, TipoDoc, sfd.Sesion.cKeyEmpresa))
         If resValidacion.Resultado = ApiEstado.OK Then
             Return True
         Else
@@ -178,3 +181,14 @@ Partial Public Class frmFacturacionVentas
     End Function
 
 End Class
+
+''' <summary>
+''' The login the sales screen checks document numbers for.
+''' </summary>
+Friend Module sfd
+    Public ReadOnly Property Sesion As SesionFacturacion
+        Get
+            Return New SesionFacturacion With {.cKeyEmpresa = Parametros.EmpresaGuid}
+        End Get
+    End Property
+End Module

@@ -57,6 +57,23 @@ Public Class ApiFacturacionTests
         Assert.Equal(0, Api.TimeoutSegundos)
     End Sub
 
+    <Fact> ' 010-01
+    Public Sub NumeroDelDocumentoPorTipoYEmpresa()
+        Dim sesion As New SesionFacturacion With {.cKeyEmpresa = "E-GUID"}
+        Srv.FijarRespuestaOk(GetF & "GetSecuencial", 41)
+        Assert.Equal(41, ApiFacturacion.GetSecuencial("CO", "3", "FC", sesion).Item2)
+        Dim enviado = Cuerpo(GetF & "GetSecuencial")
+        Assert.Equal({"CO", "3", "FC", "E-GUID"}, {CStr(enviado("TipoDoc")), CStr(enviado("Comprobante")), CStr(enviado("Prefijo")), CStr(enviado("cKeyEmpresa"))})
+        Srv.FijarRespuesta(GetF & "ValidaNumeroUnicoTercero", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.ValidaNumeroUnicoTercero(900, "77", "CO", sesion).DetalleTexto)
+        enviado = Cuerpo(GetF & "ValidaNumeroUnicoTercero")
+        Assert.Equal({"900", "77", "CO", "E-GUID"}, {CStr(enviado("Tercero")), CStr(enviado("NumComprobante")), CStr(enviado("TipoDoc")), CStr(enviado("cKeyEmpresa"))})
+        Srv.FijarRespuestaOk(GetF & "ValidaPrefijoNumeroUnicoTercero", Nothing)
+        Assert.Equal(ApiEstado.OK, ApiFacturacion.ValidaPrefijoNumeroUnicoTercero("FC", "77", "DS", "E-GUID").Resultado)
+        enviado = Cuerpo(GetF & "ValidaPrefijoNumeroUnicoTercero")
+        Assert.Equal({"FC", "77", "DS", "E-GUID"}, {CStr(enviado("Prefijo")), CStr(enviado("NumeroComprobante")), CStr(enviado("TipoDoc")), CStr(enviado("cKeyEmpresa"))})
+    End Sub
+
     <Fact> ' 010-03
     Public Sub MaestroDeProductos()
         Srv.FijarRespuestaOk(SetI & "SetProducto", New With {.Codigo = "A1", .Nombre = "AZUCAR"})
