@@ -256,6 +256,19 @@ Partial Public Class ApiFacturacion
     End Function
 
     ''' <summary>
+    ''' Documents found by a named server query (Filtro) for the value or date given.
+    ''' </summary>
+    Public Shared Function Consultar(Filtro As DocumentoInventarioConsulta.FiltroConsultaSQL, Optional Valor As String = Nothing, Optional Fecha As DateTime? = Nothing) As (ApiResponse, List(Of DocumentoInventarioConsulta))
+        Dim consulta = New With {.Filtro = Filtro, .Valor = Valor, .Fecha = Fecha}
+        Dim resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/Consultar", consulta)
+        Dim documentos As New List(Of DocumentoInventarioConsulta)
+        If resp.Resultado = ApiEstado.OK Then
+            documentos = JsonConvert.DeserializeObject(Of List(Of DocumentoInventarioConsulta))(resp.ObjetoRes.ToString())
+        End If
+        Return (resp, documentos)
+    End Function
+
+    ''' <summary>
     ''' The document is found only by the combination of comprobante type id, type and sequence.
     ''' </summary>
     Public Shared Function GetDocumentosInventarioBusquedaAñosAnterioresPorFiltros(IdTipoComp As Integer, TipoComp As String, SecComp As Integer) As (ApiResponse, List(Of DocumentoInventarioConsulta))

@@ -394,4 +394,12 @@ Public Class DocumentoInventarioConsulta
         End Get
     End Property
 
+    ''' <summary>
+    ''' Document queries the server runs by name (ApiFacturacion.Consultar); AñoSiguiente: documents
+    ''' dated in the year after the given date.
+    ''' </summary>
+    Public Enum FiltroConsultaSQL
+        AñoSiguiente
+    End Enum
+
 End Class

@@ -30,8 +30,9 @@ Partial Public Class frmFacturacionVentas
         Dim blAÑoAnterior As Boolean = False
         PeldenixCargando.SetCargando(Me, "Buscando Documentos Año Anterior")
 
-        Dim ApiRespuesta = Await Task.Run(Function() ApiFacturacion.GetDocumentosInventarioBusqueda(
-                                                   fechaDesde:=New Date(CDate(txbFechaDocumento.ValordelControl).Year + 1, 1, 1)))
+        Dim ApiRespuesta = Await Task.Run(Function() ApiFacturacion.Consultar(
+                                                   DocumentoInventarioConsulta.FiltroConsultaSQL.AñoSiguiente, ,
+                                                   txbFechaDocumento.ValordelControl))
 
         ' The loading overlay is removed before the result is read, so it clears on API errors
         ' too.

@@ -51,6 +51,11 @@ Public Class ApiFacturacionTests
         Assert.Equal("ANA", ApiFacturacion.GetDocumentoPorSecuencial(55, "VE").Item2.NombreTercero)
         Assert.Equal("VE", CStr(Cuerpo(GetF & "GetDocumentoPorSecuencial")("TipoDoc")))
         Assert.Equal("ANA", ApiFacturacion.GetDocumento(Nothing, 55).Item2.NombreTercero)
+        ' Documents of the year after a date come from a named server query.
+        Srv.FijarRespuestaOk(GetF & "Consultar", {New With {.Secuencial = 56}})
+        Assert.Equal(56, ApiFacturacion.Consultar(DocumentoInventarioConsulta.FiltroConsultaSQL.AñoSiguiente, , New Date(2024, 12, 31)).Item2.Single.Secuencial)
+        Assert.Equal(New Date(2024, 12, 31), CDate(Cuerpo(GetF & "Consultar")("Fecha")))
+        Assert.Equal(CInt(DocumentoInventarioConsulta.FiltroConsultaSQL.AñoSiguiente), CInt(Cuerpo(GetF & "Consultar")("Filtro")))
         Srv.FijarRespuesta(SetF & "AnularDocumentoInventario", Fallo)
         Assert.Equal("fallo", ApiFacturacion.AnularDocumentoInventario(55).DetalleTexto)
         Assert.Equal(55, CInt(Cuerpo(SetF & "AnularDocumentoInventario")("SecuencialDocumento")))
