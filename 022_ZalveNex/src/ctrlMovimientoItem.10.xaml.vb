@@ -22,13 +22,21 @@ Partial Public Class ctrlMovimientoItem
     Inherits UserControl
 
 #Region "Validaciones de negocio"
+    ''' <summary>
+    ''' The session user as the cost check reads it: Empresa is the code of the company entered with.
+    ''' </summary>
+    Private ReadOnly Property UsuarioActual As UsuarioRol
+        Get
+            Return New UsuarioRol With {.Empresa = Parametros.EmpresaIngreso.Codigo}
+        End Get
+    End Property
     Private Async Function ValidarCostoProducto(producto As String, bodega As Integer, Optional cantidad As Decimal = 0) As Task(Of Boolean)
         Dim productoActualCostoTotal As Decimal = 0
         ' An unparsable total leaves 0 here. The total is rounded to 2 decimals before it is
         ' compared with the stock value.
         Decimal.TryParse(txbTotal.ValordelControl, productoActualCostoTotal)
         productoActualCostoTotal = Math.Round(productoActualCostoTotal, 2)
-        Dim resp = Await Task.Run(Function() ApiFacturacion.GetSaldosProductos(ProductoD:=producto, ProductoH:=producto, BodegaDesde:=bodega, Bodegahasta:=bodega))
+        Dim resp = Await Task.Run(Function() Informes.ObtenerCostoProducto(producto, UsuarioActual.Empresa, bodega))
 
         ' If the cost query does not come back SATISFACTORIO, no check is made and the function
         ' returns True.

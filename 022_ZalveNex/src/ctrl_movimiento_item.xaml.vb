@@ -63,8 +63,17 @@ Partial Public Class ctrlMovimientoItem
         End If
     End Sub
 
+    ''' <summary>
+    ''' Office of the document the line belongs to: the session office.
+    ''' </summary>
+    Private ReadOnly Property OficinaMovimiento As Oficina
+        Get
+            Return Parametros.OficinaIngreso
+        End Get
+    End Property
+
     Private async function CargarProductosyExistencias(Optional bodega As Integer = 0) as Task(of Boolean)
-        Dim resultadoProductos = await Task.Run(Function() ApiFacturacion.BusquedaProductos(Parametros.OficinaIngreso.Codigo, Parametros.FechaTrabajo, bodega))
+        Dim resultadoProductos = await Task.Run(Function() ApiFacturacion.GetProductosConExistencia(bodega, OficinaMovimiento.Codigo, Parametros.FechaTrabajo))
         Dim resp = resultadoProductos.Item1
         Dim ListProduc = resultadoProductos.Item2
         If resp.Resultado = ApiEstado.OK Then

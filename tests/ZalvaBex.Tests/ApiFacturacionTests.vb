@@ -110,6 +110,16 @@ Public Class ApiFacturacionTests
         Assert.Equal(JTokenType.Null, enviado("ExcluirProductosenCero").Type)
         Srv.FijarRespuesta(GetI & "GetSaldosProductos", Fallo)
         Assert.Empty(ApiFacturacion.GetSaldosProductos("A1").Item2)
+        ' The cost check of a sales line and the stock search of the line's office.
+        Srv.FijarRespuestaOk(GetI & "ObtenerCostoProducto", {New With {.Codigo = "A1", .Valor = 800}})
+        Assert.Equal(800D, Informes.ObtenerCostoProducto("A1", 9, 3).Item2.Single.Valor)
+        enviado = Cuerpo(GetI & "ObtenerCostoProducto")
+        Assert.Equal({"A1", "9", "3"}, {CStr(enviado("Producto")), CStr(enviado("Empresa")), CStr(enviado("Bodega"))})
+        Srv.FijarRespuesta(GetI & "GetProductosConExistencia", Fallo)
+        Assert.Empty(ApiFacturacion.GetProductosConExistencia(3, 2, New Date(2024, 5, 1)).listprods)
+        enviado = Cuerpo(GetI & "GetProductosConExistencia")
+        Assert.Equal({"3", "2"}, {CStr(enviado("Bodega")), CStr(enviado("Oficina"))})
+        Assert.Equal(New Date(2024, 5, 1), CDate(enviado("Fecha")))
         ApiFacturacion.ListaBodegas = New List(Of Bodegas) From {New Bodegas With {.Codigo = 1, .Estado = "A"}, New Bodegas With {.Codigo = 2, .Estado = "I"}}
         Assert.Equal(2S, ApiFacturacion.GetBodegas(vigente:=False).Item2.Single.Codigo)
     End Sub
