@@ -268,6 +268,14 @@ Partial Public Class ApiFacturacion
         Return (ApiResponse, ApiResponse.DetalleTexto)
     End Function
 
+    ''' <summary>
+    ''' Saves one price configuration of a promotion (a row the product import sent back).
+    ''' </summary>
+    Public Shared Function GuardarPrecioPromoConfig(precioPromoConfig As PrecioPromoConfig) As (Response As ApiResponse, resMensaje As String)
+        Dim ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetPrecioPromoConfig", precioPromoConfig)
+        Return (ApiResponse, ApiResponse.DetalleTexto)
+    End Function
+
     Public Shared Function EliminarProductoPromocion(codPromocion As Integer, tipoPromo As String, codProducto As String) As (Response As ApiResponse, resMensaje As String)
         ' codPromocion is sent as CodigoPromo. The other two keep their parameter names.
         Dim arguments As New With {.CodigoPromo = codPromocion, tipoPromo, codProducto}

@@ -132,7 +132,7 @@ Partial Public Class frmProductoPromocionesCrear
             If resp.Item2.Count > 0 Then
                 For i As Integer = 0 To resp.Item2.Count - 1
                     Dim item = resp.Item2(i)
-                    Dim resultado = Await Task.Run(Function() ApiFacturacion.GuardarProductoPromocion(item))
+                    Dim resultado = Await Task.Run(Function() ApiFacturacion.GuardarPrecioPromoConfig(item))
                     ' Only ERROR is recorded. Each one overwrites the last, so only
                     ' the final message is shown.
                     If resultado.Item1.Resultado = ApiEstado.ERROR Then

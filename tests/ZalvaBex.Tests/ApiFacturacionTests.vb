@@ -146,6 +146,10 @@ Public Class ApiFacturacionTests
         Srv.FijarRespuestaOk(GetF & "GetPrecioProductoEnPromocion", New With {.codPromoConfg = 3, .Porcentaje = 10})
         Assert.Equal(3, ApiFacturacion.GetPrecioProductoEnPromocion("A1", 2, 6, 1, hoy, 1, 3).res.codPromoConfg)
         Assert.Equal(3, CInt(Cuerpo(GetF & "GetPrecioProductoEnPromocion")("CodPromo")))
+        ' Each row the promotion import sends back is saved as a price configuration.
+        Srv.FijarRespuesta(SetF & "SetPrecioPromoConfig", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.GuardarPrecioPromoConfig(New PrecioPromoConfig With {.Secuencial = 5, .Codigo = "A1"}).resMensaje)
+        Assert.Equal("A1", CStr(Cuerpo(SetF & "SetPrecioPromoConfig")("Codigo")))
     End Sub
 
     <Fact> ' 010-06
