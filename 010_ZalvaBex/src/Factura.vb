@@ -11,6 +11,13 @@ Public Class RequestDocumentoInventario
 	Public Property RespetarCostoDevolucion As Boolean = False
 
 	''' <summary>
+	''' Saves this request (ApiFacturacion.GuardarDocumento) on a pool thread.
+	''' </summary>
+	Public Function PostAsync() As Task(Of (VelraRo.ApiResponse, DocumentoInventario))
+		Return Task.Run(Function() ApiFacturacion.GuardarDocumento(Me))
+	End Function
+
+	''' <summary>
 	''' OmitirValidacionDian and RespetarCostoDevolucion cannot be set here and stay False.
 	''' </summary>
 	Public Shared Function CreateRequestDocumento(documento As DocumentoInventario, Optional numeroAutomatico As Boolean = False, Optional Contabilizar As Boolean = True, Optional validarExistenciaMov As Boolean = False) As RequestDocumentoInventario

@@ -51,7 +51,7 @@ Partial Public Class frmFacturacionVentas
     Private Async Function MostrarDatosComp(recargar As Boolean) As Task(Of Boolean)
         If IsNothing(ComprobanteActual) Then Return True
         If recargar = True Then
-            Dim response = Await Task.Run(Function() ApiContabilidad.GetComprobante(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
+            Dim response = Await Task.Run(AddressOf ConsultarComprobanteActual)
             ' An empty reload keeps the document chosen in the search grid instead of clearing it.
             If response.Item2.Count > 0 Then
                 ComprobanteActual = response.Item2(0)
@@ -148,5 +148,12 @@ Partial Public Class frmFacturacionVentas
         btnInfo.IsEnabled = True
 
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Reloads the chosen voucher (type and id) from the server.
+    ''' </summary>
+    Private Function ConsultarComprobanteActual() As (ApiResponse, List(Of Comprobante))
+        Return ApiContabilidad.GetComprobante(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante)
     End Function
 End Class

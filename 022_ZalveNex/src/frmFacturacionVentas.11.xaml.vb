@@ -40,7 +40,7 @@ Partial Public Class frmFacturacionVentas
     Private Async Sub AnularDocumento()
         PeldenixCargando.SetCargando(Me, "Anulando Documento...")
         ' The call runs off the UI thread so the loading overlay stays responsive.
-        Dim response As ApiResponse = Await Task.Run(Function() ApiFacturacion.AnularDocumentoInventario(DocumentoActual.Secuencial))
+        Dim response As ApiResponse = Await Task.Run(Function() AnularaApi())
         PeldenixCargando.RemoveCargando(Me)
         If response.Resultado = ApiEstado.Ok Then
             PeldenixMensaje.Mostrar("Documento Anulado correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
@@ -65,7 +65,7 @@ Partial Public Class frmFacturacionVentas
                                                     .TipoDocumento = TipoDoc, .TipoComprobante = ComprobanteActual.TipoComprobante, .IdTipoComprobante = ComprobanteActual.IdComprobante,
                                                     .SecComprobante = txbNumero.ValordelControl, .Oficina = CByte(Parametros.OficinaIngreso.Codigo), .Bodega = Movimientos.First.Bodega}
                 PeldenixCargando.SetCargando(Dlg, "Importando listado de Movimientos")
-                Dim response As (response As ApiResponse, RespuestaApi As RespuestaImportaMovimientos) = Await Task.Run(Function() ApiFacturacion.SetImportarMovimientos(Doc, Movimientos))
+                Dim response As (response As ApiResponse, RespuestaApi As RespuestaImportaMovimientos) = Await Task.Run(Function() ImportarMovimientosApi(Doc, Movimientos))
                 PeldenixCargando.RemoveCargando(Dlg)
                 If Not IsNothing(response) Then
                     If response.response.Resultado = ApiEstado.Ok Then
@@ -89,5 +89,19 @@ Partial Public Class frmFacturacionVentas
             PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Annuls the current document on the server.
+    ''' </summary>
+    Private Function AnularaApi() As ApiResponse
+        Return ApiFacturacion.AnularDocumentoInventario(DocumentoActual.Secuencial)
+    End Function
+
+    ''' <summary>
+    ''' Has the server build the document's movements from the imported rows.
+    ''' </summary>
+    Private Function ImportarMovimientosApi(Doc As DocumentoInventario, Movimientos As List(Of DatosGenerarMovimiento)) As (ApiResponse, RespuestaImportaMovimientos)
+        Return ApiFacturacion.SetImportarMovimientos(Doc, Movimientos)
+    End Function
 
 End Class

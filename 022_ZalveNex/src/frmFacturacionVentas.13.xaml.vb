@@ -21,7 +21,7 @@ Partial Public Class frmFacturacionVentas
       Dim validacionOk = True
       If ResolucionActual.TipoFactura = FactElect_TipoRes.PosElectronica Then
         SetCargando(Me, "Validando Cajas asignadas")
-        Dim resultadoCajas = Await Task.Run(Function() ApiPos.GetCajas(0, 0, ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
+        Dim resultadoCajas = Await Task.Run(AddressOf VerificarComprobanteFacturado)
         RemoveCargando(Me)
 
         If resultadoCajas.Item1.Estado = "OK" Then
@@ -96,7 +96,7 @@ Partial Public Class frmFacturacionVentas
                 ' Skipped while the field has focus and once the number was edited, so typed input
                 ' is not overwritten on the next tick.
                 If Not txbNumero.EstaEnfocado Then
-                  Dim resultado = Await Task.Run(Function() ElreNor.ApiContabilidad.GetComprobanteNumSiguiente(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante))
+                  Dim resultado = Await Task.Run(AddressOf ObtenerSecuenciaDocumento)
                   If resultado.Item1.Resultado = ApiEstado.OK Then txbNumero.ValordelControl = resultado.Item2
                 End If
 
@@ -168,6 +168,20 @@ Partial Public Class frmFacturacionVentas
       End If
 
     End Sub
+
+    ''' <summary>
+    ''' Cash registers assigned to the current voucher.
+    ''' </summary>
+    Private Function VerificarComprobanteFacturado() As (ApiResponse, List(Of Caja))
+      Return ApiPos.GetCajas(0, 0, ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante)
+    End Function
+
+    ''' <summary>
+    ''' Next number of the current voucher.
+    ''' </summary>
+    Private Function ObtenerSecuenciaDocumento() As (ApiResponse, Integer)
+      Return ElreNor.ApiContabilidad.GetComprobanteNumSiguiente(ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante)
+    End Function
 
 #End Region
 

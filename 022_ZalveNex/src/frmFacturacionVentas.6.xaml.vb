@@ -26,7 +26,8 @@ Partial Public Class frmFacturacionVentas
             ' The query runs off the UI thread. After the Await, execution resumes on the UI
             ' context, so the labels below can be set directly.
             Dim vencidasCliente = Await Task.Run(Function()
-                                                     Return ApiFacturacion.ValidarFacturasVencidasTercero(Tercero, TipoCategoria)
+                                                     Dim Filtros As ClassFiltro() = {New ClassFiltro() With {.Propiedad = NameOf(FiltroCuentasCobrar.IdTercero), .Filtro = Tercero}}
+                                                     Return ValidarFacturasVencidas(TipoCategoria, Filtros)
                                                  End Function)
 
             'LISTA TODAS LAS FACTURAS VCENIDAS PARA SUMAR EL TOTAL
@@ -89,6 +90,30 @@ Partial Public Class frmFacturacionVentas
         End If
     End Sub
 
+    ''' <summary>
+    ''' Overdue invoices of category CobrarOPagar ("C" receivable, "P" payable) for the third party
+    ''' of the IdTercero filter.
+    ''' </summary>
+    Private Function ValidarFacturasVencidas(CobrarOPagar As String, Filtros As ClassFiltro()) As (res As ApiResponse, listfacturasvencidas As List(Of ValidarFacturasVencidas))
+        Dim Tercero = Filtros.First(Function(f) f.Propiedad = NameOf(FiltroCuentasCobrar.IdTercero)).Filtro
+        Return ApiFacturacion.ValidarFacturasVencidasTercero(Tercero, CobrarOPagar)
+    End Function
+
 #End Region
 
+End Class
+
+''' <summary>
+''' One filter of a query: the name of the property filtered and its value.
+''' </summary>
+Public Class ClassFiltro
+    Public Property Propiedad As String
+    Public Property Filtro As Object
+End Class
+
+''' <summary>
+''' Fields the receivables queries filter by.
+''' </summary>
+Public Class FiltroCuentasCobrar
+    Public Property IdTercero As Long
 End Class

@@ -129,9 +129,9 @@ Partial Public Class frmFacturacionVentas
 
                         PeldenixCargando.SetCargando(Me, "Guardando Documento...")
 
-                        ' The blocking save runs on a pool thread, so the UI thread
+                        ' The blocking PostAsync().Result runs on a pool thread, so the UI thread
                         ' stays free while the overlay is shown.
-                        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GuardarDocumento(request))
+                        Dim respuesta = Await Task.Run(Function() request.PostAsync().Result)
 
                         PeldenixCargando.RemoveCargando(Me)
 
@@ -152,7 +152,7 @@ Partial Public Class frmFacturacionVentas
                             Dim respuestaCotizacion As ApiResponse
 
                             If Me.CotizacionFacturar.Secuencial > 0 Then
-                                respuestaCotizacion = Await Task.Run(Function() ApiFacturacion.FacturarCotizacion(Me.CotizacionFacturar.Secuencial))
+                                respuestaCotizacion = Await Task.Run(Function() Me.SaveCotizacionFacturada())
                             End If
 
                             ' Document types that use a resolution send the current one. Returns
@@ -182,9 +182,9 @@ Partial Public Class frmFacturacionVentas
                                     PeldenixCargando.SetCargando(Me, "Enviando documento electronico...")
 
                                     If Me.TipoDoc = "DS" Or Me.TipoDoc = "DC" Then
-                                        respuestaEnviarDian = Await Task.Run(Function() ApiFacturacion.EnviarDocumentoSoporte(Me.DocumentoActual.Secuencial))
+                                        respuestaEnviarDian = Await Task.Run(Function() Me.EnviarNotaCredito())
                                     ElseIf (Me.TipoDoc = "VE" Or Me.TipoDoc = "DV") Then
-                                        respuestaEnviarDian = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(Me.DocumentoActual.Secuencial, Parametros.UsuarioIngreso.Login, Me.TipoDoc))
+                                        respuestaEnviarDian = Await Task.Run(Function() Me.EnviarFacturaSinResolucion())
                                     End If
                                     PeldenixCargando.RemoveCargando(Me)
 
@@ -221,7 +221,7 @@ Partial Public Class frmFacturacionVentas
 
                                 PeldenixCargando.SetCargando(Me, "Enviando documento electronico...")
 
-                                respDian = Await Task.Run(Function() ApiFacturacion.EnviarFacturaElectronica(Me.DocumentoActual.Secuencial, Parametros.UsuarioIngreso.Login, Me.TipoDoc))
+                                respDian = Await Task.Run(Function() Me.EnviarNotaCreditoLogistica())
 
                                 PeldenixCargando.RemoveCargando(Me)
 
@@ -300,5 +300,33 @@ Partial Public Class frmFacturacionVentas
     ''' </summary>
     Private Function VerificarNotaDianLogistica() As ApiResponse
         Return ApiFacturacion.VerificarFacturaElectronica(Me.DocumentoActual.Secuencial)
+    End Function
+
+    ''' <summary>
+    ''' Marks the quotation being invoiced as invoiced.
+    ''' </summary>
+    Private Function SaveCotizacionFacturada() As ApiResponse
+        Return ApiFacturacion.FacturarCotizacion(Me.CotizacionFacturar.Secuencial)
+    End Function
+
+    ''' <summary>
+    ''' Sends the saved support document or its adjustment (DS, DC) to DIAN.
+    ''' </summary>
+    Private Function EnviarNotaCredito() As ApiResponse
+        Return ApiFacturacion.EnviarDocumentoSoporte(Me.DocumentoActual.Secuencial)
+    End Function
+
+    ''' <summary>
+    ''' Sends the saved invoice or sales return (VE, DV) to DIAN.
+    ''' </summary>
+    Private Function EnviarFacturaSinResolucion() As ApiResponse
+        Return ApiFacturacion.EnviarFacturaElectronica(Me.DocumentoActual.Secuencial, Parametros.UsuarioIngreso.Login, Me.TipoDoc)
+    End Function
+
+    ''' <summary>
+    ''' Sends the saved logistics return to DIAN.
+    ''' </summary>
+    Private Function EnviarNotaCreditoLogistica() As ApiResponse
+        Return ApiFacturacion.EnviarFacturaElectronica(Me.DocumentoActual.Secuencial, Parametros.UsuarioIngreso.Login, Me.TipoDoc)
     End Function
 End Class
