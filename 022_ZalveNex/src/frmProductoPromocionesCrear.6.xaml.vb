@@ -39,11 +39,11 @@ Partial Public Class frmProductoPromocionesCrear
 
     Private Async Function CargarListaPresentaciones(ByVal codigoProducto As String) As Task(Of Boolean)
 
-        ' The presentations of the product are queried on the worker thread.
-        Dim rquest = codigoProducto
+        ' The request is built here with the product code and then queried on the worker thread.
+        Dim rquest = New ConsultarPresentaciones(codigoProducto)
 
         Dim Accion = New Func(Of (ApiResponse, List(Of ZalvaBex.Presentacion)))(Function()
-                                                                                               Return ApiFacturacion.GetPresentaciones(codProducto:=rquest)
+                                                                                               Return rquest.Consultar()
                                                                                            End Function)
 
         Dim resultado = Await Task.Run(Accion)
@@ -88,10 +88,10 @@ Partial Public Class frmProductoPromocionesCrear
     End Function
 
     Private Async Function CargarProductosPorPromocion(ByVal SecuencialPromocion As Integer) As Task(Of Boolean)
-        Dim request = SecuencialPromocion
+        Dim request = New ConsultarListaProductoPromociones(SecuencialPromocion)
 
         Dim Accion = New Func(Of (ApiResponse, List(Of PrecioPromoConfig)))(Function()
-                                                                                Return ApiFacturacion.GetListaProductosPromociones(codPromocion:=request)
+                                                                                Return request.ConsultarLista()
                                                                             End Function)
 
         Dim resultado = Await Task.Run(Accion)
@@ -150,4 +150,34 @@ Partial Public Class frmProductoPromocionesCrear
         Return True
     End Function
 
+End Class
+
+''' <summary>
+''' Query of the presentations of one product.
+''' </summary>
+Public Class ConsultarPresentaciones
+    Private ReadOnly CodigoProducto As String
+
+    Public Sub New(codigoProducto As String)
+        Me.CodigoProducto = codigoProducto
+    End Sub
+
+    Public Function Consultar() As (ApiResponse, List(Of ZalvaBex.Presentacion))
+        Return ApiFacturacion.GetPresentaciones(codProducto:=CodigoProducto)
+    End Function
+End Class
+
+''' <summary>
+''' Query of the products (price configurations) of one promotion.
+''' </summary>
+Public Class ConsultarListaProductoPromociones
+    Private ReadOnly SecuencialPromocion As Integer
+
+    Public Sub New(secuencialPromocion As Integer)
+        Me.SecuencialPromocion = secuencialPromocion
+    End Sub
+
+    Public Function ConsultarLista() As (ApiResponse, List(Of PrecioPromoConfig))
+        Return ApiFacturacion.GetListaProductosPromociones(codPromocion:=SecuencialPromocion)
+    End Function
 End Class
