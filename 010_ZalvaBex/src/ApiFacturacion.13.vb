@@ -112,7 +112,7 @@ Partial Public Class ApiFacturacion
     End Function
 
     Public Shared Function ValidarNumeroDocumento(TipoDoc As String, Datos As DatosNumeroComprobante) As ApiResponse
-        Dim objEnvio = New With {.TipoDoc = TipoDoc, .Secuencial = Datos.Secuencial, .Comprobante = Datos.Comprobante, .Prefijo = Datos.Prefijo}
+        Dim objEnvio = New With {.TipoDoc = TipoDoc, .Secuencial = Datos.Secuencial, .Comprobante = Datos.Comprobante, .Prefijo = Datos.Prefijo, .cKeyEmpresa = Datos.Sesion.cKeyEmpresa}
         Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidarNumeroDocumento", objEnvio)
         Return Api_Resp
     End Function

@@ -34,8 +34,8 @@ Partial Public Class frmFacturacionVentas
         ' Zero, negative or unparsable input never reaches the server and is rejected here.
         If int > 0 Then
 
-            Dim resp As ApiResponse = Await Task.Run(Function() ApiFacturacion.ValidarNumeroDocumento(TipoDoc,
-                                                                                            New DatosNumeroComprobante(secComp, txbComp.ValordelControl, txbPrefijo.ValordelControl)))
+            Dim resp As ApiResponse = Await Task.Run(Function() lCliente.ValidarNumeroDocumento(TipoDoc,
+                                                                                            New DatosNumeroComprobante(secComp, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion)))
 
             If resp.Resultado = ApiEstado.OK Then
                 removerError = True

@@ -65,6 +65,9 @@ Public Class ApiFacturacionTests
     <Fact> ' 010-01
     Public Sub NumeroDelDocumentoPorTipoYEmpresa()
         Dim sesion As New SesionFacturacion With {.cKeyEmpresa = "E-GUID"}
+        Srv.FijarRespuesta(GetF & "ValidarNumeroDocumento", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.ValidarNumeroDocumento("CO", New DatosNumeroComprobante("40", "3", "FC", sesion)).DetalleTexto)
+        Assert.Equal({"40", "E-GUID"}, {CStr(Cuerpo(GetF & "ValidarNumeroDocumento")("Secuencial")), CStr(Cuerpo(GetF & "ValidarNumeroDocumento")("cKeyEmpresa"))})
         Srv.FijarRespuestaOk(GetF & "GetSecuencial", 41)
         Assert.Equal(41, ApiFacturacion.GetSecuencial("CO", "3", "FC", sesion).Item2)
         Dim enviado = Cuerpo(GetF & "GetSecuencial")
