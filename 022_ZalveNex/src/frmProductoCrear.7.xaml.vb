@@ -220,14 +220,14 @@ End Class
 
 ''' <summary>
 ''' The open session as the import reads it: Sesion.Empresa.ID is the code of the company the user
-''' entered with.
+''' entered with (the session the main window opens the local store for after each login).
 ''' </summary>
 Public Class Actual
     Public Class Sesion
         Public Class Empresa
             Public Shared ReadOnly Property ID As Integer
                 Get
-                    Return Parametros.EmpresaIngreso.Codigo
+                    Return PeldenixOffline.DatabaseSesion.SesionActual.NumeroEmpresa
                 End Get
             End Property
         End Class

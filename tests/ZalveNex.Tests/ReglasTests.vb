@@ -10,12 +10,11 @@ Imports ZalveNex
 ''' </summary>
 Public Class ReglasTests
 
-    ' Each row is stamped with the session company (AlbeNor.Parametros), a module with WPF fields that
-    ' Mono cannot load: the import runs only where WPF does.
-    <Fact(Skip:="AlbeNor.Parametros (session company) needs PresentationFramework")> ' 022-22
+    <Fact> ' 022-22
     Public Sub ImportarPresentacionesGuardaCadaUnaYJuntaLosErrores()
         Using srv As New ApiServidor.Servidor()
             Api.InicializarApi(srv.Url)
+            PeldenixOffline.DatabaseSesion.SesionActual = New PeldenixOffline.DatabaseSesion With {.NumeroEmpresa = 9}
             Const Ruta = "/Inventario/SetInventario.asmx/SetPresentacion"
             Dim importar = Function() New ProductosFinales With {
                 .Producto = New Producto With {.Codigo = "000007"},
@@ -29,13 +28,15 @@ Public Class ReglasTests
             Assert.Empty(fallo.productosImportados)
             Assert.Equal({"Error al guardar la presentacion Codigo: 1", "sin bodega",
                           "Error al guardar la presentacion Codigo: 2", "sin bodega"}, fallo.Respuesta.Detalle)
-            ' The product code of the table is replaced by the selected product.
-            Assert.Equal("000007", CStr(JObject.Parse(srv.UltimaPeticion(Ruta).Cuerpo)("Producto")))
+            ' The product code of the table is replaced by the selected product, the company by the session's.
+            Dim enviado = JObject.Parse(srv.UltimaPeticion(Ruta).Cuerpo)
+            Assert.Equal({"000007", "9"}, {CStr(enviado("Producto")), CStr(enviado("EmpresaID"))})
 
             srv.FijarRespuestaOk(Ruta, New With {.Producto = "000007"})
             Dim bien = importar().IntentarGuardarLista()
             Assert.Equal(ApiEstado.OK, bien.Respuesta.Resultado)
             Assert.Equal(2, bien.productosImportados.Count)
+            PeldenixOffline.DatabaseSesion.SesionActual = Nothing
         End Using
     End Sub
 
