@@ -112,8 +112,34 @@ Partial Public Class ApiFacturacion
     End Function
 
     Public Shared Function ValidarNumeroDocumento(TipoDoc As String, Datos As DatosNumeroComprobante) As ApiResponse
-        Dim objEnvio = New With {.TipoDoc = TipoDoc, .Secuencial = Datos.Secuencial, .Comprobante = Datos.Comprobante, .Prefijo = Datos.Prefijo}
+        Dim objEnvio = New With {.TipoDoc = TipoDoc, .Secuencial = Datos.Secuencial, .Comprobante = Datos.Comprobante, .Prefijo = Datos.Prefijo, .cKeyEmpresa = Datos.Sesion.cKeyEmpresa}
         Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidarNumeroDocumento", objEnvio)
+        Return Api_Resp
+    End Function
+
+    ''' <summary>
+    ''' Next number of the voucher and prefix for this document type in the session's company; 0 on
+    ''' a failed call.
+    ''' </summary>
+    Public Shared Function GetSecuencial(TipoDoc As String, Comprobante As String, Prefijo As String, Sesion As SesionFacturacion) As (ApiResponse, Integer)
+        Dim objEnvio = New With {.TipoDoc = TipoDoc, .Comprobante = Comprobante, .Prefijo = Prefijo, .cKeyEmpresa = Sesion.cKeyEmpresa}
+        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetSecuencial", objEnvio)
+        Dim secuencial As Integer
+        If Api_Resp.Resultado = ApiEstado.OK Then
+            secuencial = JsonConvert.DeserializeObject(Of Integer)(Api_Resp.ObjetoRes.ToString)
+        End If
+        Return (Api_Resp, secuencial)
+    End Function
+
+    Public Shared Function ValidaNumeroUnicoTercero(Tercero As Long, NumeroComprobante As String, TipoDoc As String, Sesion As SesionFacturacion) As ApiResponse
+        Dim objEnvio = New With {.Tercero = Tercero, .NumComprobante = NumeroComprobante, .TipoDoc = TipoDoc, .cKeyEmpresa = Sesion.cKeyEmpresa}
+        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidaNumeroUnicoTercero", objEnvio)
+        Return Api_Resp
+    End Function
+
+    Public Shared Function ValidaPrefijoNumeroUnicoTercero(Prefijo As String, NumeroComprobante As String, TipoDoc As String, cKeyEmpresa As String) As ApiResponse
+        Dim objEnvio = New With {.Prefijo = Prefijo, .NumeroComprobante = NumeroComprobante, .TipoDoc = TipoDoc, .cKeyEmpresa = cKeyEmpresa}
+        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/ValidaPrefijoNumeroUnicoTercero", objEnvio)
         Return Api_Resp
     End Function
 

@@ -51,10 +51,35 @@ Public Class ApiFacturacionTests
         Assert.Equal("ANA", ApiFacturacion.GetDocumentoPorSecuencial(55, "VE").Item2.NombreTercero)
         Assert.Equal("VE", CStr(Cuerpo(GetF & "GetDocumentoPorSecuencial")("TipoDoc")))
         Assert.Equal("ANA", ApiFacturacion.GetDocumento(Nothing, 55).Item2.NombreTercero)
+        ' Documents of the year after a date come from a named server query.
+        Srv.FijarRespuestaOk(GetF & "Consultar", {New With {.Secuencial = 56}})
+        Assert.Equal(56, ApiFacturacion.Consultar(DocumentoInventarioConsulta.FiltroConsultaSQL.AñoSiguiente, , New Date(2024, 12, 31)).Item2.Single.Secuencial)
+        Assert.Equal(New Date(2024, 12, 31), CDate(Cuerpo(GetF & "Consultar")("Fecha")))
+        Assert.Equal(CInt(DocumentoInventarioConsulta.FiltroConsultaSQL.AñoSiguiente), CInt(Cuerpo(GetF & "Consultar")("Filtro")))
         Srv.FijarRespuesta(SetF & "AnularDocumentoInventario", Fallo)
         Assert.Equal("fallo", ApiFacturacion.AnularDocumentoInventario(55).DetalleTexto)
         Assert.Equal(55, CInt(Cuerpo(SetF & "AnularDocumentoInventario")("SecuencialDocumento")))
         Assert.Equal(0, Api.TimeoutSegundos)
+    End Sub
+
+    <Fact> ' 010-01
+    Public Sub NumeroDelDocumentoPorTipoYEmpresa()
+        Dim sesion As New SesionFacturacion With {.cKeyEmpresa = "E-GUID"}
+        Srv.FijarRespuesta(GetF & "ValidarNumeroDocumento", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.ValidarNumeroDocumento("CO", New DatosNumeroComprobante("40", "3", "FC", sesion)).DetalleTexto)
+        Assert.Equal({"40", "E-GUID"}, {CStr(Cuerpo(GetF & "ValidarNumeroDocumento")("Secuencial")), CStr(Cuerpo(GetF & "ValidarNumeroDocumento")("cKeyEmpresa"))})
+        Srv.FijarRespuestaOk(GetF & "GetSecuencial", 41)
+        Assert.Equal(41, ApiFacturacion.GetSecuencial("CO", "3", "FC", sesion).Item2)
+        Dim enviado = Cuerpo(GetF & "GetSecuencial")
+        Assert.Equal({"CO", "3", "FC", "E-GUID"}, {CStr(enviado("TipoDoc")), CStr(enviado("Comprobante")), CStr(enviado("Prefijo")), CStr(enviado("cKeyEmpresa"))})
+        Srv.FijarRespuesta(GetF & "ValidaNumeroUnicoTercero", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.ValidaNumeroUnicoTercero(900, "77", "CO", sesion).DetalleTexto)
+        enviado = Cuerpo(GetF & "ValidaNumeroUnicoTercero")
+        Assert.Equal({"900", "77", "CO", "E-GUID"}, {CStr(enviado("Tercero")), CStr(enviado("NumComprobante")), CStr(enviado("TipoDoc")), CStr(enviado("cKeyEmpresa"))})
+        Srv.FijarRespuestaOk(GetF & "ValidaPrefijoNumeroUnicoTercero", Nothing)
+        Assert.Equal(ApiEstado.OK, ApiFacturacion.ValidaPrefijoNumeroUnicoTercero("FC", "77", "DS", "E-GUID").Resultado)
+        enviado = Cuerpo(GetF & "ValidaPrefijoNumeroUnicoTercero")
+        Assert.Equal({"FC", "77", "DS", "E-GUID"}, {CStr(enviado("Prefijo")), CStr(enviado("NumeroComprobante")), CStr(enviado("TipoDoc")), CStr(enviado("cKeyEmpresa"))})
     End Sub
 
     <Fact> ' 010-03
@@ -88,6 +113,16 @@ Public Class ApiFacturacionTests
         Assert.Equal(JTokenType.Null, enviado("ExcluirProductosenCero").Type)
         Srv.FijarRespuesta(GetI & "GetSaldosProductos", Fallo)
         Assert.Empty(ApiFacturacion.GetSaldosProductos("A1").Item2)
+        ' The cost check of a sales line and the stock search of the line's office.
+        Srv.FijarRespuestaOk(GetI & "ObtenerCostoProducto", {New With {.Codigo = "A1", .Valor = 800}})
+        Assert.Equal(800D, Informes.ObtenerCostoProducto("A1", 9, 3).Item2.Single.Valor)
+        enviado = Cuerpo(GetI & "ObtenerCostoProducto")
+        Assert.Equal({"A1", "9", "3"}, {CStr(enviado("Producto")), CStr(enviado("Empresa")), CStr(enviado("Bodega"))})
+        Srv.FijarRespuesta(GetI & "GetProductosConExistencia", Fallo)
+        Assert.Empty(ApiFacturacion.GetProductosConExistencia(3, 2, New Date(2024, 5, 1)).listprods)
+        enviado = Cuerpo(GetI & "GetProductosConExistencia")
+        Assert.Equal({"3", "2"}, {CStr(enviado("Bodega")), CStr(enviado("Oficina"))})
+        Assert.Equal(New Date(2024, 5, 1), CDate(enviado("Fecha")))
         ApiFacturacion.ListaBodegas = New List(Of Bodegas) From {New Bodegas With {.Codigo = 1, .Estado = "A"}, New Bodegas With {.Codigo = 2, .Estado = "I"}}
         Assert.Equal(2S, ApiFacturacion.GetBodegas(vigente:=False).Item2.Single.Codigo)
     End Sub
@@ -114,6 +149,10 @@ Public Class ApiFacturacionTests
         Srv.FijarRespuestaOk(GetF & "GetPrecioProductoEnPromocion", New With {.codPromoConfg = 3, .Porcentaje = 10})
         Assert.Equal(3, ApiFacturacion.GetPrecioProductoEnPromocion("A1", 2, 6, 1, hoy, 1, 3).res.codPromoConfg)
         Assert.Equal(3, CInt(Cuerpo(GetF & "GetPrecioProductoEnPromocion")("CodPromo")))
+        ' Each row the promotion import sends back is saved as a price configuration.
+        Srv.FijarRespuesta(SetF & "SetPrecioPromoConfig", Fallo)
+        Assert.Equal("fallo", ApiFacturacion.GuardarPrecioPromoConfig(New PrecioPromoConfig With {.Secuencial = 5, .Codigo = "A1"}).resMensaje)
+        Assert.Equal("A1", CStr(Cuerpo(SetF & "SetPrecioPromoConfig")("Codigo")))
     End Sub
 
     <Fact> ' 010-06
