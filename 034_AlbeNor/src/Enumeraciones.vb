@@ -42,7 +42,7 @@ End Enum
 Public Enum FormaTextoVacio
     ''' <summary>Its value is Nothing.</summary>
     DevolverNull = 1
-    ''' <summary>It stands in error and shows MensajedeError.</summary>
+    ''' <summary>It keeps its empty text; a required one stands in error and shows MensajedeError.</summary>
     MensajeError
 End Enum
 

@@ -524,6 +524,19 @@ Public Class PeldenixBusq
         End Set
     End Property
 
+    ''' <summary>False hides the search button, so the list is not opened by a click.</summary>
+    Public Property BusquedaVisible As Boolean
+        Get
+            Return Boton.Visibility = Visibility.Visible
+        End Get
+        Set(value As Boolean)
+            Boton.Visibility = If(value, Visibility.Visible, Visibility.Collapsed)
+        End Set
+    End Property
+
+    ''' <summary>True: the control takes the focus when it is loaded.</summary>
+    Public Property EnfocarOnLoad As Boolean
+
     ''' <summary>ValordelControl as a bindable property; it follows the editor's value.</summary>
     Public Shared ReadOnly ValordelControlProperty As DependencyProperty =
         DependencyProperty.Register("ValordelControl", GetType(String), GetType(PeldenixBusq),
@@ -815,6 +828,7 @@ Public Class PeldenixBusq
                 TextodelControl = _ValorPredeterminado
             End If
         End If
+        If EnfocarOnLoad Then Enfocar()
 
     End Sub
 

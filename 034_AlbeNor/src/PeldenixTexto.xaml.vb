@@ -92,6 +92,12 @@ Public Class PeldenixTexto
     Public Property ManejarPegado As Boolean
     ''' <summary>The value a number field takes when it is left empty.</summary>
     Public Property ValorAsignadoEnCero As Decimal
+    ''' <summary>Fewest characters the text box takes on leaving (0: no limit); fewer puts the field in error.</summary>
+    Public Property MinLength As Integer
+    ''' <summary>True (the default): the whole text is selected when the text box takes the focus.</summary>
+    Public Property AutoSeleccion As Boolean = True
+    ''' <summary>"Dígito": only digits can be typed, while the value stays text.</summary>
+    Public Property Teclas As String
     ''' <summary>Raised on leaving a list whose value is none of its items.</summary>
     Public Event EstadoInvalido(sender As Object, e As EventArgs)
 
@@ -687,9 +693,10 @@ Public Class PeldenixTexto
         End If
         If Not vacio AndAlso Not _ModoComboBox AndAlso Not String.IsNullOrEmpty(ExpresionRegular) AndAlso
            Not Text.RegularExpressions.Regex.IsMatch(valor.ToString(), ExpresionRegular) Then fuera = True
+        If MinLength > 0 AndAlso EditorActual() Is txtValor AndAlso txtValor.Text.Trim().Length < MinLength Then fuera = True
         If _ModoComboBox AndAlso valor IsNot Nothing AndAlso valor.ToString() <> "" AndAlso cbxValor.SelectedItem Is Nothing Then RaiseEvent EstadoInvalido(Me, EventArgs.Empty)
         If EsNumero() AndAlso Not _ModoComboBox AndAlso txtValor.Text.Trim() = "" Then SetCurrentValue(ValordelControlProperty, ValorAsignadoEnCero)
-        TieneErrorControl = (vacio AndAlso (_EsObligatorio OrElse FormaTextoVacio = FormaTextoVacio.MensajeError)) OrElse fuera
+        TieneErrorControl = (vacio AndAlso _EsObligatorio) OrElse fuera
         If EsNumero() AndAlso Not _ModoComboBox Then MostrarValor()
     End Sub
 #End Region
@@ -711,6 +718,8 @@ Public Class PeldenixTexto
             Dim formato = CultureInfo.CurrentCulture.NumberFormat
             e.Handled = Not e.Text.All(Function(c) Char.IsDigit(c) OrElse formato.NumberDecimalSeparator.Contains(c) OrElse
                                                      formato.NumberGroupSeparator.Contains(c) OrElse c = "-"c)
+        ElseIf Teclas = "Dígito" Then
+            e.Handled = Not e.Text.All(AddressOf Char.IsDigit)
         End If
     End Sub
 
@@ -753,7 +762,7 @@ Public Class PeldenixTexto
     Private Sub Editor_GotFocus(sender As Object, e As RoutedEventArgs)
         If cancelaFocus Then Return
         _valorAlEntrar = ValordelControl
-        If sender Is txtValor Then txtValor.SelectAll()
+        If sender Is txtValor AndAlso AutoSeleccion Then txtValor.SelectAll()
         RaiseEvent EntraControl(Me, e)
     End Sub
 
