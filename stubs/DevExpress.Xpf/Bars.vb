@@ -47,6 +47,7 @@ Namespace DevExpress.Xpf.Bars
                                                    Next
                                                    ArmarMenu()
                                                End Sub
+            AddHandler Items.CollectionChanged, Sub(s, e) ArmarMenu() ' the XAML may declare Items after the Bars
         End Sub
         ''' <summary>A menu item per item of every bar; a link stands for the item of Items named BarItemName.</summary>
         Private Sub ArmarMenu()

@@ -92,7 +92,11 @@ Namespace DevExpress.Xpf.Core
                     boton.Content = item
                 End If
                 Dim tab = item
-                AddHandler boton.Click, Sub() SelectedItem = tab
+                ' A click on the selected tab's header leaves it checked.
+                AddHandler boton.Click, Sub()
+                                            SelectedItem = tab
+                                            MostrarSeleccion()
+                                        End Sub
                 _cabeceras.Children.Add(boton)
             Next
             If IsInitialized AndAlso SelectedItem Is Nothing AndAlso Items.Count > 0 Then

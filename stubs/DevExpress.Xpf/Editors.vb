@@ -293,7 +293,10 @@ Namespace DevExpress.Xpf.Editors
         End Property
         Private Shared Sub ItemsSourceCambiado(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim editor = DirectCast(d, LookUpEditBase)
+            ' The old list's picks dropped by the new list do not clear EditValue; it picks in the new list.
+            editor._sincronizandoLista = True
             editor._lista.ItemsSource = TryCast(e.NewValue, IEnumerable)
+            editor._sincronizandoLista = False
             editor.MostrarValor()
         End Sub
         Public Property DisplayMember As String

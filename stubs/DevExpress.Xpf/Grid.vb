@@ -491,7 +491,7 @@ Namespace DevExpress.Xpf.Grid
                 .StringFormat = If(String.IsNullOrWhiteSpace(formato), Nothing, formato)}
         End Function
         Private Shared Function Ancho(valor As GridColumnWidth) As DataGridLength
-            If valor.UnitType = GridColumnUnitType.Star Then Return New DataGridLength(valor.Value, DataGridLengthUnitType.Star)
+            If valor.UnitType = GridColumnUnitType.Star AndAlso valor.Value > 0 Then Return New DataGridLength(valor.Value, DataGridLengthUnitType.Star)
             If valor.UnitType = GridColumnUnitType.Pixel AndAlso valor.Value > 0 Then Return New DataGridLength(valor.Value)
             Return DataGridLength.Auto
         End Function
@@ -526,8 +526,15 @@ Namespace DevExpress.Xpf.Grid
             Dim enlace As New System.Windows.Data.Binding(columna.FieldName) With {.Mode = System.Windows.Data.BindingMode.TwoWay}
             Dim caja = TryCast(e.EditingElement, TextBox)
             If caja IsNot Nothing Then
+                ' An edit begun by typing keeps the typed text (the binding would put the row's value back).
+                Dim escrito = If(TypeOf e.EditingEventArgs Is Input.TextCompositionEventArgs, caja.Text, Nothing)
                 caja.SetBinding(TextBox.TextProperty, enlace)
-                caja.SelectAll()
+                If escrito Is Nothing Then
+                    caja.SelectAll()
+                Else
+                    caja.Text = escrito
+                    caja.CaretIndex = escrito.Length
+                End If
             End If
             Dim marca = TryCast(e.EditingElement, CheckBox)
             If marca IsNot Nothing Then
