@@ -397,7 +397,8 @@ Namespace DevExpress.Xpf.Grid
         ''' SearchColumns (else the visible columns), unless a CustomRowFilter handler decides otherwise. A DataTable's
         ''' rows (no CollectionView filter) are not filtered.</summary>
         Friend Overrides Sub AplicarFiltro(avisar As Boolean)
-            _tabla.CommitEdit(DataGridEditingUnit.Row, True)
+            ' A row that cannot be posted (a value of the wrong type) is dropped: Filter/Refresh throw during an edit.
+            If Not _tabla.CommitEdit(DataGridEditingUnit.Row, True) Then _tabla.CancelEdit(DataGridEditingUnit.Row)
             Dim prueba = If(String.IsNullOrWhiteSpace(FilterString), Nothing, FiltroGrilla.Leer(FilterString))
             Dim palabras = If(View?.SearchString, "").Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
             Dim campos = If(String.IsNullOrWhiteSpace(View?.SearchColumns),
@@ -640,7 +641,8 @@ Namespace DevExpress.Xpf.Grid
         End Sub
         ''' <summary>Posts the row being edited and shows the rows' values again.</summary>
         Public Overrides Sub RefreshData()
-            _tabla.CommitEdit(DataGridEditingUnit.Row, True)
+            ' A row that cannot be posted (a value of the wrong type) is dropped: Filter/Refresh throw during an edit.
+            If Not _tabla.CommitEdit(DataGridEditingUnit.Row, True) Then _tabla.CancelEdit(DataGridEditingUnit.Row)
             _tabla.Items.Refresh()
         End Sub
         Protected Overrides ReadOnly Property VisualChildrenCount As Integer
