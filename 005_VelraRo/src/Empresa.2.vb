@@ -12,6 +12,13 @@ Public Class EmpresaCorreo
     Public Property SmtpUrl As String
     Public Property SmtpPuerto As Integer
     Public Property UsarSSL As Boolean
+    ''' <summary>The sender address (CorreoDesde), as the purposes grid of the company screen names it.</summary>
+    <JsonIgnore()>
+    Public ReadOnly Property Correo As String
+        Get
+            Return CorreoDesde
+        End Get
+    End Property
 
     ''' <summary>
     ''' Kept out of the JSON because it is derived from Proposito on every read.

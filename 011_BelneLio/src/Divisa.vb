@@ -16,6 +16,13 @@ Public Class Divisa
     Public Property ComplementoMoneda As String
     ''' <summary>Exchange rate of the currency, shown in the currencies grid of the company screen.</summary>
     Public Property CambioMoneda As Decimal
+    ''' <summary>Code of the currency (Codigo), as the currencies grid of the company screen names it.</summary>
+    <Newtonsoft.Json.JsonIgnore>
+    Public ReadOnly Property CodigoMoneda As String
+        Get
+            Return Codigo
+        End Get
+    End Property
 
 
     Public ReadOnly Property Id As String
