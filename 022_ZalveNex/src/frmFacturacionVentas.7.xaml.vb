@@ -327,6 +327,6 @@ Partial Public Class frmFacturacionVentas
     ''' Sends the saved logistics return to DIAN.
     ''' </summary>
     Private Function EnviarNotaCreditoLogistica() As ApiResponse
-        Return ApiFacturacion.EnviarFacturaElectronica(Me.DocumentoActual.Secuencial, Parametros.UsuarioIngreso.Login, Me.TipoDoc)
+        Return EnviarFacturaSinResolucion()
     End Function
 End Class
