@@ -56,7 +56,7 @@ Public Class PeldenixBusq
     Public Property ControlDestinoFoco As UIElement
 
     ''' <summary>
-    ''' ListaDatos, TextoLabel, TextodelControl and AnchoCamposBusqueda as bindable properties: a
+    ''' ListaDatos, TextoLabel and TextodelControl as bindable properties: a
     ''' value from a binding goes through the property as code setting it does.
     ''' </summary>
     Public Shared ReadOnly ListaDatosProperty As DependencyProperty =
@@ -65,17 +65,6 @@ Public Class PeldenixBusq
         DependencyProperty.Register("TextoLabel", GetType(String), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).TextoLabel = CStr(e.NewValue)))
     Public Shared ReadOnly TextodelControlProperty As DependencyProperty =
         DependencyProperty.Register("TextodelControl", GetType(String), GetType(PeldenixBusq), New PropertyMetadata(Nothing, Sub(d, e) DirectCast(d, PeldenixBusq).TextodelControl = CStr(e.NewValue)))
-    ''' <summary>Width of each field (column) of the search window; 0 leaves the columns as they are.</summary>
-    Public Shared ReadOnly AnchoCamposBusquedaProperty As DependencyProperty =
-        DependencyProperty.Register("AnchoCamposBusqueda", GetType(Double), GetType(PeldenixBusq), New PropertyMetadata(0.0))
-    Public Property AnchoCamposBusqueda As Double
-        Get
-            Return CDbl(GetValue(AnchoCamposBusquedaProperty))
-        End Get
-        Set(value As Double)
-            SetValue(AnchoCamposBusquedaProperty, value)
-        End Set
-    End Property
 
     ''' <summary>Most characters the code box takes (0: no limit).</summary>
     Public Property MaxLength As Integer
@@ -788,7 +777,6 @@ Public Class PeldenixBusq
                 busqObject.ColumnaValor = _PropiedadValor
                 busqObject.BusquedaSobreValores = _BusquedaSobreValores
                 busqObject.ModoBusqueda = _ModoBusqueda
-                busqObject.AnchoColumnas = AnchoCamposBusqueda
 
                 Dim valor As Object = PeldenixVentana.Mostrar(busqObject, TituloVentana, Me, 0, 0, False, False, 0, SizeToContent.Manual, 60, 0, 0)
                 'Establecemos La descripcion

@@ -19,8 +19,6 @@ Public Class PeldenixBusqueda
     Public Property BusquedaSobreValores As Boolean = False
     ''' <summary>1 shows the rows only once something is typed; 0 shows all rows from the start.</summary>
     Public Property ModoBusqueda As Byte
-    ''' <summary>Width given to every column (0: the columns keep theirs).</summary>
-    Public Property AnchoColumnas As Double
     ''' <summary>With False a chosen row is only kept in ItemSeleccionado and the window stays open.</summary>
     Public Property CerrarAlSeleccionarItem As Boolean = True
     Public ReadOnly Property ItemSeleccionado As Object
@@ -60,11 +58,6 @@ Public Class PeldenixBusqueda
         If Columnas.Count = 0 AndAlso lista IsNot Nothing AndAlso lista.Count > 0 Then
             For Each propiedad As PropertyInfo In lista(0).GetType().GetProperties()
                 Columnas.Add(New ColumnaGrilla With {.Dato = propiedad.Name, .Titulo = propiedad.Name})
-            Next
-        End If
-        If AnchoColumnas > 0 Then
-            For Each columna In Columnas
-                columna.Ancho = AnchoColumnas
             Next
         End If
         gridDatos.Columnas = Columnas

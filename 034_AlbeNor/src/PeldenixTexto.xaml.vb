@@ -98,8 +98,6 @@ Public Class PeldenixTexto
     Public Property AutoSeleccion As Boolean = True
     ''' <summary>"Dígito": only digits can be typed, while the value stays text.</summary>
     Public Property Teclas As String
-    ''' <summary>Raised on leaving a list whose value is none of its items.</summary>
-    Public Event EstadoInvalido(sender As Object, e As EventArgs)
 
     ''' <summary>Attached: True makes Enter in the element move the focus to the next control, as Tab does.</summary>
     Public Shared ReadOnly IsTabProperty As DependencyProperty =
@@ -694,7 +692,6 @@ Public Class PeldenixTexto
         If Not vacio AndAlso Not _ModoComboBox AndAlso Not String.IsNullOrEmpty(ExpresionRegular) AndAlso
            Not Text.RegularExpressions.Regex.IsMatch(valor.ToString(), ExpresionRegular) Then fuera = True
         If MinLength > 0 AndAlso EditorActual() Is txtValor AndAlso txtValor.Text.Trim().Length < MinLength Then fuera = True
-        If _ModoComboBox AndAlso valor IsNot Nothing AndAlso valor.ToString() <> "" AndAlso cbxValor.SelectedItem Is Nothing Then RaiseEvent EstadoInvalido(Me, EventArgs.Empty)
         If EsNumero() AndAlso Not _ModoComboBox AndAlso txtValor.Text.Trim() = "" Then SetCurrentValue(ValordelControlProperty, ValorAsignadoEnCero)
         TieneErrorControl = (vacio AndAlso _EsObligatorio) OrElse fuera
         If EsNumero() AndAlso Not _ModoComboBox Then MostrarValor()
