@@ -363,13 +363,7 @@ Partial Public Class ApiFacturacion
     ''' Products with their stock in one warehouse (0: every warehouse) of the office, at the date.
     ''' </summary>
     Public Shared Function GetProductosConExistencia(bodega As Integer, Oficina As Integer, fecha As Date) As (res As ApiResponse, listprods As List(Of BusquedaProductosOficina))
-        Dim req = New With {.Bodega = bodega, .Oficina = Oficina, .Fecha = fecha}
-        Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductosConExistencia", req)
-        Dim lst As New List(Of BusquedaProductosOficina)
-        If res.Resultado = ApiEstado.OK Then
-            lst = JsonConvert.DeserializeObject(Of List(Of BusquedaProductosOficina))(res.ObjetoRes.ToString())
-        End If
-        Return (res, lst)
+        Return BusquedaProductos(Oficina, fecha, bodega)
     End Function
 
     Public Shared Function ConsultaProductosExistenciaBodega(producto As String) As (res As ApiResponse, listExsbod As List(Of ProductosExistenciaBodega))

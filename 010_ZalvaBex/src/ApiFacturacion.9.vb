@@ -269,11 +269,11 @@ Partial Public Class ApiFacturacion
     End Function
 
     ''' <summary>
-    ''' Saves one price configuration of a promotion (a row the product import sent back).
+    ''' Saves one price configuration of a promotion (a row the product import sent back), as a product
+    ''' of the promotion.
     ''' </summary>
     Public Shared Function GuardarPrecioPromoConfig(precioPromoConfig As PrecioPromoConfig) As (Response As ApiResponse, resMensaje As String)
-        Dim ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetPrecioPromoConfig", precioPromoConfig)
-        Return (ApiResponse, ApiResponse.DetalleTexto)
+        Return GuardarProductoPromocion(precioPromoConfig)
     End Function
 
     Public Shared Function EliminarProductoPromocion(codPromocion As Integer, tipoPromo As String, codProducto As String) As (Response As ApiResponse, resMensaje As String)

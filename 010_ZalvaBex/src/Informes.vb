@@ -1,4 +1,3 @@
-Imports Newtonsoft.Json
 Imports VelraRo
 
 ''' <summary>
@@ -7,17 +6,11 @@ Imports VelraRo
 Public Class Informes
 
     ''' <summary>
-    ''' Stock quantity and total cost of one product in one warehouse of the company; an empty list
-    ''' on a failed call.
+    ''' Stock quantity and total cost of one product in one warehouse: the stock balance of that product
+    ''' and warehouse. The company is the session's, which the server takes from the token.
     ''' </summary>
     Public Shared Function ObtenerCostoProducto(producto As String, empresa As Integer, bodega As Integer) As (ApiResponse, List(Of InformeSaldoProductos))
-        Dim req = New With {.Producto = producto, .Empresa = empresa, .Bodega = bodega}
-        Dim res As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/ObtenerCostoProducto", req)
-        Dim listasaldos As New List(Of InformeSaldoProductos)
-        If res.Resultado = ApiEstado.OK Then
-            listasaldos = JsonConvert.DeserializeObject(Of List(Of InformeSaldoProductos))(res.ObjetoRes.ToString())
-        End If
-        Return (res, listasaldos)
+        Return ApiFacturacion.GetSaldosProductos(ProductoD:=producto, ProductoH:=producto, BodegaDesde:=bodega, Bodegahasta:=bodega)
     End Function
 
 End Class

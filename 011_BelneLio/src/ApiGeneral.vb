@@ -1764,17 +1764,9 @@ Public Class ApiGeneral
         Return (resp, msgTerceros)
     End Function
 
-    ''' <summary>Deletes the given third parties.</summary>
+    ''' <summary>Deletes the given third parties: the server deletes only those without movements.</summary>
     Public Shared Function EliminarCliente(listaTerceros As List(Of Cliente)) As (ApiResponse, String)
-        Dim FirmaBusca = New With {.ListaTerceros = listaTerceros}
-        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/EliminarCliente", FirmaBusca)
-        Dim msgTerceros As String = ""
-        If resp.Resultado = ApiEstado.OK Then
-            msgTerceros = "Terceros eliminados correctamente"
-        Else
-            msgTerceros = resp.DetalleTexto
-        End If
-        Return (resp, msgTerceros)
+        Return EliminarTerceroSinMovimiento(listaTerceros)
     End Function
 
     Public Shared Function ActualizarColumnaConNumerosConsecutivos(nombreTabla As String, columnaTabla As String, Optional columnaOrderBy As String = Nothing) As ApiResponse

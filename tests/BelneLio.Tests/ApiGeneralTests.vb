@@ -118,9 +118,9 @@ Public Class ApiGeneralTests
         Srv.FijarRespuesta(Set_ & "EliminarClientesRetencion", Fallo)
         Assert.Equal("fallo", ApiGeneral.EliminarClientesRetencion(5).Item2)
         Assert.Equal(5, CInt(Cuerpo(Set_ & "EliminarClientesRetencion")("Secuencial")))
-        Srv.FijarRespuestaOk(Set_ & "EliminarCliente", Nothing)
+        Srv.FijarRespuestaOk(Set_ & "EliminarTerceroSinMovimiento", Nothing)
         Assert.Equal(ApiEstado.OK, ApiGeneral.EliminarCliente(New List(Of Cliente) From {New Cliente With {.Identificacion = 700}}).Item1.Resultado)
-        Assert.Equal(700, CLng(Cuerpo(Set_ & "EliminarCliente")("ListaTerceros")(0)("Identificacion")))
+        Assert.Equal(700, CLng(Cuerpo(Set_ & "EliminarTerceroSinMovimiento")("ListaTerceros")(0)("Identificacion")))
     End Sub
 
     <Fact> ' 011-04

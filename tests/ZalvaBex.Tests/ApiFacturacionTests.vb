@@ -114,15 +114,15 @@ Public Class ApiFacturacionTests
         Srv.FijarRespuesta(GetI & "GetSaldosProductos", Fallo)
         Assert.Empty(ApiFacturacion.GetSaldosProductos("A1").Item2)
         ' The cost check of a sales line and the stock search of the line's office.
-        Srv.FijarRespuestaOk(GetI & "ObtenerCostoProducto", {New With {.Codigo = "A1", .Valor = 800}})
+        Srv.FijarRespuestaOk(GetI & "GetSaldosProductos", {New With {.Codigo = "A1", .Valor = 800}})
         Assert.Equal(800D, Informes.ObtenerCostoProducto("A1", 9, 3).Item2.Single.Valor)
-        enviado = Cuerpo(GetI & "ObtenerCostoProducto")
-        Assert.Equal({"A1", "9", "3"}, {CStr(enviado("Producto")), CStr(enviado("Empresa")), CStr(enviado("Bodega"))})
-        Srv.FijarRespuesta(GetI & "GetProductosConExistencia", Fallo)
+        enviado = Cuerpo(GetI & "GetSaldosProductos")
+        Assert.Equal({"A1", "A1", "3", "3"}, {CStr(enviado("ProductoDesde")), CStr(enviado("ProductoHasta")), CStr(enviado("BodegaDesde")), CStr(enviado("BodegaHasta"))})
+        Srv.FijarRespuesta(GetI & "BusquedaProductos", Fallo)
         Assert.Empty(ApiFacturacion.GetProductosConExistencia(3, 2, New Date(2024, 5, 1)).listprods)
-        enviado = Cuerpo(GetI & "GetProductosConExistencia")
+        enviado = Cuerpo(GetI & "BusquedaProductos")
         Assert.Equal({"3", "2"}, {CStr(enviado("Bodega")), CStr(enviado("Oficina"))})
-        Assert.Equal(New Date(2024, 5, 1), CDate(enviado("Fecha")))
+        Assert.Equal(New Date(2024, 5, 1), CDate(enviado("FechaInicio")))
         ApiFacturacion.ListaBodegas = New List(Of Bodegas) From {New Bodegas With {.Codigo = 1, .Estado = "A"}, New Bodegas With {.Codigo = 2, .Estado = "I"}}
         Assert.Equal(2S, ApiFacturacion.GetBodegas(vigente:=False).Item2.Single.Codigo)
     End Sub
@@ -150,9 +150,9 @@ Public Class ApiFacturacionTests
         Assert.Equal(3, ApiFacturacion.GetPrecioProductoEnPromocion("A1", 2, 6, 1, hoy, 1, 3).res.codPromoConfg)
         Assert.Equal(3, CInt(Cuerpo(GetF & "GetPrecioProductoEnPromocion")("CodPromo")))
         ' Each row the promotion import sends back is saved as a price configuration.
-        Srv.FijarRespuesta(SetF & "SetPrecioPromoConfig", Fallo)
+        Srv.FijarRespuesta(SetF & "SetProductoPromocion", Fallo)
         Assert.Equal("fallo", ApiFacturacion.GuardarPrecioPromoConfig(New PrecioPromoConfig With {.Secuencial = 5, .Codigo = "A1"}).resMensaje)
-        Assert.Equal("A1", CStr(Cuerpo(SetF & "SetPrecioPromoConfig")("Codigo")))
+        Assert.Equal("A1", CStr(Cuerpo(SetF & "SetProductoPromocion")("Codigo")))
     End Sub
 
     <Fact> ' 010-06
