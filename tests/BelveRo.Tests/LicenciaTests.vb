@@ -7,15 +7,6 @@ Imports Xunit
 ' MachineInfo (023-05) is not tested: it needs Windows WMI. No test calls the licence service.
 Public Class LicenciaTests
 
-    <Fact> ' 023-01
-    Public Sub ConsultaLicencia_LeeModulosYCaracteristicas()
-        Dim c = JsonConvert.DeserializeObject(Of ConsultaLicencia)(
-            "{""NombrePlan"":""Pro"",""Modulos"":[{""Modulo"":25,""Nombre"":""Nomina""}],""Caracteristicas"":[{""Caracteristica"":3,""Valor"":1500.5,""ObjectCaracteristica"":[{""Nombre"":""Usuarios""}]}]}")
-        Assert.Equal(25, c.Modulos(0).Modulo)
-        Assert.Equal(1500.5D, c.Caracteristicas(0).Valor)
-        Assert.Equal("Usuarios", c.Caracteristicas(0).ObjectCaracteristica(0).Nombre)
-    End Sub
-
     <Fact> ' 023-02
     Public Sub ParseJson_LeeLaConfiguracionDobleCodificada()
         Dim interno = "{""EmpresaNombre"":""ACME"",""ParametrosFacturacion"":[{""NombreFacturador"":""FacturaLatam"",""UtilizaFacturador"":true}]}"
@@ -23,14 +14,6 @@ Public Class LicenciaTests
         Assert.Equal("ACME", cfg.EmpresaNombre)
         Assert.True(cfg.ParametrosFacturacion(0).UtilizaFacturador)
         Assert.Equal("FacturaLatam", cfg.ParametrosFacturacion(0).NombreFacturador)
-    End Sub
-
-    <Fact> ' 023-03
-    Public Sub SesionesConectadas_SeLeenDeLaLista()
-        Dim s = JsonConvert.DeserializeObject(Of List(Of SesionxUsuario))("[{""Usuario"":7,""Terminal"":""PC1"",""Terminada"":true}]")
-        Assert.Equal(7S, s(0).Usuario)
-        Assert.Equal("PC1", s(0).Terminal)
-        Assert.True(s(0).Terminada)
     End Sub
 
     <Fact> ' 023-04

@@ -292,4 +292,12 @@ Public Class ApiContabilidadTests
         Assert.Equal("ERROR", ApiTesoreria.GuardarObligacionExt(New List(Of ObligacionExtrajudicial) From {New ObligacionExtrajudicial With {.CodTipoObligacion = "EM"}}).Estado)
         Assert.Equal("EM", CStr(Cuerpo(SetT & "SetObligacionExrajudicial")("Obligaciones")(0)("CodTipoObligacion")))
     End Sub
+
+    <Fact> ' 034-05 the voucher of an offline sale, asked for by sale code and number
+    Public Sub ComprobantePorCodigoYNumeroDeVenta()
+        Srv.FijarRespuestaOk(GetC & "ComprobantesGetByCodigoYSecVenta", New With {.SecComprobante = 31})
+        Assert.Equal(31, ApiContabilidad.ComprobantesGetByCodigoYSecVenta(21, 1001).Item2.SecComprobante)
+        Dim enviado = Cuerpo(GetC & "ComprobantesGetByCodigoYSecVenta")
+        Assert.Equal("21|1001", CStr(enviado("CodVenta")) & "|" & CStr(enviado("NumeroInterno")))
+    End Sub
 End Class

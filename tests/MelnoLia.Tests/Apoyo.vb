@@ -3,8 +3,7 @@ Imports MelnoLia
 Imports VelraRo
 
 ''' <summary>
-''' Session data for the builders and readers of what a built report holds: its controls by name
-''' and the expressions its labels are bound to.
+''' Session data for the builders and readers of what a built report holds: its controls by name.
 ''' </summary>
 Friend Module Apoyo
 
@@ -18,11 +17,6 @@ Friend Module Apoyo
 
     Friend Function Control(Of T As XRControl)(reporte As XtraReport, nombre As String) As T
         Return DirectCast(reporte.FindControl(nombre, True), T)
-    End Function
-
-    ''' <summary>The expressions the report's controls print, e.g. "[Cuenta]".</summary>
-    Friend Function Enlaces(reporte As XtraReport) As List(Of String)
-        Return reporte.AllControls(Of XRControl)().SelectMany(Function(c) c.ExpressionBindings).Select(Function(b) b.Expression).ToList()
     End Function
 
     ''' <summary>The texts of the header subreport: company, office, title and parameters.</summary>

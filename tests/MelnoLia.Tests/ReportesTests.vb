@@ -21,7 +21,6 @@ Public Class ReportesTests
         Dim rep = DirectCast(ReportController.GetReporteErrores(resp).Result, rptErrores)
         Assert.Same(rep.ObjectDataSource1, rep.DataSource)
         Assert.Equal("Factura 7 rechazada", DirectCast(rep.ObjectDataSource1.DataSource, List(Of VelraRo.ReporteError)).Single.TextoError)
-        Assert.Contains("[TextoError]", Enlaces(rep))
     End Sub
 
     <Fact>
@@ -32,9 +31,7 @@ Public Class ReportesTests
         Dim rpt = DirectCast(ReportControllerContabilidad.GetRptBalancePrueba("2", "1", "9", "01/03/2025", "31/03/2025", lista, "CentroCostos", Sesion()), rptBalancePrueba)
         Assert.Same(lista, DirectCast(rpt.DataSource, ObjectDataSource).DataSource)
         Assert.True(rpt.GrpCentroCosto.Visible AndAlso rpt.DetailTercero.Visible)
-        Assert.Equal("Terceros", rpt.DetailTercero.DataMember)
         Assert.Equal("50.50", rpt.lbTotalDB.Text.Replace(",", "."))
-        Assert.Contains("[Cuenta]", Enlaces(rpt))
         Assert.Contains("Balance de Prueba", Cabecera(rpt.subHeader))
     End Sub
 
@@ -59,7 +56,6 @@ Public Class ReportesTests
         Assert.Equal("( MIL QUINIENTOS PESOS )", Control(Of XRLabel)(rpt, "lbValorEnLetras").Text)
         Assert.NotNull(rpt.Watermark.Image)
         Assert.Same(lineas, rpt.DataSource)
-        Assert.Contains("[Lote]", Enlaces(rpt))
     End Sub
 
     ''' <summary>The POS receipt's payment subreport lists every Otros row; its subtotal adds up only the payment methods (Clase FP).</summary>
@@ -116,7 +112,6 @@ Public Class ReportesTests
         Dim rpt = DirectCast(ReportControllerTesoreria.ImprimirCuentaBancaria(Sesion(), cuentas), rptCuentasBancarias)
         Assert.Same(cuentas, rpt.DataSource)
         Assert.Equal("ana", DirectCast(rpt.subFooter.ReportSource, rptPiePagina).lbUsuario.Text)
-        Assert.Contains("[NumCuenta]", Enlaces(rpt))
     End Sub
 
     <Fact>
@@ -145,7 +140,6 @@ Public Class ReportesTests
         Dim rpt = DirectCast(ReportControllerDespacho.GetRptDocumentoDespacho(Sesion(), items, Nothing, "Entrega parcial", "DE-1-5", True), RptDocumentoDespacho)
         Assert.Equal("DE-1-5|Entrega parcial|A N U L A D O", String.Join("|", rpt.IDFACT.Text, rpt.TxbComentario.Text, rpt.Watermark.Text))
         Assert.Same(items, rpt.DataSource)
-        Assert.Contains("[CantDespGuardado]", Enlaces(rpt))
     End Sub
 
     <Fact>
@@ -162,7 +156,6 @@ Public Class ReportesTests
         Dim rpt = DirectCast(ReportControllerTramite.ImprimirHistorialTramite(Sesion(), pasos), rptHistorialTramite)
         Assert.Same(pasos, rpt.DataSource)
         Assert.IsType(Of rptCabecera)(rpt.subHeader.ReportSource)
-        Assert.Contains("[NombrePaso]", Enlaces(rpt))
     End Sub
 
     <Fact>

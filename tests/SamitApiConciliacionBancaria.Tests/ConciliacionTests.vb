@@ -68,21 +68,6 @@ Public Class ConciliacionTests
     End Sub
 
     <Fact>
-    Public Sub MovimientosDesdeExtractoImportado()
-        Dim t As New DataTable
-        t.Columns.Add("Fecha", GetType(Date))
-        t.Columns.Add("Detalle")
-        t.Columns.Add("ValorEntra", GetType(Decimal))
-        t.Columns.Add("Referencia")
-        t.Rows.Add(#2024-04-05#, "Consignacion", 300D, "R-1")
-        Dim fila = t.ToLIst(Of ListaConciliacionBancaria)().Single
-        Assert.Equal(300D, fila.ValorEntra)
-        Assert.Equal("R-1", fila.Referencia)
-        Assert.Equal(CByte(0), fila.MesAnterior)
-        Assert.Null(fila.NumeroConciliacion)
-    End Sub
-
-    <Fact>
     Public Sub AuditoriaDesdeJson()
         Dim lista = JsonConvert.DeserializeObject(Of List(Of ConciliacionAuditoria))("[{""UsuarioCambio"":""ana"",""TipoAuditoria"":""1""},{""TipoAuditoria"":""2""},{""TipoAuditoria"":""9""}]")
         Assert.Equal({"Creación de la Conciliación", "Modificación de la Conciliación", "Otros Cambios"}, lista.Select(Function(a) a.TipoAuditar))

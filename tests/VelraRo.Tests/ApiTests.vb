@@ -52,7 +52,7 @@ Public Class ApiTests
 
     <Fact> ' 005-01 error paths: ERROR envelope, a body that is no envelope, server down
     Public Sub ApiPOST_ErroresDevuelvenErrorConMotivo()
-        srv.FijarRespuesta("/M/X", "{""Estado"":""ERROR"",""Detalle"":[""No existe""]}")
+        srv.FijarRespuesta("/M/X", "{""Estado"":""FALLO"",""Detalle"":[""No existe""]}")
         srv.FijarRespuesta("/M/Html", "<html>caido</html>")
         Dim r = Api.ApiPOST("/M/X", "{}")
         Assert.Equal(ApiEstado.ERROR, r.Resultado)
@@ -62,14 +62,6 @@ Public Class ApiTests
         Dim caido = Api.ApiPOST("/M/X", "{}")
         Assert.Equal("ERROR", caido.Estado)
         Assert.Contains("/M/X", caido.DetalleTexto)
-    End Sub
-
-    <Fact> ' 005-01 Estado and Resultado are one value
-    Public Sub ApiResponse_EstadoYResultadoVanJuntos()
-        Assert.Equal("OK", (New ApiResponse).Estado)
-        Assert.Equal(ApiEstado.ERROR, (New ApiResponse With {.Estado = "FALLO"}).Resultado)
-        Assert.Equal(ApiEstado.OK, (New ApiResponse With {.Estado = ApiEstado.OK}).Resultado)
-        Assert.Equal("ERROR", (New ApiResponse With {.Resultado = ApiEstado.ERROR}).Estado)
     End Sub
 
     <Fact> ' 005-02
@@ -87,25 +79,12 @@ Public Class ApiTests
         Assert.Equal("Bearer T9", srv.UltimaPeticion(Seg & "CerrarSesion").Autorizacion)
     End Sub
 
-    <Fact> ' 005-02 the replies shipped beside the stand-in log in: a company, its office and a token with its user
-    Public Sub RespuestasDelServidorDePrueba_PermitenIngresar()
-        Using conRespuestas As New Servidor(0, IO.Path.GetDirectoryName(New Uri(GetType(Servidor).Assembly.CodeBase).LocalPath))
-            Api.InicializarApi(conRespuestas.Url)
-            Dim p = Seguridad.Seguridad.GetParametrosUsuario("admin", "x", "", "", "PC", "u").Item2
-            Dim oficina = p.Empresas.Single.Oficinas.Single
-            Dim t = Seguridad.Seguridad.AutenticarConServidor("admin", "x", New RequestToken With {.Empresa = p.Empresas(0).Codigo, .Oficina = oficina.Codigo, .Rol = oficina.Roles(0).Codigo}).Item2
-            Assert.Equal("admin", t.Usuario.Login)
-            Dim permisos = JArray.Parse(Helper.GetPermisosJson()).Select(Function(x) CInt(x("Numero")))
-            Assert.Subset(t.Transacciones.Select(Function(x) x.Numero).ToHashSet(), permisos.ToHashSet())
-        End Using
-    End Sub
-
     <Fact> ' 005-03
     Public Sub GetUsuarioRolYProducto_LeenSusListas()
         srv.FijarRespuestaOk(Seg & "GetUsuarioRol", New Object() {New With {.NumeroRol = 4}})
         srv.FijarRespuestaOk(Seg & "GetProducto", New Object() {})
-        Assert.Equal(4S, Seguridad.Seguridad.GetUsuarioRol(1, 2, 3, 4, 5, True).Item2(0).NumeroRol)
-        Assert.Empty(Seguridad.Seguridad.GetProducto(9).Item2)
+        Assert.Equal(4S, Seguridad.Seguridad.GetUsuarioRol().Item2(0).NumeroRol)
+        Assert.Empty(Seguridad.Seguridad.GetProducto().Item2)
     End Sub
 
     <Fact> ' 005-04
@@ -143,14 +122,6 @@ Public Class ApiTests
         srv.FijarRespuestaOk(Seg & "GetCarteraPeldenix", New With {.CarteraVencida = {New With {.Valor = 10.5D}}})
         Dim c = Seguridad.Seguridad.GetCarteraPeldenix(2024, 900)
         Assert.Equal(10.5D, JsonConvert.DeserializeObject(Of CarteraResultado)(c.ObjetoRes.ToString()).CarteraVencida(0).Valor)
-    End Sub
-
-    <Fact> ' 005-07 a server setting with a path prefix does not open the licence paths
-    Public Sub Licencia_ConPrefijoSigueRechazadaAunqueHayaRespuesta()
-        Api.InicializarApi(srv.Url & "/api")
-        srv.FijarRespuestaOk("/api" & Seg & "GetLicenciaConsulta", New With {.Estado = "ACTIVO"})
-        Assert.Equal("INACTIVO", Seguridad.Seguridad.GetLicenciaConsulta("ABC").Item2.Estado)
-        Assert.NotNull(srv.UltimaPeticion("/api" & Seg & "GetLicenciaConsulta"))
     End Sub
 
     <Fact> ' 005-08

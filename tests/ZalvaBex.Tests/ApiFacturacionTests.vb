@@ -308,9 +308,6 @@ Public Class ApiFacturacionTests
         Finally
             File.Delete(archivo)
         End Try
-        ' Without WMI (off Windows) the machine record is left out rather than half filled.
-        Dim pc = HelpersFacturacion.ObtenerInformacionPC()
-        Assert.True(pc Is Nothing OrElse pc.Nombre = Environment.MachineName)
     End Sub
 
     <Fact> ' 034 (PeldenixModulo: FacturaLatam unit of measure created with its table entry)

@@ -15,28 +15,31 @@ Public Class ReglasTests
         Using srv As New ApiServidor.Servidor()
             Api.InicializarApi(srv.Url)
             PeldenixOffline.DatabaseSesion.SesionActual = New PeldenixOffline.DatabaseSesion With {.NumeroEmpresa = 9}
-            Const Ruta = "/Inventario/SetInventario.asmx/SetPresentacion"
-            Dim importar = Function() New ProductosFinales With {
-                .Producto = New Producto With {.Codigo = "000007"},
-                .Importaciones = New List(Of Presentacion) From {
-                    New Presentacion With {.Producto = "X", .CodigoPresentacion = 1},
-                    New Presentacion With {.Producto = "X", .CodigoPresentacion = 2}}}
+            Try
+                Const Ruta = "/Inventario/SetInventario.asmx/SetPresentacion"
+                Dim importar = Function() New ProductosFinales With {
+                    .Producto = New Producto With {.Codigo = "000007"},
+                    .Importaciones = New List(Of Presentacion) From {
+                        New Presentacion With {.Producto = "X", .CodigoPresentacion = 1},
+                        New Presentacion With {.Producto = "X", .CodigoPresentacion = 2}}}
 
-            srv.FijarRespuesta(Ruta, "{""Resultado"":1,""Estado"":""ERROR"",""Detalle"":[""sin bodega""]}")
-            Dim fallo = importar().IntentarGuardarLista()
-            Assert.Equal(ApiEstado.ERROR, fallo.Respuesta.Resultado)
-            Assert.Empty(fallo.productosImportados)
-            Assert.Equal({"Error al guardar la presentacion Codigo: 1", "sin bodega",
-                          "Error al guardar la presentacion Codigo: 2", "sin bodega"}, fallo.Respuesta.Detalle)
-            ' The product code of the table is replaced by the selected product, the company by the session's.
-            Dim enviado = JObject.Parse(srv.UltimaPeticion(Ruta).Cuerpo)
-            Assert.Equal({"000007", "9"}, {CStr(enviado("Producto")), CStr(enviado("EmpresaID"))})
+                srv.FijarRespuesta(Ruta, "{""Resultado"":1,""Estado"":""ERROR"",""Detalle"":[""sin bodega""]}")
+                Dim fallo = importar().IntentarGuardarLista()
+                Assert.Equal(ApiEstado.ERROR, fallo.Respuesta.Resultado)
+                Assert.Empty(fallo.productosImportados)
+                Assert.Equal({"Error al guardar la presentacion Codigo: 1", "sin bodega",
+                              "Error al guardar la presentacion Codigo: 2", "sin bodega"}, fallo.Respuesta.Detalle)
+                ' The product code of the table is replaced by the selected product, the company by the session's.
+                Dim enviado = JObject.Parse(srv.UltimaPeticion(Ruta).Cuerpo)
+                Assert.Equal({"000007", "9"}, {CStr(enviado("Producto")), CStr(enviado("EmpresaID"))})
 
-            srv.FijarRespuestaOk(Ruta, New With {.Producto = "000007"})
-            Dim bien = importar().IntentarGuardarLista()
-            Assert.Equal(ApiEstado.OK, bien.Respuesta.Resultado)
-            Assert.Equal(2, bien.productosImportados.Count)
-            PeldenixOffline.DatabaseSesion.SesionActual = Nothing
+                srv.FijarRespuestaOk(Ruta, New With {.Producto = "000007"})
+                Dim bien = importar().IntentarGuardarLista()
+                Assert.Equal(ApiEstado.OK, bien.Respuesta.Resultado)
+                Assert.Equal(2, bien.productosImportados.Count)
+            Finally
+                PeldenixOffline.DatabaseSesion.SesionActual = Nothing
+            End Try
         End Using
     End Sub
 
