@@ -287,7 +287,10 @@ Partial Public Class frmCuentaCPEstadoCartera
 
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
-                                     Return MelnoLia.ReportControllerContabilidad.GetRptCuentaCPEstadoCartera(Parametros.GetReportSesion(), Todos, Vencidas, PorVencer, EntreFechas, CuentaDesde, CuentaHasta, NitDesde, NitHasta, ListaSaldos, TipoCorte, FechaDesde, FechaHasta, conEstadoCuenta, agruparPor, mostrarCuotasYEst, ConDireccion, ConObservaciones, oficinaNula)
+                                     Return MelnoLia.ReportesDocumentos.CreaDocumentoCarteraMultiple(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
+                                                                                                   TipoCorte, PorVencer, EntreFechas, FechaDesde,
+                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                    agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
             PeldenixRptVisualizar.PrevisualizarReporte(doc)

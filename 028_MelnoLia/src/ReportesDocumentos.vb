@@ -5,7 +5,7 @@ Imports ElreNor
 ''' Portfolio reports of frmCuentaCPEstadoCartera by salesperson and by municipality, with the options of
 ''' the general status report (GetRptCuentaCPEstadoCartera): cut type, third-party and account ranges,
 ''' due filter, address and account state. The layouts have no instalment column, so mostrarCuotasYEst
-''' changes nothing here.
+''' changes nothing there. CreaDocumentoCarteraMultiple is the general status report itself.
 ''' </summary>
 Public Class ReportesDocumentos
 
@@ -46,6 +46,17 @@ Public Class ReportesDocumentos
         End If
         reporte.CreateDocument()
         Return reporte
+    End Function
+
+    ''' <summary>
+    ''' The general status report of the portfolio (GetRptCuentaCPEstadoCartera) with these options.
+    ''' </summary>
+    Public Shared Function CreaDocumentoCarteraMultiple(nitDesde As String, nitHasta As String, cuentaDesde As String, cuentaHasta As String, incluyeTodasOficinas As Boolean,
+                                                        todos As Boolean, vencidas As Boolean, tipoCorte As String, porVencer As Boolean, entreFechas As Boolean,
+                                                        fechaDesde As Date, fechaHasta As Date, conDireccion As Boolean, mostrarCuotasYEst As Boolean,
+                                                        conObservaciones As Boolean, conEstadoCuenta As Boolean, agruparPor As String,
+                                                        listaEstadoCartera As List(Of SaldosDetalles), reportSesion As ReportSesionInfo) As DevExpress.XtraReports.UI.XtraReport
+        Return ReportControllerContabilidad.GetRptCuentaCPEstadoCartera(reportSesion, todos, vencidas, porVencer, entreFechas, cuentaDesde, cuentaHasta, nitDesde, nitHasta, listaEstadoCartera, tipoCorte, fechaDesde, fechaHasta, conEstadoCuenta, agruparPor, mostrarCuotasYEst, conDireccion, conObservaciones, incluyeTodasOficinas)
     End Function
 
     ''' <summary>
