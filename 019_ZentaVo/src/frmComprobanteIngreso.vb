@@ -52,7 +52,7 @@ Partial Public Class frmComprobanteIngreso
     ''' whatever it held before.
     ''' </summary>
     Private Async Function ConsultaSaldosRojos(mov As Movimiento) As Task(Of Boolean)
-        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual))
+        Dim respuesta = Await Task.Run(Function() Contabilidad.ConsultaSaldoRojo(mov))
         If respuesta.Item1.Resultado = ApiEstado.ok Then
             If respuesta.Item2.Rows.Count > 0 Then
                 TableSaldosRojos = respuesta.Item2
@@ -60,6 +60,22 @@ Partial Public Class frmComprobanteIngreso
             End If
         End If
         Return True
+    End Function
+
+    ''' <summary>
+    ''' The accounting calls of this voucher that go with the document on screen: the screen itself.
+    ''' </summary>
+    Private ReadOnly Property Contabilidad As frmComprobanteIngreso
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The red balances one movement leaves, checked against DocumentoActual (GetConsultaSaldosRojos).
+    ''' </summary>
+    Private Function ConsultaSaldoRojo(mov As Movimiento) As (ApiResponse, DataTable)
+        Return ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual)
     End Function
 
 
