@@ -220,8 +220,8 @@ Partial Public Class ApiContabilidad
         Dim respuesta As ApiResponse = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetExisteComprobanteTipoVigente", obj)
         Dim resp As Boolean = False
         If respuesta.Resultado = ApiEstado.OK Then
-            ' An OK response always means True. Otherwise DetalleTexto is read as a Boolean
-            ' ("True"/"False"); any other text gives False.
+            ' An OK response always means True. Otherwise DetalleTexto must hold text CBool can
+            ' convert, such as "True", "False" or a number, or CBool throws InvalidCastException.
             resp = True
         Else
             resp = CBool(respuesta.DetalleTexto)

@@ -457,8 +457,8 @@ Partial Public Class ApiContabilidad
     End Function
 
     ''' <summary>
-    ''' An OK result means true. Otherwise DetalleTexto is read as a Boolean ("True"/"False"); any
-    ''' other text gives False.
+    ''' An OK result means true. Otherwise DetalleTexto is converted with CBool, which throws
+    ''' InvalidCastException unless the text is a Boolean or numeric value.
     ''' </summary>
     Public Shared Function GetExisteCentroCostoDelGrupo(codigoCentroCostoGrupo As Integer, codigoCentroCosto As Integer) As (ApiResponse, Boolean)
 

@@ -20,7 +20,8 @@ Public Class frmBalanceGeneral
 
     ''' <summary>
     ''' Never Nothing, because every assignment in this class is a new list or a result checked for
-    ''' Nothing. Public, as the grid's DataContext binds it.
+    ''' Nothing.
+    ''' Public, as the grid's DataContext binds it.
     ''' </summary>
     Public Property ListaBalanceGeneral As New List(Of BalanceGeneral)
     Dim cargoForm As Boolean
