@@ -82,6 +82,7 @@ Public Class frmComprobanteBuscar
         txbTercero.ValordelControl = Nothing
         txbDetalle.ValordelControl = Nothing
         CbxUsuariosAud.ValordelControl = 0
+        CbxUsuariosAud.SelectedIndex = 0
         grillaBuscarComprobante.Datos = Nothing
         btnSeleccionar.IsEnabled = False
         btnCrearCopia.IsEnabled = False
@@ -158,6 +159,8 @@ Public Class frmComprobanteBuscar
         PeldenixCargando.SetText("Cargando Usuarios...", Me)
         Await UsuariosMod()
         CbxUsuariosAud.ValordelControl = 0
+        ' The list's value is the user's UsuarioMod, so 0 selects nothing: the first user is selected.
+        CbxUsuariosAud.SelectedIndex = 0
         PeldenixCargando.RemoveCargando(Me)
     End Sub
 #Region "Llenar Busqueda"

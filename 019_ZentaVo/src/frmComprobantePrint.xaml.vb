@@ -172,12 +172,13 @@ Public Class frmComprobantePrint
                 EnviaFacturaEmail.Contenido = contenido
 
                 Dim confirmaEmail = PeldenixVentana.Mostrar(EnviaFacturaEmail, "Enviar Email", Me, 0, 0, False, False, 0, SizeToContent.Manual)
-                ' When the dialog returns Nothing, the prefilled values are kept and the mail is
-                ' still sent.
+                ' A cancelled dialog (Nothing) sends nothing.
                 If Not IsNothing(confirmaEmail) Then
                     correo = EnviaFacturaEmail.Correo
                     asunto = EnviaFacturaEmail.Asunto
                     contenido = EnviaFacturaEmail.Contenido
+                Else
+                    Exit Sub
                 End If
 
                 'Crear lista emails
