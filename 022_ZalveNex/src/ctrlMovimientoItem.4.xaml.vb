@@ -404,11 +404,6 @@ Partial Public Class ctrlMovimientoItem
         ' carries over.
         ValidarModoInexistente(True)
     End Sub
-    ''' <summary>Unticking leaves the out-of-catalogue mode: as the Checked handler does with the box unticked.</summary>
-    Private Sub chbProductoInexistente_Unchecked(sender As Object, e As RoutedEventArgs)
-        modoInexistente = False
-        ValidarModoInexistente(True)
-    End Sub
     Private Sub ValidarModoInexistente(limpiar As Boolean)
 
         If (limpiar) Then
