@@ -118,6 +118,10 @@ Public Class ApiFacturacionTests
         Assert.Equal(800D, Informes.ObtenerCostoProducto("A1", 9, 3).Item2.Single.Valor)
         enviado = Cuerpo(GetI & "GetSaldosProductos")
         Assert.Equal({"A1", "A1", "3", "3"}, {CStr(enviado("ProductoDesde")), CStr(enviado("ProductoHasta")), CStr(enviado("BodegaDesde")), CStr(enviado("BodegaHasta"))})
+        ' No balance in that warehouse: the product's row at zero, which the sales line reads with First().
+        Srv.FijarRespuestaOk(GetI & "GetSaldosProductos", New Object() {})
+        Dim sinSaldo = Informes.ObtenerCostoProducto("A1", 9, 3).Item2.Single
+        Assert.Equal({"A1", "3", "0"}, {sinSaldo.Codigo, CStr(sinSaldo.Bodega), CStr(sinSaldo.Valor)})
         Srv.FijarRespuesta(GetI & "BusquedaProductos", Fallo)
         Assert.Empty(ApiFacturacion.GetProductosConExistencia(3, 2, New Date(2024, 5, 1)).listprods)
         enviado = Cuerpo(GetI & "BusquedaProductos")
@@ -315,11 +319,9 @@ Public Class ApiFacturacionTests
 
     <Fact> ' 034 (PeldenixModulo: FacturaLatam unit of measure created with its table entry)
     Public Sub UnidadDeMedidaLatamSeGuardaConSuCodigo()
-        Srv.FijarRespuestaOk(SetF & "GuardarEditarUnidadesLatam", Nothing)
+        Srv.FijarRespuestaOk(SetF & "SetUnidadMedidaFacturaLatam", Nothing)
         Assert.Equal(ApiEstado.OK, ApiFacturador.GuardarEditarUnidadesLatam(New UnidadMedidaFl With {.idFl = 42}, 0).Resultado)
-        Dim enviado = Cuerpo(SetF & "GuardarEditarUnidadesLatam")
-        Assert.Equal(42, CInt(enviado("Unidad")("idFl")))
-        Assert.Equal(0, CInt(enviado("Accion")))
+        Assert.Equal(42, CInt(Cuerpo(SetF & "SetUnidadMedidaFacturaLatam")("CodigoTabla")))
     End Sub
 
 End Class
