@@ -12,4 +12,10 @@ Public Class RemisionesInforme
     Property Pendiente As Decimal
     Property DocAnulado As Boolean
     Property GeneradoEn As Byte
+    ''' <summary>The line's total, as frmRemisionConsultar's Valor column reads it: ValorTotalFinal; not sent to the API.</summary>
+    <Newtonsoft.Json.JsonIgnore> ReadOnly Property ValorTotal As Decimal
+        Get
+            Return ValorTotalFinal
+        End Get
+    End Property
 End Class

@@ -11,6 +11,12 @@ Public Class SuscripcionPeriodo
     Public Property Suscripcion As Integer
     Public Property Plantilla As Integer
     Public Property PlantillaNombre As String
+    ''' <summary>The plan's name, as frmLiquidacionReporte's Plan column reads it: the template's name; not sent to the API.</summary>
+    <Newtonsoft.Json.JsonIgnore> Public ReadOnly Property PlanNombre As String
+        Get
+            Return PlantillaNombre
+        End Get
+    End Property
     Public Property Cliente As Long
     Public Property ClienteEstab As Integer
     Public Property ClienteNombre As String

@@ -95,6 +95,7 @@ Public Class frmPopUpCapturaComponentesItem
                 ' ValorFinal 500 over CantidadFinal 20 gives 25. The default presentation is
                 ' taken, or Nothing when none is marked Predeterminado.
                 Dim Promo As New Promocion With {.CodigoPromocion = ItemActual.Codigo, .CodigoProducto = txbProducto.ValordelControl, .Nombre = txbProducto.DescripciondelControl, .Cantidad = Cantidad, .Costo = BodegaReg.ValorFinal / BodegaReg.CantidadFinal, .Presentacion = ProductoAgregar.Presentaciones.FirstOrDefault(Function(p) p.Predeterminado)}
+                Promo.Bodega = Bodega
 
                 If ListaComponentes.Count > 0 Then
                     If ListaComponentes.Where(Function(p) p.CodigoProducto = Promo.CodigoProducto).Count > 0 Then
