@@ -10,8 +10,8 @@ Partial Public Class frmFacturacionVentas
     Inherits UserControl
     Implements IObserver
 
-    ' Client of the document-number checks.
-    Private ReadOnly lCliente As New ApiFacturacion
+    ' Client of the document-number checks and of the movement calculation, which reads this screen.
+    Private ReadOnly lCliente As New ClienteFacturacion(Me)
 
     ''' <summary>
     ''' When the number is invalid, focus returns to it so the user must correct it.
@@ -149,12 +149,12 @@ Partial Public Class frmFacturacionVentas
         ' The current grid rows are sent with the new movements so the server calculates against
         ' them.
         Dim movimientosGrid As List(Of MovimientoInventario) = gridMovimientos.Datos
-        Dim Tercero As BelneLio.Cliente = GetTerceroSeleccionado()
+        Dim Tercero As Tercero = GetTerceroSeleccionado()
 
         If Not IsNothing(Tercero) Then
 
             PeldenixCargando.SetCargando(Me, "Cargando Items...")
-            Dim respuesta = Await Task.Run(Function() ApiFacturacion.CalcularListaMovimientosInventario(Tercero.Identificacion, txbFechaDocumento.ValordelControl, Parametros.OficinaIngreso.Codigo, movimientos, movimientosGrid, TipoDoc, Parametros.ParametrosInventario, Tercero:=Tercero))
+            Dim respuesta = Await Task.Run(Function() lCliente.CalcularMovimientos(movimientos, movimientosGrid, Tercero, sfd.Sesion))
 
             ' The loading indicator is cleared before the result is checked, so it goes away on
             ' both success and failure.
@@ -180,6 +180,23 @@ Partial Public Class frmFacturacionVentas
 
     End Function
 
+    ''' <summary>
+    ''' ApiFacturacion's calls, and CalcularMovimientos: the party's movements calculated against the grid rows,
+    ''' handed on to CalcularListaMovimientosInventario with the screen's date, office, document type and
+    ''' inventory parameters. The company of the session is the token's.
+    ''' </summary>
+    Private Class ClienteFacturacion
+        Inherits ApiFacturacion
+        Private ReadOnly Formulario As frmFacturacionVentas
+
+        Public Sub New(formulario As frmFacturacionVentas)
+            Me.Formulario = formulario
+        End Sub
+
+        Public Function CalcularMovimientos(movimientos As List(Of MovimientoInventario), movimientosGrid As List(Of MovimientoInventario), Tercero As Tercero, Sesion As SesionFacturacion) As (Response As ApiResponse, respuestaCalculo As RespuestaCalculoMovimientos)
+            Return CalcularListaMovimientosInventario(Tercero.Identificacion, Formulario.txbFechaDocumento.ValordelControl, Parametros.OficinaIngreso.Codigo, movimientos, movimientosGrid, Formulario.TipoDoc, Parametros.ParametrosInventario, Tercero:=Tercero)
+        End Function
+    End Class
 End Class
 
 ''' <summary>
