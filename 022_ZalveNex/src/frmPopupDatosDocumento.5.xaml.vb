@@ -63,7 +63,7 @@ Partial Public Class frmPopupDatosDocumento
                 ' Only a concept with a positive code gets its ledger account looked up.
                 If conceptoSeleccionado.Codigo > 0 Then
 
-                    Dim cuentaContable = Await Task.Run(Function() ApiContabilidad.GetCuentaPorCodigo(conceptoSeleccionado.Cuenta))
+                    Dim cuentaContable = Await Task.Run(Function() ConsultarPlanDeCuentaPorCodigo(conceptoSeleccionado.Cuenta))
 
                     ' If the lookup fails, an empty PlanDeCuentas is passed instead of Nothing.
                     Dim cuentaEncontrada As New PlanDeCuentas
@@ -224,5 +224,12 @@ Partial Public Class frmPopupDatosDocumento
 
     End Sub
 
+
+    ''' <summary>
+    ''' The ledger account of the chosen concept, by its code.
+    ''' </summary>
+    Private Function ConsultarPlanDeCuentaPorCodigo(cuenta As String) As (ApiResponse, PlanDeCuentas)
+        Return ApiContabilidad.GetCuentaPorCodigo(cuenta)
+    End Function
 
 End Class

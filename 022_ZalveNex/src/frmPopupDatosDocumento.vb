@@ -26,7 +26,7 @@ Partial Public Class frmPopupDatosDocumento
                 'bucar la cuenta del asiento
 
                 Dim resplan As (respuesta As ApiResponse, cuenta As PlanDeCuentas) = Await _
-                    Task.Run(Function() ApiContabilidad.GetCuentaPorCodigo(otrosdoc.Cuenta))
+                    Task.Run(Function() FuncionPlanCuentas(otrosdoc.Cuenta))
 
                 ' This query runs for every concept with a positive code, even when the account
                 ' turns out not to be "R".
@@ -102,7 +102,7 @@ Partial Public Class frmPopupDatosDocumento
                 If otrosdoc.Codigo > 0 Then
                     'bucar la cuenta del asiento
                     Dim resplan As (respuesta As ApiResponse, cuenta As PlanDeCuentas) = Await _
-                        Task.Run(Function() ApiContabilidad.GetCuentaPorCodigo(otrosdoc.Cuenta))
+                        Task.Run(Function() FuncionPlanCuentas(otrosdoc.Cuenta))
                     ' If the account lookup fails, no message is shown and the discount controls
                     ' are set up from this new, unfilled PlanDeCuentas.
                     Dim cuentaRta As New PlanDeCuentas
@@ -126,5 +126,12 @@ Partial Public Class frmPopupDatosDocumento
         End If
     End Sub
 
+
+    ''' <summary>
+    ''' The ledger account of a charge or deduction concept, by its code.
+    ''' </summary>
+    Private Function FuncionPlanCuentas(cuenta As String) As (ApiResponse, PlanDeCuentas)
+        Return ApiContabilidad.GetCuentaPorCodigo(cuenta)
+    End Function
 
 End Class
