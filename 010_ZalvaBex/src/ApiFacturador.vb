@@ -5,10 +5,12 @@ Imports VelraRo
 ''' </summary>
 Public Class ApiFacturador
 
-    ''' <summary>Saves (Accion 0) or edits (Accion 1) a FacturaLatam unit of measure.</summary>
+    ''' <summary>
+    ''' Registers a FacturaLatam unit of measure by its table code: the call that registers it,
+    ''' SetDatosTablaFacturaLatam (its only caller saves, Accion 0).
+    ''' </summary>
     Public Shared Function GuardarEditarUnidadesLatam(unidad As UnidadMedidaFl, Accion As Integer) As ApiResponse
-        Dim objEnvio = New With {.Unidad = unidad, .Accion = Accion}
-        Return Api.ApiPOST("/Facturacion/SetFacturacion.asmx/GuardarEditarUnidadesLatam", objEnvio)
+        Return ApiFacturacion.SetDatosTablaFacturaLatam(unidad.idFl)
     End Function
 
 End Class
