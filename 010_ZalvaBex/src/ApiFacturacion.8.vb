@@ -360,7 +360,7 @@ Partial Public Class ApiFacturacion
     End Function
 
     ''' <summary>
-    ''' Products with their stock in one warehouse (0: every warehouse) of the office, at the date.
+    ''' Products with their stock in one warehouse of the office, at the date.
     ''' </summary>
     Public Shared Function GetProductosConExistencia(bodega As Integer, Oficina As Integer, fecha As Date) As (res As ApiResponse, listprods As List(Of BusquedaProductosOficina))
         Return BusquedaProductos(Oficina, fecha, bodega)
