@@ -369,7 +369,7 @@ Partial Public Class ctrlMovimientoItem
                     If EditandoMovimiento Then
                         ' When editing, the copy taken before the edit is restored, so the line in
                         ' the document does not keep the rejected serial or lot.
-                        MovimientoActual = Helper.JsonCastObject(Of Object)(copiaMovimientoActual)
+                        MovimientoActual = Helper.JsonCastObject(Of MovimientoInventario)(copiaMovimientoActual)
                     End If
                     Return
                 End If
@@ -381,7 +381,7 @@ Partial Public Class ctrlMovimientoItem
                         "Error",
                         MessageBoxButton.OK, MessageBoxImage.Error)
                     If EditandoMovimiento Then
-                        MovimientoActual = Helper.JsonCastObject(Of Object)(copiaMovimientoActual)
+                        MovimientoActual = Helper.JsonCastObject(Of MovimientoInventario)(copiaMovimientoActual)
                     End If
                     Return
                 End If
