@@ -72,6 +72,9 @@ Public Class frmGestionarGrupos
                                               .TipoDato = TipoDatoGrilla.Numero,
                                               .AlineacionHeader = HorizontalAlignment.Center,
                                               .Alineacion = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Titulo = "Acciones",
+                                              .AlineacionHeader = HorizontalAlignment.Center,
+                                              .PlantillaContenido = CType(gridGrupos.Resources("AccionesGrupo"), DataTemplate)})
 
         ' Columns already declared on the grid are added after the data columns, so they keep
         ' their place at the end.
@@ -97,6 +100,9 @@ Public Class frmGestionarGrupos
                                               .Titulo = "Estado",
                                               .TipoDato = TipoDatoGrilla.Texto,
                                               .AlineacionHeader = HorizontalAlignment.Center})
+        columnas.Add(New ColumnaGrilla With {.Titulo = "Acciones",
+                                              .AlineacionHeader = HorizontalAlignment.Center,
+                                              .PlantillaContenido = CType(gridSubgrupos.Resources("AccionesSubgrupo"), DataTemplate)})
 
         For Each columna In gridSubgrupos.Columnas
             columnas.Add(columna)
