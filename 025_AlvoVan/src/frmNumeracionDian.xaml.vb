@@ -138,6 +138,9 @@ Public Class frmNumeracionDian
         If Not cargoForm Then
             CargarImagenesFormulario()
             CrearGrilla()
+            ' The prefixes are catalogue table PrefijoDian (the first commit's Tabla="PrefijoDian"), by code.
+            Dim prefijos = Await Task.Run(Function() BelneLio.ApiGeneral.GetCatalogo("PrefijoDian", True))
+            cbxPrefijo.ItemsSource = prefijos.Item2.OrderBy(Function(c) c.Codigo).Select(Function(c) New With {c.Codigo, .Descripcion = c.Valor}).ToList()
             ' This is set before cargoForm turns True so the selection-changed handler does not
             ' load; the single load happens on the next line.
             cbxPrefijo.ValordelControl = "NI"
