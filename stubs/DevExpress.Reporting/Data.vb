@@ -1,6 +1,6 @@
 ' Stand-in for DevExpress.Data, DevExpress.Utils.CommonDialogs, DevExpress.XtraGrid, DevExpress.XtraEditors.Repository,
-' DevExpress.Office and DevExpress.XtraRichEdit (called members only): the enumerations and plain types that grid,
-' dialog and rich-text code names.
+' DevExpress.Office, DevExpress.XtraRichEdit and DevExpress.Compression (called members only): the enumerations and
+' plain types that grid, dialog and rich-text code names, and the zip archive reader.
 Namespace DevExpress.Data
 
     Public Enum SummaryItemType
