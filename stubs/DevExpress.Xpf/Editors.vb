@@ -489,8 +489,8 @@ Namespace DevExpress.Xpf.Editors
     End Class
 
     ''' <summary>Draws EditValue (bytes of a picture file, or an ImageSource) as an Image. Unless read-only, a
-    ''' double click, or Cargar in its menu (when ShowMenu), loads a picture file into EditValue as its bytes; Quitar
-    ''' clears it. Source is the picture shown; setting it sets EditValue.</summary>
+    ''' double click, or Cargar in its menu (when ShowMenu), loads a picture file into EditValue as its bytes (a file
+    ''' that is not a picture is left out); Quitar clears it. Source is the picture shown; setting it sets EditValue.</summary>
     Public Class ImageEdit
         Inherits BaseEdit
         Private ReadOnly _imagen As New Image
@@ -533,7 +533,14 @@ Namespace DevExpress.Xpf.Editors
         End Sub
         Private Sub Cargar()
             Dim dialogo As New Microsoft.Win32.OpenFileDialog With {.Filter = "Imágenes|*.png;*.jpg;*.jpeg;*.bmp;*.gif|Todos|*.*"}
-            If dialogo.ShowDialog() = True Then EditValue = IO.File.ReadAllBytes(dialogo.FileName)
+            If dialogo.ShowDialog() <> True Then Return
+            Dim bytes = IO.File.ReadAllBytes(dialogo.FileName)
+            Try
+                Imaging.BitmapFrame.Create(New IO.MemoryStream(bytes), Imaging.BitmapCreateOptions.None, Imaging.BitmapCacheOption.OnLoad)
+            Catch ex As Exception
+                Return ' not a picture: the image stays as it was
+            End Try
+            EditValue = bytes
         End Sub
         Protected Overrides Sub OnMouseDoubleClick(e As MouseButtonEventArgs)
             MyBase.OnMouseDoubleClick(e)

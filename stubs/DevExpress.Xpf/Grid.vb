@@ -4,11 +4,11 @@
 ' ShowTotalSummary is set. Picking, double-clicking and the selection calls set SelectedItem, SelectedItems and the
 ' view's FocusedRowHandle and raise the grid's and the view's events. Cells of editable columns take typed values and
 ' ticks into the row (ShowingEditor, CellValueChanged, RowUpdated; a new-item row with AddingNewRow/InitNewRow when
-' NewItemRowPosition is set). FilterString (the comparison/And/Or/Not forms the screens build), SearchString and
-' CustomRowFilter hide rows, and what the grid reports as visible follows. A right click shows the view's
-' RowCellMenuCustomizations as a context menu and raises the items' ItemClick. ExportToXlsx writes the visible
-' columns and rows with EPPlus. Other properties and collections only store values; the stand-in does not sort,
-' group or show detail rows.
+' NewItemRowPosition is set). FilterString (the comparison/And/Or/Not forms the screens build), SearchString (also
+' typed in a search box above the rows while the view's ShowSearchPanelMode is Always) and CustomRowFilter hide
+' rows, and what the grid reports as visible follows. A right click shows the view's RowCellMenuCustomizations as a
+' context menu and raises the items' ItemClick. ExportToXlsx writes the visible columns and rows with EPPlus. Other
+' properties and collections only store values; the stand-in does not sort, group or show detail rows.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 Imports System.Windows
@@ -246,8 +246,8 @@ Namespace DevExpress.Xpf.Grid
 
     ''' <summary>The grid. Rows are the items of ItemsSource in their order, less those the filter hides: the stand-in
     ''' does not sort, so a row handle and a visible index are the same number. What the user sees is a DataGrid with a
-    ''' line of totals under it: a column per visible GridColumn (its CellTemplate over the row as Row and RowData.Row,
-    ''' a check box for CheckEditSettings, else the text of its Binding or FieldName in the DisplayFormat), headed by
+    ''' line of totals under it: a column per visible GridColumn (its CellTemplate over the row as Row and RowData.Row
+    ''' and the cell's value as Value, a check box for CheckEditSettings, else the text of its Binding or FieldName in the DisplayFormat), headed by
     ''' Header. Picking rows sets SelectedItem, SelectedItems and the view's FocusedRowHandle; a double click on a row
     ''' raises the view's RowDoubleClick. A cell can be edited when the TableView allows editing, its column's
     ''' AllowEditing is not False and its property can be written.</summary>
@@ -263,6 +263,7 @@ Namespace DevExpress.Xpf.Grid
             .SelectionUnit = DataGridSelectionUnit.FullRow, .HeadersVisibility = DataGridHeadersVisibility.Column,
             .ContextMenu = New ContextMenu}
         Private ReadOnly _totales As New TextBlock With {.Margin = New Thickness(4), .Visibility = Visibility.Collapsed}
+        Private ReadOnly _buscar As New TextBox With {.Margin = New Thickness(4), .Visibility = Visibility.Collapsed}
         Private ReadOnly _raiz As New DockPanel With {.LastChildFill = True}
         ''' <summary>The GridColumn each shown column stands for.</summary>
         Private ReadOnly _columnas As New Dictionary(Of DataGridColumn, GridColumn)
@@ -284,7 +285,10 @@ Namespace DevExpress.Xpf.Grid
         Public Sub New()
             DockPanel.SetDock(_totales, Dock.Bottom)
             _raiz.Children.Add(_totales)
+            DockPanel.SetDock(_buscar, Dock.Top)
+            _raiz.Children.Add(_buscar)
             _raiz.Children.Add(_tabla)
+            AddHandler _buscar.TextChanged, Sub(s, e) If View IsNot Nothing Then View.SearchString = _buscar.Text
             AddVisualChild(_raiz)
             IsTabStop = False ' Tab goes straight to the rows (see OnGotKeyboardFocus)
             AddHandler Columns.CollectionChanged, Sub(s, e) ArmarColumnas()
@@ -423,11 +427,12 @@ Namespace DevExpress.Xpf.Grid
             Dim valor = TypeDescriptor.GetProperties(fila)(campo)?.GetValue(fila)
             Return If(TypeOf valor Is DBNull, Nothing, valor)
         End Function
-        ''' <summary>Follows the view's AllowEditing and NewItemRowPosition (a new-item row at the bottom) and
-        ''' ShowTotalSummary.</summary>
+        ''' <summary>Follows the view's AllowEditing and NewItemRowPosition (a new-item row at the bottom),
+        ''' ShowSearchPanelMode (the search box) and ShowTotalSummary.</summary>
         Friend Sub AplicarVista()
             Dim vista = TryCast(View, TableView)
             _tabla.CanUserAddRows = vista IsNot Nothing AndAlso vista.AllowEditing AndAlso vista.NewItemRowPosition <> NewItemRowPosition.None
+            _buscar.Visibility = If(View IsNot Nothing AndAlso View.ShowSearchPanelMode = ShowSearchPanelMode.Always, Visibility.Visible, Visibility.Collapsed)
             PedirTotales()
         End Sub
         Private Sub PedirTotales()
@@ -469,7 +474,7 @@ Namespace DevExpress.Xpf.Grid
             For Each columna In Columns.Where(Function(c) c.Visible)
                 Dim mostrada As DataGridColumn
                 If columna.CellTemplate IsNot Nothing Then
-                    mostrada = New DataGridTemplateColumn With {.CellTemplate = PlantillaCelda(columna.CellTemplate)}
+                    mostrada = New DataGridTemplateColumn With {.CellTemplate = PlantillaCelda(columna.CellTemplate, columna.FieldName)}
                 ElseIf TypeOf columna.EditSettings Is DevExpress.Xpf.Editors.Settings.CheckEditSettings Then
                     mostrada = New DataGridCheckBoxColumn With {.Binding = Enlace(columna)}
                 Else
@@ -488,7 +493,7 @@ Namespace DevExpress.Xpf.Grid
             If columna.Binding IsNot Nothing OrElse String.IsNullOrEmpty(columna.FieldName) Then Return columna.Binding
             Dim formato = columna.EditSettings?.DisplayFormat
             Return New System.Windows.Data.Binding(columna.FieldName) With {
-                .Mode = System.Windows.Data.BindingMode.OneWay,
+                .Mode = System.Windows.Data.BindingMode.OneWay, .ConverterCulture = Globalization.CultureInfo.CurrentCulture,
                 .StringFormat = If(String.IsNullOrWhiteSpace(formato), Nothing, formato)}
         End Function
         Private Shared Function Ancho(valor As GridColumnWidth) As DataGridLength
@@ -496,10 +501,10 @@ Namespace DevExpress.Xpf.Grid
             If valor.UnitType = GridColumnUnitType.Pixel AndAlso valor.Value > 0 Then Return New DataGridLength(valor.Value)
             Return DataGridLength.Auto
         End Function
-        Private Shared Function PlantillaCelda(plantilla As DataTemplate) As DataTemplate
+        Private Shared Function PlantillaCelda(plantilla As DataTemplate, campo As String) As DataTemplate
             Dim presentador As New FrameworkElementFactory(GetType(ContentPresenter))
             presentador.SetValue(ContentPresenter.ContentTemplateProperty, plantilla)
-            presentador.SetBinding(ContentPresenter.ContentProperty, New System.Windows.Data.Binding With {.Converter = New ConvertidorCelda()})
+            presentador.SetBinding(ContentPresenter.ContentProperty, New System.Windows.Data.Binding With {.Converter = New ConvertidorCelda(), .ConverterParameter = campo})
             Return New DataTemplate With {.VisualTree = presentador}
         End Function
         ''' <summary>An edit starts when the view allows editing, the column's AllowEditing is not False, the row's
@@ -524,7 +529,7 @@ Namespace DevExpress.Xpf.Grid
         Private Sub AlPrepararEdicion(sender As Object, e As DataGridPreparingCellForEditEventArgs)
             Dim columna As GridColumn = Nothing
             If Not _columnas.TryGetValue(e.Column, columna) OrElse columna.Binding IsNot Nothing OrElse String.IsNullOrEmpty(columna.FieldName) Then Return
-            Dim enlace As New System.Windows.Data.Binding(columna.FieldName) With {.Mode = System.Windows.Data.BindingMode.TwoWay}
+            Dim enlace As New System.Windows.Data.Binding(columna.FieldName) With {.Mode = System.Windows.Data.BindingMode.TwoWay, .ConverterCulture = Globalization.CultureInfo.CurrentCulture}
             Dim caja = TryCast(e.EditingElement, TextBox)
             If caja IsNot Nothing Then
                 ' An edit begun by typing keeps the typed text (the binding would put the row's value back).
@@ -663,12 +668,15 @@ Namespace DevExpress.Xpf.Grid
         End Function
     End Class
 
-    ''' <summary>What a cell template of the stand-in is bound to: the row, as Row and as RowData.Row.</summary>
+    ''' <summary>What a cell template of the stand-in is bound to: the row, as Row and as RowData.Row, and the cell's
+    ''' value (its column's field of the row) as Value.</summary>
     Friend Class DatosCelda
-        Public Sub New(fila As Object)
+        Public Sub New(fila As Object, valor As Object)
             Row = fila
+            Value = valor
         End Sub
         Public ReadOnly Property Row As Object
+        Public ReadOnly Property Value As Object
         Public ReadOnly Property RowData As DatosCelda
             Get
                 Return Me
@@ -679,7 +687,7 @@ Namespace DevExpress.Xpf.Grid
     Friend Class ConvertidorCelda
         Implements System.Windows.Data.IValueConverter
         Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
-            Return New DatosCelda(value)
+            Return New DatosCelda(value, GridControl.ValorCampo(value, TryCast(parameter, String)))
         End Function
         Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.ConvertBack
             Throw New NotSupportedException()
@@ -911,7 +919,17 @@ Namespace DevExpress.Xpf.Grid
                 DataControl?.AplicarFiltro(True)
             End Set
         End Property
+        Private _ShowSearchPanelMode As ShowSearchPanelMode = ShowSearchPanelMode.Never
+        ''' <summary>Always shows the grid's search box.</summary>
         Public Property ShowSearchPanelMode As ShowSearchPanelMode
+            Get
+                Return _ShowSearchPanelMode
+            End Get
+            Set(value As ShowSearchPanelMode)
+                _ShowSearchPanelMode = value
+                TryCast(DataControl, GridControl)?.AplicarVista()
+            End Set
+        End Property
         Public Property SearchPanelNullText As String
         Public Property SearchPanelHighlightResults As Boolean
         Public Property SearchPanelAllowFilter As Boolean = True

@@ -240,7 +240,7 @@ Namespace DevExpress.Xpf.PropertyGrid
             Dim definiciones = If(PropertyDefinitions.Count > 0, PropertyDefinitions.ToList(),
                 ComponentModel.TypeDescriptor.GetProperties(SelectedObject).Cast(Of ComponentModel.PropertyDescriptor)().Select(Function(p) New PropertyDefinition With {.Path = p.Name}).ToList())
             For Each definicion In definiciones
-                Dim enlace As New System.Windows.Data.Binding(definicion.Path) With {.Source = SelectedObject, .Mode = If(ComponentModel.TypeDescriptor.GetProperties(SelectedObject)(definicion.Path)?.IsReadOnly = True, System.Windows.Data.BindingMode.OneWay, System.Windows.Data.BindingMode.TwoWay), .UpdateSourceTrigger = System.Windows.Data.UpdateSourceTrigger.PropertyChanged}
+                Dim enlace As New System.Windows.Data.Binding(definicion.Path) With {.Source = SelectedObject, .Mode = If(ComponentModel.TypeDescriptor.GetProperties(SelectedObject)(definicion.Path)?.IsReadOnly = True, System.Windows.Data.BindingMode.OneWay, System.Windows.Data.BindingMode.TwoWay), .UpdateSourceTrigger = System.Windows.Data.UpdateSourceTrigger.PropertyChanged, .ConverterCulture = Globalization.CultureInfo.CurrentCulture}
                 Dim editor As FrameworkElement
                 Dim ajustes = definicion.EditSettings
                 If TypeOf ajustes Is DevExpress.Xpf.Editors.Settings.CheckEditSettings Then
