@@ -5,7 +5,9 @@
 '   A reply for path /Modulo/GetModulo.asmx/Metodo is read from {replies-folder}/Modulo/GetModulo.asmx/Metodo.json
 '   (the whole reply text, i.e. the envelope). The folder defaults to the folder of ApiServidor.exe.
 '   respuestas/ (copied into the exe's folder) holds the replies a login needs: user "admin" with one company, office and
-'   role, and a token granting the transaction numbers of Permisos.json and no licensed module.
+'   role, and a token granting the transaction numbers of Permisos.json and no licensed module; the token's FechaTrabajo
+'   is the one the GetToken request asked for. It also holds the plainest OK reply of each call the shell makes from
+'   the token to its idle main window (the synchronised tables come back empty).
 '   Point the program's server setting at http://127.0.0.1:PORT. Stop with Ctrl+C.
 ' From a test:
 '   Using srv As New ApiServidor.Servidor()            ' free port; srv.Url = "http://127.0.0.1:PORT"
@@ -150,7 +152,14 @@ Public Class Servidor
         If _respuestas.TryGetValue(ruta, respuesta) Then Return respuesta
         If _carpeta IsNot Nothing Then
             Dim archivo = Path.Combine(_carpeta, ruta.TrimStart("/"c) & ".json")
-            If File.Exists(archivo) Then Return File.ReadAllText(archivo, Encoding.UTF8)
+            If File.Exists(archivo) Then
+                Dim texto = File.ReadAllText(archivo, Encoding.UTF8)
+                If Not ruta.EndsWith("/Seguridad/ApiSeguridad.asmx/GetToken", StringComparison.OrdinalIgnoreCase) Then Return texto
+                ' As the server does, the session gets the working date it was asked for (RequestToken.FechaTrabajo).
+                Dim sobre = Linq.JObject.Parse(texto)
+                sobre("ObjetoRes")("FechaTrabajo") = Linq.JObject.Parse(_ultimas(ruta).Cuerpo)("FechaTrabajo")
+                Return sobre.ToString(Formatting.None)
+            End If
         End If
         Return Sobre("ERROR", New String() {"Sin respuesta configurada para " & ruta}, Nothing)
     End Function
