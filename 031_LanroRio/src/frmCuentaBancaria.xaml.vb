@@ -489,13 +489,14 @@ Public Class frmCuentaBancaria
             PeldenixCargando.SetCargando(Me, "Guardando...")
             ' The save call runs off the UI thread. On success the form is cleared before the
             ' reload, so the saved record is not left selected. Other open screens are told
-            ' through CerrarCentroCostoCreado.
+            ' through AC_Tesoreria.
+            ' AC_Tesoreria is sent as TiposEventosObservables.ActualizarCuentaBancaria.
             Dim resp As (res As ApiResponse, cuentaBancaria As String) = Await Task.Run(Function() ApiTesoreria.GuardarCuentaBancaria(Me.CuentaBancariaActual))
             PeldenixCargando.RemoveCargando(Me)
             If resp.res.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
                 Me.LimpiarCampos()
-                VelraRo.Observable.Notify(TiposEventosObservables.CerrarCentroCostoCreado)
+                VelraRo.Observable.Notify(TiposEventosObservables.ActualizarCuentaBancaria)
                 Await Me.CargarCuentasBancarias()
 
 
@@ -617,7 +618,7 @@ Public Class frmCuentaBancaria
                 If resp.res.Resultado = ApiEstado.OK Then
                     Me.LimpiarCampos()
                     Await Me.CargarCuentasBancarias()
-                    VelraRo.Observable.Notify(TiposEventosObservables.CerrarCentroCostoCreado)
+                    VelraRo.Observable.Notify(TiposEventosObservables.ActualizarCuentaBancaria)
                 Else
                     PeldenixMensaje.Mostrar(resp.res.DetalleTexto(), "Error")
                 End If
@@ -656,8 +657,9 @@ Public Class frmCuentaBancaria
 
 #Region "Implementacion de la clase IObserver"
     ''' <summary>
-    ''' Only bank and checkbook events trigger a reload here. CerrarCentroCostoCreado, which this screen raises
+    ''' Only bank and checkbook events trigger a reload here. AC_Tesoreria, which this screen raises
     ''' itself, is not handled, so its own saves do not reload it a second time.
+    ''' AC_Tesoreria is sent as TiposEventosObservables.ActualizarCuentaBancaria.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
