@@ -139,7 +139,7 @@ Public Class frmAsginacionPresupuestal
                     .Observacion = "",
                     .VigenciaFutura = itm.VigenciaFutura,
                     .TipoMovimientoEnum = VelraRo.TipoMovimientoPresupuestal.Reserva,
-                    .NaturalezaEnum = VelraRo.TipoMovimientoSaldo.Entrada}
+                    .NaturalezaEnum = VelraRo.TipoMovimientoSaldo.Debito}
 
                 Lista.Add(nuev)
             Next

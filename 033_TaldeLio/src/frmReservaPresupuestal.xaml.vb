@@ -269,9 +269,9 @@ Public Class frmReservaPresupuestal
         MovimientoActual.NombreRubroSnapshot = RubroSelect.NomCtaPto
         ' Guid.Parse throws a FormatException when the rubro Id is not a GUID string.
         MovimientoActual.IdRubroPresupuestoActual = Guid.Parse(RubroSelect.Id)
-        ' Every reservation line is a movement against budget accounts entering the future-year balance.
+        ' Every reservation line is a debit against budget accounts.
         MovimientoActual.TipoMovimientoEnum = TipoMovimientoPresupuestal.CuentasPresupuestales
-        MovimientoActual.NaturalezaEnum = TipoMovimientoSaldo.Entrada
+        MovimientoActual.NaturalezaEnum = TipoMovimientoSaldo.Debito
 
         ' While editing, the line at the stored position is replaced; otherwise the line is
         ' appended to the document.
