@@ -176,6 +176,7 @@ Public Class frmConfigTipoDoc
     End Sub
 
     Private Sub btnLimpiar_Click(sender As Object, e As RoutedEventArgs)
+        ConfigTipoDocActual = New ConfigTipoDoc
         Limpiar()
     End Sub
 
@@ -256,6 +257,7 @@ Public Class frmConfigTipoDoc
     ''' Copies the form into ConfigTipoDocActual in place. IdConfigTipoDoc is kept from the last
     ''' selected row, and btnGuardar uses it to choose between insert and update. UsuarioCrea is set
     ''' to the current login on both paths.
+    ''' Limpiar, a save and a delete start a new ConfigTipoDoc, so the next save after them inserts.
     ''' </summary>
     Private Sub GetConfigTipoDoc()
         ConfigTipoDocActual.Oficina = txbOficina.ValordelControl
@@ -468,6 +470,7 @@ Public Class frmConfigTipoDoc
             If resultado.Resultado = 0 Then
 
                 Limpiar()
+                ConfigTipoDocActual = New ConfigTipoDoc
 
                 Await CargarConfigTipoDoc()
 
@@ -487,6 +490,7 @@ Public Class frmConfigTipoDoc
 
             If resultado.Resultado = 0 Then
                 Limpiar()
+                ConfigTipoDocActual = New ConfigTipoDoc
 
                 Await CargarConfigTipoDoc()
 
@@ -521,6 +525,7 @@ Public Class frmConfigTipoDoc
         If resultado.Resultado = 0 Then
 
             Limpiar()
+            ConfigTipoDocActual = New ConfigTipoDoc
 
             PeldenixNotificacion.Mostrar("Configuracion eliminada correctamente", "Tesoreria", 3, Nothing, Brushes.Green)
 
