@@ -1,7 +1,6 @@
 ''' <summary>
 ''' Entrada is 0, the default value; Salida is 1.
 ''' Debito is 0 as well: the budget reservation and assignment lines send it, the value they sent as Entrada.
-''' ToString of 0 gives Debito, so MovimientoPresupuestalFuturo.Naturaleza reads DEBITO.
 ''' </summary>
 Public Enum TipoMovimientoSaldo
     Entrada
