@@ -447,6 +447,7 @@ Partial Public Class frmPrincipal
     ''' Shared entry point. MenuPrincipalActual must be set before any call.
     ''' </summary>
     Public Shared Sub AbrirFormularioEnTab(contenido As Object, titulo As String, Optional icono As ImageSource = Nothing, Optional menu As PeldenixMenu = Nothing)
+        PermisoSistema.ValidarPermisosMenu(contenido)
         Dim item = New DevExpress.Xpf.Docking.DocumentPanel() With {
             .Content = contenido,
             .Caption = titulo,
