@@ -103,7 +103,13 @@ Public Class PeldenixBusq
                 aux = TextoAux.Text
             End If
             'Se seleccionar el Item asignado
-            SeleccionarItemPorValor(ValordelControl, aux)
+            ' Rows set before their PropiedadValor (019 frmTrasladoGenera) lack the previous name: as the
+            ' key and edit handlers do, the lookup's error is swallowed; the next pick uses the names set after.
+            Try
+                SeleccionarItemPorValor(ValordelControl, aux)
+            Catch ex As Exception
+
+            End Try
         End Set
     End Property
 
@@ -740,8 +746,9 @@ Public Class PeldenixBusq
         Dim eventArgs As New CancelEventArgs
         eventArgs.Cancel = False
 
-        ' Read-only controls and those with Buscar False start with Cancel already True. AbriendoBusqueda subscribers see that
+        ' Read-only controls start with Cancel already True. AbriendoBusqueda subscribers see that
         ' and may still change it.
+        ' Controls with Buscar False start with Cancel True as well.
         If _SoloLectura Then eventArgs.Cancel = True
         If Not Buscar Then eventArgs.Cancel = True
 
