@@ -141,6 +141,14 @@ Public Class Oficina
         End Set
     End Property
 
+    ''' <summary>The office's logo (LogoOficina), as the offices grid of the company screen names it.</summary>
+    <Newtonsoft.Json.JsonIgnore>
+    Public ReadOnly Property Logo As Byte()
+        Get
+            Return LogoOficina
+        End Get
+    End Property
+
     Private _NombreComercial As String
     Public Property NombreComercial() As String
         Get
