@@ -910,6 +910,14 @@ Public Class ApiGeneral
         Return (resp, TablaDatosActualizados)
     End Function
 
+    ''' <summary>
+    ''' Saves (Accion 0) or edits a table through GuardarTabla: SetTabla stores both, so Accion is
+    ''' not sent.
+    ''' </summary>
+    Public Shared Function GuardarEditarTabla(Tabla As Tablas, Accion As Integer) As (ApiResponse, Tablas)
+        Return GuardarTabla(Tabla)
+    End Function
+
 #End Region
 
     ''' <summary>
@@ -1850,6 +1858,11 @@ Public Class ApiGeneral
     Public Shared Function GuardarClienteRetencion(clienteRet As ClientesRetencion) As ApiResponse
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetClienteRetencion", clienteRet)
         Return resp
+    End Function
+
+    ''' <summary>Saves a withholding of a third party (GuardarClienteRetencion).</summary>
+    Public Shared Function GuardarClientesRetencion(clienteRet As ClientesRetencion) As ApiResponse
+        Return GuardarClienteRetencion(clienteRet)
     End Function
 
     Public Shared Function GetBaseDatosPorEmpresa(NumeroEmpresa As String) As (ApiResponse, List(Of GestionBaseDatos))

@@ -20,7 +20,7 @@ Partial Public Class PeldenixModulo
 
                 Dim tabla = New Tablas() With {.NombreTabla = "cl_unidad_medidafl", .Descripcion = "la unidad utilizada cuando su tipo de facturacion es factura latam", .Estado = "V"}
 
-                Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GuardarTabla(tabla))
+                Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GuardarEditarTabla(tabla, 0))
                 If respuesta.Item1.Resultado = ApiEstado.OK Then
 
                     ' The unit code is the Codigo of the last entry in ListaTablas plus one; for

@@ -79,7 +79,7 @@ Partial Public Class frmTerceroReg
 
         Dim resp As ApiResponse
 
-        resp = Await Task.Run(Function() ApiGeneral.GuardarClienteRetencion(terceroRetencion))
+        resp = Await Task.Run(Function() ApiGeneral.GuardarClientesRetencion(terceroRetencion))
 
         ' On error the entry is not cleared, so the user can correct it and save again.
         If resp.Resultado = ApiEstado.OK Then

@@ -24,7 +24,7 @@ Partial Public Class frmTerceroReg
         End If
 
         PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-        Dim resp = Await Task.Run(Function() ApiGeneral.GuardarCliente(Cliente))
+        Dim resp = Await Task.Run(Function() GuardarTercero(Cliente))
         ' Removed before either branch, so the overlay never covers the error message.
         PeldenixCargando.RemoveCargando(Me)
 
@@ -64,6 +64,11 @@ Partial Public Class frmTerceroReg
             End If
             Return False
         End If
+    End Function
+
+    ''' <summary>Saves the third party of the form (SetCliente).</summary>
+    Private Function GuardarTercero(Cliente As Cliente) As ApiResponse
+        Return ApiGeneral.GuardarCliente(Cliente)
     End Function
 
 

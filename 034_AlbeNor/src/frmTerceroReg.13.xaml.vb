@@ -22,7 +22,7 @@ Partial Public Class frmTerceroReg
         If IsNothing(Cliente) OrElse (Cliente.Codigo > 0 AndAlso Not PermisoSistema.TransaccionAutorizada(2091, True)) Then Exit Sub
 
         PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-        Dim Respuesta = Await Task.Run(Function() ApiGeneral.GuardarCliente(Cliente))
+        Dim Respuesta = Await Task.Run(Function() EditarTercero(Cliente))
         PeldenixCargando.RemoveCargando(Me)
 
         If Respuesta.Resultado = ApiEstado.OK Then
@@ -69,6 +69,11 @@ Partial Public Class frmTerceroReg
 #End Region
 
 #Region "FUNCIONES PRIVADAS"
+    ''' <summary>Saves the edited third party: SetCliente stores new and existing ones alike.</summary>
+    Private Function EditarTercero(Cliente As Cliente) As ApiResponse
+        Return ApiGeneral.GuardarCliente(Cliente)
+    End Function
+
     ''' <summary>Stores the enrolled fingerprint template (XML) of the current third party, in base 64 as the server keeps it.</summary>
     Private Function GuardarHuellaTercero(huella As String) As ApiResponse
         Return Seguridad.Seguridad.GuardarHuellaTercero(TerceroActual.Identificacion, Convert.ToBase64String(Text.Encoding.ASCII.GetBytes(huella)))

@@ -207,7 +207,7 @@ Partial Public Class frmTerceroReg
         If IsNothing(TerceroActual) Then Return True
         ' The server call runs on a worker thread. The grid is assigned after the Await, back on
         ' the calling UI context.
-        Dim response = Await Task.Run(Function() ApiGeneral.GetEstablecimientosTercero(TerceroActual.Identificacion))
+        Dim response = Await Task.Run(Function() ClienteGetEstablecimientos(TerceroActual.TipoPersona, TerceroActual.Identificacion))
         If response.Item1.Resultado = ApiEstado.Ok Then
             If Not IsNothing(response.Item2) Then
                 ListaEstablecimientosCliente = response.Item2
@@ -225,7 +225,7 @@ Partial Public Class frmTerceroReg
     ''' </summary>
     Private Async Function CargarContactosTercero() As Task(Of Boolean)
         If IsNothing(TerceroActual) Then Return True
-        Dim response = Await Task.Run(Function() ApiGeneral.GetContactosTercero(TerceroActual.Identificacion, 0))
+        Dim response = Await Task.Run(Function() ClienteGetContactos(TerceroActual.TipoPersona, TerceroActual.Identificacion))
         If response.Item1.Resultado = ApiEstado.Ok Then
             If Not IsNothing(response.Item2) Then
                 ListaContactoCliente = response.Item2
@@ -243,7 +243,7 @@ Partial Public Class frmTerceroReg
     ''' </summary>
     Private Async Function CargarRelaciones() As Task(Of Boolean)
         If IsNothing(TerceroActual) Then Return True
-        Dim response = Await Task.Run(Function() ApiGeneral.GetRelacionTercero(TerceroActual.Identificacion))
+        Dim response = Await Task.Run(Function() ClienteGetRelaciones(TerceroActual.TipoPersona, TerceroActual.Identificacion))
 
         If response.Item1.Resultado = ApiEstado.Ok Then
             ListaRelacionCliente = response.Item2
@@ -252,6 +252,22 @@ Partial Public Class frmTerceroReg
 
         Return True
 
+    End Function
+
+    ''' <summary>
+    ''' The server finds the establishments, contacts and relations by identification alone; the
+    ''' person type the callers pass is not sent.
+    ''' </summary>
+    Private Function ClienteGetEstablecimientos(tipoPersona As String, identificacion As Long) As (ApiResponse, List(Of ClienteEstab))
+        Return ApiGeneral.GetEstablecimientosTercero(identificacion)
+    End Function
+
+    Private Function ClienteGetContactos(tipoPersona As String, identificacion As Long) As (ApiResponse, List(Of ClienteContacto))
+        Return ApiGeneral.GetContactosTercero(identificacion, 0)
+    End Function
+
+    Private Function ClienteGetRelaciones(tipoPersona As String, identificacion As Long) As (ApiResponse, List(Of ClienteRelacion))
+        Return ApiGeneral.GetRelacionTercero(identificacion)
     End Function
 
 End Class
