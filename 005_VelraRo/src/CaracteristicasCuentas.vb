@@ -1,5 +1,6 @@
 ''' <summary>
-''' Values run from 1 to 15; zero is not a member.
+''' Values run from 1 to 14; zero is not a member.
+''' CuentasAuxiliarBancos (15) was added after them.
 ''' </summary>
 Public Enum CaracteristicasCuentas
     PorCobrar = 1

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Event kinds passed to IObserver.UpdateFromObservable. ActualizarTodos is 0 and every later
-''' member counts up by one from its position, ending with PermisosSistemaActualizado at 96.
+''' member counts up by one from its position, ending with ActualizarUnidadEjecutora at 69.
+''' The kinds after it were added at the end, DocumentoCreado at 70 to ActualizarDatos at 98.
 ''' Inserting a member in the middle shifts the number of every member after it, so existing numbers
 ''' hold only when new kinds go at the end.
 ''' </summary>
@@ -102,4 +103,6 @@ Public Enum TiposEventosObservables
     NuevoEmpleado
     CerrarCentroCostoCreado
     PermisosSistemaActualizado
+    Ninguno
+    ActualizarDatos
 End Enum

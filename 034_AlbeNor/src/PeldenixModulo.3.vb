@@ -92,7 +92,7 @@ Partial Public Class PeldenixModulo
 
                 ' The table check runs on the thread pool. It skips the tick entirely while
                 ' offline.
-                Await Task.Run(Function() PeldenixModulo.ConsultarTablas(Nothing, False, False, TiposEventosObservables.ActualizarTodos))
+                Await Task.Run(Function() PeldenixModulo.ConsultarTablas(Nothing, False, False, TiposEventosObservables.Ninguno))
                 PeldenixModulo.EjecutandoTimer = False
             End If
         Catch ex As Exception

@@ -558,7 +558,7 @@ Partial Public Class frmPrincipal
 
     ''' <summary>
     ''' The previous document's content stops observing and the newly selected one starts. An
-    ''' already known form triggers an ActualizarTodos broadcast to refresh, while a new one is
+    ''' already known form triggers an ActualizarDatos broadcast to refresh, while a new one is
     ''' registered. Exceptions are swallowed so a tab switch is never interrupted.
     ''' </summary>
     Private Sub mdiContainer_SelectedItemChanged(sender As Object, e As DevExpress.Xpf.Docking.Base.SelectedItemChangedEventArgs)
@@ -579,7 +579,7 @@ Partial Public Class frmPrincipal
                 If TypeOf Observer Is VelraRo.IObserver Then
                     VelraRo.Observable.Attach(Observer)
                     If EsFormularioExistente(Observer) Then
-                        PeldenixModulo.ActualizarObservadores(VelraRo.TiposEventosObservables.ActualizarTodos)
+                        PeldenixModulo.ActualizarObservadores(VelraRo.TiposEventosObservables.ActualizarDatos)
                     Else
                         RegistrarFormularioAbierto(Observer)
                     End If
