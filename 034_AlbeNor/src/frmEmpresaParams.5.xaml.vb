@@ -70,8 +70,10 @@ Partial Public Class frmEmpresaParams
         CargarImagenesFormulario()
         ' The form is filled from the copy only after all lookup lists have been loaded.
         Me.SetEmpresa(Me.EmpresaActual)
-        ' Saving is tied to PuedeModificar here; the currency fields through their bindings
-        ' (Escribir/Buscar), which read the screen once it is their DataContext.
+        ' Only saving is tied to PuedeModificar here. The fields themselves are not locked by this
+        ' method.
+        ' The currency fields follow it through their bindings (Escribir/Buscar), which read the
+        ' screen once it is their DataContext.
         btnGuardar.IsEnabled = PuedeModificar
         DataContext = Me
         ' This runs after SetEmpresa, so the cents-in-words option always starts as False,

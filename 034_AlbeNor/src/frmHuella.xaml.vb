@@ -184,8 +184,9 @@ Puede usar uno de los siguientes modelos:
             ' Fewer than four scans means the loop ended through closed or three errors.
             If listaFmd.Count() = 4 Then
                 ' The four accepted scans are merged into one ANSI enrollment template and
-                ' returned as XML in Huella.VerificationView. HuellaRegistrada in Validacion mode
-                ' expects that same XML string.
+                ' returned as XML. HuellaRegistrada in Validacion mode expects that same XML
+                ' string.
+                ' The XML goes back in Huella.VerificationView of a HuellaEnrolada.
                 PeldenixVentana.Cerrar(New HuellaEnrolada(Fmd.SerializeXml(Enrollment.CreateEnrollmentFmd(DPUruNet.Constants.Formats.Fmd.ANSI, listaFmd).Data)), Me)
             Else
                 PeldenixMensaje.Mostrar("No se pudo crear el identificador de huella.
