@@ -299,6 +299,8 @@ Public Class PeldenixBusquedaMultiple
     End Sub
 
     Public Function ObtenerResponse() As Object Implements IResponseAlCerrar.ObtenerResponse
+        ' Closed with nothing preselected: Nothing, so the caller's field stays as it was.
+        If ListaItemsSeleccionados Is Nothing Then Return Nothing
         Return GetSeleccion(False)
     End Function
 

@@ -113,7 +113,7 @@ Public NotInheritable Class PeldenixVentana
             While pestana IsNot Nothing AndAlso Not TypeOf pestana Is DevExpress.Xpf.Docking.DocumentPanel
                 pestana = LogicalTreeHelper.GetParent(pestana)
             End While
-            If pestana IsNot Nothing Then frmPrincipal.MenuPrincipalActual.CerrarTab(CType(pestana, DevExpress.Xpf.Docking.DocumentPanel).Tag)
+            If pestana IsNot Nothing Then frmPrincipal.MenuPrincipalActual.pnlFormularios.DockController.Close(CType(pestana, DevExpress.Xpf.Docking.DocumentPanel))
             Return
         End If
         _resultados(ventana) = Resultado
