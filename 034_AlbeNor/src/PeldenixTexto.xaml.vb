@@ -359,7 +359,7 @@ Public Class PeldenixTexto
                 cbxValor.SelectedValuePath = "Key"
                 cbxValor.DisplayMemberPath = "Value"
                 SetCurrentValue(ItemsSourceProperty, value.Split(";"c).Select(Function(t) t.Split(New Char() {"="c}, 2)).
-                                    Select(Function(p) New KeyValuePair(Of String, String)(p(0).Trim(), If(p.Length > 1, p(1).Trim(), p(0).Trim()))).ToList())
+                                    Select(Function(p) New KeyValuePair(Of String, String)(String.Intern(p(0).Trim()), If(p.Length > 1, p(1).Trim(), p(0).Trim()))).ToList())
             Else
                 cbxValor.SelectedValuePath = ""
                 cbxValor.DisplayMemberPath = ""
@@ -369,7 +369,12 @@ Public Class PeldenixTexto
     End Property
 
     ''' <summary>A position of OpcionesCombo may come as a Boolean (False 0, True 1) or as a number of another type.</summary>
+    ''' <remarks>
+    ''' A value of ValoresCombo pairs ("True=Si;False=No") may come as a Boolean: it is its text. The values are
+    ''' interned, so code that compares the value with a literal by reference (Is "True") finds it.
+    ''' </remarks>
     Private Function ValorDeLista(valor As Object) As Object
+        If _ValoresCombo IsNot Nothing AndAlso TypeOf valor Is Boolean Then Return valor.ToString()
         If _OpcionesCombo IsNot Nothing AndAlso valor IsNot Nothing AndAlso (TypeOf valor Is Boolean OrElse IsNumeric(valor)) Then
             Return Convert.ToInt32(valor)
         End If
