@@ -42,6 +42,13 @@ Public Class Categorias
         End Get
     End Property
 
+    ''' <summary>The category code under the name lists key on (frmConteoCrear's ValueMember); not sent to the API.</summary>
+    <Newtonsoft.Json.JsonIgnore> Public ReadOnly Property Codigo As Integer
+        Get
+            Return CodigoCategoria
+        End Get
+    End Property
+
     Public ReadOnly Property TextoTipoCategoria() As String
         Get
             ' Only 0 means a product. Every other byte value is reported as a service.

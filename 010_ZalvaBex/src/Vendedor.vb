@@ -22,4 +22,11 @@ Public Class Vendedor
             Return $"{CodVendedor}"
         End Get
     End Property
+
+    ''' <summary>The seller code as text under the name lists key on (frmInformeDiarioVentas' ValueMember); not sent to the API.</summary>
+    <Newtonsoft.Json.JsonIgnore> Public ReadOnly Property Codigo As String
+        Get
+            Return Id
+        End Get
+    End Property
 End Class
