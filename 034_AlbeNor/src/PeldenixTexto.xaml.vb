@@ -370,11 +370,11 @@ Public Class PeldenixTexto
 
     ''' <summary>A position of OpcionesCombo may come as a Boolean (False 0, True 1) or as a number of another type.</summary>
     ''' <remarks>
-    ''' A value of ValoresCombo pairs ("True=Si;False=No") may come as a Boolean: it is its text. The values are
+    ''' A value of ValoresCombo ("True=Si;False=No", "1,2,3") may come as a Boolean or a number: it is its text. The values are
     ''' interned, so code that compares the value with a literal by reference (Is "True") finds it.
     ''' </remarks>
     Private Function ValorDeLista(valor As Object) As Object
-        If _ValoresCombo IsNot Nothing AndAlso TypeOf valor Is Boolean Then Return valor.ToString()
+        If _ValoresCombo IsNot Nothing AndAlso valor IsNot Nothing AndAlso Not TypeOf valor Is String Then Return valor.ToString()
         If _OpcionesCombo IsNot Nothing AndAlso valor IsNot Nothing AndAlso (TypeOf valor Is Boolean OrElse IsNumeric(valor)) Then
             Return Convert.ToInt32(valor)
         End If
@@ -648,7 +648,7 @@ Public Class PeldenixTexto
         Try
             Dim valor = ValordelControl
             If _ModoComboBox Then
-                If String.IsNullOrEmpty(cbxValor.SelectedValuePath) Then cbxValor.SelectedItem = valor Else cbxValor.SelectedValue = ValorDeLista(valor)
+                If String.IsNullOrEmpty(cbxValor.SelectedValuePath) Then cbxValor.SelectedItem = ValorDeLista(valor) Else cbxValor.SelectedValue = ValorDeLista(valor)
             ElseIf _TipodeDatos = TipodeDato.Fecha Then
                 dtpValor.SelectedDate = If(valor Is Nothing, CType(Nothing, Date?), CDate(valor))
             ElseIf _TipodeDatos = TipodeDato.SiNo Then
