@@ -127,11 +127,13 @@ Public Class Servidor
     Private Sub Atender(contexto As HttpListenerContext)
         Try
             Dim ruta = Uri.UnescapeDataString(contexto.Request.Url.AbsolutePath)
+            Dim peticion As Peticion
             Using lector As New StreamReader(contexto.Request.InputStream, Encoding.UTF8)
-                _ultimas(ruta) = New Peticion With {.Metodo = contexto.Request.HttpMethod, .Cuerpo = lector.ReadToEnd(),
-                                                   .Cabeceras = New NameValueCollection(contexto.Request.Headers)}
+                peticion = New Peticion With {.Metodo = contexto.Request.HttpMethod, .Cuerpo = lector.ReadToEnd(),
+                                              .Cabeceras = New NameValueCollection(contexto.Request.Headers)}
             End Using
-            Dim bytes = Encoding.UTF8.GetBytes(Responder(ruta))
+            _ultimas(ruta) = peticion
+            Dim bytes = Encoding.UTF8.GetBytes(Responder(ruta, peticion.Cuerpo))
             contexto.Response.ContentType = "application/json; charset=utf-8"
             contexto.Response.ContentLength64 = bytes.Length
             contexto.Response.OutputStream.Write(bytes, 0, bytes.Length)
@@ -145,7 +147,7 @@ Public Class Servidor
         "/Seguridad/ApiSeguridad.asmx/GetLicenciaConsulta", "/Seguridad/ApiSeguridad.asmx/GetCantidadEmpresasPorLicencia",
         "/Seguridad/ApiSeguridad.asmx/SetLicenciaPeldenix", "/Licencia/SetServidorLicencia.ashx", "/GetData.asmx/GetConsultaLicencia"}
 
-    Private Function Responder(ruta As String) As String
+    Private Function Responder(ruta As String, cuerpo As String) As String
         ' Detalle as one string here: BelveRo's licence client reads Detalle as a String, VelraRo takes it as one line.
         If RutasLicencia.Any(Function(r) ruta.EndsWith(r, StringComparison.OrdinalIgnoreCase)) Then Return Sobre("ERROR", "Licencia no válida: el servidor de prueba no concede licencias", Nothing)
         Dim respuesta As String = Nothing
@@ -155,13 +157,25 @@ Public Class Servidor
             If File.Exists(archivo) Then
                 Dim texto = File.ReadAllText(archivo, Encoding.UTF8)
                 If Not ruta.EndsWith("/Seguridad/ApiSeguridad.asmx/GetToken", StringComparison.OrdinalIgnoreCase) Then Return texto
-                ' As the server does, the session gets the working date it was asked for (RequestToken.FechaTrabajo).
-                Dim sobre = Linq.JObject.Parse(texto)
-                sobre("ObjetoRes")("FechaTrabajo") = Linq.JObject.Parse(_ultimas(ruta).Cuerpo)("FechaTrabajo")
+                ' As the server does, the session gets the working date its own request asked for (RequestToken.FechaTrabajo);
+                ' a reply with no session object (an ERROR envelope) or a request that is no JSON object is answered as it stands.
+                Dim sobre = TryCast(Leer(texto), Linq.JObject)
+                Dim sesion = If(sobre Is Nothing, Nothing, TryCast(sobre("ObjetoRes"), Linq.JObject))
+                Dim pedido = TryCast(Leer(cuerpo), Linq.JObject)
+                If sesion Is Nothing OrElse pedido Is Nothing Then Return texto
+                sesion("FechaTrabajo") = pedido("FechaTrabajo")
                 Return sobre.ToString(Formatting.None)
             End If
         End If
         Return Sobre("ERROR", New String() {"Sin respuesta configurada para " & ruta}, Nothing)
+    End Function
+
+    Private Shared Function Leer(texto As String) As Linq.JToken
+        Try
+            Return Linq.JToken.Parse(texto)
+        Catch ex As JsonException
+            Return Nothing
+        End Try
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -47,7 +47,7 @@ Public Class ApiTests
         Dim r = Api.ApiPOST("/M/GetM.asmx/Y", "{""a"":1}")
         Assert.Equal("{""a"":1}", srv.UltimaPeticion("/M/GetM.asmx/Y").Cuerpo)
         Assert.Equal("Bearer tk1", srv.UltimaPeticion("/M/GetM.asmx/Y").Autorizacion)
-        Assert.True(JsonConvert.DeserializeObject(Of Boolean)(r.ObjetoRes.ToString()))
+        Assert.True(DirectCast(r.ObjetoRes, Boolean)) ' as frmPrincipal reads ConsultarSiEsModoPrimo
     End Sub
 
     <Fact> ' 005-01 error paths: ERROR envelope, a body that is no envelope, server down
