@@ -337,6 +337,7 @@ Public Class frmCrearBanco
         ' WPF raises Loaded again each time the control re-enters the visual tree; this flag keeps
         ' the lists from reloading and the observer from being attached twice.
         If CargoForm Then Exit Sub
+        txbNumBanco.TipodeDatos = TipodeDato.Numeros
         CargarImagenesFormulario()
         CrearGrillaBancos()
         PeldenixCargando.SetCargando(Me, "Cargando Listado de Clientes...")

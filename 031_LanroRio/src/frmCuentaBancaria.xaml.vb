@@ -444,6 +444,8 @@ Public Class frmCuentaBancaria
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If Not cargoForm Then
+            txbFechaApertura.TipodeDatos = TipodeDato.Fecha
+            txbSobregiroAutorizado.TipodeDatos = TipodeDato.MonedaConDecimales
             Me.CrearGrillaCuentaBancaria()
             PeldenixCargando.SetCargando(Me, "Cargando Listado de CuentasBancarias...")
             Await Me.CargarCuentasBancarias()
