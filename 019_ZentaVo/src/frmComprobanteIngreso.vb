@@ -73,9 +73,14 @@ Partial Public Class frmComprobanteIngreso
 
     ''' <summary>
     ''' The red balances one movement leaves, checked against DocumentoActual (GetConsultaSaldosRojos).
+    ''' An OK answer with no rows gives an empty table, which the caller reads with Rows.Count.
     ''' </summary>
     Private Function ConsultaSaldoRojo(mov As Movimiento) As (ApiResponse, DataTable)
-        Return ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual)
+        Dim resp = ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual)
+        If resp.Item1.Resultado = ApiEstado.OK AndAlso resp.Item2 Is Nothing Then
+            resp.Item2 = New DataTable
+        End If
+        Return resp
     End Function
 
 
