@@ -657,7 +657,7 @@ Public Class frmMantenimientoDocumentos
             ' default.
             Long.TryParse(txbTercero.ValordelControl, tercero)
 
-            ' CDate throws if either date box does not hold a date.
+            ' An empty date box gives Nothing, which CDate turns into 01/01/0001.
             FechaDesde = CDate(txbFechaDesde.ValordelControl)
             FechaHasta = CDate(txbFechaHasta.ValordelControl)
 
