@@ -17,7 +17,8 @@ Partial Public Class ctrlMovimientoItem
         Dim codigoBodega = txbBodega.ValordelControl
         Dim SeCambioAlgo As Boolean = False
 
-        Dim res As (ApiResponse, List(Of ZalvaBex.InformeSaldoProductos)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetSaldosProductos(ProductoD:=TxbProducto.ValordelControl, ProductoH:=TxbProducto.ValordelControl, ConsultaPorTalla:=True, BodegaDesde:=codigoBodega, Bodegahasta:=codigoBodega))
+        Dim codigoProducto = TxbProducto.ValordelControl
+        Dim res As (ApiResponse, List(Of ZalvaBex.InformeSaldoProductos)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetSaldosProductos(ProductoD:=codigoProducto, ProductoH:=codigoProducto, ConsultaPorTalla:=True, BodegaDesde:=codigoBodega, Bodegahasta:=codigoBodega))
         If res.Item2.Count > 0 Then
             saldoProducto = res.Item2.First
             If Not IsNothing(saldoProducto) Then
