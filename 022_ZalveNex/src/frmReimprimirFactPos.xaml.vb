@@ -96,7 +96,7 @@ Partial Public Class frmReimprimirFactPos
     End Sub
 
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
-        PeldenixVentana.CentrarVentana(Me)
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     ''' <summary>
@@ -141,6 +141,7 @@ Partial Public Class frmReimprimirFactPos
 
         CargarImagenesFormulario()
         CrearGrillaDocumentosCaja()
+        gridDocumentos.Visibility = Visibility.Visible
 
         ' The loading overlay stays up through both fetches. An error in the first still lets the
         ' second run.
