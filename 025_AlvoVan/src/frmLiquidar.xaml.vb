@@ -672,7 +672,8 @@ Public Class frmLiquidar
 
         PeldenixCargando.SetCargando(Me, "Cargando Periodos con Empleados...")
         ' A null or missing inactive check box is sent to the server as False.
-        Dim resultado As (Resultado As ApiResponse, PeriodoEmpleados As NominaPeriodo) = Await Task.Run(Function() ApiNomina.GetPeriodoConEmpleados(periodoActual, If(chkVerInactivos IsNot Nothing, chkVerInactivos.IsChecked, False)))
+        Dim verInactivos = If(chkVerInactivos IsNot Nothing, chkVerInactivos.IsChecked, False)
+        Dim resultado As (Resultado As ApiResponse, PeriodoEmpleados As NominaPeriodo) = Await Task.Run(Function() ApiNomina.GetPeriodoConEmpleados(periodoActual, verInactivos))
         PeldenixCargando.RemoveCargando(Me)
 
         If resultado.Resultado.Resultado = ApiEstado.OK Then
