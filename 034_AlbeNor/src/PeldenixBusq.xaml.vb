@@ -553,6 +553,7 @@ Public Class PeldenixBusq
     <Description("Establece y Devuelve el Valor del Texto Digitado")>
     Public Property ValordelControl() As String
         Get
+            If Not CheckAccess() Then Return Dispatcher.Invoke(Function() ValordelControl)
             _ValordelControl = CType(Texto.EditValue, String)
             Return _ValordelControl
         End Get

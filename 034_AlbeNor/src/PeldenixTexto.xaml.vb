@@ -365,6 +365,7 @@ Public Class PeldenixTexto
                 cbxValor.DisplayMemberPath = ""
                 SetCurrentValue(ItemsSourceProperty, If(value, "").Split(","c).Select(Function(t) t.Trim()).ToList())
             End If
+            CoerceValue(ValordelControlProperty)
         End Set
     End Property
 
@@ -379,6 +380,17 @@ Public Class PeldenixTexto
             Return Convert.ToInt32(valor)
         End If
         Return valor
+    End Function
+
+    ''' <summary>
+    ''' The value of a ValoresCombo list: blank ("" or Nothing) is Nothing, a value whose text is a key is that key's
+    ''' (interned) text, and any other value is kept as it is (a code loaded that the list does not hold).
+    ''' </summary>
+    Private Function ClaveDeLista(valor As Object) As Object
+        If valor Is Nothing OrElse String.IsNullOrWhiteSpace(valor.ToString()) Then Return Nothing
+        Dim claves = If(_ValoresCombo.Contains("="c), _ValoresCombo.Split(";"c).Select(Function(t) t.Split("="c)(0).Trim()),
+                        _ValoresCombo.Split(","c).Select(Function(t) t.Trim()))
+        Return If(claves.Contains(valor.ToString()), String.Intern(valor.ToString()), valor)
     End Function
 
     ''' <summary>Property of the list items used as the value.</summary>
@@ -401,12 +413,19 @@ Public Class PeldenixTexto
         End Set
     End Property
 
+    ' True after SelectedValue was given a value that no item holds: the value is kept and given back.
+    Private _valorSinItem As Boolean
+
     Public Property SelectedValue As Object
         Get
+            If _valorSinItem AndAlso cbxValor.SelectedItem Is Nothing Then Return ValordelControl
             Return cbxValor.SelectedValue
         End Get
         Set(value As Object)
             cbxValor.SelectedValue = ValorDeLista(value)
+            ' A value that no item holds (or given to a control without a list) is kept as the value, and shown.
+            _valorSinItem = cbxValor.SelectedItem Is Nothing
+            If _valorSinItem Then ValordelControl = value
         End Set
     End Property
 
@@ -595,6 +614,8 @@ Public Class PeldenixTexto
     ''' </summary>
     Public Property ValordelControl As Object
         Get
+            ' Read from a worker thread, the value is taken on the control's own thread.
+            If Not CheckAccess() Then Return Dispatcher.Invoke(Function() GetValue(ValordelControlProperty))
             Return GetValue(ValordelControlProperty)
         End Get
         Set(value As Object)
@@ -604,6 +625,7 @@ Public Class PeldenixTexto
 
     Private Shared Function ValordelControl_Ajustar(d As DependencyObject, valor As Object) As Object
         Dim ctrl = DirectCast(d, PeldenixTexto)
+        If ctrl._ValoresCombo IsNot Nothing Then Return ctrl.ClaveDeLista(valor)
         If ctrl._ModoComboBox Then Return valor
         If ctrl.FormaTextoVacio = FormaTextoVacio.DevolverNull AndAlso Not ctrl.EsNumero() AndAlso
            (valor Is Nothing OrElse (TypeOf valor Is String AndAlso String.IsNullOrWhiteSpace(CStr(valor)))) Then Return Nothing
@@ -649,6 +671,8 @@ Public Class PeldenixTexto
             Dim valor = ValordelControl
             If _ModoComboBox Then
                 If String.IsNullOrEmpty(cbxValor.SelectedValuePath) Then cbxValor.SelectedItem = ValorDeLista(valor) Else cbxValor.SelectedValue = ValorDeLista(valor)
+                ' A value that no item holds (given through SelectedValue, or a code loaded as text) is shown over the empty list.
+                lbSinItem.Text = If(cbxValor.SelectedItem Is Nothing AndAlso (_valorSinItem OrElse TypeOf valor Is String), CStr(valor), "")
             ElseIf _TipodeDatos = TipodeDato.Fecha Then
                 dtpValor.SelectedDate = If(valor Is Nothing, CType(Nothing, Date?), CDate(valor))
             ElseIf _TipodeDatos = TipodeDato.SiNo Then
@@ -755,6 +779,7 @@ Public Class PeldenixTexto
     End Sub
 
     Private Sub CbxValor_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+        lbSinItem.Text = ""
         If Not _desdeEditor Then
             ValorDesdeEditor(If(String.IsNullOrEmpty(cbxValor.SelectedValuePath), cbxValor.SelectedItem, cbxValor.SelectedValue))
         End If
