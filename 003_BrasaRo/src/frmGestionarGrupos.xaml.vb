@@ -69,7 +69,7 @@ Public Class frmGestionarGrupos
 
         columnas.Add(New ColumnaGrilla With {.Dato = "CantidadSubgrupos",
                                               .Titulo = "Subgr.",
-                                              .TipoDato = TipoDatoGrilla.Numero,
+                                              .TipoDato = TipoDatoGrilla.Entero,
                                               .AlineacionHeader = HorizontalAlignment.Center,
                                               .Alineacion = HorizontalAlignment.Center})
         columnas.Add(New ColumnaGrilla With {.Titulo = "Acciones",

@@ -482,6 +482,10 @@ Public Class ColumnaGrilla
                 ' Display is left to the DisplayFormat set in the type switch below, not to the
                 ' numeric mask.
                 EditorTexto.MaskUseAsDisplayFormat = False
+            Case TipoDatoGrilla.Entero
+                EditorTexto.MaskType = DevExpress.Xpf.Editors.MaskType.Numeric
+                EditorTexto.Mask = "d"
+                EditorTexto.MaskUseAsDisplayFormat = False
             Case Else
         End Select
         UnaColumna.EditSettings = EditorTexto
@@ -554,6 +558,9 @@ Public Class ColumnaGrilla
                 UnaColumna.UnboundType = DevExpress.Data.UnboundColumnType.Integer
                 ' Whole number with group separators, rounded. For example, 1234.6 shows as 1,235
                 ' with a culture that uses a comma separator.
+                UnaColumna.EditSettings.DisplayFormat = "{0:n0}"
+            Case TipoDatoGrilla.Entero
+                UnaColumna.UnboundType = DevExpress.Data.UnboundColumnType.Integer
                 UnaColumna.EditSettings.DisplayFormat = "{0:n0}"
             Case TipoDatoGrilla.Booleano
                 Dim ModeloBooleano As New CheckEditSettings

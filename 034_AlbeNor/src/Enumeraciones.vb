@@ -13,6 +13,8 @@ Public Enum TipoDatoGrilla
     Imagen
     DecimalCondicionado
     Boton
+    ''' <summary>A whole number: typed without decimals, shown as Numero.</summary>
+    Entero
 End Enum
 
 ''' <summary>Cell format of a column in the Excel template (ColumnaGrilla.FormatoEnExcel, frmImportarAsistente).</summary>

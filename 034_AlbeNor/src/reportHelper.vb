@@ -164,6 +164,8 @@ Public Class ReportHelper
             ElseIf col.TipoDato = TipoDatoGrilla.Numero Then
                 ' No decimals, with group separators; 1234.5 prints as "1,235" under en-US.
                 xrTextDato.TextFormatString = "{0:n0}"
+            ElseIf col.TipoDato = TipoDatoGrilla.Entero Then
+                xrTextDato.TextFormatString = "{0:n0}"
             End If
 
             rptPeldenix.PageHeader.Controls.Add(xrtbTitulo)
