@@ -428,7 +428,7 @@ Partial Public Class frmEmpresaParams
             txbRetieneImpRenta.ValordelControl = EmpresaActual.RetieneRenta
             txbReteIca.ValordelControl = EmpresaActual.RetieneICA
             txbRetieneIva.ValordelControl = EmpresaActual.RetieneIVA
-            txbEsAutoretenedor.ValordelControl = EmpresaActual.RetieneIVA
+            txbEsAutoretenedor.ValordelControl = EmpresaActual.AutoRetFte
             txbNumResolucion.ValordelControl = EmpresaActual.NumResFte
             txbResponsableImpoconsumo.ValordelControl = EmpresaActual.ResponsableImpoconsumo
             Dim fecha As Date = Nothing
