@@ -56,8 +56,8 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
         ClienteContratoActual.Vendedor = txbVendedor.ValordelControl
         ClienteContratoActual.Monto = txbValorContrato.ValordelControl
         ClienteContratoActual.LimitaMonto = Me.rbtLimitarRemisiones.IsChecked
-        ' The status box holds "1" (active) or "0". SetContratoCliente writes these, and clearing
-        ' or loading the form sets "0".
+        ' The status box is a yes/no check, set from "1" (active) or "0". SetContratoCliente writes
+        ' these, and clearing or loading the form sets "0".
         ClienteContratoActual.Vigente = cbxEstadoContrato.ValordelControl
         ' Office, user and creation time are stamped on every save, so saving an existing contract
         ' also overwrites these with the current values.

@@ -119,8 +119,8 @@ Public Class frmRangoComisiones
         If menuActual.Parametro = "venta" Then
             Dim rangoventa As RangoComisionVentas = gridTipos.ItemSeleccionado
             txbNombreConfiguracion.ValordelControl = rangoventa.NombreConfiguracion
-            ' cbxEstadoConfiguracion works with 1/0 rather than True/False. GetRangoComisionVenta
-            ' converts the value back into Vigente.
+            ' cbxEstadoConfiguracion is a yes/no check, set here with 1/0 rather than True/False.
+            ' GetRangoComisionVenta reads its Boolean back into Vigente.
             cbxEstadoConfiguracion.ValordelControl = IIf(rangoventa.Vigente, 1, 0)
             chbIncluyeIva.IsChecked = rangoventa.LiqIvaIncluido
             RangoComisionVentasActual = rangoventa
