@@ -18,7 +18,7 @@ Imports Newtonsoft.Json.Linq
 '''     missing; Resultado wins when both come.
 '''   - Detalle: list of message lines (a single string is taken as one line); may be missing.
 '''   - ObjetoRes / ObjetoValidacion: any JSON value; kept as a Newtonsoft JToken (JObject, JArray,
-'''     string); true/false is a Boolean, and decimal numbers are kept as their JSON text (JRaw) so ToString
+'''     number); a string is a String, true/false is a Boolean, and decimal numbers are kept as their JSON text (JRaw) so ToString
 '''     gives JSON under any culture; null or missing gives Nothing.
 '''   - An ASMX reply wrapped as {"d": envelope} (or {"d": "envelope as text"}) is unwrapped.
 ''' A network failure, an HTTP error status or a reply that is not an envelope gives Resultado ERROR
@@ -173,6 +173,7 @@ Public NotInheritable Class Api
     Private Shared Function Valor(token As JToken) As Object
         If token Is Nothing OrElse token.Type = JTokenType.Null OrElse token.Type = JTokenType.Undefined Then Return Nothing
         If token.Type = JTokenType.Boolean Then Return token.Value(Of Boolean)()
+        If token.Type = JTokenType.String Then Return token.Value(Of String)()
         If token.Type = JTokenType.Float Then Return New JRaw(token.ToString(Formatting.None))
         Return token
     End Function

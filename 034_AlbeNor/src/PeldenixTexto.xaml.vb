@@ -86,8 +86,17 @@ Public Class PeldenixTexto
     Public Property MensajedeError As String
     ''' <summary>Title shown while the field is in error; the normal title comes back when it is not.</summary>
     Public Property TituloConError As String
-    ''' <summary>What the field does when left empty: give Nothing, or stand in error.</summary>
+    ''' <summary>What the field does when left empty: give Nothing (a number field too), or stand in error.</summary>
     Public Property FormaTextoVacio As FormaTextoVacio
+        Get
+            Return _FormaTextoVacio
+        End Get
+        Set(value As FormaTextoVacio)
+            _FormaTextoVacio = value
+            CoerceValue(ValordelControlProperty)
+        End Set
+    End Property
+    Private _FormaTextoVacio As FormaTextoVacio
     ''' <summary>True: pasted text goes through the checks of typed text (digits only in numbers, upper case).</summary>
     Public Property ManejarPegado As Boolean
     ''' <summary>The value a number field takes when it is left empty.</summary>
@@ -435,6 +444,7 @@ Public Class PeldenixTexto
         End Get
         Set(value As Object)
             cbxValor.SelectedItem = value
+            If value Is Nothing Then QuitarValor()
         End Set
     End Property
 
@@ -444,8 +454,15 @@ Public Class PeldenixTexto
         End Get
         Set(value As Integer)
             cbxValor.SelectedIndex = value
+            If value < 0 Then QuitarValor()
         End Set
     End Property
+
+    ''' <summary>A list cleared through SelectedItem or SelectedIndex also drops a value that no item holds (kept through SelectedValue or loaded).</summary>
+    Private Sub QuitarValor()
+        _valorSinItem = False
+        SetCurrentValue(ValordelControlProperty, Nothing)
+    End Sub
 #End Region
 
 #Region "Estado"
@@ -609,7 +626,7 @@ Public Class PeldenixTexto
 
 #Region "Valor"
     ''' <summary>
-    ''' The value: a String for text (never Nothing), a Decimal for numbers (0 when empty), a Date or
+    ''' The value: a String for text (never Nothing), a Decimal for numbers (0 when empty, Nothing with DevolverNull), a Date or
     ''' Nothing for dates, a Boolean for SiNo, and the selected value (or item) of a list.
     ''' </summary>
     Public Property ValordelControl As Object
@@ -627,7 +644,7 @@ Public Class PeldenixTexto
         Dim ctrl = DirectCast(d, PeldenixTexto)
         If ctrl._ValoresCombo IsNot Nothing Then Return ctrl.ClaveDeLista(valor)
         If ctrl._ModoComboBox Then Return valor
-        If ctrl.FormaTextoVacio = FormaTextoVacio.DevolverNull AndAlso Not ctrl.EsNumero() AndAlso
+        If ctrl.FormaTextoVacio = FormaTextoVacio.DevolverNull AndAlso
            (valor Is Nothing OrElse (TypeOf valor Is String AndAlso String.IsNullOrWhiteSpace(CStr(valor)))) Then Return Nothing
         If ctrl.EsNumero() Then
             Dim numero As Decimal
@@ -678,7 +695,7 @@ Public Class PeldenixTexto
             ElseIf _TipodeDatos = TipodeDato.SiNo Then
                 chkValor.IsChecked = CBool(valor)
             ElseIf EsNumero() Then
-                txtValor.Text = CDec(valor).ToString(FormatoActual(), CultureInfo.CurrentCulture)
+                txtValor.Text = If(valor Is Nothing, "", CDec(valor).ToString(FormatoActual(), CultureInfo.CurrentCulture))
             ElseIf _EsPassword Then
                 pwdValor.Password = CStr(valor)
             Else
@@ -721,7 +738,7 @@ Public Class PeldenixTexto
         If Not vacio AndAlso Not _ModoComboBox AndAlso Not String.IsNullOrEmpty(ExpresionRegular) AndAlso
            Not Text.RegularExpressions.Regex.IsMatch(valor.ToString(), ExpresionRegular) Then fuera = True
         If MinLength > 0 AndAlso EditorActual() Is txtValor AndAlso txtValor.Text.Trim().Length < MinLength Then fuera = True
-        If EsNumero() AndAlso Not _ModoComboBox AndAlso txtValor.Text.Trim() = "" Then SetCurrentValue(ValordelControlProperty, ValorAsignadoEnCero)
+        If EsNumero() AndAlso Not _ModoComboBox AndAlso txtValor.Text.Trim() = "" AndAlso FormaTextoVacio <> FormaTextoVacio.DevolverNull Then SetCurrentValue(ValordelControlProperty, ValorAsignadoEnCero)
         TieneErrorControl = (vacio AndAlso _EsObligatorio) OrElse fuera
         If EsNumero() AndAlso Not _ModoComboBox Then MostrarValor()
     End Sub

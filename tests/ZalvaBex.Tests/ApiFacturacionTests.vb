@@ -237,8 +237,13 @@ Public Class ApiFacturacionTests
             "<cac:InvoiceLine><cbc:ID>1</cbc:ID><cbc:InvoicedQuantity>2</cbc:InvoicedQuantity><cbc:LineExtensionAmount>100.00</cbc:LineExtensionAmount>" &
             "<cac:TaxTotal><cac:TaxSubtotal><cbc:TaxAmount>19.00</cbc:TaxAmount><cac:TaxCategory><cbc:Percent>19</cbc:Percent><cac:TaxScheme><cbc:ID>01</cbc:ID></cac:TaxScheme></cac:TaxCategory></cac:TaxSubtotal></cac:TaxTotal>" &
             "<cac:Item><cbc:Description>AZUCAR</cbc:Description></cac:Item><cac:Price><cbc:PriceAmount>50.00</cbc:PriceAmount></cac:Price></cac:InvoiceLine></Invoice>"
+        ' The invoice looked up by CUFE comes back as the XML text itself (a String), as the RADIAN screen loads it.
+        Srv.FijarRespuestaOk(GetF & "ConsultarXmlDian", xml)
+        Dim dian = ApiFacturacion.ConsultarXmlDian("CUFE123")
+        Assert.Equal("CUFE123", CStr(Cuerpo(GetF & "ConsultarXmlDian")("Cufe")))
+        Assert.Equal(xml, Assert.IsType(Of String)(dian.ObjetoRes))
         Dim fe As New FacturaElectronicaDianXml
-        Assert.True(fe.CargarDesdeXML(xml))
+        Assert.True(fe.CargarDesdeXML(dian.ObjetoRes))
         Assert.Equal({"FACTURA_VENTA", "FE-9", "PROV"}, {fe.TipoDocumento, fe.Encabezado.NumeroFactura, fe.Encabezado.ProveedorRazonSocial})
         Assert.Equal(119D, fe.Detalles.Single.TotalLinea)
         Assert.Throws(Of Exception)(Function() fe.CargarDesdeXML("<Pedido/>"))
