@@ -304,6 +304,7 @@ Public Class frmCuentaContableCreacion
             CuentaActual.EsdeMovimiento = True
 
         End If
+        If String.IsNullOrWhiteSpace(CuentaActual.Codigo) Then CuentaActual.Codigo = Nothing
 
         'nombre
         If Not IsNothing(txbNombre.ValordelControl) Then
