@@ -48,8 +48,8 @@ Partial Public Class frmComprobanteIngreso
     End Sub
 
     ''' <summary>
-    ''' The table is assigned only when the service answers ok and returns rows. Otherwise it keeps
-    ''' whatever it held before.
+    ''' The table is assigned only when the service answers ok and returns rows. An ok answer with
+    ''' no rows clears it (ConsultaSaldoRojo); an error keeps whatever it held before.
     ''' </summary>
     Private Async Function ConsultaSaldosRojos(mov As Movimiento) As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() Contabilidad.ConsultaSaldoRojo(mov))
@@ -79,6 +79,7 @@ Partial Public Class frmComprobanteIngreso
         Dim resp = ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual)
         If resp.Item1.Resultado = ApiEstado.OK AndAlso resp.Item2 Is Nothing Then
             resp.Item2 = New DataTable
+            TableSaldosRojos = Nothing
         End If
         Return resp
     End Function
