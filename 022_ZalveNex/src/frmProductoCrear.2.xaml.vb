@@ -353,8 +353,9 @@ Partial Public Class frmProductoCrear
         ' TryParse writes back into the property, so a blank or non-numeric profile leaves
         ' PerfilImpuesto at 0.
         Integer.TryParse(txbPerfilImpuestos.ValordelControl, ProductoActual.PerfilImpuesto)
-        ' Blank category, unit, prices and consumption tax are skipped, so ProductoActual keeps
-        ' whatever value it already held for them.
+        ' Blank category, unit, minimum price and consumption tax are skipped, so ProductoActual
+        ' keeps whatever value it already held for them. The middle and maximum prices are never
+        ' blank: an erased one reads 0.
         If Not String.IsNullOrWhiteSpace(txbCategoria.ValordelControl) Then
             ProductoActual.Categoria = txbCategoria.ValordelControl
         End If
