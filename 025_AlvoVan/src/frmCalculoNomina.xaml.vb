@@ -46,6 +46,7 @@ Public Class frmCalculoNomina
         lc.Add(New ColumnaGrilla With {.Dato = "PensionValor", .Titulo = "Pension", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         lc.Add(New ColumnaGrilla With {.Dato = "TransporteValor", .Titulo = "Transporte", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         lc.Add(New ColumnaGrilla With {.Dato = "ValorPagar", .Titulo = "Total a Pagar", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        lc._listaInterna.First(Function(c) c.Dato = "DiasLaborados").Editable = True
         gridNominaBasico.Columnas = lc
     End Sub
 #End Region 'Configuracion Formulario
@@ -171,6 +172,8 @@ Public Class frmCalculoNomina
                 ' Each settlement is awaited before the next one starts, so the service gets one
                 ' calculation request at a time, in list order.
                 For Each liq In liquidaciones.ListaLiquidaciones
+                    ' The days edited on the liquidation's row are sent; a liquidation with no row keeps its own.
+                    liq.DiasLaborados = If(Me.listaNominaBasico?.FirstOrDefault(Function(b) b.Liquidacion = liq.Id)?.DiasLaborados, liq.DiasLaborados)
                     Dim liqResp As ApiResponse = Await Task.Run(Function() ApiNomina.CalcularNomina(liq))
                 Next
             End If
