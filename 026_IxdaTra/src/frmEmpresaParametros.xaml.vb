@@ -223,7 +223,7 @@ Public Class frmEmpresaParametros
 		Dim arg As Integer = numFormato
 		Dim ld = Await Task.Run(Function() ApiContabilidad.GetComprobanteTipos(Nothing, True, arg, True))
 		If ld.Item1.Resultado = ApiEstado.OK Then
-			If ld.Item2.Count > 0 Then
+			If ld.Item2 IsNot Nothing AndAlso ld.Item2.Count > 0 Then
 				txbTipoComprobante.ListaDatos = ld.Item2
 				txbTipoComprobante.IsEnabled = True
 			Else
