@@ -7,8 +7,10 @@
 ' NewItemRowPosition is set). FilterString (the comparison/And/Or/Not forms the screens build), SearchString (also
 ' typed in a search box above the rows while the view's ShowSearchPanelMode is Always) and CustomRowFilter hide
 ' rows, and what the grid reports as visible follows. A right click shows the view's RowCellMenuCustomizations as a
-' context menu and raises the items' ItemClick. ExportToXlsx writes the visible columns and rows with EPPlus. Other
-' properties and collections only store values; the stand-in does not sort, group or show detail rows.
+' context menu and raises the items' ItemClick. ExportToXlsx writes the visible columns and rows with EPPlus. The
+' current cell going to another column, or CurrentColumn set (which moves it there in the focused row), raises the
+' view's FocusedColumnChanged. Other properties and collections only store values; the stand-in does not sort, group
+' or show detail rows.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 Imports System.Windows
@@ -176,7 +178,18 @@ Namespace DevExpress.Xpf.Grid
             End Set
         End Property
         Public ReadOnly Property SelectedItems As New ObservableCollection(Of Object)
+        Private _CurrentColumn As GridColumn
+        ''' <summary>The focused column; a change raises the view's FocusedColumnChanged and moves the current cell.</summary>
         Public Property CurrentColumn As GridColumn
+            Get
+                Return _CurrentColumn
+            End Get
+            Set(value As GridColumn)
+                If value Is _CurrentColumn Then Return
+                _CurrentColumn = value
+                AlCambiarColumna()
+            End Set
+        End Property
         Public Property SelectionMode As MultiSelectMode
         Public Property AutoGenerateColumns As AutoGenerateColumnsMode
         Public Property EnableSmartColumnsGeneration As Boolean
@@ -220,6 +233,9 @@ Namespace DevExpress.Xpf.Grid
         End Sub
         ''' <summary>Shows a new SelectedItem (before SelectedItemChanged is raised).</summary>
         Friend Overridable Sub MostrarSeleccion()
+        End Sub
+        ''' <summary>Follows a new CurrentColumn (set, not Nothing).</summary>
+        Friend Overridable Sub AlCambiarColumna()
         End Sub
         ''' <summary>Filters the rows again by FilterString, the view's SearchString and CustomRowFilter; with avisar,
         ''' FilterChanged is raised after.</summary>
@@ -299,6 +315,7 @@ Namespace DevExpress.Xpf.Grid
                     PedirTotales()
                 End Sub
             AddHandler _tabla.SelectionChanged, AddressOf AlSeleccionarFilas
+            AddHandler _tabla.CurrentCellChanged, AddressOf AlCambiarCelda
             AddHandler _tabla.MouseDoubleClick, AddressOf AlDobleClic
             AddHandler _tabla.BeginningEdit, AddressOf AlIniciarEdicion
             AddHandler _tabla.PreparingCellForEdit, AddressOf AlPrepararEdicion
@@ -396,6 +413,23 @@ Namespace DevExpress.Xpf.Grid
         End Sub
         Friend Overrides Sub MostrarSeleccion()
             If Not _sincronizando Then _tabla.SelectedItem = SelectedItem
+        End Sub
+        ''' <summary>The DataGrid's current cell going to a cell of another GridColumn sets CurrentColumn.</summary>
+        Private Sub AlCambiarCelda(sender As Object, e As EventArgs)
+            Dim columna As GridColumn = Nothing
+            If _tabla.CurrentColumn IsNot Nothing AndAlso _columnas.TryGetValue(_tabla.CurrentColumn, columna) Then CurrentColumn = columna
+        End Sub
+        ''' <summary>Raises the view's FocusedColumnChanged; once the DataGrid is done with its own move, its current
+        ''' cell goes to CurrentColumn in the focused row (setting it again inside the event only moves it once).</summary>
+        Friend Overrides Sub AlCambiarColumna()
+            If CurrentColumn Is Nothing Then Return
+            Dispatcher.BeginInvoke(Sub()
+                                       Dim mostrada = _columnas.FirstOrDefault(Function(p) p.Value Is CurrentColumn).Key
+                                       Dim fila = If(GetRow(If(View?.FocusedRowHandle, -1)), _tabla.CurrentItem)
+                                       If mostrada Is Nothing OrElse mostrada Is _tabla.CurrentColumn OrElse fila Is Nothing Then Return
+                                       _tabla.CurrentCell = New DataGridCellInfo(fila, mostrada)
+                                   End Sub)
+            TryCast(View, TableView)?.EnfocoColumna(CurrentColumn)
         End Sub
         ''' <summary>A row is shown when it meets FilterString and has every word of SearchString in one of the
         ''' SearchColumns (else the visible columns), unless a CustomRowFilter handler decides otherwise. A DataTable's
@@ -1073,6 +1107,9 @@ Namespace DevExpress.Xpf.Grid
         ''' <summary>Raises RowDoubleClick, with the view as Source and the clicked cell's column (if any) in HitInfo.</summary>
         Friend Sub DobleClicFila(columna As GridColumn)
             RaiseEvent RowDoubleClick(Me, New RowDoubleClickEventArgs(Me) With {.HitInfo = New TableViewHitInfo With {.Column = columna}})
+        End Sub
+        Friend Sub EnfocoColumna(columna As GridColumn)
+            RaiseEvent FocusedColumnChanged(Me, New FocusedColumnChangedEventArgs With {.NewColumn = columna})
         End Sub
         Friend Sub MostrandoEditor(e As ShowingEditorEventArgs)
             RaiseEvent ShowingEditor(Me, e)
