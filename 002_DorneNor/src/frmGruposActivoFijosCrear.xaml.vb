@@ -403,6 +403,7 @@ Public Class frmGruposActivoFijosCrear
         If response.Item1.Resultado = ApiEstado.OK Then
 
             ListaSucursal = response.Item2
+            If IsNothing(ListaSucursal) Then ListaSucursal = New List(Of PlanSucursal)
 
 
         Else
