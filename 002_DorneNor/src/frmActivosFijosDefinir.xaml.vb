@@ -437,8 +437,8 @@ Public Class frmActivosFijosDefinir
         Dim nuevoReg As Boolean = False
         Tipo = GetActivos_Tipo()
         ' nuevoReg flags missing input, not a new record. All three checks run before leaving, so
-        ' every missing field is marked at once. The name is rejected only when Nothing; class and
-        ' group are rejected when empty or whitespace.
+        ' every missing field is marked at once. The name is rejected when blank (the field gives
+        ' Nothing); class and group are rejected when empty or whitespace.
         If IsNothing(txbNombreActivo.ValordelControl) Then
             nuevoReg = True
             txbNombreActivo.TieneErrorControl = True
