@@ -281,7 +281,7 @@ Public Class frmActivoFijoRegistra
 
     ''' <summary>
     ''' Returns True when at least one field has an error, and callers stop on True. The first four
-    ''' checks only catch Nothing, so a blank text passes them. The lookup fields also reject
+    ''' checks catch Nothing, which those fields give when blank. The lookup fields also reject
     ''' whitespace. Error flags are set here and never cleared.
     ''' </summary>
     Private Function ValidarParaguardar() As Boolean
