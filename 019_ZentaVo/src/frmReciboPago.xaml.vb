@@ -77,7 +77,8 @@ Public Class frmReciboPago : Implements IObserver
     ''' </summary>
     Private CuentaCPActual As CuentasCP
     ''' <summary>
-    ''' Result of the last reversed-balance query. It is only replaced when the query returns rows.
+    ''' Result of the last reversed-balance query. An OK answer replaces it (Nothing when it has no
+    ''' rows); an error keeps it.
     ''' </summary>
     Private TableSaldosRojos As DataTable
 
@@ -1454,7 +1455,9 @@ Public Class frmReciboPago : Implements IObserver
         Dim resultado = Await Task.Run(Function() ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual))
 
         If resultado.Item1.Resultado = ApiEstado.OK Then
-            If resultado.Item2.Rows.Count > 0 Then
+            If resultado.Item2 Is Nothing Then
+                TableSaldosRojos = Nothing
+            ElseIf resultado.Item2.Rows.Count > 0 Then
                 TableSaldosRojos = resultado.Item2
             End If
         End If
