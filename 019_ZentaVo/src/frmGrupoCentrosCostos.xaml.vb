@@ -239,6 +239,7 @@ Public Class frmGrupoCentrosCostos
         ' Fetches its own list for the report instead of reusing listaGrupoCentroCosto; only the
         ' third argument differs from CargarGrupoCentroCosto.
         Dim rta = Await Task.Run(Function() ApiContabilidad.GetCentroCostoGrupo(0, False, True))
+        rta.Item2 = If(rta.Item2, New List(Of CentroCostoGrupo))
         If rta.Item2.Count > 0 Then
             Dim listaGrupos = rta.Item2
             PeldenixCargando.SetCargando(Me, "Generando Informe...")
