@@ -624,6 +624,7 @@ Public Class frmComprobanteDefinicion
             Dim listaComp = Resultado.Item2
             If ModoFacturacion Then
                 ' In billing mode only formats 6, 13, 16 and 21 can be chosen.
+                Resultado.Item2 = If(Resultado.Item2, New List(Of ComprobanteTipo))
                 listaComp = Resultado.Item2.Where(Function(t) t.NumeroFormato = 6 OrElse t.NumeroFormato = 13 OrElse t.NumeroFormato = 16 OrElse t.NumeroFormato = 21).ToList()
             End If
             txbTipoComprobante.ListaDatos = listaComp

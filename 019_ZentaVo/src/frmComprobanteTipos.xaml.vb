@@ -144,6 +144,7 @@ Public Class frmComprobanteTipos
                 ' Keep this set equal to the one in CargarListaFormatos: that one filters formats
                 ' by Codigo, this one filters types by NumeroFormato, so in invoicing mode every
                 ' listed type's format is in the combo.
+                TiposComprobantes = If(TiposComprobantes, New List(Of ComprobanteTipo))
                 TiposComprobantes = (From t In TiposComprobantes Where New Integer() {6, 13, 16, 21}.Contains(t.NumeroFormato)).ToList
             End If
 
