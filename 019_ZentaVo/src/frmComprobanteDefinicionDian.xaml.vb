@@ -122,8 +122,9 @@ Public Class frmComprobanteDefinicionDian
     End Sub
 
     ''' <summary>
-    ''' Writes into ResolucionActual in place and returns that same instance. CInt, CShort and CDate
-    ''' throw on empty or non-numeric text, so this runs only after the save checks.
+    ''' Writes into ResolucionActual in place and returns that same instance. CInt(txbSecuencial)
+    ''' throws on empty or non-numeric text, so this runs only after the save checks. A blank date
+    ''' gives 0001-01-01.
     ''' </summary>
     Private Function GetResolucion() As ComprobantesResDian
 
