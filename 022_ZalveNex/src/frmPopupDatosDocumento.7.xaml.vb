@@ -52,7 +52,7 @@ Partial Public Class frmPopupDatosDocumento
                     If CuentaRespRetencion.Item1.Resultado = ApiEstado.OK Then
 
                         ' The first returned concept is the suggestion; an empty result clears it.
-                        If CuentaRespRetencion.Item2.Count > 0 Then txbConceptoRetencion.ValordelControl = CStr(CuentaRespRetencion.Item2(0).Concepto) Else txbConceptoRetencion.ValordelControl = Nothing
+                        If CuentaRespRetencion.Item2?.Count > 0 Then txbConceptoRetencion.ValordelControl = CStr(CuentaRespRetencion.Item2(0).Concepto) Else txbConceptoRetencion.ValordelControl = Nothing
                     Else
 
                         txbConceptoRetencion.ValordelControl = Nothing
