@@ -60,6 +60,9 @@ Public Class PeldenixTexto
     Private _Titulo As String
     ' True while the editor itself writes ValordelControl, so the editor is not rewritten under the caret.
     Private _desdeEditor As Boolean
+    ' True while a new type, list or empty form re-reads the value: the text did not change, so CambioTexto is not raised
+    ' (from XAML it would reach the screen's handler before the screen's later elements exist).
+    Private _ajustandoTipo As Boolean
     Private _valorAlEntrar As Object
 
     Public Event EntraControl(sender As Object, e As RoutedEventArgs)
@@ -93,7 +96,7 @@ Public Class PeldenixTexto
         End Get
         Set(value As FormaTextoVacio)
             _FormaTextoVacio = value
-            CoerceValue(ValordelControlProperty)
+            AjustarValor()
         End Set
     End Property
     Private _FormaTextoVacio As FormaTextoVacio
@@ -252,7 +255,7 @@ Public Class PeldenixTexto
             _TipodeDatos = value
             If value = TipodeDato.CadenaMayuscula Then txtValor.CharacterCasing = CharacterCasing.Upper
             MostrarEditor()
-            CoerceValue(ValordelControlProperty)
+            AjustarValor()
         End Set
     End Property
 
@@ -374,7 +377,7 @@ Public Class PeldenixTexto
                 cbxValor.DisplayMemberPath = ""
                 SetCurrentValue(ItemsSourceProperty, If(value, "").Split(","c).Select(Function(t) t.Trim()).ToList())
             End If
-            CoerceValue(ValordelControlProperty)
+            AjustarValor()
         End Set
     End Property
 
@@ -674,7 +677,13 @@ Public Class PeldenixTexto
         Dim ctrl = DirectCast(d, PeldenixTexto)
         If Not ctrl._desdeEditor Then ctrl.MostrarValor()
         ctrl.MostrarGuia()
-        ctrl.AvisarCambio()
+        If Not ctrl._ajustandoTipo Then ctrl.AvisarCambio()
+    End Sub
+
+    Private Sub AjustarValor()
+        _ajustandoTipo = True
+        CoerceValue(ValordelControlProperty)
+        _ajustandoTipo = False
     End Sub
 
     Private Sub AvisarCambio()
