@@ -403,12 +403,12 @@ Public Class frmGruposActivoFijosCrear
         If response.Item1.Resultado = ApiEstado.OK Then
 
             ListaSucursal = response.Item2
-            If IsNothing(ListaSucursal) Then ListaSucursal = New List(Of PlanSucursal)
 
 
         Else
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Plan de Cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
+        If IsNothing(ListaSucursal) Then ListaSucursal = New List(Of PlanSucursal)
         Return True
     End Function
 #End Region

@@ -454,7 +454,7 @@ Public Class frmCuentaContableCreacion
     ''' </summary>
     Private Sub BuscarCoincidenciaCodigo()
         txbNombre.ValordelControl = Nothing
-        If Not IsNothing(txbCodigo1.ValordelControl) Then
+        If Not String.IsNullOrWhiteSpace(txbCodigo1.ValordelControl) Then
             Dim Codigo As String = txbCodigo1.ValordelControl.ToString
             For Each Cuenta In ListadoCuentas
                 If Cuenta.Codigo = Codigo Then

@@ -414,18 +414,29 @@ Namespace DevExpress.Xpf.Grid
         Friend Overrides Sub MostrarSeleccion()
             If Not _sincronizando Then _tabla.SelectedItem = SelectedItem
         End Sub
+        ''' <summary>The row of the DataGrid's current cell while the column change of its move is followed (Nothing
+        ''' when code sets CurrentColumn).</summary>
+        Private _filaDeCelda As Object
         ''' <summary>The DataGrid's current cell going to a cell of another GridColumn sets CurrentColumn.</summary>
         Private Sub AlCambiarCelda(sender As Object, e As EventArgs)
             Dim columna As GridColumn = Nothing
-            If _tabla.CurrentColumn IsNot Nothing AndAlso _columnas.TryGetValue(_tabla.CurrentColumn, columna) Then CurrentColumn = columna
+            If _tabla.CurrentColumn Is Nothing OrElse Not _columnas.TryGetValue(_tabla.CurrentColumn, columna) Then Return
+            _filaDeCelda = _tabla.CurrentItem
+            Try
+                CurrentColumn = columna
+            Finally
+                _filaDeCelda = Nothing
+            End Try
         End Sub
         ''' <summary>Raises the view's FocusedColumnChanged; once the DataGrid is done with its own move, its current
-        ''' cell goes to CurrentColumn in the focused row (setting it again inside the event only moves it once).</summary>
+        ''' cell goes to CurrentColumn in the row of the cell the user moved to (a Ctrl- or Shift-click leaves the
+        ''' focused row elsewhere), else in the focused row (setting it again inside the event only moves it once).</summary>
         Friend Overrides Sub AlCambiarColumna()
             If CurrentColumn Is Nothing Then Return
+            Dim filaDeCelda = _filaDeCelda
             Dispatcher.BeginInvoke(Sub()
                                        Dim mostrada = _columnas.FirstOrDefault(Function(p) p.Value Is CurrentColumn).Key
-                                       Dim fila = If(GetRow(If(View?.FocusedRowHandle, -1)), _tabla.CurrentItem)
+                                       Dim fila = If(filaDeCelda, If(GetRow(If(View?.FocusedRowHandle, -1)), _tabla.CurrentItem))
                                        If mostrada Is Nothing OrElse mostrada Is _tabla.CurrentColumn OrElse fila Is Nothing Then Return
                                        _tabla.CurrentCell = New DataGridCellInfo(fila, mostrada)
                                    End Sub)
