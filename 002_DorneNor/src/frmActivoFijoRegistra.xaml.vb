@@ -202,10 +202,10 @@ Public Class frmActivoFijoRegistra
         If String.IsNullOrWhiteSpace(txbCodActivo.ValordelControl) Then
             If ListaActivos.Count > 0 Then
                 ' Codes are ordered as integers, not as text, so "2", "9", "10" yield "10" as the
-                ' highest and the next code becomes "11"; a text sort would pick "9". Every code
-                ' in ListaActivos must convert to Integer for this ordering to run.
-                Dim Ac = ListaActivos.OrderBy(Function(A) CType(A.Codigo, Integer)).ToList.Last
-                Dim NuevoCod As String = CType(Ac.Codigo, Long) + 1
+                ' highest and the next code becomes "11"; a text sort would pick "9". Codes in
+                ' ListaActivos that are not whole numbers are left out of this ordering.
+                Dim Ac = ListaActivos.Where(Function(A) Long.TryParse(A.Codigo, Nothing)).OrderBy(Function(A) CLng(A.Codigo)).LastOrDefault
+                Dim NuevoCod As String = If(IsNothing(Ac), "1", (CLng(Ac.Codigo) + 1).ToString)
                 txbCodActivo.ValordelControl = NuevoCod
             Else
                 txbCodActivo.ValordelControl = "1"
@@ -661,6 +661,8 @@ Public Class frmActivoFijoRegistra
     Private Async Sub LimpiarActivo()
 
         ActivoActual = New ActivoCatalogo
+        btnEliminar.IsEnabled = False
+        btnImprimir.IsEnabled = False
         txbNombreActivo.ValordelControl = Nothing
         txbFechaIngreso.ValordelControl = Date.Now
         txbFInicioServ.ValordelControl = Date.Now
@@ -790,6 +792,7 @@ Public Class frmActivoFijoRegistra
                     If Not IsNothing(RespImportar) Then
                         If RespImportar.Item1.Resultado = ApiEstado.OK Then
                             PeldenixMensaje.Mostrar("Activos Fijos importadas correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
+                            Await Me.CargarActivo
                             PeldenixVentana.Cerrar(Nothing, FrmImportar)
                         Else
                             RespImportar.Item1.Detalle.Add("Revise el listado de Activos Fijos para ver el error")
@@ -810,6 +813,7 @@ Public Class frmActivoFijoRegistra
         Catch ex As Exception
             ' Any exception during conversion or sending is shown as a message, and the assistant
             ' stays open.
+            PeldenixCargando.RemoveCargando(FrmImportar)
             PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
         End Try
 
