@@ -123,6 +123,7 @@ Public Class frmActivosFijosDefinir
                 If lActivo.Count > 0 Then
                     Dim activoLocal = lActivo.First
                     SetActivos_Tipos(Nothing, activoLocal)
+                    TipoActual = activoLocal
                 End If
             End If
         End If
