@@ -364,8 +364,8 @@ Public Class frmActivosPorCuentaConsultar
                 ' nivel is converted here; cbxNivel_SaleControl fills "6" when the box is left
                 ' empty.
                 Dim respuesta = Await Task.Run(Function() ApiActivos.GetInformeActXCuenta_Balance(parametro, CInt(nivel), oficina, mesDesde, mesHasta, cuentaDesde, cuentaHasta, tipoActivo, claseActivo, terceroDesde, terceroHasta, consultaXCuenta, True))
-                ' Runs only when the call returns normally; an exception skips it and is caught
-                ' below without a message.
+                ' Runs only when the call returns normally; an exception skips it and is handled
+                ' below.
                 PeldenixCargando.RemoveCargando(Me)
                 If respuesta.Item1.Resultado = ApiEstado.OK Then
                     ' On an empty result ListaActivoXCuenta keeps the previous rows. It is read
@@ -386,7 +386,8 @@ Public Class frmActivosPorCuentaConsultar
                     PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Cargando Activos Por Cuenta", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
             Catch ex As Exception
-
+                PeldenixCargando.RemoveCargando(Me)
+                PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Activos Por Cuenta", MessageBoxButton.OK, MessageBoxImage.Error)
             End Try
         End If
     End Sub
