@@ -58,18 +58,14 @@ Public Class frmCondicionActivoFijosCrear
         txbDescripcion.Enfocar()
     End Sub
     ''' <summary>
-    ''' Copies the boxes into the current record and returns it. The same Guardar call serves both
+    ''' Copies the boxes into a new record and returns it. The same Guardar call serves both
     ''' new and existing codes. No separate update path exists here.
     ''' </summary>
     Private Function GetCondicion_Forma()
         If MenuActual.Parametro = "DefinirCondicion" Then
-            condicionFisicaActual.Codigo = txbCodigo.ValordelControl
-            condicionFisicaActual.Nombre = txbDescripcion.ValordelControl
-            Return condicionFisicaActual
+            Return New ActivoCondicionFisica With {.Codigo = txbCodigo.ValordelControl, .Nombre = txbDescripcion.ValordelControl}
         Else
-            formaAdquisicionActual.CodForma = txbCodigo.ValordelControl
-            formaAdquisicionActual.NomForma = txbDescripcion.ValordelControl
-            Return formaAdquisicionActual
+            Return New ActivoFormaAdquisicion With {.CodForma = txbCodigo.ValordelControl, .NomForma = txbDescripcion.ValordelControl}
         End If
 
     End Function
@@ -123,7 +119,7 @@ Public Class frmCondicionActivoFijosCrear
 
     ''' <summary>
     ''' Clears only the boxes and the delete button. The current record variables keep the last
-    ''' selected or loaded record, and the next save writes into it.
+    ''' selected or loaded record. The next save builds a new record from the boxes.
     ''' </summary>
     Private Sub Limpiar()
         txbCodigo.ValordelControl = Nothing
