@@ -102,6 +102,7 @@ Public Class frmGruposActivoFijosCrear
             If Buscador.Count > 0 Then
                 Dim GrupoEncontrado = Buscador.First
                 SetGrupoActivo(GrupoEncontrado)
+                GrupoActivo = GrupoEncontrado
                 txbNombreGrupo.Enfocar()
             End If
         End If
@@ -249,7 +250,7 @@ Public Class frmGruposActivoFijosCrear
                 ocupado = False
             End If
         Catch ex As Exception
-
+            ocupado = False
         End Try
 
 
@@ -391,7 +392,11 @@ Public Class frmGruposActivoFijosCrear
                 txbCtaDeterioro.ListaDatos = ListaPlandeCuentas
                 txbCtaValorizacion.ListaDatos = ListaPlandeCuentas
             Else
-                gridListagruposContables.Datos = Nothing
+                txbCtaValorH.ListaDatos = Nothing
+                txbCtaCambia.ListaDatos = Nothing
+                txbCtaGasto.ListaDatos = Nothing
+                txbCtaDeterioro.ListaDatos = Nothing
+                txbCtaValorizacion.ListaDatos = Nothing
             End If
         Else
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error Cargando la lista de Plan de Cuentas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -467,6 +472,12 @@ Public Class frmGruposActivoFijosCrear
         txbCtaValorizacion.ValordelControl = Nothing
         cbxEstado.ValordelControl = 1
         btnEliminar.IsEnabled = False
+        esEnfocado = False
+        txbCtaValorH.IsEnabled = True
+        txbCtaCambia.IsEnabled = True
+        txbCtaDeterioro.IsEnabled = True
+        txbCtaValorizacion.IsEnabled = True
+        cbxMetodoDevalua.IsEnabled = True
         txbCodGrupo.SoloLectura = False
         txbCtaValorH.SoloLectura = False
         Await CargarListaGruposActivos()
