@@ -215,8 +215,8 @@ Public Class frmUbicacionActivosFijos
         Dim consulta = Await Task.Run(Function() ApiActivos.GetListaUbicacionActivo(0, True))
 
         If consulta.Item1.Resultado = ApiEstado.OK Then
-            ' An empty result leaves the previous list and grid as they were.
-            If consulta.Item2.Count > 0 Then
+            ' An empty result clears the list and grid as well.
+            If consulta.Item2 IsNot Nothing Then
                 listaUbicacionPrincipal = consulta.Item2
                 gridListaUbiPrincipal.Datos = listaUbicacionPrincipal
             End If
@@ -292,6 +292,7 @@ Public Class frmUbicacionActivosFijos
             Await CargarUbicacionPrincipal()
         Else
             PeldenixMensaje.Mostrar(guardar.Item1.DetalleTexto, "No se pudo guardar la ubicacion principal", MessageBoxButton.OK, MessageBoxImage.Error)
+            Await CargarUbicacionPrincipal()
 
         End If
         ' Runs on both success and failure. It comes after the reload, so the proposed codes come
@@ -326,6 +327,7 @@ Public Class frmUbicacionActivosFijos
             Await CargarUbicacionPrincipal()
         Else
             PeldenixMensaje.Mostrar(guardarEsp.Item1.DetalleTexto, "No se pudo guardar la ubicacion especifica", MessageBoxButton.OK, MessageBoxImage.Error)
+            Await CargarUbicacionPrincipal()
 
         End If
         Limpiar()
