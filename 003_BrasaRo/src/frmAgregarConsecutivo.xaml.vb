@@ -112,6 +112,8 @@ Public Class frmAgregarConsecutivo
             .Codigo = Convert.ToString(txbCodigo.ValordelControl),
             .Nombre = Convert.ToString(txbNombre.ValordelControl),
             .Periodicidad = ObtenerPeriodicidad(),
+            .ValorDesde = ObtenerOpcionalLong(Convert.ToString(txbValorDesde.ValordelControl)),
+            .Incremento = ObtenerOpcionalInt(Convert.ToString(txbIncremento.ValordelControl)),
             .ValorHasta = ObtenerOpcionalLong(Convert.ToString(txbValorHasta.ValordelControl)),
             .Prefijo = Convert.ToString(txbPrefijo.ValordelControl),
             .Sufijo = Convert.ToString(txbSufijo.ValordelControl),
