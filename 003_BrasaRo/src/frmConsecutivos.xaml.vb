@@ -23,6 +23,11 @@ Public Class frmConsecutivos
     ''' then runs one more configuration query.
     ''' </summary>
     Private reconsultaConfiguracionesPendiente As Boolean
+    ''' <summary>
+    ''' Set when a type query is requested while another query is still running. The type query
+    ''' then runs once more after that query ends.
+    ''' </summary>
+    Private reconsultaTiposPendiente As Boolean
 
     Private ultimoTipoId As String
     ''' <summary>
@@ -271,9 +276,9 @@ Public Class frmConsecutivos
 
     Private Async Function ConsultarTiposAsync(Optional preservarConsecutivo As Boolean = True) As Task
         ' While either query is running, a new type query is not started. It only flags that
-        ' configurations must be re-queried once the running query ends.
-        If Me.consultandoTipos Then : reconsultaConfiguracionesPendiente = True : Exit Function : End If
-        If Me.consultandoConfiguraciones Then : reconsultaConfiguracionesPendiente = True : Exit Function : End If
+        ' types and configurations must be re-queried once the running query ends.
+        If Me.consultandoTipos Then : reconsultaTiposPendiente = True : reconsultaConfiguracionesPendiente = True : Exit Function : End If
+        If Me.consultandoConfiguraciones Then : reconsultaTiposPendiente = True : reconsultaConfiguracionesPendiente = True : Exit Function : End If
 
         Me.consultandoTipos = True
 
@@ -303,7 +308,7 @@ Public Class frmConsecutivos
             End If
 
             Await AplicarConteosAsync(lista)
-            RestaurarSeleccionTipo(lista, preservarConsecutivo)
+            Await RestaurarSeleccionTipo(lista, preservarConsecutivo)
 
         Catch
             Me.gridTipos.Datos = Nothing
@@ -312,6 +317,11 @@ Public Class frmConsecutivos
         Finally
             Me.consultandoTipos = False
         End Try
+
+        If Me.reconsultaTiposPendiente Then
+            Me.reconsultaTiposPendiente = False
+            Await Me.ConsultarTiposAsync(True)
+        End If
 
         ' This check runs after the Finally, so consultandoTipos is already clear. If a
         ' configuration query is still running, that query sets the flag again and repeats once it
@@ -374,7 +384,7 @@ Public Class frmConsecutivos
         Next
     End Function
 
-    Private Async Sub RestaurarSeleccionTipo(lista As List(Of TipoMovimientoAlmacen), preservarConsecutivo As Boolean)
+    Private Async Function RestaurarSeleccionTipo(lista As List(Of TipoMovimientoAlmacen), preservarConsecutivo As Boolean) As Task
         Dim item As TipoMovimientoAlmacen = Nothing
 
         ' Prefers the last selected type by Id. If the current filter no longer includes it, the
@@ -389,18 +399,18 @@ Public Class frmConsecutivos
 
         If item Is Nothing Then
             LimpiarDetalle()
-            Exit Sub
+            Exit Function
         End If
 
         Me.gridTipos.ItemSeleccionado = item
 
         ' When the restored type is already current, its configurations are not reloaded here.
         If tipoActual IsNot Nothing AndAlso tipoActual.Id = item.Id Then
-            Exit Sub
+            Exit Function
         End If
 
         Await SeleccionarTipoAsync(item, preservarConsecutivo)
-    End Sub
+    End Function
 
     Private Async Function SeleccionarTipoAsync(tipo As TipoMovimientoAlmacen, Optional preservarConsecutivo As Boolean = True) As Task
         ' tipoActual is replaced and the full list emptied before any await. Replies still pending
@@ -433,19 +443,23 @@ Public Class frmConsecutivos
             .TipoMovimientoId = tipoConsultadoId
         }
 
-        Dim respuestaCompleta = Await Task.Run(Function()
-                                                   Return ApiAlmacen.ConsultarConsecutivos(requestCompleto)
-                                               End Function)
+        Try
+            Dim respuestaCompleta = Await Task.Run(Function()
+                                                       Return ApiAlmacen.ConsultarConsecutivos(requestCompleto)
+                                                   End Function)
 
-        ' A failed reply keeps the previous contents. When called from SeleccionarTipoAsync that
-        ' is an empty list, so no active configuration is assumed and "Nuevo" may become enabled.
-        If respuestaCompleta Is Nothing OrElse Not respuestaCompleta.Ok Then : Exit Function : End If
-        If tipoActual Is Nothing OrElse tipoActual.Id <> tipoConsultadoId Then : Exit Function : End If
+            ' A failed reply keeps the previous contents. When called from SeleccionarTipoAsync that
+            ' is an empty list, so no active configuration is assumed and "Nuevo" may become enabled.
+            If respuestaCompleta Is Nothing OrElse Not respuestaCompleta.Ok Then : Exit Function : End If
+            If tipoActual Is Nothing OrElse tipoActual.Id <> tipoConsultadoId Then : Exit Function : End If
 
-        ' This list holds every configuration of the type, whatever the state filter.
-        ' ExisteActivaParaTipo reads it, so the "one active configuration per type" rule holds
-        ' even when the grid shows only inactive ones.
-        configuracionesTipoCompletas = respuestaCompleta.ObtenerLista(Of ConsecutivoAlmacen)()
+            ' This list holds every configuration of the type, whatever the state filter.
+            ' ExisteActivaParaTipo reads it, so the "one active configuration per type" rule holds
+            ' even when the grid shows only inactive ones.
+            configuracionesTipoCompletas = respuestaCompleta.ObtenerLista(Of ConsecutivoAlmacen)()
+        Catch
+            ' A failed call is treated like a failed reply and keeps the previous contents.
+        End Try
     End Function
 
     Private Async Function ConsultarConfiguracionesAsync(Optional preservarConsecutivo As Boolean = True) As Task
@@ -501,6 +515,11 @@ Public Class frmConsecutivos
         Finally
             Me.consultandoConfiguraciones = False
         End Try
+
+        If Me.reconsultaTiposPendiente AndAlso Not Me.consultandoTipos Then
+            Me.reconsultaTiposPendiente = False
+            Await ConsultarTiposAsync(True)
+        End If
 
         ' The flag is cleared before re-querying. Any number of requests made during one query
         ' collapse into a single extra query that preserves the selected configuration.
