@@ -7,6 +7,7 @@ Imports AlbeNor
 
 Public Class frmEditarConsecutivo
     Dim CargoForm As Boolean
+    Private guardando As Boolean
 
     Public Consecutivo As ConsecutivoAlmacen
     Public Tipo As TipoMovimientoAlmacen
@@ -166,6 +167,7 @@ Public Class frmEditarConsecutivo
     End Sub
 
     Private Async Sub btnGuardar_Click(sender As Object, e As RoutedEventArgs)
+        If guardando Then Exit Sub
         If Consecutivo Is Nothing Then Exit Sub
         If Not ValidarControles(gridInfo) Then
             PeldenixNotificacion.Mostrar("Complete los campos obligatorios", "Validación", 3, Nothing, Brushes.Red, TipoNotificacion.NoAplica, Nothing, False)
@@ -203,7 +205,12 @@ Public Class frmEditarConsecutivo
             End If
         End If
 
-        Await GuardarConsecutivo()
+        guardando = True
+        Try
+            Await GuardarConsecutivo()
+        Finally
+            guardando = False
+        End Try
     End Sub
 
     Private Async Function GuardarConsecutivo() As Task(Of Boolean)
