@@ -19,7 +19,10 @@ Public Class frmEditarSubgrupo
             Me.txbInfo.Text = $" {Me.Subgrupo.Codigo} - {Me.Subgrupo.Nombre}"
             Me.txbCodigo.ValordelControl = Me.Subgrupo.Codigo
             Me.txbNombre.ValordelControl = Me.Subgrupo.Nombre
+            ' Status is display-only, as in frmEditarGrupo: Activo is not sent on save, and
+            ' frmInactivar changes it.
             Me.ChbEstado.IsChecked = Me.Subgrupo.Activo
+            Me.ChbEstado.IsEnabled = False
             Me.txbDescripcion.ValordelControl = Me.Subgrupo.Descripcion
             Me.CargoForm = True
         End If
@@ -87,7 +90,7 @@ Public Class frmEditarSubgrupo
         Dim cambioCodigo As Object = Me.txbCodigo.ValordelControl <> Me.Subgrupo.Codigo
         Dim cambioString As Object = Me.txbNombre.ValordelControl <> Me.Subgrupo.Nombre
 
-        ' Only code or name changes require a reason; description and active-flag edits do not.
+        ' Only code or name changes require a reason; description edits do not.
         Dim motivoRequerido As Boolean = cambioCodigo OrElse cambioString
 
         If Not ValidarControles(Me.gridInfo, motivoRequerido) Then
