@@ -74,9 +74,9 @@ Public Class frmEditarTipoUnidadOperativa
                     Dim resultadoEmpleados = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing, TipoPersona.Todos))
                     If resultadoEmpleados.Item2 IsNot Nothing Then empleados = resultadoEmpleados.Item2.Where(Function(x) x.empleado).ToList()
                 End If
-                ' With no employees from either lookup, the check is skipped and the save
-                ' proceeds.
-                If empleados.Any() Then
+                ' With no employees from either lookup, every unit with a manager set counts
+                ' as having an outside manager.
+                If unidades.Any() Then
                     Dim idsEmpleados As New HashSet(Of Long)(empleados.Select(Function(x) x.Identificacion))
                     ' A unit blocks the save when its ResponsableId is above zero and matches no
                     ' employee Identificacion. Example: employees 10 and 20, a unit with 30
