@@ -270,6 +270,10 @@ Public Class frmGestionarGrupos
 
     Private Sub btnEditarSubgrupo_Click(sender As Object, e As RoutedEventArgs)
         SubgrupoSeleccionado = gridSubgrupos.ItemSeleccionado
+        If SubgrupoSeleccionado Is Nothing Then
+            PeldenixNotificacion.Mostrar("Debe seleccionar un subgrupo", "Catálogo de clasificación", 3)
+            Return
+        End If
 
         Dim forma As New frmEditarSubgrupo With {
          .GrupoPadre = GrupoSeleccionado,
@@ -284,6 +288,10 @@ Public Class frmGestionarGrupos
 
     Private Sub btnInactivarSubgrupo_Click(sender As Object, e As RoutedEventArgs)
         SubgrupoSeleccionado = gridSubgrupos.ItemSeleccionado
+        If SubgrupoSeleccionado Is Nothing Then
+            PeldenixNotificacion.Mostrar("Debe seleccionar un subgrupo", "Catálogo de clasificación", 3)
+            Return
+        End If
         Dim forma As New frmInactivar
 
         forma.Subgrupo = SubgrupoSeleccionado
@@ -405,6 +413,10 @@ Public Class frmGestionarGrupos
     Private Async Sub btnEditarGrupo_Click(sender As Object, e As RoutedEventArgs)
 
         GrupoSeleccionado = gridGrupos.ItemSeleccionado
+        If GrupoSeleccionado Is Nothing Then
+            PeldenixNotificacion.Mostrar("Debe seleccionar un grupo", "Catálogo de clasificación", 3)
+            Return
+        End If
 
         If PeldenixVentana.Mostrar(
             New frmEditarGrupo() With {.Grupo = GrupoSeleccionado},
@@ -419,6 +431,10 @@ Public Class frmGestionarGrupos
 
 
         GrupoSeleccionado = gridGrupos.ItemSeleccionado
+        If GrupoSeleccionado Is Nothing Then
+            PeldenixNotificacion.Mostrar("Debe seleccionar un grupo", "Catálogo de clasificación", 3)
+            Return
+        End If
         Dim forma As New frmInactivar
 
         forma.Grupo = GrupoSeleccionado
