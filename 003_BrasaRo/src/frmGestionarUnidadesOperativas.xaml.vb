@@ -15,6 +15,7 @@ Partial Public Class frmGestionarUnidadesOperativas
     Private cargandoInicial As Boolean
     Private inicializandoFiltros As Boolean
     Private actualizandoDependencias As Boolean
+    Private cargasZonasEnCurso As Integer
     Private columnasConfiguradas As Boolean
     Private tipos As New List(Of TipoUnidadOperativaAlmacenAdapter)
     Private comportamientos As New List(Of ComportamientoUnidadOperativaAlmacenAdapter)
@@ -258,7 +259,7 @@ Partial Public Class frmGestionarUnidadesOperativas
     End Sub
 
     Private Async Sub SedeFiltro_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        If inicializandoFiltros OrElse actualizandoDependencias OrElse cargandoInicial Then
+        If inicializandoFiltros OrElse (actualizandoDependencias AndAlso cargasZonasEnCurso = 0) OrElse cargandoInicial Then
             Return
         End If
 
@@ -266,12 +267,15 @@ Partial Public Class frmGestionarUnidadesOperativas
         ' handlers. The grid is then queried once, after the zones are loaded, instead of once per
         ' change.
         actualizandoDependencias = True
+        cargasZonasEnCurso += 1
         Try
             Await CargarZonasFiltroAsync(False)
         Finally
-            actualizandoDependencias = False
+            cargasZonasEnCurso -= 1
+            actualizandoDependencias = cargasZonasEnCurso > 0
         End Try
 
+        If cargasZonasEnCurso > 0 Then Return
         Await ConsultarAsync()
     End Sub
 
