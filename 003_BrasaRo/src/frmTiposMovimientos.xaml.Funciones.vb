@@ -47,12 +47,11 @@ Partial Public Class frmTiposMovimientos
     End Function
 
     Private Async Function ActualizarConteoSubtiposAsync() As Task
-        ' Recounts only when Datos is a List(Of TipoMovimientoAlmacen). Otherwise the grid is just
+        ' Recounts only when Datos holds TipoMovimientoAlmacen items. Otherwise the grid is just
         ' refreshed with the counts it already has.
-        Dim lista As List(Of TipoMovimientoAlmacen) = TryCast(gridTipos.Datos, List(Of TipoMovimientoAlmacen))
+        Dim lista As List(Of TipoMovimientoAlmacen) = TryCast(gridTipos.Datos, IEnumerable(Of TipoMovimientoAlmacen))?.ToList()
         If lista IsNot Nothing Then
             Await CargarConteoSubtiposAsync(lista)
-            gridTipos.Datos = lista
         End If
         gridTipos.RefrescarDatos()
     End Function
@@ -79,7 +78,7 @@ Partial Public Class frmTiposMovimientos
                 lista = lista.Where(Function(s) s.TipoMovimientoId = TipoSeleccionado.Id).ToList
             End If
             Xaml.FillObservable(Of SubtipoMovimientoAlmacen)(gridSubtipos.Datos, lista)
-            txbSubtipoContexto.Text = $"Subtipos del Tipo {TipoSeleccionado.Codigo} - {TipoSeleccionado.Nombre}"
+            If TipoSeleccionado IsNot Nothing Then txbSubtipoContexto.Text = $"Subtipos del Tipo {TipoSeleccionado.Codigo} - {TipoSeleccionado.Nombre}"
         End If
 
     End Function
