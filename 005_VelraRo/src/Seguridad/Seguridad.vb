@@ -302,7 +302,7 @@ Public Class Seguridad
                                          Optional codigoEmpresa As Integer = 0,
                                          Optional codigoOficina As Integer = 0,
                                          Optional vigente As Boolean = False) As (ApiResponse, List(Of UsuarioRol))
-        Dim req = New With {.CodigoUsuarioRol = 0, .CodigoUsuario = 0, .CodigoRol = 0, .CodigoEmpresa = 0, .CodigoOficina = 0, .Vigente = ""}
+        Dim req = New With {.CodigoUsuarioRol = CodigoUsuarioRol, .CodigoUsuario = codigoUsuario, .CodigoRol = codigoRol, .CodigoEmpresa = codigoEmpresa, .CodigoOficina = codigoOficina, .Vigente = ""}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarioRol", req, Nothing, False)
         Dim RequestUsuarioRoles As New List(Of UsuarioRol)
         If ResApi.Resultado = 0 Then
@@ -332,7 +332,7 @@ Public Class Seguridad
     End Function
 
     Public Shared Function GetProducto(Optional codProducto As Integer = 0) As (ApiResponse, List(Of ProductoSoftware))
-        Dim req = New With {.NumeroProducto = 0}
+        Dim req = New With {.NumeroProducto = codProducto}
 
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetProducto", req, Nothing, False)
         Dim RequestProductoSoftwares As New List(Of ProductoSoftware)
@@ -405,11 +405,15 @@ Public Class Seguridad
 
     Public Shared Function GuardarMultiplesRolTransaccion(rolTransacciones As RequestMultiRolTransaccion) As (ApiResponse, List(Of RolTransaccion))
         ' TimeoutSegundos is shared by every later call through Api, so it is changed only around
-        ' this request and set back to 0 right after. There is no Finally, so if ApiPOST throws,
-        ' the value stays at -1 for the calls that follow.
+        ' this request and set back to 0 right after, in a Finally so that an exception from
+        ' ApiPOST does not leave -1 for the calls that follow.
         Api.TimeoutSegundos = -1
-        Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetMultiplesRolTransaccion", rolTransacciones, Nothing, False)
-        Api.TimeoutSegundos = 0
+        Dim ResApi As ApiResponse
+        Try
+            ResApi = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetMultiplesRolTransaccion", rolTransacciones, Nothing, False)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim RequestRolTransaccion As New List(Of RolTransaccion)
         If ResApi.Resultado = 0 Then
             RequestRolTransaccion = JsonConvert.DeserializeObject(Of List(Of RolTransaccion))(ResApi.ObjetoRes.ToString)
@@ -489,8 +493,12 @@ Public Class Seguridad
     Public Shared Function GuardarCuenta(cuentaActual As Cuenta) As (ApiResponse, Cuenta)
         'llamamos al webapi que nos permite crear o actualizar una nueva cuenta
         Api.TimeoutSegundos = -1
-        Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetCuenta", cuentaActual, Nothing, False)
-        Api.TimeoutSegundos = 0
+        Dim ResApi As ApiResponse
+        Try
+            ResApi = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetCuenta", cuentaActual, Nothing, False)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
 
         'analizamos la respuesta
         Dim ResCuenta As New Cuenta
@@ -686,10 +694,14 @@ Public Class Seguridad
         ' and the creation options.
         Dim req = New With {.Empresa = EmpresaActual, .Opcion = Opcion, .AñosCrea = AñosCrea, .RutaBaseDatos = RutaBaseDatos, .LlenarDatosIniciales = LlenarDatosIniciales, .EmpresaDesde = EmpresaDesde, .EmpresaHasta = EmpresaHasta, .CrearAños = CrearAños}
         ' This is the same temporary timeout change as in GuardarMultiplesRolTransaccion, so keep
-        ' the reset directly after the call.
+        ' the reset in the Finally after the call.
         Api.TimeoutSegundos = -1
-        Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/CrearBasesDeDatos", req, Nothing, False)
-        Api.TimeoutSegundos = 0
+        Dim ResApi As ApiResponse
+        Try
+            ResApi = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/CrearBasesDeDatos", req, Nothing, False)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return ResApi
     End Function
 
