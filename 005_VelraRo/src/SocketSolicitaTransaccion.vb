@@ -25,14 +25,16 @@ Public Class SocketSolicitaTransaccion
     Public Shared Function IniciarConexion() As Boolean
         Dim Consulta = ConnectWebSocketAsync($"ws://{Api.UrlServidor}/Seguridad/SocketController.ashx")
         ' ConnectWebSocketAsync catches every exception, so Wait returns normally and the result
-        ' is True whenever this call returns.
+        ' is True only when the socket ended up open.
         Consulta.Wait()
-        Return Consulta.IsCompleted
+        Return clientWebSocket.State = WebSocketState.Open
     End Function
 
     Public Shared Sub VerificaConexionWebSocket()
 
         If clientWebSocket Is Nothing OrElse clientWebSocket.State <> WebSocketState.Open Then
+            If clientWebSocket IsNot Nothing Then clientWebSocket.Dispose()
+            clientWebSocket = New ClientWebSocket()
             IniciarConexion()
         End If
 
@@ -85,9 +87,10 @@ Public Class SocketSolicitaTransaccion
     End Function
 
     Public Shared Async Function RecibeMensajeAutorizacionAsync() As Task(Of Boolean)
-        ' A bound of 1024 allocates 1025 bytes, and each receive is decoded on its own because
-        ' EndOfMessage is not checked.
+        ' A bound of 1024 allocates 1025 bytes, and the receives are gathered until
+        ' EndOfMessage before decoding.
         Dim buffer As Byte() = New Byte(1024) {}
+        Dim acumulado As New System.IO.MemoryStream()
         Dim respuesta As Boolean
 
         Try
@@ -104,7 +107,10 @@ Public Class SocketSolicitaTransaccion
                 Else
                     If resultado.MessageType = WebSocketMessageType.Text Then
 
-                        Dim mensaje As String = Encoding.UTF8.GetString(buffer, 0, resultado.Count)
+                        acumulado.Write(buffer, 0, resultado.Count)
+                        If Not resultado.EndOfMessage Then Continue While
+                        Dim mensaje As String = Encoding.UTF8.GetString(acumulado.ToArray())
+                        acumulado.SetLength(0)
 
                         ' Only the exact, case-sensitive text "True" or "False" counts as a reply;
                         ' any other text is an authorization request.
@@ -134,6 +140,7 @@ Public Class SocketSolicitaTransaccion
 
             Await clientWebSocket.SendAsync(messageSegment, WebSocketMessageType.Text, True, CancellationToken.None)
         Catch ex As Exception
+            CerrarConexion()
         End Try
 
     End Function
