@@ -82,6 +82,7 @@ Public Class WhatsAppHelper
         Catch ex As WebException
             ' The API's error body is read and passed on in the exception message, so callers see
             ' the service's explanation.
+            If ex.Response Is Nothing Then Throw
             Using errorResponse As HttpWebResponse = ex.Response
                 Using reader As New StreamReader(errorResponse.GetResponseStream())
                     Dim errorResponseString As String = reader.ReadToEnd()
