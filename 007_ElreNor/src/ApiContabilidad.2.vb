@@ -137,6 +137,9 @@ Partial Public Class ApiContabilidad
                 End If
             End If
         Catch ex As Exception
+            VelraRo.Helper.GuardarErroresOffline(ex.Message, "DatosComprobantes")
+            repuesta = ApiResponse.CreateErrorResponse(ex.Message)
+            lista = New List(Of Comprobante)
         End Try
         Return (repuesta, lista)
     End Function
@@ -220,11 +223,15 @@ Partial Public Class ApiContabilidad
         Dim respuesta As ApiResponse = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetExisteComprobanteTipoVigente", obj)
         Dim resp As Boolean = False
         If respuesta.Resultado = ApiEstado.OK Then
-            ' An OK response always means True. Otherwise DetalleTexto must hold text CBool can
-            ' convert, such as "True", "False" or a number, or CBool throws InvalidCastException.
+            ' An OK response always means True. Otherwise DetalleTexto is read with CBool ("True",
+            ' "False" or a number), and text that does not convert gives False.
             resp = True
         Else
-            resp = CBool(respuesta.DetalleTexto)
+            Try
+                resp = CBool(respuesta.DetalleTexto)
+            Catch ex As InvalidCastException
+                resp = False
+            End Try
         End If
         Return (respuesta, resp)
     End Function
@@ -375,7 +382,7 @@ Partial Public Class ApiContabilidad
     Public Shared Function GetDetallesEstabCuota _
     (Optional ByVal numDocumento As String = Nothing, Optional ByVal terceroIdentificacion As Integer = 0, Optional ByVal numCuenta As String = Nothing, Optional ByVal numSucursal As Integer = 0, Optional ByVal fechaDocumento As String = Nothing, Optional ByVal fechaVen As String = Nothing,
     Optional cuota As Integer = 0, Optional establecimiento As Integer = 0) As (ApiResponse, List(Of DetallesEstabCuota))
-        Dim obj = New With {.NumDoc = numDocumento, .Tercero = terceroIdentificacion, .Cuenta = numCuenta, .Sucursal = numSucursal, .FechaDoc = fechaDocumento, .FechaVence = fechaVen, .Cuota = 0, .Estab = 0}
+        Dim obj = New With {.NumDoc = numDocumento, .Tercero = terceroIdentificacion, .Cuenta = numCuenta, .Sucursal = numSucursal, .FechaDoc = fechaDocumento, .FechaVence = fechaVen, .Cuota = cuota, .Estab = establecimiento}
         Dim respuesta As ApiResponse = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetDetallesEstabCuota", obj)
         Dim lista As New List(Of DetallesEstabCuota)
         If respuesta.Resultado = ApiEstado.OK Then
