@@ -55,8 +55,12 @@ Partial Public Class ApiContabilidad
         ' call and set back to 0 right after. Later calls depend on that reset, so it must stay
         ' after the POST.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RecalcularContabilidad", "{}")
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RecalcularContabilidad", "{}")
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
 
     End Function
@@ -267,8 +271,11 @@ Partial Public Class ApiContabilidad
         ' The import can run long. The shared timeout is set to -1 only for this POST and reset to
         ' 0 right after.
         Api.TimeoutSegundos = -1
-        resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/SetImportarPlanCuentas", cadena)
-        Api.TimeoutSegundos = 0
+        Try
+            resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/SetImportarPlanCuentas", cadena)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
 
         Dim lista As New List(Of PlanDeCuentas)
         ' This is the only place that parses the result without checking Resultado. A list is read
@@ -482,8 +489,12 @@ Partial Public Class ApiContabilidad
         ' Moving inconsistent postings to a new account can take long. The shared timeout is set
         ' to -1 for this POST only and reset to 0 after it.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/ActualizaMovInconsistentes", cadena)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/ActualizaMovInconsistentes", cadena)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
 
     End Function
@@ -582,8 +593,12 @@ Partial Public Class ApiContabilidad
         ' This revision can run long, so the shared timeout is set to -1 around the POST and reset
         ' to 0 right after it.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RevisarPlanDeCuentas", "{}")
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RevisarPlanDeCuentas", "{}")
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim DT As New DataTable
 
         If resp.Resultado = ApiEstado.OK Then
@@ -599,16 +614,24 @@ Partial Public Class ApiContabilidad
         ' This repair can run long, so the shared timeout is set to -1 for this POST only and
         ' reset to 0 right after it.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RepararPlanDeCuentas", "{}")
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RepararPlanDeCuentas", "{}")
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
     End Function
 
     Public Shared Function RevisarPropiedadesCuentasAñoSiguiente() As (ApiResponse, DataTable)
         ' The shared timeout is set to -1 only for this POST and reset to 0 right after it.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RevisarPropiedadesCuentasAñoSiguiente", "{}")
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/RevisarPropiedadesCuentasAñoSiguiente", "{}")
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
 
         Dim lista As New DataTable
 
