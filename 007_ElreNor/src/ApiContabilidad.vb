@@ -45,11 +45,15 @@ Partial Public Class ApiContabilidad
     End Function
 
     Public Shared Function GuardarMultiplesDocumentos(ByVal documentos As RequestMultiDocumento) As (ApiResponse, List(Of Documento))
-        ' The timeout is changed only for this call and set back to 0 afterwards. The reset is not
-        ' in a Finally, so an exception from ApiPOST leaves -1 in place for later calls.
+        ' The timeout is changed only for this call and set back to 0 afterwards, in a Finally so
+        ' that an exception from ApiPOST does not leave -1 in place for later calls.
         Api.TimeoutSegundos = -1
-        Dim Respuesta As ApiResponse = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/SetMultiplesDocumentosContables", documentos, Nothing, False)
-        Api.TimeoutSegundos = 0
+        Dim Respuesta As ApiResponse
+        Try
+            Respuesta = Api.ApiPOST("/Contabilidad/SetContabilidad.asmx/SetMultiplesDocumentosContables", documentos, Nothing, False)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim docDocumentos As New List(Of Documento)
 
         If Respuesta.Resultado = ApiEstado.Ok Then
@@ -131,8 +135,12 @@ Partial Public Class ApiContabilidad
             existe = True
         Else
             ' An Ok result always yields True. Otherwise the flag is DetalleTexto converted to
-            ' Boolean, and a value that does not convert throws here instead of returning False.
-            existe = Respuesta.DetalleTexto
+            ' Boolean, and a value that does not convert gives False.
+            Try
+                existe = Respuesta.DetalleTexto
+            Catch ex As InvalidCastException
+                existe = False
+            End Try
         End If
 
         Return (Respuesta, existe)
@@ -147,7 +155,11 @@ Partial Public Class ApiContabilidad
         Else
             ' Same rule as GetExisteCentroCostoVigente: Ok means True, otherwise DetalleTexto is
             ' converted to Boolean.
-            existe = Respuesta.DetalleTexto
+            Try
+                existe = Respuesta.DetalleTexto
+            Catch ex As InvalidCastException
+                existe = False
+            End Try
         End If
 
         Return (Respuesta, existe)
@@ -285,7 +297,11 @@ Partial Public Class ApiContabilidad
         Else
             ' Same rule as GetExisteCentroCostoVigente: Ok means True, otherwise DetalleTexto is
             ' converted to Boolean.
-            existe = ResApi.DetalleTexto
+            Try
+                existe = ResApi.DetalleTexto
+            Catch ex As InvalidCastException
+                existe = False
+            End Try
         End If
 
         Return (ResApi, existe)
