@@ -29,7 +29,7 @@ Public Class CuentasCP  'TORC
     ReadOnly Property TerceroNombreCompleto As String
         Get
             ' NumDoc is converted to a number for this test; the name is built only above zero.
-            If Me.NumDoc > 0 Then
+            If IsNumeric(Me.NumDoc) AndAlso Me.NumDoc > 0 Then
                 Try
                     ' Missing name parts leave double spaces that Trim and Replace remove, e.g.
                     ' "Ana", "", "Ruiz", "Gil" gives "Ana Ruiz Gil".
