@@ -109,7 +109,7 @@ Partial Public Class ApiFacturacion
         Dim productosNuevos As New List(Of Producto)
         Dim productos = New List(Of Producto)
 
-        ' Any exception here is swallowed without logging.
+        ' Any exception here is logged under DatosProducto and not thrown to the caller.
         Try
             productos = PeldenixOffline.DatabaseSesion.DatabaseActual.TraerListadeTabla(Of Producto)("DatosProducto")
 
@@ -131,7 +131,7 @@ Partial Public Class ApiFacturacion
 
             ' As with payment methods, the sync row is written only when the delta has rows.
             If productosNuevos.Count > 0 Then
-                ' A failure while saving or reloading is swallowed here. productos then keeps the
+                ' A failure while saving or reloading is logged here. productos then keeps the
                 ' table read before the save.
                 Try
                     'Guardar información 
@@ -142,12 +142,14 @@ Partial Public Class ApiFacturacion
 
                     PeldenixOffline.DatabaseSesion.DatabaseActual.GuardaTipo_InsertaOactualiza(tBLocal, "Tablas")
                 Catch ex As Exception
+                    Helper.GuardarErroresOffline(ex.Message, "DatosProducto")
                 End Try
             End If
         Catch ex As Exception
+            Helper.GuardarErroresOffline(ex.Message, "DatosProducto")
         End Try
         ' This line is outside the Try, so ListaProductos is always replaced. After a failure it
-        ' gets the local table if that read worked, else an empty list. No error is logged.
+        ' gets the local table if that read worked, else an empty list. The error is logged.
         ListaProductos = productos
     End Sub
 
@@ -167,8 +169,7 @@ Partial Public Class ApiFacturacion
         End If
 
         ' The cached list is used only when there is no search text and no provider. With search
-        ' text the server is queried. With a provider but no search text, the full synced list is
-        ' returned with none of the filters applied.
+        ' text or a provider the server is queried.
         If (ApiFacturacion.ListaProductos.Count > 0 And String.IsNullOrWhiteSpace(param.ParametroBusqueda)) And proveedorId = 0 Then
             respuesta = New ApiResponse With {.Estado = "OK"}
             ' Until a filter runs, datosDeserial is the shared ListaProductos itself. With no
@@ -216,7 +217,7 @@ Partial Public Class ApiFacturacion
             End If
         Else
             'Revisamos si se debe traer uno solo producto
-            If Not String.IsNullOrEmpty(param.ParametroBusqueda) Then
+            If Not String.IsNullOrEmpty(param.ParametroBusqueda) OrElse param.ProveedorId <> 0 Then
                 'Hacemos llamado al servicio API, se envían los parametros de busqueda
                 respuesta = Api.ApiPOST("/Inventario/GetInventario.asmx/GetProductos", param)
                 If respuesta.Resultado = ApiEstado.OK Then
@@ -288,8 +289,12 @@ Partial Public Class ApiFacturacion
         ' TimeoutSegundos is shared state. It is set to -1 only around this import and put back to
         ' 0 afterward, so later calls do not keep -1.
         Api.TimeoutSegundos = -1
-        Dim respuesta = Api.ApiPOST("/Inventario/SetInventario.asmx/SetImportarProductos", param)
-        Api.TimeoutSegundos = 0
+        Dim respuesta As ApiResponse
+        Try
+            respuesta = Api.ApiPOST("/Inventario/SetInventario.asmx/SetImportarProductos", param)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim datosDeserial As New DataTable
         If respuesta.Resultado = ApiEstado.OK Then
             ' The DataTable holds the rows the server reports as errors, per the return name.
@@ -310,8 +315,12 @@ Partial Public Class ApiFacturacion
         Dim param = New With {.listaPresentaciones = listaPresentaciones}
         ' Same timeout handling as the product import: -1 for this call only, then back to 0.
         Api.TimeoutSegundos = -1
-        Dim respuesta = Api.ApiPOST("/Inventario/SetInventario.asmx/SetImportaPresentacion", param)
-        Api.TimeoutSegundos = 0
+        Dim respuesta As ApiResponse
+        Try
+            respuesta = Api.ApiPOST("/Inventario/SetInventario.asmx/SetImportaPresentacion", param)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim datosDeserial As New List(Of Presentacion)
         ' The failed rows come back only when the result is Error, so the list is read on Error
         ' and stays empty on OK. A caller gets the presentations that were not saved this way, not
