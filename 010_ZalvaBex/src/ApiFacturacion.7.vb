@@ -440,11 +440,12 @@ Partial Public Class ApiFacturacion
             End If
 
         Catch ex As System.Exception
+            apiRes = VelraRo.ApiResponse.CreateErrorResponse(ex.Message)
+            res = New List(Of Seriales)
 
 #If DEBUG Then
-            ' In DEBUG builds the error propagates. Otherwise it is swallowed, and the pair is
-            ' returned with whatever res held at that moment, which may be the full unfiltered
-            ' cache.
+            ' In DEBUG builds the error propagates. Otherwise the pair is returned as an ERROR
+            ' response carrying the message, with an empty list.
             Throw ex
 #End If
         End Try
