@@ -197,8 +197,8 @@ Partial Public Class ApiFacturacion
         Dim ApiResponse = New ApiResponse
         ' When the shared ListaPromociones already holds items, no request is made:
         ' GetPromocionesFecha is called and the returned ApiResponse is a freshly constructed
-        ' object, not a server reply. Both branches return ListaPromociones, not the local
-        ' Promociones list.
+        ' object, not a server reply. That branch returns ListaPromociones; the request branch
+        ' returns the fetched Promociones list.
         If ListaPromociones.Count > 0 Then
             GetPromocionesFecha()
         Else
@@ -207,6 +207,7 @@ Partial Public Class ApiFacturacion
             If ApiResponse.Resultado = ApiEstado.OK Then
                 Promociones = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of PrecioPromocion))(ApiResponse.ObjetoRes.ToString())
             End If
+            Return (ApiResponse, Promociones)
         End If
         Return (ApiResponse, ListaPromociones)
     End Function
@@ -294,11 +295,14 @@ Partial Public Class ApiFacturacion
         ' back to 0 right after the call. Any other request made between these two lines also runs
         ' with -1.
         Api.TimeoutSegundos = -1
-
-        Dim ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetImportarProductosPromocion", arguments)
-        ' This must follow the call. The next request through Api would otherwise keep the -1
-        ' setting.
-        Api.TimeoutSegundos = 0
+        Dim ApiResponse As ApiResponse
+        Try
+            ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetImportarProductosPromocion", arguments)
+        Finally
+            ' This must follow the call. The next request through Api would otherwise keep the -1
+            ' setting.
+            Api.TimeoutSegundos = 0
+        End Try
         Dim ListaProductosPromoImportados = New List(Of PrecioPromoConfig)
         ' The list is parsed whenever ObjetoRes is present, whatever Resultado says. A reply that
         ' is not OK but carries a payload still fills the list. With no payload the list stays
@@ -356,8 +360,12 @@ Partial Public Class ApiFacturacion
         ' The report call runs with the shared timeout set to -1, and the timeout goes back to 0
         ' immediately afterward.
         Api.TimeoutSegundos = -1
-        Dim ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetInformePreciosProductos", arguments)
-        Api.TimeoutSegundos = 0
+        Dim ApiResponse As ApiResponse
+        Try
+            ApiResponse = Api.ApiPOST("/Facturacion/GetFacturacion.asmx/GetInformePreciosProductos", arguments)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim ListaePreciosProducto = New List(Of InformePreciosProductos)
         If ApiResponse.Resultado = ApiEstado.OK Then
             ListaePreciosProducto = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of InformePreciosProductos))(ApiResponse.ObjetoRes.ToString())
