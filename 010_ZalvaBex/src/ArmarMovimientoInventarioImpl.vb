@@ -277,7 +277,7 @@ Public Class ArmarMovimientoInventarioImpl
                 'Se descartan los movimientos del mismo producto que esten en ese momento siendo editados 
                 'para evitar el doble conteo
                 If Not movimiento.Item = numItem Then
-                    otraCantidad += movimiento.CantidadPresentacion
+                    otraCantidad += movimiento.Cantidad
                 End If
             Next
         End If

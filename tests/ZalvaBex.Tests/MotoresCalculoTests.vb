@@ -131,8 +131,8 @@ Public Class MotoresCalculoTests
         Assert.Equal({"24", "C", "9", "4"}, {m.Cantidad.ToString("0"), m.DC, m.CC.ToString(), m.ListaPrecio.ToString()})
         Assert.Equal(50D, m.ValorIva)
         Assert.Equal(1000D, m.Costo)
-        ' Other lines of the same product push the quantity over the range: the normal tax stays.
-        m = armar(New List(Of MovimientoInventario) From {New MovimientoInventario With {.Producto = "A1", .Item = 2, .CantidadPresentacion = 10}})
+        ' Other lines of the same product (here a box of 12 units) push the quantity over the range: the normal tax stays.
+        m = armar(New List(Of MovimientoInventario) From {New MovimientoInventario With {.Producto = "A1", .Item = 2, .CantidadPresentacion = 1, .Cantidad = 12}})
         Assert.Null(m.ImpuestoCondicionado)
         Assert.Equal(190D, m.ValorIva)
     End Sub
