@@ -252,14 +252,14 @@ Public Class CalcularImpuestosImpl
                         item.Base = Math.Round(item.Base, 2)
                     Else
                         item.Base = Math.Round(ValorNoBase, 2)
-                        item.Valor = ValoresFijoImpuesto
+                        item.Valor = Math.Round(item.FactorAplica * params.Cantidad, cantidadDecimalesRedondeo)
                     End If
                 End If
             Else
                 If item.EsPorcentaje Then
                     item.Valor = Math.Round(item.Base * (item.FactorAplica / 100), cantidadDecimalesRedondeo)
                 Else
-                    item.Valor = item.FactorAplica
+                    item.Valor = Math.Round(item.FactorAplica * params.Cantidad, cantidadDecimalesRedondeo)
                 End If
             End If
         Next
