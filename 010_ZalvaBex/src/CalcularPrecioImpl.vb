@@ -340,7 +340,7 @@ Public Class CalcularPrecioImpl
     End Function
     ''' <summary>
     ''' The non-base amount is left out of the tax base and added back afterwards, e.g. (900 + taxes
-    ''' 171 + 100) / 2 = 585.5. Decimal.Divide throws DivideByZeroException when cantidad is zero.
+    ''' 171 + 100) / 2 = 585.5. A zero cantidad gives the whole amount.
     ''' </summary>
     Public Function CalcularValorUnitarioBasadoEnSubtotalSinImpuestos(params As CalcularPrecioParams, cantidad As Decimal) As Decimal
         Dim defecto = params.DatosDefecto
@@ -353,7 +353,10 @@ Public Class CalcularPrecioImpl
             Return Nothing
         End If
         Dim valorImpuestos = impuestosResult.ValorImpuestos
-        Dim valorUnidad = Decimal.Divide(subtotalSinImpuestos + valorImpuestos + valorOtroBaseImp, cantidad)
+        Dim valorUnidad = subtotalSinImpuestos + valorImpuestos + valorOtroBaseImp
+        If cantidad <> 0 Then
+            valorUnidad = Decimal.Divide(valorUnidad, cantidad)
+        End If
         Return valorUnidad
     End Function
     Public Function CalcularValorUnitarioSiProductoEsPromocion(params As CalcularPrecioParams) As Decimal
