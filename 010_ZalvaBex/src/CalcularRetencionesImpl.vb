@@ -134,7 +134,7 @@ Public Class CalcularRetencionesImpl
             Return
         End If
 
-        Dim lineasPorGrupo = lineasPorTipo.GroupBy(Function(m) New With {Key .Municipio = m.Municipio, Key .Ciiu = m.DatosProducto.CodigoActividad, Key .Producto = m.Producto}).ToList()
+        Dim lineasPorGrupo = lineasPorTipo.GroupBy(Function(m) New With {Key .Municipio = m.Municipio, Key .Ciiu = m.DatosProducto.CodigoActividad}).ToList()
 
         For Each concepto In conceptosElegibles
             ' The first client retention whose concept matches supplies the tax type. When none
@@ -164,8 +164,9 @@ Public Class CalcularRetencionesImpl
         If retencion Is Nothing OrElse tercero Is Nothing Then Exit Sub
 
         ' When excluirPorMunicipio is True, table-driven concepts are dropped, so the default pass
-        ' does not emit what the municipality and Otros passes compute from their tables.
-        Dim conceptosCandidatos = params.Conceptos.Where(Function(x) x.Concepto = codigoRetencion AndAlso x.Aplica = params.Aplica AndAlso (Not excluirPorMunicipio OrElse Not x.UsaTablaImpuesto))
+        ' does not emit what the municipality and Otros passes compute from their tables. When it
+        ' is False, only municipality table rows are taken.
+        Dim conceptosCandidatos = params.Conceptos.Where(Function(x) x.Concepto = codigoRetencion AndAlso x.Aplica = params.Aplica AndAlso If(excluirPorMunicipio, Not x.UsaTablaImpuesto, EsTablaMunicipio(x)))
 
         For Each concepto In conceptosCandidatos
             ' CShort throws OverflowException for a Codigo outside the Short range.
@@ -274,7 +275,7 @@ Public Class CalcularRetencionesImpl
         If conceptosPerfil.Count = 0 Then Exit Sub
 
         ' Bases are summed per Concepto across all lines. When several candidates share a
-        ' Concepto, they feed one bucket, and only the first one seen supplies BaseMinima and
+        ' Concepto, only the first one seen feeds the bucket and supplies BaseMinima and
         ' Porcentaje.
         Dim baseGravableMap As New Dictionary(Of Integer, Decimal)
         Dim conceptoDeMap As New Dictionary(Of Integer, ConsultaConceptoRetencion)
@@ -297,6 +298,8 @@ Public Class CalcularRetencionesImpl
                 If Not baseGravableMap.ContainsKey(candidato.Concepto) Then
                     baseGravableMap(candidato.Concepto) = 0D
                     conceptoDeMap(candidato.Concepto) = candidato
+                ElseIf conceptoDeMap(candidato.Concepto) IsNot candidato Then
+                    Continue For
                 End If
 
                 baseGravableMap(candidato.Concepto) += baseGravable
@@ -340,22 +343,15 @@ Public Class CalcularRetencionesImpl
         If lineasConValor.Count = 0 Then Exit Sub
 
         Dim lineasPorGrupo = lineasConValor.
-            GroupBy(Function(m) New With {Key .Municipio = m.Municipio, Key .Ciiu = m.DatosProducto.CodigoActividad, Key .Producto = m.Producto}).
+            GroupBy(Function(m) New With {Key .Municipio = m.Municipio, Key .Ciiu = m.DatosProducto.CodigoActividad}).
             ToList()
 
         For Each grupo In lineasPorGrupo
-            ' The group key includes Producto, so every line in the group has the same product
-            ' code, and the first line's profile stands for all of them.
-            Dim primera = grupo.First()
-            Dim perfilProducto = primera.DatosProducto.PerfilRetencion
-            Dim conceptosProducto = ConceptosDelProducto(params, perfilProducto)
-            If conceptosProducto.Count = 0 Then Continue For
-
-            Dim baseGravable = grupo.Sum(Function(m) m.Valor)
-            Dim baseIva = grupo.Sum(Function(m) m.ValorIva)
-
+            ' Lines in the group may carry different products and profiles, so each concept sums
+            ' only the lines whose profile includes it.
             For Each candidato In conceptosMunicipio
-                If Not conceptosProducto.Contains(candidato.Concepto) Then Continue For
+                Dim lineasConcepto = grupo.Where(Function(m) ConceptosDelProducto(params, m.DatosProducto.PerfilRetencion).Contains(candidato.Concepto)).ToList()
+                If lineasConcepto.Count = 0 Then Continue For
                 If Not EsConceptoElegiblePorPerfil(candidato, params, tercero) Then Continue For
 
                 Dim tarifa = candidato.ImpuestoMunicipioObjeto.
@@ -366,6 +362,8 @@ Public Class CalcularRetencionesImpl
                 ' its base would fail the minimum.
                 If acumulado.Any(Function(c) c.Codigo = candidato.Concepto AndAlso c.ConceptoTipo = tarifa.Secuencial) Then Continue For
 
+                Dim baseGravable = lineasConcepto.Sum(Function(m) m.Valor)
+                Dim baseIva = lineasConcepto.Sum(Function(m) m.ValorIva)
                 Dim base = ObtenerBaseGravable(ParseTipoImpuesto(candidato.TipoImpuesto), tercero, baseGravable, baseIva)
                 ' The tariff minimum is compared as is. A Base of zero lets any positive base
                 ' through.
