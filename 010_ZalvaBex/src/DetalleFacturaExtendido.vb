@@ -21,10 +21,11 @@ Public Class DetalleFacturaExtendido
     ''' Valida si el detalle tiene información mínima requerida
     ''' </summary>
     Public Function EsValido() As Boolean
-        ' MovimientoInv is not checked for Nothing, so calling this before a movement is assigned
-        ' throws. Whitespace-only Producto passes here but fails ValidarParaImportar.
+        ' A detail without an assigned movement is reported as not valid.
+        ' Whitespace-only Producto passes here but fails ValidarParaImportar.
         ' CodigoPresentacion zero counts as valid.
-        Return Not String.IsNullOrEmpty(MovimientoInv.Producto) AndAlso
+        Return MovimientoInv IsNot Nothing AndAlso
+               Not String.IsNullOrEmpty(MovimientoInv.Producto) AndAlso
                MovimientoInv.CodigoPresentacion >= 0
     End Function
 
