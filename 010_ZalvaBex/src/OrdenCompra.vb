@@ -183,10 +183,10 @@ Public Class OrdenDetalle
 	Public Property ValorUnidad As Decimal
 		Get
 			If _ValorUnidad = 0 Then
-				If ValorTotalFinal > 0 Then
+				If ValorTotalFinal > 0 AndAlso CantPres <> 0 Then
 					' When no unit value is stored, it is derived from the final total plus
 					' the discount, spread over CantPres. For example, total 110, discount 10
-					' and CantPres 4 give 30. A zero CantPres here raises a division error.
+					' and CantPres 4 give 30. A zero CantPres gives a unit value of 0.
 					Return (ValorTotalFinal + Descuento) / CantPres
 				Else
 					Return 0
