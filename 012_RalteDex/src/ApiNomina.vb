@@ -874,12 +874,12 @@ Public Class ApiNomina
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaBasicoPersonalizado", devolver, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
-            ' Any deserialization error is swallowed and leaves the empty list. A completed
-            ' call with unreadable data looks the same as one with no rows.
+            ' A deserialization error leaves the empty list and turns res into an error, so
+            ' unreadable data does not look like a completed call with no rows.
             Try
                 documentos = JsonConvert.DeserializeObject(Of List(Of NominaBasicoConsulta))(res.ObjetoRes.ToString)
             Catch ex As Exception
-
+                res = ApiResponse.CreateErrorResponse(ex.Message)
             End Try
         End If
         'Retorno
@@ -908,12 +908,11 @@ Public Class ApiNomina
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaDetallado", devolver, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
-            ' Deserialization errors are swallowed here too. The caller gets an empty list
-            ' with a completed res.
+            ' As above, a deserialization error leaves the empty list with an error res.
             Try
                 documentos = JsonConvert.DeserializeObject(Of List(Of ConsultaNominaDetallado))(res.ObjetoRes.ToString)
             Catch ex As Exception
-
+                res = ApiResponse.CreateErrorResponse(ex.Message)
             End Try
         End If
         'Retorno
