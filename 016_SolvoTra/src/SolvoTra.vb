@@ -608,10 +608,9 @@ Public Class ApiTramites
 
         req = Api.ApiPOST("/Flujos/SetFlujos.asmx/BloquearTramite", js, Nothing, False)
 
-        respuesta = JObject.Parse(req.ObjetoRes.ToString())("Data").ToObject(Of Tramite)()
-
         If req.Resultado = ApiEstado.Ok Then
             req.Estado = "OK"
+            respuesta = JObject.Parse(req.ObjetoRes.ToString())("Data").ToObject(Of Tramite)()
         Else
             req.Estado = "ERROR"
             req.DetalleTexto()
