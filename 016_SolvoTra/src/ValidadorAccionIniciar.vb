@@ -17,7 +17,8 @@ Public Class ValidadorAccionIniciar
         Dim tieneAccionIniciar = pasoInicio.Acciones IsNot Nothing AndAlso
                              pasoInicio.Acciones.Any(Function(a) String.Equals(a.Nombre, "INICIAR", StringComparison.OrdinalIgnoreCase))
 
-        Dim tieneAccionConDestino = pasoInicio.Acciones.Any(Function(a) a.RequierePasoHacia)
+        Dim tieneAccionConDestino = pasoInicio.Acciones IsNot Nothing AndAlso
+                             pasoInicio.Acciones.Any(Function(a) a.RequierePasoHacia)
 
         If Not tieneAccionIniciar Then
             resultado.Errores.Add(New ErrorValidacionFlujo With {
