@@ -26,6 +26,8 @@ Public Class ValidadorFlujoSinSalida
 
         visitados.Add(pasoActual.Id)
 
+        If pasoActual.Acciones Is Nothing Then Return False
+
         For Each accion In pasoActual.Acciones
             ' Targets that match no step id are skipped.
             Dim siguiente = pasos.FirstOrDefault(Function(p) p.Id = accion.IdPasoHacia)
