@@ -9,11 +9,12 @@ Public Class ValidadorPasosHuerfanos
             ' Any action in the flow whose target equals this step's id counts as an entry,
             ' including the step's own actions.
             tieneEntrada = pasos.
+                Where(Function(p) p.Acciones IsNot Nothing).
                 SelectMany(Function(p) p.Acciones).
                 Any(Function(a) a.IdPasoHacia = paso.Id)
 
             ' A step has an exit when some action has a non-blank target.
-            tieneSalida = paso.Acciones.Any(Function(a) Not String.IsNullOrWhiteSpace(a.IdPasoHacia))
+            tieneSalida = paso.Acciones IsNot Nothing AndAlso paso.Acciones.Any(Function(a) Not String.IsNullOrWhiteSpace(a.IdPasoHacia))
 
 
             ' The start step needs no entry, and the final step needs no exit.
