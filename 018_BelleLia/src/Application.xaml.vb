@@ -328,9 +328,9 @@ Class Application
     Private Shared Function FileSave(ByVal path As String, ByVal file() As Byte) As Boolean
         Try
             ' FileMode.Create truncates an existing file.
-            Dim st As New System.IO.FileStream(path, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-            st.Write(file, 0, file.Length)
-            st.Dispose()
+            Using st As New System.IO.FileStream(path, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                st.Write(file, 0, file.Length)
+            End Using
             Return True
         Catch ex As Exception
             Return False
