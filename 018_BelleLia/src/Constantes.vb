@@ -105,16 +105,16 @@ Friend NotInheritable Class Constantes
         ''' Devuelve <c>Nothing</c> cuando no hay panel para el programa corriendo ahora
         ''' (seguridad: preferimos no mandar reportes a un panel incorrecto).</summary>
         Friend Shared Function DsnActual() As String
-            ' The two tests cannot both be true, since each needs a different channel. Cloud
-            ' stable is tested first, then the peldenix channel in any edition. Example:
-            ' EsCloud=True, Canal="Peldenix" gives DsnPeldenix; EsCloud=False, Canal="stable" gives
-            ' Nothing.
-            If Constantes.App.EsCloudStable() Then
+            ' The two tests cannot both be true, since each needs a different channel. The
+            ' stable channel (Cloud or not) is tested first, then the peldenix channel in any
+            ' edition. Example: EsCloud=True, Canal="Peldenix" gives DsnPeldenix; EsCloud=False,
+            ' Canal="stable" gives DsnStable.
+            If Constantes.App.EsCloudStable() OrElse Constantes.App.EsNoCloudStable() Then
                 Return DsnStable
             ElseIf Constantes.App.EsModoEmpresa() Then
                 Return DsnPeldenix
             Else
-                ' Reached for non-Cloud stable, an empty channel or any unknown channel; callers
+                ' Reached for an empty channel or any unknown channel; callers
                 ' must handle Nothing.
                 Return Nothing
             End If
