@@ -394,7 +394,7 @@ Partial Public Class frmCuentaCPEstadoCartera
 
 #Region "Seleccted RadioButtos"
     ''' <summary>
-    ''' The grid is emptied before filtering. If either "Vencen entre" date is missing, no rows are
+    ''' The grid is emptied before filtering. If the "Vencen entre" upper date is missing, no rows are
     ''' assigned and the grid stays blank rather than showing the previous result.
     ''' </summary>
     Private Sub ActualizarGrilla()
@@ -416,7 +416,7 @@ Partial Public Class frmCuentaCPEstadoCartera
                         gridEstadoCartera.Datos = ListaSaldos.Where(Function(a) a.FechaVence <= FechaHasta And a.FechaVence >= FechaDesde).ToList
                     End If
                 ElseIf Not String.IsNullOrEmpty(FechaHasta) Then
-                    If Not String.IsNullOrEmpty(FechaDesde) Then
+                    If Not String.IsNullOrEmpty(FechaHasta) Then
                         gridEstadoCartera.Datos = ListaSaldos.Where(Function(a) a.FechaVence <= FechaHasta).ToList
                     End If
                 End If
