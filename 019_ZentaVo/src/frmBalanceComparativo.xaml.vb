@@ -173,8 +173,8 @@ Public Class frmBalanceComparativo
         Dim cAño = txbAño.ValordelControl
 
         ' Only the comparison date uses the year typed in txbAño; the cut-off date always takes
-        ' the year of Parametros.FechaTrabajo. Both strings are kept in fields because the report
-        ' preview reuses them as its column titles.
+        ' the year of Parametros.FechaTrabajo. Both strings are the grid's balance column titles;
+        ' the report preview builds its own from the controls read when it is requested.
         FechaCorte = String.Format("{0} - {1}", MesBase, Parametros.FechaTrabajo.Year)
         FechaComparacion = String.Format("{0} - {1}", MesComparativo, cAño)
 
@@ -486,15 +486,17 @@ Public Class frmBalanceComparativo
             If c.Item1.Resultado = ApiEstado.OK Then
 
                 ' The checkbox is read on the UI thread before the report is built on a worker
-                ' thread. The dates passed along are the ones stored when the grid was last built,
-                ' while level, office and months are read from the controls now.
+                ' thread. The dates passed along are built from the same months and year used to
+                ' fetch the report data.
                 Dim ImprimirFirmas = chbFirmas.IsChecked
+                Dim RptFechaCorte = String.Format("{0} - {1}", Parametros.ListaMeses(paramsCons.Mes - 1).Nombre, Parametros.FechaTrabajo.Year)
+                Dim RptFechaComparacion = String.Format("{0} - {1}", Parametros.ListaMeses(paramsCons.MesCompara - 1).Nombre, paramsCons.AñoCompara)
 
                 PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
 
                 'llamada del reporte
                 Dim ReportControlItem = Task.Run(Of XtraReport)(Function() ReportControllerContabilidad.GetRptBalanceComparativo(c.Item2, paramsCons.Nivel, paramsCons.Oficina, _
-                                                                                                               FechaCorte, FechaComparacion, ImprimirFirmas.Value, Parametros.GetReportSesion))
+                                                                                                               RptFechaCorte, RptFechaComparacion, ImprimirFirmas.Value, Parametros.GetReportSesion))
 
                 Dim nrpt As XtraReport = Await ReportControlItem
 
