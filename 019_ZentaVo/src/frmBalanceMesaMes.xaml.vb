@@ -124,6 +124,8 @@ Public Class frmBalanceMesaMes
         txbCuentaDesde.ValordelControl = Nothing
         txbCuentaHasta.ValordelControl = Nothing
         gridBalancedePrueba.Datos = Nothing
+        ListaBalancedePrueba = New List(Of BalancesPrueba)
+        CalcularSaldos()
     End Sub
 
     Private Sub BtnLimpiar_Click(sender As Object, e As RoutedEventArgs)
@@ -277,7 +279,7 @@ Public Class frmBalanceMesaMes
                 btnConsultar.IsEnabled = True
                 ' Export and report are enabled only when rows came back. Nothing here disables
                 ' them again.
-                If ListaBalancedePrueba.Count > 0 Then
+                If Not IsNothing(ListaBalancedePrueba) AndAlso ListaBalancedePrueba.Count > 0 Then
                     btnExportar.IsEnabled = True
                     btnInforme.IsEnabled = True
                 End If
@@ -285,6 +287,7 @@ Public Class frmBalanceMesaMes
                 PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error Generando el Balance de Prueba Mes a Mes", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "Error Generando el Balance de Prueba Mes a Mes", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
@@ -301,7 +304,7 @@ Public Class frmBalanceMesaMes
             HastaMes = meses
         End If
         ' The report is built from the rows already loaded, not from a fresh query.
-        If ListaBalancedePrueba.Count > 0 Then
+        If Not IsNothing(ListaBalancedePrueba) AndAlso ListaBalancedePrueba.Count > 0 Then
             Dim oficinaSeleccionada = CType(txbOficina.ItemSeleccionado, Oficina)
             Dim NombreOficina As String = ""
             If Not IsNothing(oficinaSeleccionada) Then NombreOficina = oficinaSeleccionada.Codigo & "  " & oficinaSeleccionada.Nombre
@@ -338,10 +341,11 @@ Public Class frmBalanceMesaMes
                 ' Without permission 2280 the office stays fixed at Parametros.OficinaIngreso.
                 txbOficina.SoloLectura = Not ModificarOficina
                 cbxNivel.Enfocar()
-                ' If ListaCuentas is empty, Min throws. The Catch then skips the remaining steps
-                ' and cargoForm stays False.
-                txbCuentaDesde.ValordelControl = ListaCuentas.Min(Function(c) c.Codigo)
-                txbCuentaHasta.ValordelControl = ListaCuentas.Max(Function(c) c.Codigo)
+                ' The range defaults are set only when ListaCuentas has accounts.
+                If ListaCuentas.Count > 0 Then
+                    txbCuentaDesde.ValordelControl = ListaCuentas.Min(Function(c) c.Codigo)
+                    txbCuentaHasta.ValordelControl = ListaCuentas.Max(Function(c) c.Codigo)
+                End If
                 ' Tab index n holds Tag n, because "Gral" sits at index 0. Setting the index
                 ' raises TabMeses_SelectionChanged, which also calls GetBalance.
                 tabMeses.SelectedIndex = Parametros.FechaTrabajo.Month
@@ -351,6 +355,8 @@ Public Class frmBalanceMesaMes
                 cargoForm = True
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(ex.Message, "Error cargando el formulario", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
