@@ -148,7 +148,7 @@ Public Class frmBalancePruebaAcumulado
             ' These bounds are visible positions, not positions in the column list. Columns with
             ' Visible = False take no visible index, so hiding, showing or moving columns changes
             ' which month columns respond.
-            If visibleIndex >= 4 And visibleIndex <= 15 Then
+            If visibleIndex >= 2 And visibleIndex <= 14 Then
                 Dim bac As BalanceAcumulado = gridBalanceAcumulado.ItemSeleccionado
                 ' Reads the month from the field name, for example "Mes02" gives 2 and "Mes00"
                 ' gives 0.
@@ -178,7 +178,7 @@ Public Class frmBalancePruebaAcumulado
             End If
 
         Catch ex As Exception
-
+            PeldenixMensaje.Mostrar(ex.Message, "Error abriendo el detalle de la cuenta", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
