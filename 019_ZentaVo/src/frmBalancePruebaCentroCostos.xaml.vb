@@ -64,14 +64,12 @@ Public Class frmBalancePruebaCentroCostos
 
     Private Sub CalcularSaldos()
         If Not IsNothing(ListaBalancePruebaCentroCosto) Then
-            ' VB's And is bitwise here. CInt(True) is -1 (all bits set) and CInt(False) is 0, so
-            ' posting rows keep their amount and non-posting rows add 0. For example, 1500 And -1
-            ' = 1500, while 1500 And 0 = 0. CLng rounds each amount to a whole number first, so
-            ' these labels always end in .00.
-            Dim SaldoAnterior As Long = ListaBalancePruebaCentroCosto.Sum(Function(d) CLng(d.SA) And CInt(d.EsdeMovimiento))
-            Dim Debitos As Long = ListaBalancePruebaCentroCosto.Sum(Function(d) CLng(d.DB) And CInt(d.EsdeMovimiento))
-            Dim Creditos As Long = ListaBalancePruebaCentroCosto.Sum(Function(d) CLng(d.CR) And CInt(d.EsdeMovimiento))
-            Dim SaldoFinal As Long = ListaBalancePruebaCentroCosto.Sum(Function(d) CLng(d.SF) And CInt(d.EsdeMovimiento))
+            ' Posting rows keep their amount and non-posting rows add 0. The amounts are summed as
+            ' Decimal, so the cents are kept.
+            Dim SaldoAnterior As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.SA), 0D))
+            Dim Debitos As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.DB), 0D))
+            Dim Creditos As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.CR), 0D))
+            Dim SaldoFinal As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.SF), 0D))
 
             lbSaldoAnterior.Text = SaldoAnterior.ToString("$#,##0.00")
             lbDebitos.Text = Debitos.ToString("$#,##0.00")
@@ -355,6 +353,10 @@ Public Class frmBalancePruebaCentroCostos
                 btnExportar.IsEnabled = True
                 btnInforme.IsEnabled = True
             Else
+                lbSaldoAnterior.Text = Nothing
+                lbDebitos.Text = Nothing
+                lbCreditos.Text = Nothing
+                lbSaldoFinal.Text = Nothing
                 btnExportar.IsEnabled = False
                 btnInforme.IsEnabled = False
             End If
