@@ -182,6 +182,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
         txbCuentaHasta.ValordelControl = Nothing
         txbCentroCostoDesde.ValordelControl = Nothing
         txbCentroCostoHasta.ValordelControl = Nothing
+        ListaBalancePruebaCentroCostoTerceros = New List(Of BalancesPrueba)
         grillaBalancePruebaCentroCostos.Datos = Nothing
         grillaTercerosdelaCuenta.Datos = Nothing
 
@@ -270,7 +271,7 @@ Public Class frmBalancePruebaCentroCostosTerceros
             ' Sets Tercero to 0 on each bound account row so the sheet shows account rows with
             ' third party 0, each followed by its own third-party rows. These are the same objects
             ' the grid and report use, so the 0 persists after the export.
-            For Each balance In grillaBalancePruebaCentroCostos.Datos
+            For Each balance In ListaBalancePruebaCentroCostoTerceros
                 balance.Tercero = 0
                 balanceTer.Add(balance)
                 If balance.Terceros.Count > 0 Then
