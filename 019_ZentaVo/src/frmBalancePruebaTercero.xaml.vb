@@ -301,6 +301,9 @@ Public Class frmBalancePruebaTercero : Implements IObserver
         Catch ex As Exception
             PeldenixMensaje.Mostrar($"{ex.Message}", "Error al Exportar", MessageBoxButton.OK, MessageBoxImage.Hand)
         End Try
+        For Each b In listaBalancePrueba
+            b.Tercero = b.Terceros.Count
+        Next
         ' This runs whether or not the export failed. The grid gets the account layout back and is
         ' rebound to the last standard result.
         CrearGrillaBalanceGeneral()
@@ -535,7 +538,7 @@ Public Class frmBalancePruebaTercero : Implements IObserver
 
     ''' <summary>
     ''' The overlay is removed on both the success and the failure path, so a failed query never
-    ''' leaves the screen blocked. The catch shows no message.
+    ''' leaves the screen blocked. The catch shows the error message.
     ''' </summary>
     Private Async Sub BtnConsultar_Click(sender As Object, e As Windows.RoutedEventArgs)
         Try
@@ -544,6 +547,7 @@ Public Class frmBalancePruebaTercero : Implements IObserver
             PeldenixCargando.RemoveCargando(Me)
         Catch ex As Exception
             PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar($"{ex.Message}", "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
         End Try
     End Sub
 
