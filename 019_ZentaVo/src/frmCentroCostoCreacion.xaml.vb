@@ -92,9 +92,11 @@ Public Class frmCentroCostoCreacion
         CentroCostoActual.Codigo = txbCodigoCentroCosto.ValordelControl
         CentroCostoActual.Nombre = txbNombreCentroCosto.ValordelControl
 
-        ' A blank responsible box leaves the previous Responsable on CentroCostoActual unchanged.
+        ' A blank responsible box clears the Responsable on CentroCostoActual.
         If Not String.IsNullOrWhiteSpace(txbResponsable.ValordelControl) Then
             CentroCostoActual.Responsable = txbResponsable.ValordelControl
+        Else
+            CentroCostoActual.Responsable = Nothing
         End If
 
 
@@ -115,11 +117,10 @@ Public Class frmCentroCostoCreacion
     End Function
 
     Private Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
-        Dim centro = GetCentroCosto()
 
         ' An existing code means this save modifies a record, which also needs permission 2111; a
         ' new code only needs the save button, enabled by 2110.
-        If listaCentrosCostos.Where(Function(C) C.Codigo = centro.Codigo).Count > 0 Then
+        If listaCentrosCostos.Where(Function(C) C.Codigo = txbCodigoCentroCosto.ValordelControl).Count > 0 Then
 
             If Not PuedeModificar Then
 
@@ -132,6 +133,8 @@ Public Class frmCentroCostoCreacion
             End If
 
         End If
+
+        Dim centro = GetCentroCosto()
 
         If Not IsNothing(centro) Then
 
@@ -316,10 +319,14 @@ Public Class frmCentroCostoCreacion
     End Function
 
     Private Async Function CargarResponsables() As Task(Of Boolean)
-        ' The result status is not checked; whatever comes back in Item2 becomes the lookup list.
+        ' On failure an error is shown and the lookup list keeps its previous contents.
         Dim resp = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
 
-        txbResponsable.ListaDatos = resp.Item2
+        If resp.Item1.Resultado = ApiEstado.OK Then
+            txbResponsable.ListaDatos = resp.Item2
+        Else
+            PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End If
 
         Return True
     End Function
