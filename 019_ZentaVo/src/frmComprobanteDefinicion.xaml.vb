@@ -192,6 +192,9 @@ Public Class frmComprobanteDefinicion
         If IsNothing(tipoSelec) = False Then
             Dim tipoComp As ComprobanteTipo = tipoSelec
 
+            ComprobanteActual.NumeroFormato = tipoComp.NumeroFormato
+            MostrarDatosCuenta()
+
             ' Si es factura o recibos Tipo 6 = formato factura 21 = Recibos de caja y bancaria
             If (tipoComp.NumeroFormato = 6) Or (tipoComp.NumeroFormato = 21) Then
                 pnlFacturacion.IsEnabled = True
@@ -283,10 +286,10 @@ Public Class frmComprobanteDefinicion
             lbRangoResolucion.Text = "..."
 
             lbMsjDocumento.Text = "..."
-            lbImprimeLogoEmpresa.Text = True
-            lbUsaLogoDerecha.Text = False
-            lbUsaLogoEncabezado.Text = False
-            lbUsaMarcaAgua.Text = False
+            lbImprimeLogoEmpresa.Text = "Si"
+            lbUsaLogoDerecha.Text = "No"
+            lbUsaLogoEncabezado.Text = "No"
+            lbUsaMarcaAgua.Text = "No"
 
 
             ' The voucher and resolution list are replaced after the controls are reset.
@@ -322,6 +325,9 @@ Public Class frmComprobanteDefinicion
             If Resultado.Item1.Resultado = ApiEstado.Ok Then
                 PeldenixMensaje.Mostrar("Comprobante Eliminado Correctamente", "OK")
                 Limpiar()
+
+                ApiContabilidad.ListaComprobantes = New List(Of Comprobante)
+                Observable.Notify(TiposEventosObservables.ActualizarComprobantes)
             Else
                 PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto(), "Error")
                 Limpiar()
@@ -587,6 +593,8 @@ Public Class frmComprobanteDefinicion
 
                 cargoForm = True
             Catch ex As Exception
+                PeldenixCargando.RemoveCargando(Me)
+                PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
 
             End Try
         End If
