@@ -31,7 +31,7 @@ Partial Public Class frmComprobanteDefinicionFacturacion
 
     Private Sub AplicarEstiloTexto()
 
-        Dim strNombreFuente As String = Me.cbxFuente.Font.ToString()
+        Dim strNombreFuente As String = Convert.ToString(Me.cbxFuente.EditValue)
         Dim dbTamañoFuentegeneral As Double = 0
         Me.RichEditControl1.Document.DefaultCharacterProperties.FontName = strNombreFuente
         Double.TryParse(Me.cbxFuenteTamaño.EditValue, dbTamañoFuentegeneral)
