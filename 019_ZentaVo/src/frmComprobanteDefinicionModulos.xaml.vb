@@ -9,9 +9,9 @@ Imports AlbeNor
 Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Implements IObserver
 
     ''' <summary>
-    ''' Reused between steps: a grid selection stores the grid's own row here,
-    ''' GetDefinicionComprobante writes the form values into it, and Limpiar replaces it with a new
-    ''' instance.
+    ''' Reused between steps: a grid selection stores the grid's own row here, and Limpiar replaces
+    ''' it with a new instance. GetDefinicionComprobante builds a separate instance from the form
+    ''' values.
     ''' </summary>
     Private DefinicionComprobanteActual As New ComprobanteProceso
     ''' <summary>
@@ -125,18 +125,20 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
 
     Private Function GetDefinicionComprobante() As ComprobanteProceso
 
+        Dim definicion As New ComprobanteProceso
+
         ' Always "CO", the same value used to filter the assignments loaded into the grid.
-        DefinicionComprobanteActual.AP = "CO"
-        DefinicionComprobanteActual.Proceso = cbxActividad.ValordelControl
-        DefinicionComprobanteActual.Oficina = txbOficina.ValordelControl
+        definicion.AP = "CO"
+        definicion.Proceso = cbxActividad.ValordelControl
+        definicion.Oficina = txbOficina.ValordelControl
 
         ' Requires a voucher to be picked in the voucher control, since its type and id are read
         ' from the selected item.
         Dim comprobanteSeleccionado = CType(txbComprobante.ItemSeleccionado, Comprobante)
-        DefinicionComprobanteActual.TipoComprobante = comprobanteSeleccionado.TipoComprobante
-        DefinicionComprobanteActual.IdComprobante = comprobanteSeleccionado.IdComprobante
+        definicion.TipoComprobante = comprobanteSeleccionado.TipoComprobante
+        definicion.IdComprobante = comprobanteSeleccionado.IdComprobante
 
-        Return DefinicionComprobanteActual
+        Return definicion
 
     End Function
 
@@ -158,9 +160,7 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
         If req.Item1.Resultado = ApiEstado.OK Then
             listaComprobanteProceso = req.Item2
 
-            If listaComprobanteProceso.Count > 0 Then
-                gridComprobantesAsignados.Datos = listaComprobanteProceso
-            End If
+            gridComprobantesAsignados.Datos = listaComprobanteProceso
 
         Else
             PeldenixMensaje.Mostrar(req.Item1.DetalleTexto, "Error consultando comprobante procesos", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -189,6 +189,11 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
 #Region "Metodos Eventos Asincronos"
 
     Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
+
+        If IsNothing(txbComprobante.ItemSeleccionado) Then
+            PeldenixMensaje.Mostrar("Debe seleccionar un comprobante", "Guardar", MessageBoxButton.OK, MessageBoxImage.Warning)
+            Return
+        End If
 
         Dim comprobanteGuardar = GetDefinicionComprobante()
 
