@@ -102,12 +102,12 @@ Public Class frmComprobanteDiario
         If IsNothing(CuentaSeleccionada) Then Return
         Dim numCuenta = CuentaSeleccionada.Cuenta
         Dim oficinaSeleccionada = txbOficina.ValordelControl
-        ' Both controls are read as month numbers within the working year. The start is day 1 of
-        ' the "from" month.
-        Dim fechaDesde = New DateTime(Parametros.FechaTrabajo.Year, CType(txbFechaDesde.ValordelControl, Integer), 1)
+        ' Both controls hold dates; only their months are used, within the working year. The start
+        ' is day 1 of the "from" month.
+        Dim fechaDesde = New DateTime(Parametros.FechaTrabajo.Year, CType(txbFechaDesde.ValordelControl, DateTime).Month, 1)
         ' Adding one month to day 1 and stepping back a day gives that month's last day. For
         ' example, month 2 in a non-leap year ends on Feb 28.
-        Dim fechaHasta = (New DateTime(Parametros.FechaTrabajo.Year, CType(txbFechaHasta.ValordelControl, Integer), 1)).AddMonths(1).AddDays(-1)
+        Dim fechaHasta = (New DateTime(Parametros.FechaTrabajo.Year, CType(txbFechaHasta.ValordelControl, DateTime).Month, 1)).AddMonths(1).AddDays(-1)
         frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, CType(CuentaSeleccionada.Cuenta, Long), fechaDesde, fechaHasta, CType(oficinaSeleccionada, Integer), 0, Nothing, 0, 0, 0, Nothing, 0, False, 0, True)
     End Sub
     ''' <summary>
