@@ -11,6 +11,18 @@ Imports AlbeNor
 Public Class frmComprobanteDigitaliza
     Public Property DocumentoActual As DocumentoContabilidadConsulta
     Dim ListaAdjuntos As New List(Of DocumentoImg)
+    Dim ArchivosTemporales As New List(Of String)
+    Private Sub BorrarTemporales(sender As Object, e As Windows.RoutedEventArgs)
+        ' Files still held open by a viewer are kept for a later attempt.
+        ArchivosTemporales.RemoveAll(Function(archivo)
+                                         Try
+                                             System.IO.File.Delete(archivo)
+                                             Return True
+                                         Catch ex As Exception
+                                             Return False
+                                         End Try
+                                     End Function)
+    End Sub
     Private Sub MostrarAdjuntos()
         ' Both collections are cleared so repeated calls rebuild the gallery instead of adding
         ' duplicates.
@@ -99,10 +111,12 @@ Public Class frmComprobanteDigitaliza
                             Dim extension As String = adj.TipoArchivo
 
                             ' The extension is added so the shell opens the file with the PDF
-                            ' handler. GetTempFileName itself creates a separate empty file.
-                            Dim tempFile = System.IO.Path.GetTempFileName() + "." & extension
+                            ' handler. The file is deleted when the screen is unloaded.
+                            Dim tempFile = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetRandomFileName() & "." & extension)
                             System.IO.File.WriteAllBytes(tempFile, archivoBytes)
-                            Dim process = System.Diagnostics.Process.Start(tempFile)
+                            ArchivosTemporales.Add(tempFile)
+                            Using process = System.Diagnostics.Process.Start(tempFile)
+                            End Using
                         Else
                             ' The overlay reuses the thumbnail bitmap already loaded, so no new
                             ' download is made.
@@ -183,6 +197,8 @@ Public Class frmComprobanteDigitaliza
     End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As Windows.RoutedEventArgs)
+        RemoveHandler Me.Unloaded, AddressOf BorrarTemporales
+        AddHandler Me.Unloaded, AddressOf BorrarTemporales
         galleryCategorias.Items.Clear()
         galleryDocumentos.Groups.Clear()
         imageViewPopup.Visibility = Windows.Visibility.Collapsed
