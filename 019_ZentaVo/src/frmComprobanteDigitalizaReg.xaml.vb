@@ -125,6 +125,7 @@ Public Class frmComprobanteDigitalizaReg
     End Sub
 
     Private Sub BtnCargarPdf_Click(sender As Object, e As RoutedEventArgs)
+        seleccionPdf.FileName = ""
         ' This only picks the PDF and fills the label and description. The returned attachment is
         ' discarded, and Agregar rebuilds it from the remembered file name.
         Me.GetAdjunto()
