@@ -469,7 +469,7 @@ Partial Public Class frmComprobanteIngreso
                     ' document, instalment, due date and value instead.
                     Dim cuota As Integer = 1
                     Dim vence As Date = fecha.AddDays(30)
-                    Dim abono As Integer = 0
+                    Dim abono As Decimal = 0
                     If Not IsNothing(MovimientoActual) Then
                         If Not String.IsNullOrWhiteSpace(MovimientoActual.NumeroFactura) Then
                             docCruce = MovimientoActual.NumeroFactura
