@@ -200,10 +200,11 @@ Partial Public Class frmComprobanteIngreso
                 File.Delete(ArchivoBackup)
             End If
 
-            Dim objWriter As New System.IO.StreamWriter(ArchivoBackup, True)
-            objWriter.WriteLine(texto)
-            objWriter.Flush()
-            objWriter.Close()
+            Using objWriter As New System.IO.StreamWriter(ArchivoBackup, True)
+                objWriter.WriteLine(texto)
+                objWriter.Flush()
+                objWriter.Close()
+            End Using
 
         Catch ex As Exception
 
@@ -520,12 +521,15 @@ Partial Public Class frmComprobanteIngreso
             If File.Exists(ArchivoBackup) Then
                 ' The backup replaces the current document. Items are then renumbered and the
                 ' totals recomputed from the loaded lines.
-                DocumentoActual = CargarDocContabDisco()
-                gridMovimientos.Datos = Nothing
-                gridMovimientos.Datos = DocumentoActual.Movimientos
-                RecalcularNumItemMovimientos(True)
-                CalcularDiferencia()
-                CalcularNumeroItemMov()
+                Dim docCargado = CargarDocContabDisco()
+                If Not IsNothing(docCargado) Then
+                    DocumentoActual = docCargado
+                    gridMovimientos.Datos = Nothing
+                    gridMovimientos.Datos = DocumentoActual.Movimientos
+                    RecalcularNumItemMovimientos(True)
+                    CalcularDiferencia()
+                    CalcularNumeroItemMov()
+                End If
             End If
         Catch ex As Exception
 
