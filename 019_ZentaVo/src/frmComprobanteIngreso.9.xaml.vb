@@ -63,6 +63,7 @@ Partial Public Class frmComprobanteIngreso
 				PeldenixMensaje.Mostrar(respuesta.Resultado.DetalleTexto(), "Error al guardar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
 			End If
 		Catch ex As Exception
+			PeldenixCargando.RemoveCargando(Me)
 			PeldenixMensaje.Mostrar(ex.Message, "ERROR")
 		End Try
 	End Sub
