@@ -227,11 +227,13 @@ Public Class frmComprobanteMovimientos
         If IsNothing(documento) = False Then
             Dim idDoc As Integer = documento.Secuencial
 
+            ListaMovimientosComprobantes = New List(Of ElreNor.Movimiento)
             PeldenixCargando.SetCargando(Me, "Consultando...")
             ' Fetches the single voucher with its entry lines. If the call fails or returns no
-            ' voucher, ListaMovimientosComprobantes and the totals keep their previous values.
+            ' voucher, ListaMovimientosComprobantes stays empty and the totals keep their previous values.
             Dim respuestaApi = Await Task.Run(Function() ApiContabilidad.GetDocumento(idDoc, True, 0, Nothing, 0, Nothing))
             PeldenixCargando.RemoveCargando(Me)
+            If grillaComprobantes.ItemSeleccionado IsNot documento Then Return
 
             If respuestaApi.Item1.Resultado = ApiEstado.OK Then
                 If respuestaApi.Item2.Count > 0 Then
