@@ -89,8 +89,8 @@ Public Class frmComprobanteTipos
 
     ''' <summary>
     ''' Writes the form values into TipoCompActual in place. After a grid selection that object is
-    ''' the grid's own row, so the row shows the edited values until the list is reloaded, even if
-    ''' saving is cancelled or fails.
+    ''' the grid's own row, so BtnGuardar_Click puts the previous values back when saving is
+    ''' cancelled or fails.
     ''' </summary>
     Private Function GetComprobanteTipo()
         TipoCompActual.Codigo = txbCodigoTipo.ValordelControl
@@ -99,6 +99,13 @@ Public Class frmComprobanteTipos
         TipoCompActual.NumeroFormato = cbxFormatoAsignado.SelectedValue
         Return TipoCompActual
     End Function
+
+    Private Sub RestaurarComprobanteTipo(Original As ComprobanteTipo)
+        TipoCompActual.Codigo = Original.Codigo
+        TipoCompActual.Estado = Original.Estado
+        TipoCompActual.Nombre = Original.Nombre
+        TipoCompActual.NumeroFormato = Original.NumeroFormato
+    End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         ' WPF can raise Loaded again when the control is re-attached; this keeps the setup and the
@@ -160,6 +167,7 @@ Public Class frmComprobanteTipos
 
     Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
 
+        Dim Original As New ComprobanteTipo With {.Codigo = TipoCompActual.Codigo, .Estado = TipoCompActual.Estado, .Nombre = TipoCompActual.Nombre, .NumeroFormato = TipoCompActual.NumeroFormato}
         Dim TipoComp As ComprobanteTipo = GetComprobanteTipo()
         Dim Lista As List(Of ComprobanteTipo) = grillaTiposComprobantes.Datos
 
@@ -169,6 +177,7 @@ Public Class frmComprobanteTipos
             If (From t In Lista Where t.Codigo = TipoComp.Codigo).Count > 0 Then
                 If Not PuedeModificar Then
                     PeldenixMensaje.Mostrar("Transaccion no autorizada (2035) no se puede modificar el Tipo de comprobante", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    RestaurarComprobanteTipo(Original)
                     Exit Sub
                 End If
             End If
@@ -177,7 +186,7 @@ Public Class frmComprobanteTipos
         Dim GuardarOK As Boolean = False
         ' Saving a type already used by vouchers only asks for confirmation, while deleting one is
         ' refused outright.
-        If TipoComp.CantComprobantes > 0 Then
+        If TipoComp.CantComprobantes > 0 OrElse (Not IsNothing(Lista) AndAlso (From t In Lista Where t.Codigo = TipoComp.Codigo AndAlso t.CantComprobantes > 0).Count > 0) Then
             If PeldenixMensaje.Mostrar("Este tipo ya ha sido asignado a comprobantes, ¿Seguro que desea modificarlo?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then GuardarOK = True
         Else
             GuardarOK = True
@@ -197,8 +206,11 @@ Public Class frmComprobanteTipos
                 Observable.Notify(TiposEventosObservables.ActualizarTiposComprobante)
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
+                RestaurarComprobanteTipo(Original)
                 PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
+        Else
+            RestaurarComprobanteTipo(Original)
         End If
     End Sub
 
