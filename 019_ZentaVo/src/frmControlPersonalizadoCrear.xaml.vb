@@ -167,6 +167,10 @@ Public Class frmControlPersonalizadoCrear
         ' A new control (TipoControl 0) takes the type selected in the upper grid. A control
         ' loaded for editing keeps its own type.
         If ControlActual.TipoControl = 0 Then
+            If IsNothing(ControlTipo) Then
+                PeldenixMensaje.Mostrar("Debe seleccionar un tipo de control.", "Error")
+                Return Nothing
+            End If
             ControlActual.TipoControl = ControlTipo.CodTipo
         End If
 
