@@ -240,12 +240,20 @@ Public Class frmCuentaCPAbono
     Private Async Function CargarDocumentos() As Task(Of Boolean)
         CargardoDocumentos = True
         Dim docsCP = Await Task.Run(Function() ApiContabilidad.GetCuentasCPBasico(Tercero, Oficina, TipoCP, Establecimiento, CuentaContable))
-        ' If the call fails, the previous list and grid stay as they were.
+        ' If the call fails, the error is shown and the previous list and grid stay as they were
+        ' (an empty list if none was loaded yet).
         If docsCP.Item1.Resultado = ApiEstado.OK Then
             ListaCuentasCP = docsCP.Item2
             gridCuentasCP.Datos = ListaCuentasCP
             lbCant.Text = ListaCuentasCP.Count
             lbTotal.Text = ListaCuentasCP.Sum(Function(c) c.SaldoFinal).ToString("$#,##0.00")
+            TotalAbonos = ListaCuentasCP.Sum(Function(c) c.Abono)
+            lbTotalAbonos.Text = TotalAbonos.ToString("$#,##0.00")
+        Else
+            If ListaCuentasCP Is Nothing Then
+                ListaCuentasCP = New List(Of CuentasCP)
+            End If
+            PeldenixMensaje.Mostrar(docsCP.Item1.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         CargardoDocumentos = False
         Return True
