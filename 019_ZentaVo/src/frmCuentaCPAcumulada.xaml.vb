@@ -27,8 +27,8 @@ Partial Public Class frmCuentaCPAcumulada
     Dim cargoForm As Boolean
 
     ''' <summary>
-    ''' Filled by CargarCuentas. The SaleControl handlers call Min and Max on it, so it must hold at
-    ''' least one account before focus leaves an empty account box.
+    ''' Filled by CargarCuentas. The SaleControl handlers call Min and Max on it only when it holds
+    ''' at least one account.
     ''' </summary>
     Dim listaCuentas As List(Of PlanDeCuentas)
     ''' <summary>
@@ -406,7 +406,7 @@ Partial Public Class frmCuentaCPAcumulada
     ''' starts at the first account.
     ''' </summary>
     Private Sub TxbCuentaDesde_SaleControl(sender As Object, e As EventArgs)
-        If String.IsNullOrWhiteSpace(txbCuentaDesde.ValordelControl) Then
+        If String.IsNullOrWhiteSpace(txbCuentaDesde.ValordelControl) AndAlso listaCuentas IsNot Nothing AndAlso listaCuentas.Count > 0 Then
             txbCuentaDesde.ValordelControl = listaCuentas.Min(Function(c) c.Codigo)
         End If
     End Sub
@@ -415,7 +415,7 @@ Partial Public Class frmCuentaCPAcumulada
     ''' Leaving the To account blank fills it with the highest Codigo in listaCuentas.
     ''' </summary>
     Private Sub TxbCuentaHasta_SaleControl(sender As Object, e As EventArgs)
-        If String.IsNullOrWhiteSpace(txbCuentaHasta.ValordelControl) Then
+        If String.IsNullOrWhiteSpace(txbCuentaHasta.ValordelControl) AndAlso listaCuentas IsNot Nothing AndAlso listaCuentas.Count > 0 Then
             txbCuentaHasta.ValordelControl = listaCuentas.Max(Function(c) c.Codigo)
         End If
     End Sub
@@ -424,7 +424,7 @@ Partial Public Class frmCuentaCPAcumulada
     ''' <summary>
     ''' Returns the form to its defaults and empties the grid, its columns and the total. Checking
     ''' rbnSaldoActual raises its Checked handler only if it was not already checked. The office is
-    ''' set to code 1 here, while loading uses the entry office.
+    ''' set to the entry office here, as on load.
     ''' </summary>
     Private Sub Limpiar()
         ListaSaldos = New List(Of SaldosDetalles)
@@ -434,7 +434,7 @@ Partial Public Class frmCuentaCPAcumulada
         txbNitDesde.ValordelControl = ""
         txbNitHasta.ValordelControl = ""
         rbnMostrarSaldo.IsChecked = True
-        txbOficina.ValordelControl = 1
+        txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
         gridSaldos.Datos = Nothing
         gridSaldos.Columnas = New ListaColumnaGrilla
         lbTotalSaldos.Text = "$0.00"
@@ -553,6 +553,8 @@ Partial Public Class frmCuentaCPAcumulada
         ' Error marks from an earlier attempt are cleared before validating again.
         cbxMesCorte.TieneErrorControl = False
         txbFecha.TieneErrorControl = False
+        txbCuentaDesde.TieneErrorControl = False
+        txbCuentaHasta.TieneErrorControl = False
 
         Dim TipoTercero = "C"
         Dim TerceroDesde = txbNitDesde.ValordelControl
