@@ -128,6 +128,7 @@ Public Class frmCuentaCPCrear
         If esValido Then
             ' Each Agregar replaces the listed instalments rather than appending to them.
             LimpiarGrilla()
+            Dim primerVence As Date = vence
             For i As Integer = 1 To cuotas
                 ' Every instalment carries the full amount entered, not a share of it. For
                 ' example, 3 instalments of 100 list a total of 300.
@@ -144,10 +145,10 @@ Public Class frmCuentaCPCrear
                 }
                 ' An interval of exactly 30 is taken as one calendar month, so due dates keep
                 ' their day of month; any other value adds plain days. AddMonths clamps to the
-                ' month's end, so 31 Jan gives 28 or 29 Feb, and every later instalment then falls
-                ' on that earlier day.
+                ' month's end, so 31 Jan gives 28 or 29 Feb; months are counted from the first
+                ' due date, so later instalments keep its day where the month allows.
                 If pazocuota = 30 Then
-                    vence = vence.AddMonths(1)
+                    vence = primerVence.AddMonths(i)
                 Else
                     vence = vence.AddDays(pazocuota)
                 End If
