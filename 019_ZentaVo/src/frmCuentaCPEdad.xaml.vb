@@ -187,7 +187,7 @@ Public Class frmCuentaCPEdad : Implements IObserver
         txbCuentaHasta.ValordelControl = ""
         txbNitDesde.ValordelControl = ""
         txbNitHasta.ValordelControl = ""
-        txbOficina.ValordelControl = 1
+        If ModificarOficina Then txbOficina.ValordelControl = 1 Else txbOficina.ValordelControl = Parametros.OficinaIngreso.Codigo
         rbnSaldoActual.IsChecked = True
         rbnDe0a360.IsChecked = True
         chbCalculaMora.IsChecked = False
@@ -224,6 +224,7 @@ Public Class frmCuentaCPEdad : Implements IObserver
                 If Not IsNothing(itemSel) Then
                     Dim cuenta As String = itemSel.Cuenta
                     Dim oficina As String = txbOficina.ValordelControl
+                    If String.IsNullOrWhiteSpace(oficina) Then oficina = "0"
                     ' The ledger opens from January 1 of the working year to the row's own cut-off
                     ' date.
                     Dim fechaDesde As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
@@ -243,6 +244,7 @@ Public Class frmCuentaCPEdad : Implements IObserver
                 If Not IsNothing(itemSel) Then
                     Dim cuenta As String = itemSel.Cuenta
                     Dim oficina As String = txbOficina.ValordelControl
+                    If String.IsNullOrWhiteSpace(oficina) Then oficina = "0"
                     Dim fechaDesde As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
                     Dim fechaHasta As Date = itemSel.FechaCorte
                     Dim tercero As Long = itemSel.Tercero
@@ -412,6 +414,10 @@ Public Class frmCuentaCPEdad : Implements IObserver
             fechaCorte = Parametros.FechaTrabajo
         ElseIf rbnAunCorte.IsChecked Then
             Dim mesCorte As Integer = cbxMesCorte.ValordelControl
+            If mesCorte = 0 Then
+                cbxMesCorte.TieneErrorControl = True
+                Exit Sub
+            End If
             ' The cut-off is the last day of the chosen month in the working year; for example,
             ' month 4 gives day 30.
             fechaCorte = New Date(Parametros.FechaTrabajo.Year, mesCorte, Date.DaysInMonth(Parametros.FechaTrabajo.Year, mesCorte))
@@ -436,7 +442,7 @@ Public Class frmCuentaCPEdad : Implements IObserver
         End If
 
         ' In the report call, office 0 turns off the office filter.
-        If Not IsNothing(txbOficina.ValordelControl) AndAlso txbOficina.ValordelControl = 0 Then
+        If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) AndAlso txbOficina.ValordelControl = 0 Then
             omitirFiltroOficinas = True
         End If
 
@@ -556,12 +562,17 @@ Public Class frmCuentaCPEdad : Implements IObserver
 
         PeldenixCargando.SetCargando(Me, "Consultando Datos...")
 
-        Dim resp = Await Task.Run(Function() ApiContabilidad.GetEstadoCuentasCP(
+        Dim tareaResp = Task.Run(Function() ApiContabilidad.GetEstadoCuentasCP(
                                               cobrarPagar, nitdesde, nitHasta, cuentadesde, cuentahasta, oficina, saldosActuales,
                                               incluirDescripcion, incluirMora, incluirCodigoTercero, saldosCorte, cumplimientoPagos, cumplimientoPagosMonto,
                                               mesCorte, fechaCualquiera, tipoRango, False, 0, 0, False, False, True, False, False, "", ""))
 
-        PeldenixCargando.RemoveCargando(Me)
+        Try
+            Await tareaResp
+        Finally
+            PeldenixCargando.RemoveCargando(Me)
+        End Try
+        Dim resp = tareaResp.Result
         If resp.Item1.Resultado = ApiEstado.OK Then
 
             ' The JSON round trip builds two separate sets of objects from the API result. The
