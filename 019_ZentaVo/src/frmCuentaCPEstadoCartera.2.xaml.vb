@@ -36,6 +36,7 @@ Partial Public Class frmCuentaCPEstadoCartera
                 If IsNothing(i) Then Exit Sub
                 Dim cuenta As String = i.Cuenta
                 Dim oficina As String = txbOficina.ValordelControl
+                If String.IsNullOrWhiteSpace(oficina) Then oficina = "0"
                 ' The ledger always starts on January 1 of the working year and ends at the row's
                 ' cut date.
                 Dim fechaCorte As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
@@ -44,8 +45,7 @@ Partial Public Class frmCuentaCPEstadoCartera
                 ' the working date instead.
                 If f.Year < 1960 Then f = Parametros.FechaTrabajo
                 Dim tercero As Long = i.Tercero
-                ' Only the receivables branch replaces an unset cut date. The payables branch
-                ' below passes the row's date as it is.
+                ' The payables branch below replaces an unset cut date the same way.
                 frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaCorte, f, oficina, tercero,,,,, i.NumDoc, i.Cuota, True, , True)
             End If
         ElseIf TipoCP = "pagar" Then
@@ -54,8 +54,10 @@ Partial Public Class frmCuentaCPEstadoCartera
                 If IsNothing(i) Then Exit Sub
                 Dim cuenta As String = i.Cuenta
                 Dim oficina As String = txbOficina.ValordelControl
+                If String.IsNullOrWhiteSpace(oficina) Then oficina = "0"
                 Dim fechaCorte As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
                 Dim f As Date = i.FechaCorte
+                If f.Year < 1960 Then f = Parametros.FechaTrabajo
                 Dim tercero As Long = i.Tercero
                 frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaCorte, f, oficina, tercero,,,,, i.NumDoc, i.Cuota, True, , True)
             End If
@@ -67,8 +69,8 @@ Partial Public Class frmCuentaCPEstadoCartera
     End Sub
 
     Private Sub FiltrarLista()
-        ' Selection changes raised before cargoForm is set do nothing, so no filter is applied
-        ' while the form is still loading.
+        ' Selection changes raised before cargoForm is set, at the start of the first Loaded,
+        ' do nothing.
         If Not cargoForm Then Exit Sub
 
         Dim filtro As String = ""
