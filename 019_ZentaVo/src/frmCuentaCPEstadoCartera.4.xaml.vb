@@ -17,9 +17,10 @@ Partial Public Class frmCuentaCPEstadoCartera
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
 
-        ' Loaded can fire again when the control re-enters the visual tree. cargoForm is set only
-        ' at the end, so setup and Observable.Attach run once per instance.
+        ' Loaded can fire again when the control re-enters the visual tree. cargoForm is set at
+        ' the start, so setup and Observable.Attach run once per instance.
         If Not cargoForm Then
+            cargoForm = True
 
             CargarImagenesBotones()
             Helpers.ConfigurarControlTercero(txbNit)
@@ -160,9 +161,8 @@ Partial Public Class frmCuentaCPEstadoCartera
                 'Establecer valores por defecto
                 rbnSaldoActual.IsChecked = True
                 txbFecha.ValordelControl = Parametros.FechaTrabajo
-                ' This takes the month from the system clock, not from FechaTrabajo. On a working
-                ' date of 31 December and a clock in January, the cut month is 1.
-                cbxMesCorte.ValordelControl = DateTime.Now.Month
+                ' This takes the month from FechaTrabajo, so the cut month matches the working date.
+                cbxMesCorte.ValordelControl = Parametros.FechaTrabajo.Month
 
                 pnlTitulo.Visibility = Visibility.Collapsed
             Else
@@ -214,7 +214,6 @@ Partial Public Class frmCuentaCPEstadoCartera
 
             ' After this point UpdateFromObservable can run at any time while the screen is alive.
             Observable.Attach(Me)
-            cargoForm = True
         End If
     End Sub
 
