@@ -162,6 +162,7 @@ Partial Public Class frmCuentaCPGeneralTercero
     ''' </summary>
     Private Sub gridCuentasCobrar_SeleccionaItem(sender As Object, e As EventArgs)
         Dim Oficina As String = txbOficina.ValordelControl
+        If String.IsNullOrWhiteSpace(Oficina) Then Oficina = "0"
         If TipoCP = "cobrar" Then
             'CUENTAS POR COBRAR
             If PermiteVerMovimientosCuentasCobrar Then
@@ -186,6 +187,7 @@ Partial Public Class frmCuentaCPGeneralTercero
 
     Private Sub gridCuentasPagar_SeleccionaItem(sender As Object, e As EventArgs)
         Dim Oficina As String = txbOficina.ValordelControl
+        If String.IsNullOrWhiteSpace(Oficina) Then Oficina = "0"
         If TipoCP = "cobrar" Then
             'CUENTAS POR COBRAR
             If PermiteVerMovimientosCuentasCobrar Then
