@@ -54,7 +54,7 @@ Public Class frmCuentaCPSeleccionarMulti
     End Sub
 
     Private Sub BtnTerminar_Click(sender As Object, e As RoutedEventArgs)
-    Dim listaResultante = ListaCuentasCP.Where(Function(a) a.Seleccionada).ToList
+    Dim listaResultante = If(ListaCuentasCP, New List(Of CuentasCP)).Where(Function(a) a.Seleccionada).ToList
     PeldenixVentana.Cerrar(listaResultante, Me)
   End Sub
 
