@@ -18,6 +18,7 @@ Public Class frmCuentaPlanesConsultar
     Dim cargoForm As Boolean
     Dim ListaPlanes As New List(Of Plan)
     Dim ListaCuentas As New List(Of Cuenta)
+    Dim versionVistaCuentas As Integer
 
     Private Sub CargarImagenesFormulario()
         ImgBtnConsultar.Source = New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/Buscar_32x32.png", UriKind.Relative))
@@ -228,6 +229,8 @@ Public Class frmCuentaPlanesConsultar
         ' per plan.
         If Not IsNothing(ListaCuentas) Then
             Dim cuentasRequeridas = ListaCuentas.Where(Function(c) c.PlanContable = plan.CodPlan).ToList
+            versionVistaCuentas += 1
+            Dim versionActual = versionVistaCuentas
             ' The tree is cleared even when the plan has no accounts, so an empty plan shows an
             ' empty tree and an empty grid.
             tviPlan.Items.Clear()
@@ -236,7 +239,9 @@ Public Class frmCuentaPlanesConsultar
                 ' Awaiting here yields the UI thread, so the grid can take its new data before the
                 ' tree is built. The continuation resumes on the UI thread.
                 Await Task.Delay(100)
-                CrearVistaGrafica(cuentasRequeridas)
+                If versionActual = versionVistaCuentas Then
+                    CrearVistaGrafica(cuentasRequeridas)
+                End If
             Else
                 gridCuentasporPlan.Datos = Nothing
             End If
@@ -244,10 +249,10 @@ Public Class frmCuentaPlanesConsultar
     End Sub
 
     Private Async Sub BtnConsultar_Click(sender As Object, e As Windows.RoutedEventArgs)
-        PeldenixCargando.SetCargando(Me, "Cargando Planes Contables...")
-        Await CargarPlanes()
-        PeldenixCargando.SetText("Cargando Cuentas Contables...", Me)
+        PeldenixCargando.SetCargando(Me, "Cargando Cuentas Contables...")
         Await CargarCuentas()
+        PeldenixCargando.SetText("Cargando Planes Contables...", Me)
+        Await CargarPlanes()
         PeldenixCargando.RemoveCargando(Me)
     End Sub
 
