@@ -29,15 +29,17 @@ Public Class frmCuentaPlanesCrear : Inherits UserControl
         gridPlanes.Columnas = ColsGrilla
     End Sub
     ''' <summary>
-    ''' Writes the field values into the object PlanActual already references, which after a row
-    ''' selection is the grid's own item, rather than into a new Plan.
+    ''' Writes the field values and PlanActual's CantCuentas into a new Plan, leaving the object
+    ''' PlanActual references, which after a row selection is the grid's own item, untouched.
     ''' </summary>
     Private Function GetPlan() As VelraRo.Plan
 
-        PlanActual.CodPlan = CInt(txbNumeroPlan.ValordelControl)
-        PlanActual.NombrePlan = CStr(txbNombrePlan.ValordelControl)
-        PlanActual.Comentario = CStr(txbComentario.ValordelControl)
-        Return PlanActual
+        Dim Plan As New VelraRo.Plan
+        Plan.CodPlan = CInt(txbNumeroPlan.ValordelControl)
+        Plan.NombrePlan = CStr(txbNombrePlan.ValordelControl)
+        Plan.Comentario = CStr(txbComentario.ValordelControl)
+        Plan.CantCuentas = PlanActual.CantCuentas
+        Return Plan
 
     End Function
     Private Sub SetPlan(PlanContable As VelraRo.Plan)
@@ -83,6 +85,8 @@ Public Class frmCuentaPlanesCrear : Inherits UserControl
         txbNumeroPlan.ValordelControl = Nothing
         txbNombrePlan.ValordelControl = Nothing
         txbComentario.ValordelControl = Nothing
+        PlanActual = New VelraRo.Plan
+        btnEliminar.IsEnabled = False
 
     End Sub
 #End Region
@@ -123,7 +127,8 @@ Public Class frmCuentaPlanesCrear : Inherits UserControl
 
             If AlbeNor.PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar el Plan Contable", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 AlbeNor.PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                Dim Resultado = VelraRo.Seguridad.Seguridad.EliminarPlan(PlanActual.CodPlan)
+                Dim CodPlan = PlanActual.CodPlan
+                Dim Resultado = Await Task.Run(Function() VelraRo.Seguridad.Seguridad.EliminarPlan(CodPlan))
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
                 If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
                     Limpiar()
