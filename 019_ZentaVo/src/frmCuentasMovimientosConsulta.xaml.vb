@@ -750,6 +750,7 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
             Dim cuentasValidas = False
 
             estaConsultando = True
+            Try
             Dim fechaInicial As Date = Me.txbFechaDesde.ValordelControl
             Dim fechaFinal As Date = Me.txbFechaHasta.ValordelControl
             Dim OficinaActual = Me.txbOficina.ValordelControl
@@ -847,7 +848,10 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
             Else
                 PeldenixMensaje.Mostrar("Debe seleccionar las Cuentas", "Error Consultando Saldos", MessageBoxButton.OK, MessageBoxImage.Hand)
             End If
-            estaConsultando = False
+            Finally
+                PeldenixCargando.RemoveCargando(Me)
+                estaConsultando = False
+            End Try
         End If
     End Sub
 
