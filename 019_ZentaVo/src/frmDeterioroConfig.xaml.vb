@@ -124,8 +124,8 @@ Public Class frmDeterioroConfig
         ' The setup code comes from the disabled txbDeterioroConfig, filled by the last selected
         ' setup or range. A range is therefore saved under whichever setup was shown last.
         Dim codConfig = txbDeterioroConfig.ValordelControl
-        ' TryParse stores 0 when the text is not a whole number. Validation only checks for blank
-        ' text, so non-numeric input is saved as 0.
+        ' TryParse stores 0 when the text is not a whole number. Validation rejects non-numeric
+        ' range limits and percentages, so such input is not saved.
         Int32.TryParse(codConfig, RangoActual.CodConfig)
         Dim rngDesde As String = txbRangoDesde.ValordelControl
         Int32.TryParse(rngDesde, RangoActual.RangoDesde)
@@ -223,17 +223,19 @@ Public Class frmDeterioroConfig
             ok = False
         End If
 
-        If String.IsNullOrWhiteSpace(txbRangoDesde.ValordelControl) Then
+        Dim numero As Integer
+        If Not Int32.TryParse(CStr(txbRangoDesde.ValordelControl), numero) Then
             txbRangoDesde.TieneErrorControl = True
             ok = False
         End If
 
-        If String.IsNullOrWhiteSpace(txbRangoHasta.ValordelControl) Then
+        If Not Int32.TryParse(CStr(txbRangoHasta.ValordelControl), numero) Then
             txbRangoHasta.TieneErrorControl = True
             ok = False
         End If
 
-        If String.IsNullOrWhiteSpace(txbPorcentaje.ValordelControl) Then
+        Dim valorPorcentaje As Decimal
+        If Not Decimal.TryParse(CStr(txbPorcentaje.ValordelControl), valorPorcentaje) Then
             txbPorcentaje.TieneErrorControl = True
             ok = False
         End If
@@ -336,9 +338,10 @@ Public Class frmDeterioroConfig
             LimpiarFormularioRango()
 
             PeldenixCargando.SetCargando(Me, "Cargando Rangos del Deterioro")
-            ' This replaces only ListaRangos. The range grid keeps its current rows until
-            ' FiltrarRangos runs on the next setup selection.
+            ' This replaces ListaRangos, then FiltrarRangos refreshes the range grid for the
+            ' selected setup.
             Await CargarDeterioroRangos()
+            FiltrarRangos()
             PeldenixCargando.RemoveCargando(Me)
 
             txbRangoDesde.Enfocar()
@@ -360,6 +363,7 @@ Public Class frmDeterioroConfig
                 PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error Cargando Cuentas Contables", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Cuentas Contables", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Function
 
@@ -376,6 +380,7 @@ Public Class frmDeterioroConfig
                 PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error Cargando Cuentas Contables", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Configuraciones Deterioro", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Function
 
@@ -389,6 +394,7 @@ Public Class frmDeterioroConfig
                 PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error Cargando Rangos Deterioro", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Rangos Deterioro", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Function
 
