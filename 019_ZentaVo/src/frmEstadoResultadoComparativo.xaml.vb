@@ -46,8 +46,8 @@ Public Class frmEstadoResultadoComparativo
         Dim FechaDesde = Parametros.ListaMeses(cbxMesHasta.ValordelControl - 1).Nombre
         Dim FechaComparacionDesde = Parametros.ListaMeses(cbxMesComparaHasta.ValordelControl - 1).Nombre
         Dim Ano = txbAño.ValordelControl
-        FechaCorte = $"{FechaDesde} - {Parametros.FechaTrabajo.Year}"
-        FechaComparacion = $"{FechaComparacionDesde} - {Ano}"
+        FechaCorte = $"{FechaDesde} - {Ano}"
+        FechaComparacion = $"{FechaComparacionDesde} - {Parametros.FechaTrabajo.Year}"
 
         Lista.Add(New ColumnaGrilla With {.Dato = "CodCta", .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left})
         Lista.Add(New ColumnaGrilla With {.Dato = "NomCta", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True})
@@ -171,7 +171,7 @@ Public Class frmEstadoResultadoComparativo
                 CardResultadoComp.Background = IIf(TotalResultadoComp > 0, New BrushConverter().ConvertFromString("#81FF79"), New BrushConverter().ConvertFromString("#FA5C35"))
 
             Catch ex As Exception
-
+                PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End Try
         End If
     End Sub
