@@ -24,7 +24,7 @@ Public Class frmExogenaColumna
         "dd/MM/yy",
         "d/MM/yyyy",
         "d/M/yy",
-        "dd-MM-yy",
+        "dd-MM-yyyy",
         "dd-MM-yy",
         "d-MM-yyyy",
         "d-M-yy",
@@ -106,6 +106,7 @@ Public Class frmExogenaColumna
         If infoColumnaLista.Count > 0 Then
             txbCategoria.ValordelControl = infoColumnaLista(0).Categoria
         End If
+        AgregarInformacionAMostrarCombo()
 
         txbTipo.ValordelControl = ColumnaActual.Tipo
         txbFormato.ValordelControl = ColumnaActual.Formato
@@ -121,7 +122,7 @@ Public Class frmExogenaColumna
         lista = gridColumnas.Datos
         Dim existeColumna56 As Boolean = False
         Dim existeColumna57 As Boolean = False
-        For Each item In lista
+        For Each item In If(lista, New List(Of ExogenaColumnas))
             ' Tipo 1 and 2 are the info entries whose absence the warning below reports as the
             ' document-type and third-party document columns.
             If item.Tipo = 1 Then
@@ -170,7 +171,7 @@ Public Class frmExogenaColumna
         Dim infoColumnaAMostrar As Object = txbCategoria.ValordelControl
         If Not IsNothing(infoColumnaAMostrar) Then
             ' The Tipo list is filtered by category. It is only rebuilt when this method runs,
-            ' which happens once in UserControl_Loaded.
+            ' which happens in UserControl_Loaded, SetColumna and LimpiarFormulario.
             Dim listaInfo = (From i In listaInfoColumnas Where i.Categoria = infoColumnaAMostrar).ToList
             txbTipo.ItemsSource = listaInfo
         Else
@@ -185,7 +186,7 @@ Public Class frmExogenaColumna
     Private Sub TxbCodigoColumna_SaleControl(sender As Object, e As EventArgs)
         Dim codigotxb As Object = txbCodigoColumna.ValordelControl
         If Not IsNothing(codigotxb) Then
-            If listaColumnas.Count > 0 Then
+            If listaColumnas IsNot Nothing AndAlso listaColumnas.Count > 0 Then
                 ' Typing the number of an existing column switches the form to edit it. An unknown
                 ' number is kept for a new column.
                 Dim codigoListaColumnas = (From c In listaColumnas Where c.Numero = codigotxb).ToList()
@@ -257,7 +258,9 @@ Public Class frmExogenaColumna
         If resultado.Item1.Resultado = ApiEstado.OK Then
             listaInfoColumnas = resultado.Item2
             ' Re-sorts listaColumnas. CargarColumnas must therefore have filled it first.
-            gridColumnas.Datos = listaColumnas.OrderBy(Function(c) c.Numero).ToList
+            If listaColumnas IsNot Nothing Then
+                gridColumnas.Datos = listaColumnas.OrderBy(Function(c) c.Numero).ToList
+            End If
         Else
             PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -300,6 +303,7 @@ Public Class frmExogenaColumna
         txbFormato.ValordelControl = Nothing
         txbEjemploFormato.ValordelControl = Nothing
         txbCategoria.ValordelControl = "1"
+        AgregarInformacionAMostrarCombo()
         PeldenixCargando.SetCargando(Me, "Cargando Columnas")
         Await CargarColumnas()
         PeldenixCargando.RemoveCargando(Me)
