@@ -64,9 +64,8 @@ Public Class frmExogenaDatosFinales
     End Function
 
     Private Sub btnCambiar_Click(sender As Object, e As RoutedEventArgs)
-        ' The result is ignored: on cancel the current format and version stay selected and are
-        ' reloaded.
-        SeleccionarFormatoyVersion()
+        ' On cancel the current format, version and rows stay as they are.
+        If SeleccionarFormatoyVersion() = False Then Exit Sub
         ' Clears the rows first so data from the previous format is not shown under the new
         ' columns.
         gridDatosFinales.Datos = Nothing
@@ -88,7 +87,7 @@ Public Class frmExogenaDatosFinales
         PeldenixCargando.SetText("Cargando Columnas Dinamicas", Me)
         Await CargarColumnasDinamicas()
         PeldenixCargando.RemoveCargando(Me)
-        If listaConfiguracion.Count <= 0 Then
+        If IsNothing(listaConfiguracion) OrElse listaConfiguracion.Count <= 0 Then
             PeldenixMensaje.Mostrar("No existen parametrizacion configuradas", "ERROR")
             Exit Sub
         End If
@@ -111,7 +110,7 @@ Public Class frmExogenaDatosFinales
     Private Async Function CargarColumnasDinamicas() As Task(Of Boolean)
         ' When either list is empty no request is made, and the grid keeps whatever columns it had
         ' before.
-        If listaColumnas.Count > 0 And listaConfiguracion.Count > 0 Then
+        If listaColumnas IsNot Nothing AndAlso listaConfiguracion IsNot Nothing AndAlso listaColumnas.Count > 0 AndAlso listaConfiguracion.Count > 0 Then
             Dim respuesta As (ApiResponse, List(Of ListaNombreColumnas)) = Await Task.Run(Function() ApiGeneral.GetColumnasSegunExogenaColumnas(listaColumnas, True, listaConfiguracion, FormatoActual.InformaCuantiasMenores))
             If respuesta.Item1.Resultado = ApiEstado.OK Then
                 listaColumnasDinamicas = respuesta.Item2
