@@ -358,12 +358,12 @@ Public Class frmExogenaFormato
             CargarImagenesBotones()
             CrearGrillaFormatos()
 
-            PeldenixCargando.SetCargando(Me, "Cargando Formatos")
-            Await CargarFormatos()
-            PeldenixCargando.RemoveCargando(Me)
-
             Dim cargoFormato = Await SeleccionarVersionFormato()
             If cargoFormato Then
+                PeldenixCargando.SetCargando(Me, "Cargando Formatos")
+                Await CargarFormatos()
+                PeldenixCargando.RemoveCargando(Me)
+
                 ' The title shows which version the listed formats belong to.
                 gridFormatos.Titulo = $"Formatos Existentes | Version {VersionFormatoActual.Descripcion}"
                 txbNombre.ControlDestinoFoco = btnGuardar
