@@ -72,7 +72,7 @@ Public Class frmExogenaProcesaInformacion
     End Sub
 
     Private Sub btnCambiar_Click(sender As Object, e As RoutedEventArgs)
-        SeleccionarFormatoyVersion()
+        If SeleccionarFormatoyVersion() = False Then Exit Sub
         ' Old rows are cleared so data from the previous format is not shown under the new
         ' format's columns.
         gridInformacion.Datos = Nothing
@@ -101,15 +101,17 @@ Public Class frmExogenaProcesaInformacion
             ' absorbs it, so no ledger opens.
             frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, CLng(cuenta), fechaInicial, fechaFinal, 0, tercero)
         Catch ex As Exception
-
+            If Not IsNothing(dataRow) Then
+                PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            End If
         End Try
 
     End Sub
 
     Private Async Function CargarColumnasDinamicas() As Task(Of Boolean)
-        ' Both lists must be filled by CargarColumnas and CargarConfiguracionFormato first. VB's
-        ' And evaluates both counts, so neither list may be Nothing here.
-        If listaColumnas.Count > 0 And listaConfiguracion.Count > 0 Then
+        ' Both lists must be filled by CargarColumnas and CargarConfiguracionFormato first. If
+        ' either load failed, the list is Nothing and no columns are built.
+        If listaColumnas IsNot Nothing AndAlso listaConfiguracion IsNot Nothing AndAlso listaColumnas.Count > 0 AndAlso listaConfiguracion.Count > 0 Then
             Dim valu = Await Task.Run(Function() BelneLio.ApiGeneral.GetColumnasSegunExogenaColumnas(listaColumnas, False, listaConfiguracion))
             If valu.Item1.Resultado = ApiEstado.OK Then
                 ' This local shadows the field of the same name. The field keeps the raw format
@@ -163,7 +165,7 @@ Public Class frmExogenaProcesaInformacion
         PeldenixCargando.SetText("Cargando Columnas Dinamicas", Me)
         Await CargarColumnasDinamicas()
         PeldenixCargando.RemoveCargando(Me)
-        If listaConfiguracion.Count <= 0 Then
+        If listaConfiguracion Is Nothing OrElse listaConfiguracion.Count <= 0 Then
             PeldenixMensaje.Mostrar("No existen parametrizacion configuradas", "ERROR")
             Exit Sub
         End If
