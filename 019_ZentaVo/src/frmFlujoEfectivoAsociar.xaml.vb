@@ -193,6 +193,8 @@ Public Class frmFlujoEfectivoAsociar
     Private Async Sub Asociar(Optional tipoAsociacion As String = Nothing)
         Dim cuenta As PlanDeCuentas = CType(gridCuentas.ItemSeleccionado, PlanDeCuentas)
         Dim concepto As FlujoEfectivoConcepto = CType(gridConceptos.ItemSeleccionado, FlujoEfectivoConcepto)
+        If cuenta Is Nothing Then Exit Sub
+        If tipoAsociacion IsNot Nothing AndAlso concepto Is Nothing Then Exit Sub
         Dim codigoDebito As Integer = 0
         Dim codigoCredito As Integer = 0
         ' The concept is read only on these branches, so clearing works with no concept selected.
