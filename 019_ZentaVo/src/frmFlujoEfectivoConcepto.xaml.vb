@@ -184,6 +184,9 @@ Public Class frmFlujoEfectivoConcepto
             Return
         End If
 
+        Dim codigoAnterior = ConceptoActual.FE_Codigo
+        Dim tipoAnterior = ConceptoActual.FE_TipoAC
+        Dim detalleAnterior = ConceptoActual.FE_Detalle
         Dim concepto As FlujoEfectivoConcepto = GetConcepto()
         PeldenixCargando.SetCargando(Me, "Guardando...")
         ' The save runs off the UI thread while the loading overlay is shown.
@@ -198,6 +201,9 @@ Public Class frmFlujoEfectivoConcepto
             ' next free code.
             Await CargarConceptos()
         Else
+            concepto.FE_Codigo = codigoAnterior
+            concepto.FE_TipoAC = tipoAnterior
+            concepto.FE_Detalle = detalleAnterior
             PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
@@ -208,7 +214,8 @@ Public Class frmFlujoEfectivoConcepto
             If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar la Concepto", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Guardando Datos...")
 
-                Dim result = ApiContabilidad.EliminarConceptoFlujoEfectivo(ConceptoActual.FE_Codigo)
+                Dim codigoEliminar = ConceptoActual.FE_Codigo
+                Dim result = Await Task.Run(Function() ApiContabilidad.EliminarConceptoFlujoEfectivo(codigoEliminar))
 
                 PeldenixCargando.RemoveCargando(Me)
 
@@ -259,8 +266,9 @@ Public Class frmFlujoEfectivoConcepto
                 gridConceptos.Datos = listaConceptos
                 txbCodigo.ListaDatos = listaConceptos
             Else
-                ' With an empty result the grid is cleared, but txbCodigo keeps its earlier list.
+                ' With an empty result the grid is cleared and txbCodigo gets the empty list.
                 gridConceptos.Datos = Nothing
+                txbCodigo.ListaDatos = listaConceptos
             End If
         Else
             PeldenixMensaje.Mostrar(resultConcepto.Item1.DetalleTexto, "Error Cargando Conceptos", MessageBoxButton.OK, MessageBoxImage.Error)
