@@ -207,6 +207,7 @@ Public Class frmImportarCuentasBase
     Private Async Function btnAgregarCuentasBase_Click(sender As Object, e As RoutedEventArgs) As Task
         ' Runs the parent-level marking again so the parents of the last selected row are included
         ' before the rows are converted.
+        If IsNothing(ListaCuentasBase) Then Exit Function
         SeleccionarCuentasNivelSuperior()
         ' Only the rows bound to the grid under the active filter are converted. Rows hidden by
         ' the filter are not imported, even if they are marked.
