@@ -132,6 +132,7 @@ Class frmImpuestoMunicipio
                 AlbeNor.PeldenixMensaje.Mostrar("La lista de Impuestos no contiene ningun elemento", "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
         Catch ex As Exception
+            AlbeNor.PeldenixCargando.RemoveCargando(frmImport)
             AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
         End Try
 
@@ -325,7 +326,14 @@ Class frmImpuestoMunicipio
 
         GetImpuestoMunicipio()
         AlbeNor.PeldenixCargando.SetCargando(Me, "Guardando Impuesto Municipio")
-        Dim resp As VelraRo.ApiResponse = Await Task.Run(Function() ElreNor.ApiContabilidad.GuardarImpuestoMunicipio(ImpuestoMunicipioActual))
+        Dim resp As VelraRo.ApiResponse
+        Try
+            resp = Await Task.Run(Function() ElreNor.ApiContabilidad.GuardarImpuestoMunicipio(ImpuestoMunicipioActual))
+        Catch ex As Exception
+            AlbeNor.PeldenixCargando.RemoveCargando(Me)
+            AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error Guandando Información", MessageBoxButton.OK, MessageBoxImage.Error)
+            Exit Function
+        End Try
 
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
         If resp.Resultado = VelraRo.ApiEstado.OK Then
