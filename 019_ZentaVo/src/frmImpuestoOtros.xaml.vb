@@ -467,6 +467,7 @@ Public Class frmImpuestoOtros
             End If
 
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(frm)
             PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
         End Try
     End Sub
@@ -573,6 +574,7 @@ Public Class frmImpuestoOtros
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If CargoForm = False Then
+            CargoForm = True
 
             CargarImagenesFormulario()
 
@@ -595,8 +597,6 @@ Public Class frmImpuestoOtros
             Observable.Attach(Me)
 
             txbTabla.Enfocar()
-
-            CargoForm = True
 
         End If
 
