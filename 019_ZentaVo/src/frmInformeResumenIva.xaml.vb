@@ -27,6 +27,10 @@ Public Class frmInformeResumenIva
     Private cargoForm As Boolean
     Private ListaCuentas As New List(Of PlanDeCuentas)
     Private estaConsultando As Boolean = False
+    Private cuentaDesdeConsulta As String
+    Private cuentaHastaConsulta As String
+    Private fechaDesdeConsulta As Object
+    Private fechaHastaConsulta As Object
 
 #Region "Imagenes"
 
@@ -147,6 +151,7 @@ Public Class frmInformeResumenIva
         ' Cleared first, so a failed or empty query leaves the grid empty rather than showing the
         ' previous result.
         grillaCuentas.Datos = Nothing
+        btnImprimir.IsEnabled = False
 
         Dim valido = False
 
@@ -164,6 +169,10 @@ Public Class frmInformeResumenIva
                 If Rsp.Item1.Resultado = 0 Then
                     ' Kept for printing; an empty result keeps printing disabled.
                     listaSaldosAuxiliares = Rsp.Item2
+                    cuentaDesdeConsulta = CuentaDesde
+                    cuentaHastaConsulta = CuentaHasta
+                    fechaDesdeConsulta = FechaInicial
+                    fechaHastaConsulta = FechaFinal
                     If listaSaldosAuxiliares.Count > 0 Then
                         grillaCuentas.Datos = listaSaldosAuxiliares
                         btnImprimir.IsEnabled = True
@@ -190,14 +199,13 @@ Public Class frmInformeResumenIva
     End Sub
 
     Private Async Sub BtnImprimir_Click(sender As Object, e As RoutedEventArgs)
-        ' The data comes from the last query, but the header values are read from the controls at
-        ' print time.
+        ' The data and the header values both come from the last successful query.
         If listaSaldosAuxiliares.Count > 0 Then
-            Dim CuentaDesde = txbCuentaDesde.ValordelControl
-            Dim CuentaHasta = txbCuentaHasta.ValordelControl
-            ' CDate throws if either date box is empty or holds a value that is not a date.
-            Dim FechaInicial = CDate(txbFechaDesde.ValordelControl).ToShortDateString
-            Dim FechaFinal = CDate(txbFechaHasta.ValordelControl).ToShortDateString
+            Dim CuentaDesde = cuentaDesdeConsulta
+            Dim CuentaHasta = cuentaHastaConsulta
+            ' CDate throws if either queried date was empty or held a value that is not a date.
+            Dim FechaInicial = CDate(fechaDesdeConsulta).ToShortDateString
+            Dim FechaFinal = CDate(fechaHastaConsulta).ToShortDateString
 
 
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión...")
@@ -211,6 +219,7 @@ Public Class frmInformeResumenIva
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         ' Loaded can fire again when the control re-enters the visual tree; setup runs only once.
         If Not cargoForm Then
+            cargoForm = True
             CargarImagenesFormulario()
             CrearGrillaCuentas()
 
@@ -232,7 +241,6 @@ Public Class frmInformeResumenIva
             Observable.Attach(Me)
 
             txbOficina.Enfocar()
-            cargoForm = True
         End If
     End Sub
 
