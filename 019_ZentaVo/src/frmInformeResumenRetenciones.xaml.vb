@@ -24,6 +24,10 @@ Partial Public Class frmInformeResumenRetenciones
     Private cargoForm As Boolean
     Private ListaCuentas As New List(Of PlanDeCuentas)
     Private estaConsultando As Boolean = False
+    Private desdeConsulta As String
+    Private hastaConsulta As String
+    Private fdesdeConsulta As Object
+    Private fhastaConsulta As Object
 
     Private Sub CargarImagenesFormulario()
         Me.ImgBtnLimpiar.Source = New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/Limpiar_32x32.png", UriKind.Relative))
@@ -166,6 +170,7 @@ Partial Public Class frmInformeResumenRetenciones
             ' The grid is emptied first so earlier results are not shown while the new query runs
             ' or after it fails.
             Me.grillaCuentas.Datos = Nothing
+            Me.btnImprimir.IsEnabled = False
             Dim listo As Boolean = False
 
             ' Only the account range is checked here. Office and dates go to the API as they are.
@@ -184,6 +189,10 @@ Partial Public Class frmInformeResumenRetenciones
                         ' The list is stored even when empty, because printing reads this list and
                         ' not the grid.
                         Me.listaSaldosAuxiliares = ConsultSaldoAux.Item2
+                        Me.desdeConsulta = desde
+                        Me.hastaConsulta = hasta
+                        Me.fdesdeConsulta = fdesde
+                        Me.fhastaConsulta = fhasta
                         If Me.listaSaldosAuxiliares.Count > 0 Then
                             Me.grillaCuentas.Datos = Me.listaSaldosAuxiliares
                             Me.btnImprimir.IsEnabled = True
@@ -210,13 +219,13 @@ Partial Public Class frmInformeResumenRetenciones
         If Me.listaSaldosAuxiliares.Count > 0 Then
 
 
-            ' The values are captured before Task.Run for the same reason as in the query. The
+            ' The header values are those of the last successful query, like the list. The
             ' dates become short date strings in the current culture.
-            Dim desdeCuenta As String = Me.txbCuentaDesde.ValordelControl
-            Dim hastaCuenta As String = Me.txbCuentaHasta.ValordelControl
-            ' CDate throws if the field holds something that cannot be converted to a date.
-            Dim fDesde As String = CDate(Me.txbFechaDesde.ValordelControl).ToShortDateString
-            Dim fHasta As String = CDate(Me.txbFechaHasta.ValordelControl).ToShortDateString
+            Dim desdeCuenta As String = Me.desdeConsulta
+            Dim hastaCuenta As String = Me.hastaConsulta
+            ' CDate throws if the queried value cannot be converted to a date.
+            Dim fDesde As String = CDate(Me.fdesdeConsulta).ToShortDateString
+            Dim fHasta As String = CDate(Me.fhastaConsulta).ToShortDateString
 
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión...")
             Dim reporte = Await Task.Run(Function() ReportControllerContabilidad.GetRptInformeResumenRetencion(Me.listaSaldosAuxiliares, desdeCuenta, hastaCuenta, fDesde, fHasta, Parametros.GetReportSesion()))
@@ -229,6 +238,7 @@ Partial Public Class frmInformeResumenRetenciones
         ' WPF raises Loaded every time the control enters the visual tree. The flag keeps the grid
         ' from being rebuilt and the observer from being attached twice.
         If Not Me.cargoForm Then ' Si no esta cargado el formulario 
+            Me.cargoForm = True
             CargarImagenesFormulario()
             CrearGrillaCuentas()
             AgregarTotalGrid()
@@ -250,8 +260,6 @@ Partial Public Class frmInformeResumenRetenciones
             ' reload that overlaps them.
             Observable.Attach(Me)
             Me.txbOficina.Enfocar()
-
-            Me.cargoForm = True
         End If
     End Sub
 
