@@ -173,7 +173,7 @@ Public Class frmLibroDiario
         btnExportar.IsEnabled = True
         btnInforme.IsEnabled = True
       Else
-        grillaLibroDiario.Datos = Nothing
+        Limpiar()
         PeldenixMensaje.Mostrar("No se encontraron Datos", "INFORMACION", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Exclamation)
       End If
     Else
