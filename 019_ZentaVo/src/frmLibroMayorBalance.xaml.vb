@@ -109,7 +109,7 @@ Public Class frmLibroMayorBalance
     End Sub
 
     Private Sub CalcularSaldos()
-        ' On an empty result the total labels keep whatever text they already had.
+        ' On an empty result the total labels are cleared.
         If ListaLibroMayorBalance.Count > 0 Then
             ' Only level-1 rows are summed, so each amount enters the totals once even where
             ' deeper levels break it down.
@@ -124,6 +124,11 @@ Public Class frmLibroMayorBalance
             lbTotalDebitos.Text = Debitos.ToString("$#,##0.00")
             lbTotalCreditos.Text = Creditos.ToString("$#,##0.00")
             lbTotalSaldoFinal.Text = SaldosFin.ToString("$#,##0.00")
+        Else
+            lbTotalSaldoAnterior.Text = Nothing
+            lbTotalDebitos.Text = Nothing
+            lbTotalCreditos.Text = Nothing
+            lbTotalSaldoFinal.Text = Nothing
         End If
     End Sub
 
