@@ -91,7 +91,7 @@ Public Class frmLibroOficialNumeracion
 
             End If
         Catch ex As Exception
-
+            AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
     End Sub
