@@ -23,6 +23,9 @@ Public Class frmListarDocumentos
     Private ReadOnly FechaDesde As Date = New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, 1)
     Private ReadOnly FechaHasta As Date = (New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, 1)).AddMonths(1).AddDays(-1)
     Private ListaComprobantes As List(Of Documento) = New List(Of Documento)
+    Private fechaDesdeBusqueda As Date
+    Private fechaHastaBusqueda As Date
+    Private tipoBusqueda As Comprobante
     ''' <summary>
     ''' WPF can raise Loaded again when the control re-enters the visual tree. This flag keeps
     ''' setup, including Observable.Attach, to a single run per instance.
@@ -169,6 +172,9 @@ Public Class frmListarDocumentos
 
         ' On a failed query the list is empty, so the grid clears and the totals show $0.00.
         Me.ListaComprobantes = listaDoc
+        fechaDesdeBusqueda = txbFechaDesde.ValordelControl
+        fechaHastaBusqueda = txbFechaHasta.ValordelControl
+        tipoBusqueda = txbTipo.ItemSeleccionado
         gridListaComprobantes.Datos = Me.ListaComprobantes
         CalcularSaldos()
         btnImprimir.IsEnabled = True
@@ -196,8 +202,9 @@ Public Class frmListarDocumentos
                 PeldenixCargando.RemoveCargando(Me)
 
                 If (resDocConsult.Item1.Resultado = ApiEstado.OK) Then
-                    ' An empty result opens no window and shows no message.
-                    If listaDocumentoComprobante.Count > 0 Then
+                    ' An empty result, or a voucher with no entries, opens no window and shows no
+                    ' message.
+                    If listaDocumentoComprobante.Count > 0 AndAlso listaDocumentoComprobante(0).Movimientos.Count > 0 Then
                         Dim documentoComprobante = listaDocumentoComprobante(0)
                         Dim itemMovimiento = documentoComprobante.Movimientos(0).Item
 
@@ -220,12 +227,11 @@ Public Class frmListarDocumentos
 
         'REPORTE DE COMPROBANTES
         Dim comp As New Comprobante
-        Dim fecha1 As Date = txbFechaDesde.ValordelControl
-        Dim fecha2 As Date = txbFechaHasta.ValordelControl
-        If Not IsNothing(comp) Then comp = txbTipo.ItemSeleccionado
+        Dim fecha1 As Date = fechaDesdeBusqueda
+        Dim fecha2 As Date = fechaHastaBusqueda
+        If Not IsNothing(comp) Then comp = tipoBusqueda
         PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
-        ' The report uses the rows from the last search. Its dates and type are read from the
-        ' controls at print time.
+        ' The report uses the rows, dates and type of the last search.
         Dim rptComp = Await Task.Run(Function() ReportControllerContabilidad.GetRptListarDocumentos(Parametros.GetReportSesion, Me.ListaComprobantes, fecha1.ToShortDateString, fecha2.ToShortDateString, comp))
         PeldenixCargando.RemoveCargando(Me)
         PeldenixRptVisualizar.PrevisualizarReporte(rptComp, Nothing, True)
@@ -235,6 +241,7 @@ Public Class frmListarDocumentos
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
 
         If Not cargoForm Then
+            cargoForm = True
 
             'Cargar Imagenes
             CargarImagenesFormulario()
@@ -261,7 +268,6 @@ Public Class frmListarDocumentos
 
             'Enfocar
             Me.txbTipo.Enfocar()
-            cargoForm = True
         End If
     End Sub
 
