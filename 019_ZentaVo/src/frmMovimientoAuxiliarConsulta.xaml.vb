@@ -119,11 +119,13 @@ Partial Public Class frmMovimientoAuxiliarConsulta
         PeldenixCargando.SetCargando(Me, "Cargando Movimientos...")
         Dim rpta = Await Task.Run(Function() ApiContabilidad.GetMovimientosAuxiliaresCuenta(OpcionesConsulta.FechaDesde, OpcionesConsulta.FechaHasta, OpcionesConsulta.CuentaActual.Codigo, OpcionesConsulta.Oficina, OpcionesConsulta.Tercero, OpcionesConsulta.TerceroEstab, OpcionesConsulta.CentroCosto, OpcionesConsulta.GrupoCC, OpcionesConsulta.ControlPersonalizado, OpcionesConsulta.Documento, OpcionesConsulta.DocCuota, OpcionesConsulta.ConceptoRetencion, OpcionesConsulta.CalcularSaldos))
         PeldenixCargando.RemoveCargando(Me)
-        ' On a failed result no message is shown and listaMovimientos keeps its previous value,
+        ' On a failed result the error message is shown and listaMovimientos keeps its previous value,
         ' which starts empty. Printing then does nothing and the totals stay at zero.
         If rpta.Item1.Resultado = ApiEstado.OK Then
             Me.listaMovimientos = rpta.Item2
             Me.grillaMovimientos.Datos = Me.listaMovimientos
+        Else
+            PeldenixMensaje.Mostrar(rpta.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ' Editing a document from the context menu is offered only in the balance (auxiliar) view.
