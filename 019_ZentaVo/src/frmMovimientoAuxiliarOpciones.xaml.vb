@@ -60,8 +60,8 @@ Public Class frmMovimientoAuxiliarOpciones
                 Dim msg = ""
                 ' A date before 1991 counts as not supplied, which includes the default Date of
                 ' year 1. In that case the third-party view is not opened.
-                If OpcionesConsulta.FechaDesde.Year < 1991 Then msg = " - No se envio la Fecha Desde" & vbCrLf
-                If OpcionesConsulta.FechaHasta.Year < 1991 Then msg = " - No se envio la Fecha Hasta" & vbCrLf
+                If OpcionesConsulta.FechaDesde.Year < 1991 Then msg &= " - No se envio la Fecha Desde" & vbCrLf
+                If OpcionesConsulta.FechaHasta.Year < 1991 Then msg &= " - No se envio la Fecha Hasta" & vbCrLf
 
                 If String.IsNullOrWhiteSpace(msg) Then
                     Dim frmT As New frmTerceroConsultaSaldosCuenta
