@@ -297,6 +297,8 @@ Public Class frmMovimientoDocumento
         Await CargarTerceros()
         PeldenixCargando.SetText("Cargando Centros de Costo...", Me)
         Await CargarCentrosdeCosto()
+        PeldenixCargando.SetText("Cargando Establecimientos...", Me)
+        Await CargarEstablecimientos()
         ' The loading overlay is removed before the grid is filled.
         PeldenixCargando.RemoveCargando(Me)
 
