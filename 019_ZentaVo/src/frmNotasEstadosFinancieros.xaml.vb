@@ -225,7 +225,7 @@ Public Class frmNotasEstadosFinancieros
     End Function
 
     Private Function PuedeEliminarNota() As Boolean
-        Return Not String.IsNullOrWhiteSpace(NotaActual.Codigo) And Not (NotaActual.Mes > 0 And NotaActual.Estado > 0)
+        Return Not String.IsNullOrWhiteSpace(NotaActual.Codigo) And (NotaActual.Mes > 0 And NotaActual.Estado > 0)
     End Function
 
     Private Sub txbDescripcion_PresionaTecla(sender As Object, e As KeyEventArgs)
@@ -242,6 +242,7 @@ Public Class frmNotasEstadosFinancieros
         ' Loaded fires again each time the control re-enters the visual tree, so this flag keeps
         ' the grid, account list and Observable registration from being set up twice.
         If cargoForm Then Exit Sub
+        cargoForm = True
         CargarImagenesFormulario()
         CrearGrillaNotas()
         ' Starts as a non-header note before any passed-in parameters are applied.
@@ -260,7 +261,6 @@ Public Class frmNotasEstadosFinancieros
         ' only once the screen is initialised.
         Observable.Attach(Me)
         cbxMes.Enfocar()
-        cargoForm = True
     End Sub
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
@@ -348,7 +348,8 @@ Public Class frmNotasEstadosFinancieros
             ' Runs even when no month is selected; CalcularValor checks the month itself.
             CalcularValor()
         Catch ex As Exception
-
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(ex.Message, "Error consultando Notas de Estado", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
     Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
