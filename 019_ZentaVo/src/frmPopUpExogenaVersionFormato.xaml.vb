@@ -76,6 +76,7 @@ Public Class frmPopUpExogenaVersionFormato
             GridVersion.Datos = VersionActual
         Else
             GridVersion.Datos = Nothing
+            PeldenixMensaje.Mostrar(ResultadoLlamada.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ' Always True, whatever the call result.
@@ -88,10 +89,13 @@ Public Class frmPopUpExogenaVersionFormato
         Dim ResultadoLlamada = Await Task.Run(Function() ApiGeneral.GetExogenaFormatoPorVersion(Version))
 
         PeldenixCargando.RemoveCargando(Me)
-        ' On a failed call FormatoActual keeps the previous version's list, and that list is
-        ' returned and shown.
+        ' On a failed call the error is shown and FormatoActual is emptied, so no formats are
+        ' returned or shown.
         If ResultadoLlamada.Item1.Resultado = ApiEstado.OK Then
             FormatoActual = ResultadoLlamada.Item2
+        Else
+            FormatoActual = New List(Of ExogenaFormatoPorVersionConsulta)
+            PeldenixMensaje.Mostrar(ResultadoLlamada.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return FormatoActual
