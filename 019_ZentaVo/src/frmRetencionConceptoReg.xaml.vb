@@ -71,6 +71,7 @@ Public Class frmRetencionConceptoReg
 
         txbTipoRetencion.ValordelControl = RetencionConceptoActual.TipoR
         txbCodigoConcepto.ValordelControl = RetencionConceptoActual.Codigo
+        btnEliminarConcepto.IsEnabled = PuedeEliminar
 
         txbNombreConcepto.ValordelControl = RetencionConceptoActual.NombreConcepto
         txbPorcentajeRetencion.ValordelControl = RetencionConceptoActual.Porcentaje
@@ -122,6 +123,7 @@ Public Class frmRetencionConceptoReg
     ''' </summary>
     Private Sub LimpiarTapConceptos()
         txbTipoRetencion.ValordelControl = 0
+        txbCodigoConcepto.ValordelControl = ""
         txbNombreConcepto.ValordelControl = ""
         txbPorcentajeRetencion.ValordelControl = 0D
         cbxRedondea.ValordelControl = False
@@ -192,6 +194,7 @@ Public Class frmRetencionConceptoReg
         ' WPF raises Loaded each time the control enters the visual tree; the flag keeps images,
         ' grid columns and data from loading twice.
         If Not cargoForm Then
+            cargoForm = True
             CargarImagenesFormulario()
             CrearGrillaConceptoRetencion()
 
@@ -218,7 +221,6 @@ Public Class frmRetencionConceptoReg
             ' Buttons are enabled only after loading, and read the permission properties as they
             ' are at that moment.
             Transacciones()
-            cargoForm = True
         End If
 
     End Sub
@@ -254,16 +256,16 @@ Public Class frmRetencionConceptoReg
     End Function
 
     Private Async Sub BtnGuardarConcepto_Click(sender As Object, e As RoutedEventArgs)
-        Dim pParametro = GetConcepto()
-
         ' Only changes to an existing concept (Codigo > 0) need PuedeModificar. A new concept is
         ' saved whenever the button is enabled, which Transacciones ties to PuedeGuardar.
-        If pParametro.Codigo > 0 Then
+        If RetencionConceptoActual.Codigo > 0 Then
             If Not PuedeModificar Then
                 PeldenixMensaje.Mostrar("Transaccion no autorizada (2104) no se puede modificar el Concepto de Retención", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Sub
             End If
         End If
+
+        Dim pParametro = GetConcepto()
 
         PeldenixCargando.SetCargando(Me, "Guardando...")
         ' The service call runs on a worker thread; code after the Await resumes on the UI thread,
@@ -282,6 +284,7 @@ Public Class frmRetencionConceptoReg
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            Await CargarConceptosRetencion()
         End If
     End Sub
 
