@@ -69,6 +69,7 @@ Public Class frmRetencionTipoReg
         cbxEstadoTipo.ValordelControl = RetencionTipoActual.Estado
         cbxImpuesto.ValordelControl = RetencionTipoActual.TipoImpuesto
         cbxTipoAplica.ValordelControl = RetencionTipoActual.Aplica
+        btnEliminarTipo.IsEnabled = PuedeEliminar
     End Sub
 
     Private Sub GrillaTipoRetencion_SeleccionaItemDobleClick(sender As Object, e As KeyEventArgs)
@@ -96,9 +97,10 @@ Public Class frmRetencionTipoReg
 
     ''' <summary>
     ''' A new RetencionTipos replaces the current one, so the next save starts from a fresh object
-    ''' rather than the last loaded type. The code box is not touched here.
+    ''' rather than the last loaded type. The code box is cleared too.
     ''' </summary>
     Private Sub LimpiarTapTipos()
+        txbCodigoTipo.ValordelControl = ""
         txbNombreTipo.ValordelControl = ""
         cbxEstadoTipo.ValordelControl = "V"
         cbxImpuesto.ValordelControl = 0
@@ -130,6 +132,7 @@ Public Class frmRetencionTipoReg
         ' Loaded can fire again when the control is re-added to the visual tree. This flag keeps
         ' the grid, images and data from being set up twice.
         If Not cargoForm Then
+            cargoForm = True
 
             CargarImagenesFormulario()
             CrearGrillaTipoRetencion()
@@ -143,7 +146,6 @@ Public Class frmRetencionTipoReg
             cbxImpuesto.ValordelControl = 0
             cbxTipoAplica.ValordelControl = 0
             Transacciones()
-            cargoForm = True
         End If
     End Sub
 
@@ -189,16 +191,21 @@ Public Class frmRetencionTipoReg
 
 
     Private Async Sub BtnGuardarTipo_Click(sender As Object, e As RoutedEventArgs)
-        Dim Ret = GetTipo()
-
         ' A positive Codigo means an existing type, so saving it is an update and needs
         ' PuedeModificar. New types are only gated by the Save button's enabled state.
-        If Ret.Codigo > 0 Then
+        If RetencionTipoActual.Codigo > 0 Then
             If Not PuedeModificar Then
                 PeldenixMensaje.Mostrar($"Transaccion no autorizada (2101) no se puede modificar el Tipo de Retención", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 Exit Sub
             End If
         End If
+
+        Dim Previo = RetencionTipoActual
+        Dim NombrePrevio = Previo.Nombre
+        Dim EstadoPrevio = Previo.Estado
+        Dim ImpuestoPrevio = Previo.TipoImpuesto
+        Dim AplicaPrevio = Previo.Aplica
+        Dim Ret = GetTipo()
 
         PeldenixCargando.SetCargando(Me, "Guardando...")
 
@@ -213,6 +220,10 @@ Public Class frmRetencionTipoReg
             Observable.Notify(TiposEventosObservables.ActualizarRetencionTipo)
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
+            Previo.Nombre = NombrePrevio
+            Previo.Estado = EstadoPrevio
+            Previo.TipoImpuesto = ImpuestoPrevio
+            Previo.Aplica = AplicaPrevio
             PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
