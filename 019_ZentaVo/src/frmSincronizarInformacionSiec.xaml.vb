@@ -327,6 +327,7 @@ Public Class frmSincronizarInformacionSiec
                     PeldenixMensaje.Mostrar("No se encontró el tipo de información a consultar.", "Consultar Información", MessageBoxButton.OK, MessageBoxImage.Warning)
             End Select
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "Error cargando Información", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
@@ -336,16 +337,20 @@ Public Class frmSincronizarInformacionSiec
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
 
         If Not cargoForm Then
+            cargoForm = True
             ' The images are set on first Loaded, not in the constructor, and they come from the
             ' AlbeNor assembly's resources.
             CargarImagenesBotones()
             PeldenixCargando.SetCargando(Me, $"Cargando Comprobantes...")
-            Await CargarCompobantes()
+            Try
+                Await CargarCompobantes()
+            Catch ex As Exception
+                PeldenixMensaje.Mostrar(ex.Message, "Error consultando comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
+            End Try
             PeldenixCargando.RemoveCargando(Me)
             ' Registered after the first voucher load completes, so a refresh event cannot arrive
             ' before the list exists.
             Observable.Attach(Me)
-            cargoForm = True
         End If
 
     End Sub
