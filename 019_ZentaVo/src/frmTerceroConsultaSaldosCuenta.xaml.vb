@@ -421,6 +421,7 @@ Public Class frmTerceroConsultaSaldosCuenta
         ' WPF can raise Loaded more than once for the same control, so this flag keeps loading and
         ' Observable.Attach to a single run.
         If cargoForm Then Return
+        cargoForm = True
 
 
         Helpers.ConfigurarControlTercero(txbNitDesde)
@@ -452,6 +453,7 @@ Public Class frmTerceroConsultaSaldosCuenta
                 pnlOpcionTerceros.Visibility = Visibility.Collapsed
                 pnlTitulo.Visibility = Visibility.Collapsed
                 txbNitHasta.Visibility = Visibility.Collapsed
+                CrearGrillaSaldoTercerosCuenta()
                 grillaSaldosTercerosCuenta.Titulo = "Saldos de Cuentas por Tercero"
             End If
 
@@ -496,7 +498,6 @@ Public Class frmTerceroConsultaSaldosCuenta
         ' Attaching only after loading has finished means observer notifications cannot reload
         ' lists while the initial loads are still awaited.
         Observable.Attach(Me)
-        cargoForm = True
     End Sub
 
 #End Region
