@@ -467,7 +467,7 @@ Partial Public Class frmTrasladoGenera
             Decimal.TryParse(txbValor.ValordelControl, MovimientoActual.Valor)
             ' Number, installment and due date from the picked open account take the place of the
             ' document number typed in the form.
-            If Not IsNothing(CuentaCPActual) Then
+            If Not IsNothing(CuentaCPActual) AndAlso Not String.IsNullOrWhiteSpace(CuentaCPActual.NumDoc) Then
                 MovimientoActual.NumeroFactura = CuentaCPActual.NumDoc
                 MovimientoActual.Cuota = CuentaCPActual.Cuota
                 MovimientoActual.FechaVencimiento = CuentaCPActual.FechaVence
