@@ -21,11 +21,10 @@ Partial Public Class frmTrasladoGenera
         Dim valor = txbDescripcion.ValordelControl
 
         ' A null, empty or whitespace-only description leaves the detail as it is. Any other
-        ' description replaces the detail on every entry, so text typed into the detail earlier is
-        ' overwritten by the description whenever the field is entered again. For example, with
-        ' description "Office transfer", a detail changed to "Rent" shows "Office transfer" on the
-        ' next entry.
-        If Not String.IsNullOrWhiteSpace(valor) Then
+        ' description fills the detail only while the detail is empty, so text typed or loaded into
+        ' the detail is kept when the field is entered again. For example, with description
+        ' "Office transfer", a detail changed to "Rent" still shows "Rent" on the next entry.
+        If Not String.IsNullOrWhiteSpace(valor) AndAlso String.IsNullOrWhiteSpace(txbDetalleMovimiento.ValordelControl) Then
             txbDetalleMovimiento.ValordelControl = valor
         End If
 
