@@ -15,13 +15,17 @@ Partial Public Class frmTrasladoGenera
 Inherits System.Windows.Controls.UserControl
 Implements IObserver
 
+    Private cargandoForm As Boolean
+
 #Region "Cargar form"
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
 
         ' Loaded can fire again when the control re-enters the visual tree; this flag keeps menus,
         ' handlers, the observer and the timer from being added twice.
-        If cargoForm = False Then
+        If cargoForm = False AndAlso cargandoForm = False Then
+            cargandoForm = True
+            Try
             CargarImagenesFormulario()
 
             'Cargamos los Traslado tipos con codigos y nombres.
@@ -80,6 +84,9 @@ Implements IObserver
             ' False and the next Loaded starts over.
             cargoForm = True
 
+            Finally
+                cargandoForm = False
+            End Try
         End If
     End Sub
 
