@@ -148,7 +148,7 @@ Public Class PopupItemEditor
             AlbeNor.PeldenixCargando.SetCargando(Me, "Cargando Productos...")
             Await CargarProductos()
         Catch ex As Exception
-
+            AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
         End Try
