@@ -155,7 +155,8 @@ Public Class UCInformacionGeneral
 
     End Sub
     ''' <summary>
-    ''' Focus moves to the first field on every Loaded, not only on the first one.
+    ''' Focus moves to the first field on every Loaded that does not end in a load error, not only
+    ''' on the first one. After a load error the catalogs are fetched again on the next Loaded.
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If Not cargoForm Then
@@ -181,10 +182,12 @@ Public Class UCInformacionGeneral
                 PeldenixCargando.SetText("Cargando Terceros...", Me)
                 Await CargarTerceros()
             Catch ex As Exception
+                PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Datos", MessageBoxButton.OK, MessageBoxImage.Error)
+                Return
             Finally
                 PeldenixCargando.RemoveCargando(Me)
             End Try
-            ' Runs after the loading overlay is gone, whether or not every catalog loaded.
+            ' Runs after the loading overlay is gone, once every catalog has been requested.
             If SolicitudEditar IsNot Nothing Then
 
                 CargarDatos(SolicitudEditar)
