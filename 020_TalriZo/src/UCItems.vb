@@ -15,8 +15,8 @@ Public Class UCItems
     Public Property SolicitudActual As PeldeFen.SolicitudContratacion
 
     ''' <summary>
-    ''' Set even when loading throws, so columns and lookups are loaded at most once, however often
-    ''' Loaded fires.
+    ''' Set only after a complete load, so columns and lookups are loaded once however often Loaded
+    ''' fires, and a load that throws is tried again on the next Loaded.
     ''' </summary>
     Private cargoForm As Boolean
     ''' <summary>
@@ -394,11 +394,12 @@ Public Class UCItems
 
     ''' <summary>
     ''' Renumbers from 1 with no gaps and keeps the existing relative order. OrderBy is stable, so
-    ''' equal values keep list order. For example, 1, 3, 4 after a removal become 1, 2, 3.
+    ''' equal values keep list order, and items not yet numbered (0) go last. For example, 1, 3, 4
+    ''' after a removal become 1, 2, 3.
     ''' </summary>
     Private Sub ReordenarItems()
         Dim orden As Integer = 1
-        For Each item In ListaItems.OrderBy(Function(x) x.Orden)
+        For Each item In ListaItems.OrderBy(Function(x) If(x.Orden <= 0, Integer.MaxValue, x.Orden))
             item.Orden = orden
             orden += 1
         Next
@@ -436,9 +437,13 @@ Public Class UCItems
                 Await CargarTipoItems()
                 Await CargarCuentasPresupuestales()
                 RefrescarGrilla()
+                cargoForm = True
             Catch ex As Exception
+                AlbeNor.PeldenixMensaje.Mostrar(ex.Message,
+                                                     "Error Cargando Datos",
+                                                     MessageBoxButton.OK,
+                                                     MessageBoxImage.Error)
             End Try
-            cargoForm = True
         End If
     End Sub
 
