@@ -71,7 +71,7 @@ Public Class UCNecesidad
                 PeldenixCargando.SetCargando(Me, "Cargando Municipios...")
                 Await CargarMunicipios()
             Catch ex As Exception
-
+                PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Municipios", MessageBoxButton.OK, MessageBoxImage.Error)
             Finally
                 PeldenixCargando.RemoveCargando(Me)
 
