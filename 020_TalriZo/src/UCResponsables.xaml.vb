@@ -124,6 +124,7 @@ Partial Public Class UCResponsables
             PeldenixCargando.SetCargando(Me, "Cargando Terceros...")
             Await CargarTerceros()
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "Error Cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
