@@ -82,6 +82,7 @@ Partial Public Class frmListaSolicitudes
         ' is shown again, so this flag keeps columns, the first load and the observer registration
         ' to a single run.
         If cargoForm Then Return
+        cargoForm = True
 
         CrearColumnasGrillaSolicitudes()
         CargarImagenesBotones()
@@ -93,7 +94,6 @@ Partial Public Class frmListaSolicitudes
         ' Registered only after the columns exist and the first load has finished, so a change
         ' event cannot fill the grid before it is set up.
         Observable.Attach(Me)
-        cargoForm = True
     End Sub
 
     ''' <summary>
