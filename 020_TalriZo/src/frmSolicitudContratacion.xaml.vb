@@ -156,6 +156,7 @@ Partial Public Class frmSolicitudContratacion
             Observable.Notify(TiposEventosObservables.ActualizarSolicitudesContratacion)
             PeldenixVentana.Cerrar(Nothing, Me)
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
