@@ -22,11 +22,12 @@ Public Class UCPresupuesto
             If Not SolicitudEditar Is Nothing Then
                 CargarDatos(SolicitudEditar)
             End If
+            ' Set only after a complete load, so a failed load is retried on a later Loaded.
+            cargoForm = True
         Catch ex As Exception
+            AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error cargando rubros", MessageBoxButton.OK, MessageBoxImage.Hand)
         Finally
             PeldenixCargando.RemoveCargando(Me)
-            ' Set even after an error, so a failed load is not retried on a later Loaded.
-            cargoForm = True
         End Try
     End Sub
     Private Async Function CargarRubros() As Task
