@@ -39,11 +39,11 @@ Public Class frmDespachosConsultaPendientes
         btnImprimir.IsEnabled = PermiteImprimir
         GridDespachosPendientes.MostrarBotonExportar = PermiteExportar
 
-        ' When this flag is off, both grouped options are disabled and rbtTodosPendientes is the
-        ' only choice left.
+        ' When this flag is off, rbtTodosPendientes is disabled and the query moves to the
+        ' grouped option by product (its Checked runs EligeTipoConsulta).
         If Not PermiteConsultarSinAgrupar Then
-            rbtPendienteXProd.IsEnabled = False
-            rbtPendienteXProdYBodeg.IsEnabled = False
+            rbtTodosPendientes.IsEnabled = False
+            rbtPendienteXProd.IsChecked = True
         End If
 
     End Sub
