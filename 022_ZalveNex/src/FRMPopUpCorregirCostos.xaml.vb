@@ -66,13 +66,23 @@ Public Class frmPopUpCorregirCostos
 
     Private Async Function TraeDatosDocumentosVenta() As Task(Of Boolean)
         PeldenixCargando.SetCargando(Me, "Aplicando Calculo y Consultando Datos de los Documentos...")
-        ' Only VE rows are fetched. A document listed on several rows is fetched and added once
-        ' per row. Documents whose fetch does not return OK are left out of the save list.
+        ' Only VE rows are fetched. A document listed on several rows is fetched and added once,
+        ' and each of its rows corrects that same copy. Documents whose fetch does not return OK
+        ' are left out of the save list.
+        Dim documentosTraidos As New Dictionary(Of String, DocumentoInventario)
         For Each item In Me.ListaDocumentosCosto
             If item.Tipodoc = "VE" Then
-                Dim docVenta = Await Task.Run(Function() ApiFacturacion.GetDocumentoPorSecuencial(item.SecDoc, "", 0, Nothing))
-                If docVenta.Item1.Resultado = ApiEstado.OK Then
-                    Dim documento = docVenta.Item2
+                Dim clave As String = $"{item.SecDoc}"
+                Dim documento As DocumentoInventario = Nothing
+                If Not documentosTraidos.TryGetValue(clave, documento) Then
+                    Dim docVenta = Await Task.Run(Function() ApiFacturacion.GetDocumentoPorSecuencial(item.SecDoc, "", 0, Nothing))
+                    If docVenta.Item1.Resultado = ApiEstado.OK Then
+                        documento = docVenta.Item2
+                        documentosTraidos.Add(clave, documento)
+                        Me.ListaDocumentosGuarda.Add(documento)
+                    End If
+                End If
+                If documento IsNot Nothing Then
                     For Each articulo In documento.Movimientos
                         ' Every movement with the same Item gets the new cost, not just the first
                         ' one.
@@ -80,7 +90,6 @@ Public Class frmPopUpCorregirCostos
                             articulo.Costo = item.NuevoCosto
                         End If
                     Next
-                    Me.ListaDocumentosGuarda.Add(documento)
                 End If
             End If
         Next
@@ -187,8 +196,8 @@ Public Class frmPopUpCorregirCostos
             PeldenixCargando.RemoveCargando(Me)
 
             If resp.Item1.Resultado = ApiEstado.OK Then
-                ' The list is replaced only on an OK response. On any other result the previous
-                ' rows stay loaded.
+                ' The list is replaced on an OK response. On any other result the previous rows
+                ' are cleared and the error is shown.
                 Me.ListaDocumentosCosto = resp.Item2
                 If Me.ListaDocumentosCosto.Count > 0 Then
                     Me.GridDocumentosCostos.Datos = Me.ListaDocumentosCosto
@@ -197,6 +206,11 @@ Public Class frmPopUpCorregirCostos
                     Me.GridDocumentosCostos.Datos = Nothing
                     txbFechaDesde.Enfocar()
                 End If
+            Else
+                Me.ListaDocumentosCosto = New List(Of ConsultaCostosDocumentos)
+                Me.ListaDocumentosGuarda = New List(Of DocumentoInventario)
+                Me.GridDocumentosCostos.Datos = Nothing
+                PeldenixMensaje.Mostrar(resp.Item1.DetalleTexto, "Error Consultando Documentos", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Else
             PeldenixMensaje.Mostrar(mensaje, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -218,21 +232,18 @@ Public Class frmPopUpCorregirCostos
             ' results.
             For i = 0 To Me.ListaDocumentosCosto.Count - 1
                 Dim doc = Me.ListaDocumentosCosto(i)
-                ' The unit cost is seeded from the first row, and again from any later row while
-                ' it is still zero. CO and EN rows give Costo divided by Cantidad. Any other type
-                ' gives its Costo unchanged.
-                If costoUnitario = 0 Then
-                    If doc.Tipodoc = "CO" Or doc.Tipodoc = "EN" Then
-                        costoUnitario = Math.Round(doc.Costo / doc.Cantidad, 2)
-                    Else
-                        costoUnitario = doc.Costo
-                    End If
+                ' The unit cost is seeded from the first row with a quantity, and again from any
+                ' later row while it is still zero. Every type gives Costo divided by Cantidad.
+                If costoUnitario = 0 AndAlso doc.Cantidad <> 0 Then
+                    costoUnitario = Math.Round(doc.Costo / doc.Cantidad, 2)
                 End If
                 If doc.Tipodoc = "CO" Then
                     ' A purchase's NuevoCosto is zeroed so it adds nothing to totalCosto. Its
                     ' Costo becomes the unit cost for every VE row after it until the next CO.
                     doc.NuevoCosto = 0
-                    costoUnitario = Math.Round(doc.Costo / doc.Cantidad, 2)
+                    If doc.Cantidad <> 0 Then
+                        costoUnitario = Math.Round(doc.Costo / doc.Cantidad, 2)
+                    End If
                 ElseIf doc.Tipodoc = "VE" Then
                     ' For example, a CO row with Costo 1000 and Cantidad 3 gives a unit cost of
                     ' 333.33. A following VE row with Cantidad 2 then gets 666.66.
