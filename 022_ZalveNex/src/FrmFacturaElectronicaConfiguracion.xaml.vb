@@ -53,8 +53,9 @@ Public Class frmFacturaElectronicaConfiguracion
         PeldenixCargando.SetCargando(Me, "Cargando...")
         ' CargarConfiguracion catches every exception, so RemoveCargando is always reached and the
         ' loading overlay always goes away.
-        Await CargarConfiguracion()
+        Dim cargado = Await CargarConfiguracion()
         PeldenixCargando.RemoveCargando(Me)
+        If Not cargado Then PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Async Function CargarConfiguracion() As Task(Of Boolean)
@@ -77,8 +78,11 @@ Public Class frmFacturaElectronicaConfiguracion
                 End If
             Else
                 PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando Configuración de Factura Electronica", MessageBoxButton.OK, MessageBoxImage.Error)
+                Return False
             End If
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "Error consultando Configuración de Factura Electronica", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return False
         End Try
 
         Return True
@@ -91,17 +95,22 @@ Public Class frmFacturaElectronicaConfiguracion
 
         PeldenixCargando.SetCargando(Me, "Guardando...")
 
-        Dim response = Await Task.Run(Function()
-                                          Return ApiFacturacion.GuardarConfiguracionFacturaElectronica(config)
-                                      End Function)
+        Try
+            Dim response = Await Task.Run(Function()
+                                              Return ApiFacturacion.GuardarConfiguracionFacturaElectronica(config)
+                                          End Function)
 
-        PeldenixCargando.RemoveCargando(Me)
+            PeldenixCargando.RemoveCargando(Me)
 
-        If response.Item1.Resultado = 0 Then
-            PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
-        Else
-            PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
-        End If
+            If response.Item1.Resultado = 0 Then
+                PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
+            Else
+                PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            End If
+        Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(ex.Message, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
 
     End Sub
 End Class
