@@ -553,6 +553,8 @@ Public Class frmImportarDocumentosXML
         infoProd = res.Item2
         perfilesConfig = infoProd?.ImpuestosConfig?.PerfilImpConfig
 
+        If item.Impuestos Is Nothing Then Return resultado
+
         ' With no tax profile, every item tax becomes cost, so none is kept as a separate tax.
         If perfilesConfig Is Nothing Then
             resultado.CostoFinal += item.Impuestos.Sum(Function(i) i.ValorImpuesto)
