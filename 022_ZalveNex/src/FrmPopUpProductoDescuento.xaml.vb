@@ -37,8 +37,8 @@ Public Class frmPopUpProductoDescuento
         Decimal.TryParse(txbPrecioUnitario.ValordelControl, decPrecio)
         Decimal.TryParse(txbPorceDesc.ValordelControl, decDescuento)
 
-        ' An empty, non-numeric or zero price or discount shows 0.
-        If decPrecio = 0 OrElse decDescuento = 0 Then
+        ' An empty, non-numeric or zero price shows 0.
+        If decPrecio = 0 Then
             txbResultado.ValordelControl = 0
             Exit Sub
         End If
