@@ -22,11 +22,11 @@ Partial Public Class frmProductoPromocionesCrear
         Try
             Dim ListIncluye As New List(Of Long)
             Dim listExcluye As New List(Of Long)
-            ' A null or malformed TerceroIncluye throws here, before the combos are cleared below,
-            ' so they keep the previous promotion's customers.
-            Dim CodTercero As TerceroIncluye = Newtonsoft.Json.JsonConvert.DeserializeObject(Of TerceroIncluye)(promocion.TerceroIncluye)
+            ' The combos are cleared before reading TerceroIncluye, so a null or malformed value
+            ' leaves them empty instead of keeping the previous promotion's customers.
             CbxTerceroI.EditValue = Nothing
             CbxTerceroE.EditValue = Nothing
+            Dim CodTercero As TerceroIncluye = Newtonsoft.Json.JsonConvert.DeserializeObject(Of TerceroIncluye)(promocion.TerceroIncluye)
 
             ' A "0" among the included codes is the marker for all customers (GetPromocion writes
             ' it that way), so it selects every item instead of adding a code.
@@ -91,9 +91,8 @@ Partial Public Class frmProductoPromocionesCrear
 
     Private Sub SetImpuestoCondicionadoConfiguracion(tipoIvaCondicionadoConfiguracion As TipoIvaCondicionadoConfiguracion)
         cbxTipo.ValordelControl = tipoIvaCondicionadoConfiguracion.TipoProd
-        ' Here the box is checked when Presenta is 0, while SetProductosPromociones checks it when
-        ' Presenta is not 0.
-        chbPresentacion.IsChecked = tipoIvaCondicionadoConfiguracion.Presenta = 0
+        ' As in SetProductosPromociones, the box is checked when Presenta is not 0.
+        chbPresentacion.IsChecked = tipoIvaCondicionadoConfiguracion.Presenta <> 0
         cbxPresentacion.ValordelControl = tipoIvaCondicionadoConfiguracion.Presenta
         chbPromoXcantidad.IsChecked = tipoIvaCondicionadoConfiguracion.PorCantidad
         txbDesde.ValordelControl = tipoIvaCondicionadoConfiguracion.CantMin
