@@ -284,13 +284,13 @@ Public Class frmVentasProductos
             ' clears the IVA choice.
             chbIncluirIva.IsEnabled = True
         Else
+            chbIncluirIva.IsEnabled = False
+            chbIncluirIva.IsChecked = False
             gridVentas.grid.Columns(2).Visible = True
             gridVentas.grid.Columns(3).Visible = True
             gridVentas.grid.Columns.Item("BaseCalculo").Visible = False
             gridVentas.grid.Columns.Item("BaseCalculoSinIva").Visible = False
             chbTotalesVendedor.Content = "Ventas Totales por Vendedor para Comisiones"
-            chbIncluirIva.IsEnabled = False
-            chbIncluirIva.IsChecked = False
         End If
         ' The totals change with this option, so the data is reloaded rather than only hidden or
         ' shown.
