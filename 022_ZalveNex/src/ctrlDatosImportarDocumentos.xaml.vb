@@ -42,9 +42,9 @@ Public Class ctrlDatosImportarDocumentos
     Private Sub txbFormaPago_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)
         If Not IsNothing(txbFormaPago.ItemSeleccionado) Then
             Dim fp = DirectCast(txbFormaPago.ItemSeleccionado, ZalvaBex.FormaPago)
-            ' Counts from the system clock, not Parametros.FechaTrabajo. For example, DiasPago =
-            ' 30 gives now plus 30 days, time of day included.
-            txbFechaVence.ValordelControl = DateTime.Now.AddDays(fp.DiasPago)
+            ' Counts from Parametros.FechaTrabajo. For example, DiasPago =
+            ' 30 gives the work date plus 30 days.
+            txbFechaVence.ValordelControl = Parametros.FechaTrabajo.AddDays(fp.DiasPago)
 
         End If
 
