@@ -154,7 +154,7 @@ Partial Public Class ctrlMovimientoItem
                 End If
                 If (MovimientoActual.ValorTotal > 0 And MovimientoActual.Cantidad = 0) Then
                     MovimientoActual.ValUnidadOriginal = MovimientoActual.ValorTotal
-                    copiaMovimientoActual.ValUnidadOriginal = MovimientoActual.ValUnidad
+                    copiaMovimientoActual.ValUnidadOriginal = MovimientoActual.ValorTotal
                 End If
                 txbPrecioUnitario.ValordelControl = MovimientoActual.ValUnidadOriginal
             End If
