@@ -390,7 +390,7 @@ Partial Public Class ctrlMovimientoItem
 
             ' se recorre la lista de movimientos, haciendo una proyeccion de seriales y lotes del mismo item a agregar
             For Each mov In ControlDocumento.ListaMovimientos
-                Dim codigoP As String = ControlDocumento.DatosProducto.Codigo
+                Dim codigoP As String = mov.Producto
                 Dim numItem As Int16 = mov.Item
                 If manejaSerie Then
                     If Not String.IsNullOrWhiteSpace(mov.TextoSeriales) Then
