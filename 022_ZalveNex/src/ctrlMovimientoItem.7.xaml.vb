@@ -158,9 +158,12 @@ Partial Public Class ctrlMovimientoItem
                 CargarlistaImpSaludableEditado()
             End If
             ValidarIndividualizado()
+        Else
+            PeldenixMensaje.Mostrar(res.DetalleTexto, "Error Consultando el Producto")
+            Return False
         End If
 
-        ' Every path that reaches here returns True, including when the product was not loaded.
+        ' Every path that reaches here returns True; a product that was not loaded returns False above.
         Return True
 
     End Function
@@ -230,7 +233,7 @@ Partial Public Class ctrlMovimientoItem
 
                 End If
                 ' Conditional tax is looked up only for online sales. An empty result hides the
-                ' icon but leaves any earlier ImpuestoCondicionado on the line. A failed call
+                ' icon and clears any earlier ImpuestoCondicionado on the line. A failed call
                 ' changes nothing.
                 If TipoDoc = "VE" Then
                     If Not ModoOffline Then
@@ -246,6 +249,7 @@ Partial Public Class ctrlMovimientoItem
 
                                 Else
                                     ImgDian.Visibility = Windows.Visibility.Collapsed
+                                    MovimientoActual.ImpuestoCondicionado = Nothing
 
                                 End If
                             End If
