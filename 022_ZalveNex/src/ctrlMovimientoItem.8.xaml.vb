@@ -75,7 +75,13 @@ Partial Public Class ctrlMovimientoItem
                                     TxbProducto.ErrorControl("El producto no fue encontrado")
                                 End If
                             Else
-                                If IsNothing(TxbProducto.ItemSeleccionado) Then TxbProducto.ErrorControl("El producto no fue encontrado")
+                                TxbProducto.ValidarControl()
+                                If Not IsNothing(TxbProducto.ItemSeleccionado) Then
+                                    Await CargarProducto(tCodigo)
+                                    TxbProducto.MoveToNextUIElement(e)
+                                Else
+                                    TxbProducto.ErrorControl("El producto no fue encontrado")
+                                End If
                             End If
                         Else
                             PeldenixCargando.SetCargando(Me, "Buscando...")
@@ -131,6 +137,8 @@ Partial Public Class ctrlMovimientoItem
                                 End If
                             Else
                                 'Hubo un error en la busqueda del producto
+                                PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Buscando el Producto")
+                                TxbProducto.Enfocar()
 
                             End If
 
