@@ -19,7 +19,7 @@ Partial Public Class ctrlMovimientoItem
 
             Dim resRespuesta = Await Task.Run(Function() ApiFacturacion.GetDatosProducto(itExistencia.CodigoProducto))
 
-            ' A failed lookup adds no error for this component.
+            ' A failed lookup adds an error for this component.
             If resRespuesta.Item1.Resultado = ApiEstado.OK Then
                 Dim productoTmp As Producto = resRespuesta.Item2
 
@@ -69,6 +69,8 @@ Partial Public Class ctrlMovimientoItem
                     ' stock.
                     listaErrores.Add(New ErrorObjeto With {.Codigo = productoTmp.Codigo, .Nombre = productoTmp.Nombre, .Descripcion = "Producto Excede Existencia"})
                 End If
+            Else
+                listaErrores.Add(New ErrorObjeto With {.Codigo = itExistencia.CodigoProducto, .Descripcion = "No se pudo consultar el producto"})
             End If
         Next
 
