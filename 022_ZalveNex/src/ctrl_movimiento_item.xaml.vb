@@ -87,8 +87,8 @@ Partial Public Class ctrlMovimientoItem
         Else
             PeldenixMensaje.Mostrar(resp.DetalleTexto(), "Error cargando Productos y Existencias", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
-        ' Returns True even when the load failed; errors are only shown to the user.
-        return true
+        ' Returns True only when the load succeeded; errors are shown to the user.
+        return resp.Resultado = ApiEstado.OK
     End function
 
     Private Async Sub TxbProducto_AbriendoBusqueda(sender As Object, e As CancelEventArgs)
@@ -109,6 +109,7 @@ Partial Public Class ctrlMovimientoItem
                     PeldenixCargando.SetCargando(Me, "Cargando Existencias...")
                     Dim Carga = Await CargarProductosyExistencias(CodBod)
                     PeldenixCargando.RemoveCargando(Me)
+                    If Not Carga Then Exit Sub
                     BodegaAnterior = CodBod
                 End If
                 Dim frmProd As New frmProductoBusqueda With {.ListadoProductos = ListaProductosPorBodega}
