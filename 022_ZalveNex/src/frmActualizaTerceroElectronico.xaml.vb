@@ -72,9 +72,18 @@ Partial Public Class frmActualizaTerceroElectronico
             If ReponseGestion.Resultado = 0 Then
                 ' While the reload runs, ListaTerceros is empty rather than holding the list from
                 ' before the save.
+                Dim listaAnterior = ApiGeneral.ListaTerceros
                 ApiGeneral.ListaTerceros = New List(Of Cliente)
                 PeldenixCargando.SetCargando(Me, "Cargando Terceros...")
                 Dim respuestaTerceros = Await Task.Run(Function() ApiGeneral.GetTercero(0L, Nothing, Nothing))
+                If IsNothing(respuestaTerceros.Item2) OrElse respuestaTerceros.Item2.Count = 0 Then
+                    ApiGeneral.ListaTerceros = listaAnterior
+                    PeldenixCargando.RemoveCargando(Me)
+                    PeldenixMensaje.Mostrar("Tercero guardado, pero no se pudo recargar el listado de terceros", "ERROR",
+                        MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixVentana.Cerrar(True, Me)
+                    Return
+                End If
                 ApiGeneral.ListaTerceros = respuestaTerceros.Item2
 
                 ' Notify only after ListaTerceros holds the reloaded list, so listeners read the
