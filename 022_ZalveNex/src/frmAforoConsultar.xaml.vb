@@ -213,9 +213,11 @@ Partial Public Class frmAforoConsultar
 
         PeldenixCargando.RemoveCargando(Me)
 
-        ' Only the returned list is checked. When it is Nothing or empty, nothing is printed and
-        ' no message is shown.
-        If Not IsNothing(respuesta.Item2) Then
+        ' An error status is shown to the user. When the list is Nothing or empty, nothing is
+        ' printed and no message is shown.
+        If respuesta.Item1.Resultado <> ApiEstado.OK Then
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+        ElseIf Not IsNothing(respuesta.Item2) Then
             If respuesta.Item2.Count > 0 Then
 
                 PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
