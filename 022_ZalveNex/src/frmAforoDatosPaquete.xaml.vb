@@ -141,8 +141,9 @@ Public Class frmAforoDatosPaquete
         SetCargando(Me, "Cargando Empaques...")
         ' The catalog must load before SetDatosPaquete, because CargarEmpaques selects the
         ' first entry and would otherwise overwrite the saved Empaque.
-        Await CargarEmpaques()
+        Dim EmpaquesCargados = Await CargarEmpaques()
         RemoveCargando(Me)
+        If Not EmpaquesCargados Then Exit Sub
         If Not IsNothing(PaqueteActual) Then
             If PaqueteActual.Item > 0 Then
                 SetDatosPaquete()
@@ -172,7 +173,8 @@ Public Class frmAforoDatosPaquete
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
             Case TiposEventosObservables.CAMBIO_DE_TEMA
-                Await CargarEmpaques()
+                Dim EmpaqueSeleccionado = cbxEmpaque.ValordelControl
+                If Await CargarEmpaques() AndAlso Not IsNothing(EmpaqueSeleccionado) Then cbxEmpaque.ValordelControl = EmpaqueSeleccionado
         End Select
     End Sub
 
@@ -186,6 +188,7 @@ Public Class frmAforoDatosPaquete
                 PeldenixMensaje.Mostrar("La Tabla de Catalogo cl_empaque_aforos no existe o no tiene datos", "", MessageBoxButton.OK, MessageBoxImage.Error)
                 ' An empty catalog closes the dialog with Nothing, the same result as Salir.
                 Cerrar(Nothing, Me)
+                Return False
             End If
         Else
             PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
