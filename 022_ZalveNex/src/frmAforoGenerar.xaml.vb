@@ -122,6 +122,7 @@ Public Class frmAforoGenerar
                 ' ListaPaquetes. First throws if no package matches.
                 Dim PaqueteBusq As AforoDetalle = ListaPaquetes.Where(Function(p) p.Item = Paquete.Item).First
                 PaqueteBusq.ListaProductos.Add(it)
+                ListaMovimientosTercero.Remove(it)
 
                 Dim Texto As String = ""
                 Dim Cantidad As Integer = 0
@@ -143,6 +144,10 @@ Public Class frmAforoGenerar
                 PaqueteBusq.Peso = Peso / 1000
                 PaqueteBusq.Valor = Valor
             Next
+
+            gridDocumentos.Datos = Nothing
+            gridDocumentos.Datos = ListaMovimientosTercero
+            gridDocumentos.grid.ExpandAllGroups()
 
             ctrPaquetes.Items.Refresh()
 
