@@ -288,6 +288,10 @@ Public Class frmBodegasUbicaciones
         If Not IsNothing(UbicacionPrincipalActual) AndAlso Not IsNothing(gridUbicacionPrincipal.ItemSeleccionado) Then
             Dim ubicacionPrincipal As BodegaUbicacion = gridUbicacionPrincipal.ItemSeleccionado()
             Dim result = ApiFacturacion.EliminarBodegaUbicaciones(ubicacionPrincipal.Secuencial)
+            If result.Item1.Resultado <> ApiEstado.OK Then
+                PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
+                Exit Sub
+            End If
             ' The row object taken from the grid is the one removed, so it must be the same
             ' instance held in ListaBodegaUbicacion.
             ListaBodegaUbicacion.Remove(ubicacionPrincipal)
@@ -295,6 +299,11 @@ Public Class frmBodegasUbicaciones
             ' see a changed value and redraw without the removed row.
             gridUbicacionPrincipal.Datos = Nothing
             gridUbicacionPrincipal.Datos = ListaBodegaUbicacion
+            txbDescripcionPrincipal.ValordelControl = ""
+            ' A fresh object is put in place so the next Agregar creates a new main location rather
+            ' than resending the deleted one.
+            UbicacionPrincipalActual = New BodegaUbicacion
+            btnEliminarPricipal.IsEnabled = False
         End If
     End Sub
 
@@ -304,6 +313,10 @@ Public Class frmBodegasUbicaciones
             ' A specific location is identified by its parent Secuencial together with its Codigo,
             ' so the same code may appear under different main locations.
             Dim result = ApiFacturacion.EliminarBodegaUbicacionesEspecificas(ubicacionEspecifica.SecUbicacion, ubicacionEspecifica.Codigo)
+            If result.Item1.Resultado <> ApiEstado.OK Then
+                PeldenixMensaje.Mostrar(result.Item1.DetalleTexto, "Error")
+                Exit Sub
+            End If
             ListaBodegaUbicacionEspecificas.Remove(ubicacionEspecifica)
             gridUbicacionEspecifica.Datos = Nothing
             gridUbicacionEspecifica.Datos = ListaBodegaUbicacionEspecificas
@@ -336,11 +349,6 @@ Public Class frmBodegasUbicaciones
 
     Private Sub btnEliminarPricipal_Click(sender As Object, e As RoutedEventArgs)
         QuitarUbicacionPrincipal()
-        txbDescripcionPrincipal.ValordelControl = ""
-        ' A fresh object is put in place so the next Agregar creates a new main location rather
-        ' than resending the deleted one.
-        UbicacionPrincipalActual = New BodegaUbicacion
-        btnEliminarPricipal.IsEnabled = False
     End Sub
 
     Private Sub btnEliminarEspecifica_Click(sender As Object, e As RoutedEventArgs)
@@ -473,6 +481,9 @@ Public Class frmBodegasUbicaciones
     End Sub
 
     Private Async Sub BtnAgregarPrincipal_Click(sender As Object, e As RoutedEventArgs)
+        If BodegaActual.Codigo <= 0 Then
+            Exit Sub
+        End If
         Dim ubicacion As BodegaUbicacion = GetUbicacionPrincipal()
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim result = Await Task.Run(Function() ApiFacturacion.GuardarBodegaUbicaciones(ubicacion))
@@ -492,6 +503,9 @@ Public Class frmBodegasUbicaciones
     End Sub
 
     Private Async Sub BtnAgregarEspecifica_Click(sender As Object, e As RoutedEventArgs)
+        If IsNothing(gridUbicacionPrincipal.ItemSeleccionado) Then
+            Exit Sub
+        End If
         Dim ubicacion As BodegaUbicacionEspecifica = GetUbicacionEspecifica()
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim result = Await Task.Run(Function() ApiFacturacion.GuardarBodegaUbicacionesEspecificas(ubicacion))
@@ -593,6 +607,14 @@ Public Class frmBodegasUbicaciones
         Dim lista As List(Of Bodegas)
         PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
         Dim result = ApiFacturacion.GetBodegas(0, 0, Nothing, True)
+        If result.Item1.Resultado <> ApiEstado.OK Then
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(result.Item1.DetalleTexto,
+                                 "Error cargando Bodegas",
+                                 MessageBoxButton.OK,
+                                 MessageBoxImage.Error)
+            Exit Sub
+        End If
         lista = result.Item2
 
         ' The report is built off the UI thread. The loading overlay stays up until it is ready.
