@@ -106,7 +106,7 @@ Public Class frmBuscarDocumentoAuxiliar
             End Select
 
         Catch ex As Exception
-
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
