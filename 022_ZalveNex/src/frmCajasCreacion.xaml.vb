@@ -181,11 +181,13 @@ Public Class frmCajasCreacion
 
     Public Async Function CargarCajas() As Task(Of Boolean)
         Dim Respt As (Resp As ApiResponse, lista As List(Of Caja)) = Await Task.Run(Function() GetCajas(0, 0, Nothing, 0))
-        ' On failure the previous list and grid are kept, and no message is shown.
+        ' On failure the previous list and grid are kept, and an error message is shown.
         If Respt.Resp.Resultado = ApiEstado.Ok Then
             ListaCajas = Respt.lista
             gridCajas.Datos = Nothing
             gridCajas.Datos = ListaCajas
+        Else
+            PeldenixMensaje.Mostrar(Respt.Resp.DetalleTexto, "Error consultando cajas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
