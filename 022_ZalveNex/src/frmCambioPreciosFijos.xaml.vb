@@ -141,6 +141,7 @@ Public Class frmCambioPreciosFijos
         txbFactor.ValordelControl = 0
 
         gridListaPrecioProducto.Datos = Nothing
+        ListaPreciosProductos = New List(Of PreciosFijosProductos)
 
         btnCalcular.IsEnabled = False
         btnExportar.IsEnabled = False
@@ -197,13 +198,17 @@ Public Class frmCambioPreciosFijos
 
         If response.Item1.Resultado = ApiEstado.OK Then
             ListaPreciosProductos = response.Item2
-            ' When the result is empty, the grid and buttons are left as they were, but the list
-            ' is still replaced by the empty result.
+            ' When the result is empty, the grid is cleared and Calcular and Exportar are disabled,
+            ' and the list is replaced by the empty result.
             If ListaPreciosProductos.Count > 0 Then
                 btnExportar.IsEnabled = True
                 ValidaTransacciones()
                 btnCalcular.IsEnabled = True
                 gridListaPrecioProducto.Datos = ListaPreciosProductos
+            Else
+                gridListaPrecioProducto.Datos = Nothing
+                btnExportar.IsEnabled = False
+                btnCalcular.IsEnabled = False
             End If
         Else
             PeldenixMensaje.Mostrar(response.Item1.DetalleTexto(), "Error cargando Lista de Precios de Productos", MessageBoxButton.OK, MessageBoxImage.Error)
