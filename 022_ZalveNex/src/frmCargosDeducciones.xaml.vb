@@ -135,10 +135,11 @@ Public Class frmCargosDeducciones
 
         If Not IsNothing(cuenta) Then
 
-            ' Accounts with TerCuenta "R" disable automatic calculation. The box is not unchecked
+            ' Accounts with TerCuenta "R" disable automatic calculation. The box is also unchecked
             ' here.
             If cuenta.TerCuenta = "R" Then
 
+                chbCalcula.IsChecked = False
                 chbCalcula.IsEnabled = False
 
             Else
@@ -525,11 +526,12 @@ Public Class frmCargosDeducciones
 
     Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim ConceptoBuscar As CargoDeduccionesConcepto = GetCargoDeduccion()
+        Dim codigoBuscar As Integer
+        Integer.TryParse(txbCodigo.ValordelControl, codigoBuscar)
 
         ' A code already in the list means an existing concept is being changed, which needs
         ' permission 3031.
-        If ListaConceptos.Where(Function(a) a.Codigo = ConceptoBuscar.Codigo).Count > 0 Then
+        If ListaConceptos.Where(Function(a) a.Codigo = codigoBuscar).Count > 0 Then
 
             If Not PuedeModificar Then
 
@@ -539,6 +541,8 @@ Public Class frmCargosDeducciones
             End If
 
         End If
+
+        Dim ConceptoBuscar As CargoDeduccionesConcepto = GetCargoDeduccion()
 
         If Not IsNothing(ConceptoBuscar) Then
 
