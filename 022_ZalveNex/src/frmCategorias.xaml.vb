@@ -86,11 +86,12 @@ Public Class frmCategorias
     End Sub
 
     ''' <summary>
-    ''' Values are written into CategoriaActual rather than a new object, so properties not set
+    ''' Values are written into a copy of CategoriaActual rather than a new object, so properties not set
     ''' here, such as NumeroProductos, keep whatever the last loaded category had. Limpiar does not
     ''' replace CategoriaActual.
     ''' </summary>
     Private Function GetCategoria() As Categorias
+        CategoriaActual = Helper.JsonCastObject(Of Categorias)(CategoriaActual)
         CategoriaActual.CodigoCategoria = txbCodigo.ValordelControl
         CategoriaActual.NombreCategoria = txbNombre.ValordelControl
         CategoriaActual.Descripcion = txbDescripcion.ValordelControl
@@ -527,9 +528,9 @@ Public Class frmCategorias
         If CategoriaActual.CodigoCategoria > 0 Then
             If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar la Categoria", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                ' Called directly rather than through Task.Run as saving is, so the screen waits
-                ' on this call.
-                Dim Resultado = ApiFacturacion.EliminarCategoria(CategoriaActual.CodigoCategoria)
+                ' Deleting runs off the UI thread, as saving does.
+                Dim CodigoEliminar = CategoriaActual.CodigoCategoria
+                Dim Resultado = Await Task.Run(Function() ApiFacturacion.EliminarCategoria(CodigoEliminar))
                 PeldenixCargando.RemoveCargando(Me)
                 If Resultado.Item1.Resultado = 0 Then
                     Limpiar()
