@@ -342,6 +342,7 @@ Public Class frmComisionVendedorCartera
 
             If resp.Item1.Resultado = ApiEstado.Ok Then
                 listaComisiones = resp.Item2
+                btnImprimir.IsEnabled = True
                 If listaComisiones.Count > 0 Then
                     ' Keeping the list in listaComisiones lets Imprimir use the same rows shown in
                     ' the grid.
@@ -429,6 +430,10 @@ Public Class frmComisionVendedorCartera
 
         If chbUsarVendedorFactura.IsChecked Then
             parametrosReporte += "Utilizar vendedor de la factura como cobrador,"
+        End If
+
+        If error1 Then
+            Exit Sub
         End If
 
         PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
