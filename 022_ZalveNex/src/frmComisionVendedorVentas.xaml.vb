@@ -369,7 +369,7 @@ Public Class frmComisionVendedorVentas
                                         ' of 1,000 the base would be -200, so 0 is stored.
                                         RowComision.BaseCalculo = IIf(BaseCalculo < 0, 0, BaseCalculo)
 
-                                        Dim ValorComision = 0
+                                        Dim ValorComision As Decimal = 0
 
                                         If row.Porcentaje > 0 Then
                                             ' The percentage is stored as a whole number. At 5% on
