@@ -43,7 +43,7 @@ Public Class frmConfigFacturacionElectronicaPos
     Private Sub CargarComprobantesOficina()
         If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
             Dim oficinaFac = CInt(txbOficina.ValordelControl)
-            Dim ListaComprbantesOficina = ListaComprobantes.Where(Function(r) r.Oficina = oficinaFac And r.ListaComprobanteResDian.Where(Function(res) res.TipoFactura = 4 Or res.TipoFactura = 7 And res.Vigente).ToList.Count > 0).ToList
+            Dim ListaComprbantesOficina = ListaComprobantes.Where(Function(r) r.Oficina = oficinaFac AndAlso r.ListaComprobanteResDian IsNot Nothing AndAlso r.ListaComprobanteResDian.Where(Function(res) (res.TipoFactura = 4 Or res.TipoFactura = 7) And res.Vigente).ToList.Count > 0).ToList
             txbTipo.ListaDatos = ListaComprbantesOficina
             BuscarPosElectronica(oficinaFac)
         Else
@@ -177,6 +177,7 @@ Public Class frmConfigFacturacionElectronicaPos
             Await CargarPosElectronico()
         Else
             PeldenixMensaje.Mostrar(data.DetalleTexto, "No se pudo guardar la configuracion pos electronica", MessageBoxButton.OK, MessageBoxImage.Error)
+            Await CargarPosElectronico()
         End If
         ' The form is cleared after every save attempt, whether it succeeded or failed.
         LimpiarPosFacturaElectronica()
@@ -188,7 +189,8 @@ Public Class frmConfigFacturacionElectronicaPos
         If PosFacturaElectronicaActual.Oficina <= 0 Then PeldenixMensaje.Mostrar("Se debe seleccionar una configuracion", "Error", MessageBoxButton.OK, MessageBoxImage.Information) : Exit Sub
         If PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar la configuracion de pos electronica?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
             PeldenixCargando.SetCargando(Me, "Eliminando...")
-            Dim data = ApiPos.EliminarPosFacturaElectronica(PosFacturaElectronicaActual.Oficina)
+            Dim oficinaEliminar = PosFacturaElectronicaActual.Oficina
+            Dim data = Await Task.Run(Function() ApiPos.EliminarPosFacturaElectronica(oficinaEliminar))
             PeldenixCargando.RemoveCargando(Me)
             If data.Resultado = ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(data.DetalleTexto, "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
