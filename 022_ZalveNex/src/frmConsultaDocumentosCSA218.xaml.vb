@@ -84,9 +84,8 @@ Public Class frmConsultaDocumentosCSA218
             criterio = "(False)"
         End If
         gridDocumentos.grid.FilterString = criterio.Trim
-        ' In effect, resending is enabled only when the unsent box is checked, whatever the sent
-        ' box says.
-        If chbDocumentoNoEnviado.Seleccionado Then
+        ' Resending is enabled only when the unsent box is checked and the sent box is not.
+        If chbDocumentoNoEnviado.Seleccionado AndAlso Not chbOk.Seleccionado Then
             btnReenviar.IsEnabled = True
         Else
             btnReenviar.IsEnabled = puedeReenviar
@@ -165,12 +164,16 @@ Public Class frmConsultaDocumentosCSA218
         Await ConsultarDocumentos()
     End Sub
     ''' <summary>
-    ''' The two date texts are converted with CDate, so the call fails if either text is not a valid
-    ''' date. This always returns True, whatever the result.
+    ''' The two date texts are converted with CDate. If either text is not a valid date, a message is
+    ''' shown and False is returned. Otherwise this returns True, whatever the result.
     ''' </summary>
     Private Async Function ConsultarDocumentos() As Task(Of Boolean)
         FechaDesde = txbFechaDesde.ValordelControl
         FechaHasta = txbFechaHasta.ValordelControl
+        If Not IsDate(FechaDesde) OrElse Not IsDate(FechaHasta) Then
+            PeldenixMensaje.Mostrar("Fecha no válida", "Error consultando Documentos", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return False
+        End If
         PeldenixCargando.SetCargando(Me, "Cargando Documentos...")
         Dim apiresult As (apires As ApiResponse, ListaDocumentos As List(Of DocumentoInventarioConsulta)) =
         Await Task.Run(Function() ApiFacturacion.GetDocumentosInventarioBusqueda(CDate(FechaDesde), CDate(FechaHasta), Nothing, "VE", Nothing, Nothing, Nothing, Nothing, Nothing, True))
