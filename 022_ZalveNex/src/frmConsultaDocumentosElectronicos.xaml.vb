@@ -100,10 +100,10 @@ Public Class frmConsultaDocumentosElectronicos
             ' BaseDirectory ends with a separator, so LogsJson becomes a folder inside the
             ' application directory.
             Dim RutaLogsJson As String = String.Format("{0}LogsJson", AppDomain.CurrentDomain.BaseDirectory)
-            ' hh is the 12-hour clock, so 03:04:05 in the morning and in the afternoon give the
-            ' same name on the same day. Two saves of one document within the same second also
+            ' HH is the 24-hour clock, so morning and afternoon saves on the same day get
+            ' different names. Two saves of one document within the same second still
             ' collide.
-            Dim NombreFile As String = String.Format("{0}_{1:dd-MM-yyyy_hh-mm-ss}", documento.Doc, DateTime.Now)
+            Dim NombreFile As String = String.Format("{0}_{1:dd-MM-yyyy_HH-mm-ss}", documento.Doc, DateTime.Now)
             Dim RespFiles = Helper.StringToFileTxt(JsonConvert.SerializeObject(objeto), NombreFile, RutaLogsJson)
             If RespFiles.Resultado = ApiEstado.OK Then
                 ' The path is rebuilt here, so it has to match the name StringToFileTxt gives the
@@ -397,10 +397,9 @@ Public Class frmConsultaDocumentosElectronicos
                             Resp = Await EnvioDocs(Documento)
                         End If
                         PeldenixCargando.RemoveCargando(Me)
-                        ' Only document mode collects errors. In attachment mode every row is
-                        ' marked FueEnviado whatever the result. In document mode any result other
-                        ' than Error counts as sent.
-                        If Resp.Resultado = ApiEstado.Error And Not Adjunto Then
+                        ' Both modes collect errors. Any result other than Error counts as
+                        ' sent.
+                        If Resp.Resultado = ApiEstado.Error Then
                             Errores.Detalle.Add("Documento :" & Documento.Doc & Resp.DetalleTexto())
                             If Not IsNothing(Resp.ObjetoRes) Then CrearErrorEnvioFacturaTxt(Documento, Resp.ObjetoRes, False)
                         Else
