@@ -121,6 +121,11 @@ Public Class frmConsultarPedidos
             PeldenixCargando.SetCargando(Me, "Generando Documento...")
             ' Only the report build is moved off the UI thread. Fetching the order runs on it.
             Dim resultDoc = ApiFacturacion.GetOrdenPorSecuencial(docSel.Secuencial, Nothing)
+            If resultDoc.Item1.Resultado <> ApiEstado.OK Then
+                PeldenixCargando.RemoveCargando(Me)
+                PeldenixMensaje.Mostrar(resultDoc.Item1.DetalleTexto(), "Error Consultando Pedido", MessageBoxButton.OK, MessageBoxImage.Error)
+                Return
+            End If
             Dim oDoc As OrdenCompraConsulta = resultDoc.Item2
             Dim rpt = Await Task.Run(Function() ReportControllerFacturacion.GetRptOrdenCompra(oDoc, Parametros.GetReportSesion()))
             PeldenixCargando.RemoveCargando(Me)
