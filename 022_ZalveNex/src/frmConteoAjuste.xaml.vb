@@ -101,16 +101,18 @@ Public Class frmConteoAjuste
     Private Async Function CargarBodega(codBodega) As Task(Of Boolean)
         Dim BodegaInfo = Await Task.Run(Function() ApiFacturacion.GetBodegas(codBodega, 0, Nothing, Nothing))
 
-        If BodegaInfo.Item1.Resultado = ApiEstado.OK Then
+        bodegaActual = New Bodegas
+        If BodegaInfo.Item1.Resultado = ApiEstado.OK AndAlso BodegaInfo.Item2.Any() Then
             bodegaActual = BodegaInfo.Item2.First
 
         Else
+            btnGenerarNota.IsEnabled = False
             PeldenixMensaje.Mostrar(BodegaInfo.Item1.DetalleTexto, "Error Cargando Bodega", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End If
 
-        ' Always returns True, even when the API reports an error. Errors reach the user only
-        ' through the message box.
+        ' Always returns True, even when the API reports an error. Errors reach the user through
+        ' the message box, and note generation is turned off.
         Return True
 
     End Function
@@ -143,7 +145,7 @@ Public Class frmConteoAjuste
 
     Private Sub CalcularTotales()
 
-        ' With an empty list the labels are not touched and keep whatever they last showed.
+        ' With an empty list the labels are reset to 0.00.
         If ListaConteoDatos.Count > 0 Then
             Dim valorEntradas = ListaConteoDatos.Sum(Function(c) c.ValorEntra)
             Dim valorSalidas = ListaConteoDatos.Sum(Function(c) c.ValorSale)
@@ -154,6 +156,10 @@ Public Class frmConteoAjuste
             lbValorEntradas.Text = valorEntradas.ToString("$#,##0.00")
             lbValorSalidas.Text = valorSalidas.ToString("$#,##0.00")
             lbDiferencia.Text = valorDiferencia.ToString("$#,##0.00")
+        Else
+            lbValorEntradas.Text = "0.00"
+            lbValorSalidas.Text = "0.00"
+            lbDiferencia.Text = "0.00"
         End If
 
     End Sub
@@ -194,14 +200,14 @@ Public Class frmConteoAjuste
                 ' CantidadPresentacion.
                 Movimiento.Cantidad = ConteoD.CantidadEntra * Movimiento.UnidadPresentacion
                 ' Unit value is the row value over its quantity, e.g. 150.00 / 3 = 50.00. A zero
-                ' value gives 0.
-                Movimiento.ValUnidadOriginal = IIf(ConteoD.ValorEntra > 0, ConteoD.ValorEntra / ConteoD.CantidadEntra, 0)
+                ' value or quantity gives 0.
+                Movimiento.ValUnidadOriginal = If(ConteoD.ValorEntra > 0 AndAlso ConteoD.CantidadEntra > 0, ConteoD.ValorEntra / ConteoD.CantidadEntra, 0)
             Else
                 Movimiento.DC = "C"
                 Movimiento.Costo = ConteoD.ValorSale
                 Movimiento.CantidadPresentacion = ConteoD.CantidadSale
                 Movimiento.Cantidad = ConteoD.CantidadSale * Movimiento.UnidadPresentacion
-                Movimiento.ValUnidadOriginal = IIf(ConteoD.ValorSale > 0, ConteoD.ValorSale / ConteoD.CantidadSale, 0)
+                Movimiento.ValUnidadOriginal = If(ConteoD.ValorSale > 0 AndAlso ConteoD.CantidadSale > 0, ConteoD.ValorSale / ConteoD.CantidadSale, 0)
             End If
 
             ' Movements with no positive cost are left out. Item only advances on added rows, so
@@ -321,13 +327,13 @@ Public Class frmConteoAjuste
 
                 gridProductos.Datos = ListaConteoDatos
 
-                btnImprimir.IsEnabled = True
-                btnGenerarNota.IsEnabled = True
+                btnImprimir.IsEnabled = ListaConteoDatos.Count > 0
+                btnGenerarNota.IsEnabled = ListaConteoDatos.Count > 0
 
                 CalcularTotales()
 
                 ' The warehouse supplies the cost centre (CC) for the note's movements. If loading
-                ' it fails, bodegaActual keeps its previous value.
+                ' it fails, bodegaActual is reset and note generation is turned off.
                 Await CargarBodega(Conteo.Bodega)
 
                 gridProductos.EnfocarPrimerItem()
