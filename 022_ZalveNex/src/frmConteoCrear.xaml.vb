@@ -200,7 +200,7 @@ Public Class frmConteoCrear
             Dim seguro = AlbeNor.PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar el Conteo", "", MessageBoxButton.YesNo)
             If seguro = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                Dim respuesta = ApiFacturacion.EliminarConteo(ConteoActual.IdConteo)
+                Dim respuesta = Await Task.Run(Function() ApiFacturacion.EliminarConteo(ConteoActual.IdConteo))
                 PeldenixCargando.RemoveCargando(Me)
                 If respuesta.Item1.Resultado = ApiEstado.Ok Then
                     Limpiar()
