@@ -118,8 +118,12 @@ Public Class frmConteoEntrada
         ' General" column shows that name once a count is entered.
         ConteoDatos.Ubicacion = Parametros.UsuarioIngreso.Nombre
         ' Each edited row is saved as soon as the edit is committed. The totals are recalculated
-        ' only after the save call returns.
-        Await Task.Run(Function() ApiFacturacion.GuardarConteoDatos(ConteoDatos))
+        ' only after the save succeeds.
+        Dim ResultadoGuardar = Await Task.Run(Function() ApiFacturacion.GuardarConteoDatos(ConteoDatos))
+        If ResultadoGuardar.Item1.Resultado <> ApiEstado.OK Then
+            PeldenixMensaje.Mostrar(ResultadoGuardar.Item1.DetalleTexto, "Error Guardando Conteo", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        End If
         CalcularValorConteo()
         CalcularValorProductos()
     End Sub
