@@ -145,8 +145,10 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
         ApiRespuesta = Result.Item1
         ListaContratos = Result.Item2
 
-        ' On a failed call the grid keeps its previous rows and no message is shown.
+        ' On a failed call the grid is cleared and the error is shown.
         If ApiRespuesta.Resultado = ApiEstado.Ok Then
+
+            ok = True
 
             If ListaContratos.Count > 0 Then
 
@@ -155,10 +157,12 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
                 ' An empty result clears the grid rather than binding an empty list.
                 Me.gridListaContratoClientes.Datos = Nothing
             End If
+        Else
+            Me.gridListaContratoClientes.Datos = Nothing
+            PeldenixMensaje.Mostrar(ApiRespuesta.DetalleTexto, "Error consultando Contratos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
-        ' Always returns True. Callers cannot tell a failed load from a successful one.
-        ok = True
+        ' Returns True only when the contracts were loaded.
 
         Return ok
     End Function
@@ -189,7 +193,7 @@ Public Class frmContratoClienteCrear : Implements VelraRo.IObserver
 
     Private Async Sub btnGuardar_Click(sender As Object, e As RoutedEventArgs)
         Dim hayError As Boolean
-        Dim remision As Integer = 0
+        Dim remision As Long = 0
 
         ' Only the description and the client block a save. The contract number is checked only
         ' when the field is left.
