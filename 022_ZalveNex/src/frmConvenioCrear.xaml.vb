@@ -131,7 +131,15 @@ Public Class frmConvenioCrear
                 Case "PV"
                     ConvenioActual.Valor = txbPorcentajeVariable.ValordelControl
             End Select
+        Catch ex As Exception
+
+        End Try
+        Try
             ConvenioActual.RequiereReferencia = chbReferencia.IsChecked
+        Catch ex As Exception
+
+        End Try
+        Try
             ConvenioActual.TituloReferencia = txbTituloReferencia.ValordelControl
         Catch ex As Exception
 
