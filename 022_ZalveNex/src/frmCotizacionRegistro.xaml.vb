@@ -369,7 +369,7 @@ Public Class frmCotizacionRegistro
                 End With
             End If
         Catch ex As Exception
-
+            AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error al imprimir Cotizacion", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
@@ -713,9 +713,12 @@ Public Class frmCotizacionRegistro
         Dim resCotConsultaReload As (Respuesta As ApiResponse, Objetos As CotizacionConsulta)
 
         okGuardado = False
-        ' Cleared on every call, auto-saves included. The modify-permission check in
-        ' BtnGuardar_Click therefore only applies until the next save.
-        Me.EstaModificando = False
+        ' A quote loaded through search is only saved with the modify permission (3081),
+        ' auto-saves included.
+        If Me.EstaModificando AndAlso Not PuedeModificarCotizacion Then
+            Me.AlertSave("ERROR", "Transaccion no autorizada (3081)")
+            Return False
+        End If
 
         ' Without save permission the button is disabled, so auto-saves after line changes are
         ' also skipped and return False.
@@ -941,7 +944,7 @@ Public Class frmCotizacionRegistro
             Try
                 Await Me.pnlMovimiento.CargarMovimientoEnForm(movimiento)
             Catch ex As Exception
-
+                AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error al cargar el item", MessageBoxButton.OK, MessageBoxImage.Error)
             End Try
 
         End If
