@@ -346,6 +346,7 @@ Public Class frmDocumentoPrint
     End Function
 
     Private Async Sub MenuImprimir(accion As ImprimirAccion)
+        Try
         'tomo todos los valores de la impresora para preparar el reporte
         AsignarVariables()
         Dim NombreReporte As String = ""
@@ -369,6 +370,10 @@ Public Class frmDocumentoPrint
                 ' Transfers print the movements fetched separately here, not DocumentoActual's own
                 ' list.
                 Dim ListaMov = ApiFacturacion.GetMovimientosTrasladoInventario(DocumentoActual.Secuencial)
+                If ListaMov.Item1.Resultado <> ApiEstado.OK Then
+                    PeldenixMensaje.Mostrar(ListaMov.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                    Exit Sub
+                End If
                 Reporte = ReportControllerFacturacion.GetRptTrasladoInventario(ListaMov.Item2, Parametros.GetReportSesion)
             Else
                 Reporte = ReportControllerFacturacion.GetRptDocumentoInventario(DocumentoActual, Parametros.GetReportSesion, Nothing)
@@ -385,8 +390,9 @@ Public Class frmDocumentoPrint
         End If
 
         Dim Pos As Nullable(Of Boolean) = chbImprimirPos.IsChecked
-        ' POS printing needs a comprobante; without one EsPos is False whatever the checkbox says.
-        Dim EsPos As Nullable(Of Boolean) = If(Not IsNothing(ComprobanteActual), Pos, False)
+        ' POS printing needs a comprobante and, except for orders, a loaded document; without them
+        ' EsPos is False whatever the checkbox says.
+        Dim EsPos As Nullable(Of Boolean) = If(Not IsNothing(ComprobanteActual) AndAlso (TipoDoc = "ORDEN" OrElse Not IsNothing(DocumentoActual)), Pos, False)
         ' It also needs a POS printer name configured in RegistroWindows.
         If Not String.IsNullOrWhiteSpace(RegistroWindows.Inicio.Nombre_Pos) AndAlso EsPos Then
             If TipoDoc = "ORDEN" Then
@@ -451,6 +457,7 @@ Public Class frmDocumentoPrint
                     Reporte.Landscape = True
                 End If
                 paperSourceCode = BandejaNumero
+                AddHandler Reporte.PrintingSystem.StartPrint, AddressOf PrintingSystem_StartPrint
             End If
 
         End If
@@ -553,6 +560,9 @@ Public Class frmDocumentoPrint
                     End If
                 End If
         End Select
+        Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
 
     End Sub
 
