@@ -300,4 +300,20 @@ Public Class ApiContabilidadTests
         Dim enviado = Cuerpo(GetC & "ComprobantesGetByCodigoYSecVenta")
         Assert.Equal("21|1001", CStr(enviado("CodVenta")) & "|" & CStr(enviado("NumeroInterno")))
     End Sub
+
+    <Fact> ' 007-06 a failed existence check (error text in Detalle) reads "no", not an exception
+    Public Sub ExisteCentroCostoYTipo_ConErrorDelServidorDanFalso()
+        Srv.FijarRespuesta(GetC & "GetExisteCentroCostoVigente", Fallo)
+        Assert.False(ApiContabilidad.GetExisteCentroCostoVigente(2).Item2)
+        Srv.FijarRespuesta(GetC & "GetExisteCentroCostoGrupo", Fallo)
+        Assert.False(ApiContabilidad.GetExisteCentroCostoGrupo(2).Item2)
+        Srv.FijarRespuesta(GetC & "GetExisteComprobanteTipoVigente", Fallo)
+        Assert.False(ApiContabilidad.GetExisteComprobanteTipoVigente(4).Item2)
+    End Sub
+
+    <Fact> ' 007-12 a payable row whose document number holds letters
+    Public Sub CuentasCP_NumDocConLetras_NoFalla()
+        Assert.Null(Record.Exception(Function() New CuentasCP With {.NumDoc = "F2", .TerceroPrimerNombre = "Ana"}.TerceroNombreCompleto))
+        Assert.Equal("Ana Ruiz", New CuentasCP With {.NumDoc = "12", .TerceroPrimerNombre = "Ana", .TerceroPrimerApellido = "Ruiz"}.TerceroNombreCompleto)
+    End Sub
 End Class
