@@ -134,4 +134,14 @@ Public Class ApiNominaTests
         Assert.Equal(77L, ApiNomina.GuardarCertificados220(New List(Of NominaCertificado220) From {ajuste}).Item2.Single)
         Assert.Equal(12000D, CDec(Cuerpo(SetN & "SetCertificados220")("Lista")(0)("RetencionFuente")))
     End Sub
+
+    <Fact> ' 012-03 a detail reply that does not parse is reported as an error, not as no rows
+    Public Sub NominaDetallada_RespuestaIlegible_EsError()
+        Srv.FijarRespuestaOk(GetN & "GetNominaDetallado", "no es json")
+        Dim r = ApiNomina.GetNominaDetallado(periodo:=3)
+        Assert.Equal(ApiEstado.ERROR, r.Item1.Resultado)
+        Assert.Empty(r.Item2)
+        Srv.FijarRespuestaOk(GetN & "GetNominaBasicoPersonalizado", "no es json")
+        Assert.Equal(ApiEstado.ERROR, ApiNomina.GetNominaBasicoConsultaPersonalizado(3).Item1.Resultado)
+    End Sub
 End Class
