@@ -157,4 +157,26 @@ Public Class ApiTramitesTests
         log.InsertLog("{""Mensaje"":""x""}")
         Assert.Equal("{""Mensaje"":""x""}", Srv.UltimaPeticion(Set_ & "GuardarLog").Cuerpo)
     End Sub
+
+    <Fact> ' 016-05 a lock the server refuses comes back as an error response
+    Public Sub BloquearTramite_Rechazado_DevuelveError()
+        Srv.FijarRespuesta(Set_ & "BloquearTramite", Fallo)
+        Dim r = ApiTramites.BloquearTramite("t1", "ana")
+        Assert.Equal(ApiEstado.ERROR, r.Item1.Resultado)
+        Assert.Equal("fallo", r.Item1.DetalleTexto())
+    End Sub
+
+    <Fact> ' 016-03 a step whose action list is Nothing is reported, not a crash
+    Public Sub Validadores_PasoSinListaDeAcciones()
+        Dim pasos = FlujoValido()
+        pasos(0).Acciones = Nothing
+        Dim resultado As New ResultadoValidacionFlujo()
+        Call New ValidadorAccionIniciar().Validar(pasos, resultado)
+        Call New ValidadorFlujoSinSalida().Validar(pasos, resultado)
+        Call New ValidadorPasosHuerfanos().Validar(pasos, resultado)
+        Dim mensajes = resultado.Errores.Select(Function(e) e.Mensaje).ToList()
+        Assert.Contains("El paso inicial 'Radicar' debe tener configurada la acción INICIAR.", mensajes)
+        Assert.Contains("Desde el paso 'Radicar' no existe un camino a un paso final.", mensajes)
+        Assert.Contains("El paso 'Radicar' no tiene salidas.", mensajes)
+    End Sub
 End Class
