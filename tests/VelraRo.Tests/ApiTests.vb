@@ -153,4 +153,11 @@ Public Class ApiTests
         Assert.Null(ApiReportes.GetCategoriasConReportes())
     End Sub
 
+
+    <Fact> ' 005-03 the product asked for is the one sent
+    Public Sub GetProducto_EnviaElCodigoPedido()
+        srv.FijarRespuestaOk(Seg & "GetProducto", New Object() {})
+        Seguridad.Seguridad.GetProducto(5)
+        Assert.Equal(5, CInt(JObject.Parse(srv.UltimaPeticion(Seg & "GetProducto").Cuerpo)("NumeroProducto")))
+    End Sub
 End Class
