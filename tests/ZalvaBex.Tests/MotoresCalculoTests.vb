@@ -137,4 +137,49 @@ Public Class MotoresCalculoTests
         Assert.Equal(190D, m.ValorIva)
     End Sub
 
+    <Fact>
+    Public Sub ImpuestosDeValorFijoCadaUnoPorSuValorYCantidad()
+        Dim params As New CalcularImpuestosParams With {
+            .Base = 1000, .Cantidad = 3, .TipoDocumento = TipoDocumentoInventario.Venta,
+            .EmpresaResponsableIva = True, .EmpresaResponsableImpoconsumo = True,
+            .PerfilImpConfig = {Iva(2, 1, 50, FormaValor.Valor), Iva(4, 1, 30, FormaValor.Valor)}.ToList(),
+            .ImpuestoProductosConfig = {New ProductoImpuestosConfig With {.CodTipoIva = 9, .ClaseImpuesto = 2, .ValorAplica = 10, .TextoFomaAplica = "Valor"}}.ToList()}
+        Dim r = New CalcularImpuestosImpl().CalcularImpuestos(params)
+        ' Two fixed profile taxes of 50 and 30 per unit and a class 2 product tax of 10 per unit, on 3 units.
+        Assert.Equal({150D, 90D, 30D}, r.ImpuestosMovimiento.Select(Function(i) i.Valor))
+    End Sub
+
+    <Fact>
+    Public Sub RetencionMunicipalSumaLosProductosDelMismoMunicipioYActividad()
+        Dim ica = Function() New ConsultaConceptoRetencion With {.Codigo = 4, .Concepto = 40, .Aplica = 1, .TipoR = 1, .UsaTablaImpuesto = True, .TipoImpuesto = "1",
+            .ImpuestoMunicipioObjeto = {New ImpuestoMunicipio With {.Secuencial = 7, .Municipio = "05001", .Ciiu = "4711", .Base = 100000, .Tarifa = 1}}.ToList()}
+        ' Two products sold in the same municipality under the same activity code: 1% of 600,000 + 900,000.
+        Dim porTercero As New CalcularRetencionesParams With {
+            .Aplica = 1, .Tercero = New Cliente With {.Identificacion = 900},
+            .CodigosPermitidos = New HashSet(Of Short) From {4},
+            .ListaRetencionCliente = {New ClientesRetencion With {.TipoImpuesto = 1, .ConceptoProductos = 40, .Aplica = True}}.ToList(),
+            .Conceptos = {ica()}.ToList(),
+            .Movimientos = {Linea("P", 600000), Linea("P", 900000)}.ToList()}
+        Assert.Equal({"4/7:15000.00"}, New CalcularRetencionesImpl().CalcularRetenciones(porTercero).Retenciones.Select(Function(x) $"{x.Codigo}/{x.ConceptoTipo}:{x.Valor:0.00}"))
+        Dim porPerfil As New CalcularRetencionesParams With {
+            .TipoCalculo = TipoCalculoRetencion.PorPerfiles, .Aplica = 1, .Tercero = New Cliente,
+            .TiposPerfilTercero = New HashSet(Of Integer) From {1},
+            .ConceptosPorPerfilProducto = New Dictionary(Of Integer, HashSet(Of Integer)) From {{3, New HashSet(Of Integer) From {40}}},
+            .Conceptos = {ica()}.ToList(),
+            .Movimientos = {Linea("P", 600000, 0, 3), Linea("P", 900000, 0, 3)}.ToList()}
+        Assert.Equal({"40/7:15000.00"}, New CalcularRetencionesImpl().CalcularRetenciones(porPerfil).Retenciones.Select(Function(x) $"{x.Codigo}/{x.ConceptoTipo}:{x.Valor:0.00}"))
+    End Sub
+
+    <Fact>
+    Public Sub ValorUnitarioConCantidadCero()
+        ' A purchase priced by its subtotal, with zero-cost quantity allowed and no quantity yet.
+        Dim params As New CalcularPrecioParams With {
+            .TipoDocumento = TipoDocumentoInventario.Compra, .TipoCalculo = TipoCalculoPrecio.Subtotal, .Cantidad = 0, .CantidadCostoCero = True,
+            .DatosProducto = New DatosCalculoProducto With {.PerfilImpConfig = New List(Of PerfilImpuestoConfiguracion)},
+            .DatosEmpresa = New DatosCalculoEmpresa, .DatosDefecto = New DatosCalculoDefecto With {.ValorSubTotalSinImpuestosDefecto = 1000}}
+        Assert.Equal(1000D, New CalcularPrecioImpl().CalcularPrecio(params).ValorUnidad)
+        ' An order line with a total and no presentation quantity yet.
+        Assert.Equal(0D, New OrdenDetalle With {.ValorTotalFinal = 119}.ValorUnidad)
+    End Sub
+
 End Class
