@@ -326,4 +326,21 @@ Public Class ApiFacturacionTests
         Assert.Equal(42, CInt(Cuerpo(SetF & "SetUnidadMedidaFacturaLatam")("CodigoTabla")))
     End Sub
 
+    <Fact> ' 010-05
+    Public Sub ListaDePromocionesLeidaDelServidor()
+        ' With no promotions cached yet, the list comes from the server.
+        Srv.FijarRespuestaOk(GetF & "GetListaPromociones", {New With {.Secuencial = 5}, New With {.Secuencial = 9}})
+        Assert.Equal({5, 9}, ApiFacturacion.GetListaPromociones(0, True).promociones.Select(Function(p) p.Secuencial))
+        Assert.True(CBool(Cuerpo(GetF & "GetListaPromociones")("traerSubObjetos")))
+    End Sub
+
+    <Fact> ' 010-03
+    Public Sub ProductosDeUnProveedor()
+        ' A provider is asked of the server even when the product cache is filled.
+        ApiFacturacion.ListaProductos = New List(Of Producto) From {New Producto With {.Codigo = "A1"}, New Producto With {.Codigo = "B2"}}
+        Srv.FijarRespuestaOk(GetI & "GetProductos", {New With {.Codigo = "B2"}})
+        Assert.Equal("B2", ApiFacturacion.GetProductos(proveedorId:=8).Item2.Single.Codigo)
+        Assert.Equal(8, CInt(Cuerpo(GetI & "GetProductos")("ProveedorId")))
+    End Sub
+
 End Class
