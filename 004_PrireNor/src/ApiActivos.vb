@@ -361,10 +361,14 @@ Public Class ApiActivos
         ' the next statement. Keep nothing else between the two assignments, or that call will
         ' also run under the import setting.
         Api.TimeoutSegundos = -1
-        Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetImportarActivosFijos", Req, Nothing, False)
-        ' Restores the value right after the call so the import setting does not carry over into
-        ' other requests.
-        Api.TimeoutSegundos = 0
+        Dim Response As ApiResponse
+        Try
+            Response = ApiPOST("/Activos/SetActivos.asmx/SetImportarActivosFijos", Req, Nothing, False)
+        Finally
+            ' Restores the value right after the call so the import setting does not carry over into
+            ' other requests.
+            Api.TimeoutSegundos = 0
+        End Try
         Dim ListaResult As List(Of ActivoCatalogo) = New List(Of ActivoCatalogo)
         ' Unlike every other method here, the rows come back on a rejected import: ERROR with the
         ' rows in ObjetoRes, each carrying its ErrorValidacion, for the caller to show. Any other

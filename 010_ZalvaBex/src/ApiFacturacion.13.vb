@@ -76,10 +76,14 @@ Partial Public Class ApiFacturacion
         ' The timeout is a shared setting on Api, so it is raised only around this long import and
         ' put back to 0 right after; any later call made before the reset would inherit it.
         Api.TimeoutSegundos = -1
-        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetImportarDocumentos", objEnviar)
-        ' This reset must stay directly after the POST, so other functions keep the timeout they
-        ' expect.
-        Api.TimeoutSegundos = 0
+        Dim Api_Resp As ApiResponse
+        Try
+            Api_Resp = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetImportarDocumentos", objEnviar)
+        Finally
+            ' This reset must stay directly after the POST, so other functions keep the timeout they
+            ' expect.
+            Api.TimeoutSegundos = 0
+        End Try
         Dim listDocs As New List(Of DatosImportarDocumento)
         ' The result is parsed whenever the service returned an object, even when Resultado is not
         ' OK, so the caller gets the per-document list on failure as well as on success.
@@ -214,8 +218,12 @@ Partial Public Class ApiFacturacion
         ' The long timeout covers the whole movement import; the reset below keeps it from leaking
         ' into later requests.
         Api.TimeoutSegundos = -1
-        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetImportarMovimientos", objEnvio)
-        Api.TimeoutSegundos = 0
+        Dim Api_Resp As ApiResponse
+        Try
+            Api_Resp = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/SetImportarMovimientos", objEnvio)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim respuesta As New RespuestaImportaMovimientos
         ' The answer is read regardless of Resultado, so a failed import can still return its
         ' details in RespuestaImportaMovimientos.
@@ -273,8 +281,12 @@ Partial Public Class ApiFacturacion
         ' The shared timeout is lifted only for this summary query and set back to 0 once the
         ' answer arrives.
         Api.TimeoutSegundos = -1
-        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetResumenCantidadDocumentos", objEnvio)
-        Api.TimeoutSegundos = 0
+        Dim Api_Resp As ApiResponse
+        Try
+            Api_Resp = Api.ApiPOST("/Inventario/GetInventario.asmx/GetResumenCantidadDocumentos", objEnvio)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim dt As New DataTable
         If Api_Resp.Resultado = ApiEstado.OK Then
             ' Newtonsoft reads a DataTable from an array of row objects. On failure the caller
@@ -474,8 +486,12 @@ Partial Public Class ApiFacturacion
 
         ' The cost repair can run long, so the shared timeout is changed only around this call.
         Api.TimeoutSegundos = -1
-        Dim Api_Resp As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/ArreglarDecimalesCostos", "{}")
-        Api.TimeoutSegundos = 0
+        Dim Api_Resp As ApiResponse
+        Try
+            Api_Resp = Api.ApiPOST("/Inventario/SetInventario.asmx/ArreglarDecimalesCostos", "{}")
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return Api_Resp
 
     End Function

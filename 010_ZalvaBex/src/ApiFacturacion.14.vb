@@ -9,8 +9,12 @@ Partial Public Class ApiFacturacion
 		' TimeoutSegundos is shared Api state, so this value applies to every call made until it
 		' is set back to 0 below.
 		Api.TimeoutSegundos = -1
-		Dim r = Api.ApiPOST("/Inventario/SetInventario.asmx/SetImportarProductoImpConfiguracion", request, Nothing, False)
-		Api.TimeoutSegundos = 0
+		Dim r As ApiResponse
+		Try
+			r = Api.ApiPOST("/Inventario/SetInventario.asmx/SetImportarProductoImpConfiguracion", request, Nothing, False)
+		Finally
+			Api.TimeoutSegundos = 0
+		End Try
 		Dim listaImpProductosConfigRes As New List(Of ProductoImpuestosConfig)
 		' The list is filled only when the call ends in ERROR and carries a payload. After a
 		' successful import it comes back empty, so an empty list does not mean failure.

@@ -234,8 +234,12 @@ Partial Public Class ApiFacturacion
         ' The timeout is switched to -1 for this one call and set back to 0 straight after it.
         ' Keep the reset directly after ApiPOST so later requests run with the normal setting.
         Api.TimeoutSegundos = -1
-        Dim resp As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/SetProductoProveedorProcedimiento", parametro, Nothing, False)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/Inventario/SetInventario.asmx/SetProductoProveedorProcedimiento", parametro, Nothing, False)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim listaProdProv As New List(Of ProductoProveedor)
 
         ' The list is filled only when the call returns Error and carries a payload. On OK it

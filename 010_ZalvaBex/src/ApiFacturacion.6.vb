@@ -122,8 +122,12 @@ Partial Public Class ApiFacturacion
         ' This uses the same override-and-reset pattern as the price save above, with -1 as the
         ' value.
         Api.TimeoutSegundos = -1
-        Dim Res As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/ImportarListaPreciosPorProducto", param, Nothing, False)
-        Api.TimeoutSegundos = Nothing
+        Dim Res As ApiResponse
+        Try
+            Res = Api.ApiPOST("/Inventario/SetInventario.asmx/ImportarListaPreciosPorProducto", param, Nothing, False)
+        Finally
+            Api.TimeoutSegundos = Nothing
+        End Try
         Dim _listado As New List(Of PreciosFijosProductos)
         ' Only an ERROR result is parsed. On OK the returned list
         ' is empty.

@@ -146,8 +146,12 @@ Partial Public Class ApiFacturacion
         ' TimeoutSegundos is a shared setting. It is changed only around this call and set back to
         ' 0 right after, so any other call made in between also sees -1.
         Api.TimeoutSegundos = -1
-        Dim res As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/FacturarLiquidacionPeriodos", req)
-        Api.TimeoutSegundos = 0
+        Dim res As ApiResponse
+        Try
+            res = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/FacturarLiquidacionPeriodos", req)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return res
     End Function
 
@@ -171,8 +175,12 @@ Partial Public Class ApiFacturacion
         ' Same timeout handling as in FacturarLiquidacionPeriodos: -1 for this call only, then
         ' back to 0.
         Api.TimeoutSegundos = -1
-        Dim res As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/AnularDocumentoInventario", req)
-        Api.TimeoutSegundos = 0
+        Dim res As ApiResponse
+        Try
+            res = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/AnularDocumentoInventario", req)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return res
     End Function
 
@@ -212,8 +220,12 @@ Partial Public Class ApiFacturacion
         ' Same timeout handling as in FacturarLiquidacionPeriodos: -1 for this call only, then
         ' back to 0.
         Api.TimeoutSegundos = -1
-        Dim res As ApiResponse = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/AprobarDocumentoInventario", req)
-        Api.TimeoutSegundos = 0
+        Dim res As ApiResponse
+        Try
+            res = Api.ApiPOST("/Facturacion/SetFacturacion.asmx/AprobarDocumentoInventario", req)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return res
     End Function
 

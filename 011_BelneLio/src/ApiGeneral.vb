@@ -1200,8 +1200,12 @@ Public Class ApiGeneral
         ' long-running call and put back to 0 right after, so later requests run with the usual
         ' setting. Keep the two assignments paired around the call when adding similar operations.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizarCampos", firmaBusca)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizarCampos", firmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
     End Function
 
@@ -1209,16 +1213,24 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.DatosTabla = NombreTabla}
         ' Same -1 and 0 timeout pair as ValidarCampos, around a long call.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizaCamposTabla", firmaBusca)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizaCamposTabla", firmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
     End Function
 
     Public Shared Function ActualizarTransacciones() As ApiResponse
         ' Same -1 and 0 timeout pair as ValidarCampos, around a long call.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizarTransacciones", "{}")
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/ActualizarTransacciones", "{}")
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
     End Function
 
@@ -1231,8 +1243,11 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.PasarContabilidad = pasarContabilidad, .PasarInventario = pasarInventario, .PasarSaldos = pasarSaldos, .Definitivo = Definitivo, .NitCierre = NitCierre, .OficinasCierre = OficinasCierre, .CentroCosto = CentroCosto, .CuentaGananciasPerdidas = CuentaGananciasPerdidas, .CuentaUtilidad = CuentaUtilidad}
         ' Same -1 and 0 timeout pair as ValidarCampos; the closing can run long.
         Api.TimeoutSegundos = -1
-        resp = Api.ApiPOST("/General/SetGeneral.asmx/ProcesarCierre", FirmaBusca)
-        Api.TimeoutSegundos = 0
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/ProcesarCierre", FirmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
     End Function
     ''' <summary>
@@ -1245,8 +1260,11 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.RegistroCierre = registroCierre, .OmitirTercerosSinRelacion = omitirTercerosSinRelacion, .CerrarCtasDisponible = CerrarCtasDisponible, .CerrarCtasImpuesto = CerrarCtasImpuesto, .PasarContabilidad = pasarContabilidad, .PasarInventario = pasarInventario, .PasarActivosFijos = pasarActivos, .PasarSaldos = pasarSaldos, .Definitivo = Definitivo, .NitCierre = NitCierre, .OficinasCierre = OficinasCierre, .CentroCosto = CentroCosto, .CuentaGananciasPerdidas = CuentaGananciasPerdidas, .CuentaUtilidad = CuentaUtilidad}
         ' Same -1 and 0 timeout pair as ValidarCampos.
         Api.TimeoutSegundos = -1
-        resp = Api.ApiPOST("/General/SetGeneral.asmx/ProcesarCierrePrueba", FirmaBusca)
-        Api.TimeoutSegundos = 0
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/ProcesarCierrePrueba", FirmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
     End Function
     Public Shared Function GetProcesoCierreDetalle(CodigoCierre As String) As (ApiResponse, List(Of ProcesoCierreDetalles))
@@ -1600,8 +1618,12 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.FormatoCargado = FormatoCargado, .ConfiguracionActual = ListaConfiguracion, .Columnas = Columnas}
         ' Same -1 and 0 timeout pair as ValidarCampos.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaProcesaInformacion", FirmaBusca)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaProcesaInformacion", FirmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim Tabla As New DataTable
         If resp.Resultado = ApiEstado.OK Then
             Tabla = JsonConvert.DeserializeObject(Of DataTable)(resp.ObjetoRes.ToString)
@@ -1612,8 +1634,12 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.FormatoCargado = FormatoCargado, .ConfiguracionActual = ListaConfiguracion, .Columnas = Columnas, .ColumnasDinamicas = ColumnasDinamicas}
         ' Same -1 and 0 timeout pair as ValidarCampos.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaInformacionFinal", FirmaBusca)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaInformacionFinal", FirmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim Tabla As New DataTable
         If resp.Resultado = ApiEstado.OK Then
             Tabla = JsonConvert.DeserializeObject(Of DataTable)(resp.ObjetoRes.ToString)
@@ -1638,8 +1664,12 @@ Public Class ApiGeneral
         Dim FirmaBusca = New With {.Terceros = Lstterceros}
         ' Same -1 and 0 timeout pair as ValidarCampos; imports can run long.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetImportarClientes", FirmaBusca)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/SetImportarClientes", FirmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim lstClientes = New List(Of Cliente)
         If Not IsNothing(resp.ObjetoRes) Then
             lstClientes = JsonConvert.DeserializeObject(Of List(Of Cliente))(resp.ObjetoRes.ToString)
@@ -1894,8 +1924,12 @@ Public Class ApiGeneral
     Public Shared Function ValidarProcedimientosAlmacenados() As (ApiResponse, List(Of ReporteError))
         ' Same -1 and 0 timeout pair as ValidarCampos.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/ValidarProcedimientosAlmacenados", "{}")
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/ValidarProcedimientosAlmacenados", "{}")
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Dim listaError As New List(Of ReporteError)
         If Not IsNothing(resp.ObjetoRes) Then
             listaError = JsonConvert.DeserializeObject(Of List(Of ReporteError))(resp.ObjetoRes.ToString)
@@ -1943,8 +1977,12 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.BaseDatos = baseDatos}
         ' Same -1 and 0 timeout pair as ValidarCampos, since freeing space can run long.
         Api.TimeoutSegundos = -1
-        Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/LiberarEspacioBaseDatos", firmaBusca)
-        Api.TimeoutSegundos = 0
+        Dim resp As ApiResponse
+        Try
+            resp = Api.ApiPOST("/General/SetGeneral.asmx/LiberarEspacioBaseDatos", firmaBusca)
+        Finally
+            Api.TimeoutSegundos = 0
+        End Try
         Return resp
     End Function
 
