@@ -457,8 +457,8 @@ Partial Public Class ApiContabilidad
     End Function
 
     ''' <summary>
-    ''' An OK result means true. Otherwise DetalleTexto is converted with CBool, which throws
-    ''' InvalidCastException unless the text is a Boolean or numeric value.
+    ''' An OK result means true. Otherwise DetalleTexto is converted with CBool, and text that is
+    ''' not a Boolean or numeric value gives False.
     ''' </summary>
     Public Shared Function GetExisteCentroCostoDelGrupo(codigoCentroCostoGrupo As Integer, codigoCentroCosto As Integer) As (ApiResponse, Boolean)
 
@@ -467,7 +467,11 @@ Partial Public Class ApiContabilidad
         If Resp.Resultado = ApiEstado.OK Then
             existe = True
         Else
-            existe = CBool(Resp.DetalleTexto)
+            Try
+                existe = CBool(Resp.DetalleTexto)
+            Catch ex As InvalidCastException
+                existe = False
+            End Try
         End If
 
         Return (Resp, existe)
