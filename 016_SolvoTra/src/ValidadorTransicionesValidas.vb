@@ -3,6 +3,8 @@ Public Class ValidadorTransicionesValidas
 
     Public Sub Validar(pasos As List(Of PasosFlujos), resultado As ResultadoValidacionFlujo) Implements IValidadorFlujoStrategy.Validar
         For Each paso In pasos
+            If paso.Acciones Is Nothing Then Continue For
+
             For Each accion In paso.Acciones
                 ' Blank targets are not transitions and are not checked.
                 If Not String.IsNullOrWhiteSpace(accion.IdPasoHacia) Then
