@@ -237,7 +237,7 @@ Partial Public Class frmCuentaCPEstadoCartera
 
         End If
         ' Office 0 means no office filter. An empty office control leaves oficinaNula False.
-        If Not IsNothing(txbOficina.ValordelControl) Then
+        If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
             If txbOficina.ValordelControl = 0 Then
                 oficinaNula = True
             End If
