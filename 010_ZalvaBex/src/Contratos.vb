@@ -3,10 +3,10 @@
 ''' </summary>
 Public Class Contratos
     ''' <summary>
-    ''' Oficina is Int16, with a maximum of 32767, while Cliente and Vendedor are Int32.
+    ''' Oficina is Int16, with a maximum of 32767, while Cliente is Int64 and Vendedor Int32.
     ''' </summary>
     Dim _Oficina As Int16
-    Dim _Cliente As Int32
+    Dim _Cliente As Int64
     Dim _NumContrato As String
     Dim _Descripcion As String
     ''' <summary>
@@ -44,11 +44,11 @@ Public Class Contratos
         End Set
     End Property
 
-    Public Property Cliente() As Int32
+    Public Property Cliente() As Int64
         Get
             Return _Cliente
         End Get
-        Set(ByVal Value As Int32)
+        Set(ByVal Value As Int64)
             _Cliente = Value
         End Set
     End Property
