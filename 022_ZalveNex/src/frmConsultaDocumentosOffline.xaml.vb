@@ -377,7 +377,7 @@ Public Class frmConsultaDocumentosOffline
                   ' The failed response is kept as JSON in a text file named from "VE_", the
                   ' Secuencial and the current time. That keeps it available after the message box
                   ' is closed.
-                  Helper.StringToFileTxt(Newtonsoft.Json.JsonConvert.SerializeObject(FactResp.ObjetoRes), $"VE_{doc.Secuencial}_{DateTime.Now:dd-MM-yyyy_hh-mm-ss}")
+                  Helper.StringToFileTxt(Newtonsoft.Json.JsonConvert.SerializeObject(FactResp.ObjetoRes), $"VE_{doc.Secuencial}_{DateTime.Now:dd-MM-yyyy_HH-mm-ss}")
                 End If
               End If
             End If

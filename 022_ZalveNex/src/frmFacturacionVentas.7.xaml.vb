@@ -205,10 +205,10 @@ Partial Public Class frmFacturacionVentas
 
                                         ' The failed response is written to a file named from the
                                         ' type, number and time, for example
-                                        ' "VE_1520_dd-MM-yyyy_hh-mm-ss".
+                                        ' "VE_1520_dd-MM-yyyy_HH-mm-ss".
                                         If Not IsNothing(respuestaEnviarDian.ObjetoRes) Then
                                             Dim ObjJson = JsonConvert.SerializeObject(respuestaEnviarDian.ObjetoRes)
-                                            Call Helper.StringToFileTxt(ObjJson, $"{TipoDoc}_{DocumentoActual.Secuencial}_{Date.Now:dd-MM-yyyy_hh-mm-ss}", Nothing)
+                                            Call Helper.StringToFileTxt(ObjJson, $"{TipoDoc}_{DocumentoActual.Secuencial}_{Date.Now:dd-MM-yyyy_HH-mm-ss}", Nothing)
                                         End If
                                     End If
                                 End If
@@ -240,7 +240,7 @@ Partial Public Class frmFacturacionVentas
 
                                     If Not IsNothing(respDian.ObjetoRes) Then
                                         Dim ObjJson = JsonConvert.SerializeObject(respDian.ObjetoRes)
-                                        Call Helper.StringToFileTxt(ObjJson, $"{TipoDoc}_{DocumentoActual.Secuencial}_{Date.Now:dd-MM-yyyy_hh-mm-ss}", Nothing)
+                                        Call Helper.StringToFileTxt(ObjJson, $"{TipoDoc}_{DocumentoActual.Secuencial}_{Date.Now:dd-MM-yyyy_HH-mm-ss}", Nothing)
                                     End If
                                 End If
                             End If

@@ -401,9 +401,9 @@ Public Class frmPopUpCambioDatosDocumento
                         Else
                             PeldenixMensaje.Mostrar(ResEnviar.DetalleTexto, "Error Facturacion Electronica", MessageBoxButton.OK, MessageBoxImage.Error)
                             If Not IsNothing(ResEnviar.ObjetoRes) Then
-                                ' The file name uses 12-hour hh, so runs 12 hours apart at the
-                                ' same clock time produce the same name.
-                                Helper.StringToFileTxt(Newtonsoft.Json.JsonConvert.SerializeObject(ResEnviar.ObjetoRes), $"VE_{DocNuevo.Secuencial}_{Date.Now:dd-MM-yyyy_hh-mm-ss}", Nothing)
+                                ' The file name uses 24-hour HH, so runs 12 hours apart at the
+                                ' same clock time get different names.
+                                Helper.StringToFileTxt(Newtonsoft.Json.JsonConvert.SerializeObject(ResEnviar.ObjetoRes), $"VE_{DocNuevo.Secuencial}_{Date.Now:dd-MM-yyyy_HH-mm-ss}", Nothing)
                             End If
                         End If
                     End If

@@ -58,7 +58,7 @@ Partial Public Class frmPrincipal
                                 ' failure gets its own file.
                                 Dim JsonTexto = JsonConvert.SerializeObject(Res3.ObjetoRes)
 
-                                Helper.StringToFileTxt(JsonTexto, $"VE_{ven.Secuencial}_{Date.Now:dd-MM-yyyy_hh-mm-ss}")
+                                Helper.StringToFileTxt(JsonTexto, $"VE_{ven.Secuencial}_{Date.Now:dd-MM-yyyy_HH-mm-ss}")
                             End If
 
                         End If
