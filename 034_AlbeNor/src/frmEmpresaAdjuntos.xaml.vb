@@ -13,6 +13,19 @@ Imports VelraRo
 Public Class frmEmpresaAdjuntos
 
     Dim ListaAdjuntos As New List(Of AdjuntosEmpresa)
+    Dim ArchivosTemporales As New List(Of String)
+
+    Private Sub BorrarTemporales(sender As Object, e As RoutedEventArgs)
+        ' Files still held open by a viewer are kept for a later attempt.
+        ArchivosTemporales.RemoveAll(Function(archivo)
+                                         Try
+                                             System.IO.File.Delete(archivo)
+                                             Return True
+                                         Catch ex As Exception
+                                             Return False
+                                         End Try
+                                     End Function)
+    End Sub
 
     Private Sub MostrarAdjuntos()
 
@@ -108,9 +121,11 @@ Public Class frmEmpresaAdjuntos
                 Dim imgFile = adjunto.Archivo
                 Dim ext = adjunto.Extension
                 'GUARDAR ARCHIVO
-                Dim tmpFile = System.IO.Path.GetTempFileName() & "." & ext
+                Dim tmpFile = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetRandomFileName() & "." & ext)
                 System.IO.File.WriteAllBytes(tmpFile, imgFile)
-                Process.Start(tmpFile)
+                ArchivosTemporales.Add(tmpFile)
+                Using proceso = Process.Start(tmpFile)
+                End Using
             Else
                 OpenImageViewPopup(item)
             End If
@@ -167,6 +182,8 @@ Public Class frmEmpresaAdjuntos
     End Sub
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
+        RemoveHandler Me.Unloaded, AddressOf BorrarTemporales
+        AddHandler Me.Unloaded, AddressOf BorrarTemporales
         'INICIALIZAR SELECCION
         galleryCategorias.Items.Clear()
         galleryAdjuntos.Groups.Clear()
