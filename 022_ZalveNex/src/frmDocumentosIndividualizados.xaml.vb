@@ -12,7 +12,7 @@ Imports System.Data
 ''' <summary>
 ''' Screen listing billing documents with their individualized serial fields for a date range.
 ''' _listaDocumentosActual holds the full result of the last successful query. The radio buttons
-''' only narrow what the grid shows, and changing the range needs a new query.
+''' narrow what the grid shows and what the exports write, and changing the range needs a new query.
 ''' </summary>
 Public Class frmDocumentosIndividualizados
     ' ================================================================================
@@ -107,7 +107,9 @@ Public Class frmDocumentosIndividualizados
     End Sub
 
     Private Sub FiltrarListaPorTipoDocumento()
-        If rbTodos.IsChecked Then
+        If _listaDocumentosActual Is Nothing Then
+            gridDocumentosSeriales.Datos = Nothing
+        ElseIf rbTodos.IsChecked Then
             gridDocumentosSeriales.Datos = _listaDocumentosActual
         ElseIf rbVentas.IsChecked Then
             ' Documentos de Ventas (VE)
@@ -127,6 +129,14 @@ Public Class frmDocumentosIndividualizados
             gridDocumentosSeriales.Datos = Nothing
         End If
     End Sub
+
+    Private Function ObtenerListaFiltrada() As List(Of DocumentoSerial)
+        If rbTodos.IsChecked Then Return _listaDocumentosActual
+        If rbVentas.IsChecked Then Return _listaDocumentosActual.Where(Function(d) d.TipoDoc = "VE").ToList()
+        If rbCompras.IsChecked Then Return _listaDocumentosActual.Where(Function(d) d.TipoDoc = "CO").ToList()
+        If rbTraslado.IsChecked Then Return _listaDocumentosActual.Where(Function(d) d.TipoDoc = "TR").ToList()
+        Return New List(Of DocumentoSerial)
+    End Function
 
     ' ================================================================================
     ' MÉTODOS PRIVADOS - CONFIGURACIÓN DEL FORMULARIO
@@ -300,7 +310,7 @@ Public Class frmDocumentosIndividualizados
             ' PASO 1: AGRUPAR POR CODIGO DE CONFIGURACIÓN
             ' ---------------------------------------------------------------
 
-            Dim documentosPorConfig = _listaDocumentosActual.GroupBy(Function(d) d.CodConfigInd).ToDictionary(Function(g) g.Key,
+            Dim documentosPorConfig = ObtenerListaFiltrada().GroupBy(Function(d) d.CodConfigInd).ToDictionary(Function(g) g.Key,
                                                                                                               Function(g) g.ToList())
 
             ' Diccionarios INDEPENDIENTES para cada tabla
@@ -627,11 +637,13 @@ Public Class frmDocumentosIndividualizados
                 Exit Sub
             End If
 
+            Dim listaFiltrada As List(Of DocumentoSerial) = ObtenerListaFiltrada()
+
             ' Obtener todas las columnas de seriales
-            Dim columnasSeriales As List(Of String) = ObtenerColumnasSerialesGlobal(_listaDocumentosActual)
+            Dim columnasSeriales As List(Of String) = ObtenerColumnasSerialesGlobal(listaFiltrada)
 
             ' Crear DataTable con columnas dinámicas
-            Dim dt As DataTable = CrearDataTableConColumnasSeriales(_listaDocumentosActual, columnasSeriales)
+            Dim dt As DataTable = CrearDataTableConColumnasSeriales(listaFiltrada, columnasSeriales)
             ' Uses the same column builder as the per-configuration sheets; only the serial list
             ' differs.
             Dim colTipo As ListaColumnaGrilla = CrearListaColumnasPorConfig(columnasSeriales)
