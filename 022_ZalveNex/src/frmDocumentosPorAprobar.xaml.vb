@@ -279,6 +279,11 @@ Public Class frmDocumentosPorAprobar
             End Function)
         PeldenixCargando.RemoveCargando(Me)
 
+        ' A response for a document that is no longer selected is discarded.
+        If IsNothing(DocumentoSeleccionado) OrElse DocumentoSeleccionado.Secuencial <> secuencial Then
+            Return
+        End If
+
         ' A failed load only empties the detail grid. No message is shown.
         If IsNothing(respuesta.ApiRespose) OrElse respuesta.ApiRespose.Resultado <> ApiEstado.Ok Then
             gridDetalle.Datos = Nothing
@@ -612,7 +617,8 @@ Public Class frmDocumentosPorAprobar
 
             txbTercero.ListaDatos = ListaTercerosEstablecimientos
         Catch ex As Exception
-            ex.ToString()
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar($"No fue posible cargar los clientes, revise la conexion con el servidor. {ex.Message}", "Error de Conexion", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
