@@ -59,13 +59,13 @@ Partial Public Class frmPopupDatosDocumento
                             ' the same concept code.
                             Dim descuentoArancel = ListaOtrosDescuentos.Where(Function(x) x.Tipo Like "RE*" AndAlso x.Codigo = concepto.Codigo).FirstOrDefault
                             Dim ListRet As List(Of CargoDeduccionesConcepto) = ListCargoDeduccionesConceptoRet.Where(Function(x) x.Codigo = concepto.Codigo).ToList
-                            ' Returning here ends the whole calculation, so any remaining
-                            ' withholdings are not added either.
+                            ' Skipping here moves on to the next concept, so remaining
+                            ' withholdings are still added.
                             If ListRet.Count <= 0 Then
-                                Return True
+                                Continue For
                             Else
                                 If Not IsNothing(descuentoArancel) Then
-                                    Return True
+                                    Continue For
                                 End If
                             End If
                             AgregarDesctos(concepto.Codigo, concepto.Nombre, valorBase, reteC.ConceptoProductos, tercero.Identificacion, DocumentoActual.FechaDocumento, 0, tercero.NombreTercero, concepto.NomConcepto, valorRetencion)
