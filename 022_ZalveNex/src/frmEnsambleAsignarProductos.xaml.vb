@@ -118,8 +118,8 @@ Public Class frmEnsambleAsignarProductos
     End Sub
 
     ''' <summary>
-    ''' This fills the current object in place rather than creating a new one, so the Costo set on
-    ''' grid selection or on leaving the warehouse box is kept and sent with the save.
+    ''' This fills the current object in place rather than creating a new one. The add handler
+    ''' then recalculates Costo from the quantity read here before the save.
     ''' </summary>
     Private Function GetProductoConversion() As ConversionProducto
         ProductoConversionActual.CodigoConversion = txbEnsamble.ValordelControl
@@ -391,6 +391,7 @@ Public Class frmEnsambleAsignarProductos
         If HaErrores Then Exit Sub
 
         Dim ProductoEnsamble As ConversionProducto = GetProductoConversion()
+        ProductoEnsamble.Costo = Await CalcularCostoProducto(ProductoEnsamble.CodProducto, ProductoEnsamble.Bodega)
         PeldenixCargando.SetCargando(Me, "Guardando...")
         Dim Resp = Await Task.Run(Function() ApiFacturacion.GuardarConversionProducto(ProductoEnsamble))
         PeldenixCargando.RemoveCargando(Me)
@@ -401,6 +402,8 @@ Public Class frmEnsambleAsignarProductos
             Await CargarProductosConversion(ProductoEnsamble.CodigoConversion)
             LimpiarProductoEnsamble()
             txbProducto.Enfocar()
+        Else
+            PeldenixMensaje.Mostrar(Resp.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 
@@ -453,6 +456,8 @@ Public Class frmEnsambleAsignarProductos
             Await CargarOtrosConceptos(ConceptoEnsamble.CodigoConversion)
             LimpiarConcepto()
             txbConcepto.Enfocar()
+        Else
+            PeldenixMensaje.Mostrar(Resp.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 
@@ -461,7 +466,7 @@ Public Class frmEnsambleAsignarProductos
         If Not IsNothing(ConceptoEnsamble) Then
             If PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar El Concepto?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                Dim Resp = ApiFacturacion.EliminarConceptoEnsamble(ConceptoEnsamble.CodigoConcepto)
+                Dim Resp = Await Task.Run(Function() ApiFacturacion.EliminarConceptoEnsamble(ConceptoEnsamble.CodigoConcepto))
                 PeldenixCargando.RemoveCargando(Me)
                 If Resp.Item1.Resultado = ApiEstado.OK Then
                     Await CargarOtrosConceptos(ConceptoEnsamble.CodigoConversion)
