@@ -110,6 +110,9 @@ Public Class frmEnsambleConsultarConfigConversiones
         Dim CodConversionProd = CodConversion.Secuencial
         Dim ApiRes = Await Task.Run(Function() ApiFacturacion.GetConversionesProducto(CodConversionProd, False))
 
+        ' A response for a row that is no longer focused is not shown.
+        If Not Object.ReferenceEquals(gridListaConversiones.ItemSeleccionado, CodConversion) Then Return True
+
         If ApiRes.Item1.Resultado = ApiEstado.OK Then
             If ApiRes.Item2.Count > 0 Then
                 gridListaProductosConversiones.Datos = ApiRes.Item2
@@ -135,8 +138,8 @@ Public Class frmEnsambleConsultarConfigConversiones
     Private Async Sub btnImprimir_Click(sender As Object, e As System.Windows.RoutedEventArgs)
 
         ' Printing fetches its own list with different arguments instead of using the rows in the
-        ' grid. The report can therefore differ from what is on screen. If the call fails or
-        ' returns no rows, nothing is shown.
+        ' grid. The report can therefore differ from what is on screen. If the call fails, an
+        ' error message is shown; if it returns no rows, nothing is shown.
         Dim ApiRes = Await Task.Run(Function() ApiFacturacion.GetConversiones(Nothing, True, True))
 
         If ApiRes.Item1.Resultado = ApiEstado.OK Then
@@ -153,6 +156,8 @@ Public Class frmEnsambleConsultarConfigConversiones
                 PeldenixRptVisualizar.PrevisualizarReporte(RptInforme, Nothing, True)
             End If
 
+        Else
+            PeldenixMensaje.Mostrar(ApiRes.Item1.DetalleTexto(), "Error Cargando la lista de Conversiones", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
         End If
 
     End Sub
