@@ -277,7 +277,7 @@ Public Class frmEnsambleGenerar
                 movSalidaInv.NombreProducto = producto.NombreProd
                 movSalidaInv.ProductoDescripcion = producto.NombreProd
                 movSalidaInv.CantidadPresentacion = producto.Cantidad * movimiento.Cantidad
-                Dim costoProd As Decimal
+                Dim costoProd As Decimal = 0
 
                 Dim DatosProdBod = producto.ListaExistencias.Where(Function(b) b.CodBodega = movimiento.BodOrigen).ToList
                 If DatosProdBod.Count > 0 Then
@@ -286,11 +286,12 @@ Public Class frmEnsambleGenerar
                     ' worked out, so the stock value is spread over the units not yet remitted.
                     ' Example: ValorFinal 600, CantidadFinal 120, Remisionado 20 gives 100 units
                     ' at 6.00 each.
-                    If datosProducto.Remisionado > 0 Then datosProducto.CantidadFinal -= datosProducto.Remisionado
+                    Dim cantidadFinal = datosProducto.CantidadFinal
+                    If datosProducto.Remisionado > 0 Then cantidadFinal -= datosProducto.Remisionado
                     ' Both values must be positive, which keeps a zero quantity out of the
                     ' division.
-                    If datosProducto.ValorFinal > 0 And datosProducto.CantidadFinal > 0 Then
-                        costoProd = datosProducto.ValorFinal / datosProducto.CantidadFinal
+                    If datosProducto.ValorFinal > 0 And cantidadFinal > 0 Then
+                        costoProd = datosProducto.ValorFinal / cantidadFinal
                         ' Line cost is unit cost × component quantity per assembly × assemblies
                         ' requested. Example: unit 5.00, 2 per assembly, 3 assemblies gives 30.00.
                         costoProd = producto.Cantidad * movimiento.Cantidad * costoProd
@@ -538,6 +539,7 @@ Public Class frmEnsambleGenerar
         pnlDatosProducto.Visibility = Visibility.Visible
 
         Dim resp = CType(txbTipoEnsamble.ItemSeleccionado, Conversion)
+        ConversionActual = resp
         Await ConsultarProductosEnsamble(resp)
 
         txbProducto.ValordelControl = resp.Producto
