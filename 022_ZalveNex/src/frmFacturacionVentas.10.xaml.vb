@@ -23,7 +23,7 @@ Partial Public Class frmFacturacionVentas
                 End If
             End If
         Catch ex As Exception
-
+            PeldenixMensaje.Mostrar("No se pudo recuperar el documento: " & ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
