@@ -65,8 +65,12 @@ Partial Public Class frmFacturacionVentas
                                                     .TipoDocumento = TipoDoc, .TipoComprobante = ComprobanteActual.TipoComprobante, .IdTipoComprobante = ComprobanteActual.IdComprobante,
                                                     .SecComprobante = txbNumero.ValordelControl, .Oficina = CByte(Parametros.OficinaIngreso.Codigo), .Bodega = Movimientos.First.Bodega}
                 PeldenixCargando.SetCargando(Dlg, "Importando listado de Movimientos")
-                Dim response As (response As ApiResponse, RespuestaApi As RespuestaImportaMovimientos) = Await Task.Run(Function() ImportarMovimientosApi(Doc, Movimientos))
-                PeldenixCargando.RemoveCargando(Dlg)
+                Dim response As (response As ApiResponse, RespuestaApi As RespuestaImportaMovimientos)
+                Try
+                    response = Await Task.Run(Function() ImportarMovimientosApi(Doc, Movimientos))
+                Finally
+                    PeldenixCargando.RemoveCargando(Dlg)
+                End Try
                 If Not IsNothing(response) Then
                     If response.response.Resultado = ApiEstado.Ok Then
                         PeldenixMensaje.Mostrar("Datos de Movimientos importados correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
