@@ -13,13 +13,17 @@ Imports MelnoLia
 Partial Public Class frmFacturacionVentas
     Inherits UserControl
 
+    Private configuroForm As Boolean
+
     ''' <summary>
     ''' Runs once per instance: cargoForm is set only at the very end of the successful path. An
-    ''' early return leaves it False, so the next Loaded starts over. Running the body twice would
+    ''' early return leaves it False, so the next Loaded tries again; the setup before the voucher
+    ''' choice runs only once (configuroForm). Running the body twice would
     ''' shrink txbComentario again and attach twice to Observable.
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If Not cargoForm Then
+            If Not configuroForm Then
             Dim tagMenu As Object = Helpers.GetTagPeldenixMenu(Me)
             If Not IsNothing(tagMenu) Then TipoDoc = tagMenu.Parametro
 
@@ -111,9 +115,9 @@ Partial Public Class frmFacturacionVentas
                 Case "DC"
                     lbFormDocumento.Text = "Datos de la Devolucion en Compras"
                     pnlMovimiento.Titulo = "Movimientos de la Devolucion"
-                    pnlMovimiento.PermiteDescuentos = mostrarDescuentos
                     NumeroFormato = 14
                     mostrarDescuentos = False
+                    pnlMovimiento.PermiteDescuentos = mostrarDescuentos
                     ModoCompra()
                 Case "NA"
                     lbFormDocumento.Text = "Datos de la Nota de Ajuste"
@@ -178,6 +182,9 @@ Partial Public Class frmFacturacionVentas
                     PeldenixVentana.Cerrar(Nothing, Me)
                     Return
                 End If
+            End If
+
+            configuroForm = True
             End If
 
             ' If no voucher is chosen, the form stays open without timers and is not marked as
