@@ -145,7 +145,7 @@ Partial Public Class frmFacturacionVentas
     End Function
     Private Async Function CargarListaTerceros() As Task(Of Boolean)
         Try
-            ' Exceptions are swallowed and the method still returns True, leaving both lists as
+            ' Exceptions are reported and the method still returns True, leaving both lists as
             ' they were.
             Dim listaDTerceros = Await Task.Run(Function() ApiGeneral.GetTercerosConEstabLiteBD)
 
@@ -153,7 +153,7 @@ Partial Public Class frmFacturacionVentas
             ListaTercerosEstablecimientos = listaDTerceros
             txbTercero.ListaDatos = listaDTerceros
         Catch ex As Exception
-            ex.ToString()
+            PeldenixMensaje.Mostrar(ex.Message, "Error consultando terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
     End Function
