@@ -83,7 +83,7 @@ Partial Public Class frmFacturacionVentas
         ' DS documents also need the supplier number.
         If TipoDoc = "DS" Then
             If String.IsNullOrWhiteSpace(txbNumProveedor.ValordelControl) Then
-                txbNumero.ErrorControl("El numero de proveedor es obligatorio")
+                txbNumProveedor.ErrorControl("El numero de proveedor es obligatorio")
                 DocumentoValido = False
             End If
         End If
