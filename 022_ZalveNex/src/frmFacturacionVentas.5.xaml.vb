@@ -68,8 +68,8 @@ Partial Public Class frmFacturacionVentas
         ' Otherwise the print uses whatever IdParametroFormatoDocumento the document already
         ' holds, because the first choice is not stored.
         If ParametrosPeldenix.CantidadImpresionFormatosComprobante > 3 Then
-            ' Keeps reloading the formats and asking again while more than three are returned and
-            ' the user has not cancelled. Only a cancel or a list of three or fewer ends it.
+            ' Reloads the formats and asks once more when more than three are returned. A cancel
+            ' there ends the reprint before anything is printed.
             While parametrosFormato.Count > 3 And Not accion = TipoAccionModal.Cancelada
 
                 If Not accion = TipoAccionModal.Cancelada Then
@@ -77,7 +77,9 @@ Partial Public Class frmFacturacionVentas
                     parametrosFormato = Await Task.Run(Function() ApiGeneral.GetParametrosImpresionComprobante(ComprobanteActual.IdComprobante, ComprobanteActual.Prefijo))
 
                     accion = frmParametrosFormatoDocumento.ElegirFormatoDocumento("Reemprimir", parametrosFormato)
+                    If accion = TipoAccionModal.Cancelada Then Exit Sub
                     DocumentoActual.IdParametroFormatoDocumento = accion
+                    Exit While
                 End If
 
             End While
