@@ -31,12 +31,14 @@ Partial Public Class frmFacturacionVentas
                 If DocumentoActual.TipoDocumento = "CO" Then
                     If Not Me.PuedeModificarCompra Then
                         PeldenixMensaje.Mostrar("Transaccion no autorizada (3008) no se puede modificar la compra.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                        Me.TimerActualizaNumSiguiente.Start()
                         Exit Sub
                     End If
                 ElseIf DocumentoActual.TipoDocumento = "VE" Then
 
                     If Not Me.PuedeModificarVenta Then
                         PeldenixMensaje.Mostrar("Transaccion no autorizada (3011) no se puede modificar la Venta.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                        Me.TimerActualizaNumSiguiente.Start()
                         Exit Sub
                     End If
                 End If
@@ -45,6 +47,7 @@ Partial Public Class frmFacturacionVentas
             If tieneFacturasVencidas Then
                 If Not PuedeFacturarFacVencidas And Me.DocumentoActual.TipoDocumento = "VE" Then
                     PeldenixMensaje.Mostrar("Transaccion no autorizada (3540) Cliente: no puede Facturar con Facturas Vencidas.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    Me.TimerActualizaNumSiguiente.Start()
                     Exit Sub
                 End If
             End If
@@ -72,6 +75,7 @@ Partial Public Class frmFacturacionVentas
                             If esValidoVendedor = 0 Then
                                 PeldenixMensaje.Mostrar("El documento no fue guardado", "Error al Validar Vendedor", MessageBoxButton.OK, MessageBoxImage.Error)
                                 pnlMovimiento.EnfocarControlProducto()
+                                Me.TimerActualizaNumSiguiente.Start()
                                 Exit Sub
                             Else
                                 DocumentoActual.Vendedor = esValidoVendedor
