@@ -138,7 +138,7 @@ Partial Public Class frmFacturacionVentas
             CantidadMovimientosLocal()
 
         Catch ex As Exception
-
+            PeldenixMensaje.Mostrar("No se pudo guardar el documento en disco: " & ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
     End Sub
