@@ -29,7 +29,7 @@ Partial Public Class frmFacturacionVentas
         Dim removerError As Boolean = False
 
         Dim int As Integer = 0
-        Dim aSerializar As Boolean = Int64.TryParse(secComp, int)
+        Dim aSerializar As Boolean = Integer.TryParse(secComp, int)
 
         ' Zero, negative or unparsable input never reaches the server and is rejected here.
         If int > 0 Then
