@@ -537,6 +537,8 @@ Public Class frmFormasPago
     Private Sub LimpiarFormulario(Optional limpiarCodigo As Boolean = True)
 
         If limpiarCodigo Then txbCodigo.ValordelControl = Nothing
+        MedioPagoActual = New FormaPago
+        ListaOficinasAsignadas.Clear()
         txbNombre.ValordelControl = ""
         txbCuentaPredeterminada.ValordelControl = ""
         txbDiasPago.ValordelControl = 0
@@ -788,6 +790,8 @@ Public Class frmFormasPago
         Await CargarOficinas()
         PeldenixCargando.SetText("Cargando Medios de Pago Catalogo...", Me)
         Await CargarMediosdePago()
+        PeldenixCargando.SetText("Cargando Clases de Pago...", Me)
+        Await CargarClasesdePago()
         PeldenixCargando.SetText("Cargando Medios de Pago...", Me)
         Await CargarMediosPago()
         PeldenixCargando.RemoveCargando(Me)
@@ -890,7 +894,7 @@ Public Class frmFormasPago
             If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar El Medio de Pago?", "",
                                     MessageBoxButton.YesNo) = Windows.MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                Dim Respuesta = ZalvaBex.ApiFacturacion.EliminarFormadePago(MedioPagoActual.Codigo)
+                Dim Respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.EliminarFormadePago(MedioPagoActual.Codigo))
                 PeldenixCargando.RemoveCargando(Me)
 
                 If Respuesta.Item1.Resultado = ApiEstado.OK Then
