@@ -58,6 +58,7 @@ Public Class frmImagenesConsultorPrecios
         Return ImagenActual
     End Function
     Private Sub Limpiar()
+        ImagenActual = New ConsultorPreciosImagenes
         imgImagen.EditValue = Nothing
         txbNombre.ValordelControl = Nothing
     End Sub
@@ -102,6 +103,7 @@ Public Class frmImagenesConsultorPrecios
             Dim Rta As ApiResponse = Await Task.Run(Function() ApiGeneral.EliminarConsultorPreciosImagenes(ImagenDel.Id))
             PeldenixCargando.RemoveCargando(Me)
             If Rta.Resultado = ApiEstado.OK Then
+                If ImagenActual Is ImagenDel Then Limpiar()
                 Await CargarImagenesConsultor()
             Else
                 PeldenixMensaje.Mostrar(Rta.DetalleTexto(), "Error")
