@@ -100,6 +100,7 @@ Partial Public Class frmImportarDocumentos
 				End If
 			End If
 		Catch ex As Exception
+			PeldenixCargando.RemoveCargando(CType(sender, frmImportarAsistente))
 			PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
 		End Try
 	End Sub
