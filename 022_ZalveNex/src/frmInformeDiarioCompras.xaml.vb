@@ -292,6 +292,8 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
                 btnImprimir.IsEnabled = False
             End If
         Else
+            gridInformeCompras.Datos = Nothing
+            btnImprimir.IsEnabled = False
             PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error cargando Resumen de Compras", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
@@ -336,6 +338,11 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
             Dim ConsultaResumenVentasPorPC = Await Task.Run(Function() ApiFacturacion.GetResumenVentasPorPC(FechaInicial, FechaFinal, "CO", Oficina.Codigo, 0, Nothing))
             Dim ConsultaResumenDiarioVentas = Await Task.Run(Function() ApiFacturacion.GetResumenDiarioCompras(FechaInicial, FechaFinal, Oficina.Codigo))
             PeldenixCargando.RemoveCargando(Me)
+
+            If ConsultaFormasPago.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaFormasPago.Item1.DetalleTexto, "Error cargando Formas de Pago", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
+            If ConsultaConsecutivosDocumentoPorTipo.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaConsecutivosDocumentoPorTipo.Item1.DetalleTexto, "Error cargando Consecutivos", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
+            If ConsultaResumenVentasPorPC.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaResumenVentasPorPC.Item1.DetalleTexto, "Error cargando Resumen por PC", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
+            If ConsultaResumenDiarioVentas.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaResumenDiarioVentas.Item1.DetalleTexto, "Error cargando Resumen Diario", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
 
             ' Only the data part of each result is passed on to the report.
             Dim ObjFormasPago = ConsultaFormasPago.Item2
