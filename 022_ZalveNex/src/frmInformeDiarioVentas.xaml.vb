@@ -51,6 +51,14 @@ Public Class frmInformeDiarioVentas
     ''' voucher matches the grid's seller filter.
     ''' </summary>
     Private CadenaVendedores As String = ""
+    ''' <summary>
+    ''' Dates, office and cost centre of the last successful search. The print queries use these
+    ''' so the voucher matches the loaded detail list.
+    ''' </summary>
+    Private FechaDesdeConsulta As Object
+    Private FechaHastaConsulta As Object
+    Private OficinaConsulta As Oficina
+    Private IdCentrocostoConsulta As Object
 
 #Region "Funciones y Procedimientos del Formulario"
 
@@ -204,7 +212,9 @@ Public Class frmInformeDiarioVentas
         Dim FechaHasta = txbFechaHasta.ValordelControl
         Dim IdOficina = CbxOficina.ValordelControl
         Dim IdCentrocosto = cbxCentroCosto.ValordelControl
+        Dim OficinaSeleccionada = DirectCast(CbxOficina.SelectedItem, Oficina)
 
+        CadenaVendedores = ""
         If Not IsNothing(CbxVendedor.EditValue) Then
             Dim vendedores As New List(Of String)
             ' With the checked-combo style, EditValue holds the ValueMember (Codigo) of each
@@ -223,6 +233,10 @@ Public Class frmInformeDiarioVentas
 
         If informeVentas.Item1.Resultado = ApiEstado.OK Then
             listaInformeDiarioVentas = informeVentas.Item2
+            FechaDesdeConsulta = FechaDesde
+            FechaHastaConsulta = FechaHasta
+            OficinaConsulta = OficinaSeleccionada
+            IdCentrocostoConsulta = IdCentrocosto
             ' An empty result clears the grid and disables printing, so the voucher is never built
             ' from an empty list.
             If listaInformeDiarioVentas.Count > 0 Then
@@ -243,11 +257,11 @@ Public Class frmInformeDiarioVentas
         If Not listaInformeDiarioVentas.Count > 0 Then
             Return
         End If
-        Dim FechaDesde = txbFechaDesde.ValordelControl
-        Dim FechaHasta = txbFechaHasta.ValordelControl
+        Dim FechaDesde = FechaDesdeConsulta
+        Dim FechaHasta = FechaHastaConsulta
         ' The whole Oficina object is needed because the report receives it along with its Codigo.
-        Dim oficina = DirectCast(CbxOficina.SelectedItem, Oficina)
-        Dim IdCentrocosto = cbxCentroCosto.ValordelControl
+        Dim oficina = OficinaConsulta
+        Dim IdCentrocosto = IdCentrocostoConsulta
         Dim MaquinaFacturadora = chbMaquinaFacturadora.IsChecked
         Dim ListaFormaPago As New List(Of ResumenFormaPagoAgrupada)
         Dim ListaResumenVentastPC As New List(Of ResumenVentasPorPC)
@@ -267,10 +281,21 @@ Public Class frmInformeDiarioVentas
         ' the empty list created above.
         If MaquinaFacturadora Then
             Dim MaquinasFacturadoras = Await Task.Run(Function() ApiFacturacion.GetMaquinasFacturadoras())
+            If MaquinasFacturadoras.Item1.Resultado <> ApiEstado.OK Then
+                PeldenixCargando.RemoveCargando(Me)
+                PeldenixMensaje.Mostrar(MaquinasFacturadoras.Item1.DetalleTexto, "Error preparando el reporte")
+                Return
+            End If
             ListaMaquinasFacturadoras = MaquinasFacturadoras.Item2
         End If
 
         PeldenixCargando.RemoveCargando(Me)
+        For Each estado In {Formapago.Item1, ResumenVentasPorPC.Item1, ResumenConsecutivoDocumentoPorTipo.Item1, ResumenDiarioVentas.Item1}
+            If estado.Resultado <> ApiEstado.OK Then
+                PeldenixMensaje.Mostrar(estado.DetalleTexto, "Error preparando el reporte")
+                Return
+            End If
+        Next
         ListaFormaPago = Formapago.Item2
         ListaResumenVentastPC = ResumenVentasPorPC.Item2
         ListaResumenConsecutivoDocumentoPorTipo = ResumenConsecutivoDocumentoPorTipo.Item2
