@@ -175,6 +175,11 @@ Public Class frmInformePreciosProductos
             lista = CInt(Me.txbListaPrecios.ValordelControl)
         End If
 
+        Dim clienteSeleccionado As Cliente = Me.txbTercero.ItemSeleccionado
+        If Not IsNothing(clienteSeleccionado) Then
+            tercero = clienteSeleccionado.Identificacion
+        End If
+
         If Not IsNothing(Me.CbxCategorias.EditValue) Then
             ' The checked items are joined into a comma list. For example, items 3 and 7 become
             ' "3,7," and the trim makes it "3,7".
