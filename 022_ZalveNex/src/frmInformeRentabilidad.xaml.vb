@@ -213,7 +213,7 @@ Public Class frmInformeRentabilidad
                                                    .ShowInGroupColumnFooter = "Tventa"}
                     Sumas.Add(Suma2)
                     Dim Suma3 As New GridSummaryItem With {.FieldName = "Rentabilidad",
-                                                   .SummaryType = SummaryItemType.Average,
+                                                   .SummaryType = SummaryItemType.Sum,
                                                    .DisplayFormat = "Total Utilidad: {0:N2}",
                                                    .ShowInGroupColumnFooter = "Rentabilidad"}
                     Sumas.Add(Suma3)
