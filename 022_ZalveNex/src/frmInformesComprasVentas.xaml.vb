@@ -425,6 +425,10 @@ Public Class frmInformesComprasVentas
                 PeldenixCargando.SetCargando(Me, "Preparando consultas reporte...")
                 Dim consultaMovimientos = Await Task.Run(Function() ApiFacturacion.GetResumenDiarioVentas(CDate(FechaDesde), CDate(FechaHasta), oficina.Codigo, 0, Nothing))
                 PeldenixCargando.RemoveCargando(Me)
+                If consultaMovimientos.Item1.Resultado <> ApiEstado.OK Then
+                    AlbeNor.PeldenixMensaje.Mostrar(consultaMovimientos.Item1.DetalleTexto, "Error consultando movimientos", MessageBoxButton.OK, MessageBoxImage.Hand)
+                    Exit Sub
+                End If
                 Dim movimientos = consultaMovimientos.Item2
                 PeldenixCargando.SetCargando(Me, "Preparando La Impresión de los movimientos...")
                 ' Agruparvend.Value makes the sales report follow the Agrupar por Vendedor box, as
