@@ -27,6 +27,7 @@ Public Class frmLiquidacionReporte
 
     Public Property ReporteActual As XtraReport
     Private cargoForm As Boolean = False
+    Private reporteIncompleto As Boolean = False
 
     Private Sub CrearGrillaPeriodos()
         grillaPeriodos.Columnas =
@@ -82,8 +83,9 @@ Public Class frmLiquidacionReporte
 
     Private Async Function GetReporteLiquidacion() As Task(Of XtraReport)
         ' The report is built once and kept in ReporteActual, so later preview, print or email
-        ' clicks reuse it without querying the documents again.
-        If Not IsNothing(ReporteActual) Then Return ReporteActual
+        ' clicks reuse it without querying the documents again, unless a lookup failed.
+        If Not IsNothing(ReporteActual) AndAlso Not reporteIncompleto Then Return ReporteActual
+        reporteIncompleto = False
         Dim reporte As New XtraReport()
         ' The empty report's document is created first so that ModifyDocument has a document to
         ' append the other reports' pages to.
@@ -103,6 +105,7 @@ Public Class frmLiquidacionReporte
                     reporte.ModifyDocument(Sub(x) x.AddPages(rptOrden.Pages))
                 Else
                     PeldenixMensaje.Mostrar(resOrd.Item1.DetalleTexto, $"Error consultando Orden #{periodo.DocumentoFactura}", MessageBoxButton.OK, MessageBoxImage.Error)
+                    reporteIncompleto = True
                     Exit For
                 End If
             ElseIf periodo.TipoDocumentoFactura = "FACTURA" Then
@@ -112,6 +115,7 @@ Public Class frmLiquidacionReporte
                     reporte.ModifyDocument(Sub(x) x.AddPages(rptVenta.Pages))
                 Else
                     PeldenixMensaje.Mostrar(resFact.Item1.DetalleTexto, $"Error consultando Factura #{periodo.DocumentoFactura}", MessageBoxButton.OK, MessageBoxImage.Error)
+                    reporteIncompleto = True
                     Exit For
                 End If
             End If
