@@ -234,6 +234,7 @@ Public Class frmListaPrecioFijaProductos
             txbFechaAplica.ValordelControl = Date.Now
             gridListaProductos.Datos = Nothing
             gridListaPrecios.Datos = Nothing
+            PreciosCalculados = Nothing
             btnGuardar.IsEnabled = False
             ' ValidarTransaccion overrides the line above, so the button ends up following
             ' PuedeAsignarPrecio.
@@ -276,11 +277,12 @@ Public Class frmListaPrecioFijaProductos
             Exit Sub
         End If
 
+        If IsNothing(PreciosCalculados) Then Exit Sub
         For Each dr In PreciosCalculados.Rows
             For Each Item In Me.ListaPresentaciones
                 ' Only positive cells are saved; every other list and presentation pair is left
                 ' out of the request.
-                If dr("presenta" & Item.CodigoPresentacion) > 0 Then
+                If Not IsDBNull(dr("presenta" & Item.CodigoPresentacion)) AndAlso dr("presenta" & Item.CodigoPresentacion) > 0 Then
                     ' A fixed price has no range, so the single edited value is written as
                     ' minimum, medium and maximum alike.
                     NuevosPrecios.Add(New NuevosPreciosFijosProductos With {.Lista = dr("NumeroLista"),
@@ -317,6 +319,9 @@ Public Class frmListaPrecioFijaProductos
                 Dim Resultado As List(Of PrecioProducto) = .Item2
                 ' Newest start date first.
                 gridHistorico.Datos = Resultado.OrderByDescending(Function(l) l.FechaInicio).ToList
+            Else
+                gridHistorico.Datos = Nothing
+                PeldenixMensaje.Mostrar(.Item1.DetalleTexto, "Error cargando Historico Precios", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End With
     End Sub
