@@ -206,6 +206,7 @@ Public Class frmListaPreciosCreacion
 
             For Each oficinacod In oficinasasignadas
                 Dim oficinaEncontrada As Oficina = listaOficinas.FirstOrDefault(Function(o) o.Codigo = oficinacod)
+                If IsNothing(oficinaEncontrada) Then oficinaEncontrada = New Oficina With {.Codigo = oficinacod}
                 OficinasAsigEnListaActual.Add(oficinaEncontrada)
             Next
 
@@ -219,9 +220,6 @@ Public Class frmListaPreciosCreacion
         txbObservaciones.ValordelControl = ListaActual.Observaciones
         chbListaPredeterminada.IsChecked = ListaActual.Predeterminada
         chbPrecioConIva.IsChecked = ListaActual.PrecioIncluyeIva
-        txbPorcentajeMinimo.ValordelControl = ListaActual.Porcentaje
-        txbPorcentajeMedio.ValordelControl = ListaActual.PorcentajeMedio
-        txbPorcentajeMaximo.ValordelControl = ListaActual.PorcentajeMaximo
 
         If ListaActual.FormaCalculo = 0 Then
             rbtPreciosCalculados.IsChecked = True
@@ -253,6 +251,10 @@ Public Class frmListaPreciosCreacion
                 rbtUltimoValorCompra.IsChecked = True
             End If
         End If
+
+        txbPorcentajeMinimo.ValordelControl = ListaActual.Porcentaje
+        txbPorcentajeMedio.ValordelControl = ListaActual.PorcentajeMedio
+        txbPorcentajeMaximo.ValordelControl = ListaActual.PorcentajeMaximo
 
         If ListaActual.ControlOficina = 0 Then
             rbtTodasLasOficinas.IsChecked = True
