@@ -417,8 +417,8 @@ Public Class frmMantenimientoDocumentos
     End Sub
 
     Private Sub gridDocumentosSeleccionados_SeleccionaItem(sender As Object, e As EventArgs)
-        ' Selecting a grid row opens the print window directly.
-        Imprimir()
+        ' Selecting a grid row opens the print window directly when printing is enabled.
+        If btnImprimir.IsEnabled Then Imprimir()
     End Sub
 
     Private Sub BtnAuditar_Click(sender As Object, e As RoutedEventArgs)
@@ -709,7 +709,7 @@ Public Class frmMantenimientoDocumentos
             listaProcesar = gridDocumentosSeleccionados.GetDatosFiltrados(Of DocumentoInventarioConsulta)()
         Else
             Dim docSeleccionado As DocumentoInventarioConsulta = gridDocumentosSeleccionados.ItemSeleccionado
-            listaProcesar.Add(docSeleccionado)
+            If docSeleccionado IsNot Nothing Then listaProcesar.Add(docSeleccionado)
         End If
 
         If listaProcesar.Count > 0 Then
@@ -720,6 +720,7 @@ Public Class frmMantenimientoDocumentos
                 Dim listaErrores As New List(Of String)
 
                 For Each documento As DocumentoInventarioConsulta In listaProcesar
+                    Dim erroresPrevios As Integer = listaErrores.Count
                     Dim secuencial As Integer = documento.Secuencial
                     Dim codTransaccion As DocumentoInventarioTran.CodTransaccion
 
@@ -778,9 +779,14 @@ Public Class frmMantenimientoDocumentos
                             If respuesta.Resultado = ApiEstado.Error Then listaErrores.Add(respuesta.DetalleTexto())
 
                         Case "Reimprimir"
-                            ' Imprimir works on the grid's selected item, not on the loop
-                            ' variable.
-                            Imprimir()
+                            ' Each document in the loop is printed in its own window.
+                            If documento.Secuencial > 0 Then
+                                GuardaCodTransaccion(documento, DocumentoInventarioTran.CodTransaccion.ImprimeDocumento)
+                                Dim VentanaImprimir As New frmDocumentoPrint
+                                VentanaImprimir.SecuencialDocumento = documento.Secuencial
+                                VentanaImprimir.BaseDatosDocumentos = documento.BD
+                                PeldenixVentana.Mostrar(VentanaImprimir, "Imprimir Documento", Me, 0, 0, False, False, 0, SizeToContent.Manual)
+                            End If
 
                         Case "RecuperarMovimiento"
                             ' The selected month is read again for every document. Without a
@@ -800,10 +806,9 @@ Public Class frmMantenimientoDocumentos
 
                     ' codTransaccion is set only for actions that are logged. Contabilizar,
                     ' Recontabilizar, Reimprimir and RecuperarMovimiento leave it at the enum
-                    ' default, so the > 0 test skips them. Because listaErrores covers the whole
-                    ' run, once any document fails, no later document in the same run is logged,
-                    ' even if it succeeds.
-                    If listaErrores.Count = 0 And codTransaccion > 0 Then GuardaCodTransaccion(documento, codTransaccion)
+                    ' default, so the > 0 test skips them. A document is logged only when it
+                    ' added no error of its own.
+                    If listaErrores.Count = erroresPrevios And codTransaccion > 0 Then GuardaCodTransaccion(documento, codTransaccion)
                 Next
 
                 If listaErrores.Count > 0 Then
