@@ -53,8 +53,9 @@ Public Class frmMediosPagoCreacion
         Dim itemseleccionado = CType(gridMediosPagoRef.ItemSeleccionado, CajaMedioPagoRef)
         If Not IsNothing(itemseleccionado) Then
             If AlbeNor.PeldenixMensaje.Mostrar("Desea eliminar el dato de referencia?", "Mensaje", MessageBoxButton.YesNo, MessageBoxImage.Information) = MessageBoxResult.Yes Then
-                CajaMedioPagoActual.MediosPagoReferencia.Remove(itemseleccionado)
-                gridMediosPagoRef.Datos = CajaMedioPagoActual.MediosPagoReferencia
+                Dim listaRef = CType(gridMediosPagoRef.Datos, List(Of CajaMedioPagoRef))
+                listaRef.Remove(itemseleccionado)
+                gridMediosPagoRef.Datos = listaRef
                 gridMediosPagoRef.RefrescarDatos()
             End If
         End If
