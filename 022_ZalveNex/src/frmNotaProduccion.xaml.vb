@@ -170,6 +170,7 @@ Partial Public Class frmNotaProduccion
     ''' </summary>
     Private Sub SetDocumento(documento As DocumentoInventarioConsulta)
         DocumentoActual = documento
+        pnlMovimiento.ControlDocumento.ListaMovimientos = DocumentoActual.Movimientos
 
         pnlMovimiento.txbBodega.ValordelControl = DocumentoActual.Bodega
         txbFecha.ValordelControl = DocumentoActual.FechaDocumento
@@ -351,7 +352,7 @@ Partial Public Class frmNotaProduccion
         Dim movEntra = CType(e.ItemObjeto, MovimientoInventario)
 
         If e.EditandoItem = True Then
-            Dim movimientoActual = DocumentoActual.Movimientos.FirstOrDefault(Function(m) m.Item = movEntra.Item)
+            Dim movimientoActual = DocumentoActual.Movimientos.FirstOrDefault(Function(m) m.DC = "C" And m.Item = movEntra.Item)
             If DocumentoActual.Movimientos.Count > 0 Then
                 Dim pos = DocumentoActual.Movimientos.IndexOf(movimientoActual)
 
@@ -368,8 +369,8 @@ Partial Public Class frmNotaProduccion
                 DocumentoActual.Movimientos.Add(movEntra)
             Else
                 PeldenixMensaje.Mostrar("El producto ya se encuentra en la lista de Producción", "Acción Invalida", MessageBoxButton.OK, MessageBoxImage.Error)
-                txbProducto.ValordelControl = Nothing
-                txbProducto.Enfocar()
+                pnlMovimiento.txbProducto.ValordelControl = Nothing
+                pnlMovimiento.txbProducto.Enfocar()
             End If
         End If
 
@@ -614,7 +615,7 @@ Partial Public Class frmNotaProduccion
             If PeldenixMensaje.Mostrar("¿Esta seguro que desea eliminar el item seleccionado?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                 Dim posMov = DocumentoActual.Movimientos.IndexOf(movimiento)
 
-                If pnlMovimiento.MovimientoActual.Secuencial = movimiento.Secuencial Then
+                If pnlMovimiento.MovimientoActual.Secuencial = movimiento.Secuencial AndAlso pnlMovimiento.MovimientoActual.Item = movimiento.Item Then
                     pnlMovimiento.EditandoMovimiento = False
                 End If
 
@@ -624,9 +625,9 @@ Partial Public Class frmNotaProduccion
 
                 Dim item As Integer = 1
 
-                ' Every movement, consumed and generated, is renumbered in a single run over the
-                ' list.
-                For Each mov In DocumentoActual.Movimientos
+                ' Consumed movements are renumbered from 1; generated ones keep their own
+                ' numbering.
+                For Each mov In DocumentoActual.Movimientos.Where(Function(m) m.DC = "C")
                     mov.Item = item
                     item += 1
                 Next
@@ -658,7 +659,7 @@ Partial Public Class frmNotaProduccion
                 DocumentoActual.Movimientos.Remove(DocumentoActual.Movimientos.First(Function(m) m.Producto = movimientoSeleccionado.Producto))
 
                 Dim item As Integer = 1
-                For Each mov In DocumentoActual.Movimientos
+                For Each mov In DocumentoActual.Movimientos.Where(Function(m) m.DC = "D")
                     mov.Item = item
                     item += 1
                 Next
@@ -860,6 +861,7 @@ Partial Public Class frmNotaProduccion
     ''' </summary>
     Private Async Sub LimpiarFormulario()
         DocumentoActual = New DocumentoInventario
+        pnlMovimiento.ControlDocumento.ListaMovimientos = DocumentoActual.Movimientos
         Await MostrarDatosComp(False)
 
         txbFecha.ValordelControl = AlbeNor.Parametros.FechaTrabajo
