@@ -474,7 +474,8 @@ Public Class frmOrdenCompra
 
     Private Sub BtnFacturar_Click(sender As Object, e As RoutedEventArgs)
         ' The filtered list replaces the order's lines before the question below. Declining
-        ' therefore still leaves only uninvoiced lines on this screen.
+        ' restores the original lines on this screen.
+        Dim movimientosOriginales = OrdenCompraActual.Movimientos
         Dim listFacturar = OrdenCompraActual.Movimientos.Where(Function(d) d.Facturado = False).ToList
         OrdenCompraActual.Movimientos = listFacturar
         Dim tabTitulo As String = "Registrar Ventas"
@@ -492,6 +493,8 @@ Public Class frmOrdenCompra
                 frmPrincipal.AbrirFormularioEnTab(frmNew, tabTitulo, imgTab, ItemMenu)
                 ' This screen closes only when the sales form is actually opened.
                 PeldenixVentana.Cerrar(Nothing, Me)
+            Else
+                OrdenCompraActual.Movimientos = movimientosOriginales
             End If
         Else
             frmPrincipal.AbrirFormularioEnTab(frmNew, tabTitulo, imgTab, ItemMenu)
@@ -962,7 +965,7 @@ Public Class frmOrdenCompra
         CalcularTotales()
 
         lbInfo.Visibility = Visibility.Collapsed
-        btnGuardar.IsEnabled = True
+        btnGuardar.IsEnabled = If(TipoOrden = "Cliente", PuedeCrearOrdenCliente, PuedeCrearOrdenProv)
 
         btnAnular.Visibility = Visibility.Collapsed
         btnImprimir.Visibility = Visibility.Collapsed
