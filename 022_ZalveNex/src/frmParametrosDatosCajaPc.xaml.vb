@@ -98,6 +98,7 @@ Public Class frmParametrosDatosCajaPc
         Catch e2 As Exception
 
             Console.WriteLine("Exception: " & e2.Message)
+            Throw
         End Try
 
     End Sub
