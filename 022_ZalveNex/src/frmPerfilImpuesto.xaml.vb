@@ -300,7 +300,8 @@ Public Class frmPerfilImpuesto
    End Sub
 
    Private Sub txbTipoImpuesto_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)
-      Dim TipoImpSeleccionado As IvaTipo = txbTipoImpuesto.ItemSeleccionado
+      Dim TipoImpSeleccionado As IvaTipo = TryCast(txbTipoImpuesto.ItemSeleccionado, IvaTipo)
+      If TypeOf txbTipoImpuesto.ItemSeleccionado Is RetencionConceptos Then Exit Sub
       cbxTipoProducto.Visibility = Windows.Visibility.Visible
       If Not IsNothing(TipoImpSeleccionado) Then
          ' An IVA type with ClaseImp above 0 has no product scope, so the combo is cleared and
