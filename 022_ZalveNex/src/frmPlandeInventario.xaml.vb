@@ -41,7 +41,7 @@ Public Class frmPlandeInventario
         ' A code the user already typed is left untouched.
         If String.IsNullOrWhiteSpace(txbCodigoNivel.ValordelControl) Then
             ' Expects CargarNiveles to have filled ListaNiveles first.
-            If ListaNiveles.Count > 0 Then
+            If ListaNiveles IsNot Nothing AndAlso ListaNiveles.Count > 0 Then
                 ' Sorting first makes Last the highest level number, so levels 1, 3, 2 propose 4.
                 Dim objultimoNivel As Nivel = ListaNiveles.OrderBy(Function(N) N.NumeroNivel).ToList().Last()
                 ' The sum is converted implicitly to text for the field, so 3 becomes "4".
