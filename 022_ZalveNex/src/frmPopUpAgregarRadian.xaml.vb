@@ -214,8 +214,12 @@ Class frmPopUpAgregarRadian
             ' both branches.
             PeldenixCargando.RemoveCargando(Me)
             If ApiResponse.Resultado = ApiEstado.OK Then
-                Dim objetoJson As JObject = XmlToJObject(ApiResponse.ObjetoRes)
-                SetDatosJson(objetoJson, False)
+                Try
+                    Dim objetoJson As JObject = XmlToJObject(ApiResponse.ObjetoRes)
+                    SetDatosJson(objetoJson, False)
+                Catch ex As Exception
+                    AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "ERROR")
+                End Try
             Else
                 PeldenixMensaje.Mostrar(ApiResponse.DetalleTexto, "Error al consultar", MessageBoxButton.OK, MessageBoxImage.Error)
                 Limpiar()
