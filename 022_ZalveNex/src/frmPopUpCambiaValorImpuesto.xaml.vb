@@ -24,8 +24,13 @@ Public Class frmPopUpCambiaValorImpuesto
         ' An unparseable entry leaves Valor at 0, so that tax becomes zero.
         Decimal.TryParse(cdt.ValordelControl, Valor)
         ' The control's Tag (0 IVA, 1 consumption) picks the tax class to update.
-        For Each cim As Global.ZalvaBex.MovimientoInventarioImpuesto In copiaListaImpuesto.Where(Function(p) p.CodigoClaseImpuesto = cdt.Tag)
-            If Valor <> cim.Valor Then
+        Dim lineasClase As List(Of Global.ZalvaBex.MovimientoInventarioImpuesto) = copiaListaImpuesto.Where(Function(p) p.CodigoClaseImpuesto = cdt.Tag).ToList()
+        Dim ValorActual As Decimal = lineasClase.Sum(Function(s) s.Valor)
+        ' The entered value is the class total; it is shared among the class lines in proportion
+        ' to their current values, rounded to cents, with any cent left over put on the first
+        ' line. The lines share one base, so each line gets the whole base.
+        If lineasClase.Count > 0 AndAlso Valor <> ValorActual Then
+            For Each cim As Global.ZalvaBex.MovimientoInventarioImpuesto In lineasClase
                 Dim BuscarBase As Decimal = Me.TotalMovimiento - Me.TotalNoBase
                 If cim.EsPorcentaje Then
                     ' Example: total 1190, no-base 0, no fixed taxes, new value 190 gives base
@@ -34,9 +39,10 @@ Public Class frmPopUpCambiaValorImpuesto
                 Else
                     cim.Base = BuscarBase - Valor
                 End If
-                cim.Valor = Valor
-            End If
-        Next
+                cim.Valor = Math.Round(If(ValorActual <> 0, Valor * cim.Valor / ValorActual, Valor / lineasClase.Count), 2)
+            Next
+            lineasClase(0).Valor += Valor - lineasClase.Sum(Function(s) s.Valor)
+        End If
         Calcular()
     End Sub
 
