@@ -82,6 +82,16 @@ Public Class frmPopUpCapturaComponentesItem
             txbCantidad.TieneErrorControl = True
             Return
         End If
+        ' The product data must belong to the chosen product before stock is checked.
+        If CStr(ProductoAgregar.Codigo) <> CStr(txbProducto.ValordelControl) Then
+            Dim Resultado = ApiFacturacion.GetDatosProducto(txbProducto.ValordelControl)
+            If Resultado.Item1.Resultado <> ApiEstado.OK Then
+                PeldenixMensaje.Mostrar("No se pudieron consultar los datos del producto", "Producto", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
+                txbProducto.Enfocar()
+                Return
+            End If
+            ProductoAgregar = Resultado.Item2
+        End If
         '-- disponibilidad
         Dim BodegaProducto = ProductoAgregar.ExistenciasBodegas.Where(Function(e) e.CodBodega = Bodega).ToList()
         Dim BodegaReg As New ProductoBodega
