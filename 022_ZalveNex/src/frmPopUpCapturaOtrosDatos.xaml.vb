@@ -110,7 +110,7 @@ Public Class frmPopUpCapturaOtrosDatos
         Dim Seriales As New List(Of String)
         Dim OpenFileDialog As New Microsoft.Win32.OpenFileDialog With {.Filter = "Documento de texto (*.txt)|*.txt;"}
         If OpenFileDialog.ShowDialog Then
-            Seriales = System.IO.File.ReadAllLines(OpenFileDialog.FileName).ToList
+            Seriales = System.IO.File.ReadAllLines(OpenFileDialog.FileName).Where(Function(l) Not String.IsNullOrWhiteSpace(l)).ToList
             For Each Numero In Seriales
                 If Not ListaSerialesExistentes.Exists(Function(s) s.Serial.ToLower = Numero.ToLower) Then
                     If Not ListaSerialesAgregados.Exists(Function(s) s.Serial.ToLower = Numero.ToLower) Then
