@@ -150,6 +150,7 @@ Public Class frmPopUpCodigosBarras
         Dim EstanOk As Boolean = VerificarCodigoBarra()
         If Not EstanOk Then Exit Sub
 
+        If IsNothing(gridPresentaciones.ItemSeleccionado) Then Exit Sub
         Dim CodigoBarra As ProductoCodBarras = GetCodigoBarras()
         ' Duplicates are checked within the selected presentation only.
         Dim Codigo As ProductoCodBarras = ListaProductoCodBarras.FirstOrDefault(Function(c) c.Presentacion = CodigoBarra.Presentacion AndAlso c.CodigoBarras = CodigoBarra.CodigoBarras)
