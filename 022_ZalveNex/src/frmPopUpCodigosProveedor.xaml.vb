@@ -7,8 +7,8 @@ Imports AlbeNor
 
 Public Class frmPopUpCodigosProveedor
     ''' <summary>
-    ''' Reused for every save. GetCodigoProveedor overwrites its fields in place, and after a row is
-    ''' picked in the supplier grid this is that same object from ListaProductoProveedor.
+    ''' Holds the code being edited. GetCodigoProveedor replaces it with a copy on every save, so a
+    ''' row picked in the supplier grid from ListaProductoProveedor is never changed in place.
     ''' </summary>
     Private CodigoProveedorActual As ProductoProveedor = New ProductoProveedor()
     Public Property CodPoducto As String
@@ -60,8 +60,8 @@ Public Class frmPopUpCodigosProveedor
     End Sub
     Private Sub GridProveedores_SeleccionaItem(sender As Object, e As EventArgs)
         If Not IsNothing(gridProveedores.ItemSeleccionado) Then
-            ' From here on, Agregar writes the form values into this grid row object rather than
-            ' into a new one.
+            ' Agregar writes the form values into a copy, so this grid row object stays as it was
+            ' loaded.
             CodigoProveedorActual = CType(gridProveedores.ItemSeleccionado, ProductoProveedor)
             SetCodigoProveedor(CodigoProveedorActual)
             btnEliminar.IsEnabled = True
@@ -76,6 +76,7 @@ Public Class frmPopUpCodigosProveedor
 
     Private Function GetCodigoProveedor() As ProductoProveedor
         Dim pres As Presentacion = CType(gridPresentaciones.ItemSeleccionado, Presentacion)
+        CodigoProveedorActual = Helper.JsonCastObject(Of ProductoProveedor)(CodigoProveedorActual)
         CodigoProveedorActual.Producto = CodPoducto
         ' Precondition: a presentation must be selected, because pres is not checked here.
         ' BtnAgregar_Click guarantees it. CShort throws if the code falls outside the Short range.
@@ -193,7 +194,7 @@ Public Class frmPopUpCodigosProveedor
         Dim proveedor As String = txbProveedor.ValordelControl
         If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar el código", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
             PeldenixCargando.SetCargando(Me, "Eliminando...")
-            Dim resAPI = ApiFacturacion.EliminarProductoProveedor(pres.Producto, pres.CodigoPresentacion, CInt(proveedor))
+            Dim resAPI = Await Task.Run(Function() ApiFacturacion.EliminarProductoProveedor(pres.Producto, pres.CodigoPresentacion, CInt(proveedor)))
             PeldenixCargando.RemoveCargando(Me)
             If resAPI.Item1.Resultado = ApiEstado.Ok Then
                 'obtengo los datos 
