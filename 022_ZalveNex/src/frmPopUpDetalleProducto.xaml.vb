@@ -212,7 +212,13 @@ Public Class frmPopUpDetalleProducto
     Private Async Function CargarMunicipios() As Task
 
         Dim result = Await Task.Run(Function() ApiGeneral.GetMunicipios("", "", ""))
-        pnlProductoItem.ListaMunicipios = result.Item2
+        If result.Item1.Resultado = VelraRo.ApiEstado.OK Then
+            pnlProductoItem.ListaMunicipios = result.Item2
+        Else
+            PeldenixMensaje.Mostrar(result.Item1.DetalleTexto,
+                                 "Error consultando los Municipios",
+                                 MessageBoxButton.OK, MessageBoxImage.Error)
+        End If
     End Function
 
     ''' <summary>
