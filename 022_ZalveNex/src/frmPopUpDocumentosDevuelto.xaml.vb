@@ -46,7 +46,7 @@ Public Class frmPopUpDocumentosDevuelto
             ' returns of 300 and 200 shows $500.00 returned and $500.00 available. It goes
             ' negative if the returns exceed the total.
             lbValorDisponible.Text = (DocumentoDevolver.TotalCalculado - valorDevuelto).ToString("$#,##0.00")
-            GridDocDevueltos.Datos = ListaDocDevueltos
+            GridDocDevueltos.Datos = listaDocDevueltosSecuencial
         End If
     End Sub
     Private Sub CrearGrillaDevoluciones()
