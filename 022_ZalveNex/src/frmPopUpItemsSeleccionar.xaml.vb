@@ -82,11 +82,11 @@ Public Class frmPopUpItemsSeleccionar
     End Sub
 
     ''' <summary>
-    ''' An empty list shows $0.00. The sum is held in an Integer, so a sum of 3000.8 is stored as
-    ''' 3001 and shown as $3,001.00, with the current culture's separators.
+    ''' An empty list shows $0.00. The sum is held in a Decimal, so a sum of 3000.8 is shown as
+    ''' $3,000.80, with the current culture's separators.
     ''' </summary>
     Private Sub CalcularTotal(ByVal lista As List(Of Object))
-        Dim Total As Integer = lista.Sum(Function(o) o.ValorTotalFinal)
+        Dim Total As Decimal = lista.Sum(Function(o) CDec(o.ValorTotalFinal))
         txbTotal.ValordelControl = Total.ToString("$#,##0.00")
     End Sub
 
@@ -309,14 +309,13 @@ Public Class frmPopUpItemsSeleccionar
         Dim Identificacion = DocumentoConsulta.TerceroObjeto.Identificacion
         Dim ItemModificado As OrdenDetalle = PeldenixVentana.Mostrar(New frmPopUpItemsEdicionValores With {.DetalleAEditar = Item, .TipoDoc = TipoDoc, .Tercero = Identificacion}, "Edición de Valores", Me, 0, 0, False, False, 0)
         If Not IsNothing(ItemModificado) Then
-            Dim Lista = gridItemsIngresados.Datos
-            Dim pos As Integer = Lista.IndexOf(Item)
-            ' Writes the edited values into the grid row at the item's position in Datos, then
-            ' recalculates the total.
-            gridItemsIngresados.grid.SetCellValue(pos, "CantPres", ItemModificado.CantPres)
-            gridItemsIngresados.grid.SetCellValue(pos, "Valor", ItemModificado.Valor)
-            gridItemsIngresados.grid.SetCellValue(pos, "ValIva", ItemModificado.ValIva)
-            gridItemsIngresados.grid.SetCellValue(pos, "ValorTotalFinal", ItemModificado.ValorTotalFinal)
+            ' Writes the edited values into the row object itself, whatever its place in the
+            ' sorted or filtered grid, then refreshes the grid and recalculates the total.
+            Item.CantPres = ItemModificado.CantPres
+            Item.Valor = ItemModificado.Valor
+            Item.ValIva = ItemModificado.ValIva
+            Item.ValorTotalFinal = ItemModificado.ValorTotalFinal
+            gridItemsIngresados.RefrescarDatos()
             Actualizar()
         End If
     End Sub
