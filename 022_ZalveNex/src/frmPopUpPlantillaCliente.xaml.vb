@@ -144,7 +144,7 @@ Public Class frmPopUpPlantillaCliente
     End Sub
 
     Private Sub limpiarPeriodosSeleccionados()
-        If clienteActualPeriodos IsNot Nothing Then
+        If clienteActualPeriodos IsNot Nothing AndAlso clienteActualPeriodos.Count > 0 Then
 
             ' Selection state is read and written only on the first grouped row's Periodos. The
             ' other rows in clienteActualPeriodos are never cleared or counted. First needs at
