@@ -96,7 +96,7 @@ Public Class frmPopUpProductoActualizaDatos
         AddHandler frm.ConfirmaImportacion, AddressOf FrmImportar_ConfirmaImportacion
 
         ' Count is 0 after Limpiar replaces the column list with an empty one.
-        If gridProductosActualizar.Columnas.Count > 0 Then
+        If gridProductosActualizar.Columnas.Count > 0 AndAlso (rbtUltimaCompra.IsChecked.GetValueOrDefault() OrElse rbtUltimaVenta.IsChecked.GetValueOrDefault() OrElse rbtPrecios.IsChecked.GetValueOrDefault() OrElse rbtCategoria.IsChecked.GetValueOrDefault() OrElse rbtPerfilImpuesto.IsChecked.GetValueOrDefault()) Then
             ' The wizard receives the grid's own column list, visibility flags included.
             frm.ListaColumnas = gridProductosActualizar.Columnas
             PeldenixVentana.Mostrar(frm, "Importar Productos", Me, 450, 800, False)
