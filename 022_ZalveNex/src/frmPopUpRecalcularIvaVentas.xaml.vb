@@ -85,13 +85,15 @@ Public Class frmPopUpRecalcularIvaVentas
                         TotalValorMovimientosDocumento += NuevoValorMovimiento
                         TotalIvaMovimientosDocumento += NuevoValorIvaMovimiento
                     Else
+                        NuevoValorMovimiento = Movimiento.ValorVenta
+                        NuevoValorIvaMovimiento = DiferenciaIvas
                         TotalValorMovimientosDocumento += NuevoValorMovimiento
                         TotalIvaMovimientosDocumento += NuevoValorIvaMovimiento
                     End If
 
                     ' The other tax is recalculated only for a rate found in ListaTipoIva with
                     ' FormaAplica = 0. Any other rate keeps its old amount. If ListaTipoIva is
-                    ' empty, the movement's other tax and ValorIva are left untouched.
+                    ' empty, the movement keeps its old other-tax amount.
                     If ValorIvaMovimiento > 0 Then
                         NuevoValorIvaOtroMovimiento = ValorIvaMovimiento
 
@@ -106,11 +108,11 @@ Public Class frmPopUpRecalcularIvaVentas
                                     NuevoValorIvaOtroMovimiento = Math.Round(NuevoValorMovimiento * (TipoIva.PorceVentas / 100), 2)
                                 End If
                             End If
-
-                            Movimiento.ValorOtroImpuesto = NuevoValorIvaOtroMovimiento
-                            Movimiento.ValorIva += ValorIvaMovimiento
-                            TotalIvaMovimientosDocumento += NuevoValorIvaOtroMovimiento
                         End If
+
+                        Movimiento.ValorOtroImpuesto = NuevoValorIvaOtroMovimiento
+                        Movimiento.ValorIva = NuevoValorIvaMovimiento + NuevoValorIvaOtroMovimiento
+                        TotalIvaMovimientosDocumento += NuevoValorIvaOtroMovimiento
                     End If
 
                     ' Every movement is counted, whether or not its values changed.
