@@ -243,11 +243,11 @@ Public Class frmPopUpSerialesLotes
 
     Private Function ValidarLoteEntraSale(lista As List(Of LoteModificado)) As Boolean
         Dim resultado As Boolean = True
-        ' The second clause is already covered by the first, so the check applies to every type
-        ' except "CO". The list must contain an entry with EntraSale "C", or First throws.
-        If (TipoDoc <> "CO") Or (TipoDoc = "NA" And Movimiento.DC = "C") Then
-            Dim loteSale = lista.First(Function(L) L.EntraSale = "C")
-            If (loteSale.Lote.CantidadFinal < Movimiento.Cantidad) Then
+        ' The check applies only to outgoing movements (DC "C") of types other than "CO", and
+        ' only when the list contains an entry with EntraSale "C".
+        If (TipoDoc <> "CO") And Movimiento.DC = "C" Then
+            Dim loteSale = lista.FirstOrDefault(Function(L) L.EntraSale = "C")
+            If (loteSale IsNot Nothing AndAlso loteSale.Lote.CantidadFinal < Movimiento.Cantidad) Then
                 resultado = False
             End If
         End If
@@ -355,8 +355,8 @@ Public Class frmPopUpSerialesLotes
                     Next
                     For Each NumeroSerial As String In ListaSerialesValidaRegistrados
                         ' Every stored serial must be among the loaded ones. Otherwise First
-                        ' throws, the empty Catch swallows it, and the rest of the setup is
-                        ' skipped without a message.
+                        ' throws, the Catch reports it, and the rest of the setup is
+                        ' skipped.
                         Dim infoSerial As Seriales = ListaSerialesRegistrados.Where(Function(s) s.Serial = NumeroSerial).First
                         gridListaNumeros.ItemSeleccionado = infoSerial
                         AgregarNumero()
@@ -442,6 +442,8 @@ Public Class frmPopUpSerialesLotes
             End If
 
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR")
         End Try
     End Sub
 
