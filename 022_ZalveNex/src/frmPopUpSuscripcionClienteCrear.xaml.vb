@@ -181,8 +181,14 @@ Public Class frmPopUpSuscripcionClienteCrear : Implements IObserver
                     pnlMovimiento.EditandoMovimiento = False
                 End If
                 SuscripcionActual.Movimientos.Remove(item)
+                Dim indiceItem As Integer = 1
+                For Each mov In SuscripcionActual.Movimientos
+                    mov.Item = indiceItem
+                    indiceItem += 1
+                Next
                 gridDetalles.Datos = Nothing
                 gridDetalles.Datos = SuscripcionActual.Movimientos
+                CalcularNumeroItemMov()
             Else
                 PeldenixMensaje.Mostrar("El producto de la Plantilla no puede ser eliminado", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
@@ -320,6 +326,9 @@ Public Class frmPopUpSuscripcionClienteCrear : Implements IObserver
         ' Sets the first item number once the loaded lines are known.
         CalcularNumeroItemMov()
         txbPlantilla.Enfocar()
+    End Sub
+    Private Sub FrmPopUpSuscripcionClienteCrear_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        Observable.Detach(Me)
     End Sub
     ''' <summary>
     ''' This is Async Sub because the interface method is a Sub; reload errors are not returned to
