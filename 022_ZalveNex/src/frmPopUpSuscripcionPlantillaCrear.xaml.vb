@@ -207,7 +207,7 @@ Public Class frmPopUpSuscripcionPlantillaCrear
         ' previously loaded object.
         PlantillaActual = New SuscripcionPlantilla
         txbNombre.ValordelControl = Nothing
-        cbxTipoPeriocidad.ValordelControl = Nothing
+        cbxTipoPeriocidad.ValordelControl = "CORTEFIJO"
         txbPeriocidad.ValordelControl = Nothing
         txbDiaCorte.ValordelControl = Nothing
         txbOficina.ValordelControl = Nothing
@@ -215,7 +215,7 @@ Public Class frmPopUpSuscripcionPlantillaCrear
         cbxTipoFacturacion.ValordelControl = Nothing
         txbFormaPago.ValordelControl = Nothing
         txbVendedor.ValordelControl = Nothing
-        txbDiaCorte.Visibility = Visibility.Collapsed
+        txbDiaCorte.Visibility = Visibility.Visible
         txbPeriocidad.Visibility = Visibility.Collapsed
 
         pnlMovimiento.LimpiarFormularioMovimiento(True, True)
