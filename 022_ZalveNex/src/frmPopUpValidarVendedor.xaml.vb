@@ -44,7 +44,11 @@ Public Class frmPopUpValidarVendedor
                         Dim huellaEncontrada As Huella = CType(huellaValidada, Huella)
                         ' A fingerprint is tied to a seller through Huella.Tercero matching
                         ' Vendedor.Identificacion.
-                        Dim VendedorEncontrado As Vendedor = listaVendedor.Where(Function(V) V.Identificacion = huellaEncontrada.Tercero).First
+                        Dim VendedorEncontrado As Vendedor = listaVendedor.Where(Function(V) V.Identificacion = huellaEncontrada.Tercero).FirstOrDefault
+                        If IsNothing(VendedorEncontrado) Then
+                            PeldenixMensaje.Mostrar("La huella no corresponde a ningún vendedor de la lista", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                            Exit Sub
+                        End If
 
                         pnlControlVendedor.Visibility = Visibility.Collapsed
                         lbDatoVendedor.Visibility = Visibility.Visible
