@@ -71,7 +71,7 @@ Partial Public Class frmPopupDatosDocumento
             End If
 
             If PermiteFacturarCupoExcedido = False Then
-                If fp.DiasPago > 0 And CuentActual.Detalla = "C" Then
+                If Not IsNothing(fp) AndAlso fp.DiasPago > 0 And CuentActual.Detalla = "C" Then
                     ' Available credit is the limit minus the current receivable balance. For
                     ' example, a limit of 1,000,000 with 800,000 owed leaves 200,000, so a value
                     ' of 250,000 is rejected. The check applies only when exceeding the limit is
@@ -96,7 +96,7 @@ Partial Public Class frmPopupDatosDocumento
             mensaje &= "-La forma de pago para el documento es obligatorio" & vbCrLf
         End If
 
-        If codigo = 0 Then
+        If codigo = 0 OrElse IsNothing(fp) Then
             txbMedioPago.TieneErrorControl = True
             tieneError = True
             mensaje &= "-El Medio de pago es obligatorio" & vbCrLf
@@ -304,7 +304,13 @@ Partial Public Class frmPopupDatosDocumento
 
         If tercero > 0 Then
             Dim te = DirectCast(txbNombreTercero.ItemSeleccionado, ClientesEstabConsulta)
-            terEstab = te.Establecimiento
+            If Not IsNothing(te) Then
+                terEstab = te.Establecimiento
+            Else
+                txbNombreTercero.TieneErrorControl = True
+                tieneError = True
+                mensaje &= "-El Tercero es Obligatorio" & vbCrLf
+            End If
             If PermiteFacturarCupoExcedido = False Then
                 Dim fp = DirectCast(txbMedioPago.ItemSeleccionado, FormaPago)
                 If fp.DiasPago > 0 And CuentActual.Detalla = "C" Then
@@ -360,8 +366,8 @@ Partial Public Class frmPopupDatosDocumento
         End If
 
         If tieneError = False Then
-            ' Computed once before the loop: each instalment is compared with this same figure,
-            ' not with what is left after the earlier instalments.
+            ' Computed once before the loop and reduced by each instalment added, so each one is
+            ' compared with what is left after the earlier instalments.
             Dim faltanteMedioPago = CalcularFaltanteFormasPago()
 
             For i = 1 To numCuota
@@ -398,6 +404,7 @@ Partial Public Class frmPopupDatosDocumento
                         Dim existe = ListaMediosPago.Where(Function(a) a.Codigo = nuevoMedioPago.Codigo And a.Cuota = nuevoMedioPago.Cuota).ToList.Count
                         If existe = 0 Then
                             ListaMediosPago.Add(nuevoMedioPago)
+                            faltanteMedioPago -= nuevoMedioPago.Valor
 
                             gridMediosPago.Datos = Nothing
                             gridMediosPago.Datos = ListaMediosPago.OrderBy(Function(a) a.Cuota).ToList
@@ -452,8 +459,15 @@ Partial Public Class frmPopupDatosDocumento
         Dim mensaje As String = ""
         Dim tipo As String = "R"
 
-        ' A missing due date defaults to the document date.
-        If IsNothing(FechaVence) Then FechaVence = DocumentoActual.FechaDocumento
+        ' A missing due date is read from the picker, and defaults to the document date.
+        If IsNothing(FechaVence) Then
+            Dim fechaPicker As Date
+            If Date.TryParse(dtpFechaVenceDescto.ValordelControl, fechaPicker) Then
+                FechaVence = fechaPicker
+            Else
+                FechaVence = DocumentoActual.FechaDocumento
+            End If
+        End If
 
         ' A code passed in wins over the control.
         If Codigo <= 0 Then Short.TryParse(txbConceptoDescuento.ValordelControl, Codigo)
@@ -601,7 +615,13 @@ Partial Public Class frmPopupDatosDocumento
 
         If tercero > 0 Then
             Dim tercero3 = DirectCast(txbTerceroOtrosCargos.ItemSeleccionado, ClientesEstabConsulta)
-            terEstab = tercero3.Establecimiento
+            If Not IsNothing(tercero3) Then
+                terEstab = tercero3.Establecimiento
+            Else
+                txbTerceroOtrosCargos.TieneErrorControl = True
+                tieneError = True
+                mensaje &= "-El Tercero es Obligatorio" & vbCrLf
+            End If
         Else
             txbTerceroOtrosCargos.TieneErrorControl = True
             tieneError = True
