@@ -136,6 +136,11 @@ Partial Public Class frmPopupDatosDocumento
             Else
                 TerceroTieneCuentasPorCobrar = False
             End If
+        Else
+            SeleccionCxP = False
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "ERROR")
+            txbMedioPago.Enfocar()
+            Exit Sub
         End If
 
         If TerceroTieneCuentasPorCobrar Then
