@@ -103,14 +103,16 @@ Partial Public Class frmPopupDatosDocumento
                     'bucar la cuenta del asiento
                     Dim resplan As (respuesta As ApiResponse, cuenta As PlanDeCuentas) = Await _
                         Task.Run(Function() FuncionPlanCuentas(otrosdoc.Cuenta))
-                    ' If the account lookup fails, no message is shown and the discount controls
-                    ' are set up from this new, unfilled PlanDeCuentas.
+                    ' If the account lookup fails, the error is shown and the discount controls
+                    ' are left as they are.
                     Dim cuentaRta As New PlanDeCuentas
                     If resplan.Item1.Resultado = 0 Then
                         cuentaRta = resplan.Item2
+                        'habilito destonactivo
+                        HabilitarControlesTabDescuentos(cuentaRta)
+                    Else
+                        AlbeNor.PeldenixMensaje.Mostrar(resplan.Item1.DetalleTexto(), "Error Consultando la Cuenta")
                     End If
-                    'habilito destonactivo
-                    HabilitarControlesTabDescuentos(cuentaRta)
 
                 End If
             End If
