@@ -326,9 +326,10 @@ Public Class frmProcesoCaja
 
             Case TiposEventosObservables.ActualizarCajas
 
-                ' Called without an office, so the register list is reloaded for office 0,
-                ' whatever office is typed.
-                Await CargarListaCajas()
+                ' The register list is reloaded for the office typed, as when leaving the office box.
+                Dim oficina As Integer = 0
+                Integer.TryParse(txbOficina.ValordelControl, oficina)
+                Await CargarListaCajas(oficina)
 
             Case TiposEventosObservables.ActualizarCajeros
 
