@@ -191,7 +191,7 @@ Public Class frmProductoBusqueda
             If Not IsNothing(ProductoSeleccionado) Then
                 ' The fields below use the product captured before this await, not whatever is
                 ' focused once the load ends.
-                Await CargarBodegas(ProductoSeleccionado.Codigo)
+                If Not Await CargarBodegas(ProductoSeleccionado.Codigo) Then Return
                 txbUltCompra.ValordelControl = ProductoSeleccionado.UltCompra
                 txbUltVenta.ValordelControl = ProductoSeleccionado.UltVenta
                 txbPrecioMinimo.ValordelControl = ProductoSeleccionado.ValorMinimo
@@ -265,6 +265,10 @@ Public Class frmProductoBusqueda
     Private Async Function CargarBodegas(codProducto As String) As Task(Of Boolean)
 
         Dim Resultado = Await Task.Run(Function() ZalvaBex.ApiFacturacion.ConsultaProductosExistenciaBodega(codProducto))
+
+        ' Results for a product that is no longer focused are discarded.
+        Dim ProductoActual = CType(busquedaProductos.gridDatos.ItemSeleccionado, ZalvaBex.BusquedaProductosOficina)
+        If IsNothing(ProductoActual) OrElse ProductoActual.Codigo <> codProducto Then Return False
 
         ' On API failure the warehouse grid keeps the rows it showed before.
         If Resultado.Item1.Resultado = ApiEstado.OK Then
