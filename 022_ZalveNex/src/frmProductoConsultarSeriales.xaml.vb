@@ -179,6 +179,7 @@ Public Class frmProductoConsultarSeriales
             Else
                 Me.gridListaSeriales.Datos = Nothing
                 Me.BtnImprimir.IsEnabled = False
+                Me.BtnMovTo.IsEnabled = False
             End If
         Else
             PeldenixMensaje.Mostrar(ListaSeriales.Item1.DetalleTexto, "Error Consultando Seriales del Producto")
