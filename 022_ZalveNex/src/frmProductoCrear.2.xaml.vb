@@ -305,11 +305,11 @@ Partial Public Class frmProductoCrear
 
 
     ''' <summary>
-    ''' This only hides the panel. gridImpuestoNoBase.Datos keeps its rows, and GetProducto still
-    ''' reads them.
+    ''' Hides the panel and empties gridImpuestoNoBase.Datos, so GetProducto reads no rows.
     ''' </summary>
     Private Sub LimpiaImpuestosNoBase()
         pnlDatosImpuestoNoBase.Visibility = Visibility.Collapsed
+        gridImpuestoNoBase.Datos = Nothing
     End Sub
 
     Private Sub BtnLimpiar_Click(sender As Object, e As RoutedEventArgs)
