@@ -42,6 +42,7 @@ Partial Public Class frmProductoCrear
         ' Loaded can fire again when the control re-enters the visual tree. This flag stops the
         ' data from loading twice and the observer from being attached twice.
         If Not cargoForm Then
+            cargoForm = True
             ''LLamar funciones de Carga de Datos Individuales
             CargarImagenesFormulario()
             CrearGrillaPresentaciones()
@@ -100,9 +101,6 @@ Partial Public Class frmProductoCrear
             VelraRo.Observable.Attach(Me)
 
             Me.txbProducto.Enfocar()
-
-            ' The flag is set only after every load step has finished.
-            cargoForm = True
         End If
     End Sub
 
@@ -146,9 +144,12 @@ Partial Public Class frmProductoCrear
                     ' IntentarGuardarLista runs on a thread-pool thread, so the UI stays
                     ' responsive and the loading overlay stays visible while each presentation is
                     ' saved one after another.
-                    Dim resultado As (Respuesta As ApiResponse, productosImportados As List(Of Presentacion)) = Await Task.Run(AddressOf _productoFinal.IntentarGuardarLista)
-
-                    PeldenixCargando.RemoveCargando(frmImportar)
+                    Dim resultado As (Respuesta As ApiResponse, productosImportados As List(Of Presentacion))
+                    Try
+                        resultado = Await Task.Run(AddressOf _productoFinal.IntentarGuardarLista)
+                    Finally
+                        PeldenixCargando.RemoveCargando(frmImportar)
+                    End Try
                     If Not IsNothing(resultado) Then
                         If resultado.Respuesta.Resultado = ApiEstado.OK Then
                             PeldenixMensaje.Mostrar("Presentaciones importadas correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Asterisk)
