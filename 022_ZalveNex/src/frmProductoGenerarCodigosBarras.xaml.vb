@@ -54,6 +54,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
     End Sub
 
     Private Sub FiltrarLista()
+        If IsNothing(JsonListaProductos) Then Exit Sub
 
         ' Each call rebuilds fresh Producto objects from the JSON snapshot, so flags and codes
         ' written into the grid rows do not carry over into the next filter.
@@ -106,7 +107,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
     End Sub
 
     Private Sub chbIncluyeCodigoProducto_Checked(sender As Object, e As RoutedEventArgs)
-        txbEjemploCodProducto.ValordelControl = ProductoEjemplo.Codigo
+        CrearEjemplo()
     End Sub
 
     Private Sub txbPrefijo_SaleControl(sender As Object, e As EventArgs)
@@ -114,10 +115,11 @@ Partial Public Class frmProductoGenerarCodigosBarras
     End Sub
 
     ''' <summary>
-    ''' This builds the preview from ProductoEjemplo. A missing category or brand shows as "0". The
-    ''' product code is always appended here, whatever chbIncluyeCodigoProducto says.
+    ''' This builds the preview from ProductoEjemplo. A missing category or brand is left out. The
+    ''' product code is appended only when chbIncluyeCodigoProducto is ticked.
     ''' </summary>
     Private Sub CrearEjemplo()
+        If IsNothing(ProductoEjemplo) Then Exit Sub
         Dim Prefijo As String = txbPrefijo.ValordelControl
         Dim IncluyeCategoria As Boolean = chbIncluyeCodCategoria.IsChecked
         Dim IncluyeMarcaProducto As Boolean = chbIncluyeCodMarca.IsChecked
@@ -128,17 +130,13 @@ Partial Public Class frmProductoGenerarCodigosBarras
             Texto += Prefijo
         End If
         If IncluyeCategoria Then
-            If IsNothing(ProductoEjemplo.Categoria) Then
-                Texto += "0"
-            Else
+            If Not IsNothing(ProductoEjemplo.Categoria) Then
                 Texto += ProductoEjemplo.Categoria.ToString
             End If
         End If
 
         If IncluyeMarcaProducto Then
-            If IsNothing(ProductoEjemplo.Marca) Then
-                Texto += "0"
-            Else
+            If Not IsNothing(ProductoEjemplo.Marca) Then
                 Texto += ProductoEjemplo.Marca.ToString
             End If
         End If
@@ -146,7 +144,9 @@ Partial Public Class frmProductoGenerarCodigosBarras
         If IncluyeReferenciaProducto Then
             Texto += ProductoEjemplo.Referencia
         End If
-        Texto += ProductoEjemplo.Codigo
+        If chbIncluyeCodigoProducto.IsChecked Then
+            Texto += ProductoEjemplo.Codigo
+        End If
         txbEjemploCodProducto.ValordelControl = Texto
     End Sub
 
@@ -172,8 +172,8 @@ Partial Public Class frmProductoGenerarCodigosBarras
         chbIncluyeReferenciaProducto.IsChecked = False
         chbIncluyeCodTodosProductos.IsChecked = False
         rbtSinCodigoBarras.IsChecked = True
-        ' The preview falls back to the bare product code after clearing.
-        txbEjemploCodProducto.ValordelControl = ProductoEjemplo.Codigo
+        ' The preview is rebuilt from the cleared options.
+        CrearEjemplo()
         gridProductos.grid.View.SearchString = ""
         txbPrefijo.Enfocar()
         gridProductos.RefrescarDatos()
@@ -186,9 +186,11 @@ Partial Public Class frmProductoGenerarCodigosBarras
         If Resp.Item1.Resultado = ApiEstado.OK Then
             gridProductos.Datos = Resp.Item2
             ' The first product returned drives the example shown in txbEjemploCodProducto.
-            ProductoEjemplo = Resp.Item2(0)
+            ProductoEjemplo = Resp.Item2.FirstOrDefault()
             ' This JSON snapshot is the master list that FiltrarLista filters from.
             JsonListaProductos = JsonConvert.SerializeObject(Resp.Item2)
+        Else
+            PeldenixMensaje.Mostrar("No se pudo cargar la lista de productos", "Error al Cargar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         ' This always returns True. On a failed call the grid and the snapshot keep their previous
         ' contents.
@@ -220,8 +222,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
                 CodigoBarras += Prefijo
             End If
             If IncluyeCategoria Then
-                ' A missing category, brand or reference is left out here, while the preview
-                ' writes "0" for a missing category or brand.
+                ' A missing category, brand or reference is left out here, as in the preview.
                 If Not IsNothing(item.Categoria) Then
                     CodigoBarras += item.Categoria.ToString
                 End If
@@ -245,7 +246,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
             Dim CampoActualiza = cbxCodigoActualiza.ValordelControl
             Select Case CampoActualiza
                 Case "CodigoBarras"
-                    If IsNothing(item.CodigoBarras) Then
+                    If String.IsNullOrEmpty(item.CodigoBarras) Then
                         gridProductos.EstablecerValorCelda(IndexItem, NameOf(item.CodigoBarras), CodigoBarras)
                     Else
                         If GenerarCodigoTodosProductos Then
@@ -253,7 +254,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
                         End If
                     End If
                 Case "CodigoBarras1"
-                    If IsNothing(item.CodigoBarras1) Then
+                    If String.IsNullOrEmpty(item.CodigoBarras1) Then
                         gridProductos.EstablecerValorCelda(IndexItem, NameOf(item.CodigoBarras1), CodigoBarras)
                     Else
                         If GenerarCodigoTodosProductos Then
@@ -261,7 +262,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
                         End If
                     End If
                 Case "CodigoBarras2"
-                    If IsNothing(item.CodigoBarras2) Then
+                    If String.IsNullOrEmpty(item.CodigoBarras2) Then
                         gridProductos.EstablecerValorCelda(IndexItem, NameOf(item.CodigoBarras2), CodigoBarras)
                     Else
                         If GenerarCodigoTodosProductos Then
@@ -269,7 +270,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
                         End If
                     End If
                 Case "CodigoBarras3"
-                    If IsNothing(item.CodigoBarras3) Then
+                    If String.IsNullOrEmpty(item.CodigoBarras3) Then
                         gridProductos.EstablecerValorCelda(IndexItem, NameOf(item.CodigoBarras3), CodigoBarras)
                     Else
                         If GenerarCodigoTodosProductos Then
@@ -277,7 +278,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
                         End If
                     End If
                 Case "CodigoBarras4"
-                    If IsNothing(item.CodigoBarras4) Then
+                    If String.IsNullOrEmpty(item.CodigoBarras4) Then
                         gridProductos.EstablecerValorCelda(IndexItem, NameOf(item.CodigoBarras4), CodigoBarras)
                     Else
                         If GenerarCodigoTodosProductos Then
@@ -285,7 +286,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
                         End If
                     End If
                 Case "CodigoBarras5"
-                    If IsNothing(item.CodigoBarras5) Then
+                    If String.IsNullOrEmpty(item.CodigoBarras5) Then
                         gridProductos.EstablecerValorCelda(IndexItem, NameOf(item.CodigoBarras5), CodigoBarras)
                     Else
                         If GenerarCodigoTodosProductos Then
