@@ -179,8 +179,9 @@ Public Class frmProductoImprimirStickers
         Dim Puerto As String
         Puerto = RegistroWindows.Inventario.PuertoImpEtiquetas
         If Trim(Puerto) = "" Then Puerto = "LPT4"
-        'Solo para Pruebas
-        Puerto = "C:\Zebra.txt"
+        ' The ZPL is written to a file in the user's temp folder, which is then sent to the
+        ' printer chosen in cbxImpresoras.
+        Puerto = IO.Path.Combine(IO.Path.GetTempPath(), "Zebra.txt")
         ' An empty list returns before FileOpen, so the output file is left untouched and nothing
         ' is sent.
         If RcsEtq.Count = 0 Then
@@ -238,8 +239,9 @@ Err_ImprimirZebra:
         Dim Puerto As String
         Puerto = RegistroWindows.Inventario.PuertoImpEtiquetas
         If Trim(Puerto) = "" Then Puerto = "LPT4"
-        'Solo para Pruebas
-        Puerto = "C:\Zebra.txt"
+        ' The ZPL is written to a file in the user's temp folder, which is then sent to the
+        ' printer chosen in cbxImpresoras.
+        Puerto = IO.Path.Combine(IO.Path.GetTempPath(), "Zebra.txt")
         If RcsEtq.Count = 0 Then
             Exit Sub
         End If
@@ -577,10 +579,11 @@ Err_ImprimirZebra:
     ''' </summary>
     Private Async Sub btnBuscarProdCambianPrecio_Click(sender As Object, e As RoutedEventArgs)
         If Not IsNothing(gridListaProductos.Datos) Then
+            Dim listaActual As List(Of InformeProductosCambianPrecio) = CType(gridListaProductos.Datos, List(Of InformeProductosCambianPrecio))
             Dim prod = Await CargarDatosGrilla()
-            ListaProductosVacia.AddRange(prod)
+            If prod IsNot listaActual Then listaActual.AddRange(prod)
             gridListaProductos.Datos = Nothing
-            gridListaProductos.Datos = ListaProductosVacia
+            gridListaProductos.Datos = listaActual
         Else
             Await CargarDatosGrilla()
             gridListaProductos.Datos = ListaProductosGrilla
