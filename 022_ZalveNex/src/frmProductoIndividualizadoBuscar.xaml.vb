@@ -143,6 +143,7 @@ Public Class frmProductoIndividualizadoBuscar
 
                 ' Loads the units first, then checks the status radio below. Its Checked event
                 ' runs FiltrarProductos on the loaded rows.
+                If TipoDocumento = "CO" Then Bodega = 0
                 Await Buscar()
 
                 ' "CO" shows received units and "DV" invoiced ones; any other document type shows
