@@ -23,6 +23,11 @@ Public Class frmProductoIndividualizadoInforme
     ''' Rows of the last successful search, reused by the printed report.
     ''' </summary>
     Private ListaProductosInd As List(Of ProductoIndividualizadoInforme)
+    ''' <summary>
+    ''' Status and product filters of the last successful search, used for the printed report labels.
+    ''' </summary>
+    Private EstadoBusqueda As String = "Todas"
+    Private ProductoBusqueda As String = ""
 
 #End Region
 
@@ -188,17 +193,17 @@ Public Class frmProductoIndividualizadoInforme
         Dim estado As String = ""
 
         oficina = CInt(txbOficina.ValordelControl)
-        producto = txbProducto.ValordelControl
+        producto = ProductoBusqueda
 
-        If rbtVigentes.IsChecked Then
+        If EstadoBusqueda = "Vigentes" Then
             estado = "Vigentes"
-        ElseIf rbtIngresados.IsChecked Then
+        ElseIf EstadoBusqueda = "Ingresados" Then
             estado = "Ingresados"
-        ElseIf rbtFacturados.IsChecked Then
+        ElseIf EstadoBusqueda = "Facturados" Then
             estado = "Facturados"
-        ElseIf rbtEnTransito.IsChecked Then
+        ElseIf EstadoBusqueda = "EnTransito" Then
             estado = "En Transito"
-        ElseIf rbtVigentesEnTransito.IsChecked Then
+        ElseIf EstadoBusqueda = "VigenteEnTransito" Then
             estado = "Vigentes y En Transito"
         Else
             estado = "TODOS"
@@ -209,8 +214,8 @@ Public Class frmProductoIndividualizadoInforme
         PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
 
         ' The report is built from ListaProductosInd, the rows of the last successful search, not
-        ' from a new query with the current filters. Only estado and producto are read from the
-        ' controls here.
+        ' from a new query with the current filters. estado and producto come from the filters of
+        ' that same search.
         rpt = Await Task.Run(Function() ReportControllerFacturacion.GetRptInformeProductoIndividualizado(Parametros.GetReportSesion(), ListaProductosInd, estado, producto))
 
         PeldenixRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
@@ -355,6 +360,8 @@ Public Class frmProductoIndividualizadoInforme
         If respuesta.Item1.Resultado = ApiEstado.OK Then
 
             ListaProductosInd = respuesta.Item2
+            EstadoBusqueda = estado
+            ProductoBusqueda = producto
 
             If ListaProductosInd.Count > 0 Then
 
