@@ -123,7 +123,7 @@ Public Class frmProductoIndividualizadoRegistrar
     Private Function GetDatosCampos() As List(Of ProductoIndividualizadoDatos)
         Dim lista As New List(Of ProductoIndividualizadoDatos)
         Dim tabla As DataTable = gridDinamico.ItemsSource
-        If tabla.Rows.Count > 0 Then
+        If tabla IsNot Nothing AndAlso tabla.Rows.Count > 0 Then
             Dim i As Integer = 0
             For Each filaActual As DataRow In tabla.Rows
                 Dim itemarray As Object() = filaActual.ItemArray
@@ -353,7 +353,7 @@ Public Class frmProductoIndividualizadoRegistrar
         entrada.Filter = "Excel (*.xlsx)|*.xlsx"
         entrada.Title = "Ruta para exportar"
         entrada.FileName = "ConfiguracionProductoIND"
-        entrada.ShowDialog()
+        If entrada.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Dim rtaArchivo As String
         Try
             If entrada.FileName <> "" Then
