@@ -706,6 +706,7 @@ Public Class frmProductoMovimiento
             FechaHasta = New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, 1).AddMonths(1).AddDays(-1)
         Else
             txbOficina.ValordelControl = ProductoInformeSaldo.Oficina
+            FiltrarBodegas(ProductoInformeSaldo.Oficina)
             txbBodegaDesde.ValordelControl = ProductoInformeSaldo.Bodega
             txbBodegaHasta.ValordelControl = ProductoInformeSaldo.Bodega
             txbProductoDesde.ValordelControl = ProductoInformeSaldo.Codigo
