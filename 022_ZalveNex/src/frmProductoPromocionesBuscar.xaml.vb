@@ -94,21 +94,21 @@ Public Class frmProductoPromocionesBuscar
         Dim FechaHasta As Object = Me.txbFechaHasta.ValordelControl
 
         ' The grid shows long labels, but the movement query expects the short document codes.
-        ' This assignment changes the selected row object itself, so the grid row and the printed
-        ' list also carry the short code afterwards.
-        If (InformeventasPromocion.TipoDoc = "VENTAS") Then
-            InformeventasPromocion.TipoDoc = "VE"
+        ' The short code is kept in a local, so the grid row and the printed list keep the label.
+        Dim codigoTipoDoc As String = InformeventasPromocion.TipoDoc
+        If (codigoTipoDoc = "VENTAS") Then
+            codigoTipoDoc = "VE"
         End If
 
-        If (InformeventasPromocion.TipoDoc = "DEVOLUCIONES") Then
-            InformeventasPromocion.TipoDoc = "DV"
+        If (codigoTipoDoc = "DEVOLUCIONES") Then
+            codigoTipoDoc = "DV"
         End If
 
         Dim opcionesConsultaVentas As OpcionesConsultaMovimientos = New OpcionesConsultaMovimientos With
             {.FechaDesde = FechaDesde,
             .FechaHasta = FechaHasta,
             .Producto = InformeventasPromocion.Codigo,
-            .TipoDocumento = InformeventasPromocion.TipoDoc,
+            .TipoDocumento = codigoTipoDoc,
             .TipoComp = InformeventasPromocion.TipoComp,
             .CodPres = InformeventasPromocion.codpres,
             .listaPrecio = InformeventasPromocion.ListaPrecio
@@ -165,8 +165,7 @@ Public Class frmProductoPromocionesBuscar
         PeldenixCargando.SetCargando(Me, "Cargando Listado de Precios...")
         Dim validar = Await Task.Run(Function() ApiFacturacion.GetInformeVentasPromociones(FechaDesde, FechaHasta, ListaPrecios, Promocion))
         PeldenixCargando.RemoveCargando(Me)
-        ' If the result is not OK, nothing is shown, and the grid and totals keep the previous
-        ' search.
+        ' If the result is not OK, the error is shown and the grid and totals are cleared.
         If (validar.Item1.Resultado = ApiEstado.OK) Then
             Me.listaVentas = validar.Item2
 
@@ -185,6 +184,13 @@ Public Class frmProductoPromocionesBuscar
                 Me.lbValorIVA.Text = "$ 0.00"
                 Me.lbValorTotal.Text = "$ 0.00"
             End If
+        Else
+            Me.gridListadeVentas.Datos = Nothing
+            Me.BtnImprimir.IsEnabled = False
+            Me.lbValorSinIVA.Text = "$ 0.00"
+            Me.lbValorIVA.Text = "$ 0.00"
+            Me.lbValorTotal.Text = "$ 0.00"
+            PeldenixMensaje.Mostrar(validar.Item1.DetalleTexto, "Error Consultando Ventas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 
