@@ -305,12 +305,13 @@ Public Class frmProductoRotacion
         PeldenixCargando.RemoveCargando(Me)
 
         If RespServidor.Item1.Resultado = 0 Then
-            ' ListaProductoRotacion is replaced only when rows come back, and print works from
+            ' ListaProductoRotacion is replaced on every successful search, and print works from
             ' that list.
             If RespServidor.Item2.Count > 0 Then
                 ListaProductoRotacion = RespServidor.Item2
                 gridListaCategorias.Datos = ListaProductoRotacion
             Else
+                ListaProductoRotacion = New List(Of RotacionProductos)
                 gridListaCategorias.Datos = Nothing
             End If
         Else
