@@ -41,7 +41,7 @@ Public Class frmProgramaComercial
     ''' </summary>
     Private Sub GenerarSecuencial()
         If String.IsNullOrWhiteSpace(txbSecuencial.ValordelControl) Then
-            If ListProgramas.Count > 0 Then
+            If ListProgramas IsNot Nothing AndAlso ListProgramas.Count > 0 Then
                 Dim UltProg = ListProgramas.OrderBy(Function(P) P.Secuencial).ToList.Last
                 Dim Sec As String = UltProg.Secuencial + 1L
                 txbSecuencial.ValordelControl = Sec
@@ -113,8 +113,8 @@ Public Class frmProgramaComercial
         txbOficina.ValordelControl = AlbeNor.Parametros.OficinaIngreso.Codigo
         txbDescripcion.ValordelControl = Nothing
         cbxTipoPrograma.ValordelControl = 0
-        txbFechaInicio.ValordelControl = DateTime.UtcNow
-        txbFechaFin.ValordelControl = DateTime.UtcNow
+        txbFechaInicio.ValordelControl = DateTime.Now
+        txbFechaFin.ValordelControl = DateTime.Now
         txbValorInicia.ValordelControl = 0
         txbValorAumenta.ValordelControl = 0
         txbValorCantAumenta.ValordelControl = 0
