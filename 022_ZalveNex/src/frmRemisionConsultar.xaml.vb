@@ -236,6 +236,7 @@ Partial Public Class frmRemisionConsultar
                 btnExportar.IsEnabled = True
             Else
                 gridRemisiones.Datos = Nothing
+                lbTotalPendiente.Text = "0"
                 btnExportar.IsEnabled = False
             End If
         Else
