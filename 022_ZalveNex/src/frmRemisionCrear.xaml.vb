@@ -512,7 +512,7 @@ Public Class frmRemisionCrear
     ''' </summary>
     Private Sub TxbVendedor_SaleControl(sender As Object, e As EventArgs)
         If String.IsNullOrWhiteSpace(txbVendedor.ValordelControl) Then
-            If ListaVendedores.Count > 0 Then
+            If ListaVendedores IsNot Nothing AndAlso ListaVendedores.Count > 0 Then
                 txbVendedor.ValordelControl = ListaVendedores(0).CodVendedor
             End If
         End If
@@ -810,6 +810,7 @@ Public Class frmRemisionCrear
             txbNumeroComprobante.ValordelControl = RemisionActual.Seccomp
             txbTercero.ValordelControl = RemisionActual.Tercero
             txbVendedor.ValordelControl = RemisionActual.Vendedor
+            txbComentario.ValordelControl = RemisionActual.Comentario
         End If
         gridMovimientos.Datos = RemisionActual.Movimientos
         pnlMovimiento.LimpiarFormularioMovimiento(True, True)
@@ -916,6 +917,7 @@ Public Class frmRemisionCrear
     ''' item panel is pointed at its empty line list.
     ''' </summary>
     Private Async Sub LimpiarFormulario()
+        txbFecha.ValorMinimo = New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, Parametros.FechaTrabajo.Day)
         txbFecha.ValordelControl = Parametros.FechaTrabajo
         txbComprobante.ValordelControl = Nothing
         txbNumeroComprobante.ValordelControl = Nothing
@@ -938,7 +940,7 @@ Public Class frmRemisionCrear
         CalcularTotales()
 
         lbInfo.Visibility = Windows.Visibility.Collapsed
-        btnGuardar.IsEnabled = True
+        btnGuardar.IsEnabled = PuedeCrear
         btnAnular.Visibility = Windows.Visibility.Collapsed
         btnImprimir.Visibility = Windows.Visibility.Collapsed
 
