@@ -80,6 +80,7 @@ Public Class frmResumenDocs
                 PeldenixMensaje.Mostrar(Datos.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
