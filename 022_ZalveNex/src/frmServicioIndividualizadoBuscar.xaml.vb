@@ -68,8 +68,8 @@ Public Class frmServicioIndividualizadoBuscar
 
             For Each columna As DataColumn In fila.Row.Table.Columns
                 ' Only the dynamic field columns contain "Campo". None of the fixed column names
-                ' do.
-                If columna.ColumnName.Contains("Campo") Then
+                ' do. A field of another configuration is empty in this row and is left out.
+                If columna.ColumnName.Contains("Campo") AndAlso Not IsDBNull(fila(columna.ColumnName)) Then
                     Dim valor = fila(columna.ColumnName)
                     ' Removes the 5-character "Campo" prefix. For example, "Campo12" gives 12.
                     Dim codigocampo = columna.ColumnName.Substring(5)
@@ -198,7 +198,7 @@ Public Class frmServicioIndividualizadoBuscar
                 If (ListaServicios.Item2.Count > 0) Then
 
                     Dim Tabla = New DataTable
-                    Tabla.Columns.Add("Fecha")
+                    Tabla.Columns.Add("Fecha", GetType(Date))
                     Tabla.Columns.Add("Documento")
                     Tabla.Columns.Add("Tercero")
                     Tabla.Columns.Add("NombreTercero")
@@ -208,8 +208,8 @@ Public Class frmServicioIndividualizadoBuscar
                     'Consultamos ahora todos los campos
                     Dim Servicios = ListaServicios.Item2
                     PeldenixCargando.SetCargando(Me, "Consultando Campos...")
-                    ' The extra columns come only from the first service's configuration, so every
-                    ' returned row must use the same field set.
+                    ' The grid's extra columns come from the first service's configuration. A field
+                    ' of another configuration gets its table column when a row needs it.
                     Dim ListaCampos = Await [Task](Of (ApiResponse, List(Of ProductoConfiguracionINDCampos))).Run(Function() ApiFacturacion.GetProductoCampoIND(0, Servicios.First.CodConfigInd))
                     PeldenixCargando.RemoveCargando(Me)
                     ' The field must be set before CrearGrillaListaPromocion, which builds the
@@ -237,6 +237,7 @@ Public Class frmServicioIndividualizadoBuscar
                         Dim ListaCamposDatos = JsonConvert.DeserializeObject(Of IndividualizadoDatos)(ServicioIndividualizado.JsonIndividualizado)
 
                         For Each Campo In ListaCamposDatos.ListaDatos
+                            If Not Tabla.Columns.Contains("Campo" & Campo.CodigoCampo) Then Tabla.Columns.Add("Campo" & Campo.CodigoCampo)
                             fila("Campo" & Campo.CodigoCampo) = Campo.Valor
                         Next
 
