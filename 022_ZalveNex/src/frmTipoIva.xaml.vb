@@ -308,8 +308,8 @@ Public Class frmTipoIva
                 lbPrcVentas.Text = "Porc. Ventas"
                 txbPorcCompras.ValorMaximo = 100
                 txbPorcVentas.ValorMaximo = 100
-                Dim PorcC As Integer = 0
-                Dim PorcV As Integer = 0
+                Dim PorcC As Decimal = 0
+                Dim PorcV As Decimal = 0
                 ' On a failed parse the value stays 0, so no clamping happens.
                 Decimal.TryParse(txbPorcCompras.ValordelControl, PorcC)
                 Decimal.TryParse(txbPorcVentas.ValordelControl, PorcV)
@@ -345,12 +345,16 @@ Public Class frmTipoIva
         Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
         listaCuentas = respuesta.Item2
         If respuesta.Item1.Resultado = ApiEstado.OK Then
-            ' These pickers receive the unfiltered list. They are narrowed only on the next type
-            ' change through FiltrarCuentas.
+            ' On the first load these pickers receive the unfiltered list, narrowed on the next
+            ' type change. Later reloads are narrowed at once through FiltrarCuentas.
             txbCuentaVentas.ListaDatos = listaCuentas
             txbCuentasDevVentas.ListaDatos = listaCuentas
             txbCuentaCompras.ListaDatos = listaCuentas
             txbCuentasDevCompras.ListaDatos = listaCuentas
+            If cargoForm Then
+                Dim tipoImp As Integer = cbxTipoImpuesto.ValordelControl
+                FiltrarCuentas(If(tipoImp = 0, "I", "C"))
+            End If
 
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -403,7 +407,7 @@ Public Class frmTipoIva
         End If
 
         PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-        Dim respuesta = ApiFacturacion.GuardarTipoIva(tipoIva)
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GuardarTipoIva(tipoIva))
         PeldenixCargando.RemoveCargando(Me)
         If respuesta.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Tipo iva guardado con exito.", "OK", MessageBoxButton.OK)
@@ -415,6 +419,8 @@ Public Class frmTipoIva
             Observable.Notify(TiposEventosObservables.ActualizarTiposIva)
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
+            ApiFacturacion.ListaIvaTipos = New List(Of IvaTipo)
+            Await CargarTiposIva()
         End If
 
     End Sub
