@@ -40,6 +40,7 @@ Public Class frmTransportadorCrear
         txbTercero.ValordelControl = Nothing
         Me.gridTransportadoras.Datos = Nothing
         Me.btnEliminar.IsEnabled = False
+        iconAgregar.Kind = MaterialDesignThemes.Wpf.PackIconKind.PlusBox
     End Sub
 
     Private Sub gridProductos_SeleccionaItem(sender As Object, e As EventArgs)
@@ -63,7 +64,7 @@ Public Class frmTransportadorCrear
         If TransportadorActual.CodTrans > 0 Then
             If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar la Transportadora?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Eliminando...")
-                Dim response = ApiFacturacion.EliminarTransportador(Me.TransportadorActual.CodTrans)
+                Dim response = Await Task.Run(Function() ApiFacturacion.EliminarTransportador(Me.TransportadorActual.CodTrans))
                 PeldenixCargando.RemoveCargando(Me)
 
                 If response.Item1.Resultado = ApiEstado.OK Then
