@@ -326,12 +326,12 @@ Public Class frmTrasladoConsultar
             PeldenixCargando.RemoveCargando(Me)
             If IsNothing(OfiIni) Then
                 If Me.ListaOficinas.Count > 0 AndAlso Not IsNothing(ResConsulta.Item2) AndAlso ResConsulta.Item2.Count > 0 Then
-                    OfiIni = Me.ListaOficinas.First(Function(a) a.Codigo = ResConsulta.Item2(0).OfiOrigen)
+                    OfiIni = Me.ListaOficinas.FirstOrDefault(Function(a) a.Codigo = ResConsulta.Item2(0).OfiOrigen)
                 End If
             End If
             If IsNothing(OfiFin) Then
                 If Me.ListaOficinas.Count > 0 AndAlso Not IsNothing(ResConsulta.Item2) AndAlso ResConsulta.Item2.Count > 0 Then
-                    OfiFin = Me.ListaOficinas.First(Function(a) a.Codigo = ResConsulta.Item2(0).OfiDestino)
+                    OfiFin = Me.ListaOficinas.FirstOrDefault(Function(a) a.Codigo = ResConsulta.Item2(0).OfiDestino)
                 End If
             End If
             ' A null print reply ends here with no message. The loading overlay has already been
@@ -344,6 +344,10 @@ Public Class frmTrasladoConsultar
                 ' This report lists the movements of the destination document. Imprimir Documento
                 ' lists the movements of the origin document.
                 Dim Res = Await Task.Run(Function() ApiContabilidad.GetTrasladoPorCodigo(ItemSelect.CodTraslado, 0, 0))
+                If IsNothing(Res.Item2) Then
+                    PeldenixCargando.RemoveCargando(Me)
+                    Exit Sub
+                End If
                 Dim TrasMov = Await Task.Run(Function() ApiFacturacion.GetMovimientosTrasladoInventario(Res.Item2.DocumentoDestino))
                 Dim Rep As XtraReport = ReportControllerFacturacion.GetRptTrasladoInventario(TrasMov.Item2, Parametros.GetReportSesion)
                 PeldenixCargando.RemoveCargando(Me)
