@@ -20,8 +20,8 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
         Dim oficinaCodigo As Oficina = txbOficinaOrigen.ItemSeleccionado
         If Not IsNothing(oficinaCodigo) Then
             Dim bodegas = FiltrarBodegas(oficinaCodigo.Codigo)
-            ' When the office has no warehouses, the previous list stays in place.
-            If bodegas.Count > 0 Then txbBodegaOrigen.ListaDatos = bodegas
+            ' When the office has no warehouses, the list is left empty.
+            txbBodegaOrigen.ListaDatos = bodegas
             Dim comprobantes = ListaComprobantes.Where(Function(c) c.Oficina = oficinaCodigo.Codigo).ToList()
             txbDocumentoOrigen.ListaDatos = comprobantes
         End If
@@ -38,7 +38,7 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
             txbBodegaDestino.IsEnabled = True
             txbDocumentoDestino.IsEnabled = True
             Dim bodegas = FiltrarBodegas(oficinaCodigo.Codigo)
-            If bodegas.Count > 0 Then txbBodegaDestino.ListaDatos = bodegas
+            txbBodegaDestino.ListaDatos = bodegas
             Dim comprobantes = ListaComprobantes.Where(Function(c) c.Oficina = oficinaCodigo.Codigo).ToList()
             txbDocumentoDestino.ListaDatos = comprobantes
         Else
@@ -348,8 +348,7 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
                                                                                   CType(txbBodegoDestino, Integer),
                                                                                   Parametros.FechaTrabajo.Day, Parametros.FechaTrabajo.Month,
                                                                                   0, 0, 0, Nothing, Nothing, 0, "T", Nothing, Nothing, Nothing, False)
-                ' With no balance in the destination, the destination fields keep their current
-                ' values.
+                ' With no balance in the destination, the destination fields are set to zero.
                 If saldo.Item2.Count > 0 Then
                     With saldo.Item2.First
                         txbExistenciaDestino.ValordelControl = .Cantidad
@@ -361,6 +360,11 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
                         txbAjusteDestino.ValordelControl = .Ajuste
                         txbTotalDestino.ValordelControl = .Valor
                     End With
+                Else
+                    txbExistenciaDestino.ValordelControl = 0D
+                    txbCostoDestino.ValordelControl = 0D
+                    txbAjusteDestino.ValordelControl = 0D
+                    txbTotalDestino.ValordelControl = 0D
                 End If
             End If
         End If
