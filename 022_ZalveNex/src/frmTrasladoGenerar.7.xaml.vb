@@ -91,6 +91,8 @@ Partial Public Class frmTrasladoGenerar
 
             If resultadoTraslado.Item1.Resultado = ApiEstado.Ok Then
                 If Not IsNothing(resultadoTraslado.Item2) Then
+                    Dim trasladoAnterior = TrasladoActual
+                    Dim documentoOrigenAnterior = DocumentoActualOrigen
                     TrasladoActual = resultadoTraslado.Item2
                     DocumentoActualOrigen = movimientoEditar
 
@@ -104,13 +106,19 @@ Partial Public Class frmTrasladoGenerar
                             Dim resultadoDocDestino = Await Task.Run(Function()
                                                                          Return ApiFacturacion.GetDocumento(Me, movimientoEditar.SecTrasladoDestino)
                                                                      End Function)
-                            ' If the destination document cannot be read, no message is shown and
-                            ' the form is not filled.
+                            ' If the destination document cannot be read, an error is shown, the
+                            ' previous transfer is kept and the form is not filled.
                             If resultadoDocDestino.Item1.Resultado = ApiEstado.Ok Then
                                 DocumentoActualDestino = resultadoDocDestino.Item2
                                 SetDocumento(movimientoEditar, DocumentoActualDestino)
+                            Else
+                                TrasladoActual = trasladoAnterior
+                                DocumentoActualOrigen = documentoOrigenAnterior
+                                PeldenixMensaje.Mostrar(resultadoDocDestino.Item1.DetalleTexto(), "Error al cargar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
                             End If
                         Else
+                            TrasladoActual = trasladoAnterior
+                            DocumentoActualOrigen = documentoOrigenAnterior
                             PeldenixMensaje.Mostrar("El documento no tiene registrado el SecTrasDestino", "Documento con Error", MessageBoxButton.OK, MessageBoxImage.Error)
                         End If
                     Else
@@ -120,9 +128,11 @@ Partial Public Class frmTrasladoGenerar
                     CalcularTotales()
                 Else
                     ' This message appears only when the call succeeds but returns no transfer; a
-                    ' failed call shows nothing.
+                    ' failed call shows its error detail.
                     PeldenixMensaje.Mostrar("El Traslado no se originó en la Oficina Actual", "Traslado No Valido")
                 End If
+            Else
+                PeldenixMensaje.Mostrar(resultadoTraslado.Item1.DetalleTexto(), "Error al cargar Documento", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
 
             ' Any error mark on the description is cleared whenever a document was chosen, even if
