@@ -20,7 +20,7 @@ Public Class frmUltimaCompraProducto
             })
         columnasReportes.Add(New ColumnaGrilla With {
             .Dato = "NombreProveedor",
-            .Titulo = "Nombre Producto",
+            .Titulo = "Nombre Proveedor",
             .TipoDato = TipoDatoGrilla.Texto,
             .AlineacionHeader = HorizontalAlignment.Center,
             .AutoAncho = True
