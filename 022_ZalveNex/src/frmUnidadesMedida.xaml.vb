@@ -49,9 +49,9 @@ Public Class frmUnidadesMedida
     End Sub
 
     Private Sub LimpiarFormulario()
-        ' Resetting the code to zero makes the next save create a new unit instead of overwriting
-        ' the one last selected.
-        UnidadMedidaActual.CodigoUnidadMedida = 0
+        ' Starting from a new unit (code zero) makes the next save create a new unit instead of
+        ' overwriting the one last selected.
+        UnidadMedidaActual = New ZalvaBex.UnidadMedida
         txbNombre.ValordelControl = Nothing
         txbSigla.ValordelControl = Nothing
         cbxEstado.ValordelControl = "A"
