@@ -136,7 +136,7 @@ Public Class frmVendedorCreacion
             ' therefore all clear the field below.
             Integer.TryParse(txbCodigo.ValordelControl, Codigo)
 
-            If Codigo > 0 Then
+            If Codigo > 0 AndAlso Codigo <= Short.MaxValue Then
 
                 If ExisteCodigoVendedor(Codigo) = True Then
 
@@ -415,6 +415,10 @@ Public Class frmVendedorCreacion
 
         Else
             PeldenixMensaje.Mostrar(viResult.viApiResponse.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+
+            ApiFacturacion.ListaVendedores = New List(Of Vendedor)
+
+            Await CargarVendedores()
 
         End If
 
