@@ -92,7 +92,7 @@ Public Class frmVentasImpactosVendedor
             If Not String.IsNullOrWhiteSpace(txbCategoriaDesde.ValordelControl) Then
                 txbCategoriaHasta.ValordelControl = txbCategoriaDesde.ValordelControl
             End If
-        ElseIf txbCategoriaHasta.ValordelControl < txbCategoriaDesde.ValordelControl Then
+        ElseIf Val(txbCategoriaHasta.ValordelControl) < Val(txbCategoriaDesde.ValordelControl) Then
             txbCategoriaHasta.ValordelControl = txbCategoriaDesde.ValordelControl
         End If
     End Sub
