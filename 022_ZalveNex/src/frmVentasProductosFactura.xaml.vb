@@ -320,7 +320,7 @@ Public Class frmVentasProductosFactura
             End If
         Else
             ' Same rule as the product range: an inverted category range is collapsed onto Desde.
-            If txbCategoriaHasta.ValordelControl < txbCategoriaDesde.ValordelControl Then
+            If Val(txbCategoriaHasta.ValordelControl) < Val(txbCategoriaDesde.ValordelControl) Then
                 txbCategoriaHasta.ValordelControl = txbCategoriaDesde.ValordelControl
             End If
         End If
