@@ -64,7 +64,12 @@ Public Class frmAsignarConceptos
 
     End Sub
     Private Sub MenuEditarConcepto_ItemClick(sender As Object, e As ItemClickEventArgs)
-        conceptoLiquidacionActual = gridConceptos.ItemSeleccionado
+        Dim seleccionado As NominaConceptoLiquidacion = gridConceptos.ItemSeleccionado
+        If IsNothing(seleccionado) Then
+            Return
+        End If
+        txbConceptos.ValordelControl = Nothing
+        conceptoLiquidacionActual = seleccionado
         SetConcepto(conceptoLiquidacionActual)
     End Sub
     Private Sub MenuQuitarConcepto_ItemClick(sender As Object, e As ItemClickEventArgs)
