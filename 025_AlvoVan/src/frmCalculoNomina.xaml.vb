@@ -167,6 +167,8 @@ Public Class frmCalculoNomina
     Private Async Sub btnCalcularNomina_Click(sender As Object, e As RoutedEventArgs)
         If Not IsNothing(Me.PeriodoSeleccionado) Then
             PeldenixCargando.SetCargando(Me, "Calculando Liquidaciones...")
+            Dim hayError As Boolean = False
+            Dim mensajeError As String = ""
             Dim liquidaciones As (rta As ApiResponse, ListaLiquidaciones As List(Of NominaLiquidacion)) = Await Task.Run(Function() ApiNomina.GetLiquidacion(Me.PeriodoSeleccionado.Id, 0, 0))
             If liquidaciones.rta.Resultado = ApiEstado.Ok Then
                 ' Each settlement is awaited before the next one starts, so the service gets one
@@ -175,11 +177,21 @@ Public Class frmCalculoNomina
                     ' The days edited on the liquidation's row are sent; a liquidation with no row keeps its own.
                     liq.DiasLaborados = If(Me.listaNominaBasico?.FirstOrDefault(Function(b) b.Liquidacion = liq.Id)?.DiasLaborados, liq.DiasLaborados)
                     Dim liqResp As ApiResponse = Await Task.Run(Function() ApiNomina.CalcularNomina(liq))
+                    If liqResp.Resultado <> ApiEstado.Ok Then
+                        hayError = True
+                        mensajeError &= liqResp.DetalleTexto & vbCrLf
+                    End If
                 Next
+            Else
+                hayError = True
+                mensajeError = liquidaciones.rta.DetalleTexto
             End If
             ' The overlay is removed before reloading because CargarNominaBasico sets and removes
             ' its own overlay.
             PeldenixCargando.RemoveCargando(Me)
+            If hayError Then
+                PeldenixMensaje.Mostrar(mensajeError, "Error Calculando Liquidaciones", MessageBoxButton.OK, MessageBoxImage.Error)
+            End If
             Await Me.CargarNominaBasico(Me.PeriodoSeleccionado.Id)
         End If
     End Sub
