@@ -406,11 +406,13 @@ Public Class frmCertificadoIngresos
     ''' <summary>Acepta tanto el formato interno (45000000.50) como el que da Excel
     ''' con símbolo de pesos, puntos de miles o coma decimal.</summary>
     Private Shared Function TryParsearDecimal(texto As String, ByRef numero As Decimal) As Boolean
-        ' Tried in this order: current culture, then invariant, then thousands dots removed and
+        ' The export format (digits, a point and one or two decimals, e.g. "1234.57") is read as
+        ' invariant first. Otherwise tried in this order: current culture, then invariant, then thousands dots removed and
         ' the decimal comma turned into a point. Example: "$ 45.000.000,50" becomes
         ' "45.000.000,50"; if the current culture cannot read it, invariant also fails, and the
         ' last attempt reads "45000000.50" as 45000000.5.
         Dim limpio As String = texto.Replace("$", "").Replace(" ", "").Trim()
+        If System.Text.RegularExpressions.Regex.IsMatch(limpio, "^\d+\.\d{1,2}$") AndAlso Decimal.TryParse(limpio, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, numero) Then Return True
         If Decimal.TryParse(limpio, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, numero) Then Return True
         If Decimal.TryParse(limpio, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.InvariantCulture, numero) Then Return True
         Return Decimal.TryParse(limpio.Replace(".", "").Replace(",", "."), System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.InvariantCulture, numero)
@@ -745,8 +747,8 @@ Public Class frmCertificadoIngresos
         Long.TryParse(Me.txbEmpleado.ValordelControl, empleado)
         Dim alcance As String = If(empleado > 0, $"del empleado {empleado}", "de TODOS los empleados")
 
-        ' Avisar de los ajustes guardados en pantalla que se perderían.
-        Dim sinGuardar = listaCertificados.Where(Function(c) c.Guardado).Count()
+        ' Avisar de los ajustes en pantalla, guardados o no, que se perderían.
+        Dim sinGuardar = listaCertificados.Where(Function(c) c.Ajustado OrElse c.Guardado).Count()
         Dim avisoSinGuardar As String = If(sinGuardar > 0, $"Hoy hay {sinGuardar} certificado(s) ajustado(s) en pantalla que se perderían." & vbCrLf, "")
 
         If PeldenixMensaje.Mostrar($"Se van a BORRAR los ajustes guardados del año {año} {alcance}." & vbCrLf & vbCrLf &
