@@ -130,7 +130,7 @@ Public Class frmConceptosNominaCrear
             txbConceptos.Enfocar()
         End If
 
-        cbxEstado.ValordelControl = True
+        If ConceptoActual.Id <= 0 Then cbxEstado.ValordelControl = True
         cargoForm = True
     End Sub
 
