@@ -211,15 +211,18 @@ Public Class frmContabilizaNomina
     End Sub
 
     ''' <summary>
-    ''' Any exception from the preview is discarded so the loading overlay is always removed. In
-    ''' that case the grid keeps its previous rows.
+    ''' Any exception from the preview is shown as a message and the loading overlay is always
+    ''' removed. In that case the previous rows are cleared so they cannot be posted.
     ''' </summary>
     Private Async Sub btnVisualizar_Click(sender As Object, e As RoutedEventArgs)
         PeldenixCargando.SetCargando(Me, "Preparando Contabilizacion...")
         Try
             Dim Respuesta = Await SubVisualizarContabilizacion()
         Catch ex As Exception
-
+            listMovimientos = New List(Of MovimientoImportacionNomina)
+            gridDocumentos.Datos = Nothing
+            CalcularTotales()
+            PeldenixMensaje.Mostrar(ex.Message, "Error generando documento Contable", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
         PeldenixCargando.RemoveCargando(Me)
@@ -375,7 +378,8 @@ Public Class frmContabilizaNomina
                 Date.TryParse(Mov.FechaVence, NuevoMovimiento.FechaVencimiento)
                 Decimal.TryParse(Mov.BaseRet, NuevoMovimiento.Base)
                 Integer.TryParse(Mov.ConceptoRet, NuevoMovimiento.ConceptoRetencion)
-                Decimal.TryParse(Mov.BaseIva, NuevoMovimiento.Base)
+                ' Base holds one value: a withholding line keeps its BaseRet, the VAT base applies otherwise.
+                If NuevoMovimiento.ConceptoRetencion = 0 Then Decimal.TryParse(Mov.BaseIva, NuevoMovimiento.Base)
                 Integer.TryParse(Mov.CodigoIva, NuevoMovimiento.ConceptoIva)
                 NuevoMovimiento.CodigoActivoFijo = Mov.Activo
                 NuevoMovimiento.ControlPerzonalizado = Mov.CodigoCP
@@ -403,6 +407,9 @@ Public Class frmContabilizaNomina
                     ' the in-memory copy carries the document sequence even if the save fails.
                     LiquidacionActual.Documento = documentoContable.Secuencial
                     Dim Result = Await Task.Run(Function() ApiNomina.SetLiquidacion(LiquidacionActual))
+                    If Result.Resultado <> ApiEstado.OK Then
+                        PeldenixMensaje.Mostrar(Result.DetalleTexto, "Error Guardando Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
+                    End If
                 End If
 
             Next
