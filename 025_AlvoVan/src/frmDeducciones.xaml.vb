@@ -97,7 +97,7 @@ Partial Public Class frmDeducciones
         AnticipoActual.Descripcion = txbDescripcion.ValordelControl
         Dim valor As String = txbValor.ValordelControl
         ' When the text does not parse under the current culture, TryParse writes 0 into
-        ' ValorDescuento, so the record is saved with a zero value.
+        ' ValorDescuento; GuardarAnticipo rejects such text before calling here.
         Decimal.TryParse(valor, AnticipoActual.ValorDescuento)
         Return AnticipoActual
     End Function
@@ -223,6 +223,11 @@ Partial Public Class frmDeducciones
             Return
         End If
         Dim result = ApiNomina.EliminarAnticipo(anticipos.Id)
+        If result.Item1.Resultado <> VelraRo.ApiEstado.Ok Then
+            PeldenixMensaje.Mostrar(result.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        End If
+        Limpiar()
         ' Deletion is followed by a reload and a recalculation, in that order, under one overlay.
         SetCargando(Me, "Cargando Anticipos...")
         Await CargarAnticipos()
@@ -231,6 +236,12 @@ Partial Public Class frmDeducciones
     End Sub
 
     Private Async Sub GuardarAnticipo()
+        Dim valorTexto As String = txbValor.ValordelControl
+        Dim valorDigitado As Decimal
+        If Not Decimal.TryParse(valorTexto, valorDigitado) Then
+            PeldenixMensaje.Mostrar("El valor ingresado no es válido", "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        End If
         AnticipoActual = GetAnticipo()
         SetCargando(Me, "Guardando...")
 
@@ -284,6 +295,10 @@ Partial Public Class frmDeducciones
             Return
         End If
         Dim result = ApiNomina.EliminarLibranza(libranzas.Id)
+        If result.Item1.Resultado <> VelraRo.ApiEstado.Ok Then
+            PeldenixMensaje.Mostrar(result.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        End If
 
         SetCargando(Me, "Cargando Libranzas...")
         Await CargarLibranzas()
