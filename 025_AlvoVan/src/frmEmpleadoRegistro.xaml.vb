@@ -223,8 +223,8 @@ Public Class frmEmpleadoRegistro
     End Sub
 
     ''' <summary>
-    ''' Identificacion and TipoIdentificacion come only from the selected tercero item. If nothing
-    ''' is selected, they keep the defaults of a new NominaEmpleado.
+    ''' Identificacion and TipoIdentificacion come from the selected tercero item. If nothing
+    ''' is selected, they are taken from EmpleadoActual.
     ''' </summary>
     Private Function GetEmpleado() As NominaEmpleado
         Dim empleado As New NominaEmpleado
@@ -232,6 +232,9 @@ Public Class frmEmpleadoRegistro
         If Not IsNothing(cliente) Then
             empleado.Identificacion = cliente.Identificacion
             empleado.TipoIdentificacion = cliente.TipoIdentificacion
+        ElseIf Not IsNothing(EmpleadoActual) Then
+            empleado.Identificacion = EmpleadoActual.Identificacion
+            empleado.TipoIdentificacion = EmpleadoActual.TipoIdentificacion
         End If
         empleado.Vigente = cbxEstado.ValordelControl
         empleado.PrimerNombre = txbPrimerNombre.ValordelControl
@@ -297,11 +300,12 @@ Public Class frmEmpleadoRegistro
             txbDepartamento.ValordelControl = Nothing
             txbMunicipio.ValordelControl = Nothing
             ' DepartamentosPorPais returns Nothing for a country without departments. In that case
-            ' only the municipality list is cleared.
+            ' the department and municipality lists are cleared.
             Dim listadep = DepartamentosPorPais(pais.Codigo)
             If Not IsNothing(listadep) Then
                 txbDepartamento.ListaDatos = listadep
             Else
+                txbDepartamento.ListaDatos = Nothing
                 txbMunicipio.ListaDatos = Nothing
             End If
         Else
@@ -493,8 +497,8 @@ Public Class frmEmpleadoRegistro
     End Function
 
     ''' <summary>
-    ''' Saves the funds one at a time, each waiting for the previous one. The individual responses
-    ''' are not checked, and the method always returns True.
+    ''' Saves the funds one at a time, each waiting for the previous one. It stops at the first
+    ''' failed response, shows its message and returns False.
     ''' </summary>
     Private Async Function GuardarFondoEmpleado() As Task(Of Boolean)
         Dim ListaFondos As List(Of NominaFondoEmpleado)
@@ -504,6 +508,10 @@ Public Class frmEmpleadoRegistro
         For Each fondo In ListaFondos
             TareaApi = Task.Run(Function() ApiNomina.GuardarFondoEmpleado(fondo))
             respuesta = Await TareaApi
+            If respuesta.Resultado <> ApiEstado.OK Then
+                PeldenixMensaje.Mostrar(respuesta.DetalleTexto, "Error al guardar fondos", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                Return False
+            End If
         Next
         Return True
     End Function
@@ -515,13 +523,14 @@ Public Class frmEmpleadoRegistro
         Dim TareaEmpleado = Await Task.Run(Function() ApiNomina.SetEmpleado(EmpleadoActual))
         PeldenixCargando.RemoveCargando(Me)
         If TareaEmpleado.Resultado = ApiEstado.OK Then
-            PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
             ' Funds are written only after the employee save succeeds, because each fund row
             ' references the employee's identification.
-            Await GuardarFondoEmpleado()
-            ' The window closes with the save response. Cancel closes with Nothing, which lets the
-            ' caller tell the two apart.
-            PeldenixVentana.Cerrar(TareaEmpleado, Me)
+            If Await GuardarFondoEmpleado() Then
+                PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
+                ' The window closes with the save response. Cancel closes with Nothing, which lets the
+                ' caller tell the two apart.
+                PeldenixVentana.Cerrar(TareaEmpleado, Me)
+            End If
         Else
             PeldenixMensaje.Mostrar(TareaEmpleado.DetalleTexto, "Error al guardar", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         End If
