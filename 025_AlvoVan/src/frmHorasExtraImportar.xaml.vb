@@ -277,13 +277,12 @@ Public Class frmHorasExtraImportar : Inherits UserControl
 			' A blank start defaults to 19:00 for nocturnal types and 07:00 for the rest, matching
 			' the note shown in the import template.
 			horaInicio = TimeSpan.FromHours(If(EsNocturna(tipo.Codigo), HORA_INICIO_NOCTURNA, HORA_INICIO_DIURNA))
-		ElseIf Not TimeSpan.TryParse(fila.HoraInicio.Trim(), horaInicio) Then
+		ElseIf Not TimeSpan.TryParseExact(fila.HoraInicio.Trim(), {"h\:mm", "hh\:mm", "h\:mm\:ss", "hh\:mm\:ss", "%h", "hh"}, Globalization.CultureInfo.InvariantCulture, horaInicio) Then
 			empleadoFila.ErrorValidacion = "La hora de inicio no es válida (use hh:mm)."
 			Return empleadoFila
 		End If
 
-		' The grid shows only the hour and minute of the combined date and time, so any day part
-		' of the parsed start does not appear here.
+		' The grid shows the start as hour and minute of the combined date and time.
 		empleadoFila.HoraInicio = (fecha.Date + horaInicio).ToString("HH:mm")
 		empleadoFila.Aviso = RevisarFranjaHoraria(tipo, horaInicio, cantidad)
 		empleadoFila.HoraExtra = New NominaHoraExtra With {
