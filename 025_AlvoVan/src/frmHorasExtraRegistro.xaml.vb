@@ -44,7 +44,7 @@ Public Class frmHorasExtraRegistro
             Dim cantidad As Decimal = CDec(txbCantidad.ValordelControl)
             HoraExtraActual.Cantidad = cantidad
             ' The end time is derived from the start time, e.g. 08:00 plus 3 hours gives 11:00.
-            HoraExtraActual.HoraFin = DateAdd("h", cantidad, fecha)
+            HoraExtraActual.HoraFin = fecha.AddHours(CDbl(cantidad))
         End If
         ' With no type chosen, Tipo and Porcentaje keep their earlier values.
         If Not String.IsNullOrWhiteSpace(cbxTipoHorasExtra.ValordelControl) Then
@@ -150,7 +150,10 @@ Public Class frmHorasExtraRegistro
     Private Async Sub QuitarHoraSeleccionada()
         Dim item As NominaHoraExtra = CType(gridHorasExtra.ItemSeleccionado, NominaHoraExtra)
         If Not IsNothing(item) Then
-            ApiNomina.EliminarHoraExtra(item)
+            Dim resultado = ApiNomina.EliminarHoraExtra(item)
+            If resultado.Item1.Resultado <> ApiEstado.OK Then
+                PeldenixMensaje.Mostrar(resultado.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
+            End If
             PeldenixCargando.SetCargando(Me, "Cargando Horas Extra...")
             Await CargarHorasExtra()
             PeldenixCargando.RemoveCargando(Me)
