@@ -206,8 +206,8 @@ Partial Public Class frmNominaInformacion
     End Function
 
     ''' <summary>
-    ''' The summary is built from the whole loaded list. A failed build removes the overlay and
-    ''' shows nothing.
+    ''' The summary is built from the whole loaded list. A build that throws removes the overlay
+    ''' and shows the error.
     ''' </summary>
     Private Async Sub btnResumenNomina_Click(sender As Object, e As RoutedEventArgs)
         If listaNominaBasico.Count > 0 Then
@@ -225,6 +225,7 @@ Partial Public Class frmNominaInformacion
             If Not IsNothing(ReportePrincipal) Then
                 PeldenixRptVisualizar.PrevisualizarReporte(ReportePrincipal, Nothing, True)
             Else
+                If Not IsNothing(erro) Then PeldenixMensaje.Mostrar(erro.Message, "Error Generando Resumen de Nomina", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return
             End If
 
@@ -241,8 +242,8 @@ Partial Public Class frmNominaInformacion
 
     ''' <summary>
     ''' Async Sub, so callers continue without waiting. Pay parameters come from ParametroActual,
-    ''' which follows the working year. If the report cannot be built, the overlay is removed and
-    ''' nothing is shown.
+    ''' which follows the working year. If building the report throws, the overlay is removed and
+    ''' the error is shown.
     ''' </summary>
     Private Async Sub ImprimirReporte(lista As List(Of ConsultaNominaDetallado))
         If lista.Count > 0 Then
@@ -260,6 +261,7 @@ Partial Public Class frmNominaInformacion
             If Not IsNothing(ReportePrincipal) Then
                 PeldenixRptVisualizar.PrevisualizarReporte(ReportePrincipal, Nothing, True)
             Else
+                If Not IsNothing(erro) Then PeldenixMensaje.Mostrar(erro.Message, "Error Generando Desprendible", MessageBoxButton.OK, MessageBoxImage.Error)
                 Return
             End If
         End If
