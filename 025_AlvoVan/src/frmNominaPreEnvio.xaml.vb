@@ -292,6 +292,7 @@ Public Class frmNominaPreEnvio
                 Else
                     nombreHoja = $"Periodo {g.Key.PeriodoId}"
                 End If
+                If datosExportar.ContainsKey(nombreHoja) Then nombreHoja &= $" ({g.Key.PeriodoId})"
 
                 Dim dt = ConstruirTablaPivotePreNomina(g.ToList())
                 Dim columnas = ConstruirColumnasPivotePreNomina(dt)
@@ -723,15 +724,20 @@ Public Class frmNominaPreEnvio
         ' Read on the UI thread before Task.Run, since WPF controls may not be touched from a
         ' worker thread.
         Dim agrupar As Boolean? = chkAgruparConceptos.IsChecked
+        Dim mensajeError As String = Nothing
         PeldenixCargando.SetCargando(Me, "Preparando La Impresion del Documento...")
         Try
             ' A failure here leaves reporte as Nothing and nothing is previewed.
             reporte = Await Task.Run(Function() MelnoLia.ReportControllerNomina.GetRptDesprendibleNomina(Parametros.GetReportSesion(), ParametroActual, Parametros.OficinaIngreso, lista, agrupar.Value))
         Catch ex As Exception
+            mensajeError = ex.Message
         End Try
         ' Placed after the Try so the loading overlay is removed whether or not the report was
         ' built.
         PeldenixCargando.RemoveCargando(Me)
+        If mensajeError IsNot Nothing Then
+            PeldenixMensaje.Mostrar("Error al generar el desprendible: " & mensajeError, "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+        End If
 
         If reporte IsNot Nothing Then
             PeldenixRptVisualizar.PrevisualizarReporte(reporte, TituloDesprendible(lista), True, False)
@@ -755,13 +761,18 @@ Public Class frmNominaPreEnvio
         End If
 
         Dim reporte As XtraReport = Nothing
+        Dim mensajeError As String = Nothing
         PeldenixCargando.SetCargando(Me, "Preparando La Impresion del Documento...")
         Try
             ' Covers all of listaDetallada, regardless of grid selection or filter.
             reporte = Await Task.Run(Function() MelnoLia.ReportControllerNomina.GetRptResumenNomina(Parametros.GetReportSesion(), Parametros.OficinaIngreso, listaDetallada))
         Catch ex As Exception
+            mensajeError = ex.Message
         End Try
         PeldenixCargando.RemoveCargando(Me)
+        If mensajeError IsNot Nothing Then
+            PeldenixMensaje.Mostrar("Error al generar el resumen de nómina: " & mensajeError, "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+        End If
 
         If reporte IsNot Nothing Then
             PeldenixRptVisualizar.PrevisualizarReporte(reporte, "Resumen Nómina", True, False)
