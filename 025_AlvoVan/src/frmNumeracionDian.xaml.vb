@@ -17,6 +17,9 @@ Public Class frmNumeracionDian
     ''Controla que el formulario solo se prepare una vez
     Dim cargoForm As Boolean
 
+    ''Prefijo al que pertenece la numeracion cargada
+    Dim prefijoActual As String
+
     Private Sub CargarImagenesFormulario()
 
         imgBtnAjustar.Source = New BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/Numero_32x32.png", UriKind.Relative))
@@ -59,7 +62,7 @@ Public Class frmNumeracionDian
 
         ' The checks below compare against the loaded counter, so there must be a successful query
         ' first.
-        If IsNothing(numeracionActual) Then
+        If IsNothing(numeracionActual) OrElse prefijoActual <> PrefijoSeleccionado() Then
             PeldenixNotificacion.Mostrar("Primero consulte la numeracion", "Notificacion de PELDENIX", 3, Nothing, Brushes.OrangeRed)
             Exit Sub
         End If
@@ -81,10 +84,11 @@ Public Class frmNumeracionDian
             Exit Sub
         End If
 
-        ' The new number must be above the last one used. Going back would repeat documents
-        ' already filed with the DIAN.
-        If proximoNuevo <= numeracionActual.UltimoConsecutivo Then
-            PeldenixMensaje.Mostrar($"El proximo documento debe ser mayor que {prefijo}{numeracionActual.UltimoConsecutivo}, que es el ultimo numero ya usado." + vbNewLine + vbNewLine + "La numeracion solo se puede adelantar: retroceder haria que se repitieran documentos que ya estan radicados en la DIAN.", "No se puede retroceder", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+        ' The new number must be above the last one used and not below the current next one.
+        ' Going back would repeat documents already filed with the DIAN or reissue numbers
+        ' reserved by an earlier jump.
+        If proximoNuevo <= numeracionActual.UltimoConsecutivo OrElse proximoNuevo < numeracionActual.ProximoConsecutivo Then
+            PeldenixMensaje.Mostrar($"El proximo documento debe ser mayor que {prefijo}{numeracionActual.UltimoConsecutivo}, que es el ultimo numero ya usado, y no menor que {prefijo}{numeracionActual.ProximoConsecutivo}, porque los numeros saltados antes quedan reservados." + vbNewLine + vbNewLine + "La numeracion solo se puede adelantar: retroceder haria que se repitieran documentos que ya estan radicados en la DIAN.", "No se puede retroceder", MessageBoxButton.OK, MessageBoxImage.Exclamation)
             txbProximoNuevo.Enfocar()
             Exit Sub
         End If
@@ -177,6 +181,7 @@ Public Class frmNumeracionDian
         ' This is assigned only after a successful query; on failure the previous numbering stays
         ' loaded.
         numeracionActual = resultado.Item2
+        prefijoActual = prefijo
 
         ''Panel de estado: que numero salio y que numero sale el proximo
         txtUltimoUsado.Text = If(numeracionActual.UltimoConsecutivo = 0, "ninguno todavia", $"{prefijo}{numeracionActual.UltimoConsecutivo}")
