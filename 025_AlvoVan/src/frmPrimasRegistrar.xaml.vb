@@ -108,8 +108,11 @@ Public Class frmPrimasRegistrar
 
 
     Private Async Function Guardar() As Task(Of Boolean)
+        ' Without a loaded bonus (the query failed) nothing is saved.
+        If IsNothing(Me.PrimaActual) Then Return True
 
         Dim validado = False
+        Me.txbValorPago.TieneErrorControl = False
 
         If IsNothing(Me.txbCantidadDias.ValordelControl) Then
             validado = True
