@@ -54,6 +54,13 @@ Public Class frmTramoRegistro
         'Los dias de los tramos se restan del contrato principal
         Dim diasPeriodo = If(Me.PeriodoActual IsNot Nothing, Me.PeriodoActual.DiasCalendario, 30)
         Dim diasTramosActuales = DiasOtrosTramos(Nothing)
+        If Me.TramoEditar IsNot Nothing AndAlso Me.EmpleadoActual IsNot Nothing AndAlso Me.EmpleadoActual.ListaLiquidaciones IsNot Nothing Then
+            Dim primarioActual = Me.EmpleadoActual.ListaLiquidaciones.OrderBy(Function(l) l.Id).FirstOrDefault()
+            Dim editado = Me.EmpleadoActual.ListaLiquidaciones.FirstOrDefault(Function(l) l.Id = Me.TramoEditar.Id)
+            If editado IsNot Nothing AndAlso primarioActual IsNot Nothing AndAlso editado.Id <> primarioActual.Id Then
+                diasTramosActuales -= If(editado.DiasLaboraPeriodo > 0, editado.DiasLaboraPeriodo, editado.DiasLaborados)
+            End If
+        End If
         ' The minus one keeps at least one day for the principal contract. For example, a 30-day
         ' period with 8 days in other segments allows up to 21 days here.
         Dim maxTramo = Math.Max(0, diasPeriodo - diasTramosActuales - 1)
@@ -284,11 +291,20 @@ Public Class frmTramoRegistro
         ' success message.
         If resultTablas.Item1.Resultado = 0 Then
             'Calculo de las liquidaciones del empleado en el periodo
+            Dim errorCalculo As String = ""
             For Each liq In resultTablas.Item2
-                Await Task.Run(Function()
-                                   Return ApiNomina.CalcularNomina(liq)
-                               End Function)
+                Dim resultC = Await Task.Run(Function()
+                                                 Return ApiNomina.CalcularNomina(liq)
+                                             End Function)
+                If resultC.Resultado Then errorCalculo &= resultC.DetalleTexto() & vbCrLf
             Next
+            If errorCalculo <> "" Then
+                PeldenixCargando.RemoveCargando(Me)
+                PeldenixMensaje.Mostrar("El tramo se creo, pero no se pudo recalcular la liquidacion: " & errorCalculo, "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
+                Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
+                PeldenixVentana.Cerrar(Nothing, Me)
+                Exit Sub
+            End If
         End If
 
         PeldenixCargando.RemoveCargando(Me)
