@@ -96,6 +96,20 @@ Public Class frmVacacionesRegistro
     End Function
 
     ''' <summary>
+    ''' Copia los campos que escribe GetVacacion de una vacación a otra.
+    ''' </summary>
+    Private Sub CopiarCamposVacacion(desde As NominaVacacion, hacia As NominaVacacion)
+        hacia.Liquidacion = desde.Liquidacion
+        hacia.Compensada = desde.Compensada
+        hacia.Tipo = desde.Tipo
+        hacia.Cantidad = desde.Cantidad
+        hacia.ValorPago = desde.ValorPago
+        hacia.FechaInicio = desde.FechaInicio
+        hacia.FechaFin = desde.FechaFin
+        hacia.Empleado = desde.Empleado
+    End Sub
+
+    ''' <summary>
     ''' Selecciona la manera de mostrar el tipo de vacaciones. Cuando la vacación
     ''' es <c>compensada</c>, el tipo de vacaciones no tiene sentido y los campos de fecha
     ''' tampoco. Se escondera el tipo de vacaciones, las fechas y se dejará libre el campo
@@ -329,10 +343,13 @@ Public Class frmVacacionesRegistro
         End If
         ' The form is copied into VacacionActual only after the control checks pass, so a rejected
         ' form does not touch the selected row.
+        Dim respaldo As New NominaVacacion
+        CopiarCamposVacacion(VacacionActual, respaldo)
         VacacionActual = GetVacacion()
         'contra las yas registradas
         Dim valida_contra_las_otras = ValidarContraLasYaRegistradas(VacacionActual)
         If Not String.IsNullOrWhiteSpace(valida_contra_las_otras) Then
+            CopiarCamposVacacion(respaldo, VacacionActual)
             PeldenixMensaje.Mostrar(valida_contra_las_otras, "Revise los días", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return False
         End If
@@ -351,6 +368,7 @@ Public Class frmVacacionesRegistro
             Await CargarVacaciones()
             LimpiarFormulario()
         Else
+            CopiarCamposVacacion(respaldo, VacacionActual)
             PeldenixMensaje.Mostrar(respuesta.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         ' False means the form or the limit and overlap check stopped the save. A service error
