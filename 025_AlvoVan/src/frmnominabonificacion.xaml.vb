@@ -100,6 +100,9 @@ Public Class frmNominaBonificacion
     End Sub
 
     Private Async Sub Guardar()
+        If IsNothing(BonificacionActual) Then
+            Return
+        End If
         BonificacionActual = GetBonificacion()
 
         PeldenixCargando.SetCargando(Me, "Guardando...")
