@@ -282,7 +282,7 @@ Public Class frmEmpresaParametros
 		Await CargarComprobantes(tipo)
 	End Sub
 
-	Private Async Sub SetEmpresaParametros()
+	Private Async Function SetEmpresaParametros() As Task
 		cbxFormaFactura.ValordelControl = EmpresaActual.FormaFactura
 		' Setting the type raises CambioValor, which clears the voucher. So the voucher list is
 		' loaded and EmpIdComp assigned only after the type is set.
@@ -303,7 +303,7 @@ Public Class frmEmpresaParametros
 		txbFormaPagoDatafono.ValordelControl = EmpresaActual.EmpFPdatafono
 		chbFacturaDomicilio.IsChecked = EmpresaActual.FacturarDomicilio
 		txbServicioDomicilio.ValordelControl = EmpresaActual.ProdDomicilio
-	End Sub
+	End Function
 
 	Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
 
@@ -339,7 +339,7 @@ Public Class frmEmpresaParametros
 		' Only a missing data source stops the save here; an empty table still passes.
 		If IsNothing(gridUmbral.Datos) Then
 			novalido = True
-			PeldenixMensaje.Mostrar("ERROR", "Debe incluir valores de umbral")
+			PeldenixMensaje.Mostrar("Debe incluir valores de umbral", "ERROR")
 
 		End If
 
@@ -360,9 +360,10 @@ Public Class frmEmpresaParametros
 	End Sub
 
 	Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
-		' Loaded can fire again when the control re-enters the visual tree. CargoForm is set only
-		' at the end, so the lookups and the threshold table are built once.
+		' Loaded can fire again when the control re-enters the visual tree. CargoForm is set before
+		' the first Await, so the lookups and the threshold table are built once.
 		If CargoForm Then Return
+		CargoForm = True
 		CargarImagenesFormulario()
 		CrearGrillaUmbral()
 		CargarImagenEmpresa()
@@ -383,7 +384,6 @@ Public Class frmEmpresaParametros
 		Await CargarFormasPago()
 		PeldenixCargando.SetText("Cargando Productos...", Me)
 		Await CargarProductos()
-		PeldenixCargando.RemoveCargando(Me)
 		' An Id of 0 means nothing is stored for this company yet. The fields are prefilled from
 		' the logged-in company and office, and Telefono1 is preferred over Telefono2.
 		If EmpresaActual.Id = 0 Then
@@ -397,8 +397,9 @@ Public Class frmEmpresaParametros
 			End If
 
 		Else
-			SetEmpresaParametros()
+			Await SetEmpresaParametros()
 		End If
+		PeldenixCargando.RemoveCargando(Me)
 
 		' This runs after EmpresaActual is loaded, because it reads ConfEnvio.
 		CargarUmbral()
