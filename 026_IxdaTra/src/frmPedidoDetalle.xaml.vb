@@ -428,6 +428,8 @@ Public Class frmPedidoDetalle
                 Return Nothing
             End If
 
+            DatosTercero = NewTercero
+
         End If
 
         ' Agregar detalles
@@ -517,7 +519,7 @@ Public Class frmPedidoDetalle
         Dim RespuestaProducto As (ApiResponse, ZalvaBex.Producto) = Await Task.Run(Function() ApiFacturacion.GetDatosProducto(Me.PedidoActual.DatosEmpresa.ProdDomicilio))
         Dim DatosProd As ZalvaBex.Producto
 
-        If Not IsNothing(RespuestaProducto) Then
+        If Not IsNothing(RespuestaProducto.Item2) Then
             DatosProd = RespuestaProducto.Item2
 
             MovDomicilio.ProductoDescripcion = DatosProd.Nombre
