@@ -52,7 +52,7 @@ Public Class frmProductoRegistro
     End Sub
 
     Private Sub LimpiarFormulario()
-        ProductoDatosWebActual = New ProductoDatosWeb
+        ProductoDatosWebActual = Nothing
         LimpiarPresentacion()
 
 
@@ -64,8 +64,8 @@ Public Class frmProductoRegistro
 
     End Sub
     Private Function GetProducto() As ProductoDatosWeb
-        ' ProductoDatosWebActual is Nothing only until LimpiarFormulario first runs. After that, a
-        ' fresh record goes through the modification branch.
+        ' ProductoDatosWebActual is Nothing after LimpiarFormulario runs, so a fresh record goes
+        ' through the creation branch.
         If IsNothing(ProductoDatosWebActual) Then
             ProductoDatosWebActual = New ProductoDatosWeb With {
                 .FechaCrea = Date.Now, .UsuarioCrea = Parametros.UsuarioIngreso.Login, .TerminalCrea = Parametros.UsuarioIngreso.Terminal
@@ -140,6 +140,7 @@ Public Class frmProductoRegistro
                 ListaDatosWeb = listado.Item2
                 gridPresentaciones.Datos = listado.Item2
             Else
+                ListaDatosWeb = listado.Item2
                 gridPresentaciones.Datos = Nothing
             End If
         Else
@@ -172,6 +173,8 @@ Public Class frmProductoRegistro
             ' price and any saved web data for that packaging.
             If presentaciones.Count > 0 Then cbxPresentacion.SelectedIndex = 0
 
+        Else
+            PeldenixMensaje.Mostrar(listado.Item1.DetalleTexto, "Error Cargando Datos del Producto", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
