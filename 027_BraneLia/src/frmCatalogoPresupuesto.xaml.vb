@@ -522,7 +522,7 @@ Public Class frmCatalogoPresupuesto
     ''' </summary>
     Private Async Sub cbxTipoPresupuesto_ComboSelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)
         CrearGrillaCatalogoCuentas()
-        ListaCatalogo = Nothing
+        ListaCatalogo = New List(Of ResPtoCtas)
         gridPlanCuentas.Datos = Nothing
         If Not IsNothing(cbxTipoPresupuesto.ValordelControl) Then
             Await CargarCuentasResPto(CByte(cbxTipoPresupuesto.ValordelControl))
@@ -595,6 +595,9 @@ Public Class frmCatalogoPresupuesto
         ' and the filter has to include them.
         Dim cuentasValidadas = ValidarSeleccionAgrupada(ListaCatalogoPlanAnual)
         Dim cuentasSeleccionadas = ListaCatalogoPlanAnual.Where(Function(c) c.Seleccion = True).ToList
+        If cuentasValidadas.Count = 0 Then
+            Exit Sub
+        End If
 
         ' The loop iterates a separate ToList copy, so removing from ListaCatalogoPlanAnual inside
         ' it does not disturb the enumeration.
@@ -618,7 +621,7 @@ Public Class frmCatalogoPresupuesto
         ' instead of the local flags.
         If resultado.Item1.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Cuentas Desasignadas correctamente.", "Desasignación", MessageBoxButton.OK, MessageBoxImage.Information)
-            ListaCatalogo = Nothing
+            ListaCatalogo = New List(Of ResPtoCtas)
             gridPlanCuentas.Datos = Nothing
             If Not IsNothing(cbxTipoPresupuesto.ValordelControl) Then
                 Await CargarCuentasResPto(CByte(cbxTipoPresupuesto.ValordelControl))
@@ -695,6 +698,7 @@ Public Class frmCatalogoPresupuesto
                 Await CargarCuentasPlanAnual()
             End If
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Function
 
