@@ -166,8 +166,9 @@ Public Class frmEmpresaParametros
             ' A Nothing result leaves the company's sources untouched.
             Dim resultado = PeldenixVentana.Mostrar(New frmAsignarfuentesPresupuestales With {.FuentesPresupuestales = copia}, "Fuente Presupuestal", Me, 0, 0, False, False, 0, SizeToContent.Manual, 70, 0, 0)
             If Not IsNothing(resultado) Then
-                ' Returned sources are merged, never removed. With A,B assigned and B,C returned,
-                ' the list becomes A,B,C.
+                ' The assigned sources are made to match the returned ones. With A,B assigned and
+                ' B,C returned, the list becomes B,C.
+                Me.FuentePresupuestalEmpresa.RemoveAll(Function(x) Not CType(resultado, List(Of FuentesF)).Any(Function(i) i.CodFuenteF = x.CodFuenteF))
                 For Each item As FuentesF In CType(resultado, List(Of FuentesF))
                     If Not Me.FuentePresupuestalEmpresa.Any(Function(x) x.CodFuenteF = item.CodFuenteF) Then
                         Me.FuentePresupuestalEmpresa.Add(New FuentePresupuestalEmpresa With {.CodFuenteF = item.CodFuenteF, .NomFuente = item.NomFuente})
@@ -282,9 +283,9 @@ Public Class frmEmpresaParametros
         ' why the catalogue loads come first in UserControl_Loaded.
         Me.txbAmbitoAplicacion.ValordelControl = Me.ParametrosEmpresa.AmbitoAplicacion
         Me.txbCodigoEntidad.ValordelControl = Me.ParametrosEmpresa.CodigoEntidad
+        Me.txbTipoCatalogo.ValordelControl = Me.ParametrosEmpresa.TipoCatalogoPTO
         Me.txbSeccionPresupuestal.ValordelControl = Me.ParametrosEmpresa.SeccionPresupuestal
         Me.txbSectorPresupuestal.ValordelControl = Me.ParametrosEmpresa.SectorPresupuestal
-        Me.txbTipoCatalogo.ValordelControl = Me.ParametrosEmpresa.TipoCatalogoPTO
         Me.chbControlaSaldosXUnidadesEjecutoras.IsChecked = Me.ParametrosEmpresa.ControlaSaldosXUnidadesEjecutoras
         Me.chbManejaPresupuestoXUnidadesEjecutoras.IsChecked = Me.ParametrosEmpresa.ManejaPresupuestoXUnidadesEjecutoras
         Me.chbObligaDefinirProductos.IsChecked = Me.ParametrosEmpresa.ObligaDefinirProductos
@@ -444,6 +445,7 @@ Public Class frmEmpresaParametros
                 PeldenixMensaje.Mostrar("Faltan datos por Ingresar", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "Error al Guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         ' The Exit Sub paths above return before reaching this focus call.
