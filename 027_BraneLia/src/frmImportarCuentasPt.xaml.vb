@@ -115,7 +115,7 @@ Public Class frmImportarCuentasPt
             ' button closes with Nothing.
             PeldenixVentana.Cerrar(True, Me)
         Else
-            PeldenixMensaje.Mostrar("Error al asignar cuentas: " & res.DetalleTexto & " | " & res.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("Error al asignar cuentas: " & res.Resultado.ToString() & " | " & res.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 
