@@ -25,6 +25,8 @@ Public Class frmInformePresupuestoInicial
 
     Dim cargoForm As Boolean
     Dim estaConsultando As Boolean = False
+    Dim situacionConsultada As String = String.Empty
+    Dim detalladoConsultado As Boolean
 
 #Region "Inicio Ventana y Form"
 
@@ -235,6 +237,8 @@ Public Class frmInformePresupuestoInicial
             ' The rows are split by area according to the checkbox at query time; toggling it
             ' later does not rebuild the grid until Consultar runs again.
             ListaInforme = ArmarInforme()
+            situacionConsultada = situacionFondos.ToUpper
+            detalladoConsultado = chbDetallado.IsChecked.Value
 
             grillaPresupuesto.Datos = ListaInforme
 
@@ -282,27 +286,33 @@ Public Class frmInformePresupuestoInicial
         If ListaInforme.Count = 0 Then Exit Sub
 
         ' Upper-cased to match how the situation appears in the on-screen messages.
-        Dim situacionFondos = txbSituacionFondos.ValordelControl.ToUpper
-        Dim detallado = chbDetallado.IsChecked.Value
+        Dim situacionFondos = situacionConsultada
+        Dim detallado = detalladoConsultado
 
         ' If the document's unit is not in the loaded list, the report gets an empty unit name
         ' instead of failing.
         Dim unidadEjecutora = ListaUnidadesEjecutoras.FirstOrDefault(Function(u) u.UnidadID = DocumentoConsultado.UnidadID)
         Dim unidadNombre = If(unidadEjecutora IsNot Nothing, $"{unidadEjecutora.CodigoUnidad} - {unidadEjecutora.NombreUnidad}", String.Empty)
 
-        PeldenixCargando.SetCargando(Me, "Preparando La Impresión...")
+        Try
+            PeldenixCargando.SetCargando(Me, "Preparando La Impresión...")
 
-        ' The report is built off the UI thread so the loading overlay stays responsive.
-        Dim reporte As DevExpress.XtraReports.UI.XtraReport =
-                Await Task.Run(Function() ReportControllerPresupuesto.GetRptPresupuestoInicial(
-                                                                                               ListaInforme,
-                                                                                               situacionFondos,
-                                                                                               unidadNombre,
-                                                                                               detallado,
-                                                                                               Parametros.GetReportSesion()))
-        PeldenixCargando.RemoveCargando(Me)
+            ' The report is built off the UI thread so the loading overlay stays responsive.
+            Dim reporte As DevExpress.XtraReports.UI.XtraReport =
+                    Await Task.Run(Function() ReportControllerPresupuesto.GetRptPresupuestoInicial(
+                                                                                                   ListaInforme,
+                                                                                                   situacionFondos,
+                                                                                                   unidadNombre,
+                                                                                                   detallado,
+                                                                                                   Parametros.GetReportSesion()))
+            PeldenixCargando.RemoveCargando(Me)
 
-        PeldenixRptVisualizar.PrevisualizarReporte(reporte, Nothing, True, False)
+            PeldenixRptVisualizar.PrevisualizarReporte(reporte, Nothing, True, False)
+        Catch ex As Exception
+            PeldenixMensaje.Mostrar($"Error preparando la impresión: {ex.Message}", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+        Finally
+            PeldenixCargando.RemoveCargando(Me)
+        End Try
 
     End Sub
 
