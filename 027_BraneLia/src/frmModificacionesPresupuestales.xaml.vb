@@ -1469,6 +1469,13 @@ Public Class frmModificacionesPresupuestales
 
         PeldenixCargando.RemoveCargando(Me)
 
+        If resultado.ApiResponse.Resultado <> ApiEstado.Ok Then
+            PeldenixMensaje.Mostrar(resultado.ApiResponse.DetalleTexto(), "Error Cargando Tipos de Documento",
+                                 MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixVentana.Cerrar(Nothing, Me)
+            Return False
+        End If
+
         Dim tiposDocumentos As List(Of TipoDocumentoPresupuesto) = resultado.tipoDocumentos
         Me.TiposDocumento = tiposDocumentos
 
@@ -1734,16 +1741,17 @@ Public Class frmModificacionesPresupuestales
                     Await Me.ActualizarBotonVersiones()
                 Else
                     PeldenixMensaje.Mostrar("Documento Guardado Correctamente", "", MessageBoxButton.OK, MessageBoxImage.Information)
-                    ' Actualizan los documentos aptos para afectar
-                    If Not Me.TipoDocumentoAfecta Is Nothing Then
-                        PeldenixCargando.SetCargando(Me, $"Cargando Documentos de {Me.TipoDocumentoAfecta.NombreTipoMov}")
-                        Await Me.CargarDocumentosAfectables()
-                        PeldenixCargando.RemoveCargando(Me)
-                    End If
                 End If
 
                 ' Siempre limpia el formulario
                 Me.LimpiarFormulario()
+
+                ' Actualizan los documentos aptos para afectar
+                If Not Me.TipoDocumentoAfecta Is Nothing Then
+                    PeldenixCargando.SetCargando(Me, $"Cargando Documentos de {Me.TipoDocumentoAfecta.NombreTipoMov}")
+                    Await Me.CargarDocumentosAfectables()
+                    PeldenixCargando.RemoveCargando(Me)
+                End If
             Else
                 '---- Error de guardado: El documento queda intacto
                 PeldenixMensaje.Mostrar(resultado.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
