@@ -28,7 +28,7 @@ Public Class frmPopUpDetalleEjecucion
     ''' </summary>
     Private ListaDetalle As New List(Of EjecucionPresupuestalDetalle)
     ''' <summary>
-    ''' Set only after the first load finishes, so later Loaded events skip setup and the query.
+    ''' Set when the first load starts, so later Loaded events skip setup and the query.
     ''' </summary>
     Private cargoForm As Boolean
     ' ----------------------------------------------------------------------------------
@@ -105,6 +105,7 @@ Public Class frmPopUpDetalleEjecucion
     ' ----------------------------------------------------------------------------------
     Private Async Sub UserControl_Loaded(sender As Object, e As Windows.RoutedEventArgs)
         If cargoForm Then Return 'porque se dispara cada vez que tengo cualquier tipo de alerta
+        cargoForm = True
         CargarImagenesFormulario()
         CrearColumnasGrilla()
         lbEncabezado.Text = String.Format("Detalle de {0}", EtapaEjecucionHelper.NombreDe(Etapa))
