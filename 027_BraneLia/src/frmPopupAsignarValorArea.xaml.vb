@@ -105,7 +105,7 @@ Partial Public Class frmPopUpAsignarValorArea
             ' A negative entry is stored as 0 before the rows are summed.
             If newValor < 0 Then fuentePresupuestal.Valor = 0
 
-            Dim datosFuente = GridFuente.GetDatosFiltrados(Of FuentePresupuestalEmpresa)
+            Dim datosFuente = ListaFuentes
 
             ' Order matters: movements are written first, then the area total is recomputed from
             ' the document, so the area grid matches what Accept returns.
@@ -115,12 +115,12 @@ Partial Public Class frmPopUpAsignarValorArea
                 Dim areaConvalor = CalcularValorTotalDelArea(AreaActual)
                 Call InsertarEnGridNuevoValorArea(areaConvalor)
 
-                ' Drops this area's movements whose source is not among the rows the grid
-                ' currently shows, so a source hidden by a filter loses its movement too.
+                ' Drops this area's movements whose source is not in the list of sources,
+                ' including any source the grid filter currently hides.
                 DocumentoCopy.Movimientos.RemoveAll(Function(x) x.CtaPto = MovimientoAtual.CtaPto AndAlso x.Area = AreaActual.Id AndAlso Not datosFuente.Any(Function(f) f.CodFuenteF = x.FuentePto))
 
             Else
-                ' With no rows shown, every movement of this account and area is removed and the
+                ' With no sources listed, every movement of this account and area is removed and the
                 ' area total becomes zero.
                 DocumentoCopy.Movimientos.RemoveAll(Function(x) x.CtaPto = MovimientoAtual.CtaPto AndAlso x.Area = AreaActual.Id)
                 AreaActual.Valor = 0
