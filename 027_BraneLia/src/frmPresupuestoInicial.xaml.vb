@@ -20,6 +20,9 @@ Partial Public Class frmPresupuestoInicial
     Private ListaCuentasPresupuestales As New List(Of CuentaPto)
     Private ListaAreas As New List(Of Area)
 
+    Private FilasIngresos As New List(Of MovimientoPresupuesto)
+    Private FilasGastos As New List(Of MovimientoPresupuesto)
+
     Private TipoSituacion As String
     Public Property DocumentoActual As New DocumentoPresupuesto
 
@@ -242,8 +245,8 @@ Partial Public Class frmPresupuestoInicial
     ''' grid must already hold the account rows built by CargarCuentasEnGrid.
     ''' </summary>
     Private Sub RefrescarValoresEnGrillas()
-        Dim ListadoIngresosAgrid As List(Of MovimientoPresupuesto) = GridIngresos.GetDatosFiltrados(Of MovimientoPresupuesto)()
-        Dim ListadoGastoAgrid As List(Of MovimientoPresupuesto) = GridGastos.GetDatosFiltrados(Of MovimientoPresupuesto)()
+        Dim ListadoIngresosAgrid As List(Of MovimientoPresupuesto) = FilasIngresos
+        Dim ListadoGastoAgrid As List(Of MovimientoPresupuesto) = FilasGastos
         Dim ListaMovimientosCopy As List(Of MovimientoPresupuesto) = DocumentoActual.Movimientos.ToCopy()
 
         For Each Item In ListadoIngresosAgrid
@@ -294,6 +297,8 @@ Partial Public Class frmPresupuestoInicial
             ListadoMovimientoPresupuestoGastos.Add(MovimientoPresupuesto)
         Next
 
+        FilasIngresos = ListadoMovimientoPresupuestoIngresos
+        FilasGastos = ListadoMovimientoPresupuestoGastos
         GridIngresos.Datos = ListadoMovimientoPresupuestoIngresos
         GridGastos.Datos = ListadoMovimientoPresupuestoGastos
     End Sub
@@ -323,7 +328,7 @@ Partial Public Class frmPresupuestoInicial
             ' just entered.
             Movimiento.ValorD = DocumentoActual.Movimientos.Where(Function(x) x.CtaPto = Movimiento.CtaPto).Sum(Function(x) x.ValorD)
 
-            Dim ListadoIngresosAgrid As List(Of MovimientoPresupuesto) = GridIngresos.GetDatosFiltrados(Of MovimientoPresupuesto)()
+            Dim ListadoIngresosAgrid As List(Of MovimientoPresupuesto) = FilasIngresos
             Dim IndexEnfocado = GridIngresos.GetItemEnfocadoIndex()
             Dim IndexEnfocadoRealGrid = ListadoIngresosAgrid.IndexOf(Movimiento, IndexEnfocado)
 
@@ -346,7 +351,7 @@ Partial Public Class frmPresupuestoInicial
             ' The row shows the sum for the account over all areas and sources, not only the value
             ' just entered.
             Movimiento.ValorC = DocumentoActual.Movimientos.Where(Function(x) x.CtaPto = Movimiento.CtaPto).Sum(Function(x) x.ValorC)
-            Dim ListadoGastoAgrid As List(Of MovimientoPresupuesto) = GridGastos.GetDatosFiltrados(Of MovimientoPresupuesto)()
+            Dim ListadoGastoAgrid As List(Of MovimientoPresupuesto) = FilasGastos
             Dim IndexEnfocado = GridGastos.GetItemEnfocadoIndex()
             Dim IndexEnfocadoRealGrid = ListadoGastoAgrid.IndexOf(Movimiento, IndexEnfocado)
 
@@ -619,7 +624,7 @@ Partial Public Class frmPresupuestoInicial
         End If
 
         '-----------------------Obteniendo ultima version-------------------------------------
-        Dim ultimaVersion = response.Item2.FirstOrDefault(Function(x) x.Etiqueta.ToUpper = TipoSituacion.ToUpper)
+        Dim ultimaVersion = response.Item2.FirstOrDefault(Function(x) x.Etiqueta.ToUpper = If(TipoSituacion, "").ToUpper)
 
         If IsNothing(ultimaVersion) Then
             Exit Function
