@@ -64,9 +64,9 @@ Public Class frmSeccionPresupuestal
         Dim removedor As List(Of SeccionPresupuestal)
         removedor = Me.gridSeccionPresupuestal.Datos
 
-        ' This checks the whole list, not the enabled rows. If no row is enabled, the dialog
-        ' closes with an empty list and no warning.
-        If Not IsNothing(removedor) AndAlso removedor.Count = 0 Then
+        ' This checks the enabled rows. If no row is enabled, a warning is shown and the dialog
+        ' stays open.
+        If Not IsNothing(removedor) AndAlso Not removedor.Any(Function(s) s.Habilitado) Then
             PeldenixMensaje.Mostrar("No se ha seleccionado ningun item de la lista", "Mensaje", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
         Else
 
