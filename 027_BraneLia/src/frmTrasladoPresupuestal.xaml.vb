@@ -347,6 +347,11 @@ Public Class frmTrasladoPresupuestal
         Dim vResultado = vResultadoObj.Item1
         Dim vListaTipos = vResultadoObj.Item2
         PeldenixCargando.RemoveCargando(Me)
+        If vResultado.Resultado <> ApiEstado.Ok OrElse vListaTipos Is Nothing Then
+            PeldenixMensaje.Mostrar(vResultado.DetalleTexto(), "Error Cargando Tipos de Documento", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixVentana.Cerrar(Nothing, Me)
+            Return False
+        End If
 
         ' Matched case-insensitively against the menu code.
         Dim vComprobante = vListaTipos.FirstOrDefault(Function(x) String.Equals(x.CodigoTipoMov, CodigoTipoMovMenu, StringComparison.OrdinalIgnoreCase))
