@@ -129,6 +129,7 @@ Public Class frmUnidadEjecutora
                 PeldenixCargando.RemoveCargando(Me)
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "Error Guardando Unidad Ejecutora", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         ' Focus goes back to the section code whether the save worked or not.
