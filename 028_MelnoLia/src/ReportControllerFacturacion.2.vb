@@ -93,11 +93,12 @@ Partial Public Class ReportControllerFacturacion
                 ' prints without a watermark.
                 Try
 
-                    Dim WC As New Net.WebClient
+                    Using WC As New Net.WebClient
                     Dim b() As Byte = WC.DownloadData(reportSesion.UrlPeldenixApiHosted & "/Media/GetImage.ashx?tipo=comprobanteImageMarcaAgua&id=" & documento.ObjetoComprobante.Codigo & "&token=" & reportSesion.token)
                     rpt.Watermark.ImageSource = New DevExpress.XtraPrinting.Drawing.ImageSource(ByteToImage(b))
                     rpt.Watermark.ImageViewMode = DevExpress.XtraPrinting.Drawing.ImageViewMode.Zoom
                     rpt.Watermark.ImageTransparency = 180
+                    End Using
 
                 Catch ex As Exception
 
