@@ -131,6 +131,7 @@ Partial Public Class ReportControllerFacturacion
     Public Shared Sub SetReportFont(ByVal reporte As XtraReport, ByVal nombreFuente As String, ByVal tamañoFuente As Decimal)
         Dim labels = reporte.AllControls(Of XRLabel)
         For Each control As DevExpress.XtraReports.UI.XRLabel In labels
+            If TypeOf control Is XRTableCell Then Continue For
 #Disable Warning BC36079 ' Tipo de datos Objeto no podrá convertirse al tipo Single porque el tipo de Option Strict Sí prohíbe las conversiones implícitas al tipo Single
             Dim font = control.Font
 #Enable Warning BC36079 ' Tipo de datos Objeto no podrá convertirse al tipo Single porque el tipo de Option Strict Sí prohíbe las conversiones implícitas al tipo Single
@@ -287,7 +288,7 @@ Partial Public Class ReportControllerFacturacion
                 If Not String.IsNullOrWhiteSpace(reportSesion.UrlPeldenixApiHosted) Then
                     'La marca de agua esta definida como una imagen almacenada en el servidor de archivos, se debe buscar en el servidor de archivos
                     Try
-                        Dim imageClient As New Net.WebClient
+                        Using imageClient As New Net.WebClient
                         ' The session token travels in the query string. Any download or decoding
                         ' failure is swallowed, so the document still prints without the image
                         ' watermark.
@@ -297,6 +298,7 @@ Partial Public Class ReportControllerFacturacion
                         ' The image watermark is used only when the document is not voided, the
                         ' voucher enables it and a hosted URL is configured.
                         reporteFinal.Watermark.ImageTransparency = 180
+                        End Using
                     Catch ex As Exception
 
                     End Try
