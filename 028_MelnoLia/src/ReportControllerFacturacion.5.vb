@@ -237,8 +237,9 @@ Partial Public Class ReportControllerFacturacion
                 ' Any network or server error is swallowed, and the quotation then prints without
                 ' a watermark.
                 Try
-                    Dim fclient As New WebClient()
-                    Data = fclient.DownloadData(reportSesion.UrlPeldenixApiHosted & "/Media/GetImage.ashx?tipo=plantillaMarcaAgua&id=" & plantilla.Secuencial & "&token=" & reportSesion.token)
+                    Using fclient As New WebClient()
+                        Data = fclient.DownloadData(reportSesion.UrlPeldenixApiHosted & "/Media/GetImage.ashx?tipo=plantillaMarcaAgua&id=" & plantilla.Secuencial & "&token=" & reportSesion.token)
+                    End Using
                 Catch ex As Exception
                     'Si no puede obtener la imagen, no hay marca de agua.
                 End Try
@@ -249,8 +250,9 @@ Partial Public Class ReportControllerFacturacion
 
                 If Cotizacion.ObjetoComprobante.UsaMarcaAgua AndAlso Not String.IsNullOrWhiteSpace(reportSesion.UrlPeldenixApiHosted) Then
                     Try
-                        Dim fclient As New WebClient()
-                        Data = fclient.DownloadData(reportSesion.UrlPeldenixApiHosted & "/Media/GetImage.ashx?tipo=comprobanteImageMarcaAgua&id=" & Cotizacion.ObjetoComprobante.Codigo & "&token=" & reportSesion.token)
+                        Using fclient As New WebClient()
+                            Data = fclient.DownloadData(reportSesion.UrlPeldenixApiHosted & "/Media/GetImage.ashx?tipo=comprobanteImageMarcaAgua&id=" & Cotizacion.ObjetoComprobante.Codigo & "&token=" & reportSesion.token)
+                        End Using
                     Catch ex As Exception
                         'Si llega un error no hay marca de agua.
                     End Try
@@ -278,10 +280,11 @@ Partial Public Class ReportControllerFacturacion
                 ' A failed download or an unreadable image leaves the report without a watermark
                 ' rather than failing the whole quotation.
                 Try
-                    Dim fclient As New WebClient()
-                    Dim Data() As Byte = fclient.DownloadData(reportSesion.UrlPeldenixApiHosted & "/Media/GetImage.ashx?tipo=comprobanteImageMarcaAgua&id=" & Cotizacion.ObjetoComprobante.Codigo & "&token=" & reportSesion.token)
-                    reporte.Watermark.ImageSource = New ImageSource(ByteToImage(Data))
-                    reporte.Watermark.ImageViewMode = ImageViewMode.Zoom
+                    Using fclient As New WebClient()
+                        Dim Data() As Byte = fclient.DownloadData(reportSesion.UrlPeldenixApiHosted & "/Media/GetImage.ashx?tipo=comprobanteImageMarcaAgua&id=" & Cotizacion.ObjetoComprobante.Codigo & "&token=" & reportSesion.token)
+                        reporte.Watermark.ImageSource = New ImageSource(ByteToImage(Data))
+                        reporte.Watermark.ImageViewMode = ImageViewMode.Zoom
+                    End Using
                 Catch ex As Exception
                     'Si llega un error no aplica la marca de agua.
                 End Try
@@ -303,9 +306,8 @@ Partial Public Class ReportControllerFacturacion
         ' An empty array returns Nothing instead of letting Image.FromStream fail.
         If imageData.Length > 0 Then
             Dim img As Image
-            Using ms As New MemoryStream(imageData)
-                img = Image.FromStream(ms)
-            End Using
+            Dim ms As New MemoryStream(imageData)
+            img = Image.FromStream(ms)
             Return img
         End If
         Return Nothing
