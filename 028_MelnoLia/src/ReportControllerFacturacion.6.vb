@@ -145,11 +145,12 @@ Partial Public Class ReportControllerFacturacion
         ' this branch. The missing bound then prints as blank, e.g. " De A100 A ".
         If Not String.IsNullOrWhiteSpace(productoDesde & productoHasta) Then
             textProductos = " De " & productoDesde & " A " & productoHasta
-        Else
-            ' With no product range given, the title shows the first row's code as both bounds. An
-            ' empty list therefore throws here, and a list holding several products is still
-            ' titled with that first product only.
+        ElseIf listaProductoMovimientos.Count > 0 AndAlso listaProductoMovimientos.TrueForAll(Function(m) Object.Equals(m.Codigo, listaProductoMovimientos.Item(0).Codigo)) Then
+            ' With no product range given and every row on one product, the title shows that
+            ' product's code as both bounds. An empty list or several products add no range.
             textProductos = " De " & listaProductoMovimientos.Item(0).Codigo & " A " & listaProductoMovimientos.Item(0).Codigo
+        Else
+            textProductos = ""
         End If
         If agruparPorProducto = True Then
             ' Each swap removes Item(0) and adds the new entry, so the designed report must hold
