@@ -52,8 +52,8 @@ Partial Public Class ReportControllerFacturacion
         End If
 
         'Se calculan los porcentajes
-        Dim porcSurtido = Math.Round(cantSurtidos / listaSupervision.Count * 100, 2)
-        Dim porcNoSurtido = Math.Round(cantNoSurtidos / listaSupervision.Count * 100, 2)
+        Dim porcSurtido = If(listaSupervision.Count = 0, 0.0, Math.Round(cantSurtidos / listaSupervision.Count * 100, 2))
+        Dim porcNoSurtido = If(listaSupervision.Count = 0, 0.0, Math.Round(cantNoSurtidos / listaSupervision.Count * 100, 2))
         rptSupervision.lbPorcSurtido.Text = $"{porcSurtido}%"
         rptSupervision.lbPorcNoSurtido.Text = $"{porcNoSurtido}%"
 
@@ -66,9 +66,9 @@ Partial Public Class ReportControllerFacturacion
 
         'Si la cantidad de precios no OK es 0 se oculta del reporte
         If cantPreciosNoOK <= 0 Then
-            ' Only the price-error header is hidden here; the subreport's detail band is left
-            ' as it is.
+            ' The price-error header and the subreport's detail band are hidden here.
             rptSupervicionPrecios.PageHeaderNoPrecio.Visible = False
+            rptSupervicionPrecios.Detail.Visible = False
         End If
 
         'Se calculan los porcentajes

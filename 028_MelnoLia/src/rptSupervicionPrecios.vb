@@ -15,13 +15,14 @@ Public Class rptSupervicionPrecios
     Public ReadOnly lbCantPrecioError As XRLabel = Etiqueta("lbCantPrecioError")
     Public ReadOnly lbPorcPrecioError As XRLabel = Etiqueta("lbPorcPrecioError")
     Public ReadOnly PageHeaderNoPrecio As PageHeaderBand
+    Public ReadOnly Detail As DetailBand
 
     Public Sub New()
         Armar(Me, {Alinear(New XRPanel With {.Name = "pnlSupervisados"}, Etiqueta("ttSupervisados", "Supervisados"), lbCantidadSupervision),
                    Alinear(New XRPanel With {.Name = "pnlPrecioOk"}, Etiqueta("ttPrecioOk", "Precio correcto"), lbCantPrecioOK, lbPorcPrecioOk),
                    Alinear(New XRPanel With {.Name = "pnlPrecioError"}, Etiqueta("ttPrecioError", "Precio errado"), lbCantPrecioError, lbPorcPrecioError)}, {})
         PageHeaderNoPrecio = Agregar(Me, New PageHeaderBand With {.Name = "PageHeaderNoPrecio"}, Titulos("Producto", "NombreProducto", "Precio"))
-        Agregar(Me, New DetailBand With {.Name = "Detail"}, Campos("Producto", "NombreProducto", "Precio"))
+        Detail = Agregar(Me, New DetailBand With {.Name = "Detail"}, Campos("Producto", "NombreProducto", "Precio"))
     End Sub
 
 End Class
