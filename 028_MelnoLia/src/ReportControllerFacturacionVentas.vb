@@ -183,7 +183,7 @@ Partial Public Class ReportControllerFacturacion
 
         If Not IsNothing(InformeRangosVentas) Then
             Titulo = "Rangos de Comisiones por Ventas"
-            reporte.DetalleCartera.Visible = False
+            reporte.DetalleCartera.Visible = Not IsNothing(InformeRangosCartera)
             reporte.DetalleVentas.DataSource = InformeRangosVentas
         End If
 
@@ -191,7 +191,7 @@ Partial Public Class ReportControllerFacturacion
         ' sales list is passed too. With neither list, the title is empty.
         If Not IsNothing(InformeRangosCartera) Then
             Titulo = "Rangos de Comisiones por Cartera"
-            reporte.DetalleVentas.Visible = False
+            reporte.DetalleVentas.Visible = Not IsNothing(InformeRangosVentas)
             reporte.DetalleCartera.DataSource = InformeRangosCartera
         End If
 
