@@ -240,9 +240,9 @@ Public Class ReportController
         Dim biImage As Image = Nothing
         ' Null data or bytes that are not a valid image throw here; CargarLogosDesdeUrl catches
         ' that per logo.
-        Using ms = New IO.MemoryStream(imageData)
-            biImage = Image.FromStream(ms)
-        End Using
+        ' The stream stays open for the image's lifetime, as GDI+ requires.
+        Dim ms = New IO.MemoryStream(imageData)
+        biImage = Image.FromStream(ms)
         Return New ImageSource(biImage)
     End Function
 
