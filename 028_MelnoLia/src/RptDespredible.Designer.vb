@@ -168,7 +168,7 @@ Partial Class RptDespredible
         Me.GroupHeader1.HeightF = 545.0!
         Me.GroupHeader1.Level = 1
         Me.GroupHeader1.Name = "GroupHeader1"
-        Me.GroupHeader1.PageBreak = DevExpress.XtraReports.UI.PageBreak.AfterBand
+        Me.GroupHeader1.PageBreak = DevExpress.XtraReports.UI.PageBreak.BeforeBandExceptFirstEntry
         Me.GroupHeader1.StylePriority.UseBackColor = False
         '
         'subHeader
