@@ -142,7 +142,7 @@ Partial Class RptDesprendible3
         Me.GroupHeader1.HeightF = 82.9401!
         Me.GroupHeader1.Level = 1
         Me.GroupHeader1.Name = "GroupHeader1"
-        Me.GroupHeader1.PageBreak = DevExpress.XtraReports.UI.PageBreak.AfterBand
+        Me.GroupHeader1.PageBreak = DevExpress.XtraReports.UI.PageBreak.BeforeBandExceptFirstEntry
         Me.GroupHeader1.StylePriority.UseBackColor = False
         '
         'XrSubreport1
