@@ -15,8 +15,8 @@ Public Class RptDesprendible4
 
     Private Sub GroupHeader1_BeforePrint(sender As Object, e As CancelEventArgs) Handles GroupHeader1.BeforePrint
 
-        ' Any exception while reading the row is swallowed. The subreport is then built from
-        ' whatever items were added before the failure, which may be none.
+        ' Any exception while reading the row is passed on to the caller, so an incomplete
+        ' data block is never printed silently.
         Try
 
             Dim Dr = DirectCast(Me.GetCurrentRow(), RalteDex.ConsultaNominaDetallado)
@@ -159,7 +159,7 @@ Public Class RptDesprendible4
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Dim MiSubDatosTercero As New RptSubDatosTercero()
