@@ -355,7 +355,7 @@ Partial Class rptCarteraMunicipio
         Me.XrLabel41.SizeF = New System.Drawing.SizeF(301.4038!, 40.0!)
         Me.XrLabel41.StylePriority.UseFont = False
         Me.XrLabel41.StylePriority.UseTextAlignment = False
-        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel41.Summary = XrSummary6
         Me.XrLabel41.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel41.TextFormatString = "{0:n2}"
