@@ -2025,6 +2025,10 @@ Optional listaNotas As List(Of NotasEstadosFinancieros) = Nothing) As DevExpress
             documentacion.lbCuenta.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
             documentacion.lbCuenta.TextFormatString = "{0:#,#}"
             documentacion.lbDireccionTercero.Visible = False
+            ' The footers follow the swap: the third-party total closes the outer group and the
+            ' subtotal the inner one.
+            documentacion.PieGrupoTercero.Level = 2
+            documentacion.PieGrupoCuenta.Level = 0
         Else
             ' In account-first order, the address goes on the third-party line, so the
             ' account-line address is hidden.

@@ -472,6 +472,7 @@ Partial Class rptCarteraVendedor
         Me.PieGrupoCuenta.GroupUnion = DevExpress.XtraReports.UI.GroupFooterUnion.WithLastDetail
         Me.PieGrupoCuenta.HeightF = 41.1122!
         Me.PieGrupoCuenta.KeepTogether = True
+        Me.PieGrupoCuenta.Level = 2
         Me.PieGrupoCuenta.Name = "PieGrupoCuenta"
         '
         'XrLine4
@@ -517,7 +518,7 @@ Partial Class rptCarteraVendedor
         Me.PieGrupoTercero.GroupUnion = DevExpress.XtraReports.UI.GroupFooterUnion.WithLastDetail
         Me.PieGrupoTercero.HeightF = 38.71172!
         Me.PieGrupoTercero.KeepTogether = True
-        Me.PieGrupoTercero.Level = 2
+        Me.PieGrupoTercero.Level = 0
         Me.PieGrupoTercero.Name = "PieGrupoTercero"
         '
         'ObjectDataSource1
