@@ -479,7 +479,7 @@ Partial Class rptConsultaMovimientoInventario
         Me.lbValorFinalTotal.StylePriority.UseBorders = False
         Me.lbValorFinalTotal.StylePriority.UseFont = False
         Me.lbValorFinalTotal.StylePriority.UseTextAlignment = False
-        GroupSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        GroupSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lbValorFinalTotal.Summary = GroupSummary1
         Me.lbValorFinalTotal.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.lbValorFinalTotal.TextFormatString = "{0:c2}"
