@@ -517,7 +517,7 @@ Partial Class rptConteo
         ' 
         XrLabel6.Borders = DevExpress.XtraPrinting.BorderSide.None
         XrLabel6.Dpi = 254F
-        XrLabel6.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "Sum([CostoExistencia])")})
+        XrLabel6.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "Sum([CostoExistencia]-[CostoConteoFisico])")})
         XrLabel6.Font = New DevExpress.Drawing.DXFont("Arial", 7.5F, DevExpress.Drawing.DXFontStyle.Bold)
         XrLabel6.LocationFloat = New DevExpress.Utils.PointFloat(1671.579F, 2.005939F)
         XrLabel6.Name = "XrLabel6"
