@@ -520,7 +520,7 @@ Class rptCuentaCPEdadDetallado
         Me.lbTotalCuentasRango7.SizeF = New System.Drawing.SizeF(209.9744!, 44.28455!)
         Me.lbTotalCuentasRango7.StylePriority.UseFont = False
         Me.lbTotalCuentasRango7.StylePriority.UseTextAlignment = False
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lbTotalCuentasRango7.Summary = XrSummary1
         Me.lbTotalCuentasRango7.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.lbTotalCuentasRango7.TextFormatString = "{0:c0}"
@@ -550,7 +550,7 @@ Class rptCuentaCPEdadDetallado
         Me.XrLabel33.SizeF = New System.Drawing.SizeF(215.0002!, 44.28455!)
         Me.XrLabel33.StylePriority.UseFont = False
         Me.XrLabel33.StylePriority.UseTextAlignment = False
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel33.Summary = XrSummary2
         Me.XrLabel33.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel33.TextFormatString = "{0:c0}"
@@ -566,7 +566,7 @@ Class rptCuentaCPEdadDetallado
         Me.XrLabel34.SizeF = New System.Drawing.SizeF(214.9999!, 44.28455!)
         Me.XrLabel34.StylePriority.UseFont = False
         Me.XrLabel34.StylePriority.UseTextAlignment = False
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel34.Summary = XrSummary3
         Me.XrLabel34.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel34.TextFormatString = "{0:c0}"
@@ -583,7 +583,7 @@ Class rptCuentaCPEdadDetallado
         Me.XrLabel35.SizeF = New System.Drawing.SizeF(214.9995!, 44.28455!)
         Me.XrLabel35.StylePriority.UseFont = False
         Me.XrLabel35.StylePriority.UseTextAlignment = False
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel35.Summary = XrSummary4
         Me.XrLabel35.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel35.TextFormatString = "{0:c0}"
@@ -600,7 +600,7 @@ Class rptCuentaCPEdadDetallado
         Me.XrLabel36.SizeF = New System.Drawing.SizeF(215.0!, 44.28455!)
         Me.XrLabel36.StylePriority.UseFont = False
         Me.XrLabel36.StylePriority.UseTextAlignment = False
-        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel36.Summary = XrSummary5
         Me.XrLabel36.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel36.TextFormatString = "{0:c0}"
@@ -617,7 +617,7 @@ Class rptCuentaCPEdadDetallado
         Me.XrLabel37.SizeF = New System.Drawing.SizeF(214.2974!, 44.28455!)
         Me.XrLabel37.StylePriority.UseFont = False
         Me.XrLabel37.StylePriority.UseTextAlignment = False
-        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel37.Summary = XrSummary6
         Me.XrLabel37.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel37.TextFormatString = "{0:c0}"
@@ -633,7 +633,7 @@ Class rptCuentaCPEdadDetallado
         Me.XrLabel38.SizeF = New System.Drawing.SizeF(312.6473!, 44.28455!)
         Me.XrLabel38.StylePriority.UseFont = False
         Me.XrLabel38.StylePriority.UseTextAlignment = False
-        XrSummary7.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary7.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel38.Summary = XrSummary7
         Me.XrLabel38.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel38.TextFormatString = "{0:c0}"
@@ -649,7 +649,7 @@ Class rptCuentaCPEdadDetallado
         Me.XrLabel39.SizeF = New System.Drawing.SizeF(215.0!, 44.28455!)
         Me.XrLabel39.StylePriority.UseFont = False
         Me.XrLabel39.StylePriority.UseTextAlignment = False
-        XrSummary8.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary8.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel39.Summary = XrSummary8
         Me.XrLabel39.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrLabel39.TextFormatString = "{0:c0}"
