@@ -612,7 +612,7 @@ Partial Class rptCuentaCPEstadoCartera
         Me.PieTextoVence.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.XrLabel37, Me.XrLine5, Me.XrLabel39})
         Me.PieTextoVence.Dpi = 254.0!
         Me.PieTextoVence.HeightF = 38.71172!
-        Me.PieTextoVence.Level = 2
+        Me.PieTextoVence.Level = 3
         Me.PieTextoVence.Name = "PieTextoVence"
         '
         'XrLabel37
