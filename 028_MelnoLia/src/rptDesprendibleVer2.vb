@@ -12,12 +12,13 @@ Partial Public Class rptDesprendibleVer2
 
     ''' <summary>
     ''' Runs once per detail row and splits the bound list into earnings and deductions for the
-    ''' employee and period whose values the header labels hold when this runs.
+    ''' employee and period of the current data row.
     ''' </summary>
     Private Sub Detail_BeforePrint(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Detail.BeforePrint
         Dim d = DirectCast(Me.DataSource, List(Of ConsultaNominaDetallado))
-        Dim dtoDevengados As List(Of ConsultaNominaDetallado) = (d.Where(Function(dto) dto.Identificacion = TxtIdentificacion.Text And dto.EsDeduccion = False And dto.PeriodoPago = txbPeriodoPago.Text)).ToList()
-        Dim dtoDeducciones As List(Of ConsultaNominaDetallado) = (d.Where(Function(dto) dto.Identificacion = TxtIdentificacion.Text And dto.EsDeduccion = True And dto.PeriodoPago = txbPeriodoPago.Text)).ToList()
+        Dim actual = DirectCast(Me.GetCurrentRow(), ConsultaNominaDetallado)
+        Dim dtoDevengados As List(Of ConsultaNominaDetallado) = (d.Where(Function(dto) dto.Identificacion = actual.Identificacion And dto.EsDeduccion = False And dto.PeriodoPago = actual.PeriodoPago)).ToList()
+        Dim dtoDeducciones As List(Of ConsultaNominaDetallado) = (d.Where(Function(dto) dto.Identificacion = actual.Identificacion And dto.EsDeduccion = True And dto.PeriodoPago = actual.PeriodoPago)).ToList()
         Dim subDevengados As RptSubReportDevengados = New RptSubReportDevengados()
         ' Both sides use the same subreport type, each given its own list.
         Dim subDeducciones As RptSubReportDevengados = New RptSubReportDevengados()
