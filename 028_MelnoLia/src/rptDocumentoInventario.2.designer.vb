@@ -869,7 +869,7 @@ Partial Class rptDocumentoInventario
         Me.cdTotalValor.Multiline = True
         Me.cdTotalValor.Name = "cdTotalValor"
         Me.cdTotalValor.StylePriority.UseTextAlignment = False
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.cdTotalValor.Summary = XrSummary2
         Me.cdTotalValor.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.cdTotalValor.TextFormatString = "{0:#,##0.##}"
@@ -881,7 +881,7 @@ Partial Class rptDocumentoInventario
         Me.cdTotalImpuestos.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "sumSum([Movimientos].[ValorIva])")})
         Me.cdTotalImpuestos.Name = "cdTotalImpuestos"
         Me.cdTotalImpuestos.StylePriority.UseTextAlignment = False
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.cdTotalImpuestos.Summary = XrSummary3
         Me.cdTotalImpuestos.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.cdTotalImpuestos.TextFormatString = "{0:#,##0.##}"
@@ -893,7 +893,7 @@ Partial Class rptDocumentoInventario
         Me.cdTotalReport.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "sumSum([Movimientos].[ValorTotal]) + sumSum([Movimientos].[Fletes])")})
         Me.cdTotalReport.Name = "cdTotalReport"
         Me.cdTotalReport.StylePriority.UseTextAlignment = False
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.cdTotalReport.Summary = XrSummary4
         Me.cdTotalReport.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.cdTotalReport.TextFormatString = "{0:#,##0.##}"
