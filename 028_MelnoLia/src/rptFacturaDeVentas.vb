@@ -78,12 +78,14 @@ Partial Public Class rptFacturaDeVentas
         Dim datosProdIndividualizado = Me.DetalleMovimientos.GetCurrentColumnValue("DatosProdIndividualizado")
         If datosProdIndividualizado IsNot Nothing Then
             Me.SecuencialProdIND.Text = datosProdIndividualizado.Secuencial
+        Else
+            Me.SecuencialProdIND.Text = String.Empty
         End If
     End Sub
 
     Private Sub reportLote_BeforePrint(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles reportLote.BeforePrint
         Try
-            Dim value = CStr(Me.DetalleMovimientos.GetCurrentColumnValue("Lote"))
+            Dim value = Convert.ToString(Me.DetalleMovimientos.GetCurrentColumnValue("Lote"))
             ' Visibility is set on both branches because the band is reused for every row.
             If String.IsNullOrWhiteSpace(value) Then
                 Me.reportLote.Visible = False
