@@ -950,7 +950,7 @@ Partial Class rptFacturaDeVentas18
         Me.lbCantidadComponente.LocationFloat = New DevExpress.Utils.PointFloat(254.0693!, 0.0!)
         Me.lbCantidadComponente.Name = "lbCantidadComponente"
         Me.lbCantidadComponente.Padding = New DevExpress.XtraPrinting.PaddingInfo(5, 5, 0, 0, 254.0!)
-        Me.lbCantidadComponente.SizeF = New System.Drawing.SizeF(5.000031!, 30.0!)
+        Me.lbCantidadComponente.SizeF = New System.Drawing.SizeF(93.044!, 30.0!)
         Me.lbCantidadComponente.StylePriority.UseFont = False
         '
         'lbComponentePromocion
