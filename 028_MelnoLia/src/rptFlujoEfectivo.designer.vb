@@ -354,7 +354,7 @@ Partial Class rptFlujoEfectivo
         Me.XrPageInfo4.LocationFloat = New DevExpress.Utils.PointFloat(1872.716!, 90.93567!)
         Me.XrPageInfo4.Name = "XrPageInfo4"
         Me.XrPageInfo4.Padding = New DevExpress.XtraPrinting.PaddingInfo(5, 5, 0, 0, 254.0!)
-        Me.XrPageInfo4.PageInfo = DevExpress.XtraPrinting.PageInfo.NumberOfTotal
+        Me.XrPageInfo4.PageInfo = DevExpress.XtraPrinting.PageInfo.Total
         Me.XrPageInfo4.SizeF = New System.Drawing.SizeF(88.28369!, 33.4707!)
         Me.XrPageInfo4.StylePriority.UseFont = False
         Me.XrPageInfo4.StylePriority.UseTextAlignment = False
