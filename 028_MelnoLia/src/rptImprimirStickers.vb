@@ -115,6 +115,7 @@ Public Class rptImprimirStickers
            .WidthF = 800
         }
 
+        ReportFooter.Controls.Clear()
         ReportFooter.Controls.Add(tbl)
         Dim titultocabecera As XRTableRow = New XRTableRow()
         tbl.Rows.Add(titultocabecera)
