@@ -569,7 +569,7 @@ Public Class rptInformeVentasProductos
         Me.XrLabel10.SizeF = New System.Drawing.SizeF(475.0001!, 36.63079!)
         Me.XrLabel10.StylePriority.UseFont = False
         Me.XrLabel10.StylePriority.UseTextAlignment = False
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrLabel10.Summary = XrSummary3
         Me.XrLabel10.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrLabel10.TextFormatString = "{0:#,##0.##}"
@@ -600,7 +600,7 @@ Public Class rptInformeVentasProductos
         Me.XrLabel12.SizeF = New System.Drawing.SizeF(475.0!, 36.63079!)
         Me.XrLabel12.StylePriority.UseFont = False
         Me.XrLabel12.StylePriority.UseTextAlignment = False
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrLabel12.Summary = XrSummary4
         Me.XrLabel12.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrLabel12.TextFormatString = "{0:#,##0.##}"
