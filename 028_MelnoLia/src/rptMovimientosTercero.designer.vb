@@ -685,7 +685,7 @@ Partial Class rptMovimientosTercero
     'XrLabel31
     '
     Me.XrLabel31.Dpi = 254.0!
-    Me.XrLabel31.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "[SaldoAnterior]")})
+    Me.XrLabel31.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "[SaldoFinal]")})
     Me.XrLabel31.Font = New DXFont("Arial", 6.75!, DevExpress.Drawing.DXFontStyle.Bold)
     Me.XrLabel31.LocationFloat = New DevExpress.Utils.PointFloat(1734.152!, 0.0!)
     Me.XrLabel31.Name = "XrLabel31"
