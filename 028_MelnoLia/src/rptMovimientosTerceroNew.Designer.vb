@@ -787,7 +787,7 @@ Partial Class rptMovimientosTerceroNew
         'XrLabel35
         '
         Me.XrLabel35.Dpi = 254.0!
-        Me.XrLabel35.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "sumCount([CentroCostoNombre])")})
+        Me.XrLabel35.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "sumCount([Movimientos].[Item])")})
         Me.XrLabel35.Font = New System.Drawing.Font("Arial", 6.75!, System.Drawing.FontStyle.Bold)
         Me.XrLabel35.LocationFloat = New DevExpress.Utils.PointFloat(342.9673!, 0!)
         Me.XrLabel35.Name = "XrLabel35"
