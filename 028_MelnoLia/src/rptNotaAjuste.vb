@@ -15,7 +15,7 @@ Public Class rptNotaAjuste
     Private Sub reportLote_BeforePrint(sender As Object, e As CancelEventArgs) Handles reportLote.BeforePrint
         Try
             ' Hide the lot and expiry row when the movement's lot is null, empty or blank.
-            If String.IsNullOrWhiteSpace(DetalleMovimientos.GetCurrentColumnValue("Lote")) Then
+            If String.IsNullOrWhiteSpace(Convert.ToString(DetalleMovimientos.GetCurrentColumnValue("Lote"))) Then
                 reportLote.Visible = False
             Else
                 reportLote.Visible = True
