@@ -3,7 +3,7 @@ Imports DevExpress.XtraPrinting
 
 
 ''' <summary>
-''' All layout, bindings and per-page running totals live in InitializeComponent.
+''' All layout, bindings and whole-report totals live in InitializeComponent.
 ''' </summary>
 Public Class rptOrdenCompraProveedores
 
