@@ -134,7 +134,7 @@ Partial Class rptProductosSaldos
         Me.XrLabel14.AnchorHorizontal = CType((DevExpress.XtraReports.UI.HorizontalAnchorStyles.Left Or DevExpress.XtraReports.UI.HorizontalAnchorStyles.Right), DevExpress.XtraReports.UI.HorizontalAnchorStyles)
         Me.XrLabel14.CanGrow = False
         Me.XrLabel14.Dpi = 254.0!
-        Me.XrLabel14.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "Round([Valor]/[Cantidad],2)")})
+        Me.XrLabel14.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "Iif([Cantidad] = 0, 0, Round([Valor]/[Cantidad],2))")})
         Me.XrLabel14.Font = New DevExpress.Drawing.DXFont("Arial Narrow", 7.8!)
         Me.XrLabel14.LocationFloat = New DevExpress.Utils.PointFloat(1422.643!, 0.0!)
         Me.XrLabel14.Name = "XrLabel14"
