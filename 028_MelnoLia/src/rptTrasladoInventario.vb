@@ -36,9 +36,9 @@ Partial Public Class rptTrasladoInventario
     ''' </summary>
     Private Sub reportLote_BeforePrint(sender As Object, e As CancelEventArgs) Handles reportLote.BeforePrint
         Try
-            ' A DBNull lot becomes an empty string through ToString, so it also counts as no lot
-            ' and hides the band.
-            If String.IsNullOrWhiteSpace(GetCurrentColumnValue("Lote").ToString) = True Then
+            ' A Nothing or DBNull lot becomes an empty string through Convert.ToString, so it also
+            ' counts as no lot and hides the band.
+            If String.IsNullOrWhiteSpace(System.Convert.ToString(GetCurrentColumnValue("Lote"))) = True Then
                 reportLote.Visible = False
             Else
                 ' Both branches are needed because the same band object prints every row, so a lot
