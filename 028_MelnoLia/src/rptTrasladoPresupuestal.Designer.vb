@@ -626,7 +626,7 @@ Partial Class rptTrasladoPresupuestal
         Me.lbTotalValor.StylePriority.UseBorderWidth = False
         XrSummary1.FormatString = "{0:$#,##0.00}"
         XrSummary1.IgnoreNullValues = True
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lbTotalValor.Summary = XrSummary1
         Me.lbTotalValor.Text = "lbTotalValor"
         Me.lbTotalValor.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
