@@ -113,8 +113,15 @@ Public Class frmMesaCrear
     Private Sub txbNumero_SaleControl(sender As Object, e As EventArgs)
         If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) AndAlso Not String.IsNullOrWhiteSpace(txbNumero.ValordelControl) Then
             ' CShort throws on text that is not a whole number or lies outside -32768 to 32767.
-            Dim oficina As Short = CShort(txbOficina.ValordelControl)
-            Dim numero As Short = CShort(txbNumero.ValordelControl)
+            ' Such text is ignored here and the form stays as it was.
+            Dim oficina As Short
+            Dim numero As Short
+            Try
+                oficina = CShort(txbOficina.ValordelControl)
+                numero = CShort(txbNumero.ValordelControl)
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                Return
+            End Try
             Dim mesaEncontrada As Mesa = ListaMesas.FirstOrDefault(Function(m) m.Oficina = oficina AndAlso m.Numero = numero)
             If Not IsNothing(mesaEncontrada) Then
                 MesaActual = mesaEncontrada
