@@ -136,6 +136,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
     Private Async Function CargarAutorizadas() As Task(Of Boolean)
         If Not ocupado Then
             ocupado = True
+            Try
             Dim rol = txbRol.ValordelControl
             Dim producto = txbProducto.ValordelControl
             PeldenixCargando.SetCargando(Me, "Cargando transacciones...")
@@ -157,7 +158,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
                 For Each Transaccion In res.Item2
 
                     Dim RolTran As RolTransaccion
-                    If ret.Item2.Count > 0 Then
+                    If ret.Item2 IsNot Nothing Then
                         ' Matches on both the transaction number and the selected role, so rows
                         ' for other roles are ignored.
                         RolTran = ret.Item2.FirstOrDefault(Function(a) a.Numtransaccion = Transaccion.Numero And a.NumeroRol = rol)
@@ -194,7 +195,12 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
                 txbRol.IsEnabled = True
                 txbProducto.IsEnabled = True
             End If
-            ocupado = False
+            Catch ex As Exception
+                PeldenixCargando.RemoveCargando(Me)
+                Throw
+            Finally
+                ocupado = False
+            End Try
         End If
 
         Return True
@@ -206,6 +212,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
         ' This reads the displayed list, so checked items hidden by the current filter are not
         ' sent.
         lista = listaNoAutorizadas.ItemsSource
+        If lista Is Nothing Then Return
 
         Dim request = New RequestMultiRolTransaccion
 
@@ -251,6 +258,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
     Private Async Sub BtnNoAutorizar_Click(sender As Object, e As RoutedEventArgs)
         Dim lista As List(Of ObjetoSelect)
         lista = listaAutorizadas.ItemsSource
+        If lista Is Nothing Then Return
 
         Dim request = New RequestMultiRolTransaccion
 
@@ -290,7 +298,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
 
     ''' <summary>
     ''' Transactions load only when both role and product have a value. Any exception from the load
-    ''' is swallowed here.
+    ''' is shown in a message here.
     ''' </summary>
     Private Async Sub TxbProducto_SaleControl(sender As Object, e As EventArgs)
         If (Not String.IsNullOrWhiteSpace(txbRol.ValordelControl)) Then
@@ -298,7 +306,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
                 Try
                     Await CargarAutorizadas()
                 Catch ex As Exception
-
+                    PeldenixMensaje.Mostrar(ex.Message, "Error")
                 End Try
             End If
         End If
