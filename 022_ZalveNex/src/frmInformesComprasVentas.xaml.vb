@@ -442,6 +442,10 @@ Public Class frmInformesComprasVentas
                 PeldenixCargando.SetCargando(Me, "Preparando consultas reporte...")
                 Dim consultaMovimientos = Await Task.Run(Function() ApiFacturacion.GetResumenFormaPago(CDate(FechaDesde), CDate(FechaHasta), "VE", oficina.Codigo, 0, CStr(FormaPago), True, Nothing))
                 PeldenixCargando.RemoveCargando(Me)
+                If consultaMovimientos.Item1.Resultado <> ApiEstado.OK Then
+                    AlbeNor.PeldenixMensaje.Mostrar(consultaMovimientos.Item1.DetalleTexto, "Error consultando movimientos", MessageBoxButton.OK, MessageBoxImage.Hand)
+                    Exit Sub
+                End If
                 Dim movimientos = consultaMovimientos.Item2
                 PeldenixCargando.SetCargando(Me, "Preparando La Impresión de los movimientos...")
                 Dim reporteVentas = Await Task.Run(Function() ReportControllerFacturacion.GetRptInformeVentasFormaPago(Parametros.GetReportSesion, Me.InformeVentasFormaPago, movimientos, CDate(FechaDesde), CDate(FechaHasta), oficina.Nombre, CStr(FormaPago)))
