@@ -261,6 +261,8 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
                 btnImprimir.IsEnabled = False
             End If
         Else
+            gridInformeCompras.Datos = Nothing
+            btnImprimir.IsEnabled = False
             PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error cargando Informe de Compras", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
