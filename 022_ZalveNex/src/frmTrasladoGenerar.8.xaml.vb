@@ -92,6 +92,7 @@ Partial Public Class frmTrasladoGenerar
             End If
         Catch ex As Exception
             ' Any exception ends here as a message and leaves the wizard open.
+            AlbeNor.PeldenixCargando.RemoveCargando(DirectCast(sender, AlbeNor.frmImportarAsistente))
             AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
