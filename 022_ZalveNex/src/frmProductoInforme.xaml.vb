@@ -302,6 +302,7 @@ Public Class frmProductoInforme
             End If
         Catch ex As Exception
             PeldenixMensaje.Mostrar(String.Format("Ocurrio un error: {0}", ex.Message), "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
+            PeldenixCargando.RemoveCargando(frm)
         End Try
     End Sub
 
