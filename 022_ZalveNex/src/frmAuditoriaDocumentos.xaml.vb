@@ -102,12 +102,12 @@ Partial Public Class frmAuditoriaDocumentos
     Private Async Function CargarTerceros() As Task
         Try
             PeldenixCargando.SetCargando(Me, "Cargando Terceros...")
-            ' On failure the exception is discarded and the tercero search keeps its previous
-            ' list.
+            ' On failure the error is shown and the tercero search keeps its previous list.
             ListaTercerosEstablecimientos = Await Task.Run(Function() ApiGeneral.GetTercerosConEstabLiteBD())
             txbTercero.ListaDatos = ListaTercerosEstablecimientos
         Catch ex As Exception
-            ex.ToString()
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar($"No fue posible cargar los terceros, revise la conexion con el servidor. {ex.Message}", "Error de Conexion", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
