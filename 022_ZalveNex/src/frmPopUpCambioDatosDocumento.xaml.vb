@@ -250,7 +250,7 @@ Public Class frmPopUpCambioDatosDocumento
             txbTerceroDocOriginal.ListaDatos = Terceros
             txbTerceroDocNuevo.ListaDatos = Terceros
         Catch ex As Exception
-            ex.ToString()
+            PeldenixMensaje.Mostrar(ex.Message, "Error consultando terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
         Return True
