@@ -22,6 +22,13 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
     Private cargoForm As Boolean
     Private InformeDiarioCompras As New List(Of InformeDiarioCompras)
     Private ResumenCompras As New List(Of ResumenComprasTercero)
+    ''' <summary>
+    ''' Dates and office of the last successful search. Printing uses these so the report matches
+    ''' the loaded rows.
+    ''' </summary>
+    Private FechaDesdeConsulta As Object
+    Private FechaHastaConsulta As Object
+    Private OficinaConsulta As Oficina
 #End Region
 
 #Region "Generales"
@@ -229,6 +236,7 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
         Dim CodigoOficina As Object = cbxOficina.ValordelControl
         Dim FechaDesde As Object = txbFechaDesde.ValordelControl
         Dim FechaHasta As Object = txbFechaHasta.ValordelControl
+        Dim OficinaSeleccionada As Oficina = cbxOficina.SelectedItem
 
         PeldenixCargando.SetCargando(Me, "Cargando Informe Diario de Compras...")
 
@@ -240,6 +248,7 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
 
         If Resultado.Item1.Resultado = ApiEstado.OK Then
             InformeDiarioCompras = Resultado.Item2
+            FechaDesdeConsulta = FechaDesde : FechaHastaConsulta = FechaHasta : OficinaConsulta = OficinaSeleccionada
 
             If InformeDiarioCompras.Count > 0 Then
                 ' Columns are rebuilt on every search because the summary mode replaces them with
@@ -271,6 +280,7 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
         Dim CodigoOficina As Object = cbxOficina.ValordelControl
         Dim FechaDesde As Object = txbFechaDesde.ValordelControl
         Dim FechaHasta As Object = txbFechaHasta.ValordelControl
+        Dim OficinaSeleccionada As Oficina = cbxOficina.SelectedItem
 
         PeldenixCargando.SetCargando(Me, "Cargando Informe Diario de Compras...")
 
@@ -280,6 +290,7 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
 
         If Resultado.Item1.Resultado = ApiEstado.OK Then
             ResumenCompras = Resultado.Item2
+            FechaDesdeConsulta = FechaDesde : FechaHastaConsulta = FechaHasta : OficinaConsulta = OficinaSeleccionada
             If ResumenCompras.Count > 0 Then
                 CrearGrillaResumenCompras()
                 gridInformeCompras.Datos = ResumenCompras
@@ -306,14 +317,14 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
 #Region "Imprimir"
 
     ''' <summary>
-    ''' Rows come from the last search, but dates and office are read from the controls at print
-    ''' time. The extra queries and report headings follow the current filters.
+    ''' Rows, dates and office all come from the last search, so the extra queries and report
+    ''' headings match the loaded rows even if the filters were changed afterwards.
     ''' </summary>
     Private Async Sub btnImprimir_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim FechaInicial As Object = txbFechaDesde.ValordelControl
-        Dim FechaFinal As Object = txbFechaHasta.ValordelControl
-        Dim Oficina As Oficina = cbxOficina.SelectedItem
+        Dim FechaInicial As Object = FechaDesdeConsulta
+        Dim FechaFinal As Object = FechaHastaConsulta
+        Dim Oficina As Oficina = OficinaConsulta
 
 
         ' Summary mode prints only the per-supplier report and returns. The extra queries below
