@@ -313,7 +313,7 @@ Partial Public Class frmPopupDatosDocumento
             End If
             If PermiteFacturarCupoExcedido = False Then
                 Dim fp = DirectCast(txbMedioPago.ItemSeleccionado, FormaPago)
-                If fp.DiasPago > 0 And CuentActual.Detalla = "C" Then
+                If Not IsNothing(fp) AndAlso fp.DiasPago > 0 And CuentActual.Detalla = "C" Then
                     Dim CupoDisponible = CupoCreditoTercero - SaldoCarteraTercero
                     If valor > CupoDisponible Then
                         tieneError = True
