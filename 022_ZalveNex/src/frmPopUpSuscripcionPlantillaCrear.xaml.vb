@@ -445,6 +445,9 @@ Public Class frmPopUpSuscripcionPlantillaCrear
         ' load and form setup are done.
         Observable.Attach(Me)
     End Sub
+    Private Sub FrmPopUpSuscripcionPlantillaCrear_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        Observable.Detach(Me)
+    End Sub
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         ' Only these two events trigger a reload, and any other event type is ignored.
