@@ -111,7 +111,7 @@ Public Class frmMediosPagoCreacion
     Private Sub btnSalir_Click(sender As Object, e As RoutedEventArgs)
         PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
-    Private Sub btnEliminar_Click(sender As Object, e As RoutedEventArgs)
+    Private Async Sub btnEliminar_Click(sender As Object, e As RoutedEventArgs)
         ' This checks the working object's code, which is set by selecting a row or by a save
         ' attempt, not the code generated into txbCodigo.
         If CajaMedioPagoActual.CodMedio <= 0 Then
@@ -121,7 +121,7 @@ Public Class frmMediosPagoCreacion
         If Not IsNothing(CajaMedioPagoActual) Then
             If AlbeNor.PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar el medio de pago?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 AlbeNor.PeldenixCargando.SetCargando(Me, "Eliminando...")
-                Dim result As ApiResponse = ApiPos.EliminarMedioPago(CajaMedioPagoActual.CodMedio)
+                Dim result As ApiResponse = Await Task.Run(Function() ApiPos.EliminarMedioPago(CajaMedioPagoActual.CodMedio))
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
                 If result.Resultado = ApiEstado.OK Then
                     AlbeNor.PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
