@@ -238,7 +238,7 @@ Public Class frmVentasProductos
                 txbCategoriaHasta.ValordelControl = txbCategoriaDesde.ValordelControl
             End If
         Else
-            If txbCategoriaHasta.ValordelControl < txbCategoriaDesde.ValordelControl Then
+            If Val(txbCategoriaHasta.ValordelControl) < Val(txbCategoriaDesde.ValordelControl) Then
                 txbCategoriaHasta.ValordelControl = txbCategoriaDesde.ValordelControl
             End If
         End If
