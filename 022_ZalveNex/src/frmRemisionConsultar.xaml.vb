@@ -18,6 +18,12 @@ Partial Public Class frmRemisionConsultar
     <PermisoSistema(3556)> Private PuedeImprimir As Boolean = True
     Private cargoForm As Boolean
     Private ListaConsultaRemisiones As New List(Of ZalvaBex.RemisionesInforme)
+    ''' <summary>
+    ''' Dates and status of the last successful search, printed with its rows.
+    ''' </summary>
+    Private FechaDesdeBusqueda As Date
+    Private FechaHastaBusqueda As Date
+    Private TipoBusqueda As String = "Todas"
 
 #End Region
 
@@ -225,6 +231,9 @@ Partial Public Class frmRemisionConsultar
 
         If Resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ListaConsultaRemisiones = Resultado.Item2
+            FechaDesdeBusqueda = FechaDesde
+            FechaHastaBusqueda = FechaHasta
+            TipoBusqueda = Tipo
             If ListaConsultaRemisiones.Count > 0 Then
                 gridRemisiones.Datos = ListaConsultaRemisiones
 
@@ -247,29 +256,13 @@ Partial Public Class frmRemisionConsultar
     End Sub
 
     Private Async Sub btnImprimir_Click(sender As Object, e As RoutedEventArgs)
-        Dim FechaDesde As Object = txbFechaDesde.ValordelControl
-        Dim FechaHasta As Object = txbFechaHasta.ValordelControl
-
-        Dim Tipo As String = "Todas"
-
-        ' Nothing is printed without results. The list comes from the last search, but the dates
-        ' and status are read from the controls now. Dates edited since that search therefore go
-        ' into the report without a new query.
+        ' Nothing is printed without results. The list, dates and status all come from the last
+        ' search, so dates edited since then do not reach the report without a new query.
         If ListaConsultaRemisiones.Count > 0 Then
 
-            ' This mapping must stay in step with the one in Buscar. The same strings go to the
-            ' report that went to the query.
-            If rbtActualizadas.IsChecked Then
-                Tipo = "Actualizadas"
-            ElseIf rbtAnuladas.IsChecked Then
-                Tipo = "Anuladas"
-            ElseIf rbtFacturadas.IsChecked Then
-                Tipo = "Facturadas"
-            ElseIf rbtNoActualizadas.IsChecked Then
-                Tipo = "NoActualizadas"
-            ElseIf rbtNoFacturadas.IsChecked Then
-                Tipo = "NoFacturadas"
-            End If
+            Dim FechaDesde As Date = FechaDesdeBusqueda
+            Dim FechaHasta As Date = FechaHastaBusqueda
+            Dim Tipo As String = TipoBusqueda
 
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Documento...")
 
