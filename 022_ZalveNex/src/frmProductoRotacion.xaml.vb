@@ -12,6 +12,11 @@ Public Class frmProductoRotacion
     Implements IObserver
     Private ListaProductoRotacion As List(Of RotacionProductos) = New List(Of RotacionProductos)
     ''' <summary>
+    ''' Months of the last successful search, printed with its rows.
+    ''' </summary>
+    Private MesDesdeBusqueda As CodigoNombreTipo
+    Private MesHastaBusqueda As CodigoNombreTipo
+    ''' <summary>
     ''' Transacciones copies these flags onto the print and export buttons. Both buttons stay
     ''' enabled unless a flag is False when Transacciones runs.
     ''' </summary>
@@ -305,8 +310,10 @@ Public Class frmProductoRotacion
         PeldenixCargando.RemoveCargando(Me)
 
         If RespServidor.Item1.Resultado = 0 Then
-            ' ListaProductoRotacion is replaced on every successful search, and print works from
-            ' that list.
+            ' ListaProductoRotacion and the months are replaced on every successful search, and
+            ' print works from them.
+            MesDesdeBusqueda = txbMesDesde.SelectedItem
+            MesHastaBusqueda = txbMesHasta.SelectedItem
             If RespServidor.Item2.Count > 0 Then
                 ListaProductoRotacion = RespServidor.Item2
                 gridListaCategorias.Datos = ListaProductoRotacion
@@ -323,12 +330,12 @@ Public Class frmProductoRotacion
 #End Region
 
     ''' <summary>
-    ''' The report header uses the month names from the selected items. Nothing is printed while the
+    ''' The report header uses the month names of the last search. Nothing is printed while the
     ''' list is empty.
     ''' </summary>
     Private Async Sub BtnImprimir_Click(sender As Object, e As RoutedEventArgs)
-        Dim MesDesde As CodigoNombreTipo = txbMesDesde.SelectedItem
-        Dim MesHasta As CodigoNombreTipo = txbMesHasta.SelectedItem
+        Dim MesDesde As CodigoNombreTipo = MesDesdeBusqueda
+        Dim MesHasta As CodigoNombreTipo = MesHastaBusqueda
 
         If ListaProductoRotacion.Count > 0 Then
             PeldenixCargando.SetCargando(Me, "Preparando la Impresion del Documento...")
