@@ -25,6 +25,13 @@ Public Class frmProductoPromocionesBuscar
     ''' </summary>
     Private ReadOnly FechaHasta As Date = New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, Parametros.FechaTrabajo.Day)
     Private listaVentas As List(Of VentasProductoPromocionesInforme)
+    ''' <summary>
+    ''' Filters of the last successful search, printed with its rows.
+    ''' </summary>
+    Private FechaDesdeBusqueda As Object
+    Private FechaHastaBusqueda As Object
+    Private ListaPreciosBusqueda As ListaPrecios
+    Private PromocionBusqueda As PrecioPromocion
     Private cargoForm As Boolean
 
 #End Region
@@ -168,6 +175,10 @@ Public Class frmProductoPromocionesBuscar
         ' If the result is not OK, the error is shown and the grid and totals are cleared.
         If (validar.Item1.Resultado = ApiEstado.OK) Then
             Me.listaVentas = validar.Item2
+            Me.FechaDesdeBusqueda = FechaDesde
+            Me.FechaHastaBusqueda = FechaHasta
+            Me.ListaPreciosBusqueda = Me.txbListaPrecios.ItemSeleccionado
+            Me.PromocionBusqueda = Me.txbPromocionProductos.ItemSeleccionado
 
             If (Me.listaVentas.Count > 0) Then
                 Me.gridListadeVentas.Datos = Me.listaVentas
@@ -198,15 +209,15 @@ Public Class frmProductoPromocionesBuscar
         ' The print button is enabled only after a search returns rows. This check also covers a
         ' later search that comes back empty.
         If (Me.listaVentas.Count > 0) Then
-            Dim FechaDesde = Me.txbFechaDesde.ValordelControl
-            Dim FechaHasta = Me.txbFechaHasta.ValordelControl
-            Dim ListaPrecios As ListaPrecios = Me.txbListaPrecios.ItemSeleccionado
-            Dim Promocion As PrecioPromocion = Me.txbPromocionProductos.ItemSeleccionado
+            Dim FechaDesde = Me.FechaDesdeBusqueda
+            Dim FechaHasta = Me.FechaHastaBusqueda
+            Dim ListaPrecios As ListaPrecios = Me.ListaPreciosBusqueda
+            Dim Promocion As PrecioPromocion = Me.PromocionBusqueda
 
             Dim reporte As XtraReport
             PeldenixCargando.SetCargando(Me, "Preparando Impresion...")
             ' The report is built from the rows already in the grid, not from a new query. The
-            ' selected list and promotion are passed only so the report can use them.
+            ' dates, list and promotion are those of the search that gave these rows.
             reporte = Await Task.Run(Function() ReportControllerFacturacion.GetRptVentasyDevolucionPorListayPromo(Parametros.GetReportSesion, FechaDesde, FechaHasta, Me.listaVentas, ListaPrecios, Promocion))
             PeldenixCargando.RemoveCargando(Me)
             PeldenixRptVisualizar.PrevisualizarReporte(reporte, Nothing, True)
