@@ -124,6 +124,7 @@ Public Class frmUnidadesMedida
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(salida.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            Await CargarUnidadesMedida()
 
         End If
 
