@@ -163,6 +163,7 @@ Public Class frmTransportadorCrear
                 txbTercero.Enfocar()
             Else
                 PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error al guardar Transportadora", MessageBoxButton.OK, MessageBoxImage.Error)
+                Await CargarTransportadoras()
             End If
         End If
     End Sub
