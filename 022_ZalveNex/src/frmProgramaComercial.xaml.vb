@@ -168,6 +168,7 @@ Public Class frmProgramaComercial
                 LimpiarPrograma()
             Else
                 PeldenixMensaje.Mostrar(ResultadoProm.Item1.DetalleTexto, "Error Guardando Programa", MessageBoxButton.OK, MessageBoxImage.Error)
+                Await CargarListaProgramas()
             End If
         Else
             txbDescripcion.TieneErrorControl = True
