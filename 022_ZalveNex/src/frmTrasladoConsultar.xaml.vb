@@ -311,6 +311,7 @@ Public Class frmTrasladoConsultar
                 End If
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "ERROR")
         End Try
     End Sub
