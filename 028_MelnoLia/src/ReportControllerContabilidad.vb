@@ -116,7 +116,7 @@ Public Class ReportControllerContabilidad
                 ' without the image watermark.
                 Try
 
-                    Dim webClient = New System.Net.WebClient()
+                    Using webClient = New System.Net.WebClient()
                     Dim imageBytes As Byte() = webClient.DownloadData(
                     $"{reportSesion.UrlPeldenixApiHosted}/Media/GetImage.ashx?tipo=comprobanteImageMarcaAgua&id={CInt(documento.ComprobanteObjeto.Codigo)}&token={reportSesion.token}"
                 )
@@ -126,6 +126,7 @@ Public Class ReportControllerContabilidad
                     ' ImageTransparency ranges from 0 (opaque) to 255 (fully transparent), so
                     ' 180 leaves the image faint behind the text.
                     reporte.Watermark.ImageTransparency = 180
+                    End Using
 
                 Catch ex As Exception
 
