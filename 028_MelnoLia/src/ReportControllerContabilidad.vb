@@ -205,9 +205,9 @@ Public Class ReportControllerContabilidad
     ''' </summary>
     Public Shared Function ByteToImage(imageData As Byte()) As System.Drawing.Image
         Dim newImage As System.Drawing.Image
-        Using ms As New System.IO.MemoryStream(imageData)
-            newImage = System.Drawing.Image.FromStream(ms)
-        End Using
+        ' The stream stays open for the image's lifetime, as GDI+ requires.
+        Dim ms As New System.IO.MemoryStream(imageData)
+        newImage = System.Drawing.Image.FromStream(ms)
 
         Return newImage
     End Function
