@@ -72,8 +72,8 @@ Partial Public Class ReportControllerFacturacion
         End If
 
         'Se calculan los porcentajes
-        Dim porcPreciosOk = Math.Round(cantPreciosOK / listaSupervision.Count * 100, 2)
-        Dim porcPreciosNoOk = Math.Round(cantPreciosNoOK / listaSupervision.Count * 100, 2)
+        Dim porcPreciosOk = If(listaSupervision.Count = 0, 0.0, Math.Round(cantPreciosOK / listaSupervision.Count * 100, 2))
+        Dim porcPreciosNoOk = If(listaSupervision.Count = 0, 0.0, Math.Round(cantPreciosNoOK / listaSupervision.Count * 100, 2))
         rptSupervicionPrecios.lbPorcPrecioOk.Text = $"{porcPreciosOk}%"
         rptSupervicionPrecios.lbPorcPrecioError.Text = $"{porcPreciosNoOk}%"
 
