@@ -95,10 +95,10 @@ Public Class RptDesprendible3
 
             End If
         Catch ex As Exception
-
+            Throw
         End Try
-        ' This runs even when an exception was swallowed above, so the subreport shows whatever
-        ' rows were collected before the failure.
+        ' Any exception above is passed on to the caller, so an incomplete data block is never
+        ' printed silently.
         Dim Mireporte As New RptSubDatosTercero
         Mireporte.DataSource = DatosTercero
         XrSubreport1.ReportSource = Mireporte
