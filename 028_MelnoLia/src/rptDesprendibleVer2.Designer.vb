@@ -132,7 +132,7 @@ Partial Class rptDesprendibleVer2
         Me.GroupHeader1.HeightF = 248.0204!
         Me.GroupHeader1.Level = 1
         Me.GroupHeader1.Name = "GroupHeader1"
-        Me.GroupHeader1.PageBreak = DevExpress.XtraReports.UI.PageBreak.AfterBand
+        Me.GroupHeader1.PageBreak = DevExpress.XtraReports.UI.PageBreak.BeforeBandExceptFirstEntry
         Me.GroupHeader1.StylePriority.UseBackColor = False
         '
         'txbPeriodoPago
