@@ -1314,7 +1314,7 @@ Partial Class rptFacturaDeVentas18
         Me.XrPageInfo2.LocationFloat = New DevExpress.Utils.PointFloat(1817.979!, 120.9358!)
         Me.XrPageInfo2.Name = "XrPageInfo2"
         Me.XrPageInfo2.Padding = New DevExpress.XtraPrinting.PaddingInfo(5, 5, 0, 0, 254.0!)
-        Me.XrPageInfo2.PageInfo = DevExpress.XtraPrinting.PageInfo.NumberOfTotal
+        Me.XrPageInfo2.PageInfo = DevExpress.XtraPrinting.PageInfo.Total
         Me.XrPageInfo2.SizeF = New System.Drawing.SizeF(82.021!, 30.00001!)
         Me.XrPageInfo2.StylePriority.UseFont = False
         Me.XrPageInfo2.StylePriority.UseTextAlignment = False

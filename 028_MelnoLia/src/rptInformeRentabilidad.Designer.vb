@@ -858,7 +858,7 @@ Partial Class rptInformeRentabilidad
         Me.XrPageInfo2.LocationFloat = New DevExpress.Utils.PointFloat(1946.103!, 10.86801!)
         Me.XrPageInfo2.Name = "XrPageInfo2"
         Me.XrPageInfo2.Padding = New DevExpress.XtraPrinting.PaddingInfo(5, 5, 0, 0, 254.0!)
-        Me.XrPageInfo2.PageInfo = DevExpress.XtraPrinting.PageInfo.NumberOfTotal
+        Me.XrPageInfo2.PageInfo = DevExpress.XtraPrinting.PageInfo.Total
         Me.XrPageInfo2.SizeF = New System.Drawing.SizeF(95.25024!, 30.00001!)
         Me.XrPageInfo2.StylePriority.UseFont = False
         Me.XrPageInfo2.StylePriority.UseTextAlignment = False

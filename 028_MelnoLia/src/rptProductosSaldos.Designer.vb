@@ -705,7 +705,7 @@ Partial Class rptProductosSaldos
         Me.XrPageInfo2.LocationFloat = New DevExpress.Utils.PointFloat(1923.462!, 90.93508!)
         Me.XrPageInfo2.Name = "XrPageInfo2"
         Me.XrPageInfo2.Padding = New DevExpress.XtraPrinting.PaddingInfo(5, 5, 0, 0, 254.0!)
-        Me.XrPageInfo2.PageInfo = DevExpress.XtraPrinting.PageInfo.NumberOfTotal
+        Me.XrPageInfo2.PageInfo = DevExpress.XtraPrinting.PageInfo.Total
         Me.XrPageInfo2.SizeF = New System.Drawing.SizeF(90.04749!, 30.00002!)
         Me.XrPageInfo2.StylePriority.UseFont = False
         Me.XrPageInfo2.StylePriority.UseTextAlignment = False
