@@ -54,7 +54,7 @@ Partial Public Class rptDocumentoInventario
     Private Sub reportLote_BeforePrint(sender As Object, e As CancelEventArgs) Handles reportLote.BeforePrint
         Try
             ' Si la columna Lote está vacía, ocultar la información
-            If String.IsNullOrWhiteSpace(DetalleMovimientos.GetCurrentColumnValue("Lote")) Then
+            If String.IsNullOrWhiteSpace(Convert.ToString(DetalleMovimientos.GetCurrentColumnValue("Lote"))) Then
                 ' Visible is set on both branches because a band hidden for one row would
                 ' otherwise stay hidden for every row after it.
                 reportLote.Visible = False
