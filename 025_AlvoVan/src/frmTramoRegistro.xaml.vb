@@ -391,11 +391,20 @@ Public Class frmTramoRegistro
                                               Return ApiNomina.GetLiquidacion(PeriodoActual.Id, EmpleadoActual.Identificacion, 0)
                                           End Function)
         If resultTablas.Item1.Resultado = 0 Then
+            Dim errorCalculo As String = ""
             For Each liq In resultTablas.Item2
-                Await Task.Run(Function()
-                                   Return ApiNomina.CalcularNomina(liq)
-                               End Function)
+                Dim resultC = Await Task.Run(Function()
+                                                 Return ApiNomina.CalcularNomina(liq)
+                                             End Function)
+                If resultC.Resultado Then errorCalculo &= resultC.DetalleTexto() & vbCrLf
             Next
+            If errorCalculo <> "" Then
+                PeldenixCargando.RemoveCargando(Me)
+                PeldenixMensaje.Mostrar("El tramo se actualizo, pero no se pudo recalcular la liquidacion: " & errorCalculo, "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
+                Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
+                PeldenixVentana.Cerrar(Nothing, Me)
+                Exit Function
+            End If
         End If
 
         PeldenixCargando.RemoveCargando(Me)
