@@ -299,6 +299,7 @@ Partial Public Class frmDeducciones
             PeldenixMensaje.Mostrar(result.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
             Return
         End If
+        Limpiar()
 
         SetCargando(Me, "Cargando Libranzas...")
         Await CargarLibranzas()
