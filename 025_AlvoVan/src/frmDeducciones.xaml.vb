@@ -120,7 +120,8 @@ Partial Public Class frmDeducciones
         LibranzaActual.Empleado = EmpleadoActual.Identificacion
         LibranzaActual.Descripcion = txbDescripcion.ValordelControl
         Dim valor As String = txbValor.ValordelControl
-        ' Unparseable text makes TryParse store 0 in ValorDescuento.
+        ' Unparseable text makes TryParse store 0 in ValorDescuento; GuardarLibranza rejects such
+        ' text before calling here.
         Decimal.TryParse(valor, LibranzaActual.ValorDescuento)
         Return LibranzaActual
     End Function
@@ -312,6 +313,12 @@ Partial Public Class frmDeducciones
     End Sub
 
     Private Async Sub GuardarLibranza()
+        Dim valorTexto As String = txbValor.ValordelControl
+        Dim valorDigitado As Decimal
+        If Not Decimal.TryParse(valorTexto, valorDigitado) Then
+            PeldenixMensaje.Mostrar("El valor ingresado no es válido", "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        End If
 
         LibranzaActual = GetLibranza()
 
