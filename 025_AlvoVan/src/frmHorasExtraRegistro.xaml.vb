@@ -153,6 +153,8 @@ Public Class frmHorasExtraRegistro
             Dim resultado = ApiNomina.EliminarHoraExtra(item)
             If resultado.Item1.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(resultado.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Error)
+            Else
+                Limpiar()
             End If
             PeldenixCargando.SetCargando(Me, "Cargando Horas Extra...")
             Await CargarHorasExtra()
