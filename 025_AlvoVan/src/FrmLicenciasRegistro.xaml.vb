@@ -85,6 +85,19 @@ Public Class frmLicenciasRegistro
     End Function
 
     ''' <summary>
+    ''' Copia los campos que escribe GetLicencia de una licencia a otra.
+    ''' </summary>
+    Private Sub CopiarCamposLicencia(desde As NominaLicencia, hacia As NominaLicencia)
+        hacia.Liquidacion = desde.Liquidacion
+        hacia.CantidadDias = desde.CantidadDias
+        hacia.ValorPago = desde.ValorPago
+        hacia.FechaInicio = desde.FechaInicio
+        hacia.FechaFin = desde.FechaFin
+        hacia.Empleado = desde.Empleado
+        hacia.Tipo = desde.Tipo
+    End Sub
+
+    ''' <summary>
     ''' Returns True when any field fails, so callers stop on True.
     ''' </summary>
     Private Function ValidarFormulario() As Boolean
@@ -266,10 +279,15 @@ Public Class frmLicenciasRegistro
 
     Private Async Function Guardar() As Task(Of Boolean)
         If ValidarFormulario() Then Return False
+        ' LicenciaActual may be the grid's own row: its values are restored when the save is
+        ' rejected or fails, so the grid and summary keep only saved data.
+        Dim respaldo As New NominaLicencia
+        CopiarCamposLicencia(LicenciaActual, respaldo)
         LicenciaActual = GetLicencia()
 
         Dim erroresDias As String = ValidarContraLasYaRegistradas(LicenciaActual)
         If Not String.IsNullOrWhiteSpace(erroresDias) Then
+            CopiarCamposLicencia(respaldo, LicenciaActual)
             PeldenixMensaje.Mostrar(erroresDias, "Revise los días", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return False
         End If
@@ -288,6 +306,7 @@ Public Class frmLicenciasRegistro
             Await CargarLicencias()
             LimpiarFormulario()
         Else
+            CopiarCamposLicencia(respaldo, LicenciaActual)
             PeldenixMensaje.Mostrar(resultado.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
