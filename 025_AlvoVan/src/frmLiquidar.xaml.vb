@@ -579,6 +579,7 @@ Public Class frmLiquidar
         PeldenixCargando.RemoveCargando(Me)
 
         If Resultado.Item1.Resultado = ApiEstado.OK Then
+            Dim errorCalculo As String = ""
             If Not IsNothing(PeriodoActual) Then
                 PeldenixCargando.SetCargando(Me, "Recalculando...")
                 ' The remaining liquidations of the employee are recalculated in the background
@@ -588,14 +589,21 @@ Public Class frmLiquidar
                                    Dim Liquidaciones = ApiNomina.GetLiquidacion(PeriodoActual.Id, CInt(empleado.Identificacion))
                                    If Liquidaciones.Item1.Resultado = ApiEstado.OK Then
                                        For Each Liquidacion In Liquidaciones.Item2
-                                           ApiNomina.CalcularNomina(Liquidacion)
+                                           Dim resultC = ApiNomina.CalcularNomina(Liquidacion)
+                                           If resultC.Resultado <> ApiEstado.OK Then errorCalculo &= resultC.DetalleTexto() & vbCrLf
                                        Next
+                                   Else
+                                       errorCalculo = Liquidaciones.Item1.DetalleTexto() & vbCrLf
                                    End If
                                End Sub)
                 PeldenixCargando.RemoveCargando(Me)
                 Await CargarPeriodosEmpleados(PeriodoActual.Id)
             End If
-            PeldenixMensaje.Mostrar("Tramo eliminado correctamente.", "Mensaje Samit")
+            If errorCalculo <> "" Then
+                PeldenixMensaje.Mostrar("El tramo se elimino, pero no se pudo recalcular la liquidacion: " & errorCalculo, "Atencion", MessageBoxButton.OK, MessageBoxImage.Warning)
+            Else
+                PeldenixMensaje.Mostrar("Tramo eliminado correctamente.", "Mensaje Samit")
+            End If
         Else
             PeldenixMensaje.Mostrar(Resultado.Item2, "Error eliminando el tramo", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
