@@ -287,24 +287,25 @@ Public Class frmTramoRegistro
                                               Return ApiNomina.GetLiquidacion(PeriodoActual.Id, EmpleadoActual.Identificacion, 0)
                                           End Function)
         ' Every liquidation of the employee in the period is recalculated, one at a time. When the
-        ' query does not report 0, no recalculation runs and the form still closes with the
-        ' success message.
+        ' query does not report 0, no recalculation runs and the form closes with a warning.
+        Dim errorCalculo As String = ""
         If resultTablas.Item1.Resultado = 0 Then
             'Calculo de las liquidaciones del empleado en el periodo
-            Dim errorCalculo As String = ""
             For Each liq In resultTablas.Item2
                 Dim resultC = Await Task.Run(Function()
                                                  Return ApiNomina.CalcularNomina(liq)
                                              End Function)
                 If resultC.Resultado Then errorCalculo &= resultC.DetalleTexto() & vbCrLf
             Next
-            If errorCalculo <> "" Then
-                PeldenixCargando.RemoveCargando(Me)
-                PeldenixMensaje.Mostrar("El tramo se creo, pero no se pudo recalcular la liquidacion: " & errorCalculo, "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
-                Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
-                PeldenixVentana.Cerrar(Nothing, Me)
-                Exit Sub
-            End If
+        Else
+            errorCalculo = resultTablas.Item1.DetalleTexto() & vbCrLf
+        End If
+        If errorCalculo <> "" Then
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar("El tramo se creo, pero no se pudo recalcular la liquidacion: " & errorCalculo, "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
+            Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
+            PeldenixVentana.Cerrar(Nothing, Me)
+            Exit Sub
         End If
 
         PeldenixCargando.RemoveCargando(Me)
@@ -390,21 +391,23 @@ Public Class frmTramoRegistro
         Dim resultTablas = Await Task.Run(Function()
                                               Return ApiNomina.GetLiquidacion(PeriodoActual.Id, EmpleadoActual.Identificacion, 0)
                                           End Function)
+        Dim errorCalculo As String = ""
         If resultTablas.Item1.Resultado = 0 Then
-            Dim errorCalculo As String = ""
             For Each liq In resultTablas.Item2
                 Dim resultC = Await Task.Run(Function()
                                                  Return ApiNomina.CalcularNomina(liq)
                                              End Function)
                 If resultC.Resultado Then errorCalculo &= resultC.DetalleTexto() & vbCrLf
             Next
-            If errorCalculo <> "" Then
-                PeldenixCargando.RemoveCargando(Me)
-                PeldenixMensaje.Mostrar("El tramo se actualizo, pero no se pudo recalcular la liquidacion: " & errorCalculo, "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
-                Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
-                PeldenixVentana.Cerrar(Nothing, Me)
-                Exit Function
-            End If
+        Else
+            errorCalculo = resultTablas.Item1.DetalleTexto() & vbCrLf
+        End If
+        If errorCalculo <> "" Then
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar("El tramo se actualizo, pero no se pudo recalcular la liquidacion: " & errorCalculo, "Atencion", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning)
+            Observable.Notify(TiposEventosObservables.ActualizarNominaNovedades)
+            PeldenixVentana.Cerrar(Nothing, Me)
+            Exit Function
         End If
 
         PeldenixCargando.RemoveCargando(Me)
