@@ -234,6 +234,7 @@ Partial Public Class frmDeducciones
         Await CargarAnticipos()
         Dim resultcalcular = Await Task.Run(Function() ApiNomina.CalcularNomina(EmpleadoActual.LiquidacionActual))
         RemoveCargando(Me)
+        If resultcalcular.Resultado <> VelraRo.ApiEstado.Ok Then PeldenixMensaje.Mostrar(resultcalcular.DetalleTexto(), "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
     End Sub
 
     Private Async Sub GuardarAnticipo()
@@ -265,6 +266,7 @@ Partial Public Class frmDeducciones
             Dim resultcalcular = Await Task.Run(Function() ApiNomina.CalcularNomina(EmpleadoActual.LiquidacionActual))
 
             RemoveCargando(Me)
+            If resultcalcular.Resultado <> VelraRo.ApiEstado.Ok Then PeldenixMensaje.Mostrar(resultcalcular.DetalleTexto(), "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
         Else
             PeldenixMensaje.Mostrar(resultadoGuardado.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
@@ -310,6 +312,7 @@ Partial Public Class frmDeducciones
         Dim resultcalcular = Await Task.Run(Function() ApiNomina.CalcularNomina(EmpleadoActual.LiquidacionActual))
 
         RemoveCargando(Me)
+        If resultcalcular.Resultado <> VelraRo.ApiEstado.Ok Then PeldenixMensaje.Mostrar(resultcalcular.DetalleTexto(), "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
     End Sub
 
     Private Async Sub GuardarLibranza()
@@ -337,6 +340,7 @@ Partial Public Class frmDeducciones
             Dim resultcalcular = Await Task.Run(Function() ApiNomina.CalcularNomina(EmpleadoActual.LiquidacionActual))
 
             RemoveCargando(Me)
+            If resultcalcular.Resultado <> VelraRo.ApiEstado.Ok Then PeldenixMensaje.Mostrar(resultcalcular.DetalleTexto(), "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
         Else
             PeldenixMensaje.Mostrar(resultadoGuardado.DetalleTexto(), "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
