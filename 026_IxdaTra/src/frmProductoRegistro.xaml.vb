@@ -217,6 +217,8 @@ Public Class frmProductoRegistro
             If Not IsNothing(prodDatosweb) Then
                 ProductoDatosWebActual = prodDatosweb
                 CargarDatosPresentacion(ProductoDatosWebActual)
+            Else
+                ProductoDatosWebActual = Nothing
             End If
 
         End If
