@@ -581,7 +581,7 @@ Public Class frmCatalogoPresupuesto
         If respuesta.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar(respuesta.DetalleTexto(), "Asignación", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
-            PeldenixMensaje.Mostrar("Error al asignar cuentas: " & respuesta.DetalleTexto() & " | " & respuesta.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar("Error al asignar cuentas: " & respuesta.Resultado.ToString() & " | " & respuesta.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         gridPlanCuentas.RefrescarDatos()
         gridPlanAnual.RefrescarDatos()
