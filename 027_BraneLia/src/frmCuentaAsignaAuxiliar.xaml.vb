@@ -185,6 +185,7 @@ Public Class frmCuentaAsignaAuxiliar
             PeldenixVentana.Cerrar(Cuenta, Me)
 
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar($"Error al guardar la cuenta: {ex.Message}", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
@@ -230,6 +231,7 @@ Public Class frmCuentaAsignaAuxiliar
             End If
 
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar($"Error: {ex.Message}", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
