@@ -55,15 +55,16 @@ Public Class frmMesaCrear
     End Sub
 
     ''' <summary>
-    ''' All empty required fields are marked before returning, so the user sees every error at once.
+    ''' All empty required fields, and an office or number that is not a whole number from -32768 to
+    ''' 32767, are marked before returning, so the user sees every error at once.
     ''' </summary>
     Private Function ValidarCampos() As Boolean
         Dim todoBien As Boolean = True
-        If String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
+        If String.IsNullOrWhiteSpace(txbOficina.ValordelControl) OrElse Not Short.TryParse(txbOficina.ValordelControl, Nothing) Then
             txbOficina.TieneErrorControl = True
             todoBien = False
         End If
-        If String.IsNullOrWhiteSpace(txbNumero.ValordelControl) Then
+        If String.IsNullOrWhiteSpace(txbNumero.ValordelControl) OrElse Not Short.TryParse(txbNumero.ValordelControl, Nothing) Then
             txbNumero.TieneErrorControl = True
             todoBien = False
         End If
