@@ -422,7 +422,7 @@ Public Class frmDespachoGenerar
                 PeldenixMensaje.Mostrar(_response.ApiResponse.DetalleTexto, "Error Consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
-            ex.ToString()
+            PeldenixMensaje.Mostrar($"No fue posible cargar los terceros, revise la conexion con el servidor. {ex.Message}", "Error de Conexion", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
 

@@ -546,8 +546,7 @@ Public Class frmRemisionCrear
 #Region "Cargar Datos"
 
     ''' <summary>
-    ''' Any failure is caught and ignored: no message is shown, and txbTercero keeps whatever list
-    ''' it had before.
+    ''' A failure is shown, and txbTercero keeps whatever list it had before.
     ''' </summary>
     Private Async Function CargarClientes() As Task(Of Boolean)
         Try
@@ -555,7 +554,7 @@ Public Class frmRemisionCrear
             txbTercero.ListaDatos = ClientesLista
 
         Catch ex As Exception
-            ex.ToString()
+            PeldenixMensaje.Mostrar($"No fue posible cargar los clientes, revise la conexion con el servidor. {ex.Message}", "Error de Conexion", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
         Return True
