@@ -1012,6 +1012,7 @@ Public Class frmOrdenCompra
                 PeldenixMensaje.Mostrar("La lista de Movimientos no contiene ningun elemento", "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(DirectCast(sender, frmImportarAsistente))
             PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
