@@ -171,7 +171,7 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
             ' Once the document has lines, the origin and destination fields are locked, so all
             ' lines share the same warehouses and vouchers.
             HabilitarCamposOrigenDestino()
-            btnGuardar.IsEnabled = True
+            btnGuardar.IsEnabled = PuedeCrear
             gridMovimientos.Datos = Nothing
             gridMovimientos.Datos = DocumentoActualOrigen.Movimientos
             pnlMovimiento.pnlBodega.Visibility = Visibility.Visible
@@ -283,7 +283,7 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
         pnlMovimiento.LimpiarFormularioMovimiento(True, True)
 
         pnlMovimiento.IsEnabled = True
-        btnGuardar.IsEnabled = True
+        btnGuardar.IsEnabled = PuedeCrear
         btnImprimir.IsEnabled = False
         btnAnular.IsEnabled = False
         txbDescripcion.IsEnabled = True
