@@ -232,10 +232,10 @@ Public Module Helpers
     Public Function ByteToImageAlt(ByVal imageData As Byte()) As System.Drawing.Image
         ' An empty array gives Nothing.
         If imageData.Length > 0 Then
-            Using memoryStream As New MemoryStream(imageData)
-                Dim img As System.Drawing.Image = System.Drawing.Image.FromStream(memoryStream)
-                Return img
-            End Using
+            ' The stream stays open for the image's lifetime, as GDI+ requires.
+            Dim memoryStream As New MemoryStream(imageData)
+            Dim img As System.Drawing.Image = System.Drawing.Image.FromStream(memoryStream)
+            Return img
         Else
             Return Nothing
         End If
