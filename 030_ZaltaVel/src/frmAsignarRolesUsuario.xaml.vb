@@ -41,7 +41,7 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
         gridRolesUsuario.Columnas = New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = "Login", .Titulo = "Usuario", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 120},
             New ColumnaGrilla With {.Dato = "NumeroRol", .Titulo = "Rol", .TipoDato = TipoDatoGrilla.Numero, .Ancho = 60, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = "NombreRol", .Titulo = "Nombre Rol", .TipoDato = TipoDatoGrilla.Numero, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = "NombreRol", .Titulo = "Nombre Rol", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = "Empresa", .Titulo = "Empresa", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 60, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "Oficina", .Titulo = "Oficina", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 60, .Alineacion = HorizontalAlignment.Center},
             New ColumnaGrilla With {.Dato = "EstadoTexto", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Booleano, .Ancho = 120, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
@@ -228,9 +228,10 @@ Public Class frmAsignarRolesUsuario : Inherits UserControl : Implements IObserve
 
     Private Async Sub TxbEmpresa_SaleControl(sender As Object, e As EventArgs)
         Dim empresa = txbEmpresa.ValordelControl
-        If Not String.IsNullOrWhiteSpace(empresa) Then
+        Dim codEmpresa As Integer
+        If Not String.IsNullOrWhiteSpace(empresa) AndAlso Integer.TryParse(empresa, codEmpresa) Then
 
-            Await CargarOficinas(CInt(empresa))
+            Await CargarOficinas(codEmpresa)
             txbOficina.IsEnabled = True
             txbOficina.Enfocar()
         Else
