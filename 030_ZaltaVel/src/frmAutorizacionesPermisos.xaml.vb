@@ -4,7 +4,7 @@ Imports BelneLio
 Imports VelraRo
 
 Public Class frmAutorizacionesPermisos
-    Private listadoSolicitudes As List(Of SolicitaPermisoTransaccion)
+    Private listadoSolicitudes As New List(Of SolicitaPermisoTransaccion)
     Private cargoForm As Boolean
 
     Private Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
