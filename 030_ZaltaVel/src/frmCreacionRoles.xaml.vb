@@ -148,10 +148,10 @@ Public Class frmCreacionRoles
             ' A Codigo of 0 or less is a role that was never saved, so there is no usage to count.
             If RolActual.Codigo > 0 Then
 
+                btnEliminar.IsEnabled = False
                 Dim requesting = Await Task.Run(Function() Seguridad.Seguridad.GetCantidadPorRol(RolActual.Codigo))
                 ' Delete is enabled only when the query succeeds and reports no users on the role.
-                ' If it fails or returns Nothing, the button keeps its state from the previous
-                ' selection.
+                ' If it fails or returns Nothing, the button stays disabled.
                 If requesting.Item1.Resultado = 0 Then
                     If Not IsNothing(requesting.Item2) Then
                         If requesting.Item2 > 0 Then btnEliminar.IsEnabled = False Else btnEliminar.IsEnabled = True
