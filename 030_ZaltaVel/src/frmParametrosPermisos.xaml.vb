@@ -62,6 +62,7 @@ Public Class frmParametrosPermisos
         If String.IsNullOrWhiteSpace(txbProducto.ValordelControl) Then : txbProducto.TieneErrorControl = True : Return False
         End If
         ocupado = True
+        Try
         Dim producto As Integer = 0
         ' A non-numeric value leaves producto at 0, and the request is still sent with it.
         Integer.TryParse(txbProducto.ValordelControl.ToString, producto)
@@ -77,8 +78,10 @@ Public Class frmParametrosPermisos
         Else
             PeldenixMensaje.Mostrar(res.DetalleTexto, "Error", MessageBoxButton.OK)
         End If
-        PeldenixCargando.RemoveCargando(Me)
-        ocupado = False
+        Finally
+            PeldenixCargando.RemoveCargando(Me)
+            ocupado = False
+        End Try
         ' Returns True even when the API reported an error; False means only busy or no product.
         Return True
     End Function
