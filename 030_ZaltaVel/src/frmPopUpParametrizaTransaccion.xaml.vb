@@ -58,7 +58,9 @@ Public Class frmPopUpParametrizaTransaccion
             ListaUsuariosAsignados.Clear()
             For Each s In usu
                 Dim rol = ListaRoles.FirstOrDefault(Function(o) o.Codigo = s)
-                ListaUsuariosAsignados.Add(rol)
+                If rol IsNot Nothing Then
+                    ListaUsuariosAsignados.Add(rol)
+                End If
             Next
             ' The same list object is assigned each time, so Datos is cleared before it is set
             ' again.
