@@ -52,6 +52,8 @@ Public Class frmUsuarioCreacion
         UsuarioActual.EsUsuarioCloud = chxEsUsuarioCloud.IsChecked.Value
         If String.IsNullOrWhiteSpace(Me.txbTerceroRelaciona.ValordelControl) = False Then
             UsuarioActual.Tercero = CLng(txbTerceroRelaciona.ValordelControl)
+        Else
+            UsuarioActual.Tercero = Nothing
         End If
 
         Return UsuarioActual
@@ -136,6 +138,9 @@ Public Class frmUsuarioCreacion
 
                 gridUsuarios.Datos = listaUsuario
             End If
+        Else
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error")
+            Return False
         End If
 
         Return True
