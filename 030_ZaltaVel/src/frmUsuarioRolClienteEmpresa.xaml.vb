@@ -75,6 +75,8 @@ Public Class frmUsuarioRolClienteEmpresa
                 Await CargarListadoOficinas(numEmp)
             End If
         Catch ex As Exception
+            txbOficina.ListaDatos = Nothing
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End Try
     End Sub
