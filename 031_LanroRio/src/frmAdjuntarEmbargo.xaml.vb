@@ -245,6 +245,7 @@ Partial Public Class frmAdjuntarEmbargo
 
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
             Catch ex As Exception
+                AlbeNor.PeldenixCargando.RemoveCargando(Me)
                 AlbeNor.PeldenixMensaje.Mostrar($"Error al cargar el PDF: {ex.Message}", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End Try
         End If
