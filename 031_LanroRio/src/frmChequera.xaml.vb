@@ -248,8 +248,9 @@ Public Class frmChequera
     End Sub
 
     ''' <summary>
-    ''' Every time this field is left, NumFinal is overwritten with the count. For example, 50
-    ''' cheques gives NumFinal 50. Non-numeric input leaves NumFinal as it was.
+    ''' Every time this field is left, NumFinal is overwritten with start plus count minus one, or with
+    ''' the count when no start is given. For example, 50 cheques from 101 gives NumFinal 150.
+    ''' Non-numeric input leaves NumFinal as it was.
     ''' </summary>
     Private Sub txbNumeroCheques_SaleControl(sender As Object, e As EventArgs)
         Dim numeroCheques As Integer
@@ -257,7 +258,12 @@ Public Class frmChequera
         ' Verificar si puede convertir el numCheques a Integer
         If Integer.TryParse(txbNumeroCheques.ValordelControl, numeroCheques) Then
             ' El número de cheques se ha ingresado correctamente, ahora establecer NumFinal
-            txbNumeroFinal.ValordelControl = numeroCheques
+            Dim numeroInicio As Integer
+            If Integer.TryParse(txbNumeroInicio.ValordelControl, numeroInicio) Then
+                txbNumeroFinal.ValordelControl = numeroInicio + numeroCheques - 1
+            Else
+                txbNumeroFinal.ValordelControl = numeroCheques
+            End If
         End If
     End Sub
     Private Sub txbNumeroInicio_SaleControl(sender As Object, e As EventArgs)
@@ -273,6 +279,8 @@ Public Class frmChequera
                 txbNumeroCheques.Enfocar()
                 Return
             End If
+
+            txbNumeroCheques_SaleControl(sender, e)
 
             Dim numInicio As Integer
             Dim numFinal As Integer
@@ -506,10 +514,17 @@ Public Class frmChequera
         If IsNothing(chequera) Then Return
 
         PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-        ' Called directly on the UI thread, unlike the loaders, between showing and removing the
+        ' Called on a background task, like the loaders, between showing and removing the
         ' loading indicator.
-        Dim response As ApiResponse = ApiTesoreria.SetChequeras(chequera)
-        PeldenixCargando.RemoveCargando(Me)
+        Dim response As ApiResponse = Nothing
+        Try
+            response = Await Task.Run(Function() ApiTesoreria.SetChequeras(chequera))
+        Catch ex As Exception
+            PeldenixMensaje.Mostrar("Error en SetChequeras: " & ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        Finally
+            PeldenixCargando.RemoveCargando(Me)
+        End Try
         If response.Resultado = ApiEstado.OK Then
             ' The form is cleared before reloading the grid for the current mode. Other observers
             ' are notified only after the reload.
