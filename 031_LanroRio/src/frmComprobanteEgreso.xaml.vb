@@ -75,7 +75,7 @@ Public Class frmComprobanteEgreso
         Dim MenuQuitar = New BarButtonItem
         MenuQuitar.Content = "Quitar Movimiento"
         MenuQuitar.Glyph = New Media.Imaging.BitmapImage(New Uri("/AlbeNor;component/Recursos/Iconos/Acciones/Eliminar_32x32.png", UriKind.Relative))
-        AddHandler MenuQuitar.ItemClick, AddressOf MenuQuitar_ItemClick
+        AddHandler MenuQuitar.ItemClick, AddressOf MenuQuitarObligacion_ItemClick
         gridObligaciones.AccionesMenu.Add(MenuQuitar)
     End Sub
     Private Function CrearGrillaDetallePagos() As PeldenixGrilla
@@ -97,6 +97,19 @@ Public Class frmComprobanteEgreso
     End Function
     Private Sub MenuQuitar_ItemClick(sender As Object, e As ItemClickEventArgs)
         QuitarMovimiento()
+    End Sub
+    Private Sub MenuQuitarObligacion_ItemClick(sender As Object, e As ItemClickEventArgs)
+        Dim obligacionSeleccionada = CType(Me.gridObligaciones.ItemSeleccionado, ObligacionMaster)
+        If obligacionSeleccionada Is Nothing Then Return
+        Dim result = PeldenixMensaje.Mostrar("¿Está seguro que desea eliminar el movimiento seleccionado?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question)
+        If result <> MessageBoxResult.Yes Then Return
+        listaMovimientos.RemoveAll(Function(x) x.TipoMovimiento = "OBLIGACION" AndAlso x.Concepto = obligacionSeleccionada.Concepto)
+        Me.gridMovimientos.Datos = Nothing
+        Me.gridMovimientos.Datos = ConstruirVistaPagos()
+        Me.gridObligaciones.Datos = Nothing
+        Me.gridObligaciones.Datos = ConstruirVistaObligaciones()
+        ActualizarTotales()
+        ValidarBotonGuardar()
     End Sub
 
     Private Sub QuitarMovimiento()
@@ -313,9 +326,9 @@ Public Class frmComprobanteEgreso
                 Throw New Exception("No existe movimiento de pago para generar contrapartida")
             End If
 
-            ' The bank ledger account comes from the first PAGO's bank number. Saving throws if
-            ' that number is not in listaCuentasBancarias, which stays empty when
-            ' CargarCuentasBancarias fails.
+            ' The bank ledger account comes from the first PAGO's bank number. This throws, and
+            ' saving stops with a message, if that number is not in listaCuentasBancarias, which
+            ' stays empty when CargarCuentasBancarias fails.
             Dim movimientoCtaPagoTes = listaCuentasBancarias.FirstOrDefault(Function(c) c.NumCuenta = movimientoPagoTes.CuentaBanco)
             If movimientoCtaPagoTes Is Nothing Then
                 Throw New Exception($"No se encontró cuenta bancaria: {movimientoPagoTes.CuentaBanco}")
@@ -528,8 +541,6 @@ Public Class frmComprobanteEgreso
                         End If
                         If mov.SaldoDisponible > 0 Then
                             Dim valorAbono = Math.Min(mov.SaldoDisponible, valorRestanteCtaCobro)
-                            mov.SaldoDisponible -= valorAbono
-                            valorRestanteCtaCobro -= valorAbono
 
                             Dim ConceptoTesoreria = listaConceptos.FirstOrDefault(Function(x) x.Id = obligacion.IdConceptoTesoreria)
                             If ConceptoTesoreria Is Nothing Then
@@ -538,6 +549,8 @@ Public Class frmComprobanteEgreso
                                 ' are still processed.
                                 Exit For
                             End If
+                            mov.SaldoDisponible -= valorAbono
+                            valorRestanteCtaCobro -= valorAbono
 
                             ' Each deduction points at its payment through IdMovimientoOrigen (the
                             ' stable link) and copies the payment's Item only for display. It uses
@@ -831,7 +844,10 @@ Public Class frmComprobanteEgreso
 
 
         Catch ex As Exception
-
+            Me.ListaObligaciones = New List(Of PagosPorTerceroReporte)
+            Me.btnPagarObligaciones.IsEnabled = False
+            Me.btnGuardar.IsEnabled = False
+            PeldenixMensaje.Mostrar(ex.Message, "Error los pagos por tercero", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         Return True
     End Function
@@ -877,7 +893,7 @@ Public Class frmComprobanteEgreso
         End If
         ' Queries payables ("P") for one tercero by passing the same identification as both range
         ' limits. Pay is enabled only when at least one balance row comes back.
-        Dim dicionario = Await ConsultaCP("P", tercero.Identificacion, tercero.Identificacion, Nothing, Nothing, Parametros.OficinaIngreso.Codigo, True, False, False, False, False, True, False, 0, 0, False, 0, 0, False, False)
+        Dim dicionario = Await ConsultaCP("P", tercero.Identificacion, tercero.Identificacion, Nothing, Nothing, If(String.IsNullOrWhiteSpace(Me.txbOficina.ValordelControl), Parametros.OficinaIngreso.Codigo, CInt(Me.txbOficina.ValordelControl)), True, False, False, False, False, True, False, 0, 0, False, 0, 0, False, False)
         Me.btnPagar.IsEnabled = dicionario
 
         Dim obli = Await CargarObligaciones()
@@ -910,9 +926,20 @@ Public Class frmComprobanteEgreso
             Call PeldenixMensaje.Mostrar("No hay movimientos para guardar")
             Return
         End If
-        Dim listaDocsTesoreria = ConstruirDocumentosTesoreria()
-        If listaDocsTesoreria.Count <= 0 Then Return
-        Dim listaDocsContables As List(Of Documento) = ConstruirDocumentosContables(listaDocsTesoreria)
+        If Me.listaConfigOficina Is Nothing OrElse Me.listaConfigOficina.Count = 0 Then
+            PeldenixMensaje.Mostrar("No hay Configuraciones de un tipo de documento para esta oficina")
+            Return
+        End If
+        Dim listaDocsTesoreria As List(Of DocumentoTesoreria) = Nothing
+        Dim listaDocsContables As List(Of Documento) = Nothing
+        Try
+            listaDocsTesoreria = ConstruirDocumentosTesoreria()
+            If listaDocsTesoreria.Count <= 0 Then Return
+            listaDocsContables = ConstruirDocumentosContables(listaDocsTesoreria)
+        Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        End Try
         If Not IsNothing(Me.listaConfigOficina.FirstOrDefault.TipoCompPresupuestal) Then
             Dim listaDocsPresupuestaes = ConstruirComprobantePresupuestal(listaDocsTesoreria)
             For Each docPresupuestal In listaDocsPresupuestaes
