@@ -97,9 +97,12 @@ Public Class frmComprobanteReciboBuscar
         Dim json = JsonConvert.SerializeObject(New With {Key .IdOficina = If(Oficina = 0, Nothing, Oficina), Key .Tercero = If(String.IsNullOrWhiteSpace(TerceroDocumento), Nothing, TerceroDocumento), Key .NumDocumento = If(String.IsNullOrWhiteSpace(Numero), Nothing, Numero),
                                          Key .FechaDesde = If(FechaDesde Is Nothing, Nothing, FechaDesde.Value.ToString("yyyy-MM-dd")), Key .FechaHasta = If(FechaHasta Is Nothing, Nothing, FechaHasta.Value.ToString("yyyy-MM-dd")), .TipoDocumento = TipoComprobante})
         Dim ResultadoDoc = Await Task.Run(Function() ApiTesoreria.ConsultarDocTesoreria(json))
-        ' On failure the grid keeps its previous rows and no message is shown.
+        ' On failure the grid is emptied and an error message is shown.
         If ResultadoDoc.Item1.Resultado = ApiEstado.Ok Then
             grillaBuscarComprobante.Datos = ResultadoDoc.Item2
+        Else
+            grillaBuscarComprobante.Datos = Nothing
+            PeldenixMensaje.Mostrar(ResultadoDoc.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 End Class
