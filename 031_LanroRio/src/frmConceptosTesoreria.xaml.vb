@@ -465,6 +465,8 @@ Public Class frmConceptosTesoreria
             PeldenixCargando.SetCargando(Me, "Cargando...")
             Await CargarConceptos()
             PeldenixCargando.RemoveCargando(Me)
+        Else
+            PeldenixMensaje.Mostrar(Resp.DetalleTexto, "Error")
         End If
 
 
