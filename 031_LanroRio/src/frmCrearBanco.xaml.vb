@@ -197,6 +197,7 @@ Public Class frmCrearBanco
             If Not IsNothing(Departamentos) Then
                 txbDepartamento.ListaDatos = Departamentos
             Else
+                txbDepartamento.ListaDatos = Nothing
                 txbCiudad.ListaDatos = Nothing
             End If
         Else
@@ -242,10 +243,9 @@ Public Class frmCrearBanco
         Dim resultado = Await Task.Run(Function() ApiTesoreria.GetBancos)
         If resultado.Item1.Resultado = ApiEstado.OK Then
 
-            ' With an empty result the grid keeps whatever rows it already showed.
-            If resultado.Item2.Count > 0 Then
-                gridListaBancos.Datos = resultado.Item2
-            Else
+            ' With an empty result the grid is emptied as well and a message is shown.
+            gridListaBancos.Datos = resultado.Item2
+            If resultado.Item2.Count = 0 Then
                 PeldenixMensaje.Mostrar("No existe Registros a Mostrar", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
 
@@ -292,7 +292,7 @@ Public Class frmCrearBanco
         If BancoActual.NumBanco > 0 Then
             If PeldenixMensaje.Mostrar("Esta seguro que desea eliminar el banco", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Eliminando Banco...")
-                Dim resultado = ApiTesoreria.EliminarBanco(BancoActual.NumBanco) ' Les Enviamos el Id del Banco
+                Dim resultado = Await Task.Run(Function() ApiTesoreria.EliminarBanco(BancoActual.NumBanco)) ' Les Enviamos el Id del Banco
 
                 PeldenixCargando.RemoveCargando(Me)
                 If resultado.Item1.Resultado = ApiEstado.OK Then
