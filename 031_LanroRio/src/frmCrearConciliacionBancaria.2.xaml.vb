@@ -131,14 +131,14 @@ Partial Public Class frmCrearConciliacionBancaria
                 ListaCtaConciliadas = ListaNoConciliadasCuentas.FirstOrDefault(Function(mov) mov.Fecha >= FechaMenos90D AndAlso mov.Fecha <= ListaNoConciliadasBanco.Fecha AndAlso
                                                                     mov.Fecha = ListaNoConciliadasBanco.Fecha AndAlso
                                                                     mov.ValorEntra = ListaNoConciliadasBanco.ValorEntra AndAlso
-                                                                    mov.ValorSale = 0.0)
+                                                                    mov.ValorSale = 0.0 AndAlso mov.Seleccionado = False)
             Else
                 ' Any bank row whose ValorEntra is not above zero is matched on ValorSale, so a
                 ' row with both values at zero pairs with a ledger row that also has both at zero.
                 ListaCtaConciliadas = ListaNoConciliadasCuentas.FirstOrDefault(Function(mov) mov.Fecha >= FechaMenos90D AndAlso mov.Fecha <= ListaNoConciliadasBanco.Fecha AndAlso
                                                                      mov.Fecha = ListaNoConciliadasBanco.Fecha AndAlso
                                                                      mov.ValorEntra = 0.0 AndAlso
-                                                                     mov.ValorSale = ListaNoConciliadasBanco.ValorSale)
+                                                                     mov.ValorSale = ListaNoConciliadasBanco.ValorSale AndAlso mov.Seleccionado = False)
             End If
 
             If Not ListaCtaConciliadas Is Nothing Then
