@@ -26,11 +26,10 @@ Partial Public Class frmCrearConciliacionBancaria
         Dim ConciliadasBancos = ListaNoConciliadasBancos.Where(Function(x) x.Seleccionado).ToList
         Dim ConciliadasCuentas = ListaNoConciliadasCuentas.Where(Function(x) x.Seleccionado).ToList
 
-        ' Exists with a predicate that always returns True is True whenever the matched ledger
-        ' list has any row.
-        Dim TieneValor = ListaConciliadasCuentas.Exists(Function(x) True)
+        ' True whenever at least one row is selected on either side.
+        Dim TieneValor = ConciliadasBancos.Count > 0 OrElse ConciliadasCuentas.Count > 0
         Try
-            ' Selected rows get a match number only when the matched ledger list already has rows.
+            ' Selected rows get a match number whenever any row is selected.
             ' The free number is looked up in the bank list.
             If TieneValor Then
                 _NumConcilia = EncuentraNumeroFaltante(ListaConciliadasBancos)
@@ -154,7 +153,9 @@ Partial Public Class frmCrearConciliacionBancaria
         Try
 
             For Each item In ListaNumeros
-                Numeros.Add(item.NumeroConciliacion)
+                If item.NumeroConciliacion.HasValue Then
+                    Numeros.Add(item.NumeroConciliacion.Value)
+                End If
             Next
 
             ' This branch runs when the list holds exactly one number.
