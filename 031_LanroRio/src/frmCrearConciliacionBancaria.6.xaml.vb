@@ -111,7 +111,7 @@ Partial Public Class frmCrearConciliacionBancaria
             End If
 
         Catch ex As Exception
-
+            PeldenixMensaje.Mostrar(ex.Message, "Error consultando conciliaciones", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End Try
 
