@@ -120,7 +120,6 @@ Partial Public Class frmCrearConciliacionBancaria
                     If Not conciliacion Is Nothing AndAlso Not conciliacion.DatosConciliacion Is Nothing Then
                         Dim datosBase = conciliacion.DatosConciliacion
                         Dim conciliabanco = JsonConvert.DeserializeObject(Of ConciliacionBancaria)(datosBase.JsonConcilia)
-                        Me.AuditoriaConciliacion = JsonConvert.DeserializeObject(Of List(Of ConciliacionAuditoria))(datosBase.JsonAuditoria)
 
                         ' Only entries whose CodigoMes equals the previous month are taken; older
                         ' entries carried inside that reconciliation are skipped.
