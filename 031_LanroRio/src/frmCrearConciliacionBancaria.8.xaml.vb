@@ -28,8 +28,6 @@ Partial Public Class frmCrearConciliacionBancaria
                     If ConcilMesAnterior IsNot Nothing AndAlso ConcilMesAnterior.DatosConciliacion IsNot Nothing Then
                         Dim datosConciliaciones = ConcilMesAnterior.DatosConciliacion
                         Dim Figma As ConciliacionBancaria = JsonConvert.DeserializeObject(Of ConciliacionBancaria)(datosConciliaciones.JsonConcilia)
-                        ' This replaces the current audit trail with the previous month's.
-                        AuditoriaConciliacion = JsonConvert.DeserializeObject(Of List(Of ConciliacionAuditoria))(datosConciliaciones.JsonAuditoria)
 
                         ' Null rows and rows with OrdenGrupo 2 are not carried over.
                         Dim filasSinConciliar = Figma.ListaNoConciliaBancos.Where(Function(n) n IsNot Nothing AndAlso
