@@ -215,6 +215,7 @@ Partial Public Class frmCrearConciliacionBancaria
             PeldenixCargando.RemoveCargando(Me)
             PeldenixRptVisualizar.PrevisualizarReporte(Reporte, Nothing, True, False)
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar($"Se Presentaron Errores al Momento de Generar los datos {vbCrLf} {ex.Message}", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
