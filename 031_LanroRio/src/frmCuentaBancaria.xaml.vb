@@ -221,6 +221,7 @@ Public Class frmCuentaBancaria
         txbFechaApertura.ValordelControl = Parametros.FechaTrabajo
         txbBanco.ValordelControl = Nothing
         txbFechaCancelacion.ValordelControl = Nothing
+        txbFechaCancelacion.EsObligatorio = False
         txbCuentaContable.ValordelControl = Nothing
         txbSobregiroAutorizado.ValordelControl = Nothing
         txbChequetaActual.ValordelControl = Nothing
