@@ -438,7 +438,7 @@ Public Class frmCuentasEgresoXPagar
         ' Oficina must be numeric, since CInt fails on any other text.
         Dim rs = Await Task.Run(Function() ElreNor.ApiContabilidad.GetCuentasCPBasico(Me.Tercero, CInt(Me.Oficina), "P", 0, cuentaConcepto, True))
 
-        ' On failure the previous list and labels stay as they were.
+        ' On failure an error is shown and False is returned; the caller keeps the emptied list.
         If rs.Item1.Resultado = ApiEstado.OK Then
             Me.ListaCuentasCP = rs.Item2
 
@@ -457,9 +457,11 @@ Public Class frmCuentasEgresoXPagar
             lbCant.Text = CStr(Me.ListaCuentasCP.Count)
             lbTotal.Text = Me.ListaCuentasCP.Sum(Function(c) c.SaldoFinal).ToString("$#,##0.00")
 
+        Else
+            AlbeNor.PeldenixMensaje.Mostrar(rs.Item1.DetalleTexto, "Error consultando los documentos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         CargardoDocumentos = False
-        Return True
+        Return rs.Item1.Resultado = ApiEstado.OK
     End Function
 
     ''' <summary>
@@ -497,7 +499,9 @@ Public Class frmCuentasEgresoXPagar
                 If CacheConceptos.ContainsKey(cuentaConcepto) Then
                     ListaCuentasCP = ClonarLista(CacheConceptos(cuentaConcepto))
                 Else
-                    Await CargarDocumentos(cuentaConcepto)
+                    ListaCuentasCP = New List(Of CuentasCP)()
+                    ' A failed load is not cached, so choosing the concept again retries it.
+                    If Not Await CargarDocumentos(cuentaConcepto) Then ConceptoActual = Nothing
                 End If
 
                 gridDeudas.Datos = ListaCuentasCP
