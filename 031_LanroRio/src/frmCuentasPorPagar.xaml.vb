@@ -451,7 +451,7 @@ Public Class frmCuentasPorPagar
         If CacheConceptos.ContainsKey(cuentaNueva) Then
             ListaCuentasCP = ClonarLista(CacheConceptos(cuentaNueva))
         Else
-            Await CargarDocumentos(cuentaNueva)
+            If Not Await CargarDocumentos(cuentaNueva) Then ConceptoActual = Nothing
         End If
 
         gridDeudas.Datos = ListaCuentasCP
@@ -485,6 +485,11 @@ Public Class frmCuentasPorPagar
             gridDeudas.Datos = ListaCuentasCP
             lbCant.Text = ListaCuentasCP.Count
             lbTotal.Text = ListaCuentasCP.Sum(Function(c) c.SaldoFinal).ToString("$#,##0.00")
+        Else
+            ListaCuentasCP = New List(Of CuentasCP)
+            AlbeNor.PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error consultando los documentos", MessageBoxButton.OK, MessageBoxImage.Error)
+            CargardoDocumentos = False
+            Return False
         End If
         CargardoDocumentos = False
         Return True
@@ -493,6 +498,7 @@ Public Class frmCuentasPorPagar
     Private ListaCuentasCP As List(Of CuentasCP)
     Private Async Sub gridDeudas_EnfocaItem(sender As Object, e As EventArgs)
         DeudaActual = gridDeudas.ItemSeleccionado
+        index = ListaCuentasCP.IndexOf(DeudaActual)
 
         ' A debt with its own rows shows them. Otherwise the payment methods are fetched again,
         ' giving a new list so values typed for one debt do not carry over to another.
@@ -511,6 +517,5 @@ Public Class frmCuentasPorPagar
             TotalFormasPago = DeudaActual.FormasPago.Sum(Function(x) x.Valor)
             ActualizarTotalAbonar()
         End If
-        index = ListaCuentasCP.IndexOf(DeudaActual)
     End Sub
 End Class
