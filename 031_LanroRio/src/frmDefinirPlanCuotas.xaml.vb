@@ -81,7 +81,7 @@ Public Class frmDefinirPlanCuotas
         txbTipoObligacion.ValordelControl = ObligacionExtActual.CodTipoObligacion
 
         txbSaldoPendiente.ValordelControl = ObligacionExtActual.SaldoPendiente
-        txbValorTotal.ValordelControl = ObligacionExtActual.TotalPagado
+        txbValorTotal.ValordelControl = ObligacionExtActual.ValorObligacion
 
         txbFechaVencimiento.ValordelControl = ObligacionExtActual.FechaVencimiento
     End Sub
