@@ -26,7 +26,7 @@ Public Class frmObligacionExtrajudicial
     Dim CargoForm As Boolean
     Dim listaOficinas As New List(Of Oficina)
     Dim ObligacionExtActual As New ObligacionExtrajudicial
-    Dim ListaTerceros As List(Of ClientesEstabConsulta)
+    Dim ListaTerceros As New List(Of ClientesEstabConsulta)
     Dim ListaTipoObligacion As List(Of TipoObligacion)
     Dim ListaEstadosObl As List(Of EstadoObligacion)
     Dim cargandoDatos As Boolean = False
@@ -34,7 +34,7 @@ Public Class frmObligacionExtrajudicial
     Public listaPagosPorTercero As New List(Of PagosPorTerceroReporte)
     Public listaObligacionesExt As New List(Of ObligacionExtrajudicial)
     Public listaObligacionesVencer As New List(Of ObligacionesVencerReporte)
-    Dim ListaConceptos As List(Of ConceptoTesoreria)
+    Dim ListaConceptos As New List(Of ConceptoTesoreria)
     ''' <summary>
     ''' Pending rows: new ones plus stored ones edited since the last load. Emptied after a
     ''' successful save.
@@ -151,7 +151,7 @@ Public Class frmObligacionExtrajudicial
             Dim UnicaOficina = listaOficinas.First()
             txbOficina.ValordelControl = UnicaOficina.Codigo
         End If
-        ' ListaConceptos must already be loaded here. Only concepts with Tipo "D" are default
+        ' ListaConceptos is empty until loaded. Only concepts with Tipo "D" are default
         ' candidates, and one is pre-selected only when exactly one exists.
         Dim ListaConceptosDefault = ListaConceptos.Where(Function(c) c.Tipo = "D").ToList()
         If ListaConceptosDefault.Count = 1 Then
@@ -374,7 +374,7 @@ Public Class frmObligacionExtrajudicial
 
     ''' <summary>
     ''' Used by the workflow save. Every grid row has its Id cleared, is marked EnTramite = False,
-    ''' and is appended to obligacionesNuevas, whether or not it is already there.
+    ''' and is appended to obligacionesNuevas unless it is already there.
     ''' </summary>
     Private Function ObtenerDatosSinId() As Object
         Dim Lista = gridListaObligacionesExt.Datos
@@ -383,7 +383,9 @@ Public Class frmObligacionExtrajudicial
             For Each item In Lista
                 item.IdObligacionExtrajudicial = Nothing
                 item.EnTramite = False
-                obligacionesNuevas.Add(item)
+                If Not obligacionesNuevas.Any(Function(o) o Is item) Then
+                    obligacionesNuevas.Add(item)
+                End If
             Next
             Dim lObl = CType(obligacionesNuevas, Object)
             Return lObl
@@ -579,6 +581,7 @@ Public Class frmObligacionExtrajudicial
                 txbOficina.ListaDatos = listaOficinas
             End If
         End If
+        Limpiar()
     End Sub
 
     Public Sub ModoLectura() Implements IFormularioDinamico.ModoLectura
@@ -721,7 +724,7 @@ Public Class frmObligacionExtrajudicial
         Try
             Dim ListaTer As List(Of ClientesEstabConsulta)
             ' Failures here arrive as exceptions rather than as a status tuple. On failure
-            ' ListaTerceros stays Nothing, and the name lookups elsewhere read it.
+            ' ListaTerceros stays empty, and the name lookups elsewhere read it.
             ListaTer = Await Task.Run(Function() ApiGeneral.GetTercerosConEstabLiteBD())
 
             Me.ListaTerceros = ListaTer
@@ -782,19 +785,22 @@ Public Class frmObligacionExtrajudicial
         End If
 
         Limpiar()
+        obligacionesNuevas.Clear()
         AlbeNor.PeldenixCargando.SetCargando(Me, "Cargando...")
         Await CargarObligacionesExt()
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
     End Sub
 
     Private Async Sub btnGuardar_Click(sender As Object, e As RoutedEventArgs)
-        ' New rows lose their temporary GUID here, before the request. If the save fails they stay
-        ' pending without it.
+        ' New rows lose their temporary GUID here, before the request. If the save fails it is
+        ' put back.
         Dim lstCast = gridListaObligacionesExt.Datos
 
         If lstCast IsNot Nothing AndAlso lstCast.Count > 0 Then
+            Dim idsTemporales As New List(Of KeyValuePair(Of ObligacionExtrajudicial, Object))
             For Each item In lstCast
                 If item.Nuevo Then
+                    idsTemporales.Add(New KeyValuePair(Of ObligacionExtrajudicial, Object)(item, item.IdObligacionExtrajudicial))
                     item.IdObligacionExtrajudicial = Nothing
                 End If
             Next
@@ -816,6 +822,9 @@ Public Class frmObligacionExtrajudicial
 
                     AlbeNor.PeldenixNotificacion.Mostrar($"Obligación guardada correctamente", "Obligaciones extrajudiciales ", 3, Nothing, Brushes.Green)
                 Else
+                    For Each par In idsTemporales
+                        par.Key.IdObligacionExtrajudicial = par.Value
+                    Next
                     AlbeNor.PeldenixMensaje.Mostrar(ResApi.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
             Else
@@ -915,13 +924,12 @@ Public Class frmObligacionExtrajudicial
         If consultaObligacionesVencer.Item1.Resultado = ApiEstado.OK Then
             Dim ListaOblVen = consultaObligacionesVencer.Item2
             If ListaOblVen IsNot Nothing AndAlso ListaOblVen.Count > 0 Then
-                Dim terceroDeObligacion = ListaTerceros.FirstOrDefault(Function(t) t.Identificacion = ObligacionExtActual.Tercero)
-
-                If terceroDeObligacion IsNot Nothing Then
-                    For Each oblExt In ListaOblVen
+                For Each oblExt In ListaOblVen
+                    Dim terceroDeObligacion = ListaTerceros.FirstOrDefault(Function(t) t.Identificacion = oblExt.Tercero)
+                    If terceroDeObligacion IsNot Nothing Then
                         oblExt.NombreTercero = terceroDeObligacion.Nombre
-                    Next
-                End If
+                    End If
+                Next
                 listaObligacionesVencer = ListaOblVen
                 SetCargando(Me, "Preparando las obligaciones a vencer...")
                 Dim rptObVencer As XtraReport = Await Task.Run(Function() ReportControllerTesoreria.ImprimirObligacionesVencer(Parametros.GetReportSesion, listaObligacionesVencer))
