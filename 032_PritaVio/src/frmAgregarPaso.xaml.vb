@@ -569,16 +569,19 @@ Partial Public Class frmAgregarPaso
                             PeldenixCargando.RemoveCargando(Me)
 
                             If MesnajeAsignaaAccionesPaso.Resultado = ApiEstado.OK Then
-                                PeldenixNotificacion.Mostrar("Exito", "Acciones asignadas correctamente")
+                                PeldenixNotificacion.Mostrar("Acciones asignadas correctamente", "Exito")
                                 LimpiarCampos()
                                 PeldenixVentana.Cerrar(UltimoPasoCreado.IdDefinicionFlujo, Me)
                             Else
+                                ' The step is already saved and the fields cleared, so the window
+                                ' still closes with the flow's Id and frmFlujos reloads the steps.
                                 PeldenixMensaje.Mostrar(MesnajeAsignaaAccionesPaso.DetalleTexto(), "Error")
+                                PeldenixVentana.Cerrar(UltimoPasoCreado.IdDefinicionFlujo, Me)
                             End If
 
+                        Else
+                            PeldenixVentana.Cerrar(PasoAGuardar.IdDefinicionFlujo, Me)
                         End If
-
-                        PeldenixVentana.Cerrar(PasoAGuardar.IdDefinicionFlujo, Me)
 
                     Else
                         PeldenixMensaje.Mostrar(MensajeApi.DetalleTexto(), "Error")
@@ -661,7 +664,7 @@ Partial Public Class frmAgregarPaso
             Dim MensajeApi As ApiResponse = ApiTramites.SetPasosFlujosPermisos(JsonActividad)
             PeldenixCargando.RemoveCargando(Me)
             If MensajeApi.Resultado = ApiEstado.OK Then
-                PeldenixNotificacion.Mostrar("Exito", "Permisos asignados correctamente")
+                PeldenixNotificacion.Mostrar("Permisos asignados correctamente", "Exito")
                 Return True
             Else
                 PeldenixMensaje.Mostrar(MensajeApi.DetalleTexto(), "Error")
@@ -678,12 +681,12 @@ Partial Public Class frmAgregarPaso
         txbNombre.ValordelControl = PasoActual.NombrePaso
         cbxVistas.ValordelControl = PasoActual.IdRecursoPeldenix.ToLower()
 
-        ' Only actions with a destination become assignments. Action ids are lower-cased and
-        ' destinations upper-cased here, and the rest of this class sees them in that form.
+        ' Only actions with a destination become assignments. Action ids take the catalog's letter
+        ' case and destinations are upper-cased here, and the rest of this class sees them in that form.
         Dim accionesAsignadas = PasoActual.AccionesPasoFlujo.
                        Where(Function(x) x.IdPasoHacia IsNot Nothing).
                        Select(Function(x) New AccionPorPaso With {
-                       .IdAccion = x.IdAccion.ToLower(),
+                       .IdAccion = If(ListaAcciones.FirstOrDefault(Function(a) String.Equals(a.Id, x.IdAccion, StringComparison.OrdinalIgnoreCase))?.Id, x.IdAccion),
                        .IdPasoFlujo = x.IdPasoHacia.ToUpper()
                        }).
                        ToList()
@@ -927,9 +930,8 @@ Partial Public Class frmAgregarPaso
                 ' selected actions.
                 accionesLegibles = String.Join(";", {ACCIONES_BASE, resultado})
                 AsignarPasoAccion(accionesLegibles)
+                txbAccionPermitida.ValordelControl = accionesLegibles
             End If
-
-            txbAccionPermitida.ValordelControl = accionesLegibles
 
         End If
     End Sub
