@@ -162,6 +162,7 @@ Partial Public Class frmBandejaEntrada
         ' switch. This flag keeps the setup below to one run, because CrearGrillaBandejaEntrada
         ' appends columns and would add them twice. Cases still reload on every Loaded.
         If Not CargoForm Then
+            CargoForm = True
             CargarImagenesFormulario()
             CrearGrillaBandejaEntrada()
             ' The order matters. CargarTercero looks up Usuario.Tercero, so the user must be
@@ -251,7 +252,7 @@ Partial Public Class frmBandejaEntrada
 
         If Acciones.Item1.Resultado = ApiEstado.OK AndAlso Not IsNothing(Acciones) Then
             If Acciones.Item2 Is Nothing OrElse Not (Acciones.Item2).Any() Then
-                Me.gridBandejaEntrada.Datos = Nothing
+                listaAccionesPorPaso = New List(Of AccionesPorPaso)
                 PeldenixNotificacion.Mostrar("No hay Acciones disponibles.",
               "Notificacion de PELDENIX",
               3,
@@ -263,7 +264,7 @@ Partial Public Class frmBandejaEntrada
                    )
             Else
                 ' Only the first entry's actions are kept. When the response is empty,
-                ' listaAccionesPorPaso keeps whatever the previously opened case left in it.
+                ' listaAccionesPorPaso is cleared above.
                 listaAccionesPorPaso = Acciones.Item2?.FirstOrDefault?.Acciones
             End If
         End If
