@@ -82,8 +82,11 @@ Public Class frmBandejaSalida
 
 #Region "Botón de estado"
     Private Sub VerHistorialAcciones_Click(sender As Object, e As RoutedEventArgs)
-        ' Takes the grid's selected item, not the row that owns the clicked button.
-        tramiteActual = gridBandejaSalida.ItemSeleccionado
+        ' Takes the row that owns the clicked button (the cell template is bound to the cell's
+        ' data, whose RowData.Row is the row), not the grid's selected item.
+        Dim celda As Object = DirectCast(sender, FrameworkElement).DataContext
+        tramiteActual = TryCast(If(celda IsNot Nothing, celda.RowData.Row, Nothing), Tramite)
+        If tramiteActual Is Nothing Then Exit Sub
         PeldenixVentana.Mostrar(New frmHistorialAcciones With {.TramiteActual = tramiteActual}, "Detalle del trámite", Me, EstadoInicialVentana.Predeterminado, AccionesVentana.Todas, False, False, 0, SizeToContent.Manual, 90, 0, 0)
     End Sub
 
