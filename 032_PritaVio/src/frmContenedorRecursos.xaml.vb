@@ -618,6 +618,9 @@ Public Class frmContenedorRecursos
         If Not CargoForm Then
             ' Bloquear el paso actual
             Dim result As Boolean = Await BloquearTramite()
+            If Not result Then
+                Exit Sub
+            End If
 
 
             ' These fields must be set before InicializarTemporizador, which reads expiresAt. They
@@ -632,7 +635,7 @@ Public Class frmContenedorRecursos
             ' Verificar si ya expiró
             If tramiteBloqueado IsNot Nothing AndAlso expiresAt > DateTime.MinValue Then
                 If DateTime.Now >= expiresAt Then
-                    TiempoExpirado()
+                    If Not _tiempoExpirado Then TiempoExpirado()
                     Exit Sub
                 End If
             End If
@@ -872,6 +875,10 @@ Public Class frmContenedorRecursos
         ' DockItemClosing fires for every item in the manager. Only the panel that hosts this
         ' control releases its lock.
         If doc IsNot Nothing AndAlso doc.Content Is Me AndAlso tramiteBloqueado IsNot Nothing Then
+            Dim manager As DockLayoutManager = If(TryCast(sender, DockLayoutManager), FindDockManager())
+            If manager IsNot Nothing Then
+                RemoveHandler manager.DockItemClosing, AddressOf Manager_DockItemClosing
+            End If
             Try
                 AlbeNor.PeldenixCargando.SetCargando(Me, "Bloqueando paso actual...")
 
@@ -914,6 +921,11 @@ Public Class frmContenedorRecursos
 
         Dim result As ApiResponse = resultTuple.Item1
         Dim tramiteRetorno As Tramite = resultTuple.Item2
+
+        If result Is Nothing OrElse result.Resultado <> 0 OrElse tramiteRetorno Is Nothing Then
+            AlbeNor.PeldenixMensaje.Mostrar(If(result IsNot Nothing, result.DetalleTexto, "Error validando el trámite"), "Error")
+            Return False
+        End If
 
         If Not tramiteRetorno.LockValido Then
 
