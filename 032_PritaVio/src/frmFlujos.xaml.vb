@@ -387,7 +387,7 @@ Partial Public Class frmFlujos
         End If
         limpiarCampos()
         ' Cleared together with the text so the Id doesn't carry over to the next edit.
-        _idDefinicionFlujo = ""
+        _idDefinicionFlujo = Nothing
         Await CargarFlujos()
         PeldenixNotificacion.Mostrar("Flujo actualizado correctamente", "Flujos", 3, Nothing, System.Windows.Media.Brushes.Green)
     End Sub
@@ -451,6 +451,7 @@ Partial Public Class frmFlujos
 
         ' Steps are loaded for the selected flow whatever its state, so published versions still
         ' list their steps.
+        If FlujoActual Is Nothing Then Return
         Dim peticion = New With {.IdDefinicionFlujo = FlujoActual.Id}
         Dim json = Newtonsoft.Json.JsonConvert.SerializeObject(peticion)
         If Not IsNothing(peticion) Then
