@@ -84,7 +84,7 @@ Partial Public Class frmHistorialAcciones
         Dim nombrePaso As String
         ' Initiators, and cases with no history, see the current step. Participants see the step
         ' of the first history entry.
-        If TramiteActual.TipoUsuario = "INICIADOR" OrElse TramiteActual.HistorialAcciones Is Nothing Then
+        If TramiteActual.TipoUsuario = "INICIADOR" OrElse TramiteActual.HistorialAcciones Is Nothing OrElse Not TramiteActual.HistorialAcciones.Any() Then
             idPaso = TramiteActual.IdPasoActual
 
             nombrePaso = TramiteActual.NombrePaso
@@ -131,7 +131,7 @@ Partial Public Class frmHistorialAcciones
                 ' When the case has no history, the list keeps its earlier contents and only the
                 ' current-state row below is added.
                 If TramiteActual.HistorialAcciones IsNot Nothing Then
-                    listaHistorialAcciones = TramiteActual.HistorialAcciones
+                    listaHistorialAcciones = New List(Of SolvoTra.HistorialAcciones)(TramiteActual.HistorialAcciones)
                     gridHistorialAcciones.Datos = listaHistorialAcciones
 
                 End If
@@ -202,7 +202,7 @@ Partial Public Class frmHistorialAcciones
             If TramiteActual.TipoUsuario = "INICIADOR" Then
                 gridHistorialAcciones.Titulo = $"Historial de acciones sobre trámite {TramiteActual.Consecutivo}"
             ElseIf TramiteActual.TipoUsuario = "PARTICIPANTE" Then
-                If TramiteActual.HistorialAcciones IsNot Nothing Then
+                If TramiteActual.HistorialAcciones IsNot Nothing AndAlso TramiteActual.HistorialAcciones.Any() Then
                     gridHistorialAcciones.Titulo = $"Historial de acciones sobre '{TramiteActual.HistorialAcciones(0).NombrePaso}'"
 
                 Else
@@ -224,7 +224,7 @@ Partial Public Class frmHistorialAcciones
         ' This picks the same step as CargarInformacionFormulario, so the form shown matches the
         ' data loaded into it: the current step for initiators or when there is no history,
         ' otherwise the first history entry.
-        If TramiteActual.TipoUsuario = "INICIADOR" OrElse TramiteActual.HistorialAcciones Is Nothing Then
+        If TramiteActual.TipoUsuario = "INICIADOR" OrElse TramiteActual.HistorialAcciones Is Nothing OrElse Not TramiteActual.HistorialAcciones.Any() Then
             idReciurso = TramiteActual.NombreRecursoPaso
         Else
             idReciurso = TramiteActual.HistorialAcciones(0).NombreRecursoPaso
