@@ -19,6 +19,7 @@ Partial Public Class frmHistorialPasos
 
     Private listaHistorialPasos As List(Of TramitePasosHistorial) = New List(Of TramitePasosHistorial)
     Private listaHistorialAcciones As List(Of AccionesDetalladas) = New List(Of AccionesDetalladas)
+    Private ultimaSolicitudAcciones As Integer
 
     Private Sub SetLogger()
         AppLogger.Configure(New ApiAppLogWriter("/Flujos/SetFlujos.asmx/GuardarLog"), Parametros.UsuarioIngreso.Login)
@@ -123,7 +124,12 @@ Partial Public Class frmHistorialPasos
         ' Filters by case and step, e.g. {"TramiteId":"T1","PasoId":"P2"}.
         Dim Body = Newtonsoft.Json.JsonConvert.SerializeObject(New With {.TramiteId = Me.IdTramite, .PasoId = idPaso})
 
+        Me.ultimaSolicitudAcciones += 1
+        Dim solicitud As Integer = Me.ultimaSolicitudAcciones
         Dim resultado = Await Task.Run(Function() ApiTramites.GetHistorialDeAccionesDetalladas(Body))
+        If solicitud <> Me.ultimaSolicitudAcciones Then
+            Return
+        End If
         Dim response As ApiResponse = resultado.Item1
         ' On a failed request the grid keeps the actions of the previously focused step.
         If response.Resultado <> ApiEstado.OK Then
