@@ -226,6 +226,8 @@ Partial Public Class frmHistorialTramite
             If (listaHistorialTramite.Count = 0) Then
                 PeldenixNotificacion.Mostrar("No hay pasos en ese trámite", "Trámites", 3)
             End If
+        Else
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error cargando pasos del trámite", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
     End Function
@@ -233,15 +235,18 @@ Partial Public Class frmHistorialTramite
     Private Async Sub btnImprimir_Click(sender As Object, e As RoutedEventArgs)
 
         Dim tramiteselecionado As New Tramite
-        If gridHistorial.ItemSeleccionado IsNot Nothing Then
-
-            tramiteselecionado = gridHistorial.ItemSeleccionado
-            Await cargarHistorialPasosTramites(tramiteselecionado.Id)
+        If gridHistorial.ItemSeleccionado Is Nothing Then
+            PeldenixMensaje.Mostrar("Seleccione un trámite.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            Exit Sub
         End If
 
+        tramiteselecionado = gridHistorial.ItemSeleccionado
+        Dim listaAnterior = listaHistorialTramite
+        Await cargarHistorialPasosTramites(tramiteselecionado.Id)
+        If listaHistorialTramite Is listaAnterior Then Exit Sub
 
-        ' With no selected row, the report is built from whatever listaHistorialTramite already
-        ' holds.
+
+        ' The report is built only from the steps just loaded for the selected row.
         PeldenixCargando.SetCargando(Me, "Preparando La Impresión del Historial del trámite...")
 
         ' The report is built on a worker thread while the loading overlay is shown. Only the
