@@ -302,8 +302,8 @@ Partial Public Class frmIniciarTramite
                 )
                 If Not IsNothing(jsonData) Then
                     PeldenixCargando.SetCargando(Me, "Iniciando Tramite...")
-                    ' SetTramite runs on the UI thread, between showing and removing the overlay.
-                    Dim resultadoTramite As ApiResponse = ApiTramites.SetTramite(jsonData)
+                    ' SetTramite runs off the UI thread, between showing and removing the overlay.
+                    Dim resultadoTramite As ApiResponse = Await Task.Run(Function() ApiTramites.SetTramite(jsonData))
                     PeldenixCargando.RemoveCargando(Me)
                     If resultadoTramite.Resultado = ApiEstado.OK Then
                         PeldenixNotificacion.Mostrar("Trámite iniciado correctamente", "Trámites", 3, Nothing, Brushes.Green, Nothing, Nothing, False)
@@ -334,8 +334,9 @@ Partial Public Class frmIniciarTramite
             If Not IsNothing(requestPasoFlujo) Then
                 CargarPasosFlujo(currentTraId)
             End If
-            ' The first entry of listaPasosDTO is passed to AbrirRecurso as the step to open.
-            PasoInicial = Me.listaPasosDTO.FirstOrDefault
+            ' The entry of listaPasosDTO matching the procedure's current step is passed to
+            ' AbrirRecurso as the step to open, falling back to the first entry.
+            PasoInicial = If(Me.listaPasosDTO.FirstOrDefault(Function(p) p.Id = tramite.IdPasoFlujo), Me.listaPasosDTO.FirstOrDefault)
             AbrirRecurso(PasoInicial, tramite)
         End If
 
