@@ -251,7 +251,7 @@ Public Class frmDiagrama
                     Dim nodoDestinoMasBajo = nodosDestino.OrderBy(Function(n) n.Position.Y).LastOrDefault()
                     Dim espacioVertical = 40.0 ' Alto del diamante
                     Dim bordeInferiorOrigen = nodoOrigen.Position.Y + nodoOrigen.Height
-                    Dim espacioDisponible = nodoDestinoMasBajo.Position.Y - bordeInferiorOrigen
+                    Dim espacioDisponible = If(nodoDestinoMasBajo Is Nothing, espacio_y, nodoDestinoMasBajo.Position.Y - bordeInferiorOrigen)
                     ' The diamond is centred vertically in the gap between the step's bottom
                     ' edge and the top of its lowest target, i.e. the one with the largest Y.
                     ' For example, a step at Y 150 with height 84 ends at 234; a target at 424
@@ -641,8 +641,10 @@ Public Class frmDiagrama
             Me.ErroresAgrupados = New ObservableCollection(Of GrupoErrores)(erroresAgrupados)
         Else
             ' With no validation result the list is empty, so HayErrores is False and the
-            ' error panel stays hidden.
+            ' error panel is hidden.
             Me.MensajesValidacion = New ObservableCollection(Of ErrorValidacionFlujo)()
+            Me.ErroresAgrupados = New ObservableCollection(Of GrupoErrores)()
+            PanelMensajesError.Visibility = Visibility.Collapsed
         End If
 
         Call DibujarFlujo(Me.PasosFlujo)
