@@ -268,6 +268,7 @@ Public Class frmAsginacionPresupuestal
             End If
 
         Catch ex As Exception
+            AlbeNor.PeldenixCargando.RemoveCargando(Me)
             AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error Guardando Documento", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End Try
