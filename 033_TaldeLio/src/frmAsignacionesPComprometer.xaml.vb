@@ -180,6 +180,7 @@ Public Class frmAsignacionesPComprometer
 
             PeldenixCargando.SetCargando(Me, "Cargando...")
             Dim Carg = Await CargarAsignacionesDelRubro()
+            If ListaAsignaciones IsNot Nothing Then ValidarAsignacionesDisponibles()
             PeldenixCargando.RemoveCargando(Me)
             CrearGrillaAsignaciones()
             CrearCondicionesGrilla()
