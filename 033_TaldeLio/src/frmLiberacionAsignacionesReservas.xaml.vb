@@ -92,12 +92,14 @@ Public Class frmLiberacionAsignacionesReservas
     Private Sub GetRequest()
         Dim Rubros = CType(txbARubroCodigo.ItemSeleccionado, RubroSaldoAsignacion)
 
-        ' With no rubro selected, Request keeps whatever the previous query or a clear left in it.
+        ' With no rubro selected, the rubro id is cleared so the query asks for one.
         ' The base year and state are only refreshed together with the rubro.
         If Rubros IsNot Nothing Then
             Request.IdIdRubroPresupuestoActual = Rubros.Id
             Request.VigenciaBase = txbVigenciaBase.ValordelControl
             Request.Estado = cbxEstado.ValordelControl
+        Else
+            Request.IdIdRubroPresupuestoActual = Nothing
         End If
     End Sub
 
@@ -209,6 +211,7 @@ Public Class frmLiberacionAsignacionesReservas
                 If decision = MessageBoxResult.Yes Then
                     ' No loading overlay is shown during this call. The confirmation dialog is the
                     ' only guard against a second click.
+                    Try
                     Dim Respuesta = Await Task.Run(Function() ApiVigencia.LiberarAsignacion(liberacion))
 
                     If Respuesta.Resultado = ApiEstado.OK Then
@@ -219,6 +222,9 @@ Public Class frmLiberacionAsignacionesReservas
                     Else
                         PeldenixMensaje.Mostrar(Respuesta.DetalleTexto, "Error")
                     End If
+                    Catch ex As Exception
+                        PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    End Try
                 End If
             End If
         End If
@@ -253,6 +259,7 @@ Public Class frmLiberacionAsignacionesReservas
 
         ' The overlay is set only after the user confirms, so a cancelled dialog leaves the screen
         ' untouched.
+        Try
         PeldenixCargando.SetCargando(Me, "Anulando Reserva Presupuestal")
         Dim Respuesta = Await Task.Run(Function() ApiVigencia.SetLiberarReservaPresupuestalFutura(liberacion))
         PeldenixCargando.RemoveCargando(Me)
@@ -266,6 +273,10 @@ Public Class frmLiberacionAsignacionesReservas
         Else
             PeldenixMensaje.Mostrar(Respuesta.DetalleTexto, "Error")
         End If
+        Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
     End Sub
 #End Region
 
@@ -293,7 +304,7 @@ Public Class frmLiberacionAsignacionesReservas
 
             If OCons.Item1.Resultado = ApiEstado.OK Then
                 If OCons.Item2.Count <= 0 Then
-                    GridDetallesReserva.Datos = Nothing
+                    limpiarGrillas()
                     Exit Function
                 Else
                     GridDetallesReserva.Datos = OCons.Item2
@@ -332,11 +343,16 @@ Public Class frmLiberacionAsignacionesReservas
         ' "Activo" is the default state filter, and BtnLimpiar restores it.
         cbxEstado.ValordelControl = "Activo"
 
-        PeldenixCargando.SetCargando(Me, "Cargando RubroPresupuestal")
-        Await CargarRubroPresupuestal()
-        PeldenixCargando.RemoveCargando(Me)
-        txbARubroCodigo.Enfocar()
-        CargoForm = True
+        Try
+            PeldenixCargando.SetCargando(Me, "Cargando RubroPresupuestal")
+            Await CargarRubroPresupuestal()
+            PeldenixCargando.RemoveCargando(Me)
+            txbARubroCodigo.Enfocar()
+            CargoForm = True
+        Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
     End Sub
 
     Private Async Function CargarRubroPresupuestal() As Task
