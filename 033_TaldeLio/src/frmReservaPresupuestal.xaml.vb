@@ -218,10 +218,10 @@ Public Class frmReservaPresupuestal
         ' Every check runs, even after one fails, so all invalid fields are flagged at once.
         Dim value As Boolean = True
 
-        Dim Valor As Integer = 0
-        ' Text that does not parse as an Integer leaves Valor at 0, so it is rejected like a zero
+        Dim Valor As Decimal = 0
+        ' Text that does not parse as a Decimal leaves Valor at 0, so it is rejected like a zero
         ' or negative amount.
-        integer.TryParse(txbValorMovimientoMov.ValordelControl, Valor)
+        Decimal.TryParse(txbValorMovimientoMov.ValordelControl, Valor)
         If Valor <= 0 Then
             txbValorMovimientoMov.TieneErrorControl = True
             value = False
@@ -335,6 +335,10 @@ Public Class frmReservaPresupuestal
                 SaldoRubro = Resultado.Item2
                 txbPresupuestoAprobado.ValordelControl = SaldoRubro.PresupuestoAprobado
                 txbSaldoDisponible.ValordelControl = SaldoRubro.SaldoDisponibleParaReservar
+            Else
+                txbPresupuestoAprobado.ValordelControl = 0
+                txbSaldoDisponible.ValordelControl = 0
+                PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto(), "Error Cargando Saldos del Rubro", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
     End Function
@@ -358,6 +362,7 @@ Public Class frmReservaPresupuestal
                 PeldenixMensaje.Mostrar(Resultado.DetalleTexto(), "Error Guardando Documento", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "Error Guardando Documento", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         ' Focus goes back to the area field after success, failure or exception.
