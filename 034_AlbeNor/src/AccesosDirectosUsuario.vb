@@ -26,6 +26,19 @@ Public Class AccesosDirectosUsuario
         Return New List(Of AccesoDirectoUsuario)()
     End Function
 
+    ''' <summary>
+    ''' Same as Leer, but read or parse errors are thrown to the caller.
+    ''' </summary>
+    Private Shared Function LeerParaEscribir() As List(Of AccesoDirectoUsuario)
+        If File.Exists(Archivo) Then
+            Dim lista = JsonConvert.DeserializeObject(Of List(Of AccesoDirectoUsuario))(
+                File.ReadAllText(Archivo))
+            If lista IsNot Nothing Then Return lista
+        End If
+
+        Return New List(Of AccesoDirectoUsuario)()
+    End Function
+
     Public Shared Function LeerEmpresa(
         codigoEmpresa As Integer) As List(Of AccesoDirectoUsuario)
 
@@ -44,7 +57,7 @@ Public Class AccesosDirectosUsuario
         Try
             ' Entries of other companies are kept as they are; this company's entries are replaced
             ' entirely by the new list.
-            Dim actuales = Leer().
+            Dim actuales = LeerParaEscribir().
                 Where(Function(a) a.CodigoEmpresa <> codigoEmpresa).
                 ToList()
 
@@ -77,7 +90,7 @@ Public Class AccesosDirectosUsuario
     ''' </summary>
     Public Shared Function Restablecer(codigoEmpresa As Integer) As Boolean
         Try
-            Escribir(Leer().Where(Function(a) a.CodigoEmpresa <> codigoEmpresa).ToList())
+            Escribir(LeerParaEscribir().Where(Function(a) a.CodigoEmpresa <> codigoEmpresa).ToList())
             Return True
         Catch ex As Exception
             Return False
