@@ -762,9 +762,8 @@ Public Class ColumnaGrilla
         gridView.Columns.Add(UnaColumna)
 
         If Me.Agrupar Then
-            ' The second argument is False, so this grouping does not clear or disturb any earlier
-            ' grouping.
-            gridView.GroupBy(UnaColumna.Name, False)
+            ' This grouping is appended after any earlier grouping and does not clear or disturb it.
+            gridView.GroupBy(UnaColumna.Name)
             ' Set after grouping. The grouped column is then ordered by the grid's custom sort
             ' handling rather than by its values.
             UnaColumna.SortMode = DevExpress.XtraGrid.ColumnSortMode.Custom
