@@ -118,23 +118,29 @@ Public Class DigitalPersonaHuella
         Dim Reader As Reader = DeviceHuella.ObjetoLector
         ' The reader is opened exclusively, then CancelCapture clears any pending capture before a
         ' new one starts.
+        Dim captureResult As DPUruNet.CaptureResult = Nothing
         Reader.Open(Constants.CapturePriority.DP_PRIORITY_EXCLUSIVE)
-        Reader.CancelCapture()
+        Try
+            Reader.CancelCapture()
 
-        'Encendemos los Led del dispositivo.
-        Reader.UpdateLed(Constants.LedId.AllLeds, Constants.LedCommand.On)
+            'Encendemos los Led del dispositivo.
+            Reader.UpdateLed(Constants.LedId.AllLeds, Constants.LedCommand.On)
 
-        'Esperaremos por la captura de la huella.
-        Dim captureResult As DPUruNet.CaptureResult = _
-            Reader.Capture(Constants.Formats.Fid.ANSI, Constants.CaptureProcessing.DP_IMG_PROC_DEFAULT, 5000, Reader.Capabilities.Resolutions(0))
+            'Esperaremos por la captura de la huella.
+            captureResult = _
+                Reader.Capture(Constants.Formats.Fid.ANSI, Constants.CaptureProcessing.DP_IMG_PROC_DEFAULT, 5000, Reader.Capabilities.Resolutions(0))
+        Finally
+            Try
+                'Apagar los Led
+                Reader.UpdateLed(Constants.LedId.AllLeds, Constants.LedCommand.Off)
 
-        'Apagar los Led
-        Reader.UpdateLed(Constants.LedId.AllLeds, Constants.LedCommand.Off)
-
-        'Liberamos el Reader
-        Reader.CancelCapture()
-        ' The capture result is still read after Dispose.
-        Reader.Dispose()
+                'Liberamos el Reader
+                Reader.CancelCapture()
+            Finally
+                ' The capture result is still read after Dispose.
+                Reader.Dispose()
+            End Try
+        End Try
         ' On timeout or any other non-success code, LecturaHuella and Feature stay Nothing.
         If captureResult.ResultCode = Constants.ResultCode.DP_SUCCESS Then
             Dim DataFMD = DPUruNet.FeatureExtraction.CreateFmdFromFid(captureResult.Data, Constants.Formats.Fmd.ANSI)
@@ -176,7 +182,7 @@ Public Class DigitalPersonaHuella
                 result.SetPixel(x, y, System.Drawing.Color.FromArgb(c, c, c))
             Next
         Next
-        result.Save("\imagenHuella.bmp")
+        result.Save(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "imagenHuella.bmp"))
         Return result
     End Function
 End Class
