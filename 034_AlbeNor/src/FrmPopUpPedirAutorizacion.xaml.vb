@@ -25,6 +25,7 @@ Public Class frmPopUpPedirAutorizacion
     Private Sub RevisarRespuestaAutorizacion(sender As Object, mensaje As String)
         ' Only the first reply is handled, so a later reply cannot notify or close again.
         If cargoAlerta Then Return
+        RemoveHandler VelraRo.SocketSolicitaTransaccion.RecibeRespuestaAutorizacion, AddressOf RevisarRespuestaAutorizacion
         ' Any message other than exactly "True" counts as rejected.
         Dim replica As Boolean = mensaje = "True"
         Dim strReplica As String = If(replica, "autorizada", "rechazada")
@@ -38,6 +39,7 @@ Public Class frmPopUpPedirAutorizacion
     End Sub
 
     Private Sub BtnCancelar_Click(sender As Object, e As RoutedEventArgs)
+        RemoveHandler VelraRo.SocketSolicitaTransaccion.RecibeRespuestaAutorizacion, AddressOf RevisarRespuestaAutorizacion
         PeldenixVentana.Cerrar(False, Me)
     End Sub
 
@@ -51,9 +53,12 @@ Public Class frmPopUpPedirAutorizacion
             PeldenixCargando.SetCargando(Me, "Enviando solicitud")
             Await Task.Run(Function() SocketSolicitaTransaccion.EnviarMensajeAsync(UsuariosDisponibles, resultado.Item2.Secuencial))
             PeldenixCargando.RemoveCargando(Me)
+            ' The pop-up stays open until the reply arrives or the user cancels.
+            AdvertenciaAutorizacion()
+        Else
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
-        ' The pop-up stays open until the reply arrives or the user cancels.
-        AdvertenciaAutorizacion()
     End Sub
 
     Private Function GetDatosSolicitud() As SolicitaPermisoTransaccion
