@@ -17,8 +17,9 @@ Partial Public Class InfoPanel
         Set(value As InlineCollection)
             ' Whatever lines were there before are dropped, so the text shows only the given
             ' inlines.
+            Dim lineas As New List(Of Inline)(value)
             lbTexto.Inlines.Clear()
-            lbTexto.Inlines.AddRange(value)
+            lbTexto.Inlines.AddRange(lineas)
         End Set
     End Property
 
