@@ -66,7 +66,7 @@ Public Class LoginController
                                           parametrosConexion As ResponseParametros)
         Try
             If Not String.IsNullOrWhiteSpace(servidor) OrElse Not String.IsNullOrWhiteSpace(instancia) Then
-                Parametros.ServidorBaseDatos = servidor & "\" & instancia
+                Parametros.ServidorBaseDatos = If(String.IsNullOrWhiteSpace(instancia), servidor, servidor & "\" & instancia)
             Else
                 Parametros.ServidorBaseDatos = token.Servidor
             End If
