@@ -38,11 +38,12 @@ Public Module Parametros
         If String.Equals(canal, "peldenix", StringComparison.OrdinalIgnoreCase) Then
             EmpresaApiUrl = "empresa.servidor-sql.example"
             EmpresaSqlServer = "empresa.servidor-sql.example\PELDENIX2025"
+            ModoEmpresaEditable = False
         ElseIf String.Equals(canal, "electro", StringComparison.OrdinalIgnoreCase) Then
             EmpresaApiUrl = "servidor-canal.example/Samitapi"
             EmpresaSqlServer = "servidor-canal.example\PELDENIX2025"
-            ' Only this branch sets ModoEmpresaEditable. The other channel leaves it as it was, so
-            ' switching channels later does not clear it.
+            ' Only this channel is editable. The other channel clears ModoEmpresaEditable, so
+            ' switching channels later resets it.
             ModoEmpresaEditable = True
         Else
             Return False
