@@ -11,6 +11,7 @@ Public Class PeldenixBoton
     Inherits UserControl
 
     Private tooltipTimer As DispatcherTimer
+    Private ventanaAtajo As Window
 
     Public Shared ReadOnly Texto1Property As DependencyProperty =
         DependencyProperty.Register("Texto1", GetType(String), GetType(PeldenixBoton))
@@ -156,6 +157,7 @@ Public Class PeldenixBoton
             AddHandler ventana.KeyDown, AddressOf ManejarAtajo
             RemoveHandler Me.Unloaded, AddressOf OnControlUnloaded
             AddHandler Me.Unloaded, AddressOf OnControlUnloaded
+            ventanaAtajo = ventana
         End If
 
         ' Aplicar borde definido por el usuario (si existe)
@@ -167,9 +169,10 @@ Public Class PeldenixBoton
     End Sub
 
     Private Sub OnControlUnloaded(sender As Object, e As RoutedEventArgs)
-        Dim ventana = Window.GetWindow(Me)
+        Dim ventana = ventanaAtajo
         If ventana IsNot Nothing Then
             RemoveHandler ventana.KeyDown, AddressOf ManejarAtajo
+            ventanaAtajo = Nothing
         End If
     End Sub
 
@@ -187,14 +190,13 @@ Public Class PeldenixBoton
         Dim usarShift = partes.Contains("SHIFT")
         Dim teclaStr = partes.Last()
 
-        ' A shortcut that lists several modifiers matches when any one of them is held, so
-        ' "CTRL+SHIFT+S" also fires on Ctrl+S alone. A shortcut with no modifiers fires only when
+        ' Ctrl, Alt and Shift must be held exactly as the shortcut lists them, so
+        ' "CTRL+SHIFT+S" does not fire on Ctrl+S alone. A shortcut with no modifiers fires only when
         ' none are held.
         Dim modOk = (
-            (Keyboard.Modifiers = ModifierKeys.None AndAlso Not usarCtrl AndAlso Not usarAlt AndAlso Not usarShift) OrElse
-        (usarCtrl AndAlso (Keyboard.Modifiers And ModifierKeys.Control) <> 0) OrElse
-        (usarAlt AndAlso (Keyboard.Modifiers And ModifierKeys.Alt) <> 0) OrElse
-        (usarShift AndAlso (Keyboard.Modifiers And ModifierKeys.Shift) <> 0)
+            (((Keyboard.Modifiers And ModifierKeys.Control) <> 0) = usarCtrl) AndAlso
+        (((Keyboard.Modifiers And ModifierKeys.Alt) <> 0) = usarAlt) AndAlso
+        (((Keyboard.Modifiers And ModifierKeys.Shift) <> 0) = usarShift)
     )
 
         If Not modOk Then Return
