@@ -1075,7 +1075,7 @@ Public Class PeldenixBusq
                 Exit Sub 'Solo se validan los Campos Númericos
             End If
 
-            If CDbl(ValordelControl) < CDbl(_ValorMinimo) Or CDbl(ValordelControl) > CDbl(_ValorMaximo) Then
+            If IsNumeric(ValordelControl) AndAlso (CDbl(ValordelControl) < CDbl(_ValorMinimo) Or CDbl(ValordelControl) > CDbl(_ValorMaximo)) Then
                 Texto.Focus()
                 ' With limits 1 and 100 under en-US formatting, the tip reads "Debe digitar
                 ' Valores entre 1.00 Y 100.00".
