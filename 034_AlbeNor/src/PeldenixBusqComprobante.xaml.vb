@@ -294,8 +294,8 @@ Partial Public Class PeldenixBusqComprobante
 	End Sub
 	''' <summary>
 	''' Types load before vouchers. ControlCargado is set last, so property changes made earlier
-	''' do not start a second load. If anything throws, the error is swallowed and the control
-	''' is neither marked loaded nor attached to the observable.
+	''' do not start a second load. If anything throws, the error is shown and the control
+	''' is marked loaded but not attached to the observable.
 	''' </summary>
 	Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
 		Try
@@ -309,7 +309,8 @@ Partial Public Class PeldenixBusqComprobante
 			Observable.Attach(Me)
 			ControlCargado = True
 		Catch ex As Exception
-
+			ControlCargado = True
+			PeldenixMensaje.Mostrar(ex.Message, "Error consultando los tipos de comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
 		End Try
 	End Sub
 	''' <summary>
@@ -392,7 +393,7 @@ LblRecargaTipo: RecargaPendiente = False
 			' same TipoComprobante.
 			VerificarDatosComprobantes()
 		Catch ex As Exception
-
+			PeldenixMensaje.Mostrar(ex.Message, "Error consultando los comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
 		Finally
 			' Cleared even when a load throws; otherwise every later TipoComprobante change
 			' would only set RecargaPendiente and never load.
