@@ -44,7 +44,7 @@ Public Class PeldenixBusquedaMultiple
             If NoDefinido Then 'Si la columna no esta definida se toman las columnas por defecto del dato
                 If Not IsNothing(Datos) Then
                     For Each dato As PropertyInfo In Datos(0).GetType.GetProperties
-                        Dim columna As New ColumnaGrilla
+                        Dim columna As ColumnaGrilla = If(dato.Name = "Seleccionar", ObtenerColumna(), New ColumnaGrilla)
                         columna.Dato = dato.Name
                         columna.Titulo = dato.Name
                         Columnas.Add(columna)
@@ -66,8 +66,8 @@ Public Class PeldenixBusquedaMultiple
                     Dim lista As List(Of Object) = Datos.Cast(Of Object).ToList()
                     Dim Resultado As New List(Of Object)
                     For Each item In lista
-                        ' First throws when no property is named ColumnaValor. The empty Catch
-                        ' then ends the load without the refresh and focus steps.
+                        ' First throws when no property is named ColumnaValor. The Catch then
+                        ' reports the error and ends the load without the refresh and focus steps.
                         Dim prop As PropertyInfo = item.GetType().GetProperties().First(Function(c) c.Name = ColumnaValor)
                         If prop.GetValue(item).ToString().StartsWith(Filtro) Then
                             Resultado.Add(item)
@@ -101,7 +101,7 @@ Public Class PeldenixBusquedaMultiple
                             Dim valor = valorProperty.GetValue(item)
                             ' Both sides are compared through ToString, so preselected codes match
                             ' values of any type.
-                            item.Seleccionar = ListaItemsSeleccionados.Cast(Of Object).Any(Function(x) x.ToString() = valor.ToString())
+                            item.Seleccionar = valor IsNot Nothing AndAlso ListaItemsSeleccionados.Cast(Of Object).Any(Function(x) x.ToString() = valor.ToString())
                         End If
                     Next
                 End If
@@ -112,7 +112,7 @@ Public Class PeldenixBusquedaMultiple
             gridDatos.Focus()
             gridDatos.EnfocarPrimerItem()
         Catch ex As Exception
-
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR")
         End Try
     End Sub
 
@@ -136,10 +136,16 @@ Public Class PeldenixBusquedaMultiple
 
         ' A default filter of "0" is treated as no filter.
         If filtroDefecto = "0" Then filtroDefecto = Nothing
-        columnas.Add(ObtenerColumna())
+        Dim columnasBusqueda As New ListaColumnaGrilla
+        If columnas IsNot Nothing Then
+            For Each col As ColumnaGrilla In columnas
+                columnasBusqueda.Add(col)
+            Next
+        End If
+        If columnasBusqueda.Count > 0 Then columnasBusqueda.Add(ObtenerColumna())
         ' The grid gets copies, so ticking rows does not change the caller's objects.
         vbusqueda.Datos = CloneList(datos)
-        vbusqueda.Columnas = columnas
+        vbusqueda.Columnas = columnasBusqueda
         vbusqueda.Filtro = filtroDefecto
         vbusqueda.ColumnasFiltro = columnasFiltro
         vbusqueda.ColumnaValor = columnaCodigo
@@ -223,7 +229,7 @@ Public Class PeldenixBusquedaMultiple
         Dim Cadena As String
 
         If Not confirma Then
-            Cadena = String.Join(";", ListaItemsSeleccionados.Cast(Of Object).Select(Function(x) x.ToString()))
+            Cadena = If(ListaItemsSeleccionados Is Nothing, "", String.Join(";", ListaItemsSeleccionados.Cast(Of Object).Select(Function(x) x.ToString())))
         Else
             gridDatos.RefrescarDatos()
             If gridDatos.Datos Is Nothing Then
