@@ -83,8 +83,8 @@ Partial Public Class PeldenixModulo
                 Next
 
                 'Actualizamos la Fecha de Sync de la Tabla de Auditoria
-                If ActualizoRegistrosEliminados = True Then
-                    ' The sync date moves to now only when at least one local row was deleted.
+                If ActualizoRegistrosEliminados = True OrElse ResRegistrosAuditoria Is Nothing Then
+                    ' The sync date moves to now when at least one local row was deleted or no row was stored.
                     ' Otherwise the row read at the start is saved back unchanged.
                     ResRegistrosAuditoria = New BdLocalTablas With {.id = IdAuditoria, .FechaUltSincronizacion = Now, .FechaUltIntentoSincronizacion = Now, .NombreTabla = "AuditoriaEliminados"}
                 End If
@@ -93,8 +93,12 @@ Partial Public Class PeldenixModulo
                 Dim ResActualizaLogs As BdLocalTablas = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas").FirstOrDefault(Function(x) x.id = IdAuditoria)
                 If ResActualizaLogs Is Nothing Then
                     ' First run with no stored audit row: both dates take the server's
-                    ' FechaActualiza.
-                    ResRegistrosAuditoria = New BdLocalTablas With {.id = IdAuditoria, .FechaUltSincronizacion = DatosConsultas.FechaActualiza, .FechaUltIntentoSincronizacion = DatosConsultas.FechaActualiza, .NombreTabla = "AuditoriaEliminados"}
+                    ' FechaActualiza, or now when the server gave no data.
+                    ResRegistrosAuditoria = New BdLocalTablas With {.id = IdAuditoria, .FechaUltSincronizacion = Now, .FechaUltIntentoSincronizacion = Now, .NombreTabla = "AuditoriaEliminados"}
+                    If DatosConsultas IsNot Nothing Then
+                        ResRegistrosAuditoria.FechaUltSincronizacion = DatosConsultas.FechaActualiza
+                        ResRegistrosAuditoria.FechaUltIntentoSincronizacion = DatosConsultas.FechaActualiza
+                    End If
                 Else
                     ' No deletions came back: keep the last sync date and record only the attempt
                     ' time, so the next query covers the same window again.
