@@ -82,7 +82,7 @@ Public Class ListaColumnaVGrid
     Public Function Add(value As Object) As Integer Implements IList.Add
         _listaInterna.Add(CType(value, ColumnaVGrid))
         RaiseEvent CambioLista(Me, Nothing)
-        Return Nothing
+        Return _listaInterna.Count - 1
     End Function
 
     Public Function Contains(value As Object) As Boolean Implements IList.Contains
