@@ -156,12 +156,26 @@ Public Class PeldenixVerticalGrid
             If prop Is Nothing OrElse Not prop.CanWrite Then Continue For
 
             Dim raw As Object = def.ValorInicial
-            raw = NormalizarValorInicial(prop.PropertyType, def, raw)
+            raw = ConvertirValor(prop.PropertyType, NormalizarValorInicial(prop.PropertyType, def, raw))
 
             If raw IsNot Nothing Then prop.SetValue(instancia, raw)
 
         Next
         Return instancia
+    End Function
+
+    Private Function ConvertirValor(propType As Type, texto As String) As Object
+        If propType Is GetType(String) OrElse propType Is GetType(Object) Then Return texto
+        Dim destino As Type = If(Nullable.GetUnderlyingType(propType), propType)
+        If String.IsNullOrEmpty(texto) Then Return Nothing
+        Dim dt As Date
+        If destino Is GetType(Date) AndAlso Date.TryParseExact(texto, "dd/MM/yyyy", CultureInfo.CurrentCulture, DateTimeStyles.None, dt) Then Return dt
+        Dim n As Decimal
+        If destino IsNot GetType(Boolean) AndAlso destino IsNot GetType(Date) AndAlso
+            Decimal.TryParse(texto, NumberStyles.Number, CultureInfo.InvariantCulture, n) Then
+            Return Convert.ChangeType(n, destino, CultureInfo.InvariantCulture)
+        End If
+        Return Convert.ChangeType(texto, destino, CultureInfo.InvariantCulture)
     End Function
 
     Private Function NormalizarValorInicial(propType As Type,
