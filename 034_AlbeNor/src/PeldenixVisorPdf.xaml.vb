@@ -121,7 +121,7 @@ Public Class PeldenixVisorPdf
     Private Async Sub CargarPdf(url As String, Optional dataBytes As Byte() = Nothing)
         Try
             If dataBytes Is Nothing Then
-                Dim cliente As New WebClient
+                Using cliente As New WebClient
                 PeldenixCargando.SetCargando(Me, "Cargando documento...")
                 Dim descarga = cliente.DownloadDataTaskAsync(url)
                 ' Whichever task ends first wins. After 10,000 ms without data the panel reports a
@@ -133,10 +133,12 @@ Public Class PeldenixVisorPdf
                     ' below handles it.
                     dataBytes = descarga.Result
                 Else
+                    cliente.CancelAsync()
                     PeldenixMensaje.Mostrar("(TimeOut) La Dian no respondió.", "Error Consultando Documento", MessageBoxButton.OK, MessageBoxImage.Error)
                     PeldenixVentana.Cerrar(Nothing, Me)
                     Exit Sub
                 End If
+                End Using
             End If
 
             If EsPdf(dataBytes) Then
