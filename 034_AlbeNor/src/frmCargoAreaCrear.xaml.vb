@@ -402,6 +402,7 @@ Public Class frmCargoAreaCrear
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If Not CargoForm Then
+            CargoForm = True
             CargarImagenesFormulario()
             CrearGrillaCargos()
             CrearGrillAreas()
