@@ -152,7 +152,7 @@ Public Class frmCarteraLiviana
 
     Private Sub FiltrarLista()
         ' Selection changes that arrive before the first load finishes are ignored, because the
-        ' grid has no columns or data yet. The flag is only set at the end of UserControl_Loaded.
+        ' grid has no columns or data yet. The flag is set when UserControl_Loaded ends, even after an error.
         If cargoForm Then
             Dim filtro As String = ""
 
@@ -165,7 +165,7 @@ Public Class frmCarteraLiviana
 
             If chbNoVencidas.Seleccionado Then
                 If Not String.IsNullOrWhiteSpace(filtro) Then filtro &= " OR "
-                filtro &= "(([DiasMora] <= 0) AND ([Saldo] >= 0))"
+                filtro &= "(([DiasMora] <= 0) AND ([Saldo] > -1))"
             End If
 
             ' This clause and the orange format condition both use Saldo <= -1. Change them
@@ -215,7 +215,9 @@ Public Class frmCarteraLiviana
 
             End If
         Catch ex As Exception
-
+            PeldenixCargando.RemoveCargando(Me)
+            cargoForm = True
+            PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
     End Sub
