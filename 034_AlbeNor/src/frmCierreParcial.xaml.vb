@@ -518,9 +518,9 @@ Public Class frmCierreParcial
                         ' Nothing above, so dereferencing them here is covered.
                         resultadoApi = Await Task.Run(Function() ApiGeneral.EjecutarCierrePrueba(RegistroCierreActual, CBool(SacarTercerosRelevantes), False, False, True, True, True, True, True, NitCierre.Identificacion, OficinasCierre, CentroCosto, CuentaUtilidad.Codigo, CuentaPerdidaUtilidad.Codigo))
 
-                        TabOpcionesCierreDefinitivo.IsEnabled = True
                         DetenerActualizacionEstados()
                     End If
+                    TabOpcionesCierreDefinitivo.IsEnabled = True
                 End If
             Else
                 HayError = Await RevisarCuentas()
