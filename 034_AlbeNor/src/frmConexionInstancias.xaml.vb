@@ -69,9 +69,9 @@ Public Class frmConexionInstancias
         If txbNombreInstancia.ValordelControl.Trim() <> "" Then
             Dim ListaServidores As Object = GetAllSettings("PeldenixSQL", claveServers)
             If Not IsNothing(ListaServidores) Then
-                ' The duplicate search runs only when UBound > 0, that is, with two or more stored
+                ' The duplicate search runs when UBound >= 0, that is, with one or more stored
                 ' servers.
-                If UBound(ListaServidores) > 0 Then
+                If UBound(ListaServidores) >= 0 Then
                     For Index As Integer = LBound(ListaServidores) To UBound(ListaServidores)
                         If ListaServidores(Index, 1) = NewServidor Then
                             Existe = True
