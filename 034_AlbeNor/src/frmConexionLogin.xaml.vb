@@ -136,6 +136,8 @@ Public Class frmConexionLogin
                 End If
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
+            AlbeNor.PeldenixMensaje.Mostrar(ex.Message, "Error al Validar Credenciales", MessageBoxButton.OK, MessageBoxImage.Error)
             Return False
         Finally
             Me.btnSiguiente.IsEnabled = True
