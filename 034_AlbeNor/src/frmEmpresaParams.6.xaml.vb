@@ -41,6 +41,7 @@ Partial Public Class frmEmpresaParams
                 Return True
             End If
         Catch ex As Exception
+            System.Windows.MessageBox.Show(ex.Message)
             Return False
         End Try
     End Function
