@@ -175,6 +175,7 @@ Partial Public Class frmEmpresaParams
         txbNombreLocal.ValordelControl = ""
         txbCentavosEnLetras.ValordelControl = ""
         txbComplemento.ValordelControl = ""
+        txbFormatoMoneda.ValordelControl = ""
 
         ' A new instance keeps GetDivisa from writing over the currency shown before.
         DivisaActual = New BelneLio.Divisa
