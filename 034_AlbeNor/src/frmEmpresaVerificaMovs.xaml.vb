@@ -37,7 +37,7 @@ Public Class frmEmpresaVerificaMovs
     Private Sub CrearColumnasCuenta()
         Dim lcs As New ListaColumnaGrilla From {
             New ColumnaGrilla With {.Dato = NameOf(MovimientoInconsistente.IdCuenta), .Titulo = "Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-            New ColumnaGrilla With {.Dato = NameOf(MovimientoInconsistente.NomCuenta), .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
+            New ColumnaGrilla With {.Dato = NameOf(MovimientoInconsistente.NomCuenta), .Titulo = "Nombre Cuenta", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left, .AutoAncho = True},
             New ColumnaGrilla With {.Dato = NameOf(MovimientoInconsistente.CantidadMovs), .Titulo = "Cantidad Movs.", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right}
         }
 
@@ -62,6 +62,7 @@ Public Class frmEmpresaVerificaMovs
                 Movimiento.CantidadMovs = Gr.Count()
                 ListaCuentas.Add(Movimiento)
             Next
+            gridMovimientos.Datos = Nothing
             gridCuentas.Datos = ListaCuentas
         Else
             ' Both grids are cleared so entries from before an update do not stay on screen after
@@ -155,6 +156,10 @@ Public Class frmEmpresaVerificaMovs
 
         Dim CuentaNueva As String = txbCuentaNueva.ValordelControl
         Dim FilaMovSelect As MovimientoInconsistente = gridCuentas.ItemSeleccionado
+        If IsNothing(FilaMovSelect) Then
+            PeldenixMensaje.Mostrar("No se ha seleccionado la cuenta a Actualizar", "Error", MessageBoxButton.OK, MessageBoxImage.Information)
+            Return
+        End If
 
         ' A blank or whitespace target stops before any confirmation or server call.
         If Not String.IsNullOrWhiteSpace(CuentaNueva) Then
