@@ -392,7 +392,7 @@ Public Class frmImportarAsistente
             Case AlbeNor.FormatoColumna.Booleano
                 Return "Ingrese 0 o 1"
             Case AlbeNor.FormatoColumna.Texto
-                If columna.ListaValidaTexto IsNot Nothing Then
+                If columna.ListaValidaTexto IsNot Nothing AndAlso columna.ListaValidaTexto.Length > 0 Then
                     Return $"Seleccione: {String.Join(", ", columna.ListaValidaTexto)}"
                 End If
                 Return $"Máximo {columna.MaximoLargo} caracteres"
@@ -417,7 +417,7 @@ Public Class frmImportarAsistente
         }
         If dlFile.ShowDialog = Forms.DialogResult.OK Then
             Try
-                Dim workbook = New DevExpress.Spreadsheet.Workbook()
+                Using workbook = New DevExpress.Spreadsheet.Workbook()
                 workbook.LoadDocument(dlFile.FileName)
                 Dim worksheet As DevExpress.Spreadsheet.Worksheet = workbook.Worksheets(0)
                 ' The sheet name is the marker that the file came from this template for this
@@ -435,6 +435,7 @@ Public Class frmImportarAsistente
                 ' ValidaFormatoExcel fills ErrorValidacion in place and returns the same table.
                 Me.ListaDatos = ValidaFormatoExcel(tabla)
                 Me.gridListaImportar.Datos = Me.ListaDatos
+                End Using
             Catch ex As Exception
                 PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Hand)
             End Try
@@ -581,7 +582,7 @@ Public Class frmImportarAsistente
             If tipoDestino Is GetType(Decimal) Then Return Decimal.Parse(texto)
             ' Date is DateTime in VB, so this matches the DateTime type declared for Fecha.
             If tipoDestino Is GetType(Date) Then Return Date.Parse(texto)
-            If tipoDestino Is GetType(Boolean) Then Return Boolean.Parse(texto)
+            If tipoDestino Is GetType(Boolean) Then Return StringABooleano(texto)
             Return texto
         Catch
             ' Any parse failure yields DBNull instead of an exception.

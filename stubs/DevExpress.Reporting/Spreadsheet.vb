@@ -33,6 +33,7 @@ Namespace DevExpress.Spreadsheet
     End Class
 
     Public Class Workbook
+        Implements IDisposable
         Public Sub New()
             Worksheets.Add()
         End Sub
@@ -44,6 +45,8 @@ Namespace DevExpress.Spreadsheet
         Public Sub EndUpdate()
         End Sub
         Public Sub SaveDocument(fileName As String, format As DocumentFormat)
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
         Public Sub LoadDocument(fileName As String)
             Worksheets.Clear()
