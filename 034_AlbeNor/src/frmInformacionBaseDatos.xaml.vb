@@ -61,6 +61,7 @@ Public Class frmInformacionBaseDatos
 
     Private Sub ItemEnfocado()
         Dim bd As InformacionBD = CType(Me.GridBaseDatos.ItemSeleccionado, InformacionBD)
+        Me.btnLiberarEspacio.Visibility = Visibility.Collapsed
 
         If Not IsNothing(bd) Then
             Dim _bdNombre As String = bd.NombreBD
@@ -82,6 +83,7 @@ Public Class frmInformacionBaseDatos
     Private Async Sub BtnLiberarEspacio_Click(sender As Object, e As RoutedEventArgs)
 
         Dim _baseDatos As InformacionBD = DirectCast(Me.GridBaseDatos.ItemSeleccionado, InformacionBD)
+        If IsNothing(_baseDatos) Then Exit Sub
 
         If Debugger.IsAttached Then
             Await LiberarEspacioBaseDatos(_baseDatos)
