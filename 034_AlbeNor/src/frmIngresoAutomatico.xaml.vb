@@ -145,10 +145,10 @@ Public Class frmIngresoAutomatico
     End Sub
 
     Private Sub CancelarEspera(cerrarVentana As Boolean)
-        ' This does nothing once the countdown has ended or been cancelled, so cancelling can
-        ' never interrupt a connection already in progress.
-        If IsNothing(CuentaRegresiva) OrElse Not CuentaRegresiva.Activa Then Exit Sub
-        CuentaRegresiva.Cancelar()
+        ' This does nothing once the connection has started, so cancelling can never
+        ' interrupt a connection already in progress.
+        If Bloqueado Then Exit Sub
+        If Not IsNothing(CuentaRegresiva) AndAlso CuentaRegresiva.Activa Then CuentaRegresiva.Cancelar()
         If cerrarVentana Then Abandonar("")
     End Sub
 
