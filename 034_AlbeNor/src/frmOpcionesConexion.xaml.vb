@@ -223,7 +223,7 @@ Partial Public Class frmOpcionesConexion
             RegistroWindows.Inicio.UsarAnimaciones = CBool(gridConfiguraciones.GetValor(Of String)("UsarAnimaciones"))
 
         Catch ex As Exception
-
+            System.Windows.MessageBox.Show("No se pudieron guardar todas las configuraciones: " & ex.Message, "Opciones de conexión", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         ' Runs after the Try, so it runs even when a save step throws. Rebuilding the grid from
         ' the stored values shows what was actually written; if an assignment failed partway, the
