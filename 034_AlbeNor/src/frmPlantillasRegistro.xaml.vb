@@ -141,9 +141,10 @@ Public Class frmPlantillasRegistro
             SetObjeto(PlantillaActual)
             PeldenixCargando.SetCargando(Me, "Cargando Plantilla...")
             Try
-                Dim wc = New WebClient()
+                Using wc = New WebClient()
                 Dim imageBytes = Await Task.Run(Function() wc.DownloadData(Api.HttpUrlServidor & "/Media/GetImage.ashx" & "?tipo=" & "plantillaMarcaAgua" & "&id=" & PlantillaActual.Secuencial & "&token=" & Api.Token))
                 PlantillaActual.MarcaAgua = imageBytes
+                End Using
             Catch
             End Try
             PeldenixCargando.RemoveCargando(Me)
