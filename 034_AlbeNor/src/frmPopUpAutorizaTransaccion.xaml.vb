@@ -87,6 +87,9 @@ Public Class frmPopUpAutorizaTransaccion
     Public Async Sub EnviarRespuesta(respuesta As String)
         PeldenixCargando.SetCargando(Me, "Enviando Respuesta")
 
+        Dim estadoAnterior = DatosTransaccionAutorizar.Estado
+        Dim codigoAutorizaAnterior = DatosTransaccionAutorizar.CodigoUsuarioAutoriza
+        Dim nombreAutorizaAnterior = DatosTransaccionAutorizar.NombreUsuarioAutoriza
         Dim datosNuevos = GetDatosNuevosTransaccion(respuesta)
         Dim result = Await Task.Run(Function()
                                         Return ApiGeneral.SetRespuestaSolicitudTransaccion(datosNuevos)
@@ -96,9 +99,16 @@ Public Class frmPopUpAutorizaTransaccion
             ' The requester is told of the decision only after the server stores it, and gets the
             ' same "True"/"False" text used to choose the state.
             Await SocketSolicitaTransaccion.EnviaRespuestaTransaccionAsync(DatosTransaccionAutorizar.CodigoUsuario, respuesta)
+        Else
+            DatosTransaccionAutorizar.Estado = estadoAnterior
+            DatosTransaccionAutorizar.CodigoUsuarioAutoriza = codigoAutorizaAnterior
+            DatosTransaccionAutorizar.NombreUsuarioAutoriza = nombreAutorizaAnterior
+            PeldenixCargando.RemoveCargando(Me)
+            PeldenixMensaje.Mostrar(result.DetalleTexto(), "Error", MessageBoxButton.OK)
+            Return
         End If
 
-        ' The pop-up closes whether or not the store succeeded.
+        ' The pop-up closes once the answer is stored.
         PeldenixCargando.RemoveCargando(Me)
         PeldenixVentana.Cerrar(False, Me)
     End Sub
