@@ -40,7 +40,7 @@ Public Class frmPopUpCierreRevisaCuentas
                                                    End Function)
         PeldenixCargando.RemoveCargando(Me)
         If status.Resultado = ApiEstado.OK Then
-            PeldenixMensaje.Mostrar($"Cuentas Reparadas: {status.ObjetoRes}", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar($"Cuentas Reparadas: {status.ObjetoRes}", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Information)
             ' After a successful repair the plan is checked again, so the grid keeps only the
             ' accounts still in error.
             Await RevisarCuentas()
