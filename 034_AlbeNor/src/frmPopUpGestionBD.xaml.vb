@@ -114,6 +114,7 @@ Public Class frmPopUpGestionBD
         Dim resApi As ApiResponse = Await Task.Run(Function() ApiGeneral.SetGenerarCopiaBD(listaNombres))
         If resApi.Resultado <> ApiEstado.OK Then
             PeldenixCargando.RemoveCargando(Me)
+            ListaBdDescargar = New List(Of String)
             PeldenixMensaje.Mostrar(resApi.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             Return
         End If
@@ -125,7 +126,7 @@ Public Class frmPopUpGestionBD
             ' total comes from the selection, while the loop runs over the files the server
             ' returned.
             PeldenixCargando.SetText($"Descargando archivos...{Archivo.DatabaseName} - ({cont}/{total})", Me)
-            Dim Resultado As Boolean = Await Task.Run(Function() DescargarBD(Archivo.BackupFile))
+            Dim Resultado As Boolean = Await DescargarBD(Archivo.BackupFile)
             cont += 1
             Dim estado As String = If(Resultado, "OK", "ERROR")
             sb += $"{Archivo.BackupFile} estado: {estado}" & vbNewLine
@@ -173,7 +174,7 @@ Public Class frmPopUpGestionBD
             If Not rutaLocal.StartsWith(prefijoBase, StringComparison.OrdinalIgnoreCase) Then
                 Return False
             End If
-            If ArchivoExiste(rutaOrigen) Then
+            If Await Task.Run(Function() ArchivoExiste(rutaOrigen)) Then
                 Dim request = CType(FtpWebRequest.Create(rutaOrigen), FtpWebRequest)
                 request.Credentials = New NetworkCredential(ftpUsuario, ftpPassword)
                 request.Method = WebRequestMethods.Ftp.DownloadFile
