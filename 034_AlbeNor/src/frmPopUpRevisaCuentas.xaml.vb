@@ -95,7 +95,7 @@ Public Class frmPopUpRevisaCuentas
         PeldenixCargando.RemoveCargando(Me)
         If rp.Resultado = ApiEstado.Ok Then
             PeldenixMensaje.Mostrar(rp.ObjetoRes, "Mensaje",
-                                 MessageBoxButton.OK, MessageBoxImage.Error)
+                                 MessageBoxButton.OK, MessageBoxImage.Information)
             Await VerificaCuentas()
         Else
             PeldenixMensaje.Mostrar(rp.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
