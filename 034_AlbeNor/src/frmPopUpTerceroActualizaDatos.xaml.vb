@@ -171,7 +171,7 @@ Partial Public Class frmPopUpTerceroActualizaDatos
         AddHandler formImportar.ConfirmaImportacion, AddressOf Me.FrmImportar_ConfirmaImportacion
         ' After Limpiar, Columnas is an empty list, so this blocks importing until a field is
         ' ticked again.
-        If gridTercerosActualizar.Columnas.Count > 0 Then
+        If gridTercerosActualizar.Columnas.Count > 0 AndAlso (rbtPerfilRetencion.IsChecked = True OrElse rbtCargo.IsChecked = True OrElse rbtArea.IsChecked = True OrElse rbtVendedor.IsChecked = True) Then
             formImportar.ListaColumnas = gridTercerosActualizar.Columnas
             PeldenixVentana.Mostrar(formImportar, "Importar Terceros", Me, 450, 800, False, False, 0D, , 0, 0, 0)
         Else
@@ -288,9 +288,14 @@ Partial Public Class frmPopUpTerceroActualizaDatos
                 PeldenixVentana.Cerrar(True, Me)
             Else
                 ' On a non-OK result, ObjetoRes is read as a JSON list of Cliente. That list
-                ' replaces the grid contents, so only the returned rows remain visible.
-                Dim listaResp = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of Cliente))(respuesta.Item1.ObjetoRes.ToString)
-                Me.gridTercerosActualizar.Datos = listaResp
+                ' replaces the grid contents, so only the returned rows remain visible. When it is
+                ' no such list, its text (or the error detail, if it is Nothing) is shown instead.
+                Try
+                    Dim listaResp = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of Cliente))(respuesta.Item1.ObjetoRes.ToString)
+                    Me.gridTercerosActualizar.Datos = listaResp
+                Catch ex As Exception
+                    PeldenixMensaje.Mostrar(If(respuesta.Item1.ObjetoRes?.ToString(), respuesta.Item2), "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
+                End Try
             End If
         Else
             PeldenixMensaje.Mostrar("No hay elementos para actualizar", "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
