@@ -25,11 +25,11 @@ Public Class frmPopUpVersionTablas
         columnas.Add(New ColumnaGrilla With {
             .Dato = "Comando",
             .Titulo = "Comando Error",
-            .TipoDato = TipoDatoGrilla.FechaHora})
+            .TipoDato = TipoDatoGrilla.Texto})
         columnas.Add(New ColumnaGrilla With {
             .Dato = "MensajeError",
             .Titulo = "MensajeError",
-            .TipoDato = TipoDatoGrilla.FechaHora})
+            .TipoDato = TipoDatoGrilla.Texto})
         GridTablasVersion.Columnas = columnas
     End Sub
 
@@ -131,6 +131,9 @@ Public Class frmPopUpVersionTablas
             PeldenixCargando.SetCargando(Me, "Validando Campos de la tabla")
             resultadoValidacion = Await Task.Run(Function() BelneLio.ApiGeneral.ValidarCamposTabla(version.Nombre))
             PeldenixCargando.RemoveCargando(Me)
+            If resultadoValidacion.Resultado <> VelraRo.ApiEstado.Ok Then
+                PeldenixMensaje.Mostrar(resultadoValidacion.DetalleTexto(), "Error validando campos", MessageBoxButton.OK, MessageBoxImage.Error)
+            End If
             ' Reloads from the service and reapplies the filter so the revalidated table shows its
             ' current version and error fields.
             Await CargarTablasLocales()
