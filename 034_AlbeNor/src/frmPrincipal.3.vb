@@ -49,6 +49,7 @@ Partial Public Class frmPrincipal
                     ' changed.
                     Observable.Notify(TiposEventosObservables.CargarReportesRelacionados)
                 Else
+                    Parametros.DatosSesionToken.FechaTrabajo = fechaanterior
                     PeldenixMensaje.Mostrar(resp.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 End If
             End If
@@ -102,6 +103,9 @@ Partial Public Class frmPrincipal
                     PeldenixCargando.SetCargando(Me, "Renovando Token")
                     Dim resp2 = Await RenovarToken()
                     PeldenixCargando.RemoveCargando(Me)
+                    If resp2.Resultado <> 0 Then
+                        PeldenixMensaje.Mostrar(resp2.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+                    End If
                 Else
                     PeldenixMensaje.Mostrar(resp.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 End If
@@ -164,6 +168,7 @@ Partial Public Class frmPrincipal
                 VentanaActual.Close()
             End If
         Catch ex As Exception
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
         End Try
     End Sub
 End Class
