@@ -181,7 +181,7 @@ Partial Public Class frmPrincipal
 
                 Dim TempListadoMenus As List(Of PeldenixMenu) = categoria.ListaMenus
                 For Each palabra In listadoBusqueda
-                    TempListadoMenus = TempListadoMenus.Where(Function(m) (m.Titulo.ToLower.Contains(palabra))).ToList
+                    TempListadoMenus = TempListadoMenus.Where(Function(m) (Helpers.QuitarAcentos(m.Titulo.ToLower).Contains(palabra))).ToList
                 Next
                 For Each menu In TempListadoMenus
                     ' CrearMenuGenerales reads menu.Modulo.Id, so Categoria and Modulo must be set
@@ -467,15 +467,17 @@ Partial Public Class frmPrincipal
 
 #Region "backup Menus Recientes"
     ''' <summary>
-    ''' Never returns Nothing. A missing file, a read or parse error, or a null result all yield an
-    ''' empty list.
+    ''' A missing file, a read or parse error, or a null result all yield an empty list, except
+    ''' that with errorLecturaDaNothing a read error (file locked or denied) returns Nothing.
     ''' </summary>
-    Private Function LeerMenusRecientesDeDisco() As List(Of PeldenixMenuRecientes)
+    Private Function LeerMenusRecientesDeDisco(Optional errorLecturaDaNothing As Boolean = False) As List(Of PeldenixMenuRecientes)
         Try
             If File.Exists(ArchivoBackup) Then
                 Dim menus = JsonConvert.DeserializeObject(Of List(Of PeldenixMenuRecientes))(File.ReadAllText(ArchivoBackup))
                 If menus IsNot Nothing Then Return menus
             End If
+        Catch ex As Exception When errorLecturaDaNothing AndAlso (TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException)
+            Return Nothing
         Catch ex As Exception
         End Try
         Return New List(Of PeldenixMenuRecientes)()
@@ -485,7 +487,9 @@ Partial Public Class frmPrincipal
     ''' next search rebuild the recents panel.
     ''' </summary>
     Private Sub SalvarMenusRecientesADisco(Optional Datos As PeldenixMenu = Nothing)
-        Dim menusRecientes As List(Of PeldenixMenuRecientes) = LeerMenusRecientesDeDisco()
+        ' A file that cannot be read now is left as it is, so its stored recents are not erased.
+        Dim menusRecientes As List(Of PeldenixMenuRecientes) = LeerMenusRecientesDeDisco(True)
+        If menusRecientes Is Nothing Then Return
 
         Try
             If Not IsNothing(Datos) Then
@@ -513,8 +517,8 @@ Partial Public Class frmPrincipal
             .Where(Function(m) m.CodigoEmpresa = Parametros.EmpresaIngreso.Codigo) _
             .ToList()
 
-        ' An entry with the same NombreCompilado is removed first so it is not listed twice.
-        RecientesEmpresas.RemoveAll(Function(m) m.NombreCompilado = menuActual.NombreCompilado)
+        ' An entry with the same Formulario and Parametro is removed first so it is not listed twice.
+        RecientesEmpresas.RemoveAll(Function(m) m.Formulario = menuActual.Formulario AndAlso m.Parametro = menuActual.Parametro)
 
         ' Index 0 is the oldest, so at most three entries per company remain. Example: [A,B,C]
         ' plus D gives [B,C,D], and [A,B,C] plus B gives [A,C,B].
@@ -540,10 +544,10 @@ Partial Public Class frmPrincipal
             ' Because the file is deleted first, the append-mode writer starts a fresh file. A
             ' failure after the delete leaves no file, and reading then returns an empty list.
             If File.Exists(ArchivoBackup) Then File.Delete(ArchivoBackup)
-            Dim ArchivoBackupMenus As New StreamWriter(ArchivoBackup, True)
-            ArchivoBackupMenus.WriteLine(texto) '' Creando contenido de archivo
-            ArchivoBackupMenus.Flush()
-            ArchivoBackupMenus.Close()
+            Using ArchivoBackupMenus As New StreamWriter(ArchivoBackup, True)
+                ArchivoBackupMenus.WriteLine(texto) '' Creando contenido de archivo
+                ArchivoBackupMenus.Flush()
+            End Using
         Catch ex As Exception
         End Try
     End Sub
