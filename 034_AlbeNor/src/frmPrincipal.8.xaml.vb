@@ -139,6 +139,8 @@ Partial Public Class frmPrincipal
             End If
             ValidarBotonConectar()
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
+            ocupadoConectando = False
             PeldenixMensaje.Mostrar(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
