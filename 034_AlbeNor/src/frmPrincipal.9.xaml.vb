@@ -137,7 +137,7 @@ Partial Public Class frmPrincipal
 								  End Try
 							  End Sub)
 		Catch ex As Exception
-			pnlMensajeSubiendoDocs.Visibility = Visibility.Collapsed
+			Dispatcher.BeginInvoke(New Action(Sub() pnlMensajeSubiendoDocs.Visibility = Visibility.Collapsed))
 		End Try
 	End Sub
 
