@@ -125,6 +125,7 @@ Partial Public Class frmRtfEditar
         shape.ShapeFormat.TextBox.Document.EndUpdateCharacters(properties)
         shape.RotationAngle = -45
         Dim textSize As System.Drawing.Size = Forms.TextRenderer.MeasureText(text, font)
+        font.Dispose()
         ' The measured pixel size is converted to document units at the control's DPI.
         shape.Size = New SizeF(DevExpress.Office.Utils.Units.PixelsToDocumentsF(textSize.Width, richEditControl.DpiX), DevExpress.Office.Utils.Units.PixelsToDocumentsF(textSize.Height, richEditControl.DpiY))
         shape.ShapeFormat.TextBox.HeightRule = TextBoxSizeRule.Auto
