@@ -241,7 +241,7 @@ Public Class frmTablasDeCatalogo
     End Sub
 
     Private Async Sub BtnAgregarCatalogo_Click(sender As Object, e As RoutedEventArgs)
-        If Not IsNothing(tablaCatalogoActual) Then
+        If Not IsNothing(tablaCatalogoActual) AndAlso listaTablas.Contains(tablaCatalogoActual) Then
             Dim valorTabla = GetTablaValor()
             If Not IsNothing(valorTabla) Then
                 PeldenixCargando.SetCargando(Me, "Guardando Catalogo")
@@ -338,10 +338,14 @@ Public Class frmTablasDeCatalogo
                 PeldenixMensaje.Mostrar("La lista de presentaciones presenta errores de Formato, ver lista de errores.", "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
             ElseIf listaImportar.Count > 0 Then
                 Dim tablaSeleccionada = DirectCast(gridTablaCatalogo.ItemSeleccionado, Tablas)
+                If IsNothing(tablaSeleccionada) Then
+                    PeldenixMensaje.Mostrar("Seleccione una tabla de catálogo antes de importar.", "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
+                    Return
+                End If
                 ' A table must be selected in the left grid, and every imported value takes its
-                ' Codigo. Codigo and Estado are upper-cased, so 'v' is saved as 'V', while Valor
-                ' is kept as typed.
-                Dim listaCatalogoImportar = listaImportar.Select(Function(item) New Catalogo With {.Tabla = tablaSeleccionada.Codigo, .Codigo = item.Codigo.ToUpper(), .Valor = item.Valor, .Estado = item.Estado.ToUpper()}).ToList()
+                ' Codigo. Codigo and Estado are trimmed and upper-cased, so ' v' is saved as 'V',
+                ' while Valor is kept as typed.
+                Dim listaCatalogoImportar = listaImportar.Select(Function(item) New Catalogo With {.Tabla = tablaSeleccionada.Codigo, .Codigo = item.Codigo.Trim().ToUpper(), .Valor = item.Valor, .Estado = item.Estado.Trim().ToUpper()}).ToList()
                 PeldenixCargando.SetCargando(formImportar, "Guardando catálogo")
                 Dim resultado As ApiResponse
                 ' Finally removes the overlay even if the save throws. The exception then reaches
