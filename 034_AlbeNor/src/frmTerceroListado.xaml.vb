@@ -19,8 +19,8 @@ Public Class frmTerceroListado
     Dim ListaPerfilesRetencion As New List(Of PerfilRetencion)
     ''' <summary>
     ''' Loaded can fire again each time the control re-enters the visual tree. This flag keeps grid
-    ''' setup, the data load and Observable.Attach to the first time only. It becomes True only
-    ''' after every load has finished.
+    ''' setup, the data load and Observable.Attach to the first time only. It becomes True as soon
+    ''' as the first load starts.
     ''' </summary>
     Dim cargoForm As Boolean
     Dim ListaTiposIdentificacion As New List(Of Catalogo)
@@ -264,6 +264,7 @@ Public Class frmTerceroListado
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If cargoForm = False Then
+            cargoForm = True
             ' Inicial form
             CrearGrillaTablaCatalogo()
             CargarImagenesBotones()
@@ -278,7 +279,6 @@ Public Class frmTerceroListado
             Await CargarPerfilesRetencion()
             PeldenixCargando.RemoveCargando(Me)
             Observable.Attach(Me)
-            cargoForm = True
         End If
     End Sub
     ''' <summary>
@@ -353,11 +353,16 @@ Public Class frmTerceroListado
     End Function
     ''' <summary>
     ''' The field and the grid are given the same list instance, so both always show the same
-    ''' records. Always returns True.
+    ''' records. On a failed response the error is shown, the previous list is kept and False is
+    ''' returned.
     ''' </summary>
     Private Async Function CargarTerceros() As Task(Of Boolean)
 
         Dim ListaRes As (ApiResponse, List(Of Cliente)) = Await Task.Run(Function() ApiGeneral.GetTercero(0L, Nothing, Nothing, TipoPersona.Todos))
+        If ListaRes.Item1.Resultado <> ApiEstado.OK Then
+            PeldenixMensaje.Mostrar(ListaRes.Item1.DetalleTexto, "Error cargando Terceros", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return False
+        End If
         ListaTerceros = ListaRes.Item2
         gridTerceros.Datos = ListaRes.Item2
         Return True
