@@ -79,6 +79,7 @@ Partial Public Class frmTerceroReg
         If cargoForm Then
             Return
         End If
+        cargoForm = True
 
         imgTercero.ShowMenu = False
         CrearGrillaGridEstablecimientosTercero()
@@ -174,7 +175,6 @@ Partial Public Class frmTerceroReg
         txbTipoIdentificacion.Enfocar()
 
         btnEliminar.Visibility = Visibility.Collapsed
-        cargoForm = True
 
         ' Attached only after every catalog has loaded.
         Observable.Attach(Me)
