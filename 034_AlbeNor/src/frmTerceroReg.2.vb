@@ -17,11 +17,19 @@ Partial Public Class frmTerceroReg
         ' The call runs on a worker thread so the screen stays responsive. The control assignment
         ' after Await needs to resume on the screen's own thread.
         Dim res = Await Task.Run(Function() ApiFacturacion.GetZonaVentas(0, True))
+        If res.Item1.Resultado <> ApiEstado.OK Then
+            PeldenixMensaje.Mostrar(res.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return False
+        End If
         txbZonaVentas.ListaDatos = res.Item2
         Return True
     End Function
     Private Async Function CargarPaises() As Task(Of Boolean)
         Dim res = Await Task.Run(Function() ApiGeneral.GetPaises(""))
+        If res.Item1.Resultado <> ApiEstado.OK Then
+            PeldenixMensaje.Mostrar(res.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return False
+        End If
         ' All four country pickers get the list from a single call.
         txbPaisJuridica.ListaDatos = res.Item2
         txbPaisExpDocumento.ListaDatos = res.Item2
