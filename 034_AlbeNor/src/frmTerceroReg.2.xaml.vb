@@ -276,7 +276,7 @@ Partial Public Class frmTerceroReg
     ''' chosen".
     ''' </summary>
     Private Function GetCadenaTipoIvaNoBaseSaludable() As String
-        If txbResponsableNoBaseSaludable.ValordelControl Is "True" Then
+        If CStr(txbResponsableNoBaseSaludable.ValordelControl) = "True" Then
             Dim listaTipoIva = ListaImpNoBaseSaludables.Where(Function(i) i.Seleccionado).Select(Function(e) e.CodIva).ToList()
             Return String.Join(",", listaTipoIva)
         Else
