@@ -130,6 +130,7 @@ Partial Public Class frmTerceroReg
             If Not IsNothing(listaDepartamentos) Then
                 txbDepartamento.ListaDatos = listaDepartamentos
             Else
+                txbDepartamento.ListaDatos = Nothing
                 txbMunicipio.ListaDatos = Nothing
             End If
 
@@ -148,6 +149,7 @@ Partial Public Class frmTerceroReg
             If Not IsNothing(listaDepartamentos) Then
                 txbDepNacimiento.ListaDatos = listaDepartamentos
             Else
+                txbDepNacimiento.ListaDatos = Nothing
                 txbMunNacimiento.ListaDatos = Nothing
             End If
         Else
@@ -164,6 +166,7 @@ Partial Public Class frmTerceroReg
             If Not IsNothing(listaDepartamentos) Then
                 txbDepResidencia.ListaDatos = listaDepartamentos
             Else
+                txbDepResidencia.ListaDatos = Nothing
                 txbMunResidencia.ListaDatos = Nothing
             End If
         Else
@@ -180,6 +183,7 @@ Partial Public Class frmTerceroReg
             If Not IsNothing(listaDepartamentos) Then
                 txbDepJuridica.ListaDatos = listaDepartamentos
             Else
+                txbDepJuridica.ListaDatos = Nothing
                 txbMunJuridica.ListaDatos = Nothing
             End If
         Else
@@ -418,7 +422,7 @@ Partial Public Class frmTerceroReg
 
 
     Private Sub txbResponsableNoBaseSaludable_ComboSelectionChanged(sender As Object, e As Windows.Controls.SelectionChangedEventArgs)
-        If txbResponsableNoBaseSaludable.ValordelControl Is "True" Then
+        If Convert.ToString(txbResponsableNoBaseSaludable.ValordelControl) = "True" Then
             GridImptosSaludables.Visibility = Visibility.Visible
         Else
             GridImptosSaludables.Visibility = Visibility.Collapsed
