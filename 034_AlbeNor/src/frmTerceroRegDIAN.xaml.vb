@@ -63,7 +63,7 @@ Public Class frmTerceroRegDIAN
     ' 🧹 Validación de entrada (KeyDown)
     Private Sub TxbNumeroIdentificacion_PresionaTecla(sender As Object, e As KeyEventArgs)
         Try
-            If Not Char.IsDigit(ChrW(e.Key)) AndAlso e.Key <> Key.Back AndAlso e.Key <> Key.Delete AndAlso e.Key <> Key.Tab Then
+            If Not ((e.Key >= Key.D0 AndAlso e.Key <= Key.D9) OrElse (e.Key >= Key.NumPad0 AndAlso e.Key <= Key.NumPad9)) AndAlso e.Key <> Key.Back AndAlso e.Key <> Key.Delete AndAlso e.Key <> Key.Tab Then
                 e.Handled = True
             End If
         Catch ex As Exception
@@ -84,6 +84,7 @@ Public Class frmTerceroRegDIAN
                 If Not IsNothing(ListaDepartamento) Then
                     cmbDepResidencia.ListaDatos = ListaDepartamento
                 Else
+                    cmbDepResidencia.ListaDatos = Nothing
                     cmbMunResidencia.ListaDatos = Nothing
                 End If
 
@@ -352,7 +353,7 @@ Public Class frmTerceroRegDIAN
         End If
 
         If Not String.IsNullOrWhiteSpace(Me.txbNumeroIdentificacion.ValordelControl) Then
-            Me.txbNumeroIdentificacion.ValordelControl = Me.DocumentoTercero
+            If Me.DocumentoTercero > 0 Then Me.txbNumeroIdentificacion.ValordelControl = Me.DocumentoTercero
             ' Once a number is present, focus moves to Save so the user can confirm straight away.
             EnfocarControlAsync(Me.btnGuardar)
         End If
@@ -362,10 +363,12 @@ Public Class frmTerceroRegDIAN
         Me.txbPrimerApellido.ValordelControl = Me.PrimerApellido
         Me.txbSegundoApellido.ValordelControl = Me.SegundoApellido
         Me.txbEmail.ValordelControl = Me.Correo
-        ' The check digit comes from DocumentoTercero, not from the text typed in the number box.
-        Me.txbDv.ValordelControl = CalculoDigitoVerificacion(Me.DocumentoTercero)
-        ' Replaces the default type set above with the TipoIdentificacion property.
-        Me.cmbTipoIdentificacion.ValordelControl = TipoIdentificacion
+        ' The check digit comes from DocumentoTercero when set, otherwise from the number box.
+        Dim numeroDv As Long = 0
+        Long.TryParse(Me.txbNumeroIdentificacion.ValordelControl, numeroDv)
+        Me.txbDv.ValordelControl = CalculoDigitoVerificacion(If(Me.DocumentoTercero > 0, Me.DocumentoTercero, numeroDv))
+        ' Replaces the default type set above with the TipoIdentificacion property, when it is set.
+        If Not String.IsNullOrWhiteSpace(TipoIdentificacion) Then Me.cmbTipoIdentificacion.ValordelControl = TipoIdentificacion
         ' Every call writes these fixed values, including after a lookup. Any address or phone
         ' typed earlier is lost.
         Me.txbDireccion.ValordelControl = "NO REGISTRADA"
@@ -567,6 +570,7 @@ Public Class frmTerceroRegDIAN
         Try
 
             Dim DOCUMENTO = Me.txbNumeroIdentificacion.ValordelControl
+            If String.IsNullOrWhiteSpace(DOCUMENTO) Then Exit Sub
 
             If Not String.IsNullOrWhiteSpace(DOCUMENTO) Then
                 ' This call runs on the UI thread. A non-numeric entry makes CLng throw, which the
