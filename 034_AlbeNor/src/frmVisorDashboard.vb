@@ -28,8 +28,8 @@ Public Class frmVisorDashboard
     ''' </summary>
     Private ParametrosActuales As Dictionary(Of String, Dictionary(Of String, Object))
     ''' <summary>
-    ''' Set only after the first list load completes, so search changes made before then do not
-    ''' repaint the tree.
+    ''' Set once the first list load has ended (even when it failed), so search changes made before
+    ''' then do not repaint the tree.
     ''' </summary>
     Private CargoForm As Boolean = False
 
@@ -221,10 +221,14 @@ Public Class frmVisorDashboard
         ' to run, and the viewer receives empty tables.
         If String.IsNullOrWhiteSpace(dashboard.DefinitionJson) Then Return Nothing
 
-        ' Any deserialization failure is swallowed and handled the same as a blank definition.
+        ' Any deserialization failure is reported to the user and then handled the same as a blank
+        ' definition.
         Try
             Return JsonConvert.DeserializeObject(Of DashDefinition)(dashboard.DefinitionJson)
-        Catch
+        Catch ex As Exception
+            PeldenixMensaje.Mostrar(
+            $"No fue posible leer la definición del dashboard: {ex.Message}",
+            "Visualizador de Dashboard", MessageBoxButton.OK, MessageBoxImage.Warning)
             Return Nothing
         End Try
 
@@ -571,7 +575,13 @@ Public Class frmVisorDashboard
 
     Private Async Sub BtnRecargar_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
 
-        Await CargarDashboards()
+        Try
+            Await CargarDashboards()
+        Catch ex As Exception
+            PeldenixMensaje.Mostrar(
+            $"Error al cargar el listado de dashboards: {ex.Message}",
+            "Visualizador de Dashboard", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
     End Sub
 
     '------------------------------------------------------------------------------------------------------------------
@@ -600,9 +610,15 @@ Public Class frmVisorDashboard
         '------------------------------------------------------
         'Carga el listado inicial
         '------------------------------------------------------
-        Await CargarDashboards()
+        Try
+            Await CargarDashboards()
+        Catch ex As Exception
+            PeldenixMensaje.Mostrar(
+            $"Error al cargar el listado de dashboards: {ex.Message}",
+            "Visualizador de Dashboard", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
 
-        ' Reached only if the initial load did not throw.
+        ' Reached whether or not the initial load succeeded, so search stays usable.
         CargoForm = True
     End Sub
 End Class
