@@ -398,7 +398,7 @@ Public Class frmVisorReportes
         DefinicionActual = Nothing
         ParametrosActuales = Nothing
         btnParametros.IsEnabled = False
-        docVisor.DocumentSource = Nothing
+        LiberarDocumento()
         lblTituloReporte.Text = "Seleccione un reporte"
         lblDescripcionReporte.Text = "Seleccione un reporte para visualizarlo"
         PintarReportes()
@@ -468,13 +468,15 @@ Public Class frmVisorReportes
             ' Only when all tables are empty (including the empty fallback tables) is the message
             ' shown.
             If Datos.Tables.Cast(Of DataTable)().Sum(Function(t) t.Rows.Count) = 0 Then
-                docVisor.DocumentSource = Nothing
+                LiberarDocumento()
                 PeldenixMensaje.Mostrar("La consulta no devolvió información con esos filtros." & vbCrLf & vbCrLf &
                                      "Use el botón Parámetros para cambiarlos e intentar de nuevo.", "Visor de Reportes", MessageBoxButton.OK, MessageBoxImage.Information)
                 Return
             End If
 
-            docVisor.DocumentSource = ArmarReporte(Reporte, Datos)
+            Dim Nuevo As XtraReport = ArmarReporte(Reporte, Datos)
+            LiberarDocumento()
+            docVisor.DocumentSource = Nuevo
 
         Catch Ex As Exception
             PeldenixMensaje.Mostrar($"Error al generar el reporte: {Ex.Message}", "Visor de Reportes", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -482,6 +484,12 @@ Public Class frmVisorReportes
             PeldenixCargando.RemoveCargando(Me)
         End Try
     End Function
+    Private Sub LiberarDocumento()
+        Dim Anterior As XtraReport = TryCast(docVisor.DocumentSource, XtraReport)
+        docVisor.DocumentSource = Nothing
+        If Not IsNothing(Anterior) Then Anterior.Dispose()
+    End Sub
+
     Private Async Sub BtnParametros_Click(sender As Object, e As RoutedEventArgs)
 
         If IsNothing(ReporteSeleccionado) OrElse Not TieneParametros() Then Return
@@ -500,7 +508,7 @@ Public Class frmVisorReportes
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         CargarImagenesFormulario()
         Await CargarReportes()
-        ' The flag is set only after the categories exist.
+        ' The flag is set once the first load has ended, even when it failed.
         CargoForm = True
     End Sub
     Private Async Function CargarReportes() As Task
@@ -508,11 +516,14 @@ Public Class frmVisorReportes
         Try
             Categorias = Await Task.Run(Function() ApiReportes.GetCategoriasConReportes())
 
+        Catch Ex As Exception
+            PeldenixMensaje.Mostrar($"Error al cargar el listado de reportes: {Ex.Message}", "Visor de Reportes", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
         Finally
             PeldenixCargando.RemoveCargando(Me)
         End Try
-        ' The tree is repainted only when loading succeeded. If the API call throws, the spinner
-        ' is still removed.
+        ' The tree is repainted only when loading succeeded. If the API call throws, the error is
+        ' shown and the spinner is still removed.
         PintarReportes()
     End Function
 End Class
