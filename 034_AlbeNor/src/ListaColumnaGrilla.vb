@@ -87,9 +87,7 @@ Public Class ListaColumnaGrilla
     Public Function Add(value As Object) As Integer Implements IList.Add
         _listaInterna.Add(value)
         RaiseEvent CambioLista(Me, Nothing)
-        ' Nothing converts to Integer 0, so every call returns 0 rather than the new column's
-        ' index.
-        Return Nothing
+        Return _listaInterna.Count - 1
     End Function
 
     Public Function Contains(value As Object) As Boolean Implements IList.Contains
