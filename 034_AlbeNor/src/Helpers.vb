@@ -184,14 +184,14 @@ Public Module Helpers
     Public Function BitmapSourceToBitmap(srs As BitmapSource) As System.Drawing.Bitmap
         Dim width As Integer = srs.PixelWidth
         Dim height As Integer = srs.PixelHeight
-        Dim stride As Integer = width * ((srs.Format.BitsPerPixel + 7) / 8)
+        Dim stride As Integer = ((width * srs.Format.BitsPerPixel + 31) \ 32) * 4
         Dim ptr As IntPtr = IntPtr.Zero
 
         Try
             ptr = System.Runtime.InteropServices.Marshal.AllocHGlobal(height * stride)
             srs.CopyPixels(New Int32Rect(0, 0, width, height), ptr, height * stride, stride)
 
-            Using btm As New System.Drawing.Bitmap(width, height, stride, System.Drawing.Imaging.PixelFormat.Format1bppIndexed, ptr)
+            Using btm As New System.Drawing.Bitmap(width, height, stride, If(srs.Format.BitsPerPixel = 24, System.Drawing.Imaging.PixelFormat.Format24bppRgb, If(srs.Format.BitsPerPixel = 1, System.Drawing.Imaging.PixelFormat.Format1bppIndexed, System.Drawing.Imaging.PixelFormat.Format32bppArgb)), ptr)
                 Return New Bitmap(btm)
             End Using
         Finally
@@ -202,8 +202,9 @@ Public Module Helpers
     End Function
     Public Function ResizeBitmap(ByVal bm_source As Bitmap, ByVal width As Integer, ByVal height As Integer)
         Dim result As Bitmap = New Bitmap(width, height)
-        Dim g As Graphics = Graphics.FromImage(result)
-        g.DrawImage(bm_source, 0, 0, result.Width + 1, result.Height + 1)
+        Using g As Graphics = Graphics.FromImage(result)
+            g.DrawImage(bm_source, 0, 0, result.Width + 1, result.Height + 1)
+        End Using
         Return result
     End Function
     Public Function ImageToByte(ByVal image As System.Drawing.Image) As Byte()
@@ -291,7 +292,7 @@ Public Module Helpers
         Dim control As Control = _control
         ' When the control sits in a ContentPresenter inside a DocumentPanel, the panel's Tag is
         ' returned instead of the control's.
-        If Not IsNothing(control.Parent) AndAlso TypeOf CType(control.Parent, ContentPresenter).Parent Is DevExpress.Xpf.Docking.DocumentPanel Then
+        If Not IsNothing(control.Parent) AndAlso TypeOf control.Parent Is ContentPresenter AndAlso TypeOf CType(control.Parent, ContentPresenter).Parent Is DevExpress.Xpf.Docking.DocumentPanel Then
             control = CType(control.Parent, ContentPresenter).Parent
         End If
         Return control.Tag
@@ -331,8 +332,8 @@ Public Module Helpers
 
             memoryStream.Position = 0
 
+            ' The stream stays open for the bitmap's lifetime, as GDI+ requires.
             bmpReturn = System.Drawing.Bitmap.FromStream(memoryStream)
-            memoryStream.Close()
             byteBuffer = Nothing
         End If
 
@@ -410,15 +411,16 @@ Public Module Helpers
         Return direccion
     End Function
     ''' <summary>
-    ''' Each month counts as 30 days and each year as 360. Example: day 15 of month 1 to day 15 of
-    ''' month 3 in the same year gives 60. The result is negative when FecFin is earlier.
+    ''' Each month counts as 30 days and each year as 360; day 31 counts as day 30. Example: day 15
+    ''' of month 1 to day 15 of month 3 in the same year gives 60. The result is negative when
+    ''' FecFin is earlier.
     ''' </summary>
     Public Function Dias360(ByVal FecIni As Date, ByVal FecFin As Date) As Long
         Dim FecIni360 As Long
         Dim FecFin360 As Long
 
-        FecIni360 = Year(FecIni) * 360 + Month(FecIni) * 30 + Microsoft.VisualBasic.DateAndTime.Day(FecIni)
-        FecFin360 = Year(FecFin) * 360 + Month(FecFin) * 30 + Microsoft.VisualBasic.DateAndTime.Day(FecFin)
+        FecIni360 = Year(FecIni) * 360 + Month(FecIni) * 30 + Math.Min(Microsoft.VisualBasic.DateAndTime.Day(FecIni), 30)
+        FecFin360 = Year(FecFin) * 360 + Month(FecFin) * 30 + Math.Min(Microsoft.VisualBasic.DateAndTime.Day(FecFin), 30)
 
         Dias360 = FecFin360 - FecIni360
     End Function
@@ -529,7 +531,9 @@ Public Module Helpers
         Dim saveFileDialog As New Microsoft.Win32.SaveFileDialog With {.Filter = "Excel (*.xlsx)|*.xlsx",
                                               .Title = "Ruta para exportar",
                                               .FileName = If(String.IsNullOrEmpty(NombreArchivo), "NombreArchivoExcell", NombreArchivo)}
-        saveFileDialog.ShowDialog()
+        If Not saveFileDialog.ShowDialog().GetValueOrDefault() Then
+            Return
+        End If
 
         Try
             If saveFileDialog.FileName <> "" Then
@@ -639,8 +643,8 @@ Public Module Helpers
     Public Function ObtenerBase64Recurso(uri As Uri) As String
         Dim resource = Application.GetResourceStream(uri)
         Dim bytes As Byte()
-        Using ms As New MemoryStream()
-            resource.Stream.CopyTo(ms)
+        Using resourceStream As Stream = resource.Stream, ms As New MemoryStream()
+            resourceStream.CopyTo(ms)
             bytes = ms.ToArray()
         End Using
         Return Convert.ToBase64String(bytes)
