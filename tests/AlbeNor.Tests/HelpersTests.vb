@@ -1,7 +1,7 @@
 Imports ApiServidor
 Imports Xunit
 
-' Rules under the screens: the DIAN check digit, and the audit call of the shell's pending-audit button.
+' Rules under the screens: the DIAN check digit, the 360-day count, and the audit call of the shell's pending-audit button.
 <Collection("ApiServidor")>
 Public Class HelpersTests
 
@@ -9,6 +9,12 @@ Public Class HelpersTests
     Public Sub DigitoVerificacionDelNit()
         Assert.Equal(4, AlbeNor.Helpers.CalculoDigitoVerificacion(800197268))
         Assert.Equal(8, AlbeNor.Helpers.CalculoDigitoVerificacion(900123456))
+    End Sub
+
+    <Fact> ' Helpers.Dias360: day 31 counts as day 30
+    Public Sub Dias360CuentaElDia31ComoTreinta()
+        Assert.Equal(60L, AlbeNor.Helpers.Dias360(#1/15/2025#, #3/15/2025#))
+        Assert.Equal(1L, AlbeNor.Helpers.Dias360(#1/31/2025#, #2/1/2025#))
     End Sub
 
     <Fact> ' 034-05
