@@ -1,7 +1,7 @@
 Imports ApiServidor
 Imports Xunit
 
-' Rules under the screens: the DIAN check digit, the 360-day count, and the audit call of the shell's pending-audit button.
+' Rules under the screens: the DIAN check digit, the 360-day count, the shortcuts file, and the audit call of the shell's pending-audit button.
 <Collection("ApiServidor")>
 Public Class HelpersTests
 
@@ -15,6 +15,18 @@ Public Class HelpersTests
     Public Sub Dias360CuentaElDia31ComoTreinta()
         Assert.Equal(60L, AlbeNor.Helpers.Dias360(#1/15/2025#, #3/15/2025#))
         Assert.Equal(1L, AlbeNor.Helpers.Dias360(#1/31/2025#, #2/1/2025#))
+    End Sub
+
+    <Fact> ' AccesosDirectosUsuario: a file that does not read is not overwritten
+    Public Sub RestablecerConservaUnArchivoDeAccesosIlegible()
+        Dim archivo = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccesosDirectos.json")
+        IO.File.WriteAllText(archivo, "[{""CodigoEmpresa"":2,")
+        Try
+            Assert.False(AlbeNor.AccesosDirectosUsuario.Restablecer(1))
+            Assert.True(IO.File.Exists(archivo))
+        Finally
+            IO.File.Delete(archivo)
+        End Try
     End Sub
 
     <Fact> ' 034-05
