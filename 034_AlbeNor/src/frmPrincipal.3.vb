@@ -64,6 +64,8 @@ Partial Public Class frmPrincipal
             Dim Respuesta = PeldenixVentana.Mostrar(New frmCambioOficina(), "Cambio de Oficina", Me, 0, 0, False, False, 0, Windows.SizeToContent.Manual, 0, 0, 0)
             If IsNothing(Respuesta) = False Then
                 Dim oficina As VelraRo.ResponseParamOficina = Respuesta
+                Dim oficinaAnterior = Parametros.DatosSesionToken.Oficina
+                Dim guidOficinaAnterior = Parametros.DatosSesionToken.GuidOficina
                 Parametros.DatosSesionToken.Oficina = oficina.Codigo
                 Parametros.DatosSesionToken.GuidOficina = oficina.Guid
                 PeldenixCargando.SetCargando(Me, "Cambiando Oficina")
@@ -73,6 +75,8 @@ Partial Public Class frmPrincipal
                     MostrarDatosIngreso(True)
                     Observable.Notify(TiposEventosObservables.ActualizarTodos)
                 Else
+                    Parametros.DatosSesionToken.Oficina = oficinaAnterior
+                    Parametros.DatosSesionToken.GuidOficina = guidOficinaAnterior
                     PeldenixMensaje.Mostrar(resp.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                 End If
             End If
