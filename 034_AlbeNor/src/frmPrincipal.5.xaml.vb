@@ -127,7 +127,8 @@ Partial Public Class frmPrincipal
             Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaBloqueoContabilidad(CambioFechaInventario, EmpresaIngreso.Codigo, CambiarInventario))
             If Respuesta.Resultado = ApiEstado.OK Then
                 ' The token is renewed only after the server accepts the change.
-                Await RenovarToken()
+                Dim RespToken = Await RenovarToken()
+                If RespToken.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(RespToken.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             Else
                 PeldenixMensaje.Mostrar(Respuesta.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
@@ -152,7 +153,8 @@ Partial Public Class frmPrincipal
 
                 Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaBloqueoInventario(CambioFechaInventario, EmpresaIngreso.Codigo))
                 If Respuesta.Resultado = ApiEstado.OK Then
-                    Await RenovarToken()
+                    Dim RespToken = Await RenovarToken()
+                    If RespToken.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(RespToken.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                 Else
                     PeldenixMensaje.Mostrar(Respuesta.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If

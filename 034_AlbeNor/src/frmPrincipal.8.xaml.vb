@@ -45,7 +45,8 @@ Partial Public Class frmPrincipal
                     idOficina = Parametros.OficinaIngreso.Codigo
                 End If
                 Await Task.Run(Function() ApiFacturacion.ValidarFechaServidor(idOficina))
-                Await RenovarToken()
+                Dim RespToken = Await RenovarToken()
+                If RespToken.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(RespToken.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
     End Sub
