@@ -524,6 +524,8 @@ Public Class frmCuentasEgresoXPagar
     ''' </summary>
     Private Async Sub gridDeudas_EnfocaItem(sender As Object, e As EventArgs)
         DeudaActual = CType(gridDeudas.ItemSeleccionado, CuentasCP)
+        ' Saved for the write-back after each value edit, before the method list reloads.
+        index = ListaCuentasCP.IndexOf(DeudaActual)
 
         If DeudaActual.FormasPago.Count > 0 Then
             gridFormasPago.Datos = DeudaActual.FormasPago
@@ -540,8 +542,5 @@ Public Class frmCuentasEgresoXPagar
             TotalFormasPago = DeudaActual.FormasPago.Sum(Function(x) x.Valor)
             ActualizarTotalAbonar()
         End If
-
-        ' Saved for the write-back after each value edit.
-        index = ListaCuentasCP.IndexOf(DeudaActual)
     End Sub
 End Class
