@@ -27,8 +27,8 @@ Public Class frmObligacionExtrajudicial
     Dim listaOficinas As New List(Of Oficina)
     Dim ObligacionExtActual As New ObligacionExtrajudicial
     Dim ListaTerceros As New List(Of ClientesEstabConsulta)
-    Dim ListaTipoObligacion As List(Of TipoObligacion)
-    Dim ListaEstadosObl As List(Of EstadoObligacion)
+    Dim ListaTipoObligacion As New List(Of TipoObligacion)
+    Dim ListaEstadosObl As New List(Of EstadoObligacion)
     Dim cargandoDatos As Boolean = False
     Public listaHistorialPagos As New List(Of ObligacionConPagosReporte)
     Public listaPagosPorTercero As New List(Of PagosPorTerceroReporte)
