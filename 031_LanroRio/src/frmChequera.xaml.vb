@@ -550,7 +550,7 @@ Public Class frmChequera
                 PeldenixCargando.SetCargando(Me, "Eliminando Chequera...")
 
                 ' Llamada al API para eliminar
-                Dim response = ApiTesoreria.EliminarChequera(SetChequeraActual.CodChequera)
+                Dim response = Await Task.Run(Function() ApiTesoreria.EliminarChequera(SetChequeraActual.CodChequera))
 
                 ' Ocultar indicador de cargando
                 PeldenixCargando.RemoveCargando(Me)

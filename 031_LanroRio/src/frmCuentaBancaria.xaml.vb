@@ -610,13 +610,13 @@ Public Class frmCuentaBancaria
 
     ''' <summary>
     ''' Requires an account selected from the grid, since LimpiarCampos empties
-    ''' CuentaBancariaActualVista. Unlike save, the delete call runs on the UI thread.
+    ''' CuentaBancariaActualVista. Like save, the delete call runs off the UI thread.
     ''' </summary>
     Private Async Sub btnEliminar_Click(sender As Object, e As RoutedEventArgs)
         If Not String.IsNullOrEmpty(Me.CuentaBancariaActualVista.NumCuenta) Then
             If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar la Cuenta Bancaria", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Eliminando Cuenta Bancaria...")
-                Dim resp As (res As ApiResponse, mensaje As String) = ApiTesoreria.EliminarCuentaBancaria(Me.CuentaBancariaActualVista.NumCuenta)
+                Dim resp As (res As ApiResponse, mensaje As String) = Await Task.Run(Function() ApiTesoreria.EliminarCuentaBancaria(Me.CuentaBancariaActualVista.NumCuenta))
                 PeldenixCargando.RemoveCargando(Me)
                 If resp.res.Resultado = ApiEstado.OK Then
                     Me.LimpiarCampos()
