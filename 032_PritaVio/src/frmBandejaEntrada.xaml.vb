@@ -272,9 +272,9 @@ Partial Public Class frmBandejaEntrada
     End Function
 
     Private Async Sub btnAbrirTramite_Click(sender As Object, e As RoutedEventArgs)
-        ' Grid rows are Tramite objects because Datos is only ever set to listaTramites, so the
-        ' cast holds for any selected row.
-        Dim Consulta = If(Not IsNothing(gridBandejaEntrada.ItemSeleccionado), DirectCast(gridBandejaEntrada.ItemSeleccionado, Tramite), Nothing)
+        ' Grid rows are Tramite objects because Datos is only ever set to listaTramites. The row is
+        ' the one that owns the clicked cell (its RowData.Row), not the grid's selected item.
+        Dim Consulta = TryCast(DirectCast(sender, FrameworkElement).DataContext?.RowData.Row, Tramite)
         If Not IsNothing(Consulta) Then
             Dim Idpasoactual = New With {
         Key .IdPasoFlujo = Consulta.IdPasoActual
