@@ -172,8 +172,9 @@ Partial Public Class frmHistorialAcciones
 
 
     Private Sub VerDetalleAccion_Click(sender As Object, e As RoutedEventArgs)
-        Dim historialAcciones As SolvoTra.HistorialAcciones = CType(gridHistorialAcciones.ItemSeleccionado, SolvoTra.HistorialAcciones)
-        ' With no row selected there is nothing to show.
+        ' The row that owns the clicked button (its cell's RowData.Row), not the grid's selected item.
+        Dim historialAcciones As SolvoTra.HistorialAcciones = TryCast(DirectCast(sender, FrameworkElement).DataContext?.RowData.Row, SolvoTra.HistorialAcciones)
+        ' With no row there is nothing to show.
         If historialAcciones Is Nothing Then
             Return
         End If
