@@ -74,8 +74,10 @@ Partial Public Class frmHistorialPasos
     Private Sub btnVerPaso_Click(sender As Object, e As RoutedEventArgs)
         Dim SeleccionPasos As New TramitePasosHistorial
 
-        If Me.grillaHistorialPasos.ItemSeleccionado IsNot Nothing Then
-            SeleccionPasos = Me.grillaHistorialPasos.ItemSeleccionado
+        ' The row that owns the clicked button (its cell's RowData.Row), not the grid's selected item.
+        Dim fila = DirectCast(sender, FrameworkElement).DataContext?.RowData.Row
+        If fila IsNot Nothing Then
+            SeleccionPasos = fila
 
             Dim Recurso As New frmHistorialRecurso
             Recurso.NombreRecurso = SeleccionPasos.Recurso
