@@ -140,10 +140,12 @@ Partial Public Class frmHistorialTramite
 
     Private Sub btnVerPasosHistorial_Click(sender As Object, e As RoutedEventArgs)
         Dim TramiteSelec As New Tramite
-        If gridHistorial.ItemSeleccionado IsNot Nothing Then
+        ' The row that owns the clicked button (its cell's RowData.Row), not the grid's selected item.
+        Dim fila = DirectCast(sender, FrameworkElement).DataContext?.RowData.Row
+        If fila IsNot Nothing Then
 
 
-            TramiteSelec = gridHistorial.ItemSeleccionado
+            TramiteSelec = fila
 
             ' IdPasoActual is passed along with the procedure Id so the steps window receives the
             ' current step.
@@ -235,12 +237,14 @@ Partial Public Class frmHistorialTramite
     Private Async Sub btnImprimir_Click(sender As Object, e As RoutedEventArgs)
 
         Dim tramiteselecionado As New Tramite
-        If gridHistorial.ItemSeleccionado Is Nothing Then
+        ' The row that owns the clicked button (its cell's RowData.Row), not the grid's selected item.
+        Dim fila = DirectCast(sender, FrameworkElement).DataContext?.RowData.Row
+        If fila Is Nothing Then
             PeldenixMensaje.Mostrar("Seleccione un trámite.", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
             Exit Sub
         End If
 
-        tramiteselecionado = gridHistorial.ItemSeleccionado
+        tramiteselecionado = fila
         Dim listaAnterior = listaHistorialTramite
         Await cargarHistorialPasosTramites(tramiteselecionado.Id)
         If listaHistorialTramite Is listaAnterior Then Exit Sub
