@@ -281,8 +281,10 @@ Partial Public Class frmIniciarTramite
         If IsNothing(resultado) = False Then
             ' Implicit conversion: the dialog result has to be an AsuntoTramiteResultado.
             Dim asunto As AsuntoTramiteResultado = resultado
-            If IsNothing(gridListaFlujos.ItemSeleccionado) = False Then
-                Me.FlujoActual = gridListaFlujos.ItemSeleccionado
+            ' The row that owns the clicked button (its cell's RowData.Row), not the grid's selected item.
+            Dim fila = DirectCast(sender, FrameworkElement).DataContext?.RowData.Row
+            If IsNothing(fila) = False Then
+                Me.FlujoActual = fila
                 Dim requestPasoFlujo = New With {.IdDefinicionFlujo = Me.FlujoActual.Id}
                 ' Serializes to {"IdDefinicionFlujo":<flow Id>}.
                 Dim currentTraId = JsonConvert.SerializeObject(requestPasoFlujo)
@@ -320,8 +322,10 @@ Partial Public Class frmIniciarTramite
     End Sub
     Private Async Sub btnEjecutarTramite_Click(sender As Object, e As RoutedEventArgs)
         Dim tramite As New TramiteDto
-        If IsNothing(gridListaTramites.ItemSeleccionado) = False Then
-            tramite = gridListaTramites.ItemSeleccionado
+        ' The row that owns the clicked button (its cell's RowData.Row), not the grid's selected item.
+        Dim fila = DirectCast(sender, FrameworkElement).DataContext?.RowData.Row
+        If IsNothing(fila) = False Then
+            tramite = fila
             Dim requestAcciones = New With {.IdPasoFlujo = tramite.IdPasoFlujo}
             Dim currentPasoId = JsonConvert.SerializeObject(requestAcciones)
             ' This is awaited so listaAccionesPorPaso is loaded before AbrirRecurso passes it to
