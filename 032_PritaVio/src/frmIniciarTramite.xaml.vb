@@ -239,10 +239,11 @@ Partial Public Class frmIniciarTramite
         If (resultado.Item1.Resultado = ApiEstado.OK) Then
             If IsNothing(resultado) = False Then
                 If resultado.Item2 Is Nothing OrElse Not resultado.Item2.Any() Then
+                    Me.listaAccionesPorPaso = New List(Of AccionesPorPaso)
                     AlbeNor.PeldenixMensaje.Mostrar("No hay Acciones disponibles.", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
                 Else
-                    ' Only the Acciones of the first returned entry are kept. An empty or failed
-                    ' result leaves the previous list in place.
+                    ' Only the Acciones of the first returned entry are kept. An empty result
+                    ' clears the list above; a failed one leaves the previous list in place.
                     Me.listaAccionesPorPaso = resultado.Item2?.FirstOrDefault()?.Acciones
                 End If
             End If
