@@ -166,14 +166,12 @@ Public Class frmBandejaSalida
             GoTo CargarBandeja
         End If
 
+        ' Set before the awaits, so a Loaded that fires while they run doesn't build the grid again.
+        CargoForm = True
         CargarImagenesFormulario()
         CrearGrillaBandejaSalida()
         Await CargarTercero()
         Await CargarUsuario()
-
-        ' Set only after the first-load steps finish, so an exception before this point lets the
-        ' next load retry them.
-        CargoForm = True
 
 CargarBandeja:
         Await CargarTramites()
