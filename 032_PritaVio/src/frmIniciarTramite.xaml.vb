@@ -149,6 +149,7 @@ Partial Public Class frmIniciarTramite
         ' grids get built only once, because each build appends columns, and makes user and
         ' third-party data load only once. Later loads only refresh the procedures list.
         If CargoForm = False Then
+            CargoForm = True
             CrearGrillaFlujos()
             CrearGrillaTramites()
             PeldenixCargando.SetCargando(Me, "cargando Usuarios..")
