@@ -90,7 +90,8 @@ Partial Public Class frmEmpresaParams
                 ' renewed before the office list reloads, so the session picks up the change
                 ' first.
                 If oficina.Codigo = Parametros.OficinaIngreso.Codigo Then
-                    Await frmPrincipal.RenovarToken()
+                    Dim RespToken = Await frmPrincipal.RenovarToken()
+                    If RespToken.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(RespToken.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
 
                 Await CargarOficinasEmpresa()
