@@ -5,7 +5,7 @@ Imports Xunit
 <Collection("ApiServidor")>
 Public Class HelpersTests
 
-    <Fact> ' 034-10, 034-27
+    <Fact>
     Public Sub DigitoVerificacionDelNit()
         Assert.Equal(4, AlbeNor.Helpers.CalculoDigitoVerificacion(800197268))
         Assert.Equal(8, AlbeNor.Helpers.CalculoDigitoVerificacion(900123456))
@@ -29,7 +29,7 @@ Public Class HelpersTests
         End Try
     End Sub
 
-    <Fact> ' 034-05
+    <Fact>
     Public Sub PendientesAuditoriaLeeLosConteosYSuError()
         Const Ruta = "/Auditoria/GetAuditoria.asmx/GetPendientesAuditoria"
         Using srv As New Servidor()

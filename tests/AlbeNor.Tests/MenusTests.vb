@@ -15,7 +15,7 @@ Public Class MenusTests
         Return JArray.Parse(VelraRo.Helper.GetMenusJson()).SelectMany(Function(m) m("ListaCategorias")).SelectMany(Function(c) c("ListaMenus"))
     End Function
 
-    <Fact> ' 034-02, 034-04
+    <Fact>
     Public Sub CadaModuloNombraSuDllYLasPantallasDeAlbeNorExisten()
         Dim modulos = JArray.Parse(VelraRo.Helper.GetMenusJson())
         Assert.Equal(15, modulos.Select(Function(m) CInt(m("Modulo"))).Distinct().Count())
@@ -33,7 +33,7 @@ Public Class MenusTests
         Assert.Equal(4, Menus().Count(Function(m) CStr(m("Formulario")) = "frmCambioFecha" AndAlso m("Parametro") IsNot Nothing))
     End Sub
 
-    <Fact> ' 034-03
+    <Fact>
     Public Sub CadaMenuTieneElPermisoQueLoHabilita()
         Dim permisos = JsonConvert.DeserializeObject(Of List(Of AlbeNor.PermisoSistema))(VelraRo.Helper.GetPermisosJson())
         ' The shell enables a menu when "Formulario|Parametro" equals a valid "Menu|Parametros".

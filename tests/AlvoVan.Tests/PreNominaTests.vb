@@ -1,10 +1,10 @@
 Imports Xunit
 
 ''' <summary>
-''' 025-08: the per-employee totals row of the pre-payroll review (the only payroll rule of AlvoVan outside the screens).
+''' The per-employee totals row of the pre-payroll review (the only payroll rule of AlvoVan outside the screens).
 ''' </summary>
 Public Class PreNominaTests
-    <Fact> ' 025-08
+    <Fact>
     Public Sub ResumenEmpleado_PeriodoYNeto()
         Dim r As New EmpleadoResumenPreNomina With {.Mes = 3, .Año = 2024, .TotalDevengado = 1000D, .TotalDeducido = 1200D}
         Assert.Equal("Marzo 2024", r.PeriodoNombre)

@@ -58,7 +58,7 @@ Public Class ApiGeneralTests
         Return DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas").Single(Function(t) t.id = id).FechaUltSincronizacion
     End Function
 
-    <Fact> ' 011-01
+    <Fact>
     Public Sub Oficinas_SincronizanDesdeSuPropioSello()
         ApiGeneral.ListaOficinas = New List(Of Oficina)
         Sello(4, #1/1/2020#)
@@ -76,7 +76,7 @@ Public Class ApiGeneralTests
         Assert.Equal(9, CInt(Cuerpo("/Seguridad/ApiSeguridad.asmx/GetOficinas")("Codigo")))
     End Sub
 
-    <Fact> ' 011-02
+    <Fact>
     Public Sub Terceros()
         ApiGeneral.ListaTerceros = New List(Of Cliente)
         FijarSincronizacion(Get_ & "GetTercerosFecha", #6/1/2024#, {New With {.Identificacion = 900, .proveedor = True, .TipoPersona = "J"}, New With {.Identificacion = 800, .TipoPersona = "N"}})
@@ -91,7 +91,7 @@ Public Class ApiGeneralTests
         Assert.Equal("fallo", ApiGeneral.EliminarTerceroSinMovimiento(New List(Of Cliente)).Item2)
     End Sub
 
-    <Fact> ' 011-03
+    <Fact>
     Public Sub SubregistrosDelTercero()
         Srv.FijarRespuestaOk(Get_ & "GetContactosTercero", {New With {.Cliente = 900, .CodigoContacto = 1, .Nombre = "Ana", .Email = "a@b.co"}})
         Assert.Equal("a@b.co", ApiGeneral.GetContactosTercero(900, 0).Item2.Single.Email)
@@ -107,7 +107,7 @@ Public Class ApiGeneralTests
         Assert.Equal(800, CLng(Cuerpo(Set_ & "EliminarRelacionTercero")("IdentificacionRelaciona")))
     End Sub
 
-    <Fact> ' 034-10 (frmTerceroReg: withholding rows by Secuencial, deleting the party)
+    <Fact> ' frmTerceroReg: withholding rows by Secuencial, deleting the party
     Public Sub RetencionesPorSecuencialYBorradoDelTercero()
         Srv.FijarRespuestaOk(Get_ & "GetClientesRetencion", {New With {.Secuencial = 5, .Tercero = 900, .TipoImpuesto = 1}})
         Assert.Equal(5, ApiGeneral.GetClientesRetencion(0, New Cliente With {.Codigo = 12}.Secuencial).Item2.Single.Secuencial)
@@ -123,7 +123,7 @@ Public Class ApiGeneralTests
         Assert.Equal(700, CLng(Cuerpo(Set_ & "EliminarTerceroSinMovimiento")("ListaTerceros")(0)("Identificacion")))
     End Sub
 
-    <Fact> ' 011-04
+    <Fact>
     Public Sub CatalogosYTablas()
         ApiGeneral.ListaCatalogo = New List(Of Catalogo)
         FijarSincronizacion(Get_ & "GetCatalogoFecha", #6/1/2024#, {New With {.Tabla = 3, .Codigo = "01", .NombreTabla = "Ciudad ", .Estado = "V"}, New With {.Tabla = 3, .Codigo = "02", .NombreTabla = "ciudad", .Estado = "I"}})
@@ -136,7 +136,7 @@ Public Class ApiGeneralTests
         Assert.Equal("fallo", ApiGeneral.EliminarCatalogo(3, "03").Item2)
     End Sub
 
-    <Fact> ' 011-05
+    <Fact>
     Public Sub GeografiaYDivisas()
         ApiGeneral.ListaMunicipios = New List(Of Municipios)
         FijarSincronizacion(Get_ & "GetMunicipiosFecha", #6/1/2024#, {New With {.IdMunicipio = "05001", .CodigoDepartamento = "05"}, New With {.IdMunicipio = "11001", .CodigoDepartamento = "11"}})
@@ -148,7 +148,7 @@ Public Class ApiGeneralTests
         Assert.Equal("EUR", CStr(Cuerpo(Get_ & "GetDivisaPorCodigo")("Codigo")))
     End Sub
 
-    <Fact> ' 011-06
+    <Fact>
     Public Sub CierreDeAño()
         Srv.FijarRespuestaOk(Set_ & "ProcesarCierre", Nothing)
         Assert.Equal(ApiEstado.OK, ApiGeneral.EjecutarCierre(Definitivo:=True, NitCierre:=900).Resultado)
@@ -160,7 +160,7 @@ Public Class ApiGeneralTests
         Assert.Equal("fallo", ApiGeneral.ValidaFechaCierre().Item2)
     End Sub
 
-    <Fact> ' 011-07
+    <Fact>
     Public Sub Exogena()
         Srv.FijarRespuestaOk(Get_ & "GetExogenaColumnas", New Object() {})
         ApiGeneral.GetExogenaColumnas(5)
@@ -172,7 +172,7 @@ Public Class ApiGeneralTests
         Assert.Equal(0, ApiGeneral.GetExogenaProcesaInformacion(Nothing, Nothing, Nothing).Item2.Rows.Count)
     End Sub
 
-    <Fact> ' 011-08
+    <Fact>
     Public Sub MantenimientoDeBaseDeDatos()
         ' Rows and detail lines both become report rows, whatever Resultado says.
         Srv.FijarRespuesta(Set_ & "ValidarProcedimientosAlmacenados", "{""Resultado"":1,""Detalle"":[""sin acceso""],""ObjetoRes"":[{""Objeto"":""sp_x"",""TextoError"":""falta""}]}")
@@ -184,7 +184,7 @@ Public Class ApiGeneralTests
         Assert.Equal(1, CInt(Cuerpo(Get_ & "GetAñosEmpresa")("Empresa")))
     End Sub
 
-    <Fact> ' 011-09
+    <Fact>
     Public Sub PlantillasReportesYCorreo()
         Srv.FijarRespuestaOk(Get_ & "GetPlantillas", {New With {.Secuencial = 3, .Nombre = "Carta"}})
         Assert.Equal("Carta", ApiGeneral.GetPlantillas(3, "F", True).Item2.Single.Nombre)
@@ -194,7 +194,7 @@ Public Class ApiGeneralTests
         Assert.Equal("a@b.co", CStr(Cuerpo(Set_ & "EnviarCorreo")("CorreoDestino")))
     End Sub
 
-    <Fact> ' 011-10
+    <Fact>
     Public Sub SolicitudesDePermiso()
         Srv.FijarRespuestaOk(Set_ & "SetSolicitudPermisoTransaccion", New With {.Secuencial = 4, .Estado = "A"})
         Dim r = ApiGeneral.EnviarSolicitudTransaccion(New SolicitaPermisoTransaccion With {.NumeroTransaccion = 12})
@@ -204,7 +204,7 @@ Public Class ApiGeneralTests
         Assert.Empty(ApiGeneral.GetSolicitudesTransaccion().Item2)
     End Sub
 
-    <Fact> ' 011-11
+    <Fact>
     Public Sub CargosAreasYReferencias()
         Srv.FijarRespuestaOk(Get_ & "GetCargos", {New With {.Id = 1, .NombreCargo = "Cajero"}})
         Assert.Equal("Cajero", ApiGeneral.GetCargos().Item2.Single.NombreCargo)
@@ -213,7 +213,7 @@ Public Class ApiGeneralTests
         Assert.Null(ApiGeneral.GetAreaPorId(2).Item2)
     End Sub
 
-    <Fact> ' 011-12
+    <Fact>
     Public Sub ConsultorDePrecios()
         Srv.FijarRespuestaOk(Get_ & "GetParametrosConsultorPrecios", New With {.Titulo = "Precios", .DuracionImagenes = 5})
         Assert.Equal(5, ApiGeneral.GetParametrosConsultorPrecios().Item2.DuracionImagenes)
@@ -222,7 +222,7 @@ Public Class ApiGeneralTests
         Assert.True(CBool(Cuerpo(Set_ & "SetParametrosConsultorPrecios")("MostrarTitulo")))
     End Sub
 
-    <Fact> ' 011-13
+    <Fact>
     Public Sub HistorialDeAuditoria()
         Srv.FijarRespuestaOk(Get_ & "GetHistorioObjetos", {New With {.Objeto = "{}", .CodigoModifica = "X1"}})
         Assert.Equal("X1", ApiGeneral.GetHistorioObjetos(4, "X1").Item2.Single.CodigoModifica)

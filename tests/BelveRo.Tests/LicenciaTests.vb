@@ -4,10 +4,10 @@ Imports Newtonsoft.Json
 Imports Xunit
 
 ' The licence DTOs as VelraRo reads them from the API, and the old licence client's local rules.
-' MachineInfo (023-05) is not tested: it needs Windows WMI. No test calls the licence service.
+' MachineInfo is not tested: it needs Windows WMI. No test calls the licence service.
 Public Class LicenciaTests
 
-    <Fact> ' 023-02
+    <Fact>
     Public Sub ParseJson_LeeLaConfiguracionDobleCodificada()
         Dim interno = "{""EmpresaNombre"":""ACME"",""ParametrosFacturacion"":[{""NombreFacturador"":""FacturaLatam"",""UtilizaFacturador"":true}]}"
         Dim cfg = JsonResponse.ParseJson(JsonConvert.SerializeObject(New JsonResponse With {.ParametroFacturacion = interno}))
@@ -16,14 +16,14 @@ Public Class LicenciaTests
         Assert.Equal("FacturaLatam", cfg.ParametrosFacturacion(0).NombreFacturador)
     End Sub
 
-    <Fact> ' 023-04
+    <Fact>
     Public Sub Licencia_SoloActivoEsActiva()
         Assert.Equal(EstadosLicencia.ACTIVO, (New Licencia With {.Estado = "ACTIVO"}).EstadoLicencia)
         Assert.Equal(EstadosLicencia.INACTIVO, (New Licencia With {.Estado = "activo"}).EstadoLicencia)
         Assert.Equal(EstadosLicencia.INACTIVO, (New Licencia).EstadoLicencia)
     End Sub
 
-    <Fact> ' 023-04
+    <Fact>
     Public Sub WebQuery_SinServidorDevuelveErrorInterno()
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
@@ -35,7 +35,7 @@ Public Class LicenciaTests
         Assert.Equal("[]", WebQuery.GetQueryJson(url))
     End Sub
 
-    <Fact> ' 023-06
+    <Fact>
     Public Sub SecureData_DescifraLoQueCifra()
         Dim s As New SecureData With {.saltValue = "sal"}
         Dim cifrado = s.Encrypt("clave ñ 123")
@@ -44,7 +44,7 @@ Public Class LicenciaTests
         Assert.NotEqual(cifrado, New SecureData With {.saltValue = "otra"}.Encrypt("clave ñ 123"))
     End Sub
 
-    <Fact> ' 023-07
+    <Fact>
     Public Sub PlanesDocumento_SonContiguosYElUltimoEsAbierto()
         Dim planes = New PlanDocumentoElectronico().ListaPlanes
         For i = 1 To planes.Count - 1

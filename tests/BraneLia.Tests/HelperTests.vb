@@ -4,7 +4,7 @@ Imports VelraRo
 Imports Xunit
 
 ''' <summary>
-''' 027-09: the budget row builders of BraneLia.Helper (pure transforms under the budget screens).
+''' The budget row builders of BraneLia.Helper (pure transforms under the budget screens).
 ''' </summary>
 Public Class HelperTests
 
@@ -15,7 +15,7 @@ Public Class HelperTests
     Private Shared ReadOnly Fuentes As New List(Of FuentePresupuestalEmpresa) From {New FuentePresupuestalEmpresa With {.CodFuenteF = "F1", .NomFuente = "Propios"}}
     Private Shared ReadOnly Areas As New List(Of Area) From {New Area With {.Id = 7, .Codigo = "A7", .Nombre = "Salud"}, New Area With {.Id = 8, .Codigo = "A8", .Nombre = "Obras"}}
 
-    <Fact> ' 027-09
+    <Fact>
     Public Sub AgregarCuentasPadre_SubeHastaLaRaizSinRepetir()
         Dim plan = New List(Of ResPtoCtas) From {
             New ResPtoCtas With {.CodCtaPto = "1"}, New ResPtoCtas With {.CodCtaPto = "1.2"},

@@ -19,7 +19,7 @@ Public Class ApiDespachoTests
         Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
     End Function
 
-    <Fact> ' 021-01, 009-01
+    <Fact>
     Public Sub Generar_FacturasGuardarYDocumento()
         Srv.FijarRespuestaOk(Get_ & "GetConsultaFacturas", {New With {.NDoc = "FV-9", .Items = {New With {.Producto = "P", .cantdis = 0.5D}}}})
         Dim f = ApiDespacho.GetConsultaFacturas(#2024-03-01#, #2024-03-31#, 2, "3", Nothing, "FV-9").Item2.Single
@@ -42,7 +42,7 @@ Public Class ApiDespachoTests
         Assert.Equal(12, CInt(Cuerpo(Get_ & "GetGeneraDocumento")("CodDespacho")))
     End Sub
 
-    <Fact> ' 021-02, 009-02
+    <Fact>
     Public Sub Consultar_YAnular()
         Srv.FijarRespuestaOk(Get_ & "GetconsultaDespacho", {New With {.despachoid = 5, .ListaItemsDespacho = {New With {.producto = "P"}}}})
         Assert.Equal("P", ApiDespacho.GetconsultaDespacho(#2024-01-01#, #2024-01-31#, 2, "", "", "", "D-5").Item2.Single.ListaItemsDespacho.Single.producto)
@@ -63,7 +63,7 @@ Public Class ApiDespachoTests
         Assert.Empty(ApiDespacho.GetconsultaDespacho(#2024-01-01#, #2024-01-31#, 2, "", "", "", "").Item2)
     End Sub
 
-    <Fact> ' 021-03 and 021-04, 009-03
+    <Fact>
     Public Sub Pendientes_YDetallesDeUnProducto()
         Srv.FijarRespuestaOk(Get_ & "GetconsultaDespachosPendientes", {New With {.Producto = "P", .CantPend = 0.2D}})
         Assert.Equal(0.2D, ApiDespacho.GetconsultaDespachosPendientes(1, 3, False).Item2.Single.CantPend)
@@ -75,7 +75,7 @@ Public Class ApiDespachoTests
         Assert.True(CBool(Cuerpo(Get_ & "GetConsultaDetallesDespacho")("TodasOficinas")))
     End Sub
 
-    <Fact> ' 009-04
+    <Fact>
     Public Sub Reparar_CantidadesDespachadas()
         Srv.FijarRespuestaOk(Get_ & "GetDespachosCantidades", {New With {.itemid = 1, .cantidad = 5D, .CantDespGuardado = 3D}})
         Dim l = ApiDespacho.GetDespachosCantidades().Item2

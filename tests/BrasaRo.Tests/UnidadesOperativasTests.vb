@@ -5,7 +5,7 @@ Imports TordeVan
 Imports Xunit
 
 ''' <summary>
-''' The operating-units grid (003-02) as frmGestionarUnidadesOperativas builds it from the server's reply:
+''' The operating-units grid as frmGestionarUnidadesOperativas builds it from the server's reply:
 ''' behaviour chips and responsible names.
 ''' </summary>
 Public Class UnidadesOperativasTests
@@ -14,7 +14,7 @@ Public Class UnidadesOperativasTests
         Return New With {.Nombre = nombre, .ActivoCatalogo = True, .ActivoAsociacion = activo}
     End Function
 
-    <Fact> ' 003-02
+    <Fact>
     Public Sub Grilla_ChipsDeComportamientosYResponsables()
         Dim respuesta = JObject.FromObject(New With {.Items = {
             New With {.Codigo = "U1", .ResponsableId = 10, .Comportamientos = {Comportamiento("Picking"), Comportamiento("Retiro", False),

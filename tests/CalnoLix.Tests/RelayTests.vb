@@ -37,7 +37,7 @@ Public Class RelayTests
         Return Function() {ruta, Srv.UltimaPeticion(ruta).Cuerpo}
     End Function
 
-    <Fact> ' 024-01
+    <Fact>
     Public Sub SendMail_EnviaElPedidoSmtpYLeeLaRespuesta()
         Dim res = JsonConvert.SerializeObject(New MailResponse With {.Id = "m1", .EmailWasSent = True})
         Dim recibido = Atender(JsonConvert.SerializeObject(New With {.Estado = "OK", .ObjetoRes = res}))
@@ -57,7 +57,7 @@ Public Class RelayTests
         Assert.True(r.ObjetoRes.EmailWasSent)
     End Sub
 
-    <Fact> ' 024-02
+    <Fact>
     Public Sub SendSms_EnviaElMensajeYLeeLaRespuesta()
         Dim res = JsonConvert.SerializeObject(New SmsResponse With {.Id = "s1", .SmsWasSent = True})
         Dim recibido = Atender(JsonConvert.SerializeObject(New With {.Estado = "OK", .ObjetoRes = res}), "/Sms/SendSms")

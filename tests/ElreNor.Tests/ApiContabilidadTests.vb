@@ -9,10 +9,10 @@ Imports VelraRo
 Imports Xunit
 
 ''' <summary>
-''' One test per job of ElreNor (007-01..17): ApiContabilidad / ApiTesoreria calls through the ERP API
+''' One test per job of ElreNor: ApiContabilidad / ApiTesoreria calls through the ERP API
 ''' stand-in (request sent, reply parsed, error path). DocumentoImg (attachment preview) needs WPF,
-''' which Mono lacks, so the attachment test keeps to the calls without it. 007-18, the log writer, is
-''' built from 016_SolvoTra's copy and tested there (016-08).
+''' which Mono lacks, so the attachment test keeps to the calls without it. The log writer is
+''' built from 016_SolvoTra's copy and tested there.
 ''' </summary>
 Public Class ApiContabilidadTests
     Implements IDisposable
@@ -52,7 +52,7 @@ Public Class ApiContabilidadTests
         End Using
     End Function
 
-    <Fact> ' 007-01
+    <Fact>
     Public Sub DocumentosContables()
         Srv.FijarRespuestaOk(GetC & "GetDocumento", {New With {.Secuencial = 7, .TipoComprobante = "CE"}})
         Assert.Equal(7, ApiContabilidad.GetDocumento(secComp:=7, tipoComp:="CE", traeMovimientos:=True).Item2.Single.Secuencial)
@@ -71,7 +71,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("8", CStr(Cuerpo(SetC & "AnularDocumentoContable")("SecDocumento")))
     End Sub
 
-    <Fact> ' 007-02
+    <Fact>
     Public Sub HistorialYCambiosDeDocumento()
         Srv.FijarRespuestaOk(GetC & "GetModificacionesPorDocumentoANT", {New With {.Documento = 3, .UsuarioMod = "ana"}})
         Assert.Equal("ana", ApiContabilidad.GetModificacionesPorDocumentoANT(3).Item2.Single.UsuarioMod)
@@ -81,7 +81,7 @@ Public Class ApiContabilidadTests
         Assert.Contains("""FechaNueva"":""2024-03-05", Srv.UltimaPeticion(SetC & "CambiarFechaDocumentoContabilidad").Cuerpo)
     End Sub
 
-    <Fact> ' 007-03
+    <Fact>
     Public Sub Adjuntos()
         Srv.FijarRespuestaOk(GetC & "GetCantidadAdjuntos", 3)
         Assert.Equal(3, ApiContabilidad.GetCantidadAdjuntos(15))
@@ -92,7 +92,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("Adjunto eliminado", ApiContabilidad.EliminarAdjuntoDocumentoContable(4).Item2)
     End Sub
 
-    <Fact> ' 007-04
+    <Fact>
     Public Sub ComprobantesYResoluciones()
         ApiContabilidad.ListaComprobantes = New List(Of Comprobante) From {
             New Comprobante With {.Codigo = 1, .TipoComprobante = "FC", .IdComprobante = 1, .Oficina = 1, .Estado = "V"},
@@ -119,7 +119,7 @@ Public Class ApiContabilidadTests
         Assert.Equal(120, CInt(enviado("SecComprobante")))
     End Sub
 
-    <Fact> ' 007-05
+    <Fact>
     Public Sub PlanDeCuentasSincronizaYFiltra()
         DatabaseSesion.InicializarBaseDatosLocal(New DatabaseSesion With {.ServidorSQL = "ElreNorTests" & Guid.NewGuid().ToString("N")})
         Try
@@ -146,7 +146,7 @@ Public Class ApiContabilidadTests
         End Try
     End Sub
 
-    <Fact> ' 007-06
+    <Fact>
     Public Sub CentrosDeCostoYGrupos()
         ApiContabilidad.ListaCentrosCosto = New List(Of CentroCosto) From {New CentroCosto With {.Codigo = 1, .Estado = "V"}, New CentroCosto With {.Codigo = 2, .Estado = "I"}}
         Assert.Equal(2S, ApiContabilidad.GetCentroCosto(soloVigentes:=False).Item2.Single.Codigo)
@@ -161,7 +161,7 @@ Public Class ApiContabilidadTests
         Assert.True(ApiContabilidad.GetExisteCentroCostoVigente(2).Item2)
     End Sub
 
-    <Fact> ' 007-07
+    <Fact>
     Public Sub ControlesPersonalizados()
         Srv.FijarRespuestaOk(GetC & "GetTipoControlesPersonalizados", {New With {.CodTipo = 2, .NomTipo = "Vehiculo"}})
         Assert.Equal("Vehiculo", ApiContabilidad.GetControlPersonalizadoTipo(2, True).Item2.Single.NomTipo)
@@ -173,7 +173,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("ABC123", CStr(Cuerpo(SetC & "SetControlPersonalizado")("Codigo")))
     End Sub
 
-    <Fact> ' 007-08
+    <Fact>
     Public Sub RetencionesEImpuestos()
         Srv.FijarRespuestaOk(GetC & "GetConceptosRetencion", {New With {.Codigo = 1, .NombreConcepto = "Compras"}})
         Assert.Equal("Compras", ApiContabilidad.GetConceptosRetencion(codTipoRetencion:=2, soloVigenteEstado:=True).Item2.Single.NombreConcepto)
@@ -187,7 +187,7 @@ Public Class ApiContabilidadTests
         Assert.Equal(99, CInt(Cuerpo(GetC & "FuncionTraerRetencionesIVARenta")("TipoRetencion")))
     End Sub
 
-    <Fact> ' 007-09
+    <Fact>
     Public Sub BalancesYLibros()
         Srv.FijarRespuestaOk(GetC & "GetBalancePruebaStandar", {New With {.Cuenta = "11", .SF = 1500.5D}})
         Assert.Equal(1500.5D, ApiContabilidad.GetLibroMayorBalance(3, 2).Item2.Single.SF)
@@ -204,7 +204,7 @@ Public Class ApiContabilidadTests
         Assert.StartsWith("CATCH GetInformeResumenIva:", iva.Item1.Detalle.Last)
     End Sub
 
-    <Fact> ' 007-10
+    <Fact>
     Public Sub NotasYFlujoDeEfectivo()
         Srv.FijarRespuestaOk(GetC & "GetNotasEstadosFinancierosPorCuentas", {New With {.Codigo = "N1", .Mes = 3}})
         Assert.Equal("N1", ApiContabilidad.GetNotasEstadosFinancieros("11", 3).NotasEstadosFinancieros.Single.Codigo)
@@ -214,7 +214,7 @@ Public Class ApiContabilidadTests
         Assert.Equal(4, CInt(Cuerpo(SetC & "SetConceptoFlujoEfectivo")("FE_Codigo")))
     End Sub
 
-    <Fact> ' 007-11
+    <Fact>
     Public Sub CarteraPorTercero()
         Srv.FijarRespuestaOk(GetC & "GetSaldosDetallesAcumulados", {New With {.NumDoc = "F1", .DiasMora = 5, .dir = "Cra 1", .bar = "Centro", .T1 = "111", .cel = "300"}})
         Dim saldo = ApiContabilidad.GetCPCPorTercero("C", "1", "9", "13", "13", 0, True, False, False, False, 3, "2024-03-31").Item2.Single
@@ -226,7 +226,7 @@ Public Class ApiContabilidadTests
         Assert.True(CBool(Cuerpo(GetC & "GetDatosCuentasCP")("CxC")))
     End Sub
 
-    <Fact> ' 007-12
+    <Fact>
     Public Sub DeterioroDeCartera()
         Srv.FijarRespuestaOk(SetC & "ContabilizarDeterioroCartera", {New With {.CtaCartera = "1305", .RangoAntiguedad = "91-180"}})
         Assert.Equal("91-180", ApiContabilidad.ContabilizarDeterioroCartera(New Date(2024, 3, 31), "ND", 1, 2, "ana", True).ResuDeterioCartera.Single.RangoAntiguedad)
@@ -235,7 +235,7 @@ Public Class ApiContabilidadTests
         Assert.Empty(ApiContabilidad.GetConfiguracionDeterioro().DeterioroConfig)
     End Sub
 
-    <Fact> ' 007-13
+    <Fact>
     Public Sub Traslados()
         Srv.FijarRespuestaOk(GetC & "GetTrasladosTipoBusqueda", {New With {.Clase = "Inventario", .CodigoClase = 2, .Tipo = 1, .Confirma = True}})
         Dim tipo = ApiContabilidad.GetTrasladosTipoBusqueda().Item2.Single
@@ -250,7 +250,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("", ApiContabilidad.AnulaTraslado(New Traslados).Item2)
     End Sub
 
-    <Fact> ' 007-14
+    <Fact>
     Public Sub ChequerasEInterfaces()
         Srv.FijarRespuestaOk(GetC & "GetChequera", New Object() {})
         Assert.Null(ApiContabilidad.GetChequera(codigoCuentaBancaria:="001").Item2)
@@ -259,7 +259,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("4135", ApiContabilidad.GetInterfazVentasSiec().IntVentasSiec.Single.CUENTA_CONTABLE)
     End Sub
 
-    <Fact> ' 007-15
+    <Fact>
     Public Sub MaestrosDeTesoreria()
         Srv.FijarRespuestaOk(GetT & "GetBancos", {New With {.NumBanco = 7, .NombreBanco = "Bancolombia"}})
         Assert.Equal("Bancolombia", ApiTesoreria.GetBancos().Item2.Single.NombreBanco)
@@ -270,7 +270,7 @@ Public Class ApiContabilidadTests
         Assert.Equal(7, CInt(Cuerpo(SetT & "SetBanco")("NumBanco")))
     End Sub
 
-    <Fact> ' 007-16
+    <Fact>
     Public Sub DocumentosDeTesoreria()
         Srv.FijarRespuestaOk(SetT & "GuardarDocumentoTesoreria", Nothing)
         Assert.Equal(ApiEstado.OK, ApiTesoreria.SetInsertarDocumentoTesoreria(New List(Of DocumentoTesoreria) From {New DocumentoTesoreria With {.NumDocumento = "RC-1"}}).Resultado)
@@ -284,7 +284,7 @@ Public Class ApiContabilidadTests
         Assert.Equal(5, CInt(Cuerpo(SetT & "GetComprobantePorSec")("secComprobante")))
     End Sub
 
-    <Fact> ' 007-17
+    <Fact>
     Public Sub ObligacionesExtrajudiciales()
         Srv.FijarRespuestaOk(GetT & "GetTiposObligacion", New With {.Data = {New With {.Codigo = "EM", .Nombre = "Embargo"}}})
         Assert.Equal("Embargo", ApiTesoreria.CargarTiposObligacion().Item2.Single.Nombre)
@@ -293,7 +293,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("EM", CStr(Cuerpo(SetT & "SetObligacionExrajudicial")("Obligaciones")(0)("CodTipoObligacion")))
     End Sub
 
-    <Fact> ' 034-05 the voucher of an offline sale, asked for by sale code and number
+    <Fact> ' the voucher of an offline sale, asked for by sale code and number
     Public Sub ComprobantePorCodigoYNumeroDeVenta()
         Srv.FijarRespuestaOk(GetC & "ComprobantesGetByCodigoYSecVenta", New With {.SecComprobante = 31})
         Assert.Equal(31, ApiContabilidad.ComprobantesGetByCodigoYSecVenta(21, 1001).Item2.SecComprobante)
@@ -301,7 +301,7 @@ Public Class ApiContabilidadTests
         Assert.Equal("21|1001", CStr(enviado("CodVenta")) & "|" & CStr(enviado("NumeroInterno")))
     End Sub
 
-    <Fact> ' 007-06 a failed existence check (error text in Detalle) reads "no", not an exception
+    <Fact> ' a failed existence check (error text in Detalle) reads "no", not an exception
     Public Sub ExisteCentroCostoYTipo_ConErrorDelServidorDanFalso()
         Srv.FijarRespuesta(GetC & "GetExisteCentroCostoVigente", Fallo)
         Assert.False(ApiContabilidad.GetExisteCentroCostoVigente(2).Item2)
@@ -311,7 +311,7 @@ Public Class ApiContabilidadTests
         Assert.False(ApiContabilidad.GetExisteComprobanteTipoVigente(4).Item2)
     End Sub
 
-    <Fact> ' 007-12 a payable row whose document number holds letters
+    <Fact> ' a payable row whose document number holds letters
     Public Sub CuentasCP_NumDocConLetras_NoFalla()
         Assert.Null(Record.Exception(Function() New CuentasCP With {.NumDoc = "F2", .TerceroPrimerNombre = "Ana"}.TerceroNombreCompleto))
         Assert.Equal("Ana Ruiz", New CuentasCP With {.NumDoc = "12", .TerceroPrimerNombre = "Ana", .TerceroPrimerApellido = "Ruiz"}.TerceroNombreCompleto)

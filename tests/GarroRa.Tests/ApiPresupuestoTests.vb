@@ -21,7 +21,7 @@ Public Class ApiPresupuestoTests
         Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
     End Function
 
-    <Fact> ' 015-01
+    <Fact>
     Public Sub PlanDeRubros()
         Srv.FijarRespuestaOk(Get_ & "GetCuentasPto", {New With {.CodCtaPto = "2.1", .NomCtaPto = "Gastos", .CodTipoCatPT = "2"}})
         Assert.Equal("Gastos", ApiPresupuesto.GetCuentasPto(True).ListaCuentas.Single.NomCtaPto)
@@ -32,7 +32,7 @@ Public Class ApiPresupuestoTests
         Assert.Equal("2.1.1", CStr(Cuerpo(Set_ & "SetCuentasPt")("CuentasPto")(0)("CodCtaPto")))
     End Sub
 
-    <Fact> ' 015-02
+    <Fact>
     Public Sub CatalogoDeResolucion()
         Srv.FijarRespuestaOk(Get_ & "GetCuentasResPto", New With {.TituloResolucion = "CCPET", .CuentasPresupuestales = {New With {.CodCtaPto = "1", .CodTipoCatPT = 2, .NomCtaPto = "Ingresos"}}})
         Dim r = ApiPresupuesto.GetCuentasResPto(3)
@@ -44,7 +44,7 @@ Public Class ApiPresupuestoTests
         Assert.Equal("Ingresos", cuenta.NomCtaPto)
     End Sub
 
-    <Fact> ' 015-03
+    <Fact>
     Public Sub DatosDeReferencia()
         Srv.FijarRespuestaOk(Get_ & "GetTipoDocumentos", {New With {.IDTipoDoc = 1}, New With {.IDTipoDoc = 8, .NombreTipoMov = "CDP"}})
         Assert.Equal("CDP", ApiPresupuesto.CargarTipoDocumentos().ListaTiposDocumento.Single.NombreTipoMov)
@@ -56,7 +56,7 @@ Public Class ApiPresupuestoTests
         Assert.Equal(0, ApiPresupuesto.GetNumeroDocumentoSiguiente(8).NumeroDoc)
     End Sub
 
-    <Fact> ' 015-04
+    <Fact>
     Public Sub DocumentosDePresupuesto()
         Srv.FijarRespuestaOk(Set_ & "SetDocumento", Nothing)
         Dim doc As New DocumentoPresupuesto With {.IDSysTipo = 8, .Valor = 1000, .ValorAfectado = 250}
@@ -75,7 +75,7 @@ Public Class ApiPresupuestoTests
         Assert.Null(ApiPresupuesto.GetPresupuestoInicialGenerado("C").documento)
     End Sub
 
-    <Fact> ' 015-05
+    <Fact>
     Public Sub EjecucionPresupuestal()
         Srv.FijarRespuestaOk(Get_ & "GetEjecucionPresupuestalDetalle", {New With {.CtaPto = "2.1"}})
         Dim tipos = EtapaEjecucionHelper.TiposDeEtapa(EtapaEjecucionHelper.EtapaDe(EtapaEjecucionHelper.TipoReduceCDP))
@@ -91,7 +91,7 @@ Public Class ApiPresupuestoTests
         Assert.Equal(0D, New EjecucionPresupuestalReporte With {.Compromisos = 5}.PorcentajeEjecucion)
     End Sub
 
-    <Fact> ' 015-06
+    <Fact>
     Public Sub TrasladosPorParejas()
         Dim pares As New List(Of ParTraslado) From {
             New ParTraslado With {.CtaPtoOrigen = "2.1", .CtaPtoDestino = "2.2", .FuentePto = "F1", .Valor = 500},
@@ -109,7 +109,7 @@ Public Class ApiPresupuestoTests
         Assert.Equal(1, TrasladoPresupuestalHelper.ArmarInformeTraslados(New List(Of DocumentoPresupuesto) From {doc}).DocumentosOmitidos)
     End Sub
 
-    <Fact> ' 015-07
+    <Fact>
     Public Sub RubrosConVigenciasFuturas()
         Srv.FijarRespuestaOk(Get_ & "GetRubrosConAsignacionesDisponibles", {New With {.CodCtaPto = "2.3", .SaldoDisponible = 12.5D, .Vigencias = {New With {.VigenciaFutura = "2026"}}}})
         Dim r = ApiPresupuesto.GetRubrosConAsignacionesDisponibles().ListaRubros.Single

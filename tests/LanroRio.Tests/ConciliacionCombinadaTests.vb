@@ -3,7 +3,7 @@ Imports PeldenixApiConciliacionBancaria
 Imports Xunit
 
 ''' <summary>
-''' 031-11: the combined matching of the bank reconciliation (ConciliacionCombinada, under
+''' The combined matching of the bank reconciliation (ConciliacionCombinada, under
 ''' frmCrearConciliacionBancaria's automatic reconciliation).
 ''' </summary>
 Public Class ConciliacionCombinadaTests
@@ -14,7 +14,7 @@ Public Class ConciliacionCombinadaTests
         Return New ListaConciliacionBancaria With {.SecuencialIngreso = sec, .ValorEntra = entra, .ValorSale = sale, .Fecha = Dia.AddDays(dias), .Seleccionado = seleccionado}
     End Function
 
-    <Fact> ' 031-11
+    <Fact>
     Public Sub Entrada_TomaLaPrimeraCombinacionDentroDeLaVentanaYLaMarca()
         ' 300 far outside the 5-day window and 300 already matched are not offered; {100, 200}
         ' is found before {250, 50} and only its movements are marked in the caller's list.

@@ -4,7 +4,7 @@ Imports MelnoLia
 Imports Xunit
 
 ''' <summary>
-''' One test per report job of MelnoLia (shared/JOBS.md 028-01 to 028-12), run with the DevExpress
+''' One test per report job of MelnoLia, run with the DevExpress
 ''' stand-in: the builder's report, its data source, parameters and bound fields.
 ''' </summary>
 Public Class ReportesTests

@@ -19,7 +19,7 @@ Public Class ApiContratacionTests
         Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
     End Function
 
-    <Fact> ' 020-01, 008-02
+    <Fact>
     Public Sub ListaDeSolicitudes()
         Srv.FijarRespuestaOk(Get_ & "GetSolicitudes", {New With {.Id = "s1", .CodigoTipoContratacion = "CD", .Activo = False,
             .ListaSolicitudItem = {New With {.ValorTotal = 0.1D}, New With {.ValorTotal = 0.2D}}}})
@@ -33,7 +33,7 @@ Public Class ApiContratacionTests
         Assert.Empty(r.Item2)
     End Sub
 
-    <Fact> ' 020-02, 008-01
+    <Fact>
     Public Sub CatalogosYGuardarSolicitud()
         Srv.FijarRespuestaOk(Get_ & "GetTiposContratacion", {New With {.Id = "t1", .Codigo = "CD"}})
         Assert.Equal("CD", ApiContratacion.GetTiposContratacion("", "", True).Item2.Single.Codigo)

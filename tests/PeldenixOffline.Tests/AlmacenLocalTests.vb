@@ -43,7 +43,7 @@ Public Class AlmacenLocalTests
         Next
     End Sub
 
-    <Fact> ' 010-13 / 011-05: a sync delta is upserted by Id and the table is read back whole
+    <Fact> ' a sync delta is upserted by Id and the table is read back whole
     Public Sub GuardarLista_ActualizaPorIdEInsertaNuevas()
         Assert.False(File.Exists(DatabaseSesion.SesionActual.RutaDatabaseFile)) ' opened at first use
         Assert.Empty(Bd.TraerListadeTabla(Of FilaCodigo)("DatosFormaPago"))
@@ -55,7 +55,7 @@ Public Class AlmacenLocalTests
         Assert.True(File.Exists(DatabaseSesion.SesionActual.RutaDatabaseFile))
     End Sub
 
-    <Fact> ' 034-06: sync stamps in "Tablas" keep their own id (0 included) and are found by condition
+    <Fact> ' sync stamps in "Tablas" keep their own id (0 included) and are found by condition
     Public Sub Tablas_SelloConIdCero_SeReemplazaYSeEncuentraPorCondicion()
         Dim numBdLocal As Integer = 0
         Bd.GuardaTipo_InsertaOactualiza(New FilaTablas With {.id = 0, .NombreTabla = "DatosCliente", .FechaUltSincronizacion = #2024-01-01#}, "Tablas")
@@ -68,7 +68,7 @@ Public Class AlmacenLocalTests
         Assert.Null(Bd.TraerObjetoTablaPorCondicion(Of FilaTablas)(Function(x) x.id = 25, "Tablas"))
     End Sub
 
-    <Fact> ' 022-13 / 010-06: offline documents get their own number and are deleted by it; rows deleted by code; a table emptied
+    <Fact> ' offline documents get their own number and are deleted by it; rows deleted by code; a table emptied
     Public Sub Borrar_PorIdPorCodigoYTablaEntera()
         Dim doc As New FilaDocumento With {.Terminado = True}
         Bd.GuardaTipo_InsertaOactualiza(doc, "DatosDocumentos")

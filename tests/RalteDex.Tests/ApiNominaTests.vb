@@ -4,7 +4,7 @@ Imports VelraRo
 Imports Xunit
 
 ''' <summary>
-''' One test per job of RalteDex (012-01..07): ApiNomina calls through the ERP API stand-in (request
+''' One test per job of RalteDex: ApiNomina calls through the ERP API stand-in (request
 ''' sent, reply parsed, error path) and the yearly certificate 220 builder.
 ''' </summary>
 Public Class ApiNominaTests
@@ -21,7 +21,7 @@ Public Class ApiNominaTests
         Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
     End Function
 
-    <Fact> ' 012-01
+    <Fact>
     Public Sub EmpleadosYBancos()
         Srv.FijarRespuestaOk(GetN & "GetEmpleados", {New With {.Identificacion = 10, .PrimerNombre = "ANA"}})
         Assert.Equal("ANA", ApiNomina.GetEmpleados(10, True).Item2.Single.PrimerNombre)
@@ -35,7 +35,7 @@ Public Class ApiNominaTests
         Assert.Empty(bancos.Item2)
     End Sub
 
-    <Fact> ' 012-02
+    <Fact>
     Public Sub PeriodosYParametros()
         Srv.FijarRespuestaOk(GetN & "GetPeriodo", {New With {.Id = 3, .Año = 2024, .Mes = 2, .Periodo = 1}})
         Assert.Equal(3, ApiNomina.GetPeriodo(2024, 2).Item2.Single.Id)
@@ -47,7 +47,7 @@ Public Class ApiNominaTests
         Assert.Equal(2025, CInt(Cuerpo(SetN & "GenerarPeriodosAño")("Año")))
     End Sub
 
-    <Fact> ' 012-03
+    <Fact>
     Public Sub LiquidacionDelPeriodo()
         Srv.FijarRespuestaOk(GetN & "GetLiquidacion", {New With {.Id = 5, .Periodo = 3, .Empleado = 10}})
         Assert.Equal(5, ApiNomina.GetLiquidacion(3).Item2.Single.Id)
@@ -61,7 +61,7 @@ Public Class ApiNominaTests
         Assert.Equal("fallo", ApiNomina.EliminarLiquidacion(5).Item2)
     End Sub
 
-    <Fact> ' 012-04
+    <Fact>
     Public Sub NovedadesDeLaLiquidacion()
         Srv.FijarRespuestaOk(SetN & "SetHorasExtraLote", Nothing)
         ApiNomina.GuardarHorasExtraLote(New List(Of NominaHoraExtra) From {New NominaHoraExtra With {.Liquidacion = 5, .Cantidad = 4}})
@@ -78,7 +78,7 @@ Public Class ApiNominaTests
         Assert.Equal(ApiEstado.OK, ApiNomina.GuardarLicencia(New NominaLicencia With {.Liquidacion = 5}).Resultado)
     End Sub
 
-    <Fact> ' 012-05
+    <Fact>
     Public Sub ConceptosYContabilizacion()
         Srv.FijarRespuestaOk(GetN & "GetConceptosNomina", {New With {.Id = 1, .CodigoDian = "HED", .ConceptoDian = New With {.Codigo = "HED", .Tipo = "DEVENGADOS"}}})
         Assert.Equal("DEVENGADOS", ApiNomina.GetConceptosNomina(True, codigoDian:="HED").Item2.Single.ConceptoDian.Tipo)
@@ -88,7 +88,7 @@ Public Class ApiNominaTests
         Assert.Equal("NM", CStr(Cuerpo(GetN & "GetContabilizacionNomina")("TipoComp")))
     End Sub
 
-    <Fact> ' 012-06
+    <Fact>
     Public Sub NominaElectronica()
         Srv.FijarRespuestaOk(GetN & "GetNumeracionNominaDian", New With {.Prefijo = "NE", .ProximoConsecutivo = 15, .Movimientos = {New With {.Numero = "NE14"}}})
         Dim numeracion = ApiNomina.GetNumeracionNominaDian("NE").Item2
@@ -101,7 +101,7 @@ Public Class ApiNominaTests
         Assert.Equal(0, Api.TimeoutSegundos)
     End Sub
 
-    <Fact> ' 012-07
+    <Fact>
     Public Sub Certificado220()
         Dim opciones = OpcionesCertificado.DesdeSesion(New Empresa With {.Nit = 900123, .Nombre = "ACME SAS", .NombreGerente = "LUIS"}, Nothing, 2024)
         Dim linea = Function(id As Long, nombre As String, mes As Integer, concepto As String, valor As Decimal, deduccion As Boolean) _
@@ -135,7 +135,7 @@ Public Class ApiNominaTests
         Assert.Equal(12000D, CDec(Cuerpo(SetN & "SetCertificados220")("Lista")(0)("RetencionFuente")))
     End Sub
 
-    <Fact> ' 012-03 a detail reply that does not parse is reported as an error, not as no rows
+    <Fact> ' a detail reply that does not parse is reported as an error, not as no rows
     Public Sub NominaDetallada_RespuestaIlegible_EsError()
         Srv.FijarRespuestaOk(GetN & "GetNominaDetallado", "no es json")
         Dim r = ApiNomina.GetNominaDetallado(periodo:=3)

@@ -37,7 +37,7 @@ Public Class ApiTramitesTests
                 .Acciones = New List(Of PasosFlujosAcciones) From {New PasosFlujosAcciones With {.Nombre = "FINALIZAR", .IdPasoHacia = "Z"}}}}
     End Function
 
-    <Fact> ' 016-01
+    <Fact>
     Public Sub DefinicionesDeFlujo()
         Srv.FijarRespuestaOk(Get_ & "GetFlujos", {New With {.Id = "f1", .NombreFlujo = "Compras", .Version = 2}})
         Assert.Equal(2, ApiTramites.GetFlujos().Item2.Single.Version)
@@ -49,7 +49,7 @@ Public Class ApiTramitesTests
         Assert.Equal("f1", CStr(Cuerpo(Set_ & "CrearNuevaVersionFlujo")("IdDefinicionFlujo")))
     End Sub
 
-    <Fact> ' 016-02
+    <Fact>
     Public Sub PasosYPantallaDelPaso()
         Srv.FijarRespuestaOk(Get_ & "GetPasoFlujo", {New With {.Id = "A", .EsInicio = True, .Acciones = {New With {.Nombre = "INICIAR", .IdPasoHacia = "Z"}}}})
         Assert.Equal("Z", ApiTramites.GetPasosFlujo("f1").Item2.Single.Acciones.Single.IdPasoHacia)
@@ -62,7 +62,7 @@ Public Class ApiTramitesTests
         Assert.Equal("fallo", r.DetalleTexto)
     End Sub
 
-    <Fact> ' 016-03
+    <Fact>
     Public Sub DiagramaValidacionYPublicacion()
         Srv.FijarRespuestaOk(Get_ & "GetFlujoDiagrama", Datos(FlujoValido()))
         Dim r = ApiTramites.GetFlujoDiagrama("f1")
@@ -77,7 +77,7 @@ Public Class ApiTramitesTests
         Assert.Equal("A", CStr(Cuerpo(Set_ & "PublicarFlujo")("ErroresPublicacion")(0)("IdPaso")))
     End Sub
 
-    <Fact> ' 016-03 rules
+    <Fact> ' rules
     Public Sub Validador_ReportaPasosSinSalidaNiPermisos()
         Dim pasos = FlujoValido()
         pasos(0).Acciones.Add(New PasosFlujosAcciones With {.Nombre = "REVISAR", .RequierePasoHacia = True, .IdPasoHacia = "M"})
@@ -100,7 +100,7 @@ Public Class ApiTramitesTests
         Assert.Contains(New ValidadorFlujo().Validar(pasos).Errores, Function(e) e.Mensaje.Contains("'ARCHIVAR'") AndAlso e.Mensaje.EndsWith("tiene uno configurado."))
     End Sub
 
-    <Fact> ' 016-04
+    <Fact>
     Public Sub IniciarYAvanzarTramite()
         Srv.FijarRespuestaOk(Set_ & "GuardarTramite", Nothing)
         Assert.Equal("OK", ApiTramites.SetTramite("{""IdFlujo"":""f1""}").Estado)
@@ -115,7 +115,7 @@ Public Class ApiTramitesTests
         Assert.Equal("t1", ApiTramites.GetinformacionTramite("{}").Item2.IdTramite)
     End Sub
 
-    <Fact> ' 016-05
+    <Fact>
     Public Sub BandejasYBloqueo()
         Srv.FijarRespuestaOk(Get_ & "GetTramitesBandejaEntrada", Datos({New With {.Id = "t1", .PasoBloqueado = True}}))
         Assert.True(ApiTramites.CargarTramitesBandejaEntrada(7, 3, 2).Item2.Single.PasoBloqueado)
@@ -128,7 +128,7 @@ Public Class ApiTramitesTests
         Assert.Equal("k9", CStr(Cuerpo(Set_ & "LiberarTramite")("LockToken")))
     End Sub
 
-    <Fact> ' 016-06
+    <Fact>
     Public Sub HistorialDelTramite()
         Srv.FijarRespuestaOk(Get_ & "GetHistorialTramite", Nothing)
         Assert.Empty(ApiTramites.GetHistorialDeTramites("{""IdTramite"":""t1""}").Item2)
@@ -139,7 +139,7 @@ Public Class ApiTramitesTests
         Assert.Equal("ERROR", ApiTramites.GetHistorialDeAccionesDetalladas("{}").Item1.Estado)
     End Sub
 
-    <Fact> ' 016-09 (unused members)
+    <Fact> ' unused members
     Public Sub PasoSueltoYAsignados()
         Srv.FijarRespuestaOk(Set_ & "GuardarPasoFlujo", Nothing)
         Assert.Equal("OK", ApiTramites.SetPasoFlujo(New PasosFlujos With {.Id = "A"}, "[]").Estado)
@@ -150,7 +150,7 @@ Public Class ApiTramitesTests
         Assert.Empty(ApiTramites.GetAsignados().Item2)
     End Sub
 
-    <Fact> ' 016-08
+    <Fact>
     Public Sub RegistroDeErroresEnElServidor()
         Dim log As IAppLogWriter = New ApiAppLogWriter(Set_ & "GuardarLog")
         Srv.FijarRespuesta(Set_ & "GuardarLog", Fallo)
@@ -158,7 +158,7 @@ Public Class ApiTramitesTests
         Assert.Equal("{""Mensaje"":""x""}", Srv.UltimaPeticion(Set_ & "GuardarLog").Cuerpo)
     End Sub
 
-    <Fact> ' 016-05 a lock the server refuses comes back as an error response
+    <Fact> ' a lock the server refuses comes back as an error response
     Public Sub BloquearTramite_Rechazado_DevuelveError()
         Srv.FijarRespuesta(Set_ & "BloquearTramite", Fallo)
         Dim r = ApiTramites.BloquearTramite("t1", "ana")
@@ -166,7 +166,7 @@ Public Class ApiTramitesTests
         Assert.Equal("fallo", r.Item1.DetalleTexto())
     End Sub
 
-    <Fact> ' 016-03 a step whose action list is Nothing is reported, not a crash
+    <Fact> ' a step whose action list is Nothing is reported, not a crash
     Public Sub Validadores_PasoSinListaDeAcciones()
         Dim pasos = FlujoValido()
         pasos(0).Acciones = Nothing

@@ -12,7 +12,7 @@ Public Class AlmacenTests
         Return String.Join(",", j.Properties().Select(Function(p) p.Name).OrderBy(Function(n) n))
     End Function
 
-    <Fact> ' 001-01 (the requests are tested through ApiAlmacen, 003-01)
+    <Fact> ' the requests are tested through ApiAlmacen
     Public Sub Sede_NombreDireccionYEstado()
         Dim s = JsonConvert.DeserializeObject(Of SedeAlmacenConsultaData)(
             "{""Items"":[{""Nombre"":""Central"",""Direccion"":""Calle 5"",""Activo"":false,""MunicipioNombre"":""X""},{""Nombre"":"" "",""Direccion"":""Calle 9""}]}").Items
@@ -22,7 +22,7 @@ Public Class AlmacenTests
         Assert.Null(s(0).MunicipioNombre)
     End Sub
 
-    <Fact> ' 001-02
+    <Fact>
     Public Sub UnidadOperativa_GuardarEnviaCeroYListaVacia_ResultadoSinId()
         Dim j = Json(New UnidadOperativaGuardarRequest With {.Nombre = "UO", .ResponsableId = 0,
                      .Comportamientos = New List(Of UnidadOperativaComportamientoItem)})
@@ -34,13 +34,13 @@ Public Class AlmacenTests
         Assert.Equal(1, r.Data.Value(Of Integer)("n"))
     End Sub
 
-    <Fact> ' 001-03
+    <Fact>
     Public Sub Catalogos_FalseSeEnvia_NothingSeOmite()
         Assert.Equal("{""EsSistema"":false}", JsonConvert.SerializeObject(New TipoUnidadOperativaConsultaRequest With {.EsSistema = False}))
         Assert.Equal("Codigo,Motivo", Nombres(Json(New ComportamientoUnidadOperativaGuardarRequest With {.Codigo = "C", .Motivo = "m"})))
     End Sub
 
-    <Fact> ' 001-04
+    <Fact>
     Public Sub TipoMovimiento_TextosDeConteo()
         Dim t As New TipoMovimientoAlmacen With {.Codigo = "E", .CantidadSubtipos = -1}
         Assert.Equal("", t.CantidadSubtiposTexto)
@@ -50,7 +50,7 @@ Public Class AlmacenTests
         Assert.Equal("{""Activo"":false}", JsonConvert.SerializeObject(New SubtipoMovimientoCambiarEstadoRequest With {.Activo = False}))
     End Sub
 
-    <Fact> ' 001-05
+    <Fact>
     Public Sub Consecutivo_Textos_YLimpiarValorHasta()
         Dim c As New ConsecutivoAlmacen With {.Periodicidad = "DIARIO", .ValorHasta = 99999}
         Assert.Equal("Diario", c.PeriodicidadTexto)
@@ -66,7 +66,7 @@ Public Class AlmacenTests
         Assert.Equal("{""Id"":""k1"",""ValorHasta"":null}", JsonConvert.SerializeObject(req))
     End Sub
 
-    <Fact> ' 001-06
+    <Fact>
     Public Sub Clasificacion_GruposConSubgrupos_YCambioDeEstado()
         Dim d = JsonConvert.DeserializeObject(Of ClasificacionConsultaData)(
             "{""TotalRegistros"":2,""Items"":[{""Id"":""1"",""Activo"":true,""Subgrupos"":[{""Id"":""a""},{""Id"":""b"",""Activo"":true}]},{""Id"":""2""}]}")

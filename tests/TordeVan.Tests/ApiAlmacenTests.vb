@@ -19,7 +19,7 @@ Public Class ApiAlmacenTests
         Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
     End Function
 
-    <Fact> ' 003-01 sites and zones, 001-01
+    <Fact> ' sites and zones
     Public Sub Sedes_ConsultaYGuardadoConCampoLimpiado()
         Srv.FijarRespuestaOk(Get_ & "ConsultarSedes", New With {.TotalRegistros = 1, .Items = {New With {.Nombre = "Central", .Activo = True}}})
         Dim res = ApiAlmacen.ConsultarSedes(New SedeConsultaRequest With {.Estado = "Activo"})
@@ -39,7 +39,7 @@ Public Class ApiAlmacenTests
         Assert.Equal("cierre", Cuerpo(Set_ & "CambiarEstadoZona")("Motivo").ToString())
     End Sub
 
-    <Fact> ' 003-02 operating units, 001-02
+    <Fact> ' operating units
     Public Sub UnidadOperativa_GuardarDevuelveId_YConfiguraComportamiento()
         Dim id = Guid.NewGuid()
         Srv.FijarRespuestaOk(Set_ & "GuardarUnidadOperativa", New With {.Exitoso = True, .Id = id})
@@ -52,7 +52,7 @@ Public Class ApiAlmacenTests
         Assert.False(Cuerpo(Set_ & "ConfigurarComportamientoUnidadOperativa").Value(Of Boolean)("Activo"))
     End Sub
 
-    <Fact> ' 003-05 / 003-06 movement types, sequences: lists, and the failure paths
+    <Fact> ' movement types, sequences: lists, and the failure paths
     Public Sub TiposMovimiento_ListaYErrores()
         Srv.FijarRespuestaOk(Get_ & "ConsultarTiposMovimiento", {New With {.Id = "t1", .Codigo = "E"}, New With {.Id = "t2"}})
         Dim res = ApiAlmacen.EjecutarPostAsync(Function() ApiAlmacen.ConsultarTiposMovimiento(New TipoMovimientoConsultaRequest With {.TextoBusqueda = "E"})).Result
@@ -68,7 +68,7 @@ Public Class ApiAlmacenTests
         Assert.Equal(ApiEstado.ERROR, res.Resultado)
     End Sub
 
-    <Fact> ' 003-07 classification
+    <Fact> ' classification
     Public Sub Clasificacion_ValidaUsoYCambiaEstado()
         Srv.FijarRespuestaOk(Get_ & "ValidarUsoClasificacion", New With {.PuedeContinuar = False, .Mensajes = {"tiene elementos"}})
         Dim res = ApiAlmacen.ValidarUsoClasificacion(New ClasificacionValidarUsoRequest With {.Id = "g1", .Accion = "INACTIVAR"})

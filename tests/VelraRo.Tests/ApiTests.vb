@@ -25,7 +25,7 @@ Public Class ApiTests
         srv.Dispose()
     End Sub
 
-    <Fact> ' 005-01
+    <Fact>
     Public Sub ApiPOST_EnviaJsonYCabecerasYLeeElSobre()
         srv.FijarRespuesta("/M/GetM.asmx/X", "{""Resultado"":0,""Estado"":""OK"",""Detalle"":[""a"",""b""],""ObjetoRes"":{""Id"":7},""ObjetoValidacion"":{""p"":1}}")
         Dim r = Api.ApiPOST("/M/GetM.asmx/X", New With {.Nombre = "ñ", .Cant = 2}, "Basic QQ==")
@@ -40,7 +40,7 @@ Public Class ApiTests
         Assert.Equal("1", CType(r.ObjetoValidacion, JObject)("p").ToString())
     End Sub
 
-    <Fact> ' 005-01
+    <Fact>
     Public Sub ApiPOST_TextoVaTalCualConElTokenDeSesion()
         srv.FijarRespuestaOk("/M/GetM.asmx/Y", True)
         Api.Token = "tk1"
@@ -50,7 +50,7 @@ Public Class ApiTests
         Assert.True(DirectCast(r.ObjetoRes, Boolean)) ' as frmPrincipal reads ConsultarSiEsModoPrimo
     End Sub
 
-    <Fact> ' 005-01 error paths: ERROR envelope, a body that is no envelope, server down
+    <Fact> ' error paths: ERROR envelope, a body that is no envelope, server down
     Public Sub ApiPOST_ErroresDevuelvenErrorConMotivo()
         srv.FijarRespuesta("/M/X", "{""Estado"":""FALLO"",""Detalle"":[""No existe""]}")
         srv.FijarRespuesta("/M/Html", "<html>caido</html>")
@@ -64,7 +64,7 @@ Public Class ApiTests
         Assert.Contains("/M/X", caido.DetalleTexto)
     End Sub
 
-    <Fact> ' 005-02
+    <Fact>
     Public Sub Login_ParametrosConBasicYTokenGuardado()
         srv.FijarRespuestaOk(Seg & "GetParametrosUsuario", New With {.Login = "ana", .Empresas = {New With {.Codigo = "1", .Oficinas = {New With {.Codigo = 3}}}}})
         srv.FijarRespuestaOk(Seg & "GetToken", New With {.Token = "T9"})
@@ -79,7 +79,7 @@ Public Class ApiTests
         Assert.Equal("Bearer T9", srv.UltimaPeticion(Seg & "CerrarSesion").Autorizacion)
     End Sub
 
-    <Fact> ' 005-03
+    <Fact>
     Public Sub GetUsuarioRolYProducto_LeenSusListas()
         srv.FijarRespuestaOk(Seg & "GetUsuarioRol", New Object() {New With {.NumeroRol = 4}})
         srv.FijarRespuestaOk(Seg & "GetProducto", New Object() {})
@@ -87,7 +87,7 @@ Public Class ApiTests
         Assert.Empty(Seguridad.Seguridad.GetProducto().Item2)
     End Sub
 
-    <Fact> ' 005-04
+    <Fact>
     Public Sub CrearDBRangos_SinLimiteDeTiempoYLuegoNormal()
         srv.FijarRespuestaOk(Seg & "GetOficinasPorEmpresa", New Object() {New With {.Codigo = 2, .Nombre = "Centro"}})
         Assert.Equal("Centro", Seguridad.Seguridad.GetOficinasPorEmpresa(1, "g").Item2(0).Nombre)
@@ -97,14 +97,14 @@ Public Class ApiTests
         Assert.Equal(0, Api.TimeoutSegundos)
     End Sub
 
-    <Fact> ' 005-05
+    <Fact>
     Public Sub GetPlanes_LeeLosPlanes()
         srv.FijarRespuestaOk(Seg & "GetPlan", New Object() {New With {.CodPlan = 1, .NombrePlan = "PUC"}})
         Assert.Equal("PUC", Seguridad.Seguridad.GetPlanes(1).Item2(0).NombrePlan)
         Assert.Equal("{""CodPlan"":1}", srv.UltimaPeticion(Seg & "GetPlan").Cuerpo)
     End Sub
 
-    <Fact> ' 005-06 a failed call gives an empty catalogue
+    <Fact> ' a failed call gives an empty catalogue
     Public Sub CatalogosPresupuesto_ListaOVacia()
         srv.FijarRespuestaOk(Seg & "GetCatalogoFuentesPresupuesto", New Object() {New With {.CodFuenteF = "1.2"}})
         Assert.Equal("1.2", Seguridad.Seguridad.GetCatalogoFuentesPresupuesto().Item2(0).CodFuenteF)
@@ -113,7 +113,7 @@ Public Class ApiTests
         Assert.Empty(r.Item2)
     End Sub
 
-    <Fact> ' 005-07 the licence stays in force: a refused query reads INACTIVO
+    <Fact> ' the licence stays in force: a refused query reads INACTIVO
     Public Sub Licencia_RechazadaEsInactivaYSeGuardaEnSuRuta()
         Dim l = Seguridad.Seguridad.GetLicenciaConsulta("ABC")
         Assert.Equal("INACTIVO", l.Item2.Estado)
@@ -124,7 +124,7 @@ Public Class ApiTests
         Assert.Equal(10.5D, JsonConvert.DeserializeObject(Of CarteraResultado)(c.ObjetoRes.ToString()).CarteraVencida(0).Valor)
     End Sub
 
-    <Fact> ' 005-08
+    <Fact>
     Public Sub GetHuellasUsuarios_ServidorComoCredencial()
         srv.FijarRespuestaOk(Seg & "GetHuellasUsuarios", New Object() {New With {.Tercero = 55, .Huella = "AAE="}})
         Dim h = Seguridad.Seguridad.GetHuellasUsuarios("srv01")
@@ -132,7 +132,7 @@ Public Class ApiTests
         Assert.Equal(55L, h.Item2(0).Tercero)
     End Sub
 
-    <Fact> ' 005-09
+    <Fact>
     Public Sub Invitaciones_EnviaYLista()
         srv.FijarRespuestaOk("/Seguridad/ApiInvitacion.asmx/GetInvitacionesUsuario", New Object() {New With {.Correo = "a@b.co", .Estado = "P"}})
         Dim l = Invitaciones.GetSolicitudesUsuarios()
@@ -141,7 +141,7 @@ Public Class ApiTests
         Assert.Contains("""Invitacion"":{", srv.UltimaPeticion("/Seguridad/ApiInvitacion.asmx/GuardarInvitacionUsuario").Cuerpo)
     End Sub
 
-    <Fact> ' 005-10
+    <Fact>
     Public Sub DashboardsYReportes_ArchivoYProcedimiento()
         srv.FijarRespuestaOk("/Dashboard/GetDashboard.asmx/GetArchivoDashboard", Convert.ToBase64String({1, 2, 3}))
         Assert.Equal(New Byte() {1, 2, 3}, ApiDashboard.GetArchivoDashboard(5))
@@ -154,7 +154,7 @@ Public Class ApiTests
     End Sub
 
 
-    <Fact> ' 005-03 the product asked for is the one sent
+    <Fact> ' the product asked for is the one sent
     Public Sub GetProducto_EnviaElCodigoPedido()
         srv.FijarRespuestaOk(Seg & "GetProducto", New Object() {})
         Seguridad.Seguridad.GetProducto(5)

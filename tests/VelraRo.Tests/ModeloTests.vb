@@ -16,7 +16,7 @@ Public Class ModeloTests
         End Sub
     End Class
 
-    <Fact> ' 005-11
+    <Fact>
     Public Sub Observable_AvisaSoloAQuienEstaSuscrito()
         Dim p As New Pantalla
         Observable.Attach(p)
@@ -35,7 +35,7 @@ Public Class ModeloTests
         End Sub
     End Class
 
-    <Fact> ' 005-13
+    <Fact>
     Public Sub AppLogger_EscribeJsonConUsuarioYCorrelacion()
         Dim w As New Escritor
         AppLogger.Configure(w, "ana")
@@ -48,7 +48,7 @@ Public Class ModeloTests
         Assert.Contains("InvalidOperationException", e("TipoExcepcion").ToString())
     End Sub
 
-    <Fact> ' 005-14 the purpose's own sender, else the company default, else none
+    <Fact> ' the purpose's own sender, else the company default, else none
     Public Sub ResolverSmtpSender_PropositoOEmpresa()
         Dim emp As New Empresa With {.EmailCorreoDesde = "general@x.co", .EmailSmtpUrl = "smtp.x.co", .EmailSmtpPuerto = 25,
             .CorreosPropositos = EmpresaCorreo.SerializarLista(New List(Of EmpresaCorreo) From {
@@ -66,7 +66,7 @@ Public Class ModeloTests
         Public Property Valor As Decimal?
     End Class
 
-    <Fact> ' 005-15 DataTable <-> objects, by name or Display name
+    <Fact> ' DataTable <-> objects, by name or Display name
     Public Sub TableToClass_IdaYVuelta()
         Dim dt As New DataTable
         dt.Columns.Add("Nombre Cliente") : dt.Columns.Add("Activo") : dt.Columns.Add("Valor")
@@ -82,7 +82,7 @@ Public Class ModeloTests
         Assert.Equal(0, "x".ToInteger())
     End Sub
 
-    <Fact> ' 005-15 rounding to decimals and to steps
+    <Fact> ' rounding to decimals and to steps
     Public Sub RedondearValores_DecimalesPasosYNegativos()
         Dim r As New RedondearValoresImpl
         Assert.Equal(1234.57D, r.RedondearValores(1234.567D, 2))
@@ -95,7 +95,7 @@ Public Class ModeloTests
         Assert.Equal(1250D, Helper.RedondearEnMultiplos(1249D, 50))
     End Sub
 
-    <Fact> ' 005-16 a sync payload (base 64 GZip) read into the shared model
+    <Fact> ' a sync payload (base 64 GZip) read into the shared model
     Public Sub DatosSincroniza_DesdeCargaComprimida()
         Dim json = "{""FechaActualiza"":""2024-05-01T10:00:00"",""DatosJson"":""[1]""}"
         Dim ms As New MemoryStream

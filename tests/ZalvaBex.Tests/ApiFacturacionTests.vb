@@ -8,7 +8,7 @@ Imports VelraRo
 Imports Xunit
 
 ''' <summary>
-''' One test per library job of ZalvaBex (010-01, 03..14) through the ERP API stand-in: request sent,
+''' One test per library job of ZalvaBex through the ERP API stand-in: request sent,
 ''' reply parsed, error path; cached masters are filtered on the client.
 ''' </summary>
 Public Class ApiFacturacionTests
@@ -38,7 +38,7 @@ Public Class ApiFacturacionTests
         Return JObject.Parse(Srv.UltimaPeticion(ruta).Cuerpo)
     End Function
 
-    <Fact> ' 010-01
+    <Fact>
     Public Sub DocumentosDeInventario()
         Srv.FijarRespuestaOk(SetF & "SetDocumentoInventario", {New With {.Secuencial = 55, .TipoDocumento = "VE"}})
         ' Lines stay out: MovimientoInventario has a WPF image property, which Mono cannot reflect.
@@ -62,7 +62,7 @@ Public Class ApiFacturacionTests
         Assert.Equal(0, Api.TimeoutSegundos)
     End Sub
 
-    <Fact> ' 010-01
+    <Fact>
     Public Sub NumeroDelDocumentoPorTipoYEmpresa()
         Dim sesion As New SesionFacturacion With {.cKeyEmpresa = "E-GUID"}
         Srv.FijarRespuesta(GetF & "ValidarNumeroDocumento", Fallo)
@@ -82,7 +82,7 @@ Public Class ApiFacturacionTests
         Assert.Equal({"FC", "77", "DS", "E-GUID"}, {CStr(enviado("Prefijo")), CStr(enviado("NumeroComprobante")), CStr(enviado("TipoDoc")), CStr(enviado("cKeyEmpresa"))})
     End Sub
 
-    <Fact> ' 010-03
+    <Fact>
     Public Sub MaestroDeProductos()
         Srv.FijarRespuestaOk(SetI & "SetProducto", New With {.Codigo = "A1", .Nombre = "AZUCAR"})
         Assert.Equal("AZUCAR", ApiFacturacion.GuardarProducto(New Producto With {.Codigo = "A1"}).Item2.Nombre)
@@ -104,7 +104,7 @@ Public Class ApiFacturacionTests
         Assert.Equal("A1", ApiFacturacion.GetProductos(nivel:=1, EsIndividualizado:=True).Item2.Single.Codigo)
     End Sub
 
-    <Fact> ' 010-04
+    <Fact>
     Public Sub BodegasYSaldos()
         Srv.FijarRespuestaOk(GetI & "GetSaldosProductos", {New With {.Codigo = "A1", .Cantidad = 4}})
         Assert.Equal(4D, ApiFacturacion.GetSaldosProductos("A1", "A1", BodegaDesde:=3).Item2.Single.Cantidad)
@@ -131,7 +131,7 @@ Public Class ApiFacturacionTests
         Assert.Equal(2S, ApiFacturacion.GetBodegas(vigente:=False).Item2.Single.Codigo)
     End Sub
 
-    <Fact> ' 010-05
+    <Fact>
     Public Sub PreciosYPromociones()
         Srv.FijarRespuestaOk(GetF & "GetPrecioProducto", New With {.ValorUnidad = 1190})
         Assert.Equal(1190D, ApiFacturacion.GetPrecioProducto("A1", 2, New Date(2024, 5, 1), 1, 900).Item2.ValorUnidad)
@@ -159,7 +159,7 @@ Public Class ApiFacturacionTests
         Assert.Equal("A1", CStr(Cuerpo(SetF & "SetProductoPromocion")("Codigo")))
     End Sub
 
-    <Fact> ' 010-06
+    <Fact>
     Public Sub ConfiguracionDeImpuestos()
         Srv.FijarRespuestaOk(SetF & "SetTipoIva", New With {.CodIva = 7, .PorceIva = 19})
         Assert.Equal(7S, ApiFacturacion.GuardarTipoIva(New IvaTipo With {.NomIva = "IVA"}).Item2.CodIva)
@@ -171,7 +171,7 @@ Public Class ApiFacturacionTests
         Assert.Equal(1S, ApiFacturacion.GetIvaTipo(Vigente:=True).Item2.Single.CodIva)
     End Sub
 
-    <Fact> ' 010-07
+    <Fact>
     Public Sub MaestrosDeVenta()
         Srv.FijarRespuestaOk(GetF & "GetZonaVentas", {New With {.Codigo = 3, .Nombre = "NORTE", .NombreMunicipio = "MEDELLIN"}})
         Assert.Equal("MEDELLIN", ApiFacturacion.GetZonaVentas(0, True).Item2.Single.NombreMunicipio)
@@ -187,7 +187,7 @@ Public Class ApiFacturacionTests
         Assert.Equal(1S, ApiFacturacion.GetFormaPago(oficina:=2).Item2.Single.Codigo)
     End Sub
 
-    <Fact> ' 010-08
+    <Fact>
     Public Sub CotizacionesConTextoRtf()
         Srv.FijarRespuestaOk(SetF & "SetCotizacion", New With {.Secuencial = 31})
         Assert.Equal(31, ApiFacturacion.GuardarCotizacion(New Cotizacion With {.Asunto = "OFERTA"}).Item2.Secuencial)
@@ -205,7 +205,7 @@ Public Class ApiFacturacionTests
         Assert.Equal(2, Text.RegularExpressions.Regex.Matches(texto, "\\row").Count)
     End Sub
 
-    <Fact> ' 010-09
+    <Fact>
     Public Sub Suscripciones()
         Srv.FijarRespuestaOk(SetF & "SetSuscripcion", New With {.Id = 4})
         Assert.Equal(4, ApiFacturacion.GuardarSuscripcion(New Suscripcion With {.Plantilla = 7, .Movimientos = Nothing}).Item2.Id)
@@ -217,7 +217,7 @@ Public Class ApiFacturacionTests
         Assert.Empty(ApiFacturacion.GetCalcularPeriodosPorFacturar(7).Item2)
     End Sub
 
-    <Fact> ' 010-10
+    <Fact>
     Public Sub FacturaElectronicaYXmlDian()
         Srv.FijarRespuestaOk(SetF & "EnviarFacturaElectronica", "CUFE123")
         Assert.Equal(ApiEstado.OK, ApiFacturacion.EnviarFacturaElectronica(12, "nadie", "VE").Resultado)
@@ -249,7 +249,7 @@ Public Class ApiFacturacionTests
         Assert.Throws(Of Exception)(Function() fe.CargarDesdeXML("<Pedido/>"))
     End Sub
 
-    <Fact> ' 010-11
+    <Fact>
     Public Sub InformesDeVentas()
         Srv.FijarRespuestaOk(GetF & "GetInformeVentas", {New With {.Oficina = 1}})
         Assert.Single(ApiFacturacion.GetInformeVentas(New Date(2024, 5, 1), New Date(2024, 5, 31), 1).listado)
@@ -258,7 +258,7 @@ Public Class ApiFacturacionTests
         Assert.Empty(ApiFacturacion.GetInformeVentas(New Date(2024, 5, 1), New Date(2024, 5, 31)).listado)
     End Sub
 
-    <Fact> ' 010-12
+    <Fact>
     Public Sub MesasYAforos()
         Srv.FijarRespuestaOk("/Restaurante/GetRestaurante.asmx/GetMesas", {New With {.Numero = 3, .Puestos = 4}})
         Assert.Equal(4S, ApiFacturacion.GetMesas(3, 1).Item2.Single.Puestos)
@@ -279,7 +279,7 @@ Public Class ApiFacturacionTests
         End Using
     End Function
 
-    <Fact> ' 010-13
+    <Fact>
     Public Sub ProductosSincronizadosConSuPropiaMarca()
         DatabaseSesion.InicializarBaseDatosLocal(New DatabaseSesion With {.ServidorSQL = "ZalvaBexTests" & Guid.NewGuid().ToString("N")})
         Try
@@ -305,7 +305,7 @@ Public Class ApiFacturacionTests
         End Try
     End Sub
 
-    <Fact> ' 010-14
+    <Fact>
     Public Sub InformacionDeCajaYEquipo()
         ' The program builds the path with "\" (a folder on Windows, part of the file name elsewhere).
         Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & "Config")
@@ -326,7 +326,7 @@ Public Class ApiFacturacionTests
         Assert.Equal(42, CInt(Cuerpo(SetF & "SetUnidadMedidaFacturaLatam")("CodigoTabla")))
     End Sub
 
-    <Fact> ' 010-05
+    <Fact>
     Public Sub ListaDePromocionesLeidaDelServidor()
         ' With no promotions cached yet, the list comes from the server.
         Srv.FijarRespuestaOk(GetF & "GetListaPromociones", {New With {.Secuencial = 5}, New With {.Secuencial = 9}})
@@ -334,7 +334,7 @@ Public Class ApiFacturacionTests
         Assert.True(CBool(Cuerpo(GetF & "GetListaPromociones")("traerSubObjetos")))
     End Sub
 
-    <Fact> ' 010-03
+    <Fact>
     Public Sub ProductosDeUnProveedor()
         ' A provider is asked of the server even when the product cache is filled.
         ApiFacturacion.ListaProductos = New List(Of Producto) From {New Producto With {.Codigo = "A1"}, New Producto With {.Codigo = "B2"}}

@@ -3,7 +3,7 @@ Imports ElreNor
 Imports Xunit
 
 ''' <summary>
-''' Job 010-02: the client-side engines a sale line rests on (price, taxes, withholdings, movement),
+''' The client-side engines a sale line rests on (price, taxes, withholdings, movement),
 ''' fed with chosen values.
 ''' </summary>
 Public Class MotoresCalculoTests

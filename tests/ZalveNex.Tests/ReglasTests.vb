@@ -6,11 +6,11 @@ Imports ZalveNex
 
 ''' <summary>
 ''' Library rules of ZalveNex that run without WPF: the presentation import of the product master
-''' (022-22, through the ERP API stand-in) and the description of a movements query.
+''' (through the ERP API stand-in) and the description of a movements query.
 ''' </summary>
 Public Class ReglasTests
 
-    <Fact> ' 022-22
+    <Fact>
     Public Sub ImportarPresentacionesGuardaCadaUnaYJuntaLosErrores()
         Using srv As New ApiServidor.Servidor()
             Api.InicializarApi(srv.Url)
