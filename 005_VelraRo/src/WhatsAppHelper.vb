@@ -76,8 +76,7 @@ Public Class WhatsAppHelper
             Dim response As HttpWebResponse = request.GetResponse()
             Using reader As New StreamReader(response.GetResponseStream())
                 Dim responseFromServer As String = reader.ReadToEnd()
-                Dim whatsAppResponse As WhatsAppResponse = JsonConvert.DeserializeObject(Of WhatsAppResponse)(responseFromServer)
-                Return whatsAppResponse
+                Return JsonConvert.DeserializeObject(Of WhatsAppResponse)(responseFromServer)
             End Using
         Catch ex As WebException
             ' The API's error body is read and passed on in the exception message, so callers see
