@@ -6,8 +6,7 @@ Public Class RequestDocumento
     Public Property Documento As Documento = New Documento()
 
     Public Shared Function CreateRequestDocumento(ByVal documento As Documento, Optional ByVal numeroAutomatico As Boolean = False) As RequestDocumento
-        Dim requestDocumento As RequestDocumento = New RequestDocumento With {.Documento = documento, .NumeroDocumentoAutomatico = numeroAutomatico}
-        Return requestDocumento
+        Return New RequestDocumento With {.Documento = documento, .NumeroDocumentoAutomatico = numeroAutomatico}
     End Function
 
     ''' <summary>
