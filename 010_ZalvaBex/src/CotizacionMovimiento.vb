@@ -36,8 +36,7 @@ Public Class CotizacionMovimiento
             Try
                 ' Decimal division by zero throws, so an UnidPresenta of 0 makes Cantidad 1.
                 ' Example: CantidadPresentacion 12 with UnidPresenta 6 gives 2.
-                Dim Unidades As Decimal = CantidadPresentacion / UnidPresenta
-                Return Unidades
+                Return CantidadPresentacion / UnidPresenta
             Catch ex As Exception
                 Return 1
             End Try

@@ -260,8 +260,7 @@ Public Module HelpersFacturacion
             .TipoMovimientoDefecto = tipoMovDefecto,
             .ModoInexistente = modoInexistente
         }
-        Dim resultado As MovimientoInventario = BuildMovimientoII.ArmarMovimiento(ParametrosCalcularMovimiento)
-        Return resultado
+        Return BuildMovimientoII.ArmarMovimiento(ParametrosCalcularMovimiento)
 
     End Function
     ''' <summary>

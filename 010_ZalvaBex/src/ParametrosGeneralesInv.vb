@@ -84,8 +84,7 @@ Public Class ParametrosGeneralesInv
     ''' </summary>
     Public ReadOnly Property ID As Integer
         Get
-            Dim valTemp As Integer = Secuencial
-            Return valTemp
+            Return Secuencial
         End Get
     End Property
 #End Region
