@@ -29,12 +29,9 @@ Public Class CalcularRetencionesParams
     Public Property CodigosPermitidos As New HashSet(Of Short)
 
     ''' <summary>
-    ''' Alcance:
-    ''' *  Estar√she con la [VEN-569]
-    ''' 
     ''' Objetivo:
-    ''' * Si el Tercero es Retenible y la Configuracion de la entidad es Facturacion __[VEN-572]__ y 
-    ''' donde LCR_NUPE ~= TER_CODIGO ___[VEN-569]___
+    ''' * Si el Tercero es Retenible y la Configuracion de la entidad es Facturacion y 
+    ''' donde LCR_NUPE ~= TER_CODIGO
     ''' </summary>
     ''' <returns></returns>
     Public Property ListaRetencionCliente As List(Of ClientesRetencion) = New List(Of ClientesRetencion)
