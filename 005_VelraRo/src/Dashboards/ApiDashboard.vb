@@ -13,7 +13,7 @@ Public Class ApiDashboard
 
         ' A failed call, a nonzero Resultado or an empty payload all return Nothing instead of
         ' throwing, so callers must check for Nothing.
-        If IsNothing(Response) OrElse Response.Resultado <> 0 OrElse IsNothing(Response.ObjetoRes) Then
+        If IsNothing(Response) OrElse Response.Resultado <> ApiEstado.OK OrElse IsNothing(Response.ObjetoRes) Then
             Return Nothing
         End If
 
@@ -28,7 +28,7 @@ Public Class ApiDashboard
         Dim Response As ApiResponse = Api.ApiPOST("/Dashboard/GetDashboard.asmx/GetCategoriasDashboard", "{}", Nothing, False)
 
 
-        If IsNothing(Response) OrElse Response.Resultado <> 0 OrElse IsNothing(Response.ObjetoRes) Then
+        If IsNothing(Response) OrElse Response.Resultado <> ApiEstado.OK OrElse IsNothing(Response.ObjetoRes) Then
             Return Nothing
         End If
 
@@ -43,7 +43,7 @@ Public Class ApiDashboard
            .Id = id
         }, Nothing, False)
 
-        If IsNothing(Response) OrElse Response.Resultado <> 0 OrElse IsNothing(Response.ObjetoRes) Then
+        If IsNothing(Response) OrElse Response.Resultado <> ApiEstado.OK OrElse IsNothing(Response.ObjetoRes) Then
             Return Nothing
         End If
 

@@ -10,7 +10,7 @@ Public Class ApiReportes
 
         Dim oRespuesta As ApiResponse = Api.ApiPOST("/Reportes/GetApiReportes.asmx/GetCategoriasConReportes", "{}", Nothing, False)
         ' Nothing covers every failure: no response, a nonzero Resultado or no payload.
-        If IsNothing(oRespuesta) OrElse Not oRespuesta.Resultado = 0 OrElse IsNothing(oRespuesta.ObjetoRes) Then
+        If IsNothing(oRespuesta) OrElse Not oRespuesta.Resultado = ApiEstado.OK OrElse IsNothing(oRespuesta.ObjetoRes) Then
             Return Nothing
         End If
         Return JsonConvert.DeserializeObject(Of List(Of CategoriaReporteDto))(oRespuesta.ObjetoRes.ToString())
@@ -34,7 +34,7 @@ Public Class ApiReportes
         Dim oRespuesta As ApiResponse = Api.ApiPOST("/Reportes/SetApiReportes.asmx/ExcuteAsync", obj, Nothing, False)
         ' Only a missing response or a nonzero Resultado returns Nothing. On success Data can
         ' still be Nothing when ObjetoRes is absent.
-        If IsNothing(oRespuesta) OrElse Not oRespuesta.Resultado = 0 Then
+        If IsNothing(oRespuesta) OrElse Not oRespuesta.Resultado = ApiEstado.OK Then
             Return Nothing
         End If
 
