@@ -25,7 +25,7 @@ Partial Public Class ApiFacturacion
             Dim datosDeserial As New List(Of FormaPago)
             Dim resulSincroniza As New DatosSincroniza
             Dim response = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/GetFormasPagoFecha", param)
-            If response.Resultado = 0 Then
+            If response.Resultado = ApiEstado.OK Then
                 ' The payload is base64 of a compressed string. Its JSON is a DatosSincroniza
                 ' whose DatosJson is itself JSON text of the list, so it is deserialized twice.
                 resulSincroniza = Newtonsoft.Json.JsonConvert.DeserializeObject(Of DatosSincroniza)(Helper.DecompressString(Convert.FromBase64String(response.ObjetoRes.ToString)))
