@@ -8,15 +8,15 @@ Imports GarroRa
 Partial Public Class ApiContabilidad
 
 
-	Friend NotInheritable Class en
+	Friend NotInheritable Class PredicadosPlanCuentas
 		''' <summary>
-		''' Each function below compares one account field with the matching value in ym, so ym must
+		''' Each function below compares one account field with the matching value in Filtro, so Filtro must
 		''' be filled before any of them is used as a predicate.
 		''' </summary>
-		Public ym As FiltroPlanCuentas(Of String, String, String, String, Boolean?, Boolean?, Integer, Boolean?, Boolean?, Boolean?, Boolean?, Boolean?)
+		Public Filtro As FiltroPlanCuentas(Of String, String, String, String, Boolean?, Boolean?, Integer, Boolean?, Boolean?, Boolean?, Boolean?, Boolean?)
 
 		Friend Function FiltrarPorDetalla(c As PlanDeCuentas) As Boolean
-			Return c.Detalla = ym.Detalla
+			Return c.Detalla = Filtro.Detalla
 		End Function
 
 		''' <summary>
@@ -24,31 +24,31 @@ Partial Public Class ApiContabilidad
 		''' which returns False, so no account matches.
 		''' </summary>
 		Friend Function FiltrarPorMovimiento(c As PlanDeCuentas) As Boolean
-			Return c.EsdeMovimiento = ym.EsDeMovimiento
+			Return c.EsdeMovimiento = Filtro.EsDeMovimiento
 		End Function
 
 		Friend Function FiltrarPorNivel(c As PlanDeCuentas) As Boolean
-			Return c.Nivel = ym.Nivel
+			Return c.Nivel = Filtro.Nivel
 		End Function
 
 		Friend Function FiltrarPorAnticipos(c As PlanDeCuentas) As Boolean
-			Return c.EsdeAnticipos = ym.EsDeAnticipos
+			Return c.EsdeAnticipos = Filtro.EsDeAnticipos
 		End Function
 
 		Friend Function FiltrarPorBancos(c As PlanDeCuentas) As Boolean
-			Return c.EsdeBancos = ym.EsDeBancos
+			Return c.EsdeBancos = Filtro.EsDeBancos
 		End Function
 
 		Friend Function FiltrarPorAportes(c As PlanDeCuentas) As Boolean
-			Return c.EsdeAportes = ym.EsDeAportes
+			Return c.EsdeAportes = Filtro.EsDeAportes
 		End Function
 
 		Friend Function FiltrarPorDisponible(c As PlanDeCuentas) As Boolean
-			Return c.Disponible = ym.EsDisponible
+			Return c.Disponible = Filtro.EsDisponible
 		End Function
 
 		Friend Function FiltrarPorCentroCostos(c As PlanDeCuentas) As Boolean
-			Return c.ManejaCentroCostos = ym.ManejaCC
+			Return c.ManejaCentroCostos = Filtro.ManejaCC
 		End Function
 
 	End Class
