@@ -4,8 +4,7 @@ Imports Newtonsoft.Json
 Partial Public Class ApiFacturacion
 
 	Public Shared Function SetImportaProductosImpConfiguracion(listaImpProductosConfig As List(Of ProductoImpuestosConfig)) As (respuesta As ApiResponse, listaImpProductosConfig As List(Of ProductoImpuestosConfig))
-		Dim _listaImpProductosConfig = listaImpProductosConfig
-		Dim request = New With {.listaImpProducto = _listaImpProductosConfig}
+		Dim request = New With {.listaImpProducto = listaImpProductosConfig}
 		' TimeoutSegundos is shared Api state, so this value applies to every call made until it
 		' is set back to 0 below.
 		Api.TimeoutSegundos = -1
@@ -25,23 +24,19 @@ Partial Public Class ApiFacturacion
 	End Function
 
 	Public Shared Function ActualizaSerialesMovDocGuardado(DatosSeriales As DatosSerialActualizar) As ApiResponse
-		Dim _DatosSeriales = DatosSeriales
-		Dim request = New With {.SerialesModificados = _DatosSeriales}
+		Dim request = New With {.SerialesModificados = DatosSeriales}
 		Dim r = Api.ApiPOST("/Inventario/SetInventario.asmx/ActualizaSerialesMovDocGuardado", request, Nothing, False)
 		Return r
 	End Function
 
 	Public Shared Function ActualizaLoteMovDocGuardado(listaLotesModificados As List(Of LoteModificado)) As ApiResponse
-		Dim _listaLotesModificados = listaLotesModificados
-		Dim request = New With {.ListaLotesModificados = _listaLotesModificados}
+		Dim request = New With {.ListaLotesModificados = listaLotesModificados}
 		Dim r = Api.ApiPOST("/Inventario/SetInventario.asmx/ActualizaLoteMovDocGuardado", request, Nothing, False)
 		Return r
 	End Function
 
 	Public Shared Function GetConceptoRetencionPersonalizada(Optional CodConcepto As Int16 = 0, Optional PorCargosDeducciones As Boolean = False) As (respuesta As ApiResponse, ListaConceptoRetencion As List(Of ConsultaConceptoRetencion))
-		Dim _CodConcepto = CodConcepto
-		Dim _PorCargosDeducciones = PorCargosDeducciones
-		Dim request = New With {.CodConcepto = _CodConcepto, .PorCargosDeducciones = _PorCargosDeducciones}
+		Dim request = New With {.CodConcepto = CodConcepto, .PorCargosDeducciones = PorCargosDeducciones}
 		Dim r As ApiResponse = Api.ApiPOST("/Inventario/GetInventario.asmx/GetConceptoRetencionConsulta", request, Nothing, False)
 		Dim lista As New List(Of ConsultaConceptoRetencion)
 		' On any non-OK result the list is empty, never Nothing.
@@ -52,8 +47,7 @@ Partial Public Class ApiFacturacion
 	End Function
 
 	Public Shared Function ActualizarDatosProducto(listadoProductos As Object) As (respuesta As ApiResponse, mensaje As String)
-		Dim _listadoProductos = listadoProductos
-		Dim request = New With {.ListadoProductos = _listadoProductos}
+		Dim request = New With {.ListadoProductos = listadoProductos}
 		Dim resp As ApiResponse = Api.ApiPOST("/Inventario/SetInventario.asmx/ActualizarDatosProducto", request, Nothing, False)
 		Dim retorno As String
 		' On OK the message is fixed text. Otherwise it is the service detail, so callers can show
@@ -114,12 +108,7 @@ Partial Public Class ApiFacturacion
 	End Function
 
 	Public Shared Function ObtenerDocumentoOrigen(NumDoc As String, Tercero As Long, Cuenta As String, Oficina As Integer) As (respuesta As ApiResponse, resultado As Object)
-		Dim _NumDoc = NumDoc
-		Dim _Tercero = Tercero
-		Dim _Cuenta = Cuenta
-		Dim _Oficina = Oficina
-
-		Dim request = New With {.NumDoc = _NumDoc, .Tercero = _Tercero, .Cuenta = _Cuenta, .Oficina = _Oficina}
+		Dim request = New With {.NumDoc = NumDoc, .Tercero = Tercero, .Cuenta = Cuenta, .Oficina = Oficina}
 		Dim r = Api.ApiPOST("/Contabilidad/GetContabilidad.asmx/ObtenerDocumentoOrigen", request, Nothing, False)
 
 		' resultado stays Nothing when the call fails or succeeds without a payload. Callers must
@@ -168,8 +157,7 @@ Partial Public Class ApiFacturacion
 
 	' Pantalla Gestion Combos
 	Public Shared Function AsignarPerfilAGruposProductosHeredados(asignaciones As List(Of AsignacionGrupoPerfilHeredado)) As ApiResponse
-		Dim _asignaciones = asignaciones
-		Dim request = New With {.Asignaciones = _asignaciones}
+		Dim request = New With {.Asignaciones = asignaciones}
 		Dim r = Api.ApiPOST("/Inventario/SetInventario.asmx/AsignarPerfilAGruposProductosHeredados", request, Nothing, False)
 		Return r
 	End Function
