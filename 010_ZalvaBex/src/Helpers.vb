@@ -903,19 +903,19 @@ Public Module HelpersFacturacion
                     ' is used. FormaAplica 1 is a fixed amount and 0 is a percentage.
                     If iva.PorceVentas > 0 And (TipoDoc = "VE" Or TipoDoc = "DV" Or TipoDoc = "COTIZA") Then
                         impuestoAdd.FactorAplica = iva.PorceVentas
-                        If iva.FormaAplica = 1 Then
+                        If iva.FormaAplica = FormaValor.Valor Then
                             impuestoAdd.EsPorcentaje = False
                             TotalImpFixed = TotalImpFixed + iva.PorceVentas
-                        ElseIf iva.FormaAplica = 0 Then
+                        ElseIf iva.FormaAplica = FormaValor.Porcentaje Then
                             impuestoAdd.EsPorcentaje = True
                             TotalImpPrecentage = TotalImpPrecentage + iva.PorceVentas
                         End If
                     ElseIf iva.PorceIva > 0 Then
                         impuestoAdd.FactorAplica = iva.PorceIva
-                        If iva.FormaAplica = 1 Then
+                        If iva.FormaAplica = FormaValor.Valor Then
                             impuestoAdd.EsPorcentaje = False
                             TotalImpFixed = TotalImpFixed + iva.PorceIva
-                        ElseIf iva.FormaAplica = 0 Then
+                        ElseIf iva.FormaAplica = FormaValor.Porcentaje Then
                             impuestoAdd.EsPorcentaje = True
                             TotalImpPrecentage = TotalImpPrecentage + iva.PorceIva
                         End If

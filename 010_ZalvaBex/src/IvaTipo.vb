@@ -41,7 +41,7 @@ Public Class IvaTipo
     Public ReadOnly Property TextoFomaAplica() As String
         Get
             ' Any nonzero value reads as Valor, while Tipo gives Fn for values above 1.
-            If FormaAplica = 0 Then
+            If FormaAplica = FormaValor.Porcentaje Then
                 Return "Porcentaje"
             Else
                 Return "Valor"
@@ -52,8 +52,8 @@ Public Class IvaTipo
     Public ReadOnly Property Tipo() As String
         Get
             ' Short symbol for the rate column: 0 gives %, 1 gives $, and anything else gives Fn.
-            If FormaAplica = 0 Then Return "%"
-            If FormaAplica = 1 Then Return "$"
+            If FormaAplica = FormaValor.Porcentaje Then Return "%"
+            If FormaAplica = FormaValor.Valor Then Return "$"
             Return "Fn"
         End Get
     End Property
