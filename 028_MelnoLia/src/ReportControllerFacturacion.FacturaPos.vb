@@ -16,22 +16,22 @@ Partial Public Class ReportControllerFacturacion
     Public Shared Function GetRptFacturaPos8_3(documento As DocumentoInventarioConsulta, reportSesion As ReportSesionInfo) As XtraReport
         Dim frm As New RptFacturaPos8_3
 
-        DirectCast(frm.TxtTel, XRLabel).Text = reportSesion.Oficina.TelefonosOficina.ToString & " - " & reportSesion.Oficina.Ciudad.ToString
-        DirectCast(frm.NombreEmpresa, XRLabel).Text = reportSesion.Empresa.Nombre
-        DirectCast(frm.NombreOficina, XRLabel).Text = String.Format("Oficina: {0}", reportSesion.Oficina.Nombre)
-        DirectCast(frm.TxtDireccionEmpresa, XRLabel).Text = reportSesion.Oficina.Direccion
+        frm.TxtTel.Text = reportSesion.Oficina.TelefonosOficina.ToString & " - " & reportSesion.Oficina.Ciudad.ToString
+        frm.NombreEmpresa.Text = reportSesion.Empresa.Nombre
+        frm.NombreOficina.Text = String.Format("Oficina: {0}", reportSesion.Oficina.Nombre)
+        frm.TxtDireccionEmpresa.Text = reportSesion.Oficina.Direccion
         ' The "#,###" format prints nothing for zero, so a Nit of 0 shows "Nit : ". For example,
         ' 900123456 shows "900,123,456" in en-US.
-        DirectCast(frm.TxtNit, XRLabel).Text = String.Format("Nit : {0}", reportSesion.Empresa.Nit.ToString("#,###"))
-        DirectCast(frm.TxtResponsable, XRLabel).Text = IIf(reportSesion.Empresa.ResponsableIVA, "Responsable del IVA", "No Responsable del IVA")
+        frm.TxtNit.Text = String.Format("Nit : {0}", reportSesion.Empresa.Nit.ToString("#,###"))
+        frm.TxtResponsable.Text = IIf(reportSesion.Empresa.ResponsableIVA, "Responsable del IVA", "No Responsable del IVA")
 
-        DirectCast(frm.TxtFactura, XRLabel).Text = String.Format("{0} : {1}", documento.ObjetoComprobante.DescripcionComprobante.ToUpper, documento.FacturaNo)
-        DirectCast(frm.TxtFechaFactura, XRLabel).Text = String.Format("Fecha: {0}", CType(documento, DocumentoInventario).FechaDocumento.ToString("dd/MM/yyyy"))
-        DirectCast(frm.TxtCliente, XRLabel).Text = String.Format("Cliente : {0}", documento.NombreTerceroConEstab)
+        frm.TxtFactura.Text = String.Format("{0} : {1}", documento.ObjetoComprobante.DescripcionComprobante.ToUpper, documento.FacturaNo)
+        frm.TxtFechaFactura.Text = String.Format("Fecha: {0}", CType(documento, DocumentoInventario).FechaDocumento.ToString("dd/MM/yyyy"))
+        frm.TxtCliente.Text = String.Format("Cliente : {0}", documento.NombreTerceroConEstab)
 
-        DirectCast(frm.LblUsuarioCaja, XRLabel).Text = reportSesion.Usuario.Nombre
-        DirectCast(frm.LblFechaSys, XRLabel).Text = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
-        DirectCast(frm.lblDescripVal, XRLabel).Text = "( " & VelraRo.NumeroALetras.NumEnLetras(documento.TotalCalculado, reportSesion.Empresa, 0) & " )"
+        frm.LblUsuarioCaja.Text = reportSesion.Usuario.Nombre
+        frm.LblFechaSys.Text = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
+        frm.lblDescripVal.Text = "( " & VelraRo.NumeroALetras.NumEnLetras(documento.TotalCalculado, reportSesion.Empresa, 0) & " )"
         DirectCast(frm.lbCufe, XRControl).Visible = False
 
         DirectCast(frm.lbCufe, XRControl).Visible = False
@@ -41,7 +41,7 @@ Partial Public Class ReportControllerFacturacion
             DirectCast(frm.lbCufe, XRControl).Visible = True
             ' The month name follows the current culture. The time uses a 12-hour clock with
             ' AM/PM.
-            DirectCast(frm.lbCufe, XRLabel).Text = If(String.IsNullOrEmpty(documento.ObjetoDocumentoDIAN.CufeCude), "", "Cufe/Cude :" & documento.ObjetoDocumentoDIAN.CufeCude & vbNewLine & " Fecha Validación: " & documento.ObjetoDocumentoDIAN.FechaValida.ToString("dd-MMMM-yyyy hh:mm tt"))
+            frm.lbCufe.Text = If(String.IsNullOrEmpty(documento.ObjetoDocumentoDIAN.CufeCude), "", "Cufe/Cude :" & documento.ObjetoDocumentoDIAN.CufeCude & vbNewLine & " Fecha Validación: " & documento.ObjetoDocumentoDIAN.FechaValida.ToString("dd-MMMM-yyyy hh:mm tt"))
             Dim QrTexto As String = Nothing
             ' If reading QRtexto throws, the exception is swallowed and QrTexto stays Nothing. The
             ' receipt then takes the provisional-notice branch below.
@@ -70,12 +70,12 @@ Partial Public Class ReportControllerFacturacion
                 End If
                 ' With QR text, the number moves into its own electronic-invoice band and the
                 ' regular heading is hidden.
-                DirectCast(frm.txtFacturaElectronica, XRLabel).Text = String.Format("{0}", documento.FacturaNo)
+                frm.txtFacturaElectronica.Text = String.Format("{0}", documento.FacturaNo)
                 DirectCast(frm.SubTxtFactElectronica, XRControl).Visible = True
                 DirectCast(frm.TxtFactura, XRControl).Visible = False
                 DirectCast(frm.subBandaQR, XRControl).Visible = True
             Else
-                DirectCast(frm.LblResolucionDian, XRLabel).Text = "Le informamos que el documento que ha recibido es provisional y se encuentra en proceso de generación de su versión electrónica definitiva."
+                frm.LblResolucionDian.Text = "Le informamos que el documento que ha recibido es provisional y se encuentra en proceso de generación de su versión electrónica definitiva."
             End If
         End If
         If String.IsNullOrWhiteSpace(documento.ObjetoComprobante.Mensaje) Then
@@ -100,7 +100,7 @@ Partial Public Class ReportControllerFacturacion
             ' row. The format uses current-culture separators. For example, 12500.5 gives
             ' "12,500.5" and 1234 gives "1,234" in en-US.
             Dim sumTotal = CType(documento, DocumentoInventario).Otros.Where(Function(F) F.Clase = "FP").Sum(Function(f) f.Valor).ToString("#,##0.##")
-            DirectCast(rptFormasPago.TxtSubTotal, XRLabel).Text = sumTotal
+            rptFormasPago.TxtSubTotal.Text = sumTotal
             frm.subFormasPago.ReportSource = rptFormasPago
         End If
         If Not String.IsNullOrWhiteSpace(CType(documento, DocumentoInventario).Comentario) Then
@@ -143,26 +143,26 @@ Partial Public Class ReportControllerFacturacion
     Public Shared Function GetRptFacturaPos8(documento As DocumentoInventarioConsulta, reportSesion As ReportSesionInfo) As XtraReport
         Dim frm As New RptFacturaPos8_2
 
-        DirectCast(frm.TxtTel, XRLabel).Text = reportSesion.Oficina.TelefonosOficina.ToString & " - " & reportSesion.Oficina.Ciudad.ToString
-        DirectCast(frm.NombreEmpresa, XRLabel).Text = reportSesion.Empresa.Nombre
-        DirectCast(frm.NombreOficina, XRLabel).Text = String.Format("Oficina: {0}", reportSesion.Oficina.Nombre)
-        DirectCast(frm.TxtDireccionEmpresa, XRLabel).Text = reportSesion.Oficina.Direccion
-        DirectCast(frm.TxtNit, XRLabel).Text = String.Format("Nit : {0}", reportSesion.Empresa.Nit.ToString("#,###"))
-        DirectCast(frm.TxtResponsable, XRLabel).Text = IIf(reportSesion.Empresa.ResponsableIVA, "Responsable del IVA", "No Responsable del IVA")
+        frm.TxtTel.Text = reportSesion.Oficina.TelefonosOficina.ToString & " - " & reportSesion.Oficina.Ciudad.ToString
+        frm.NombreEmpresa.Text = reportSesion.Empresa.Nombre
+        frm.NombreOficina.Text = String.Format("Oficina: {0}", reportSesion.Oficina.Nombre)
+        frm.TxtDireccionEmpresa.Text = reportSesion.Oficina.Direccion
+        frm.TxtNit.Text = String.Format("Nit : {0}", reportSesion.Empresa.Nit.ToString("#,###"))
+        frm.TxtResponsable.Text = IIf(reportSesion.Empresa.ResponsableIVA, "Responsable del IVA", "No Responsable del IVA")
 
-        DirectCast(frm.TxtFactura, XRLabel).Text = String.Format("{0} : {1}", documento.ObjetoComprobante.DescripcionComprobante.ToUpper, documento.FacturaNo)
-        DirectCast(frm.TxtFechaFactura, XRLabel).Text = String.Format("Fecha: {0}", CType(documento, DocumentoInventario).FechaDocumento.ToString("dd/MM/yyyy"))
-        DirectCast(frm.TxtCliente, XRLabel).Text = String.Format("Cliente : {0}", documento.NombreTerceroConEstab)
+        frm.TxtFactura.Text = String.Format("{0} : {1}", documento.ObjetoComprobante.DescripcionComprobante.ToUpper, documento.FacturaNo)
+        frm.TxtFechaFactura.Text = String.Format("Fecha: {0}", CType(documento, DocumentoInventario).FechaDocumento.ToString("dd/MM/yyyy"))
+        frm.TxtCliente.Text = String.Format("Cliente : {0}", documento.NombreTerceroConEstab)
 
-        DirectCast(frm.LblUsuarioCaja, XRLabel).Text = reportSesion.Usuario.Nombre
-        DirectCast(frm.LblFechaSys, XRLabel).Text = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
-        DirectCast(frm.lblDescripVal, XRLabel).Text = "( " & VelraRo.NumeroALetras.NumEnLetras(documento.TotalCalculado, reportSesion.Empresa, 0) & " )"
+        frm.LblUsuarioCaja.Text = reportSesion.Usuario.Nombre
+        frm.LblFechaSys.Text = Date.Now.ToString("dd/MM/yyyy HH:mm:ss")
+        frm.lblDescripVal.Text = "( " & VelraRo.NumeroALetras.NumEnLetras(documento.TotalCalculado, reportSesion.Empresa, 0) & " )"
         DirectCast(frm.lbCufe, XRControl).Visible = False
 
         DirectCast(frm.lbCufe, XRControl).Visible = False
         If Not IsNothing(documento.ObjetoDocumentoDIAN) Then
             DirectCast(frm.lbCufe, XRControl).Visible = True
-            DirectCast(frm.lbCufe, XRLabel).Text = If(String.IsNullOrEmpty(documento.ObjetoDocumentoDIAN.CufeCude), "", "Cufe/Cude :" & documento.ObjetoDocumentoDIAN.CufeCude & vbNewLine & " Fecha Validación: " & documento.ObjetoDocumentoDIAN.FechaValida.ToString("dd-MMMM-yyyy hh:mm tt"))
+            frm.lbCufe.Text = If(String.IsNullOrEmpty(documento.ObjetoDocumentoDIAN.CufeCude), "", "Cufe/Cude :" & documento.ObjetoDocumentoDIAN.CufeCude & vbNewLine & " Fecha Validación: " & documento.ObjetoDocumentoDIAN.FechaValida.ToString("dd-MMMM-yyyy hh:mm tt"))
             Dim QrTexto As String = Nothing
             Try
                 If Not IsNothing(documento.ObjetoDocumentoDIAN) Then
@@ -180,12 +180,12 @@ Partial Public Class ReportControllerFacturacion
                     DirectCast(frm.qrCode, XRControl).Visible = True
                     frm.qrCode.Text = QrTexto
                 End If
-                DirectCast(frm.txtFacturaElectronica, XRLabel).Text = String.Format("{0}", documento.FacturaNo)
+                frm.txtFacturaElectronica.Text = String.Format("{0}", documento.FacturaNo)
                 DirectCast(frm.SubTxtFactElectronica, XRControl).Visible = True
                 DirectCast(frm.TxtFactura, XRControl).Visible = False
                 DirectCast(frm.subBandaQR, XRControl).Visible = True
             Else
-                DirectCast(frm.LblResolucionDian, XRLabel).Text = "Le informamos que el documento que ha recibido es provisional y se encuentra en proceso de generación de su versión electrónica definitiva."
+                frm.LblResolucionDian.Text = "Le informamos que el documento que ha recibido es provisional y se encuentra en proceso de generación de su versión electrónica definitiva."
             End If
         End If
         If String.IsNullOrWhiteSpace(documento.ObjetoComprobante.Mensaje) Then
@@ -202,7 +202,7 @@ Partial Public Class ReportControllerFacturacion
             Dim rptFormasPago As RptFacturaPos8FormasPago
             rptFormasPago = ReportControllerFacturacion.GetRptFacturaFormasPagoPos5(CType(documento, DocumentoInventario).Otros)
             Dim sumTotal = CType(documento, DocumentoInventario).Otros.Where(Function(F) F.Clase = "FP").Sum(Function(f) f.Valor).ToString("#,##0.##")
-            DirectCast(rptFormasPago.TxtSubTotal, XRLabel).Text = sumTotal
+            rptFormasPago.TxtSubTotal.Text = sumTotal
             frm.subFormasPago.ReportSource = rptFormasPago
         End If
         If Not String.IsNullOrWhiteSpace(CType(documento, DocumentoInventario).Comentario) Then
@@ -314,9 +314,9 @@ Partial Public Class ReportControllerFacturacion
 
     Public Shared Function GetRptVendedores(vendedor As Vendedor, reportSesion As ReportSesionInfo) As XtraReport
         Dim rpt As New rptVendedores
-        DirectCast(rpt.lbNomEmpresa, XRLabel).Text = reportSesion.Empresa.Nombre
+        rpt.lbNomEmpresa.Text = reportSesion.Empresa.Nombre
         ' Assigning Date.Now to Text converts it with the current culture and includes the time.
-        DirectCast(rpt.lbfecha, XRLabel).Text = Date.Now
+        rpt.lbfecha.Text = Date.Now
         ' A blank CodBarras hides the barcode, so no empty code is rendered.
         If String.IsNullOrWhiteSpace(vendedor.CodBarras) Then
             DirectCast(rpt.barCodeVendedor, XRControl).Visible = False
@@ -375,8 +375,8 @@ Partial Public Class ReportControllerFacturacion
         Dim rpt As New rptMovimientosVentas
         ' Header and footer come from the shared report controller, with automatic logo selection
         ' on both sides.
-        DirectCast(rpt.subHeader, XRSubreport).ReportSource = ReportController.GetReporteCabecera("BALANCE PRODUCTOS DE INVENTARIO", reportSesion, True, Nothing, TipoLogoReporte.Automatico, TipoLogoReporte.Automatico, Nothing)  '@@BalanceProducto
-        DirectCast(rpt.subFooter, XRSubreport).ReportSource = ReportController.GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal, Nothing)  '@@BalanceProducto
+        rpt.subHeader.ReportSource = ReportController.GetReporteCabecera("BALANCE PRODUCTOS DE INVENTARIO", reportSesion, True, Nothing, TipoLogoReporte.Automatico, TipoLogoReporte.Automatico, Nothing)  '@@BalanceProducto
+        rpt.subFooter.ReportSource = ReportController.GetReportePiePagina(reportSesion.Usuario.Nombre, reportSesion.Usuario.Terminal, Nothing)  '@@BalanceProducto
         rpt.DataSource = listaMovimientos
         rpt.CreateDocument()
         Return rpt
