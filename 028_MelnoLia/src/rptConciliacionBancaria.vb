@@ -4,7 +4,7 @@ Public Class rptConciliacionBancaria
 
     Private Sub SubReportCtas_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles SubReportCtas.BeforePrint
 
-        Dim _rpt As XtraReport = CType(SubReportCtas.ReportSource, XtraReport)
+        Dim _rpt As XtraReport = SubReportCtas.ReportSource
         Dim dataSource = TryCast(Me.GetCurrentRow(), PeldenixApiConciliacionBancaria.ReporteConciliacion)
 
         If dataSource IsNot Nothing Then
@@ -27,8 +27,8 @@ Public Class rptConciliacionBancaria
     End Sub
 
     Private Sub GroupFooter1_BeforePrint(sender As Object, e As ComponentModel.CancelEventArgs) Handles GroupFooter1.BeforePrint
-        Dim _rpt As XtraReport = CType(SubReportCtas.ReportSource, XtraReport)
-        Dim _rptB As XtraReport = CType(SubReportBancos.ReportSource, XtraReport)
+        Dim _rpt As XtraReport = SubReportCtas.ReportSource
+        Dim _rptB As XtraReport = SubReportBancos.ReportSource
         Dim dataSource = TryCast(Me.GetCurrentRow(), PeldenixApiConciliacionBancaria.ReporteConciliacion)
         ' Visibility is reset for every group, since an earlier group with no rows may have hidden
         ' a subreport.
