@@ -467,7 +467,7 @@ Public Class frmConfigTipoDoc
             ' never hidden behind it.
             PeldenixCargando.RemoveCargando(Me)
 
-            If resultado.Resultado = 0 Then
+            If resultado.Resultado = ApiEstado.OK Then
 
                 Limpiar()
                 ConfigTipoDocActual = New ConfigTipoDoc
@@ -488,7 +488,7 @@ Public Class frmConfigTipoDoc
 
             PeldenixCargando.RemoveCargando(Me)
 
-            If resultado.Resultado = 0 Then
+            If resultado.Resultado = ApiEstado.OK Then
                 Limpiar()
                 ConfigTipoDocActual = New ConfigTipoDoc
 
@@ -522,7 +522,7 @@ Public Class frmConfigTipoDoc
 
         Dim resultado = ApiTesoreria.EliminarConfigTipoDoc(ConfigTipoDocActual)
 
-        If resultado.Resultado = 0 Then
+        If resultado.Resultado = ApiEstado.OK Then
 
             Limpiar()
             ConfigTipoDocActual = New ConfigTipoDoc
