@@ -963,7 +963,7 @@ Public Class frmComprobanteEgreso
             Dim respuesta = Await Task.Run(Function() ApiContabilidad.GuardarDocumento(requerimiento))
             PeldenixCargando.RemoveCargando(Me)
             If respuesta.Item1.Resultado = ApiEstado.OK Then
-                Dim docGuardado = CType(respuesta.Item2, Documento)
+                Dim docGuardado = respuesta.Item2
                 ' SecDocContable is set only when the accounting save succeeds. Until then it
                 ' keeps its default, which the check below reports.
                 docTesoreria.SecDocContable = docGuardado.Secuencial

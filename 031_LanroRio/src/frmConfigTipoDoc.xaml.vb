@@ -760,7 +760,7 @@ Public Class frmConfigTipoDoc
 
             gridListaConfigTipoDoc.Datos = Nothing
 
-            Dim ListaConfig = CType(resultado.Item2, List(Of ConfigTipoDoc))
+            Dim ListaConfig = resultado.Item2
 
             If ListaConfig IsNot Nothing AndAlso ListaConfig.Count > 0 Then
                 gridListaConfigTipoDoc.Datos = ListaConfig
