@@ -33,11 +33,9 @@ Partial Public Class frmCrearConciliacionBancaria
                         Dim filasSinConciliar = Figma.ListaNoConciliaBancos.Where(Function(n) n IsNot Nothing AndAlso
                                                                                   n.OrdenGrupo <> 2).ToList()
 
-                        Dim lstFiltrados = filasSinConciliar
-
-                        Dim cantidadConciliados = lstFiltrados.Count
+                        Dim cantidadConciliados = filasSinConciliar.Count
                         If cantidadConciliados > 0 Then
-                            ConciliacionActual.ListaNoConciliaBancos.AddRange(lstFiltrados)
+                            ConciliacionActual.ListaNoConciliaBancos.AddRange(filasSinConciliar)
                             PeldenixMensaje.Mostrar($"Se Adicionaron {cantidadConciliados} Registro a los no conciliados", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
                             gridNoConciliadasBancos.Datos = ConciliacionActual.ListaNoConciliaBancos
                             gridNoConciliadasBancos.RefrescarDatos()

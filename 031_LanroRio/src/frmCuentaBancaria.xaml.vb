@@ -140,12 +140,11 @@ Public Class frmCuentaBancaria
 
         ' The columns defined here come first, and any columns already on the grid are appended
         ' after them. The combined list is then assigned back to the grid.
-        Dim cols = columnas
         For Each colGrillaCuenta In gridCuentaBancaria.Columnas
-            cols.Add(colGrillaCuenta)
+            columnas.Add(colGrillaCuenta)
         Next
 
-        gridCuentaBancaria.Columnas = cols
+        gridCuentaBancaria.Columnas = columnas
 
     End Sub
     ''' <summary>

@@ -60,13 +60,11 @@ Public Class frmCuentasEgresoXPagar
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "SaldoFinal", .Titulo = "Saldo", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "ValorFormasPago", .Titulo = "Abono", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 100, .CongelarColumna = FixedStyle.Right, .Alineacion = Windows.HorizontalAlignment.Right})
 
-        ' ListaTemp is the same list as ListaColumnas. Columns already on the grid are appended
-        ' after the ones defined here.
-        Dim ListaTemp As ListaColumnaGrilla = ListaColumnas
+        ' Columns already on the grid are appended after the ones defined here.
         For Each c In gridDeudas.Columnas
-            ListaTemp.Add(c)
+            ListaColumnas.Add(c)
         Next
-        gridDeudas.Columnas = ListaTemp
+        gridDeudas.Columnas = ListaColumnas
     End Sub
 
     ''' <summary>
@@ -84,12 +82,10 @@ Public Class frmCuentasEgresoXPagar
         ListaColumnas.Add(New ColumnaGrilla() With {.Dato = "Valor", .Titulo = "Vr Abono", .TipoDato = TipoDatoGrilla.Moneda, .Alineacion = Windows.HorizontalAlignment.Right, .Ancho = 100, .Editable = True})
 
 
-        Dim ListaTemp As ListaColumnaGrilla = ListaColumnas
-
         For Each c In gridFormasPago.Columnas
-            ListaTemp.Add(c)
+            ListaColumnas.Add(c)
         Next
-        gridFormasPago.Columnas = ListaTemp
+        gridFormasPago.Columnas = ListaColumnas
     End Sub
 
     Private Sub txbConcepto_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)

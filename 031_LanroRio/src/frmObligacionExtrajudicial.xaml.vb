@@ -387,8 +387,7 @@ Public Class frmObligacionExtrajudicial
                     obligacionesNuevas.Add(item)
                 End If
             Next
-            Dim lObl = CType(obligacionesNuevas, Object)
-            Return lObl
+            Return obligacionesNuevas
         End If
         Return Nothing
     End Function
