@@ -27,16 +27,16 @@ Partial Public Class frmCrearConciliacionBancaria
                     Dim ConcilMesAnterior As ConciliacionBancaria = result2.Item2.FirstOrDefault()
                     If ConcilMesAnterior IsNot Nothing AndAlso ConcilMesAnterior.DatosConciliacion IsNot Nothing Then
                         Dim datosConciliaciones = ConcilMesAnterior.DatosConciliacion
-                        Dim Figma As ConciliacionBancaria = JsonConvert.DeserializeObject(Of ConciliacionBancaria)(datosConciliaciones.JsonConcilia)
+                        Dim conciliacionAnterior As ConciliacionBancaria = JsonConvert.DeserializeObject(Of ConciliacionBancaria)(datosConciliaciones.JsonConcilia)
 
                         ' Null rows and rows with OrdenGrupo 2 are not carried over.
-                        Dim filasSinConciliar = Figma.ListaNoConciliaBancos.Where(Function(n) n IsNot Nothing AndAlso
+                        Dim filasSinConciliar = conciliacionAnterior.ListaNoConciliaBancos.Where(Function(n) n IsNot Nothing AndAlso
                                                                                   n.OrdenGrupo <> 2).ToList()
 
-                        Dim cantidadConciliados = filasSinConciliar.Count
-                        If cantidadConciliados > 0 Then
+                        Dim cantidadNoConciliados = filasSinConciliar.Count
+                        If cantidadNoConciliados > 0 Then
                             ConciliacionActual.ListaNoConciliaBancos.AddRange(filasSinConciliar)
-                            PeldenixMensaje.Mostrar($"Se Adicionaron {cantidadConciliados} Registro a los no conciliados", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
+                            PeldenixMensaje.Mostrar($"Se Adicionaron {cantidadNoConciliados} Registro a los no conciliados", "Información", MessageBoxButton.OK, MessageBoxImage.Information)
                             gridNoConciliadasBancos.Datos = ConciliacionActual.ListaNoConciliaBancos
                             gridNoConciliadasBancos.RefrescarDatos()
                         Else
