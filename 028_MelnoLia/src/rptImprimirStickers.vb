@@ -163,16 +163,15 @@ Public Class rptImprimirStickers
                 etiquetaValor.AutoWidth = True
                 etiquetaValor.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
 
-                ' This is the same label object as etiquetaValor, not a copy. The changes below
-                ' move and re-align the price label itself, which is added to the cell only once.
-                Dim etiquetaObservacion = etiquetaValor
+                ' The changes below move and re-align the price label, which is added to the cell
+                ' only once.
                 ' Without a barcode the price is centred across the full cell width instead of
                 ' left-aligned.
                 If Not esDisenoCodigoBarras Then
-                    etiquetaObservacion.AutoWidth = False
-                    etiquetaObservacion.LocationF = New PointF(15, 30)
-                    etiquetaObservacion.WidthF = 220
-                    etiquetaObservacion.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
+                    etiquetaValor.AutoWidth = False
+                    etiquetaValor.LocationF = New PointF(15, 30)
+                    etiquetaValor.WidthF = 220
+                    etiquetaValor.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
                 End If
 
                 Dim etiquetaObservacion2 = New XRLabel()
@@ -256,8 +255,8 @@ Public Class rptImprimirStickers
 
 
                 cellNombre.Controls.Add(etiquetaNombre)
-                cellNombre.Controls.Add(etiquetaObservacion)
-                etiquetaObservacion.TextFormatString = "{0:c2}"
+                cellNombre.Controls.Add(etiquetaValor)
+                etiquetaValor.TextFormatString = "{0:c2}"
                 cellNombre.Controls.Add(etiquetaObservacion2)
                 cellNombre.Controls.Add(Fecha)
                 cellNombre.Controls.Add(firmaPeldenix)
