@@ -89,7 +89,7 @@ Public Class DocumentoPresupuesto
         Get
             ' Not clamped: Valor 1000 with ValorAfectado 250 gives 750, and affecting more than
             ' Valor gives a negative balance.
-            Return CDec(Me.Valor - Me.ValorAfectado)
+            Return Me.Valor - Me.ValorAfectado
         End Get
     End Property
 
