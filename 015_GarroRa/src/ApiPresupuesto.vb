@@ -153,7 +153,7 @@ Public Class ApiPresupuesto
         ' With the default True, every type whose IDTipoDoc is 1 is dropped. The filter also runs
         ' after a failed call, where it works on the empty list.
         If ExcluirPresupuestoInicial Then
-            ListaTiposDocumento = ListaTiposDocumento.Where(Function(x) x.IDTipoDoc <> 1).ToList
+            ListaTiposDocumento = ListaTiposDocumento.Where(Function(x) x.IDTipoDoc <> TipoPresupuestoInicial).ToList
         End If
         Return (ApiR, ListaTiposDocumento)
     End Function
@@ -248,7 +248,7 @@ Public Class ApiPresupuesto
     ''' <summary>
     ''' idSysTipo defaults to 1, unlike GetDocumentosPresupuesto, where the default is 0.
     ''' </summary>
-    Public Shared Function GetPresupuestoInicialGenerado(situacionFondos As String, Optional idSysTipo As Short = 1) As (ApiR As ApiResponse, documento As DocumentoPresupuesto)
+    Public Shared Function GetPresupuestoInicialGenerado(situacionFondos As String, Optional idSysTipo As Short = TipoPresupuestoInicial) As (ApiR As ApiResponse, documento As DocumentoPresupuesto)
         Dim documento As DocumentoPresupuesto = Nothing
         Dim Parametros = New With {Key .SituacionFondos = situacionFondos, Key .IDSysTipo = idSysTipo}
         Dim ApiR As ApiResponse = Api.ApiPOST("/Presupuesto/GetPresupuesto.asmx/GetPresupuestoInicialGenerado", Parametros, Nothing, False)
