@@ -14,7 +14,7 @@ Public Class ApiNomina
     Public Shared Function GetEntidadesBancarias() As (ApiResponse, List(Of EntidadBancaria))
         Dim res As ApiResponse
         'Datos
-        Dim nomina As New List(Of EntidadBancaria)
+        Dim entidades As New List(Of EntidadBancaria)
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetEntidadesBancarias", "{}", Nothing, False)
         'Se consuman los datos
@@ -25,11 +25,11 @@ Public Class ApiNomina
             ' A failed call and a call with no rows both return an empty list. Only
             ' res.Resultado tells them apart.
             If jdatos.Count > 0 Then
-                nomina = jdatos
+                entidades = jdatos
             End If
         End If
         'Retorno
-        Return (res, nomina)
+        Return (res, entidades)
     End Function
 
     ''' <summary>
@@ -87,7 +87,7 @@ Public Class ApiNomina
     Public Shared Function GetPeriodoConEmpleados(Optional codigo As Integer = 0, Optional incluirInactivos As Boolean = False) As (ApiResponse, NominaPeriodo)
         Dim res As ApiResponse
         'Datos
-        Dim monedas As New NominaPeriodo
+        Dim periodo As New NominaPeriodo
         ' codigo defaults to 0 and inactive employees are left out unless incluirInactivos is
         ' True.
         Dim devolver = New With {.Codigo = codigo, .IncluirInactivos = incluirInactivos}
@@ -99,11 +99,11 @@ Public Class ApiNomina
             ' A JSON null reply deserializes to Nothing and is skipped, keeping the empty
             ' period.
             If Not IsNothing(jdatos) Then
-                monedas = jdatos
+                periodo = jdatos
             End If
         End If
         'Retorno
-        Return (res, monedas)
+        Return (res, periodo)
     End Function
     Public Shared Function GetParametros(año As Integer) As (ApiResponse, NominaParametros)
         Dim res As ApiResponse
@@ -151,7 +151,7 @@ Public Class ApiNomina
                                         Optional tipoHora As String = Nothing) As (ApiResponse, List(Of NominaHoraExtra))
         Dim res As ApiResponse
         'Datos
-        Dim liquidaciones As New List(Of NominaHoraExtra)
+        Dim horasExtra As New List(Of NominaHoraExtra)
         Dim devolver = New With {.Liquidacion = liquidacion, .TipoHora = tipoHora}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetHoraExtra", devolver, Nothing, False)
@@ -159,16 +159,16 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaHoraExtra))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                liquidaciones = jdatos
+                horasExtra = jdatos
             End If
         End If
         'Retorno
-        Return (res, liquidaciones)
+        Return (res, horasExtra)
     End Function
     Public Shared Function GetVacacion(Optional liquidacion As Integer = Nothing) As (ApiResponse, List(Of NominaVacacion))
         Dim res As ApiResponse
         'Datos
-        Dim liquidaciones As New List(Of NominaVacacion)
+        Dim vacaciones As New List(Of NominaVacacion)
         Dim devolver = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetVacacion", devolver, Nothing, False)
@@ -176,16 +176,16 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaVacacion))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                liquidaciones = jdatos
+                vacaciones = jdatos
             End If
         End If
         'Retorno
-        Return (res, liquidaciones)
+        Return (res, vacaciones)
     End Function
     Public Shared Function GetLicencia(Optional liquidacion As Integer = Nothing) As (ApiResponse, List(Of NominaLicencia))
         Dim res As ApiResponse
         'Datos
-        Dim liquidaciones As New List(Of NominaLicencia)
+        Dim licencias As New List(Of NominaLicencia)
         Dim devolver = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLicencia", devolver, Nothing, False)
@@ -193,16 +193,16 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLicencia))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                liquidaciones = jdatos
+                licencias = jdatos
             End If
         End If
         'Retorno
-        Return (res, liquidaciones)
+        Return (res, licencias)
     End Function
     Public Shared Function GetIncapacidad(Optional liquidacion As Integer = Nothing) As (ApiResponse, List(Of NominaIncapacidad))
         Dim res As ApiResponse
         'Datos
-        Dim liquidaciones As New List(Of NominaIncapacidad)
+        Dim incapacidades As New List(Of NominaIncapacidad)
         Dim devolver = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetIncapacidad", devolver, Nothing, False)
@@ -210,16 +210,16 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaIncapacidad))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                liquidaciones = jdatos
+                incapacidades = jdatos
             End If
         End If
         'Retorno
-        Return (res, liquidaciones)
+        Return (res, incapacidades)
     End Function
     Public Shared Function GetPrima(Optional liquidacion As Integer = Nothing) As (ApiResponse, List(Of NominaPrima))
         Dim res As ApiResponse
         'Datos
-        Dim liquidaciones As New List(Of NominaPrima)
+        Dim primas As New List(Of NominaPrima)
         Dim devolver = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPrima", devolver, Nothing, False)
@@ -227,11 +227,11 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaPrima))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                liquidaciones = jdatos
+                primas = jdatos
             End If
         End If
         'Retorno
-        Return (res, liquidaciones)
+        Return (res, primas)
     End Function
 
     Public Shared Function SetEmpleado(empleado As NominaEmpleado) As ApiResponse
@@ -370,7 +370,7 @@ Public Class ApiNomina
     Public Shared Function GetNomina(Optional id As Integer = Nothing, Optional oficina As Integer = Nothing, Optional incluirSubObjetos As Boolean = Nothing) As (ApiResponse, List(Of NominaNomina))
         Dim res As ApiResponse
         'Datos
-        Dim prestaciones As New List(Of NominaNomina)
+        Dim nominas As New List(Of NominaNomina)
         ' The member incluirSubObjetos is written in lower camel case, unlike its neighbours.
         ' Keep its spelling when editing.
         Dim devolver = New With {.Id = id, .Oficina = oficina, .incluirSubObjetos = incluirSubObjetos}
@@ -380,11 +380,11 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaNomina))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                prestaciones = jdatos
+                nominas = jdatos
             End If
         End If
         'Retorno
-        Return (res, prestaciones)
+        Return (res, nominas)
     End Function
     Public Shared Function GuardarNomina(nomina As NominaNomina) As ApiResponse
         Return Api.ApiPOST("/Nomina/SetNomina.asmx/SetNomina", nomina, Nothing, False)
@@ -392,7 +392,7 @@ Public Class ApiNomina
     Public Shared Function GetCuentaConcepto(Optional nomina As Integer = Nothing) As (ApiResponse, List(Of NominaCuenta))
         Dim res As ApiResponse
         'Datos
-        Dim prestaciones As New List(Of NominaCuenta)
+        Dim cuentas As New List(Of NominaCuenta)
         Dim devolver = New With {.Nomina = nomina}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCuentaConcepto", devolver, Nothing, False)
@@ -400,17 +400,17 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaCuenta))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                prestaciones = jdatos
+                cuentas = jdatos
             End If
         End If
         'Retorno
-        Return (res, prestaciones)
+        Return (res, cuentas)
     End Function
 
     Public Shared Function GetLiquidacionesPorEmpleado(Identificacion As Long, Optional año As Integer = Nothing) As (ApiResponse, List(Of NominaLiquidacion))
         Dim res As ApiResponse
         'Datos
-        Dim prestaciones As New List(Of NominaLiquidacion)
+        Dim liquidaciones As New List(Of NominaLiquidacion)
         Dim devolver = New With {.Identificacion = Identificacion, .Año = año}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLiquidacionesPorEmpleado", devolver, Nothing, False)
@@ -418,11 +418,11 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLiquidacion))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                prestaciones = jdatos
+                liquidaciones = jdatos
             End If
         End If
         'Retorno
-        Return (res, prestaciones)
+        Return (res, liquidaciones)
     End Function
 
     Public Shared Function CalcularNomina(liquidacion As NominaLiquidacion) As ApiResponse
@@ -493,10 +493,10 @@ Public Class ApiNomina
         End If
         Return (res, mensaje)
     End Function
-    Public Shared Function EliminarNominaLicencia(vacacionActual As NominaLicencia) As (ApiResponse, String)
+    Public Shared Function EliminarNominaLicencia(licenciaActual As NominaLicencia) As (ApiResponse, String)
         Dim res As ApiResponse
         Dim mensaje As String = ""
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaLicencia", vacacionActual, Nothing, False)
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaLicencia", licenciaActual, Nothing, False)
         If res.Resultado = ApiEstado.OK Then
             mensaje = "Vacacion eliminada correctamente"
         Else
@@ -645,7 +645,7 @@ Public Class ApiNomina
     ''' </summary>
     Public Shared Function GetBonificacionPorLiquidacion(Optional liquidacion As Integer = Nothing) As (ApiResponse, NominaBonificacion)
         Dim res As ApiResponse
-        Dim Prima As New NominaBonificacion
+        Dim bonificacion As New NominaBonificacion
         Dim devolver = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetBonificacionPorLiquidacion", devolver, Nothing, False)
@@ -655,14 +655,14 @@ Public Class ApiNomina
             ' a new NominaBonificacion, a completed call with no object gives Nothing, and
             ' otherwise the deserialized bonificación is returned.
             If Not IsNothing(res.ObjetoRes) Then
-                Prima = JsonConvert.DeserializeObject(Of NominaBonificacion)(res.ObjetoRes.ToString)
+                bonificacion = JsonConvert.DeserializeObject(Of NominaBonificacion)(res.ObjetoRes.ToString)
             Else
                 ' Nothing here marks a completed call that returned no bonificación.
-                Prima = Nothing
+                bonificacion = Nothing
             End If
         End If
         'Retorno
-        Return (res, Prima)
+        Return (res, bonificacion)
     End Function
     Public Shared Function EliminarNominaBonificacion(IdBonificacion As Integer) As (ApiResponse, String)
         Dim res As ApiResponse
@@ -695,7 +695,7 @@ Public Class ApiNomina
                                                     Optional codigoDian As String = Nothing) As (ApiResponse, List(Of NominaConceptoPersonalizado))
         Dim res As ApiResponse
         'Datos
-        Dim prestaciones As New List(Of NominaConceptoPersonalizado)
+        Dim conceptos As New List(Of NominaConceptoPersonalizado)
         Dim devolver = New With {.Activo = activo, .AumentaDisminuye = aumentaDisminuye, .CodigoDian = codigoDian}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoPersonalizado", devolver, Nothing, False)
@@ -703,16 +703,16 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaConceptoPersonalizado))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                prestaciones = jdatos
+                conceptos = jdatos
             End If
         End If
         'Retorno
-        Return (res, prestaciones)
+        Return (res, conceptos)
     End Function
     Public Shared Function GetConceptoLiquidacion(Optional liquidacion As Integer = Nothing, Optional idConcepto As Integer = Nothing) As (ApiResponse, List(Of NominaConceptoLiquidacion))
         Dim res As ApiResponse
         'Datos
-        Dim prestaciones As New List(Of NominaConceptoLiquidacion)
+        Dim conceptos As New List(Of NominaConceptoLiquidacion)
         ' The request uses IdLiquidacion and IdConceptoPersonalizado, not the parameter names
         ' liquidacion and idConcepto.
         Dim devolver = New With {.IdLiquidacion = liquidacion, .IdConceptoPersonalizado = idConcepto}
@@ -722,11 +722,11 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaConceptoLiquidacion))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                prestaciones = jdatos
+                conceptos = jdatos
             End If
         End If
         'Retorno
-        Return (res, prestaciones)
+        Return (res, conceptos)
     End Function
     Public Shared Function GuardarConceptoPersonalizado(concepto As NominaConceptoPersonalizado) As ApiResponse
         Return Api.ApiPOST("/Nomina/SetNomina.asmx/SetConceptoPersonalizado", concepto, Nothing, False)
@@ -804,7 +804,7 @@ Public Class ApiNomina
                                               Optional codigoDian As String = Nothing) As (ApiResponse, List(Of Nominaconceptos))
         Dim res As ApiResponse
         'Datos
-        Dim prestaciones As New List(Of Nominaconceptos)
+        Dim conceptos As New List(Of Nominaconceptos)
         Dim devolver = New With {.Activo = activo, .AumentaDisminuye = aumentaDisminuye, .CodigoDian = codigoDian}
         'Se ejecuta el llamado
         res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptosNomina", devolver, Nothing, False)
@@ -812,11 +812,11 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of Nominaconceptos))(res.ObjetoRes.ToString)
             If jdatos.Count > 0 Then
-                prestaciones = jdatos
+                conceptos = jdatos
             End If
         End If
         'Retorno
-        Return (res, prestaciones)
+        Return (res, conceptos)
     End Function
     Public Shared Function GuardarConceptoNomina(concepto As Nominaconceptos) As ApiResponse
         Return Api.ApiPOST("/Nomina/SetNomina.asmx/SetConceptosNomina", concepto, Nothing, False)
@@ -845,7 +845,7 @@ Public Class ApiNomina
     Public Shared Function GetContabilizacionNomina(IdPeriodo As Integer, Oficina As Integer, CentroCosto As Integer, TipoComprobante As String, IdComprobante As Integer, Detalle As String, Cuenta As String, CuentaCredito As String, Optional Empleado As Long = 0) As (ApiResponse, List(Of MovimientoImportacionNomina))
         Dim res As ApiResponse
         'Datos
-        Dim documentos As New List(Of MovimientoImportacionNomina)
+        Dim movimientos As New List(Of MovimientoImportacionNomina)
         ' TipoComprobante is sent as TipoComp, and the other members keep the parameter names.
         Dim devolver = New With {.IdPeriodo = IdPeriodo, .Oficina = Oficina,
                                  .CentroCosto = CentroCosto, .TipoComp = TipoComprobante,
@@ -857,10 +857,10 @@ Public Class ApiNomina
         If res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
             ' ObjetoRes is checked for Nothing first, but a JSON null still deserializes to
             ' Nothing and replaces the empty list.
-            documentos = JsonConvert.DeserializeObject(Of List(Of MovimientoImportacionNomina))(res.ObjetoRes.ToString)
+            movimientos = JsonConvert.DeserializeObject(Of List(Of MovimientoImportacionNomina))(res.ObjetoRes.ToString)
         End If
         'Retorno
-        Return (res, documentos)
+        Return (res, movimientos)
     End Function
     ''' <summary>
     ''' Empleado is a Long, so Nothing makes it 0, and liquidación also defaults to 0.
