@@ -873,23 +873,23 @@ Public Class ApiGeneral
     End Sub
 
     ''' <summary>
-    ''' ContadorTemp keeps its default of 0 when the call does not succeed.
+    ''' numeroMaximo keeps its default of 0 when the call does not succeed.
     ''' </summary>
     Public Shared Function GetNumeroMaximo(tablacampo As String, tablanombre As String) As (ApiResponse, Integer)
         Dim FirmaBusca = New With {.CampoTabla = tablacampo, .NombreTabla = tablanombre}
         Dim resp As ApiResponse
-        Dim ContadorTemp As Integer
+        Dim numeroMaximo As Integer
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetNumeroMaximo", FirmaBusca)
         If resp.Resultado = ApiEstado.OK Then
             Dim Contador = JsonConvert.DeserializeObject(Of Integer)(resp.ObjetoRes.ToString)
             If Not IsNothing(Contador) Then
-                ContadorTemp = Contador
+                numeroMaximo = Contador
             Else
-                ContadorTemp = 0
+                numeroMaximo = 0
             End If
         End If
 
-        Return (resp, ContadorTemp)
+        Return (resp, numeroMaximo)
     End Function
 
     ''' <summary>
@@ -1052,9 +1052,9 @@ Public Class ApiGeneral
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetRelacionTercero", terceroRelacion)
         Dim terceroRelaModif = New ClienteRelacion
         If resp.Resultado = ApiEstado.OK Then
-            Dim lstTerceroCont As List(Of ClienteRelacion) = JsonConvert.DeserializeObject(Of List(Of ClienteRelacion))(resp.ObjetoRes.ToString)
-            If lstTerceroCont.Count > 0 Then
-                terceroRelaModif = lstTerceroCont(0)
+            Dim lstTerceroRela As List(Of ClienteRelacion) = JsonConvert.DeserializeObject(Of List(Of ClienteRelacion))(resp.ObjetoRes.ToString)
+            If lstTerceroRela.Count > 0 Then
+                terceroRelaModif = lstTerceroRela(0)
             Else
                 terceroRelaModif = Nothing
             End If
@@ -1453,11 +1453,11 @@ Public Class ApiGeneral
     Public Shared Function GetExogenaConceptos(Optional Concepto As Integer = 0) As (ApiResponse, List(Of ExogenaConcepto))
         Dim FirmaBusca = New With {.Concepto = Concepto}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetExogenaConcepto", FirmaBusca)
-        Dim lstFormatos As New List(Of ExogenaConcepto)
+        Dim lstConceptos As New List(Of ExogenaConcepto)
         If resp.Resultado = ApiEstado.OK Then
-            lstFormatos = JsonConvert.DeserializeObject(Of List(Of ExogenaConcepto))(resp.ObjetoRes.ToString)
+            lstConceptos = JsonConvert.DeserializeObject(Of List(Of ExogenaConcepto))(resp.ObjetoRes.ToString)
         End If
-        Return (resp, lstFormatos)
+        Return (resp, lstConceptos)
     End Function
     Public Shared Function GuardarExogenaConcepto(ConceptoActual As ExogenaConcepto) As (ApiResponse, ExogenaConcepto)
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetExogenaConcepto", ConceptoActual)
@@ -1731,11 +1731,11 @@ Public Class ApiGeneral
 
     Public Shared Function GetConsultorPreciosImagenes() As (ApiResponse, List(Of ConsultorPreciosImagenes))
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetConsultorPreciosImagenes", "{}")
-        Dim lstValores As New List(Of ConsultorPreciosImagenes)
+        Dim lstImagenes As New List(Of ConsultorPreciosImagenes)
         If resp.Resultado = ApiEstado.OK Then
-            lstValores = JsonConvert.DeserializeObject(Of List(Of ConsultorPreciosImagenes))(resp.ObjetoRes.ToString)
+            lstImagenes = JsonConvert.DeserializeObject(Of List(Of ConsultorPreciosImagenes))(resp.ObjetoRes.ToString)
         End If
-        Return (resp, lstValores)
+        Return (resp, lstImagenes)
     End Function
 
     Public Shared Function GuardarConsultorPreciosImagenes(ImagenConsultorActual As ConsultorPreciosImagenes) As ApiResponse
@@ -2025,11 +2025,11 @@ Public Class ApiGeneral
     Public Shared Function GetCargos(Optional id As Integer = 0, Optional centroCosto As Integer = 0, Optional dependencia As Integer = 0, Optional vigente As Boolean = False) As (ApiResponse, List(Of Cargo))
         Dim FirmaBusca = New With {.Id = id, .CentroCosto = centroCosto, .Dependencia = dependencia, .Vigencia = vigente}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetCargos", FirmaBusca)
-        Dim EntidadPublica As New List(Of Cargo)
+        Dim lstCargos As New List(Of Cargo)
         If resp.Resultado = ApiEstado.OK AndAlso Not IsNothing(resp.ObjetoRes) Then
-            EntidadPublica = JsonConvert.DeserializeObject(Of List(Of Cargo))(resp.ObjetoRes.ToString)
+            lstCargos = JsonConvert.DeserializeObject(Of List(Of Cargo))(resp.ObjetoRes.ToString)
         End If
-        Return (resp, EntidadPublica)
+        Return (resp, lstCargos)
     End Function
     ''' <summary>
     ''' Returns Nothing when the call fails or has no payload.
@@ -2101,11 +2101,11 @@ Public Class ApiGeneral
     Public Shared Function GetReportesPersonalizados(Optional esVigente As Nullable(Of Boolean) = Nothing) As (ApiResponse, List(Of ReporteDiseños))
         Dim FirmaBusca = New With {.Vigente = esVigente}
         Dim resp = Api.ApiPOST("/General/GetGeneral.asmx/GetReportes", FirmaBusca)
-        Dim lstVersiones As New List(Of ReporteDiseños)
+        Dim lstReportes As New List(Of ReporteDiseños)
         If resp.Resultado = ApiEstado.OK Then
-            lstVersiones = JsonConvert.DeserializeObject(Of List(Of ReporteDiseños))(resp.ObjetoRes.ToString)
+            lstReportes = JsonConvert.DeserializeObject(Of List(Of ReporteDiseños))(resp.ObjetoRes.ToString)
         End If
-        Return (resp, lstVersiones)
+        Return (resp, lstReportes)
     End Function
 
 #End Region
