@@ -338,7 +338,7 @@ Public Class ApiGeneral
 
 #Region "Terceros"
 
-    Public Shared Function GetTercero(Optional documento As Long = Nothing, Optional Proveedor As Nullable(Of Boolean) = Nothing, Optional Empleado As Nullable(Of Boolean) = Nothing, Optional TipoPersona As TipoPersona = 0) As (ApiResponse, List(Of Cliente))
+    Public Shared Function GetTercero(Optional documento As Long = Nothing, Optional Proveedor As Nullable(Of Boolean) = Nothing, Optional Empleado As Nullable(Of Boolean) = Nothing, Optional TipoPersona As TipoPersona = TipoPersona.Todos) As (ApiResponse, List(Of Cliente))
         Dim firmaBusca = New With {.identificacion = documento, .SoloProveedor = Proveedor, .SoloEmpleado = Empleado, .TipoPersona = TipoPersona}
         Dim resp = New ApiResponse
         Dim lstTerceros As New List(Of Cliente)
