@@ -169,8 +169,8 @@ Public Class ApiActivos
         Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetValoresProceso", SetValoresProcesoreq, Nothing, False)
         Return Response
     End Function
-    Public Shared Function GuardarDocProceso(Procesot As ActivoProcDevDoc) As (ApiResponse, String)
-        Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetDocProceso", Procesot, Nothing, False)
+    Public Shared Function GuardarDocProceso(DocProceso As ActivoProcDevDoc) As (ApiResponse, String)
+        Dim Response As ApiResponse = ApiPOST("/Activos/SetActivos.asmx/SetDocProceso", DocProceso, Nothing, False)
         Dim Mensaje As String
         If Response.Resultado = ApiEstado.OK Then Mensaje = "Registros de Documentos de los procesos Agregados Correctamente" Else Mensaje = Response.DetalleTexto
         Return (Response, Mensaje)
