@@ -399,7 +399,7 @@ Public Class ApiGeneral
         Dim FechaUltima = New With {.FechaBusca = ""}
         If Not IsNothing(DatabaseSesion.DatabaseActual) Then
             Dim Tablas As IList(Of BdLocalTablas) = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
-            BdTablaFecha = If(Tablas.Count() > 0, Tablas.Where(Function(x) x.id = 0).FirstOrDefault, Nothing)
+            BdTablaFecha = If(Tablas.Count() > 0, Tablas.Where(Function(x) x.id = TablasSincroniza.Terceros).FirstOrDefault, Nothing)
             If Not IsNothing(BdTablaFecha) Then
                 FechaUltima.FechaBusca = Format(BdTablaFecha.FechaUltSincronizacion, "dd/MM/yyyy HH:mm:ss")
             End If
@@ -421,7 +421,7 @@ Public Class ApiGeneral
                     DatabaseSesion.DatabaseActual.GuardarLista_InsertaOactualiza(Of Cliente)(Listado, "DatosCliente")
                     BdTablaFecha = New BdLocalTablas
                     ' Row id 0 in "Tablas" holds the stamp for the third-party sync.
-                    BdTablaFecha.id = 0
+                    BdTablaFecha.id = TablasSincroniza.Terceros
                     BdTablaFecha.FechaUltSincronizacion = DatSincronizaDB.FechaActualiza
                     BdTablaFecha.NombreTabla = "DatosCliente"
                     DatabaseSesion.DatabaseActual.GuardaTipo_InsertaOactualiza(Of BdLocalTablas)(BdTablaFecha, "Tablas")
@@ -492,7 +492,7 @@ Public Class ApiGeneral
         Dim FechaUltima = New With {.FechaBusca = ""}
         Try
             Dim Tablas As IList(Of BdLocalTablas) = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
-            BdTablas = If(Tablas.Count() > 0, Tablas.Where(Function(x) x.id = 3).FirstOrDefault, Nothing)
+            BdTablas = If(Tablas.Count() > 0, Tablas.Where(Function(x) x.id = TablasSincroniza.TercerosEstab).FirstOrDefault, Nothing)
             If Not IsNothing(BdTablas) Then
                 FechaUltima.FechaBusca = Format(BdTablas.FechaUltSincronizacion, "dd/MM/yyyy HH:mm:ss")
             End If
@@ -508,7 +508,7 @@ Public Class ApiGeneral
                 Try
                     DatabaseSesion.DatabaseActual.GuardarLista_InsertaOactualiza(Of ClientesEstabConsulta)(lstTerceros, "DatosClienteEstab")
                     BdTablas = New BdLocalTablas()
-                    BdTablas.id = 3
+                    BdTablas.id = TablasSincroniza.TercerosEstab
                     BdTablas.FechaUltSincronizacion = DatSincronizaDB.FechaActualiza
                     BdTablas.NombreTabla = "DatosClienteEstab"
                     DatabaseSesion.DatabaseActual.GuardaTipo_InsertaOactualiza(Of BdLocalTablas)(BdTablas, "Tablas")
