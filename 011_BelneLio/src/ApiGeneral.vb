@@ -755,16 +755,16 @@ Public Class ApiGeneral
         Dim firmaBusca = New With {.Identificacion = identificacionTercero, .IdentificacionRelacionTercero = RelacionTerceroIdentificacion}
         Dim resp As ApiResponse
         resp = Api.ApiPOST("/General/GetGeneral.asmx/GetRelacionTerceros", firmaBusca)
-        Dim lstTerceroRela As New ClienteRelacion
+        Dim terceroRelacion As New ClienteRelacion
         If resp.Resultado = ApiEstado.OK Then
             Dim ConsRelacion As List(Of ClienteRelacion) = JsonConvert.DeserializeObject(Of List(Of ClienteRelacion))(resp.ObjetoRes.ToString)
             If ConsRelacion.Count > 0 Then
-                lstTerceroRela = ConsRelacion(0)
+                terceroRelacion = ConsRelacion(0)
             Else
-                lstTerceroRela = Nothing
+                terceroRelacion = Nothing
             End If
         End If
-        Return (resp, lstTerceroRela)
+        Return (resp, terceroRelacion)
     End Function
     Public Shared Function GetEstablecimientosTercero(identificacionTercero As Long, Optional EstablecimientoCodigo As Integer = 0, Optional incluirItemTodos As Boolean = False) As (ApiResponse, List(Of ClienteEstab))
         Dim firmaBusca = New With {.Cliente = identificacionTercero, .CodigoEstablecimiento = EstablecimientoCodigo}
@@ -1814,17 +1814,17 @@ Public Class ApiGeneral
     End Function
 
     ''' <summary>
-    ''' modifico stays an empty SolicitaPermisoTransaccion when the call fails or returns no
+    ''' solicitudGuardada stays an empty SolicitaPermisoTransaccion when the call fails or returns no
     ''' payload.
     ''' </summary>
     Public Shared Function EnviarSolicitudTransaccion(datosSolicitud As SolicitaPermisoTransaccion) As (ApiResponse, SolicitaPermisoTransaccion)
         Dim firmaBusca = New With {.DatosSolicitud = datosSolicitud}
         Dim resp = Api.ApiPOST("/General/SetGeneral.asmx/SetSolicitudPermisoTransaccion", firmaBusca)
-        Dim modifico As New SolicitaPermisoTransaccion
+        Dim solicitudGuardada As New SolicitaPermisoTransaccion
         If resp.Resultado = ApiEstado.OK AndAlso resp.ObjetoRes IsNot Nothing Then
-            modifico = JsonConvert.DeserializeObject(Of SolicitaPermisoTransaccion)(resp.ObjetoRes.ToString)
+            solicitudGuardada = JsonConvert.DeserializeObject(Of SolicitaPermisoTransaccion)(resp.ObjetoRes.ToString)
         End If
-        Return (resp, modifico)
+        Return (resp, solicitudGuardada)
     End Function
 
     Public Shared Function GetSolicitudesTransaccion(Optional secuencial As Integer = 0) As (ApiResponse, List(Of SolicitaPermisoTransaccion))
