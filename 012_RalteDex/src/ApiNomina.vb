@@ -43,9 +43,9 @@ Public Class ApiNomina
         Dim empleados As New List(Of NominaEmpleado)
         ' The request field is Vigente, in the singular, while the parameter is Vigentes. Keep
         ' the member name when renaming the parameter.
-        Dim devolver = New With {.Identificacion = Identificacion, .Vigente = Vigentes}
+        Dim req = New With {.Identificacion = Identificacion, .Vigente = Vigentes}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetEmpleados", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetEmpleados", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaEmpleado))(res.ObjetoRes.ToString)
@@ -67,9 +67,9 @@ Public Class ApiNomina
         'Datos
         Dim periodos As New List(Of NominaPeriodo)
         ' Año and Mes are always present in the request, as 0 when omitted.
-        Dim devolver = New With {.Año = año, .Mes = mes}
+        Dim req = New With {.Año = año, .Mes = mes}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPeriodo", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPeriodo", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaPeriodo))(res.ObjetoRes.ToString)
@@ -90,9 +90,9 @@ Public Class ApiNomina
         Dim periodo As New NominaPeriodo
         ' codigo defaults to 0 and inactive employees are left out unless incluirInactivos is
         ' True.
-        Dim devolver = New With {.Codigo = codigo, .IncluirInactivos = incluirInactivos}
+        Dim req = New With {.Codigo = codigo, .IncluirInactivos = incluirInactivos}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPeriodoConEmpleados", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPeriodoConEmpleados", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of NominaPeriodo)(res.ObjetoRes.ToString)
@@ -109,9 +109,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim parametros As New NominaParametros
-        Dim devolver = New With {.Año = año}
+        Dim req = New With {.Año = año}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetParametros", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetParametros", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of NominaParametros)(res.ObjetoRes.ToString)
@@ -134,9 +134,9 @@ Public Class ApiNomina
         'Datos
         Dim liquidaciones As New List(Of NominaLiquidacion)
         ' Every filter is sent, including the ones left at 0.
-        Dim devolver = New With {.Periodo = periodo, .Empleado = empleado, .Año = año}
+        Dim req = New With {.Periodo = periodo, .Empleado = empleado, .Año = año}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLiquidacion", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLiquidacion", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLiquidacion))(res.ObjetoRes.ToString)
@@ -152,9 +152,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim horasExtra As New List(Of NominaHoraExtra)
-        Dim devolver = New With {.Liquidacion = liquidacion, .TipoHora = tipoHora}
+        Dim req = New With {.Liquidacion = liquidacion, .TipoHora = tipoHora}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetHoraExtra", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetHoraExtra", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaHoraExtra))(res.ObjetoRes.ToString)
@@ -169,9 +169,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim vacaciones As New List(Of NominaVacacion)
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetVacacion", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetVacacion", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaVacacion))(res.ObjetoRes.ToString)
@@ -186,9 +186,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim licencias As New List(Of NominaLicencia)
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLicencia", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLicencia", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLicencia))(res.ObjetoRes.ToString)
@@ -203,9 +203,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim incapacidades As New List(Of NominaIncapacidad)
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetIncapacidad", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetIncapacidad", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaIncapacidad))(res.ObjetoRes.ToString)
@@ -220,9 +220,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim primas As New List(Of NominaPrima)
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPrima", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPrima", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaPrima))(res.ObjetoRes.ToString)
@@ -248,8 +248,8 @@ Public Class ApiNomina
     Public Shared Function EliminarLiquidacion(idLiquidacion As Integer) As (ApiResponse, String)
         Dim res As ApiResponse
         Dim mensaje As String = ""
-        Dim devolver = New With {.Id = idLiquidacion}
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarLiquidacion", devolver, Nothing, False)
+        Dim req = New With {.Id = idLiquidacion}
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarLiquidacion", req, Nothing, False)
         If res.Resultado = ApiEstado.OK Then
             ' On success the message is this fixed text, not text from the service. On failure
             ' it is the service's DetalleTexto.
@@ -268,8 +268,8 @@ Public Class ApiNomina
     Public Shared Function GuardarHorasExtraLote(horasExtra As List(Of NominaHoraExtra)) As ApiResponse
         ' The list is wrapped in an object under HorasExtra instead of being posted as a bare
         ' array.
-        Dim devolver = New With {.HorasExtra = horasExtra}
-        Return Api.ApiPOST("/Nomina/SetNomina.asmx/SetHorasExtraLote", devolver, Nothing, False)
+        Dim req = New With {.HorasExtra = horasExtra}
+        Return Api.ApiPOST("/Nomina/SetNomina.asmx/SetHorasExtraLote", req, Nothing, False)
     End Function
     Public Shared Function EliminarHoraExtra(HoraExtra As NominaHoraExtra) As (ApiResponse, String)
         Dim res As ApiResponse
@@ -292,16 +292,16 @@ Public Class ApiNomina
         Return Api.ApiPOST("/Nomina/SetNomina.asmx/SetCesantia", cesantia, Nothing, False)
     End Function
     Public Shared Function GenerarPeriodosAño(año As Integer) As ApiResponse
-        Dim devolver = New With {.Año = año}
-        Return Api.ApiPOST("/Nomina/SetNomina.asmx/GenerarPeriodosAño", devolver, Nothing, False)
+        Dim req = New With {.Año = año}
+        Return Api.ApiPOST("/Nomina/SetNomina.asmx/GenerarPeriodosAño", req, Nothing, False)
     End Function
     Public Shared Function GetCesantia(Optional liquidacion As Integer = Nothing) As (ApiResponse, List(Of NominaCesantias))
         Dim res As ApiResponse
         'Datos
         Dim cesantias As New List(Of NominaCesantias)
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCesantia", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCesantia", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaCesantias))(res.ObjetoRes.ToString)
@@ -317,8 +317,8 @@ Public Class ApiNomina
     ''' empleado defaults to 0, while año is required.
     ''' </summary>
     Public Shared Function GetCertificados220(año As Integer, Optional empleado As Long = 0) As (ApiResponse, List(Of NominaCertificado220))
-        Dim devolver = New With {.Año = año, .Empleado = empleado}
-        Dim res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCertificado220", devolver, Nothing, False)
+        Dim req = New With {.Año = año, .Empleado = empleado}
+        Dim res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCertificado220", req, Nothing, False)
         Dim lista As New List(Of NominaCertificado220)
         ' This guards against a Nothing response and a Nothing object, which most getters here
         ' do not. Both cases return an empty list.
@@ -336,8 +336,8 @@ Public Class ApiNomina
     ''' service returns for this save.
     ''' </summary>
     Public Shared Function GuardarCertificados220(lista As List(Of NominaCertificado220)) As (ApiResponse, List(Of Long))
-        Dim devolver = New With {.Lista = lista}
-        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/SetCertificados220", devolver, Nothing, False)
+        Dim req = New With {.Lista = lista}
+        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/SetCertificados220", req, Nothing, False)
         Dim nuevos As New List(Of Long)
         ' Unlike the getters, this does not check Resultado. Whatever ObjetoRes holds is tried
         ' as a list of Long, even after a failed call.
@@ -357,8 +357,8 @@ Public Class ApiNomina
     ''' empleado defaults to 0 and is always sent alongside año.
     ''' </summary>
     Public Shared Function EliminarCertificados220(año As Integer, Optional empleado As Long = 0) As ApiResponse
-        Dim devolver = New With {.Año = año, .Empleado = empleado}
-        Return Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarCertificados220", devolver, Nothing, False)
+        Dim req = New With {.Año = año, .Empleado = empleado}
+        Return Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarCertificados220", req, Nothing, False)
     End Function
     Public Shared Function GuardarParametros(parametros As NominaParametros) As ApiResponse
         Return Api.ApiPOST("/Nomina/SetNomina.asmx/SetParametros", parametros, Nothing, False)
@@ -373,9 +373,9 @@ Public Class ApiNomina
         Dim nominas As New List(Of NominaNomina)
         ' The member incluirSubObjetos is written in lower camel case, unlike its neighbours.
         ' Keep its spelling when editing.
-        Dim devolver = New With {.Id = id, .Oficina = oficina, .incluirSubObjetos = incluirSubObjetos}
+        Dim req = New With {.Id = id, .Oficina = oficina, .incluirSubObjetos = incluirSubObjetos}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNomina", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNomina", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaNomina))(res.ObjetoRes.ToString)
@@ -393,9 +393,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim cuentas As New List(Of NominaCuenta)
-        Dim devolver = New With {.Nomina = nomina}
+        Dim req = New With {.Nomina = nomina}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCuentaConcepto", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetCuentaConcepto", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaCuenta))(res.ObjetoRes.ToString)
@@ -411,9 +411,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim liquidaciones As New List(Of NominaLiquidacion)
-        Dim devolver = New With {.Identificacion = Identificacion, .Año = año}
+        Dim req = New With {.Identificacion = Identificacion, .Año = año}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLiquidacionesPorEmpleado", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLiquidacionesPorEmpleado", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaLiquidacion))(res.ObjetoRes.ToString)
@@ -435,9 +435,9 @@ Public Class ApiNomina
     Public Shared Function GetPrimaPorLiquidacion(liquidacion As Integer) As (ApiResponse, NominaPrima)
         Dim res As ApiResponse
         Dim Prima As New NominaPrima
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPrimaPorLiquidacion", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetPrimaPorLiquidacion", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             ' The result has three shapes. If the call did not complete, you get a new, empty
@@ -511,9 +511,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim anticipos As New List(Of NominaAnticipo)
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetAnticipos", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetAnticipos", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             ' Unlike most list getters, this assigns the deserialized value directly. An empty
@@ -529,8 +529,8 @@ Public Class ApiNomina
     Public Shared Function EliminarAnticipo(IdAnticipo As Integer) As (ApiResponse, String)
         Dim res As ApiResponse
         Dim mensaje As String = ""
-        Dim devolver = New With {.Id = IdAnticipo}
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarAnticipo", devolver, Nothing, False)
+        Dim req = New With {.Id = IdAnticipo}
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarAnticipo", req, Nothing, False)
         If res.Resultado = ApiEstado.OK Then
             mensaje = "Anticipo eliminado correctamente"
         Else
@@ -543,9 +543,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim libranzas As New List(Of NominaLibranza)
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLibranzas", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetLibranzas", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             ' As in GetAnticipos, a JSON null here returns Nothing rather than an empty list.
@@ -560,8 +560,8 @@ Public Class ApiNomina
     Public Shared Function EliminarLibranza(IdLibranza As Integer) As (ApiResponse, String)
         Dim res As ApiResponse
         Dim mensaje As String = ""
-        Dim devolver = New With {.Id = IdLibranza}
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarLibranza", devolver, Nothing, False)
+        Dim req = New With {.Id = IdLibranza}
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarLibranza", req, Nothing, False)
         If res.Resultado = ApiEstado.OK Then
             mensaje = "Libranza eliminado correctamente"
         Else
@@ -576,12 +576,12 @@ Public Class ApiNomina
     ''' </summary>
     Public Shared Function EnviarNominaElectronica(codigoLiquidacion As Integer) As ApiResponse
         ' The liquidación code is sent under the name SecuencialLiquidacion.
-        Dim devolver = New With {.SecuencialLiquidacion = codigoLiquidacion}
+        Dim req = New With {.SecuencialLiquidacion = codigoLiquidacion}
         ' Api.TimeoutSegundos is a shared setting, so this value applies to every call made
         ' through Api until the reset two lines down. The reset must stay right after the
         ' call, or later calls keep the 10000-second limit.
         Api.TimeoutSegundos = 10000
-        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/EnviarNominaElectronica", devolver, Nothing, False)
+        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/EnviarNominaElectronica", req, Nothing, False)
         ' This sets the shared timeout back to 0 for everything that follows. It only runs if
         ' ApiPOST returns normally.
         Api.TimeoutSegundos = 0
@@ -592,8 +592,8 @@ Public Class ApiNomina
     ''' maximoFilas defaults to 50 and is passed through unchanged.
     ''' </summary>
     Public Shared Function GetNumeracionNominaDian(prefijo As String, Optional maximoFilas As Integer = 50) As (ApiResponse, NumeracionDian)
-        Dim devolver = New With {.Prefijo = prefijo, .MaximoFilas = maximoFilas}
-        Dim res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNumeracionNominaDian", devolver, Nothing, False)
+        Dim req = New With {.Prefijo = prefijo, .MaximoFilas = maximoFilas}
+        Dim res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNumeracionNominaDian", req, Nothing, False)
         Dim numeracion As NumeracionDian = Nothing
         ' If ApiPOST returns Nothing, both tuple items are Nothing, so callers must check res
         ' before using it.
@@ -610,28 +610,28 @@ Public Class ApiNomina
     ''' The consecutivo and the reason go together in one request for the given prefijo.
     ''' </summary>
     Public Shared Function AjustarNumeracionNominaDian(prefijo As String, proximoConsecutivo As Integer, motivo As String) As ApiResponse
-        Dim devolver = New With {.Prefijo = prefijo, .ProximoConsecutivo = proximoConsecutivo, .Motivo = motivo}
-        Return Api.ApiPOST("/Nomina/SetNomina.asmx/AjustarNumeracionNominaDian", devolver, Nothing, False)
+        Dim req = New With {.Prefijo = prefijo, .ProximoConsecutivo = proximoConsecutivo, .Motivo = motivo}
+        Return Api.ApiPOST("/Nomina/SetNomina.asmx/AjustarNumeracionNominaDian", req, Nothing, False)
     End Function
 
     ''' <summary>
     ''' This uses the same extended-timeout pattern as EnviarNominaElectronica.
     ''' </summary>
     Public Shared Function EliminarNominaElectronica(codigoLiquidacion As Integer) As ApiResponse
-        Dim devolver = New With {.SecuencialLiquidacion = codigoLiquidacion}
+        Dim req = New With {.SecuencialLiquidacion = codigoLiquidacion}
         ' As in EnviarNominaElectronica, the timeout is raised on the shared Api setting only
         ' around this one call.
         Api.TimeoutSegundos = 10000
-        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaElectronica", devolver, Nothing, False)
+        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaElectronica", req, Nothing, False)
         Api.TimeoutSegundos = 0
         Return res
     End Function
     Public Shared Function GetNominaBasicoConsulta(periodo As Integer) As (ApiResponse, List(Of NominaBasicoConsulta))
         Dim res As ApiResponse
         Dim respuesta As New List(Of NominaBasicoConsulta)
-        Dim devolver = New With {.Periodo = periodo}
+        Dim req = New With {.Periodo = periodo}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaBasicoConsulta", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaBasicoConsulta", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             ' A JSON null here returns Nothing rather than an empty list.
@@ -646,9 +646,9 @@ Public Class ApiNomina
     Public Shared Function GetBonificacionPorLiquidacion(Optional liquidacion As Integer = Nothing) As (ApiResponse, NominaBonificacion)
         Dim res As ApiResponse
         Dim bonificacion As New NominaBonificacion
-        Dim devolver = New With {.Liquidacion = liquidacion}
+        Dim req = New With {.Liquidacion = liquidacion}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetBonificacionPorLiquidacion", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetBonificacionPorLiquidacion", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             ' This has the same three outcomes as GetPrimaPorLiquidacion. A failed call gives
@@ -667,8 +667,8 @@ Public Class ApiNomina
     Public Shared Function EliminarNominaBonificacion(IdBonificacion As Integer) As (ApiResponse, String)
         Dim res As ApiResponse
         Dim mensaje As String = ""
-        Dim devolver = New With {.IdBonificacion = IdBonificacion}
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaBonificacion", devolver, Nothing, False)
+        Dim req = New With {.IdBonificacion = IdBonificacion}
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaBonificacion", req, Nothing, False)
         If res.Resultado = ApiEstado.OK Then
             mensaje = "Bonificacion eliminada correctamente"
         Else
@@ -696,9 +696,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim conceptos As New List(Of NominaConceptoPersonalizado)
-        Dim devolver = New With {.Activo = activo, .AumentaDisminuye = aumentaDisminuye, .CodigoDian = codigoDian}
+        Dim req = New With {.Activo = activo, .AumentaDisminuye = aumentaDisminuye, .CodigoDian = codigoDian}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoPersonalizado", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoPersonalizado", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaConceptoPersonalizado))(res.ObjetoRes.ToString)
@@ -715,9 +715,9 @@ Public Class ApiNomina
         Dim conceptos As New List(Of NominaConceptoLiquidacion)
         ' The request uses IdLiquidacion and IdConceptoPersonalizado, not the parameter names
         ' liquidacion and idConcepto.
-        Dim devolver = New With {.IdLiquidacion = liquidacion, .IdConceptoPersonalizado = idConcepto}
+        Dim req = New With {.IdLiquidacion = liquidacion, .IdConceptoPersonalizado = idConcepto}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoLiquidacion", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoLiquidacion", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of NominaConceptoLiquidacion))(res.ObjetoRes.ToString)
@@ -740,8 +740,8 @@ Public Class ApiNomina
                                             Optional codigoDian As String = Nothing) As (ApiResponse, List(Of ConceptoBasesVista))
         ' The member order differs from the parameter order, but the members are matched by
         ' name.
-        Dim devolver = New With {.CodigoDian = codigoDian, .IncluirDefaults = incluirDefaults}
-        Dim res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoBases", devolver, Nothing, False)
+        Dim req = New With {.CodigoDian = codigoDian, .IncluirDefaults = incluirDefaults}
+        Dim res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptoBases", req, Nothing, False)
         Dim conceptos As New List(Of ConceptoBasesVista)
         If res.Resultado = ApiEstado.OK Then
             Dim data = JsonConvert.DeserializeObject(Of List(Of ConceptoBasesVista))(res.ObjetoRes.ToString())
@@ -759,8 +759,8 @@ Public Class ApiNomina
     ''' The id is sent as IdConceptoBases.
     ''' </summary>
     Public Shared Function EliminarConceptoBases(idConceptoBases As Integer) As (ApiResponse, String)
-        Dim devolver = New With {.IdConceptoBases = idConceptoBases}
-        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoBases", devolver, Nothing, False)
+        Dim req = New With {.IdConceptoBases = idConceptoBases}
+        Dim res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoBases", req, Nothing, False)
         ' The message is DetalleTexto whatever the outcome. Use res.Resultado to know whether
         ' the delete happened.
         Return (res, res.DetalleTexto)
@@ -776,8 +776,8 @@ Public Class ApiNomina
         Dim res As ApiResponse
         Dim mensaje As String = ""
 
-        Dim devolver = New With {.IdConceptoPersonalizado = idConcepto}
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoPersonalizado", devolver, Nothing, False)
+        Dim req = New With {.IdConceptoPersonalizado = idConcepto}
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoPersonalizado", req, Nothing, False)
         ' Both branches return the service's DetalleTexto, so the message alone does not show
         ' success. Check res.Resultado.
         If res.Resultado = ApiEstado.OK Then
@@ -790,8 +790,8 @@ Public Class ApiNomina
     Public Shared Function EliminarConceptoLiquidacion(idConcepto As Integer) As (ApiResponse, String)
         Dim res As ApiResponse
         Dim mensaje As String = ""
-        Dim devolver = New With {.IdConceptoLiquidacion = idConcepto}
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoLiquidacion", devolver, Nothing, False)
+        Dim req = New With {.IdConceptoLiquidacion = idConcepto}
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConceptoLiquidacion", req, Nothing, False)
         If res.Resultado = ApiEstado.OK Then
             mensaje = res.DetalleTexto
         Else
@@ -805,9 +805,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim conceptos As New List(Of Nominaconceptos)
-        Dim devolver = New With {.Activo = activo, .AumentaDisminuye = aumentaDisminuye, .CodigoDian = codigoDian}
+        Dim req = New With {.Activo = activo, .AumentaDisminuye = aumentaDisminuye, .CodigoDian = codigoDian}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptosNomina", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetConceptosNomina", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             Dim jdatos = JsonConvert.DeserializeObject(Of List(Of Nominaconceptos))(res.ObjetoRes.ToString)
@@ -825,8 +825,8 @@ Public Class ApiNomina
     Public Shared Function EliminarConceptoNomina(idConcepto As Integer) As (ApiResponse, String)
         Dim res As ApiResponse
         Dim mensaje As String = ""
-        Dim devolver = New With {.IdConcepto = idConcepto}
-        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConcepto", devolver, Nothing, False)
+        Dim req = New With {.IdConcepto = idConcepto}
+        res = Api.ApiPOST("/Nomina/SetNomina.asmx/EliminarNominaConcepto", req, Nothing, False)
         If res.Resultado = ApiEstado.OK Then
             mensaje = res.DetalleTexto
         Else
@@ -847,12 +847,12 @@ Public Class ApiNomina
         'Datos
         Dim movimientos As New List(Of MovimientoImportacionNomina)
         ' TipoComprobante is sent as TipoComp, and the other members keep the parameter names.
-        Dim devolver = New With {.IdPeriodo = IdPeriodo, .Oficina = Oficina,
+        Dim req = New With {.IdPeriodo = IdPeriodo, .Oficina = Oficina,
                                  .CentroCosto = CentroCosto, .TipoComp = TipoComprobante,
                                  .IdComprobante = IdComprobante, .Detalle = Detalle,
                                  .Cuenta = Cuenta, .CuentaCredito = CuentaCredito, .Empleado = Empleado}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetContabilizacionNomina", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetContabilizacionNomina", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK AndAlso Not IsNothing(res.ObjetoRes) Then
             ' ObjetoRes is checked for Nothing first, but a JSON null still deserializes to
@@ -869,9 +869,9 @@ Public Class ApiNomina
         Dim res As ApiResponse
         'Datos
         Dim documentos As New List(Of NominaBasicoConsulta)
-        Dim devolver = New With {.Liquidacion = liquidacion, .Empleado = empleado, .Periodo = periodo}
+        Dim req = New With {.Liquidacion = liquidacion, .Empleado = empleado, .Periodo = periodo}
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaBasicoPersonalizado", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaBasicoPersonalizado", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             ' A deserialization error leaves the empty list and turns res into an error, so
@@ -895,7 +895,7 @@ Public Class ApiNomina
         'Datos
         Dim documentos As New List(Of ConsultaNominaDetallado)
         ' Every filter is sent, including the ones left at their defaults.
-        Dim devolver = New With {
+        Dim req = New With {
             .Liquidacion = liquidacion,
             .Empleado = empleado,
             .Periodo = periodo,
@@ -905,7 +905,7 @@ Public Class ApiNomina
             .IncluirCesantiasNoSumadas = incluirCesantiasNoSumadas
         }
         'Se ejecuta el llamado
-        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaDetallado", devolver, Nothing, False)
+        res = Api.ApiPOST("/Nomina/GetNomina.asmx/GetNominaDetallado", req, Nothing, False)
         'Se consuman los datos
         If res.Resultado = ApiEstado.OK Then
             ' As above, a deserialization error leaves the empty list with an error res.
