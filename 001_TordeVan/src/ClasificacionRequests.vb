@@ -21,7 +21,7 @@ End Class
 ''' Save request for a group; without Id it creates one.
 ''' </summary>
 Public Class GrupoClasificacionGuardarRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property Id As String
 
@@ -48,7 +48,7 @@ End Class
 ''' Activates or inactivates a group or subgroup. TipoClasificacion: GRUPO or SUBGRUPO.
 ''' </summary>
 Public Class ClasificacionCambiarEstadoRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property TipoClasificacion As String
 

@@ -1,11 +1,11 @@
 Imports Newtonsoft.Json
 
 ''' <summary>
-''' Save request for a unit behavior. Like the other save requests it inherits F04RequestBase, which
+''' Save request for a unit behavior. Like the other save requests it inherits CambioRequestBase, which
 ''' the search requests do not.
 ''' </summary>
 Public Class ComportamientoUnidadOperativaGuardarRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property Id As String
 

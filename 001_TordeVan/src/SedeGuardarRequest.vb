@@ -5,7 +5,7 @@ Imports Newtonsoft.Json
 ''' field is absent rather than sent as null.
 ''' </summary>
 Public Class SedeGuardarRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property Id As String
 

@@ -1,7 +1,7 @@
 Imports Newtonsoft.Json
 
 Public Class TipoUnidadOperativaGuardarRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property Id As String
 

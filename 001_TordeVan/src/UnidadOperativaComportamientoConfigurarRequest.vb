@@ -1,7 +1,7 @@
 Imports Newtonsoft.Json
 
 Public Class UnidadOperativaComportamientoConfigurarRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
 
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property UnidadOperativaId As String

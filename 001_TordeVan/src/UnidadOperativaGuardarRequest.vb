@@ -5,7 +5,7 @@ Imports Newtonsoft.Json
 ''' Nothing, so an unset field is absent instead of sent as null.
 ''' </summary>
 Public Class UnidadOperativaGuardarRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
 
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property Id As String

@@ -1,11 +1,11 @@
 Imports Newtonsoft.Json
 
 ''' <summary>
-''' Save request for a zone. Like the other save requests it inherits F04RequestBase, which the
+''' Save request for a zone. Like the other save requests it inherits CambioRequestBase, which the
 ''' search requests do not. Unset properties are omitted from the JSON.
 ''' </summary>
 Public Class ZonaGuardarRequest
-    Inherits F04RequestBase
+    Inherits CambioRequestBase
     <JsonProperty(NullValueHandling:=NullValueHandling.Ignore)>
     Public Property Id As String
 
