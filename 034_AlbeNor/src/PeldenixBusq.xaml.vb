@@ -1135,7 +1135,7 @@ Public Class PeldenixBusq
         If _TipodeDatos = TipodeDato.Numeros Or _TipodeDatos = TipodeDato.NumerosConFormato Or
             _TipodeDatos = TipodeDato.NumerosCon_2_Decimales Or _TipodeDatos = TipodeDato.NumerosCon_4_Decimales Then
             '{10,9,8,7,6,5,4,3,2,1,0,BackSpace}
-            If (e.Key >= 34 And e.Key <= 43) Or (e.Key >= 74 And e.Key <= 83) Or (e.Key = Key.Back) Then
+            If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Or (e.Key = Key.Back) Then
                 buscarporTextodelControl = True
             End If
         Else

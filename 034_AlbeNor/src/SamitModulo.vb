@@ -12,7 +12,7 @@ Partial Public Class PeldenixModulo
     Public Shared Async Function ConsultarTablas(Optional NombreTabla As String = Nothing,
                                                   Optional IgnorarFechaBusqueda As Boolean = False,
                                                   Optional VerificarExistenciaBD As Boolean = False,
-                                                  Optional ActualizarObservadorEspecifico As VelraRo.TiposEventosObservables = 0) As Task(Of Boolean)
+                                                  Optional ActualizarObservadorEspecifico As VelraRo.TiposEventosObservables = VelraRo.TiposEventosObservables.ActualizarTodos) As Task(Of Boolean)
 
         ' Observers hear of the reloaded lists on the UI thread (it was left unassigned, so Invoke threw).
         Dim _ConsultarTablas As Action = Sub() ActualizarObservadores(ActualizarObservadorEspecifico)

@@ -202,7 +202,7 @@ Public Class frmIngresoAutomatico
                 Exit Function
             End If
 
-            If respParametros.Item1.Resultado <> 0 Then
+            If respParametros.Item1.Resultado <> ApiEstado.OK Then
                 Abandonar(respParametros.Item1.DetalleTexto)
                 Exit Function
             End If
@@ -267,7 +267,7 @@ Public Class frmIngresoAutomatico
 
             ' A second unload check after the token call. When closed, no message is shown.
             ' Otherwise a nonzero Resultado carries the server's reason.
-            If Cerrado OrElse TokenResponse.Item1.Resultado <> 0 Then
+            If Cerrado OrElse TokenResponse.Item1.Resultado <> ApiEstado.OK Then
                 Abandonar(If(Cerrado, "", TokenResponse.Item1.DetalleTexto))
                 Exit Function
             End If

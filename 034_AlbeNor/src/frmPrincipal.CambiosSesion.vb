@@ -17,7 +17,7 @@ Partial Public Class frmPrincipal
                 PeldenixCargando.SetCargando(Me, "Cambiando Fecha Trabajo")
                 Dim resp = Await RenovarToken()
                 PeldenixCargando.RemoveCargando(Me)
-                If resp.Resultado = 0 Then
+                If resp.Resultado = ApiEstado.OK Then
                     MostrarDatosIngreso(True)
                     ' Only a change of year triggers revalidation and a full resync. A change
                     ' within the same year only refreshes the displayed session data.
@@ -71,7 +71,7 @@ Partial Public Class frmPrincipal
                 PeldenixCargando.SetCargando(Me, "Cambiando Oficina")
                 Dim resp = Await RenovarToken()
                 PeldenixCargando.RemoveCargando(Me)
-                If resp.Resultado = 0 Then
+                If resp.Resultado = ApiEstado.OK Then
                     MostrarDatosIngreso(True)
                     Observable.Notify(TiposEventosObservables.ActualizarTodos)
                 Else
@@ -103,11 +103,11 @@ Partial Public Class frmPrincipal
                                               Return Seguridad.Seguridad.CambiarFechaVentasOficina(fecha, Parametros.EmpresaIngreso.Codigo, oficinaSelect)
                                           End Function)
                 PeldenixCargando.RemoveCargando(Me)
-                If resp.Resultado = 0 Then
+                If resp.Resultado = ApiEstado.OK Then
                     PeldenixCargando.SetCargando(Me, "Renovando Token")
                     Dim resp2 = Await RenovarToken()
                     PeldenixCargando.RemoveCargando(Me)
-                    If resp2.Resultado <> 0 Then
+                    If resp2.Resultado <> ApiEstado.OK Then
                         PeldenixMensaje.Mostrar(resp2.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
                     End If
                 Else
@@ -124,7 +124,7 @@ Partial Public Class frmPrincipal
                 Exit Sub
             Else
                 Dim resp = Await RenovarToken()
-                If resp.Resultado = 0 Then
+                If resp.Resultado = ApiEstado.OK Then
                     MostrarDatosIngreso(True)
                 Else
                     PeldenixMensaje.Mostrar(resp.DetalleTexto(), "ERROR", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
@@ -148,7 +148,7 @@ Partial Public Class frmPrincipal
                                   End Function)
         ' On failure, the Parametros values are left as they were, and the caller gets Item1 to
         ' report the error.
-        If Resp.Item1.Resultado = 0 Then
+        If Resp.Item1.Resultado = ApiEstado.OK Then
             Parametros.TokenApi = Resp.Item2.Token
             Parametros.OficinaIngreso = Resp.Item2.Oficina
             Parametros.FechaTrabajo = Resp.Item2.FechaTrabajo
