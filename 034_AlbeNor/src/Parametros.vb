@@ -107,7 +107,7 @@ Public Module Parametros
             .Usuario = UsuarioIngreso,
             .FechaTrabajo = FechaTrabajo,
             .token = TokenApi,
-            .UrlPeldenixApiHosted = CStr(Api.HttpUrlServidor)
+            .UrlPeldenixApiHosted = Api.HttpUrlServidor
         }
     End Function
 

@@ -115,7 +115,7 @@ Public Class frmCambioOficina
 
     Private Function IdentificadorEmpresa(empresa As VelraRo.ResponseParamEmpresa) As String
         If VelraRo.Helper.CloudModoActivo Then
-            Return CStr(empresa.CodigoName)
+            Return empresa.CodigoName
         Else
             Return empresa.Codigo
         End If

@@ -85,8 +85,8 @@ Public Class frmIngresoAutomatico
         ' Cloud mode matches the saved code against CodigoName, otherwise against Codigo. The
         ' comparison is an exact string match.
         Return parametros.Empresas.Find(Function(em) If(Helper.CloudModoActivo,
-                                                        CType(em.CodigoName, String),
-                                                        CType(em.Codigo, String)) = codigo)
+                                                        em.CodigoName,
+                                                        em.Codigo) = codigo)
     End Function
 
     Private Function BuscarOficina(empresa As ResponseParamEmpresa) As ResponseParamOficina
