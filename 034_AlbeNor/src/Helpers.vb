@@ -235,8 +235,7 @@ Public Module Helpers
         If imageData.Length > 0 Then
             ' The stream stays open for the image's lifetime, as GDI+ requires.
             Dim memoryStream As New MemoryStream(imageData)
-            Dim img As System.Drawing.Image = System.Drawing.Image.FromStream(memoryStream)
-            Return img
+            Return System.Drawing.Image.FromStream(memoryStream)
         Else
             Return Nothing
         End If
@@ -615,8 +614,7 @@ Public Module Helpers
             rng.GetBytes(bytes)
         End Using
         ' Mod 899999 yields 0 to 899998, so the code is always six digits, from 100000 to 999998.
-        Dim codigo As Integer = CInt(100000 + (BitConverter.ToUInt32(bytes, 0) Mod 899999UI))
-        Return codigo
+        Return CInt(100000 + (BitConverter.ToUInt32(bytes, 0) Mod 899999UI))
     End Function
     Public Function ObtenerImpresoras() As List(Of String)
         Dim impresoras As New List(Of String)

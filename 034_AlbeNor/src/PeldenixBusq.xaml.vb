@@ -1171,8 +1171,7 @@ Public Class PeldenixBusq
         For Each item As Object In lista
             Dim tipo As Type = item.GetType
             If tipo.GetProperty(Me.PropiedadValor).GetValue(item) = valor Then
-                Dim mostrar As String = tipo.GetProperty(Me.PropiedadMostrar).GetValue(item).ToString
-                Return mostrar
+                Return tipo.GetProperty(Me.PropiedadMostrar).GetValue(item).ToString
             End If
         Next
 

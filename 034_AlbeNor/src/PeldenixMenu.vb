@@ -109,9 +109,7 @@ Public Class PeldenixMenu
             ' First exported type whose name matches Formulario exactly, case included; it needs a
             ' public parameterless constructor and must be a UserControl.
             If (Module1.Name = menu.Formulario) Then
-                Dim newObjeto As Object = Activator.CreateInstance(Module1)
-                Dim inst As Object = newObjeto
-                Return inst
+                Return Activator.CreateInstance(Module1)
             End If
         Next
 

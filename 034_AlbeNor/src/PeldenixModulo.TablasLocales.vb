@@ -155,9 +155,7 @@ Partial Public Class PeldenixModulo
     ''' database.
     ''' </summary>
     Private Shared Function ObtenerBdLocal(numBdLocal As Integer) As BdLocalTablas
-        Dim itemBdLocal = DatabaseSesion.DatabaseActual.TraerObjetoTablaPorCondicion(Of BdLocalTablas)(Function(x) x.id = numBdLocal, "Tablas")
-
-        Return itemBdLocal
+        Return DatabaseSesion.DatabaseActual.TraerObjetoTablaPorCondicion(Of BdLocalTablas)(Function(x) x.id = numBdLocal, "Tablas")
     End Function
 
     ''' <summary>
@@ -167,9 +165,7 @@ Partial Public Class PeldenixModulo
     ''' </summary>
     Private Shared Function DeserializarDatos(Of T)(base64String As String) As T
         Dim JsonDatos As String = VelraRo.Helper.DecompressString(Convert.FromBase64String(base64String))
-        Dim ListaItemsOtros = Newtonsoft.Json.JsonConvert.DeserializeObject(Of T)(JsonDatos)
-
-        Return ListaItemsOtros
+        Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of T)(JsonDatos)
     End Function
 
 

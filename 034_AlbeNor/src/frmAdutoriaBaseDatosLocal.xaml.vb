@@ -61,8 +61,7 @@ Public Class frmAdutoriaBaseDatosLocal
         ' The table list is read on a worker thread so the UI stays responsive. After the Await,
         ' the grid is assigned back on the UI thread.
         Dim Tablas As List(Of BdLocalTablas) = Await Task.Run(Function()
-                                                                  Dim Res = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
-                                                                  Return Res
+                                                                  Return DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
                                                               End Function)
         GridTablasLocales.Datos = Nothing
 

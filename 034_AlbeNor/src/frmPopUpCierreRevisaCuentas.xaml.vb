@@ -35,8 +35,7 @@ Public Class frmPopUpCierreRevisaCuentas
         ' The service call runs off the UI thread so the loading indicator can show while it
         ' works.
         Dim status As ApiResponse = Await Task.Run(Function()
-                                                       Dim ObjRes As ApiResponse = ApiContabilidad.RepararPlanDeCuentas()
-                                                       Return ObjRes
+                                                       Return ApiContabilidad.RepararPlanDeCuentas()
                                                    End Function)
         PeldenixCargando.RemoveCargando(Me)
         If status.Resultado = ApiEstado.OK Then

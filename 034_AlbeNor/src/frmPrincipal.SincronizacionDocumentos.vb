@@ -87,8 +87,7 @@ Partial Public Class frmPrincipal
         ' DetenerSincronizacionLocal sets DatabaseActual to Nothing, so this check must come
         ' before reading the table.
         If IsNothing(DatabaseSesion.DatabaseActual) = True Then Return New List(Of ZalvaBex.DocumentoInventario)
-        Dim lista = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ZalvaBex.DocumentoInventario)("DatosDocumentos").Where(Function(d) d.Terminado).ToList()
-        Return lista
+        Return DatabaseSesion.DatabaseActual.TraerListadeTabla(Of ZalvaBex.DocumentoInventario)("DatosDocumentos").Where(Function(d) d.Terminado).ToList()
 
     End Function
 #End Region
