@@ -1127,15 +1127,15 @@ Public Class PeldenixGrilla
     Public Shared Sub ExportarExcelMultipleHojas(nombreArchivo As String, hojas As Dictionary(Of String, Object), columnas As Dictionary(Of String, ListaColumnaGrilla))
         Try
             'Implementación de exportación
-            Dim saveFileDialog2 As New Microsoft.Win32.SaveFileDialog()
-            saveFileDialog2.Filter = "Archivos Excel (*.xlsx)|*.xlsx"
-            saveFileDialog2.Title = "Exportar Múltiples Hojas"
-            saveFileDialog2.FileName = If(String.IsNullOrEmpty(nombreArchivo), "Exportacion.xlsx", nombreArchivo)
+            Dim saveFileDialog As New Microsoft.Win32.SaveFileDialog()
+            saveFileDialog.Filter = "Archivos Excel (*.xlsx)|*.xlsx"
+            saveFileDialog.Title = "Exportar Múltiples Hojas"
+            saveFileDialog.FileName = If(String.IsNullOrEmpty(nombreArchivo), "Exportacion.xlsx", nombreArchivo)
 
             ' ShowDialog returns a nullable Boolean here. Cancel (False) and Nothing both skip
             ' the export.
-            If saveFileDialog2.ShowDialog() = True Then
-                Dim rutaArchivo As String = saveFileDialog2.FileName
+            If saveFileDialog.ShowDialog() = True Then
+                Dim rutaArchivo As String = saveFileDialog.FileName
                 ' The existing file is deleted before the workbook is built. If any sheet then
                 ' fails, the path holds neither the old file nor a new one.
                 If System.IO.File.Exists(rutaArchivo) Then

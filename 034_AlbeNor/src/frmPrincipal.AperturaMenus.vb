@@ -575,7 +575,7 @@ Partial Public Class frmPrincipal
         End If
 
         If Helpers.UsarAnimaciones() Then
-            Dim resizeAnimation2 As New DoubleAnimation With {
+            Dim resizeAnimation As New DoubleAnimation With {
             .To = newWidth,
             .Duration = New Duration(duration),
             .FillBehavior = FillBehavior.Stop,
@@ -583,7 +583,7 @@ Partial Public Class frmPrincipal
         }
             ' MaxWidth is set to the target after starting the animation, so nothing jumps back
             ' when the Stop fill ends.
-            imgFondo.BeginAnimation(MaxWidthProperty, resizeAnimation2)
+            imgFondo.BeginAnimation(MaxWidthProperty, resizeAnimation)
 
             imgFondo.MaxWidth = newWidth
         Else

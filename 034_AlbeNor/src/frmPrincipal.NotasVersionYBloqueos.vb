@@ -116,15 +116,15 @@ Partial Public Class frmPrincipal
 
         If Not IsNothing(NuevaFechaBloqueo) Then
 
-            Dim CambioFechaInventario As Date = NuevaFechaBloqueo
+            Dim CambioFechaContabilidad As Date = NuevaFechaBloqueo
 
 
             ' If the new accounting lock date is later than the inventory lock date, the inventory
             ' date moves with it. For example, accounting set to 31 March with inventory at 28
             ' February moves both. An equal or earlier date leaves inventory as it is.
-            Dim CambiarInventario = IIf(CambioFechaInventario > EmpresaIngreso.FechaBloqueoInventario, True, False)
+            Dim CambiarInventario = IIf(CambioFechaContabilidad > EmpresaIngreso.FechaBloqueoInventario, True, False)
 
-            Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaBloqueoContabilidad(CambioFechaInventario, EmpresaIngreso.Codigo, CambiarInventario))
+            Dim Respuesta = Await Task.Run(Function() Seguridad.Seguridad.CambiarFechaBloqueoContabilidad(CambioFechaContabilidad, EmpresaIngreso.Codigo, CambiarInventario))
             If Respuesta.Resultado = ApiEstado.OK Then
                 ' The token is renewed only after the server accepts the change.
                 Dim RespToken = Await RenovarToken()

@@ -49,14 +49,14 @@ Partial Public Class frmPrincipal
                         ' confirmation.
                         If (Comprobante.TipoFactura = 4 Or Comprobante.TipoFactura = 6) And Not String.IsNullOrWhiteSpace(Comprobante.ClaveTecnica) Then
 
-                            Dim Res3 As ApiResponse = Await Task.Run(Function() ApiContabilidad.ComprobantesDianUpdateByKey(ven.TipoDocumento, ven.SecComprobante))
-                            If Res3.Resultado = ApiEstado.Ok Then
+                            Dim ResConfirmacion As ApiResponse = Await Task.Run(Function() ApiContabilidad.ComprobantesDianUpdateByKey(ven.TipoDocumento, ven.SecComprobante))
+                            If ResConfirmacion.Resultado = ApiEstado.Ok Then
 
                                 Task.Run(Function() ApiFacturacion.PedidoLiberarByDocId(ven.IdDocVenta))
-                            ElseIf Not IsNothing(Res3.ObjetoRes) Then ' si tiene error lo guardamos en archivo
+                            ElseIf Not IsNothing(ResConfirmacion.ObjetoRes) Then ' si tiene error lo guardamos en archivo
                                 ' The file name carries the time down to seconds, so each
                                 ' failure gets its own file.
-                                Dim JsonTexto = JsonConvert.SerializeObject(Res3.ObjetoRes)
+                                Dim JsonTexto = JsonConvert.SerializeObject(ResConfirmacion.ObjetoRes)
 
                                 Helper.StringToFileTxt(JsonTexto, $"VE_{ven.Secuencial}_{Date.Now:dd-MM-yyyy_HH-mm-ss}")
                             End If
