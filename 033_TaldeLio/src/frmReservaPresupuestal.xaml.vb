@@ -310,7 +310,7 @@ Public Class frmReservaPresupuestal
     End Function
 
     Private Async Function CargarAreasPresupuestales() As Task
-        Dim Resultado As (ApiResponse, List(Of Area)) = Await Task.Run(Function() ApiGeneral.GetAreas(0, 0, False, True))
+        Dim Resultado As (ApiResponse, List(Of Area)) = Await Task.Run(Function() ApiGeneral.GetAreas(EstadoAreaEnum.Todos, 0, False, True))
         If Resultado.Item1.Resultado = ApiEstado.Ok Then
             Me.txbArea.ListaDatos = Resultado.Item2
         Else
