@@ -116,7 +116,7 @@ Public Class frmConsultaModificacionesPresupuestales
         Dim formuuid As String
         ' Only the code "TR", in any letter case, opens the transfer form. Every other code opens
         ' the modifications form.
-        If String.Equals(tipoDoc.CodigoTipoMov, "TR", StringComparison.OrdinalIgnoreCase) Then
+        If String.Equals(tipoDoc.CodigoTipoMov, CodigoTrasladoPresupuestal, StringComparison.OrdinalIgnoreCase) Then
             formuuid = NameOf(frmTrasladoPresupuestal)
             frm = New frmTrasladoPresupuestal With {.DocumentoACargar = appr}
         Else

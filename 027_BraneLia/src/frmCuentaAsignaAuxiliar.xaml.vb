@@ -31,7 +31,7 @@ Public Class frmCuentaAsignaAuxiliar
                 Dim CodTipoPT = CuentaPadre.CodTipoPT
                 ' Only at level 5 for type 1, or level 6 for type 2, is the auxiliary code capped
                 ' at 3 characters.
-                If (NivelCtaPto = 5 AndAlso CodTipoPT = 1) OrElse (NivelCtaPto = 6 AndAlso CodTipoPT = 2) Then
+                If (NivelCtaPto = 5 AndAlso CodTipoPT = TipoPresupuestoIngresos) OrElse (NivelCtaPto = 6 AndAlso CodTipoPT = TipoPresupuestoGastos) Then
                     txbCuentaAuxiliar.MaxLength = 3
                 End If
             End If

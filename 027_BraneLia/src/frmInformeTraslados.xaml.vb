@@ -363,7 +363,7 @@ Public Class frmInformeTraslados
 
         ' The first type whose code is "TR", ignoring case, is taken. If none exists, queries are
         ' impossible, so the form closes.
-        TipoTraslado = lista.FirstOrDefault(Function(t) String.Equals(t.CodigoTipoMov, "TR", StringComparison.OrdinalIgnoreCase))
+        TipoTraslado = lista.FirstOrDefault(Function(t) String.Equals(t.CodigoTipoMov, CodigoTrasladoPresupuestal, StringComparison.OrdinalIgnoreCase))
 
         If TipoTraslado Is Nothing Then
             PeldenixMensaje.Mostrar($"El tipo de documento presupuestal ""TR"" no está parametrizado.", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -914,7 +914,7 @@ Public Class frmModificacionesPresupuestales
 
         ' A CodTipoPT of 1 puts the value on the debit side. Every other type puts it on the
         ' credit side.
-        If cuentaSeleccionada.CodTipoPT = 1 Then
+        If cuentaSeleccionada.CodTipoPT = TipoPresupuestoIngresos Then
             Me.MovimientoActual.ValorD = valor
         Else
             Me.MovimientoActual.ValorC = valor

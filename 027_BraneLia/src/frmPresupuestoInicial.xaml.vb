@@ -273,8 +273,8 @@ Partial Public Class frmPresupuestoInicial
         GridIngresos.RefrescarDatos()
         GridGastos.RefrescarDatos()
 
-        Dim ListadoCuentasIngresos As List(Of CuentaPto) = ListaCuentasPresupuestales.Where(Function(x) x.CodTipoPT = 1).ToList
-        Dim ListadoCuentasGastos As List(Of CuentaPto) = ListaCuentasPresupuestales.Where(Function(x) x.CodTipoPT = 2).ToList
+        Dim ListadoCuentasIngresos As List(Of CuentaPto) = ListaCuentasPresupuestales.Where(Function(x) x.CodTipoPT = TipoPresupuestoIngresos).ToList
+        Dim ListadoCuentasGastos As List(Of CuentaPto) = ListaCuentasPresupuestales.Where(Function(x) x.CodTipoPT = TipoPresupuestoGastos).ToList
 
         Dim ListadoMovimientoPresupuestoIngresos As New List(Of MovimientoPresupuesto)
         Dim ListadoMovimientoPresupuestoGastos As New List(Of MovimientoPresupuesto)

@@ -85,7 +85,7 @@ Public Class frmTrasladoPresupuestal
         If Not cargoForm Then
             Dim vTagPeticion = Helpers.GetTagPeldenixMenu(Me)
             If Not IsNothing(vTagPeticion) Then CodigoTipoMovMenu = vTagPeticion.Parametro
-            If String.IsNullOrWhiteSpace(CodigoTipoMovMenu) Then CodigoTipoMovMenu = "TR"
+            If String.IsNullOrWhiteSpace(CodigoTipoMovMenu) Then CodigoTipoMovMenu = CodigoTrasladoPresupuestal
 
             CargarImagenesFormulario()
             CrearColumnasGrilla()
@@ -439,7 +439,7 @@ Public Class frmTrasladoPresupuestal
             .NombreAreaDestino = vAreaDestino.Nombre,
             .FuentePto = txbFuente.ValordelControl,
             .NombreFuente = If(vFuente Is Nothing, "", vFuente.NomFuente),
-            .EsIngreso = vOrigen.CodTipoPT = 1,
+            .EsIngreso = vOrigen.CodTipoPT = TipoPresupuestoIngresos,
             .Valor = vMonto
         }
 
