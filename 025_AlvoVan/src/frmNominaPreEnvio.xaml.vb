@@ -928,7 +928,7 @@ Public Class frmNominaPreEnvio
             Dim respuesta As ApiResponse = BelneLio.ApiGeneral.EnviarCorreo(correoEnvio)
 
             ' Resultado 0 means success, as in the other API calls here.
-            If respuesta.Resultado = 0 Then
+            If respuesta.Resultado = ApiEstado.OK Then
                 EnviarUnDesprendible = (True, "")
             Else
                 EnviarUnDesprendible = (False, respuesta.DetalleTexto())
@@ -965,7 +965,7 @@ Public Class frmNominaPreEnvio
     ''' </summary>
     Public Async Function CargarOficinas() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetOficinas(0, True, 0, True))
-        If respuesta.Item1.Resultado = 0 Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             Me.txbOficina.ListaDatos = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Oficinas", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
@@ -975,7 +975,7 @@ Public Class frmNominaPreEnvio
 
     Public Async Function CargarEmpleados() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiNomina.GetEmpleados(0, Nothing))
-        If respuesta.Item1.Resultado = 0 Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             listaEmpleados = respuesta.Item2
             Me.txbEmpleado.ListaDatos = respuesta.Item2
         Else
@@ -986,7 +986,7 @@ Public Class frmNominaPreEnvio
 
     Public Async Function CargarAños() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetAñosEmpresa(Parametros.EmpresaIngreso.Codigo))
-        If respuesta.Item1.Resultado = 0 Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ' An empty year list leaves the combo's items unchanged.
             If (respuesta.Item2.Count > 0) Then
                 Me.cbxAño.ItemsSource = respuesta.Item2
@@ -1015,7 +1015,7 @@ Public Class frmNominaPreEnvio
 
         ' The overlay is removed before any message box is shown.
         PeldenixCargando.RemoveCargando(Me)
-        If respuesta.Item1.Resultado = 0 Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             listaDetallada = respuesta.Item2
             ConstruirResumenEmpleados()
             ConstruirTablaGeneral()
@@ -1070,7 +1070,7 @@ Public Class frmNominaPreEnvio
 
     Public Async Function CargarParametros(añoActual As Integer) As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiNomina.GetParametros(añoActual))
-        If respuesta.Item1.Resultado = 0 Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ParametroActual = respuesta.Item2
         Else
             PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error Consultando Parametros", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)

@@ -289,7 +289,7 @@ Public Class frmTramoRegistro
         ' Every liquidation of the employee in the period is recalculated, one at a time. When the
         ' query does not report 0, no recalculation runs and the form closes with a warning.
         Dim errorCalculo As String = ""
-        If resultTablas.Item1.Resultado = 0 Then
+        If resultTablas.Item1.Resultado = ApiEstado.OK Then
             'Calculo de las liquidaciones del empleado en el periodo
             For Each liq In resultTablas.Item2
                 Dim resultC = Await Task.Run(Function()
@@ -392,7 +392,7 @@ Public Class frmTramoRegistro
                                               Return ApiNomina.GetLiquidacion(PeriodoActual.Id, EmpleadoActual.Identificacion, 0)
                                           End Function)
         Dim errorCalculo As String = ""
-        If resultTablas.Item1.Resultado = 0 Then
+        If resultTablas.Item1.Resultado = ApiEstado.OK Then
             For Each liq In resultTablas.Item2
                 Dim resultC = Await Task.Run(Function()
                                                  Return ApiNomina.CalcularNomina(liq)

@@ -358,7 +358,7 @@ Public Class frmVacacionesRegistro
         ' The service call runs off the UI thread so the loading overlay stays responsive.
         Dim respuesta = Await Task.Run(Function() ApiNomina.GuardarVacacion(VacacionActual))
         PeldenixCargando.RemoveCargando(Me)
-        If respuesta.Resultado = 0 Then
+        If respuesta.Resultado = ApiEstado.OK Then
             PeldenixNotificacion.Mostrar("Vacaciones guardadas correctamente", "Notificacion de PELDENIX", 3, Nothing, System.Windows.Media.Brushes.Green, TipoNotificacion.NoAplica, Nothing, False)
             ' This publishes the vacation-registry event so other subscribers can refresh their
             ' data.

@@ -65,7 +65,7 @@ Public Class frmNominaBonificacion
         ' Task.Run keeps the API call off the UI thread; after the Await, code runs on the UI
         ' thread again, so controls can be updated.
         Dim result = Await Task.Run(Function() ApiNomina.GetBonificacionPorLiquidacion(EmpleadoActual.LiquidacionActual.Id))
-        If result.Item1.Resultado = 0 Then
+        If result.Item1.Resultado = ApiEstado.OK Then
             If Not IsNothing(result.Item2) Then
                 BonificacionActual = result.Item2
                 SetBonificacion(BonificacionActual)
@@ -86,7 +86,7 @@ Public Class frmNominaBonificacion
             PeldenixCargando.SetCargando(Me, "Eliminando...")
             Dim result = Await Task.Run(Function() ApiNomina.EliminarNominaBonificacion(BonificacionActual.Id))
             PeldenixCargando.RemoveCargando(Me)
-            If result.Item1.Resultado <> 0 Then
+            If result.Item1.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar(result.Item2, "Error al eliminar", MessageBoxButton.OK, MessageBoxImage.Hand)
                 Return
             End If
@@ -109,7 +109,7 @@ Public Class frmNominaBonificacion
         Dim result = Await Task.Run(Function() ApiNomina.GuardarBonificacion(BonificacionActual))
         PeldenixCargando.RemoveCargando(Me)
 
-        If result.Resultado = 0 Then
+        If result.Resultado = ApiEstado.OK Then
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             ' Reloading after a save takes the server's copy, which shows the delete button.
             Await CargarBonificacion()
