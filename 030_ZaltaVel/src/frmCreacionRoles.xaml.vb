@@ -152,7 +152,7 @@ Public Class frmCreacionRoles
                 Dim requesting = Await Task.Run(Function() Seguridad.Seguridad.GetCantidadPorRol(RolActual.Codigo))
                 ' Delete is enabled only when the query succeeds and reports no users on the role.
                 ' If it fails or returns Nothing, the button stays disabled.
-                If requesting.Item1.Resultado = 0 Then
+                If requesting.Item1.Resultado = ApiEstado.OK Then
                     If Not IsNothing(requesting.Item2) Then
                         If requesting.Item2 > 0 Then btnEliminar.IsEnabled = False Else btnEliminar.IsEnabled = True
                     End If

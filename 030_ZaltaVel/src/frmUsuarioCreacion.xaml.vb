@@ -132,7 +132,7 @@ Public Class frmUsuarioCreacion
 
     Private Async Function CargarUsuarios() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.GetUsuarios(0, "", False, False, False))
-        If respuesta.Item1.Resultado = 0 Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If IsNothing(respuesta.Item2) = False Then
                 listaUsuario = respuesta.Item2
 
@@ -175,7 +175,7 @@ Public Class frmUsuarioCreacion
                     PeldenixCargando.SetCargando(Me, "Guardando Datos...")
                     Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.GuardarUsuario(usuarioGuardar))
                     PeldenixCargando.RemoveCargando(Me)
-                    If respuesta.Resultado = 0 Then
+                    If respuesta.Resultado = ApiEstado.OK Then
                         LimpiarFormulario()
                         Await CargarUsuarios()
                         Observable.Notify(TiposEventosObservables.ActualizarUsuarios)
@@ -194,7 +194,7 @@ Public Class frmUsuarioCreacion
         If UsuarioActual.NumUsuario > 0 Then
             If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar el Usuario?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 Dim cantidad = Await Task.Run(Function() Seguridad.Seguridad.GetCantidadPorUsuario(CInt(UsuarioActual.NumUsuario)))
-                If cantidad.Item1.Resultado = 0 Then
+                If cantidad.Item1.Resultado = ApiEstado.OK Then
                     If IsNothing(cantidad.Item2) = False Then
                         If cantidad.Item2 > 0 Then
                             PeldenixMensaje.Mostrar("El usuario no puede ser eliminado porque tiene roles asignados", "Error")
@@ -203,7 +203,7 @@ Public Class frmUsuarioCreacion
                             PeldenixCargando.SetCargando(Me, "Eliminando Usuario...")
                             Dim respuesta = Await Task.Run(Function() Seguridad.Seguridad.EliminarUsuario(CInt(UsuarioActual.NumUsuario)))
                             PeldenixCargando.RemoveCargando(Me)
-                            If respuesta.Item1.Resultado = 0 Then
+                            If respuesta.Item1.Resultado = ApiEstado.OK Then
                                 LimpiarFormulario()
                                 Await CargarUsuarios()
                                 Observable.Notify(TiposEventosObservables.ActualizarUsuarios)
@@ -248,7 +248,7 @@ Public Class frmUsuarioCreacion
 
     Private Async Function CargarTercerosControl() As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
-        If respuesta.Item1.Resultado = 0 Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             If IsNothing(respuesta.Item2) = False Then
                 txbTerceroRelaciona.ListaDatos = respuesta.Item2
                 txbIdentificacion.ListaDatos = respuesta.Item2
