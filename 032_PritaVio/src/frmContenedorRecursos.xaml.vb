@@ -393,7 +393,7 @@ Public Class frmContenedorRecursos
             ' shown.
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
 
-            If result.Item1.Resultado = 0 Then
+            If result.Item1.Resultado = ApiEstado.OK Then
                 InfoTramite = result.Item2
 
                 If InfoTramite IsNot Nothing Then
@@ -467,7 +467,7 @@ Public Class frmContenedorRecursos
             'Realizamos la llamada a la api y esperamos por un Api Response
             Dim result = ApiTramites.SetTramiteInformacion(jsonGuardarTramite)
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
-            If result.Resultado = 0 Then
+            If result.Resultado = ApiEstado.OK Then
                 AlbeNor.PeldenixNotificacion.Mostrar("Información del trámite guardada correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                 ' Reloading after the save shows the form with the information the server now
                 ' holds.
@@ -502,7 +502,7 @@ Public Class frmContenedorRecursos
         Dim result = ApiTramites.LiberarTramite(tramiteBloqueado.LockToken)
 
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
-        If result.Resultado = 0 Then
+        If result.Resultado = ApiEstado.OK Then
             AlbeNor.PeldenixVentana.Cerrar(Nothing, Me)
         Else
             AlbeNor.PeldenixMensaje.Mostrar("Error liberando el trámite", "Error")
@@ -551,11 +551,11 @@ Public Class frmContenedorRecursos
 
             ' The lock is released only after the finish call succeeds. If the release fails, the
             ' view stays open with a warning.
-            If result.Resultado = 0 Then
+            If result.Resultado = ApiEstado.OK Then
                 AlbeNor.PeldenixCargando.SetCargando(Me, "Liberando el paso...")
                 Dim resultLiberacion = ApiTramites.LiberarTramite(tramiteBloqueado.LockToken)
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
-                If resultLiberacion.Resultado = 0 Then
+                If resultLiberacion.Resultado = ApiEstado.OK Then
                     AlbeNor.PeldenixNotificacion.Mostrar("Trámite finalizado correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                     AlbeNor.PeldenixVentana.Cerrar(Nothing, Me)
                 Else
@@ -724,7 +724,7 @@ Public Class frmContenedorRecursos
         Dim tramiteRetorno As Tramite = resultTuple.Item2
 
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
-        If result.Resultado = 0 Then
+        If result.Resultado = ApiEstado.OK Then
 
             ' Actualizar variables de tiempo
             If tramiteRetorno IsNot Nothing Then
@@ -765,7 +765,7 @@ Public Class frmContenedorRecursos
                 AlbeNor.PeldenixCargando.SetCargando(Me, "Liberando el trámite...")
                 Dim resultLiberacion = ApiTramites.LiberarTramite(tramiteBloqueado.LockToken)
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)
-                If resultLiberacion.Resultado = 0 Then
+                If resultLiberacion.Resultado = ApiEstado.OK Then
                     AlbeNor.PeldenixNotificacion.Mostrar("Se ejecutó la acción correctamente", "Trámites", 3, Nothing, Brushes.Green, AlbeNor.TipoNotificacion.NoAplica, Nothing, False)
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar("Se ejecutó la acción pero no se pudo liberar el bloqueo", "Advertencia")
@@ -922,7 +922,7 @@ Public Class frmContenedorRecursos
         Dim result As ApiResponse = resultTuple.Item1
         Dim tramiteRetorno As Tramite = resultTuple.Item2
 
-        If result Is Nothing OrElse result.Resultado <> 0 OrElse tramiteRetorno Is Nothing Then
+        If result Is Nothing OrElse result.Resultado <> ApiEstado.OK OrElse tramiteRetorno Is Nothing Then
             AlbeNor.PeldenixMensaje.Mostrar(If(result IsNot Nothing, result.DetalleTexto, "Error validando el trámite"), "Error")
             Return False
         End If
