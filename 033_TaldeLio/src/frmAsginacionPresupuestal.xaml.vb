@@ -192,7 +192,7 @@ Public Class frmAsginacionPresupuestal
 
         ' Only Resultado 0 counts as success. Any other value shows DetalleTexto and leaves the
         ' previous list in place.
-        If resp.Item1.Resultado = 0 Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
 
             txbRubroPresupuestalMov.ListaDatos = resp.Item2
         Else
@@ -203,7 +203,7 @@ Public Class frmAsginacionPresupuestal
 
         Dim resp As (ApiResponse, List(Of Area)) = Await Task.Run(Function() BelneLio.ApiGeneral.GetAreas(EstadoAreaEnum.Todos, 0, False, True))
 
-        If resp.Item1.Resultado = 0 Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
 
             txbArea.ListaDatos = resp.Item2
         Else
@@ -221,7 +221,7 @@ Public Class frmAsginacionPresupuestal
         AlbeNor.PeldenixCargando.SetCargando(Me, "Cargando Reservas disponibles")
         Dim resp As (ApiResponse, List(Of SaldoPresupuestalFuturo)) = Await Task.Run(Function() ObsaFen.ApiVigencia.GetReservasDisponiblesAsignar(RubroEncontrado.Id))
         AlbeNor.PeldenixCargando.RemoveCargando(Me)
-        If resp.Item1.Resultado = 0 Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             AsignarvaloresRubro(RubroEncontrado, resp.Item2)
 
         Else
@@ -240,7 +240,7 @@ Public Class frmAsginacionPresupuestal
 
         Dim resp As (ApiResponse, List(Of ObsaFen.AñoVigenciaFutura)) = Await Task.Run(Function() ObsaFen.ApiVigencia.GetAñosVigenciasFuturasRubro(Guid.Parse(RubroEncontrado.Id)))
 
-        If resp.Item1.Resultado = 0 Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
 
             txbVigenciaConsulta.ItemsSource = resp.Item2
         Else
@@ -256,7 +256,7 @@ Public Class frmAsginacionPresupuestal
 
             Dim resp As ApiResponse = Await Task.Run(Function() ObsaFen.ApiVigencia.SetAsignacionPresupuestalFutura(DocumentoActual))
             AlbeNor.PeldenixCargando.RemoveCargando(Me)
-            If resp.Resultado = 0 Then
+            If resp.Resultado = ApiEstado.OK Then
                 ' Clearing happens only on success. After an error the document and its rows stay,
                 ' so saving can be retried without re-entering them.
                 LimpiarFormulario()
