@@ -402,18 +402,18 @@ Public Class frmActivosPorCuentaConsultar
         If MenuActual.Parametro = "ConsultarCuenta" Then
             ' IIf evaluates both arguments and returns Object, so both fields are read on every
             ' row and CDec is needed before summing.
-            saldoanteriorTo = CDec(ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.SAA, s.SA))))
-            DebitosTo = CDec(ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.DBA, s.DB))))
-            CreditosTo = CDec(ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.CRA, s.CR))))
-            SaldoFinalTo = CDec(ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.SFA, s.SF))))
+            saldoanteriorTo = ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.SAA, s.SA)))
+            DebitosTo = ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.DBA, s.DB)))
+            CreditosTo = ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.CRA, s.CR)))
+            SaldoFinalTo = ListaActivoXCuenta.Sum(Function(s) CDec(IIf(Consulta = 0, s.SFA, s.SF)))
 
         Else
             ' In balance mode only rows with Nivel = 1 enter the totals. Rows at other levels are
             ' shown in the grid but not added.
-            saldoanteriorTo = CDec(ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(a) a.SA))
-            DebitosTo = CDec(ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(s) s.DB))
-            CreditosTo = CDec(ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(s) s.CR))
-            SaldoFinalTo = CDec(ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(s) s.SF))
+            saldoanteriorTo = ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(a) a.SA)
+            DebitosTo = ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(s) s.DB)
+            CreditosTo = ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(s) s.CR)
+            SaldoFinalTo = ListaActivoXCuenta.Where(Function(s) s.Nivel = 1).Sum(Function(s) s.SF)
         End If
 
         ' "$" is a literal, and the group and decimal separators follow the current culture. For
