@@ -74,7 +74,7 @@ Partial Public Class frmEditarTipo
 
         Next
 
-        Return CBool(hayValidacion = False)
+        Return hayValidacion = False
 
     End Function
 
