@@ -129,7 +129,7 @@ Class Application
             ' A Nothing DSN turns reporting off, but the context line is still written to the
             ' local log.
             Dim v = Constantes.Sentry.DsnActual()
-            SentryLog($"Init: canal=[{Constantes.Contexto.Canal}] cloud={Constantes.Contexto.EsCloud} " & $"version=[{Constantes.Contexto.VersionLocal}] reporta={CBool(v IsNot Nothing)}")
+            SentryLog($"Init: canal=[{Constantes.Contexto.Canal}] cloud={Constantes.Contexto.EsCloud} " & $"version=[{Constantes.Contexto.VersionLocal}] reporta={v IsNot Nothing}")
             If v Is Nothing Then Return
 
             IniciarSentryCore(v, Constantes.Contexto.VersionLocal)
