@@ -307,8 +307,8 @@ Public Class frmModificacionesPresupuestales
 
     Private Sub ActualizarTitulos()
 
-        Dim nombreMov As String = CStr(If(Me.ComprobanteActual Is Nothing, "", Me.ComprobanteActual.NombreTipoMov))
-        Dim sufijoDoc As String = CStr(If(Me.EditandoDocumento, $" - No: {Me.DocumentoActual.NumeroDocumentoVigencia}", ""))
+        Dim nombreMov As String = If(Me.ComprobanteActual Is Nothing, "", Me.ComprobanteActual.NombreTipoMov)
+        Dim sufijoDoc As String = If(Me.EditandoDocumento, $" - No: {Me.DocumentoActual.NumeroDocumentoVigencia}", "")
         Me.lbTituloDoc.Content = $"Datos del Documento - {nombreMov}{sufijoDoc}"
         Me.lbMovimiento.Content = $"Movimiento del Documento - {nombreMov}"
 
@@ -723,8 +723,8 @@ Public Class frmModificacionesPresupuestales
         If Me.TipoDocumentoAfecta Is Nothing OrElse Me.txbNumDocPtoAfecta.SoloLectura Then Return
 
         Dim textoDigitado As String = TextoDe(Me.txbNumDocPtoAfecta.ValordelControl)
-        Dim textoActual As String = CStr(If(Me.DocumentoAfectaSeleccionado Is Nothing,
-                                            "", Me.DocumentoAfectaSeleccionado.NumeroDocumentoVigencia))
+        Dim textoActual As String = If(Me.DocumentoAfectaSeleccionado Is Nothing,
+                                            "", Me.DocumentoAfectaSeleccionado.NumeroDocumentoVigencia)
 
         ' Unchanged text returns here, so leaving the field without edits keeps the current
         ' selection and its error state.
