@@ -586,10 +586,9 @@ Public Class frmCalculaActivoFijo
 
 
     Private Async Function Cargar_ActivosDev(ByVal mes As Integer, Optional fchIngresa As Date? = Nothing) As Task(Of List(Of CalculaActivoFijo))
-        Dim mesAjuste = mes
 
 
-        Dim response = Await Task.Run(Function() ApiActivos.GetCargarActivosDev(mesAjuste, fchIngresa))
+        Dim response = Await Task.Run(Function() ApiActivos.GetCargarActivosDev(mes, fchIngresa))
         If response.Item1.Resultado = ApiEstado.Ok Then
             ' An empty response leaves ListaCalActivos as it was.
             If response.Item2.Count > 0 Then

@@ -213,25 +213,24 @@ Public Class frmGruposActivoFijosCrear
     ''' running. With esEnfocado set the check stays silent; otherwise it shows the error message.
     ''' </summary>
     Private Function VerificarCuentas(seleccionado As PlanDeCuentas, Optional titulolb As String = Nothing) As Boolean
-        Dim aux = seleccionado
         Dim TieneSaldos As Boolean = False
         Dim EstaenSucursal As Boolean = False
         Dim TieneMovimientos As Boolean = False
         Try
             If Not ocupado Then
                 ocupado = True
-                If Not IsNothing(aux) Then
-                    If aux.CuentaEstadisticas.CantMovimientos > 0 Then
+                If Not IsNothing(seleccionado) Then
+                    If seleccionado.CuentaEstadisticas.CantMovimientos > 0 Then
                         TieneSaldos = True
                     End If
                 End If
 
                 'EstaenSucursal
 
-                If Not IsNothing(aux.Codigo) Then
+                If Not IsNothing(seleccionado.Codigo) Then
                     ' Count() is read as a Boolean here, so any matching branch row marks the
                     ' account as tied to a branch.
-                    If ListaSucursal.Where(Function(p) p.Cuenta = aux.Codigo).Count() Then
+                    If ListaSucursal.Where(Function(p) p.Cuenta = seleccionado.Codigo).Count() Then
                         EstaenSucursal = True
                     End If
                 End If
@@ -243,7 +242,7 @@ Public Class frmGruposActivoFijosCrear
                     End If
                 Else
                     If TieneSaldos Or EstaenSucursal Then
-                        PeldenixMensaje.Mostrar($"La Cuenta { titulolb}: Tiene Saldo y/o Movimientos, No Puede Asignarse. Cuenta {aux.Codigo} {aux.NombreCuenta}", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+                        PeldenixMensaje.Mostrar($"La Cuenta { titulolb}: Tiene Saldo y/o Movimientos, No Puede Asignarse. Cuenta {seleccionado.Codigo} {seleccionado.NombreCuenta}", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                         TieneMovimientos = True
                     End If
                 End If
