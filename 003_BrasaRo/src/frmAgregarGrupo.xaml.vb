@@ -83,9 +83,8 @@ Public Class frmAgregarGrupo
 
             ' The blocking API call runs on a worker thread. The await resumes on the UI thread,
             ' where the messages and the close below run.
-            Dim response = Await Task.Run(Function() ApiAlmacen.GuardarGrupoClasificacion(requestGuardar))
+            Dim respuesta = Await Task.Run(Function() ApiAlmacen.GuardarGrupoClasificacion(requestGuardar))
 
-            Dim respuesta As ApiResponse = response
             If respuesta Is Nothing Then
                 AlbeNor.PeldenixMensaje.Mostrar("No se recibió respuesta del servidor",
                                                     "Error", MessageBoxImage.Error)

@@ -27,7 +27,7 @@ Public Class frmTiposMovimientos
 
     ''' <summary>
     ''' The defined columns go first, and any columns already in gridTipos.Columnas are appended
-    ''' after them. ListaNueva is the same list as ListaColumnas, not a copy.
+    ''' after them.
     ''' </summary>
     Private Sub CrearGrillaTipos()
         Dim ListaColumnas As New ListaColumnaGrilla
@@ -38,11 +38,10 @@ Public Class frmTiposMovimientos
             .Add(New ColumnaGrilla With {.Dato = "CantidadSubtiposTexto", .Titulo = "Subtipos", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .AutoAncho = True})
             .Add(New ColumnaGrilla With {.Dato = "NombreEstado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         End With
-        Dim ListaNueva As ListaColumnaGrilla = ListaColumnas
         For Each itm In gridTipos.Columnas
-            ListaNueva.Add(itm)
+            ListaColumnas.Add(itm)
         Next
-        gridTipos.Columnas = ListaNueva
+        gridTipos.Columnas = ListaColumnas
     End Sub
 
     Private Sub CrearGrillaSubtipos()
@@ -53,11 +52,10 @@ Public Class frmTiposMovimientos
             .Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Descripción", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
             .Add(New ColumnaGrilla With {.Dato = "NombreEstado", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center})
         End With
-        Dim ListaNueva As ListaColumnaGrilla = ListaColumnas
         For Each itm In gridSubtipos.Columnas
-            ListaNueva.Add(itm)
+            ListaColumnas.Add(itm)
         Next
-        gridSubtipos.Columnas = ListaNueva
+        gridSubtipos.Columnas = ListaColumnas
     End Sub
 
     Private Function ObtenerEstadoTipo() As String
