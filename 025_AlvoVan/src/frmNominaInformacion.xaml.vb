@@ -308,8 +308,7 @@ Partial Public Class frmNominaInformacion
     ''' leaves the filters and loaded rows unchanged.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        Dim eventoAccion = tipoEvento
-        Select Case eventoAccion
+        Select Case tipoEvento
             Case TiposEventosObservables.ActualizarTodos
                 Await CargarParametros(Parametros.FechaTrabajo.Year)
         End Select
