@@ -220,8 +220,7 @@ Public Class frmEmpresaParametros
 	End Function
 
 	Private Async Function CargarTiposComprobante(numFormato As Integer) As Task(Of Boolean)
-		Dim arg As Integer = numFormato
-		Dim ld = Await Task.Run(Function() ApiContabilidad.GetComprobanteTipos(Nothing, True, arg, True))
+		Dim ld = Await Task.Run(Function() ApiContabilidad.GetComprobanteTipos(Nothing, True, numFormato, True))
 		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2 IsNot Nothing AndAlso ld.Item2.Count > 0 Then
 				txbTipoComprobante.ListaDatos = ld.Item2
@@ -255,8 +254,7 @@ Public Class frmEmpresaParametros
 	End Sub
 
 	Private Async Function CargarComprobantes(tipo As String) As Task(Of Boolean)
-		Dim tip = tipo
-		Dim ld = Await Task.Run(Function() ApiContabilidad.GetComprobante(tip, 0, 0, True, 0, True, True))
+		Dim ld = Await Task.Run(Function() ApiContabilidad.GetComprobante(tipo, 0, 0, True, 0, True, True))
 
 		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
@@ -409,8 +407,7 @@ Public Class frmEmpresaParametros
 
 	Private Async Function CargarEmpresaParametros(idEmpresa As Integer) As Task(Of Boolean)
 
-		Dim id As Integer = idEmpresa
-		Dim ld = Await Task.Run(Function() ApiPedidos.GetEmpresaParametros(id))
+		Dim ld = Await Task.Run(Function() ApiPedidos.GetEmpresaParametros(idEmpresa))
 		If ld.Item1.Resultado = ApiEstado.OK Then
 			If ld.Item2.Count > 0 Then
 				' Only the first returned record is used. On an empty result, EmpresaActual keeps

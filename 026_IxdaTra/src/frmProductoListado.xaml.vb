@@ -174,8 +174,7 @@ Public Class frmProductoListado
     End Sub
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        Dim TipoEventoTemp = tipoEvento
-        Select Case TipoEventoTemp
+        Select Case tipoEvento
             ' Only product updates trigger a reload. Other event types are ignored.
             Case TiposEventosObservables.ActualizarProductoParametrizados
                 Await ConsultarProductosParametrizados()
