@@ -198,14 +198,13 @@ Public Class frmCuentaAsignaAuxiliar
 
     Private Async Function CargarCuentaPorCodigo(codigo As String) As Task
 
-        Dim cxCodigo As String = codigo
         Dim Response As ApiResponse
         Dim OctaPto As CuentaPto
         Try
             PeldenixCargando.SetCargando(Me, "Cargando Cuenta...")
 
             Dim Catalogo = Await Task.Run(Function()
-                                              Return ApiPresupuesto.GetCuentaPtoPorCodigo(CuentaPadre.CodResPto, CuentaPadre.CodTipoPT, CuentaPadre.CodTipoCatPT, cxCodigo)
+                                              Return ApiPresupuesto.GetCuentaPtoPorCodigo(CuentaPadre.CodResPto, CuentaPadre.CodTipoPT, CuentaPadre.CodTipoCatPT, codigo)
                                           End Function)
 
             Response = Catalogo.Item1

@@ -35,16 +35,14 @@ Public Class frmEmpresaParametros
         Dim nuevasColumnas = New ListaColumnaGrilla
         nuevasColumnas.Add(New ColumnaGrilla With {.Dato = "CodSeccion", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto})
         nuevasColumnas.Add(New ColumnaGrilla With {.Dato = "DescripcionSeccion", .Titulo = "Descripción Sección", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
-        Dim columnas = nuevasColumnas
-        GridSeccionPresupuestal.Columnas = columnas
+        GridSeccionPresupuestal.Columnas = nuevasColumnas
     End Sub
 
     Private Sub CrearColumnasGrillaFuente()
         Dim nuevasColumnas = New ListaColumnaGrilla
         nuevasColumnas.Add(New ColumnaGrilla With {.Dato = "CodFuenteF", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto})
         nuevasColumnas.Add(New ColumnaGrilla With {.Dato = "NomFuente", .Titulo = "Descripción Fuente", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
-        Dim columnas = nuevasColumnas
-        GridFuentePresupuestal.Columnas = columnas
+        GridFuentePresupuestal.Columnas = nuevasColumnas
     End Sub
 
     Private Sub txbTipoCatalogo_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)

@@ -89,8 +89,7 @@ Public Class frmImportarCuentasPt
     Private Async Function CargarCatalogoCompleto() As Task(Of Boolean)
         ' The server call runs off the UI thread, and Await resumes on it, so ListaCatalogo and
         ' the message box are touched from the UI thread.
-        Dim result = Await Task.Run(Function() ApiPresupuesto.GetCatalogoCompleto())
-        Dim res = result
+        Dim res = Await Task.Run(Function() ApiPresupuesto.GetCatalogoCompleto())
         If res.Item1.Resultado = ApiEstado.OK Then
             ListaCatalogo = New List(Of ResPtoCtas)(res.Item2.CuentasPresupuestales)
         Else
