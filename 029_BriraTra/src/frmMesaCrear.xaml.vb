@@ -168,8 +168,7 @@ Public Class frmMesaCrear
         ' The API call runs off the UI thread. Await resumes on the dispatcher, so the controls
         ' are updated after it safely.
         Dim respuestaApi As (ApiResponse As ApiResponse, ListadoObjetos As List(Of Oficina)) = Await Task.Run(Function() As (ApiResponse, List(Of Oficina))
-                                                                                                                    Dim resInterno = ApiGeneral.GetOficinas(0, True, 0L, False)
-                                                                                                                    Return resInterno
+                                                                                                                    Return ApiGeneral.GetOficinas(0, True, 0L, False)
                                                                                                                 End Function)
 
         If respuestaApi.ApiResponse.Resultado = ApiEstado.OK Then
@@ -184,8 +183,7 @@ Public Class frmMesaCrear
 
     Private Async Function CargarMesas() As Task(Of Boolean)
         Dim respuestaApi As (ApiResponse As ApiResponse, ListadoObjetos As List(Of Mesa)) = Await Task.Run(Function() As (ApiResponse, List(Of Mesa))
-                                                                                                                Dim resInterno = ApiFacturacion.GetMesas(0, 0, Nothing)
-                                                                                                                Return resInterno
+                                                                                                                Return ApiFacturacion.GetMesas(0, 0, Nothing)
                                                                                                             End Function)
 
         If respuestaApi.ApiResponse.Resultado = ApiEstado.OK Then
