@@ -346,8 +346,7 @@ Public Class frmAsignarFuncionesRol : Implements IObserver
     ''' Only the role list is reloaded. The transaction lists are left as they are.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        Dim evento = tipoEvento
-        Select Case evento
+        Select Case tipoEvento
             Case TiposEventosObservables.ActualizarRoles
                 Await CargarRolesControl()
         End Select
