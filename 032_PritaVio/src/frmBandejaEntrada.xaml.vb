@@ -105,13 +105,12 @@ Partial Public Class frmBandejaEntrada
         .PlantillaContenido = DirectCast(FindResource("CeldaFechaPasoBloqueado"), DataTemplate)
     })
 
-        ' listadoColumnas is the same list as listaColumnas, so the columns built here come first
+        ' The columns built here come first
         ' and any columns already declared on the grid follow them.
-        Dim listadoColumnas As AlbeNor.ListaColumnaGrilla = listaColumnas
         For Each columna In Me.gridBandejaEntrada.Columnas
-            listadoColumnas.Add(columna)
+            listaColumnas.Add(columna)
         Next
-        Me.gridBandejaEntrada.Columnas = listadoColumnas
+        Me.gridBandejaEntrada.Columnas = listaColumnas
 
     End Sub
 
@@ -247,8 +246,7 @@ Partial Public Class frmBandejaEntrada
 
         ' The argument is JSON text passed through unchanged, for example {"IdPasoFlujo":42} for a
         ' numeric step id 42.
-        Dim NumPaso As String = json
-        Dim Acciones = Await Task.Run(Function() GetAccionesPorPasos(NumPaso))
+        Dim Acciones = Await Task.Run(Function() GetAccionesPorPasos(json))
 
         If Acciones.Item1.Resultado = ApiEstado.OK AndAlso Not IsNothing(Acciones) Then
             If Acciones.Item2 Is Nothing OrElse Not (Acciones.Item2).Any() Then

@@ -65,12 +65,10 @@ Partial Public Class frmFlujos
         columnas.Add(New ColumnaGrilla() With {.Dato = "UsuarioCrea", .Titulo = "Creado por", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center})
         ' The Estado column binds the row's Nombre property. The flow's own name is NombreFlujo.
         columnas.Add(New ColumnaGrilla() With {.Dato = "Nombre", .Titulo = "Estado", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
-        ' This is the same list instance as columnas, not a copy.
-        Dim lista As ListaColumnaGrilla = columnas
         For Each columna In gridFlujo.Columnas
-            lista.Add(columna)
+            columnas.Add(columna)
         Next
-        gridFlujo.Columnas = lista
+        gridFlujo.Columnas = columnas
     End Sub
 
     Private Sub CrearGrillaPasos()
@@ -78,11 +76,10 @@ Partial Public Class frmFlujos
         columnas.Add(New ColumnaGrilla() With {.Dato = "NombrePaso", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla() With {.Dato = "NombreFlujo", .Titulo = "Flujo", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = Windows.HorizontalAlignment.Center, .AutoAncho = True})
         columnas.Add(New ColumnaGrilla() With {.Dato = "OrdenPaso", .Titulo = "Orden", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = Windows.HorizontalAlignment.Center, .Ancho = 50})
-        Dim lista As ListaColumnaGrilla = columnas
         For Each columna In gridPasos.Columnas
-            lista.Add(columna)
+            columnas.Add(columna)
         Next
-        gridPasos.Columnas = lista
+        gridPasos.Columnas = columnas
     End Sub
 
     Private Sub ValidarTransaccion()

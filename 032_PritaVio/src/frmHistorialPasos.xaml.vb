@@ -39,11 +39,10 @@ Partial Public Class frmHistorialPasos
 
         ' The columns defined above come first, followed by any columns the grid already had;
         ' running this again would duplicate them.
-        Dim listaNueva = Lista2
         For Each Columna In Me.grillaHistorialPasos.Columnas
-            listaNueva.Add(Columna)
+            Lista2.Add(Columna)
         Next
-        Me.grillaHistorialPasos.Columnas = listaNueva
+        Me.grillaHistorialPasos.Columnas = Lista2
 
     End Sub
 
@@ -58,11 +57,10 @@ Partial Public Class frmHistorialPasos
 
 
         ' Same ordering as the steps grid: new columns before existing ones.
-        Dim listaNueva = Lista2
         For Each Columna In Me.grillaHistorialAcciones.Columnas
-            listaNueva.Add(Columna)
+            Lista2.Add(Columna)
         Next
-        Me.grillaHistorialAcciones.Columnas = listaNueva
+        Me.grillaHistorialAcciones.Columnas = Lista2
 
     End Sub
 

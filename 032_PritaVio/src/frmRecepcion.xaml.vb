@@ -139,8 +139,7 @@ Public Class frmRecepcion
     ''' Always True; no field is checked.
     ''' </summary>
     Public Function EsValido() As Boolean Implements IFormularioDinamico.EsValido
-        Dim motivoValido = True
-        Return motivoValido
+        Return True
     End Function
 
     ''' <summary>
