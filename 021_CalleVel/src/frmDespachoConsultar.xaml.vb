@@ -127,13 +127,13 @@ Public Class frmDespachoConsultar
 			GridListaMovimientos.Datos = DespachoSeleccionado.ListaItemsDespacho
 			GridListaMovimientos.Titulo = "Movimiento Despacho " + DespachoItem.codigodespacho
 			Try
-				Dim bi3 As BitmapImage = New BitmapImage()
-				bi3.BeginInit()
+				Dim imagenRetirador As BitmapImage = New BitmapImage()
+				imagenRetirador.BeginInit()
 				' The random "rn" value makes the URI different on every selection, so WPF does
 				' not reuse a previously cached image for the same dispatch id.
-				bi3.UriSource = New Uri(Api.HttpUrlServidor & "/Media/GetImage.ashx?tipo=" & "Despacho" & "&id=" & DespachoItem.despachoid & "&token=" & Parametros.TokenApi & "&rn=" & New Random().Next(10, 9999))
-				bi3.EndInit()
-				Me.ImgRetirador.EditValue = bi3
+				imagenRetirador.UriSource = New Uri(Api.HttpUrlServidor & "/Media/GetImage.ashx?tipo=" & "Despacho" & "&id=" & DespachoItem.despachoid & "&token=" & Parametros.TokenApi & "&rn=" & New Random().Next(10, 9999))
+				imagenRetirador.EndInit()
+				Me.ImgRetirador.EditValue = imagenRetirador
 			Catch ex As Exception
 			End Try
 		Else
@@ -169,9 +169,9 @@ Public Class frmDespachoConsultar
 		If IsNothing(txbCliente.ItemSeleccionado) Then Return
 		' Choosing a customer narrows the invoice lookup to that customer's invoices. If no
 		' invoices are loaded, the invoice list is left as it was.
-		Dim aux As Long = CType(txbCliente.ValordelControl, Long)
+		Dim codigoCliente As Long = CType(txbCliente.ValordelControl, Long)
 		If ListaFacturas.Count > 0 Then
-			txbDocumento.ListaDatos = (From f In ListaFacturas Where f.Tercero = aux).ToList
+			txbDocumento.ListaDatos = (From f In ListaFacturas Where f.Tercero = codigoCliente).ToList
 		End If
 	End Sub
 
@@ -221,13 +221,13 @@ Public Class frmDespachoConsultar
 			' Each loader shows its own error and always returns True, so these results carry no
 			' status. CargarFacturas reads the date fields, so the dates must be set first, as
 			' they are above.
-			Dim R1 As Boolean = Await CargarListaProductos()
+			Dim productosCargados As Boolean = Await CargarListaProductos()
 			PeldenixCargando.SetText("Cargando Lista Terceros...", Me)
-			Dim R2 As Boolean = Await CargarTerceros()
+			Dim tercerosCargados As Boolean = Await CargarTerceros()
 			PeldenixCargando.SetText("Consultando Facturas...", Me)
-			Dim R4 As Boolean = Await CargarFacturas()
+			Dim facturasCargadas As Boolean = Await CargarFacturas()
 			PeldenixCargando.SetText("Consulta Despachos...", Me)
-			Dim R3 As Boolean = Await CargarListaDespachos()
+			Dim despachosCargados As Boolean = Await CargarListaDespachos()
 
 			PeldenixCargando.RemoveCargando(Me)
 		End If

@@ -173,12 +173,12 @@ Public Class frmDespachosConsultaPendientes
 
         ' Invoices cover the whole calendar year of the working date. A working date in March
         ' loads 1 January to 31 December of that year.
-        Dim f1 As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
-        Dim f2 As Date = New Date(Parametros.FechaTrabajo.Year, 12, 31)
+        Dim fechaDesde As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
+        Dim fechaHasta As Date = New Date(Parametros.FechaTrabajo.Year, 12, 31)
         ' The API call runs on a worker thread. The code after Await resumes on the UI thread,
         ' which is why it can set control properties.
         Dim rta = Await Task.Run(Function() As ValueTuple(Of ApiResponse, List(Of DocumentoInventarioConsulta))
-                                     Return ApiFacturacion.GetDocumentosInventarioBusqueda(f1, f2, Nothing, "VE", Nothing, Nothing, Nothing, Nothing, Nothing)
+                                     Return ApiFacturacion.GetDocumentosInventarioBusqueda(fechaDesde, fechaHasta, Nothing, "VE", Nothing, Nothing, Nothing, Nothing, Nothing)
                                  End Function)
 
         ' On failure ListaFacturas keeps its previous value, which is Nothing on first load. The
