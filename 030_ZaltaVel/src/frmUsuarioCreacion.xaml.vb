@@ -78,11 +78,11 @@ Public Class frmUsuarioCreacion
         Else
             chxEsUsuarioCloud.IsChecked = Usuario.EsUsuarioCloud
         End If
-        Dim bi3 As New System.Windows.Media.Imaging.BitmapImage()
-        bi3.BeginInit()
-        bi3.UriSource = New Uri(Api.HttpUrlServidor & "/Media/GetImage.ashx" & "?tipo=" & "tercero" & "&id=" & Usuario.Identificacion & "&token=" & AlbeNor.Parametros.TokenApi)
-        bi3.EndInit()
-        Me.imgUsuario.Source = bi3
+        Dim imagenUsuario As New System.Windows.Media.Imaging.BitmapImage()
+        imagenUsuario.BeginInit()
+        imagenUsuario.UriSource = New Uri(Api.HttpUrlServidor & "/Media/GetImage.ashx" & "?tipo=" & "tercero" & "&id=" & Usuario.Identificacion & "&token=" & AlbeNor.Parametros.TokenApi)
+        imagenUsuario.EndInit()
+        Me.imgUsuario.Source = imagenUsuario
         txbLoginUsuario.SoloLectura = True
     End Sub
 
