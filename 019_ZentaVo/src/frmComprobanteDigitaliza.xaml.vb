@@ -174,7 +174,7 @@ Public Class frmComprobanteDigitaliza
         ' Task.Run keeps the blocking service call off the UI thread.
         Dim adjunRet = Await Task.Run(Function() ApiContabilidad.GetDocumentoImg(0, DocumentoActual.Secuencial))
         ' A Resultado of 0 is handled as success. Any other value shows DetalleTexto.
-        If adjunRet.Item1.Resultado = 0 Then
+        If adjunRet.Item1.Resultado = ApiEstado.OK Then
             ListaAdjuntos = adjunRet.Item2
         Else
             PeldenixMensaje.Mostrar(adjunRet.Item1.DetalleTexto, "Error consultando adjuntos", MessageBoxButton.OK, MessageBoxImage.Stop)
@@ -233,7 +233,7 @@ Public Class frmComprobanteDigitaliza
         Dim RetEliminar = Await Task.Run(Function() ApiContabilidad.EliminarAdjuntoDocumentoContable(secuencialAdjunto))
         ' The screen is refreshed only when the delete succeeded. Otherwise the old gallery stays
         ' as it was.
-        If RetEliminar.Item1.Resultado = 0 Then
+        If RetEliminar.Item1.Resultado = ApiEstado.OK Then
             PeldenixCargando.SetCargando(Me, "Cargando Adjuntos")
             Await CargarAdjuntos()
             PeldenixCargando.RemoveCargando(Me)

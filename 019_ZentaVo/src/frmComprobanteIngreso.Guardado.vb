@@ -48,7 +48,7 @@ Partial Public Class frmComprobanteIngreso
 			Dim respuesta As (Resultado As ApiResponse, documento As Documento) = Await Task.Run(Function() ApiContabilidad.GuardarDocumento(xRequest))
 			PeldenixCargando.RemoveCargando(Me)
 			' A Resultado of 0 means success; anything else shows the service's error detail.
-			If respuesta.Resultado.Resultado = 0 Then
+			If respuesta.Resultado.Resultado = ApiEstado.OK Then
 
 				Dim xDocumento As Documento = respuesta.Item2
 				Dim xformPrint As New frmComprobantePrint

@@ -108,11 +108,11 @@ Partial Public Class frmComprobanteIngreso
             txbControlP.IsEnabled = True
             Dim cpt = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizadoTipo(0, cuenta.CodPlan))
             ' Only the first grouping returned is used for the label and the list.
-            If cpt.Item1.Resultado = 0 AndAlso cpt.Item2.Count > 0 Then
+            If cpt.Item1.Resultado = ApiEstado.OK AndAlso cpt.Item2.Count > 0 Then
                 Dim _agr = cpt.Item2.First
                 txbControlP.TextoLabel = _agr.NomDatoSolicitado & ":"
                 Dim cp = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizado(0, cuenta.CodPlan, _agr.CodAgrupacion))
-                If cp.Item1.Resultado = 0 Then
+                If cp.Item1.Resultado = ApiEstado.OK Then
                     txbControlP.ListaDatos = cp.Item2
                 End If
             End If
@@ -137,7 +137,7 @@ Partial Public Class frmComprobanteIngreso
             txbConcepto.ColumnasBusqueda = ColConcepto
             ' Only withholding concepts of type "IR" are listed.
             Dim Conceptos = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion(0, 0, NomTipoRet:="IR"))
-            If Conceptos.Item1.Resultado = 0 Then
+            If Conceptos.Item1.Resultado = ApiEstado.OK Then
                 txbConcepto.ListaDatos = Conceptos.Item2
             End If
             txbConcepto.IsEnabled = True
@@ -156,7 +156,7 @@ Partial Public Class frmComprobanteIngreso
                                                                    .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}}, Nothing)
             txbConcepto.ColumnasBusqueda = ColIva
             Dim _iv = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, True))
-            If _iv.Item1.Resultado = 0 Then
+            If _iv.Item1.Resultado = ApiEstado.OK Then
                 Dim IvasCuenta As List(Of IvaTipo)
                 ' Only VAT types whose TipoLinea equals the account's TerCuenta, "I" or "C", are
                 ' offered.

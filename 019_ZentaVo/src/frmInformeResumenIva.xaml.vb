@@ -115,7 +115,7 @@ Public Class frmInformeResumenIva
         ' On success the list is replaced even when empty, but the search boxes keep their
         ' previous lists in that case.
         Dim RspCuentas = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, "I", Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If RspCuentas.Item1.Resultado = 0 Then
+        If RspCuentas.Item1.Resultado = ApiEstado.OK Then
             ListaCuentas = RspCuentas.Item2
             If ListaCuentas.Count > 0 Then
                 txbCuentaDesde.ListaDatos = ListaCuentas
@@ -166,7 +166,7 @@ Public Class frmInformeResumenIva
                 Dim Rsp = Await Task.Run(Function() ApiContabilidad.GetInformeResumenIva(FechaInicial, FechaFinal, CuentaDesde, CuentaHasta, Oficina))
                 PeldenixCargando.RemoveCargando(Me)
 
-                If Rsp.Item1.Resultado = 0 Then
+                If Rsp.Item1.Resultado = ApiEstado.OK Then
                     ' Kept for printing; an empty result keeps printing disabled.
                     listaSaldosAuxiliares = Rsp.Item2
                     cuentaDesdeConsulta = CuentaDesde
@@ -258,7 +258,7 @@ Public Class frmInformeResumenIva
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim RspOficinas = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
-        If RspOficinas.Item1.Resultado = 0 Then
+        If RspOficinas.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = RspOficinas.Item2
         Else
             PeldenixMensaje.Mostrar(RspOficinas.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)

@@ -138,7 +138,7 @@ Public Class frmRetencionCertificados
     ''' </summary>
     Public Async Function CargarTerceros() As Task(Of Boolean)
         Dim resp = Await Task.Run(Function() GetTercero(0, Nothing, Nothing))
-        If resp.Item1.Resultado = 0 Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             txbNitDesde.ListaDatos = resp.Item2
             txbNitHasta.ListaDatos = resp.Item2
         Else
@@ -175,7 +175,7 @@ Public Class frmRetencionCertificados
 
         ' On failure the previous list and grid are left as they were, and so are the button
         ' states.
-        If resp.Item1.Resultado = 0 Then
+        If resp.Item1.Resultado = ApiEstado.OK Then
             ListaRetencionCertificados = resp.Item2
             grillaTerceros.Datos = ListaRetencionCertificados
             If ListaRetencionCertificados.Count > 0 Then
