@@ -66,10 +66,10 @@ Public Class frmBalancePruebaCentroCostos
         If Not IsNothing(ListaBalancePruebaCentroCosto) Then
             ' Posting rows keep their amount and non-posting rows add 0. The amounts are summed as
             ' Decimal, so the cents are kept.
-            Dim SaldoAnterior As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.SA), 0D))
-            Dim Debitos As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.DB), 0D))
-            Dim Creditos As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.CR), 0D))
-            Dim SaldoFinal As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, CDec(d.SF), 0D))
+            Dim SaldoAnterior As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, d.SA, 0D))
+            Dim Debitos As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, d.DB, 0D))
+            Dim Creditos As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, d.CR, 0D))
+            Dim SaldoFinal As Decimal = ListaBalancePruebaCentroCosto.Sum(Function(d) If(d.EsdeMovimiento, d.SF, 0D))
 
             lbSaldoAnterior.Text = SaldoAnterior.ToString("$#,##0.00")
             lbDebitos.Text = Debitos.ToString("$#,##0.00")

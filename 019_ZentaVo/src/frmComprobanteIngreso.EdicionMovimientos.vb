@@ -120,7 +120,7 @@ Partial Public Class frmComprobanteIngreso
     Private Sub EditarMovimiento(movimiento As Movimiento)
         Try
             If Not IsNothing(movimiento) Then
-                MovimientoActual = CType(movimiento, Movimiento)
+                MovimientoActual = movimiento
                 CargarMovimientoEnForm(MovimientoActual)
             End If
         Catch ex As Exception

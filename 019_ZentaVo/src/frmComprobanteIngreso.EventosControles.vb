@@ -25,7 +25,7 @@ Partial Public Class frmComprobanteIngreso
             Dim numComprobante = ComprobanteActual.IdComprobante
             ' Builds the document name from type, 3-digit voucher id and 7-digit number; for
             ' example type "C", id 5 and number 123 give "C0050000123".
-            Dim nombreDocumento = tipoComprobante & numComprobante.ToString.PadLeft(3, "0") & CStr(numero).PadLeft(7, "0")
+            Dim nombreDocumento = tipoComprobante & numComprobante.ToString.PadLeft(3, "0") & numero.PadLeft(7, "0")
             Dim fechadoc As Date = dtpFechaDocumento.ValordelControl
 
             Dim txtTitulo As String = "Crear Cuentas por " & IIf(tipo = "C", "COBRAR", "PAGAR")

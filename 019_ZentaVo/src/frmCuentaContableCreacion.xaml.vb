@@ -716,42 +716,42 @@ Public Class frmCuentaContableCreacion
         ' for the new suffix.
         If CuentaActual.SecuencialCuenta > 0 Then
             If Not CuentaActual.Nivel > 2 Then
-                txbCodigo1.ValordelControl = CType(cod1.Substring(0, cod1.Length - 1), String)
-                txbCodigo2.ValordelControl = CType(cod1.Substring(cod1.Length - 1, 1), String)
+                txbCodigo1.ValordelControl = cod1.Substring(0, cod1.Length - 1)
+                txbCodigo2.ValordelControl = cod1.Substring(cod1.Length - 1, 1)
             Else
-                txbCodigo1.ValordelControl = CType(cod1.Substring(0, cod1.Length - 2), String)
-                txbCodigo2.ValordelControl = CType(cod1.Substring(cod1.Length - 2, 2), String)
+                txbCodigo1.ValordelControl = cod1.Substring(0, cod1.Length - 2)
+                txbCodigo2.ValordelControl = cod1.Substring(cod1.Length - 2, 2)
             End If
         Else
-            txbCodigo1.ValordelControl = CType(cod1, String)
+            txbCodigo1.ValordelControl = cod1
             txbCodigo2.SoloLectura = False
         End If
 
         'nombre
-        txbNombre.ValordelControl = CType(CuentaActual.NombreCuenta, String)
+        txbNombre.ValordelControl = CuentaActual.NombreCuenta
 
         'clasificacion
-        txbClasificacion.ValordelControl = CType(CuentaActual.Corriente, Boolean)
+        txbClasificacion.ValordelControl = CuentaActual.Corriente
 
         'disponible
-        txbDisponible.ValordelControl = CType(CuentaActual.Disponible, Boolean)
+        txbDisponible.ValordelControl = CuentaActual.Disponible
 
-        txbBancos.SelectedValue = CType(CuentaActual.EsdeBancos, Boolean)
+        txbBancos.SelectedValue = CuentaActual.EsdeBancos
 
         'naturaleza
-        txbNaturaleza.ValordelControl = CType(CuentaActual.NaturalezaCuenta, Boolean)
+        txbNaturaleza.ValordelControl = CuentaActual.NaturalezaCuenta
 
         'tercero
-        txbTerceros.ValordelControl = CType(CuentaActual.TerCuenta, String)
+        txbTerceros.ValordelControl = CuentaActual.TerCuenta
 
         'e_detalla
-        txbDetalla.ValordelControl = CType(CuentaActual.Detalla, String)
+        txbDetalla.ValordelControl = CuentaActual.Detalla
 
         'centroDeCosto
-        txbCentrodeCostos.ValordelControl = CType(CuentaActual.ManejaCentroCostos, Boolean)
+        txbCentrodeCostos.ValordelControl = CuentaActual.ManejaCentroCostos
 
         'estado
-        txbEstado.ValordelControl = CType(CuentaActual.Estado, String)
+        txbEstado.ValordelControl = CuentaActual.Estado
 
         chbMovContraNaturaleza.IsChecked = CuentaActual.PermiteMovtoCNat
         chbSaldoContraNaturaleza.IsChecked = CuentaActual.PermiteSaldoCNat
@@ -767,8 +767,8 @@ Public Class frmCuentaContableCreacion
 
         pnlEstadisticaCuenta.Visibility = Visibility.Visible
 
-        txbNumeroMov.ValordelControl = CType(CuentaActual.CuentaEstadisticas.CantMovimientos, Int32)
-        txbSaldoActual.ValordelControl = CType(CuentaActual.CuentaEstadisticas.SaldoFinal, Decimal)
+        txbNumeroMov.ValordelControl = CuentaActual.CuentaEstadisticas.CantMovimientos
+        txbSaldoActual.ValordelControl = CuentaActual.CuentaEstadisticas.SaldoFinal
 
         lbCreadaPor.Text = CuentaActual.UsuarioGenera
         lbFechaCreada.Text = CuentaActual.FechaGenera.ToString
