@@ -438,8 +438,7 @@ Partial Public Class frmComprobanteIngreso
         ' digits, then the number padded to 7; for example "RC", 5 and "123" give "RC0050000123".
         ' PadLeft never truncates, so longer parts keep their full length. Without a
         ' ComprobanteActual it returns an empty string.
-        Dim doc_Cruce As String = ComprobanteActual.TipoComprobante & ComprobanteActual.IdComprobante.ToString.PadLeft(3, "0") & numeroDoc.PadLeft(7, "0")
-        Return doc_Cruce
+        Return ComprobanteActual.TipoComprobante & ComprobanteActual.IdComprobante.ToString.PadLeft(3, "0") & numeroDoc.PadLeft(7, "0")
     End Function
 
     Private Sub TxbDocumento_EntraControl(sender As Object, e As RoutedEventArgs)

@@ -505,9 +505,7 @@ Partial Public Class frmComprobanteIngreso
     Private Function CargarDocContabDisco() As Documento
         Try
             Dim documentoContabilidad = File.ReadAllText(ArchivoBackup)
-            Dim objDoc = JsonConvert.DeserializeObject(Of Documento)(documentoContabilidad)
-
-            Return objDoc
+            Return JsonConvert.DeserializeObject(Of Documento)(documentoContabilidad)
 
         Catch ex As Exception
 

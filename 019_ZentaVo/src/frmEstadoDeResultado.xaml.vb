@@ -177,8 +177,7 @@ Public Class frmEstadoDeResultado
         Dim delimitador As String = ","
         ' Joins the account codes of every loaded row, including the "Result" row. For example,
         ' rows "4", "41" and "Result" give "4,41,Result".
-        Dim resultado As String = String.Join(delimitador, listaEstadoResultado.Select(Function(c) c.CodCta))
-        Return resultado
+        Return String.Join(delimitador, listaEstadoResultado.Select(Function(c) c.CodCta))
     End Function
 
     ''' <summary>

@@ -118,8 +118,7 @@ Public Class frmFlujoEfectivo : Implements IObserver
         Dim separador As String = ","
         ' Builds one account code per row, in grid order, and keeps duplicates, e.g.
         ' "1105,1110,1105".
-        Dim cuentas As String = String.Join(separador, listaFlujoEfectivo.Select(Function(c) c.Mov_Cuenta))
-        Return cuentas
+        Return String.Join(separador, listaFlujoEfectivo.Select(Function(c) c.Mov_Cuenta))
     End Function
 
     Private Sub CbxMesDesde_PresionaTecla(sender As Object, e As KeyEventArgs)

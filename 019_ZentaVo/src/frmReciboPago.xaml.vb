@@ -817,8 +817,7 @@ Public Class frmReciboPago : Implements IObserver
     ''' </summary>
     Function CalcularDocCruce(ByVal numeroDoc As String) As String
         If ComprobanteActual Is Nothing Then Return ""
-        Dim resultado = ComprobanteActual.TipoComprobante & ComprobanteActual.IdComprobante.ToString.PadLeft(3, "0"c) & numeroDoc.PadLeft(7, "0"c)
-        Return resultado
+        Return ComprobanteActual.TipoComprobante & ComprobanteActual.IdComprobante.ToString.PadLeft(3, "0"c) & numeroDoc.PadLeft(7, "0"c)
     End Function
 
 #End Region
