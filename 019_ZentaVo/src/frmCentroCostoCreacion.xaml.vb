@@ -278,15 +278,15 @@ Public Class frmCentroCostoCreacion
         If CentroCostoActual.Codigo > 0 Then
             If PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar el Centro de costo?", "Confirmación", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                Dim x = ApiContabilidad.EliminarCentroCosto(CentroCostoActual)
+                Dim respuesta = ApiContabilidad.EliminarCentroCosto(CentroCostoActual)
                 PeldenixCargando.RemoveCargando(Me)
-                If x.Item1.Resultado = ApiEstado.OK Then
+                If respuesta.Item1.Resultado = ApiEstado.OK Then
 
                     LimpiarFormulario()
                     Observable.Notify(TiposEventosObservables.ActualizarCentrosCosto)
 
                 Else
-                    PeldenixMensaje.Mostrar(x.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     ' On failure the form is still cleared and the list reloaded.
                     LimpiarFormulario()
                 End If

@@ -238,17 +238,17 @@ Partial Public Class frmCuentaCPGeneralTercero
     ''' currency.
     ''' </summary>
     Private Sub Calcular()
-        Dim Datos1 As List(Of ElreNor.SaldosDetalles) = gridCuentasCobrar.Datos
-        Dim Datos2 As List(Of ElreNor.SaldosDetalles) = gridCuentasPagar.Datos
-        If IsNothing(Datos1) = False Then
-            Dim totalCobrar = Datos1.Sum(Function(x) x.Saldo)
+        Dim datosCobrar As List(Of ElreNor.SaldosDetalles) = gridCuentasCobrar.Datos
+        Dim datosPagar As List(Of ElreNor.SaldosDetalles) = gridCuentasPagar.Datos
+        If IsNothing(datosCobrar) = False Then
+            Dim totalCobrar = datosCobrar.Sum(Function(x) x.Saldo)
             lbTotalCobrar.Text = totalCobrar.ToString("C2")
         Else
             lbTotalCobrar.Text = "$0.00"
         End If
 
-        If IsNothing(Datos2) = False Then
-            Dim totalPagar = Datos2.Sum(Function(x) x.Saldo)
+        If IsNothing(datosPagar) = False Then
+            Dim totalPagar = datosPagar.Sum(Function(x) x.Saldo)
             lbTotalPagar.Text = totalPagar.ToString("C2")
         Else
             lbTotalPagar.Text = "$0.00"

@@ -130,24 +130,24 @@ Implements IObserver
             If IsNothing(ComprobanteActualOrigen) = False Then
                 ' Task.Run keeps the API call off the UI thread; the code after Await resumes on
                 ' it, so the text box can be updated directly.
-                Dim o = Await Task.Run(Function() ApiContabilidad.GetComprobanteNumSiguiente(ComprobanteActualOrigen.TipoComprobante, ComprobanteActualOrigen.IdComprobante))
-                If o.Item1.Resultado = ApiEstado.OK Then
-                    If Not o.Item2 = numeroComprobanteOrigen Then
-                        ComprobanteActualOrigen.NumeroSiguiente = o.Item2
-                        numeroComprobanteOrigen = o.Item2
-                        txbDocOrigen.ValordelControl = o.Item2
+                Dim respuestaOrigen = Await Task.Run(Function() ApiContabilidad.GetComprobanteNumSiguiente(ComprobanteActualOrigen.TipoComprobante, ComprobanteActualOrigen.IdComprobante))
+                If respuestaOrigen.Item1.Resultado = ApiEstado.OK Then
+                    If Not respuestaOrigen.Item2 = numeroComprobanteOrigen Then
+                        ComprobanteActualOrigen.NumeroSiguiente = respuestaOrigen.Item2
+                        numeroComprobanteOrigen = respuestaOrigen.Item2
+                        txbDocOrigen.ValordelControl = respuestaOrigen.Item2
                     End If
                 End If
             End If
 
             ' Checked separately from the origin, because either voucher can still be Nothing.
             If IsNothing(comprobanteActualDestino) = False Then
-                Dim p = Await Task.Run(Function() ApiContabilidad.GetComprobanteNumSiguiente(comprobanteActualDestino.TipoComprobante, comprobanteActualDestino.IdComprobante))
-                If p.Item1.Resultado = ApiEstado.OK Then
-                    If Not p.Item2 = numeroComprobanteDestino Then
-                        comprobanteActualDestino.NumeroSiguiente = p.Item2
-                        numeroComprobanteDestino = p.Item2
-                        txbDocDestino.ValordelControl = p.Item2
+                Dim respuestaDestino = Await Task.Run(Function() ApiContabilidad.GetComprobanteNumSiguiente(comprobanteActualDestino.TipoComprobante, comprobanteActualDestino.IdComprobante))
+                If respuestaDestino.Item1.Resultado = ApiEstado.OK Then
+                    If Not respuestaDestino.Item2 = numeroComprobanteDestino Then
+                        comprobanteActualDestino.NumeroSiguiente = respuestaDestino.Item2
+                        numeroComprobanteDestino = respuestaDestino.Item2
+                        txbDocDestino.ValordelControl = respuestaDestino.Item2
                     End If
                 End If
             End If
