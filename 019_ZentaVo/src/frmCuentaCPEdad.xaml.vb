@@ -391,8 +391,7 @@ Public Class frmCuentaCPEdad : Implements IObserver
             Await ConsultaCPEdades()
             gridSaldos.grid.ExpandAllGroups()
         Catch ex As Exception
-            Dim exmsg = ex
-            PeldenixMensaje.Mostrar(exmsg.Message, "ERROR")
+            PeldenixMensaje.Mostrar(ex.Message, "ERROR")
         End Try
 
     End Sub

@@ -315,8 +315,7 @@ Public Class frmGrupoCentrosCostos
     ''' group grid keeps its data.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As VelraRo.TiposEventosObservables) Implements VelraRo.IObserver.UpdateFromObservable
-        Dim evento = tipoEvento
-        Select Case evento
+        Select Case tipoEvento
             Case VelraRo.TiposEventosObservables.ActualizarCentrosCosto
                 Await Me.CargarCentrosCostos()
         End Select

@@ -546,14 +546,12 @@ Public Class frmImpuestoOtros
 
     Private Async Function CargarTablasImpuestos() As Task(Of Boolean)
 
-        Dim resultadoTask = Await Task.Run(Function() As (Estado As ApiResponse, ListaTablas As List(Of Catalogo))
+        Dim resultado = Await Task.Run(Function() As (Estado As ApiResponse, ListaTablas As List(Of Catalogo))
 
                                                Return ApiGeneral.GetCatalogo("cl_impuestosotros", True, Nothing, 0)
 
                                            End Function)
 
-
-        Dim resultado = resultadoTask
 
         ' Replacing this list changes the codes that the next import will accept in the Tabla
         ' column.

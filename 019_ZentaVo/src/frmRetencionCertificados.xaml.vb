@@ -249,8 +249,7 @@ Public Class frmRetencionCertificados
     End Sub
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        Dim _eventoActual As TiposEventosObservables = tipoEvento
-        Select Case _eventoActual
+        Select Case tipoEvento
             Case TiposEventosObservables.ActualizarTodos
             Case TiposEventosObservables.ActualizarTerceros
                 ' Only general-module updates are handled, by reloading the supplier list. Other
