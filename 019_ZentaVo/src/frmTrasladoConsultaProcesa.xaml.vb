@@ -182,7 +182,7 @@ Public Class frmTrasladoConsultaProcesa
         If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
             ' Types with Clase 2 are never offered in the filter. If the call fails, the previous
             ' list stays.
-            listaTiposTraslados = respuesta.Item2.Where(Function(a) a.Clase <> 2).ToList
+            listaTiposTraslados = respuesta.Item2.Where(Function(a) a.Clase <> ClaseRecursoTraslado.Inventario_de_Mercancías).ToList
             txbTipoTraslado.ListaDatos = listaTiposTraslados
         End If
         Return True

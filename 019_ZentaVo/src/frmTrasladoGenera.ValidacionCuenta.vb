@@ -56,7 +56,7 @@ Partial Public Class frmTrasladoGenera
     Private Async Sub TxbCuentaMov_SaleControl(sender As Object, e As EventArgs)
         Dim codigo = DirectCast(txbCuentaMov.ItemSeleccionado, PlanDeCuentas)
         If IsNothing(codigo) Then Exit Sub
-        If TrasladoTipoActual.Clase = 1 Then
+        If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Efectivo_y_o_Fondos Then
             If Not codigo.Disponible Then
                 PeldenixMensaje.Mostrar("La cuenta no es de disponible", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 ' A rejected account is cleared and refocused, and the field setup below is
@@ -66,7 +66,7 @@ Partial Public Class frmTrasladoGenera
                 Exit Sub
             End If
         End If
-        If TrasladoTipoActual.Clase = 3 Then
+        If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Cuentas_por_Cobrar Then
             If Not codigo.Detalla = "C" Then
                 PeldenixMensaje.Mostrar("La cuenta no controla saldos de Cuentas por Cobrar", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""
@@ -74,7 +74,7 @@ Partial Public Class frmTrasladoGenera
                 Exit Sub
             End If
         End If
-        If TrasladoTipoActual.Clase = 6 Then
+        If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Cuentas_por_Pagar Then
             If Not codigo.Detalla = "P" Then
                 PeldenixMensaje.Mostrar("La cuenta no controla saldos de Cuentas por Pagar", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""
@@ -82,7 +82,7 @@ Partial Public Class frmTrasladoGenera
                 Exit Sub
             End If
         End If
-        If TrasladoTipoActual.Clase = 9 Then
+        If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Traslados_de_Gastos Then
             If Not codigo.Codigo.StartsWith("5") Then
                 PeldenixMensaje.Mostrar("La cuenta no es de gastos", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""
@@ -90,7 +90,7 @@ Partial Public Class frmTrasladoGenera
                 Exit Sub
             End If
         End If
-        If TrasladoTipoActual.Clase = 7 Then
+        If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Otros_Pasivos Then
             If Not codigo.Codigo.StartsWith("2") Then
                 PeldenixMensaje.Mostrar("La cuenta no es de pasivos", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""

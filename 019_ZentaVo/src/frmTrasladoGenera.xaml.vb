@@ -283,7 +283,7 @@ Partial Public Class frmTrasladoGenera
         Dim busqueda As New PeldenixBusqueda With {
             .ColumnaValor = "Tipo",
             .Columnas = columnas,
-            .Datos = listaTiposTraslados.Where(Function(a) Not a.Clase = 2).ToList
+            .Datos = listaTiposTraslados.Where(Function(a) Not a.Clase = ClaseRecursoTraslado.Inventario_de_Mercancías).ToList
         }
 
         Dim tipoActual = AlbeNor.PeldenixVentana.Mostrar(busqueda, "Tipo de Traslados", Me, 400, 600, False, False, 0, SizeToContent.Manual)
@@ -312,13 +312,13 @@ Partial Public Class frmTrasladoGenera
             btnNuevaCP.IsEnabled = True
             btnActivos.IsEnabled = True
 
-            If TrasladoTipoActual.Clase = 3 Then
+            If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Cuentas_por_Cobrar Then
                 btnNuevaCP.IsEnabled = False
                 btnActivos.IsEnabled = False
-            ElseIf TrasladoTipoActual.Clase = 6 Then
+            ElseIf TrasladoTipoActual.Clase = ClaseRecursoTraslado.Cuentas_por_Pagar Then
                 btnNuevaCC.IsEnabled = False
                 btnActivos.IsEnabled = False
-            ElseIf TrasladoTipoActual.Clase = 4 Then
+            ElseIf TrasladoTipoActual.Clase = ClaseRecursoTraslado.Propiedad_Planta_y_Equipo_Activos Then
                 btnNuevaCC.IsEnabled = False
                 btnNuevaCP.IsEnabled = False
             Else
@@ -331,17 +331,17 @@ Partial Public Class frmTrasladoGenera
             ' Any other class leaves the side as it was.
             Select Case TrasladoTipoActual.Clase
 
-                Case 1
+                Case ClaseRecursoTraslado.Efectivo_y_o_Fondos
                     txbDC.ValordelControl = "C"
-                Case 3
+                Case ClaseRecursoTraslado.Cuentas_por_Cobrar
                     txbDC.ValordelControl = "C"
-                Case 6
+                Case ClaseRecursoTraslado.Cuentas_por_Pagar
                     txbDC.ValordelControl = "D"
-                Case 9
+                Case ClaseRecursoTraslado.Traslados_de_Gastos
                     txbDC.ValordelControl = "C"
-                Case 7
+                Case ClaseRecursoTraslado.Otros_Pasivos
                     txbDC.ValordelControl = "D"
-                Case 4
+                Case ClaseRecursoTraslado.Propiedad_Planta_y_Equipo_Activos
                     txbDC.ValordelControl = "C"
             End Select
 
