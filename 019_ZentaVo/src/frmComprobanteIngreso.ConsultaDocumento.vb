@@ -50,8 +50,8 @@ Partial Public Class frmComprobanteIngreso : Inherits UserControl : Implements V
     Private Async Sub TxbNumero_SaleControl(sender As Object, e As EventArgs)
         If Not IsNothing(ComprobanteActual) And Not String.IsNullOrEmpty(txbNumero.ValordelControl) Then
             Dim num As Integer
-            Dim existe = Integer.TryParse(txbNumero.ValordelControl, num)
-            If existe Then
+            Dim esNumero = Integer.TryParse(txbNumero.ValordelControl, num)
+            If esNumero Then
                 AlbeNor.PeldenixCargando.SetCargando(Me, "Consultando documento...")
                 Dim doc = Await GetDocumentoCompleto(num, ComprobanteActual.TipoComprobante, ComprobanteActual.IdComprobante)
                 AlbeNor.PeldenixCargando.RemoveCargando(Me)

@@ -31,35 +31,35 @@ Partial Public Class frmCuentaCPEstadoCartera
         ' Any TipoCP other than "cobrar" or "pagar" opens nothing.
         If TipoCP = "cobrar" Then
             If PermiteVerMovimientosCuentasCobrar Then
-                Dim i As SaldosDetalles = gridEstadoCartera.ItemSeleccionado
+                Dim saldo As SaldosDetalles = gridEstadoCartera.ItemSeleccionado
                 ' Without a selected row nothing opens.
-                If IsNothing(i) Then Exit Sub
-                Dim cuenta As String = i.Cuenta
+                If IsNothing(saldo) Then Exit Sub
+                Dim cuenta As String = saldo.Cuenta
                 Dim oficina As String = txbOficina.ValordelControl
                 If String.IsNullOrWhiteSpace(oficina) Then oficina = "0"
                 ' The ledger always starts on January 1 of the working year and ends at the row's
                 ' cut date.
-                Dim fechaCorte As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
-                Dim f As Date = i.FechaCorte
+                Dim fechaDesde As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
+                Dim fechaHasta As Date = saldo.FechaCorte
                 ' A cut date with a year before 1960 is treated as unset, so the ledger runs up to
                 ' the working date instead.
-                If f.Year < 1960 Then f = Parametros.FechaTrabajo
-                Dim tercero As Long = i.Tercero
+                If fechaHasta.Year < 1960 Then fechaHasta = Parametros.FechaTrabajo
+                Dim tercero As Long = saldo.Tercero
                 ' The payables branch below replaces an unset cut date the same way.
-                frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaCorte, f, oficina, tercero,,,,, i.NumDoc, i.Cuota, True, , True)
+                frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaDesde, fechaHasta, oficina, tercero,,,,, saldo.NumDoc, saldo.Cuota, True, , True)
             End If
         ElseIf TipoCP = "pagar" Then
             If PermiteVerMovimientosCuentasPagar Then
-                Dim i As SaldosDetalles = gridEstadoCartera.ItemSeleccionado
-                If IsNothing(i) Then Exit Sub
-                Dim cuenta As String = i.Cuenta
+                Dim saldo As SaldosDetalles = gridEstadoCartera.ItemSeleccionado
+                If IsNothing(saldo) Then Exit Sub
+                Dim cuenta As String = saldo.Cuenta
                 Dim oficina As String = txbOficina.ValordelControl
                 If String.IsNullOrWhiteSpace(oficina) Then oficina = "0"
-                Dim fechaCorte As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
-                Dim f As Date = i.FechaCorte
-                If f.Year < 1960 Then f = Parametros.FechaTrabajo
-                Dim tercero As Long = i.Tercero
-                frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaCorte, f, oficina, tercero,,,,, i.NumDoc, i.Cuota, True, , True)
+                Dim fechaDesde As Date = New Date(Parametros.FechaTrabajo.Year, 1, 1)
+                Dim fechaHasta As Date = saldo.FechaCorte
+                If fechaHasta.Year < 1960 Then fechaHasta = Parametros.FechaTrabajo
+                Dim tercero As Long = saldo.Tercero
+                frmMovimientoAuxiliarOpciones.AbrirAuxiliaresCuenta(Me, cuenta, fechaDesde, fechaHasta, oficina, tercero,,,,, saldo.NumDoc, saldo.Cuota, True, , True)
             End If
         End If
     End Sub

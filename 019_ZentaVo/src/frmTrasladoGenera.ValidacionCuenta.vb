@@ -54,10 +54,10 @@ Partial Public Class frmTrasladoGenera
     ''' other class accepts any account.
     ''' </summary>
     Private Async Sub TxbCuentaMov_SaleControl(sender As Object, e As EventArgs)
-        Dim codigo = DirectCast(txbCuentaMov.ItemSeleccionado, PlanDeCuentas)
-        If IsNothing(codigo) Then Exit Sub
+        Dim cuenta = DirectCast(txbCuentaMov.ItemSeleccionado, PlanDeCuentas)
+        If IsNothing(cuenta) Then Exit Sub
         If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Efectivo_y_o_Fondos Then
-            If Not codigo.Disponible Then
+            If Not cuenta.Disponible Then
                 PeldenixMensaje.Mostrar("La cuenta no es de disponible", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 ' A rejected account is cleared and refocused, and the field setup below is
                 ' skipped.
@@ -67,7 +67,7 @@ Partial Public Class frmTrasladoGenera
             End If
         End If
         If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Cuentas_por_Cobrar Then
-            If Not codigo.Detalla = "C" Then
+            If Not cuenta.Detalla = "C" Then
                 PeldenixMensaje.Mostrar("La cuenta no controla saldos de Cuentas por Cobrar", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""
                 txbCuentaMov.Enfocar()
@@ -75,7 +75,7 @@ Partial Public Class frmTrasladoGenera
             End If
         End If
         If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Cuentas_por_Pagar Then
-            If Not codigo.Detalla = "P" Then
+            If Not cuenta.Detalla = "P" Then
                 PeldenixMensaje.Mostrar("La cuenta no controla saldos de Cuentas por Pagar", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""
                 txbCuentaMov.Enfocar()
@@ -83,7 +83,7 @@ Partial Public Class frmTrasladoGenera
             End If
         End If
         If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Traslados_de_Gastos Then
-            If Not codigo.Codigo.StartsWith("5") Then
+            If Not cuenta.Codigo.StartsWith("5") Then
                 PeldenixMensaje.Mostrar("La cuenta no es de gastos", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""
                 txbCuentaMov.Enfocar()
@@ -91,14 +91,14 @@ Partial Public Class frmTrasladoGenera
             End If
         End If
         If TrasladoTipoActual.Clase = ClaseRecursoTraslado.Otros_Pasivos Then
-            If Not codigo.Codigo.StartsWith("2") Then
+            If Not cuenta.Codigo.StartsWith("2") Then
                 PeldenixMensaje.Mostrar("La cuenta no es de pasivos", "Mensaje", MessageBoxButton.OK, MessageBoxImage.Warning)
                 txbCuentaMov.ValordelControl = ""
                 txbCuentaMov.Enfocar()
                 Exit Sub
             End If
         End If
-        Await ValidarCuentaMovimiento(codigo)
+        Await ValidarCuentaMovimiento(cuenta)
     End Sub
 
     Private Async Function ValidarCuentaMovimiento(cuenta As PlanDeCuentas) As Task(Of Boolean)
