@@ -22,7 +22,7 @@ Partial Public Class frmPopupDatosDocumento
         Dim ListaCargoConcepto As (ApiResponse, List(Of CargoDeduccionesConcepto))
         ListaCargoConcepto = Await Task.Run(Function() ApiFacturacion.GetCargosDeduccionesConcepto(Tipo:=TipoDoc))
 
-        If ListaCargoConcepto.Item1.Resultado = 0 Then
+        If ListaCargoConcepto.Item1.Resultado = ApiEstado.OK Then
             txbOtrosCargos.ListaDatos = ListaCargoConcepto.Item2
 
         Else
@@ -37,7 +37,7 @@ Partial Public Class frmPopupDatosDocumento
         Dim ListaConceptosRTF As (ApiResponse, List(Of RetencionConceptos))
         ListaConceptosRTF = Await Task.Run(Function() ApiContabilidad.GetConceptosRetencion(General:=True))
 
-        If ListaConceptosRTF.Item1.Resultado = 0 Then
+        If ListaConceptosRTF.Item1.Resultado = ApiEstado.OK Then
             ListaRetencionConceptos = ListaConceptosRTF.Item2
         Else
             PeldenixMensaje.Mostrar(ListaConceptosRTF.Item1.DetalleTexto, "ERROR")
@@ -49,7 +49,7 @@ Partial Public Class frmPopupDatosDocumento
         Dim ListaClaseDePagos As (ApiResponse, List(Of Catalogo))
         ListaClaseDePagos = Await Task.Run(Function() ApiGeneral.GetCatalogo("cl_FormasdePagoDian"))
 
-        If ListaClaseDePagos.Item1.Resultado = 0 Then
+        If ListaClaseDePagos.Item1.Resultado = ApiEstado.OK Then
             If ListaClaseDePagos.Item2.Count > 0 Then
                 cbxFormaPago.ItemsSource = ListaClaseDePagos.Item2
             Else
@@ -78,7 +78,7 @@ Partial Public Class frmPopupDatosDocumento
                 PeldenixCargando.RemoveCargando(Me)
                 txbNombreTercero.Enfocar()
                 Dim Cuenta As New PlanDeCuentas
-                If respuesta.Item1.Resultado = 0 Then
+                If respuesta.Item1.Resultado = ApiEstado.OK Then
                     Cuenta = respuesta.Item2
                     ' CuentActual changes only on a successful lookup; after an error it keeps the
                     ' earlier account.
@@ -130,7 +130,7 @@ Partial Public Class frmPopupDatosDocumento
         Dim Respuesta As (ApiResponse, List(Of CuentasCP))
         Respuesta = Await Task.Run(Function() ApiContabilidad.GetDatosCuentasCP(DocumentoActual.Secuencial, DocumentoActual.TipoDocumento, CxC:=If(CuentaActual.Detalla = "C", True, False)))
         PeldenixCargando.RemoveCargando(Me)
-        If Respuesta.Item1.Resultado = 0 Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             If Respuesta.Item2.Count > 0 Then
                 TerceroTieneCuentasPorCobrar = True
             Else
