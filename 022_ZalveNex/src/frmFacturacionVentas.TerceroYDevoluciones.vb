@@ -450,7 +450,7 @@ Partial Public Class frmFacturacionVentas
                 ' Example: a document total of 1,000,000 with active returns of 300,000 leaves
                 ' 700,000. A return of 700,000 passes, and one of 700,001 disables saving.
                 decValorPosible -= VlrDocDevueltos
-                strInfoTexto &= "Se han devuelto $" & CType(VlrDocDevueltos, Decimal).ToString("#,##0.00") & " en " & CStr(v.Item2.Count) & " Devoluciones Anteriores. " & vbNewLine
+                strInfoTexto &= "Se han devuelto $" & VlrDocDevueltos.ToString("#,##0.00") & " en " & CStr(v.Item2.Count) & " Devoluciones Anteriores. " & vbNewLine
             End If
 
             'validacion
