@@ -363,8 +363,7 @@ Partial Public Class ctrlMovimientoItem
             Dim codbod = CInt(txbBodega.ValordelControl)
             If Not IsNothing(MovimientoActual.DatosProducto) Then
                 If MovimientoActual.DatosProducto.ExistenciasBodegas.Count > 0 Then
-                    Dim productoBodega = MovimientoActual.DatosProducto.ExistenciasBodegas.Find(Function(x) x.CodBodega = codbod)
-                    Return productoBodega
+                    Return MovimientoActual.DatosProducto.ExistenciasBodegas.Find(Function(x) x.CodBodega = codbod)
                 End If
             End If
         End If

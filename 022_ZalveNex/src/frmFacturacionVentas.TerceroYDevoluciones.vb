@@ -191,8 +191,7 @@ Partial Public Class frmFacturacionVentas
 
     Private Function ValidaVendedor() As Short
         Dim listaVendedor = CType(txbVendedor.ListaDatos, List(Of Vendedor))
-        Dim resultVendedor = PeldenixVentana.Mostrar(New frmPopUpValidarVendedor With {.listaVendedor = listaVendedor}, "Validar Vendedor", Me, 180, 450, False)
-        Return resultVendedor
+        Return PeldenixVentana.Mostrar(New frmPopUpValidarVendedor With {.listaVendedor = listaVendedor}, "Validar Vendedor", Me, 180, 450, False)
     End Function
 
     ''' <summary>
