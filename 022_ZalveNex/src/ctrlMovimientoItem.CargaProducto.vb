@@ -87,18 +87,17 @@ Partial Public Class ctrlMovimientoItem
             res = productoList.Item1
         End If
         If res.Resultado = ApiEstado.OK Then
-            Dim prod As Producto = producto
-            Me.MovimientoActual.DatosProducto = prod
+            Me.MovimientoActual.DatosProducto = producto
             ' The caps apply only to stock transfers outside ModoPrimo. They are set before the
             ' quantity defaults below.
             If TipoDoc = "TB" And Not ApiGeneral.ModoPrimo Then
                 Await limitaValoresEnTraslados()
             End If
-            Dim lpres As List(Of Presentacion) = prod.Presentaciones
+            Dim lpres As List(Of Presentacion) = producto.Presentaciones
             cbxPresentacion.ItemsSource = lpres
             Dim cantEntrada As Decimal = 0
             Decimal.TryParse(txbCantidad.ValordelControl, cantEntrada)
-            If prod.PermiteCantDecimales Then
+            If producto.PermiteCantDecimales Then
                 txbCantidad.FormatoNumero = "#,##0.0000"
                 txbCantidad.TipodeDatos = TipodeDato.NumerosCon_2_Decimales
             Else
@@ -131,12 +130,12 @@ Partial Public Class ctrlMovimientoItem
             If MovimientoActual.Item > 0 Then
                 txbOtroBaseImpuesto.ValordelControl = MovimientoActual.VrNoBase
             Else
-                MovimientoActual.VrNoBase = prod.VrConsumo
+                MovimientoActual.VrNoBase = producto.VrConsumo
             End If
 
 
-            If prod.ManejaTallas Then
-                txbTalla.ListaDatos = prod.Tallas
+            If producto.ManejaTallas Then
+                txbTalla.ListaDatos = producto.Tallas
                 pnlTalla.Visibility = Windows.Visibility.Visible
 
             End If
@@ -144,7 +143,7 @@ Partial Public Class ctrlMovimientoItem
             ' Promotions are fetched only for sales of type R or D products. Other cases get an
             ' empty list, so promotions from a previous product do not carry over. A failed call
             ' leaves the previous list in place.
-            If (prod.TipoProducto = "R" Or prod.TipoProducto = "D") And TipoDoc = "VE" Then
+            If (producto.TipoProducto = "R" Or producto.TipoProducto = "D") And TipoDoc = "VE" Then
                 Dim ResPro As (ApiResponse, List(Of Promocion)) = Await Task.Run(Function() ZalvaBex.ApiFacturacion.ObtenerPromocionxCodProdxCodTercero(codigo, Tercero?.Identificacion))
                 If ResPro.Item1.Resultado = ApiEstado.OK Then
                     MovimientoActual.Promociones = ResPro.Item2
@@ -153,7 +152,7 @@ Partial Public Class ctrlMovimientoItem
             Else
                 MovimientoActual.Promociones = New List(Of Promocion)
             End If
-            txbNombre.ValordelControl = prod.Nombre
+            txbNombre.ValordelControl = producto.Nombre
             If EditandoMovimiento Then
                 CargarlistaImpSaludableEditado()
             End If

@@ -205,8 +205,7 @@ Public Class ProductosFinales
             If result.Resultado <> ApiEstado.OK Then
                 Respuesta.Resultado = ApiEstado.ERROR
                 Respuesta.Detalle.Add(String.Format("Error al guardar la presentacion Codigo: {0}", ImportProducto.CodigoPresentacion))
-                Dim detallesProducto As ApiResponse = result
-                For Each _Error In detallesProducto.Detalle
+                For Each _Error In result.Detalle
                     Respuesta.Detalle.Add(_Error)
                 Next
             Else
