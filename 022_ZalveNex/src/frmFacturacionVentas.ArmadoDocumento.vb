@@ -292,7 +292,7 @@ Partial Public Class frmFacturacionVentas
 
         Dim Mostrar As Boolean
         If TipoDoc = "VE" Then
-            If (ResolucionActual.TipoFactura = 1) Or (ResolucionActual.TipoFactura = 4 Or ResolucionActual.TipoFactura = 7) Then
+            If (ResolucionActual.TipoFactura = 1) Or (ResolucionActual.TipoFactura = 4 Or ResolucionActual.TipoFactura = FactElect_TipoRes.PosElectronica) Then
                 Mostrar = True
             End If
         End If

@@ -174,7 +174,7 @@ Partial Public Class frmFacturacionVentas
 
                             If Not IsNothing(resolucionEnviar) Then
                                 'envia a la Dian la factura.
-                                If (resolucionEnviar.TipoFactura = 4 Or resolucionEnviar.TipoFactura = 6 Or resolucionEnviar.TipoFactura = 7) And Not String.IsNullOrWhiteSpace(resolucionEnviar.ClaveTecnica) Then
+                                If (resolucionEnviar.TipoFactura = 4 Or resolucionEnviar.TipoFactura = 6 Or resolucionEnviar.TipoFactura = FactElect_TipoRes.PosElectronica) And Not String.IsNullOrWhiteSpace(resolucionEnviar.ClaveTecnica) Then
 
 
                                     ' Only TipoFactura 4, 6 or 7 with a non-blank ClaveTecnica is
