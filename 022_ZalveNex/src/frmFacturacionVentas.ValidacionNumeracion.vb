@@ -35,7 +35,7 @@ Partial Public Class frmFacturacionVentas
         If int > 0 Then
 
             Dim resp As ApiResponse = Await Task.Run(Function() lCliente.ValidarNumeroDocumento(TipoDoc,
-                                                                                            New DatosNumeroComprobante(secComp, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion)))
+                                                                                            New DatosNumeroComprobante(secComp, txbComp.ValordelControl, txbPrefijo.ValordelControl, SesionVentas.Sesion)))
 
             If resp.Resultado = ApiEstado.OK Then
                 removerError = True
@@ -53,7 +53,7 @@ Partial Public Class frmFacturacionVentas
         ' Clearing editoSecDocumento skips later checks until the user edits the number again.
         If removerError = False Then
 
-            Dim resSecuencial = Await Task.Run(Function() lCliente.GetSecuencial(TipoDoc, txbComp.ValordelControl, txbPrefijo.ValordelControl, sfd.Sesion))
+            Dim resSecuencial = Await Task.Run(Function() lCliente.GetSecuencial(TipoDoc, txbComp.ValordelControl, txbPrefijo.ValordelControl, SesionVentas.Sesion))
 
             If resSecuencial.Item1.Resultado = ApiEstado.OK Then
                 txbNumero.ValordelControl = resSecuencial.Item2
@@ -68,7 +68,7 @@ Partial Public Class frmFacturacionVentas
 
     Private Async Sub ValidaNumeroUnico(tercero As Long, numComprobante As String)
 
-        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaNumeroUnicoTercero(tercero, numComprobante, TipoDoc, sfd.Sesion))
+        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaNumeroUnicoTercero(tercero, numComprobante, TipoDoc, SesionVentas.Sesion))
 
         If resValidacion.Resultado = ApiEstado.ERROR Then
 
@@ -89,7 +89,7 @@ Partial Public Class frmFacturacionVentas
         ' An empty prefix or number fails without a message.
         If String.IsNullOrEmpty(prefijo) Or String.IsNullOrEmpty(numComprobante) Then Return False
 
-        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaPrefijoNumeroUnicoTercero(prefijo, numComprobante, TipoDoc, sfd.Sesion.cKeyEmpresa))
+        Dim resValidacion As ApiResponse = Await Task.Run(Function() lCliente.ValidaPrefijoNumeroUnicoTercero(prefijo, numComprobante, TipoDoc, SesionVentas.Sesion.cKeyEmpresa))
         If resValidacion.Resultado = ApiEstado.OK Then
             Return True
         Else
@@ -154,7 +154,7 @@ Partial Public Class frmFacturacionVentas
         If Not IsNothing(Tercero) Then
 
             PeldenixCargando.SetCargando(Me, "Cargando Items...")
-            Dim respuesta = Await Task.Run(Function() lCliente.CalcularMovimientos(movimientos, movimientosGrid, Tercero, sfd.Sesion))
+            Dim respuesta = Await Task.Run(Function() lCliente.CalcularMovimientos(movimientos, movimientosGrid, Tercero, SesionVentas.Sesion))
 
             ' The loading indicator is cleared before the result is checked, so it goes away on
             ' both success and failure.
@@ -202,7 +202,7 @@ End Class
 ''' <summary>
 ''' The login the sales screen checks document numbers for.
 ''' </summary>
-Friend Module sfd
+Friend Module SesionVentas
     Public ReadOnly Property Sesion As SesionFacturacion
         Get
             Return New SesionFacturacion With {.cKeyEmpresa = Parametros.EmpresaGuid}
