@@ -303,15 +303,15 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
         'llenar restantes de traslado
         Dim producto = pnlMovimiento.ControlDocumento.DatosProducto
 #Region "Existencia Origen"
-        Dim txbBodegoOrigen = txbBodegaOrigen.ValordelControl
-        Dim txbBodegoDestino = txbBodegaDestino.ValordelControl
+        Dim codBodegaOrigen = txbBodegaOrigen.ValordelControl
+        Dim codBodegaDestino = txbBodegaDestino.ValordelControl
         If Not IsNothing(producto) Then
-            If Not String.IsNullOrWhiteSpace(txbBodegoOrigen) Then
+            If Not String.IsNullOrWhiteSpace(codBodegaOrigen) Then
                 ' Product range and warehouse range both start and end at the same code, so the
                 ' query covers one product in one warehouse at the working date.
                 Dim saldo = ZalvaBex.ApiFacturacion.GetSaldosProductos(producto.Codigo, producto.Codigo, False, False,
-                                                                  CType(txbBodegoOrigen, Integer),
-                                                                  CType(txbBodegoOrigen, Integer),
+                                                                  CType(codBodegaOrigen, Integer),
+                                                                  CType(codBodegaOrigen, Integer),
                                                                   Parametros.FechaTrabajo.Day, Parametros.FechaTrabajo.Month,
                                                                   0, 0, 0, Nothing, Nothing, 0, "T", Nothing, Nothing, Nothing, False)
                 If saldo.Item2.Count > 0 Then
@@ -342,10 +342,10 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
 #Region "Existencia Destino"
             ' The destination lookup still runs after the origin was rejected, because the product
             ' object is still set.
-            If Not String.IsNullOrWhiteSpace(txbBodegoDestino) Then
+            If Not String.IsNullOrWhiteSpace(codBodegaDestino) Then
                 Dim saldo = ZalvaBex.ApiFacturacion.GetSaldosProductos(producto.Codigo, producto.Codigo, False, False,
-                                                                                  CType(txbBodegoDestino, Integer),
-                                                                                  CType(txbBodegoDestino, Integer),
+                                                                                  CType(codBodegaDestino, Integer),
+                                                                                  CType(codBodegaDestino, Integer),
                                                                                   Parametros.FechaTrabajo.Day, Parametros.FechaTrabajo.Month,
                                                                                   0, 0, 0, Nothing, Nothing, 0, "T", Nothing, Nothing, Nothing, False)
                 ' With no balance in the destination, the destination fields are set to zero.
