@@ -341,7 +341,7 @@ Partial Public Class ctrlMovimientoItem
                             + "Es Inferior al Ultimo Valor de Compra: " + MovimientoActual.PreciosConfig.UltValCompra.ToString("$#,##0.00") + vbNewLine _
                             + "Esta Seguro de Continuar?"
 
-                        Dim mensajeresult As MessageBoxResult = PeldenixMensaje.Mostrar(CStr(mensajePrecioInferior), "Mensaje",
+                        Dim mensajeresult As MessageBoxResult = PeldenixMensaje.Mostrar(mensajePrecioInferior, "Mensaje",
                                              MessageBoxButton.YesNo, MessageBoxImage.Information)
                         ' Closing the message without an answer counts as No, and the line is not
                         ' added.

@@ -32,7 +32,7 @@ Partial Public Class ctrlMovimientoItem
         Dim fechaValidacion = CDate(IIf(FechaDocumento.HasValue, FechaDocumento, Parametros.FechaTrabajo))
         If ControlDocumento.ConsultarPromociones AndAlso Not IsNothing(Presen) AndAlso
            (Prod.TipoProducto = "P" Or Prod.TipoProducto = "S") Then
-            Dim resultadoPromo = Await Task.Run(Function() ApiFacturacion.GetPrecioProductoEnPromocion(prod.Codigo, CInt(Presen.CodigoPresentacion), Presen.Cantidad, Cant, fechaValidacion, Parametros.OficinaIngreso.Codigo, IIf(CodPromo > 0, CodPromo, 0)))
+            Dim resultadoPromo = Await Task.Run(Function() ApiFacturacion.GetPrecioProductoEnPromocion(prod.Codigo, Presen.CodigoPresentacion, Presen.Cantidad, Cant, fechaValidacion, Parametros.OficinaIngreso.Codigo, IIf(CodPromo > 0, CodPromo, 0)))
             Dim resp = resultadoPromo.Item1
             Dim NewPromo = resultadoPromo.Item2
             If resp.Resultado = ApiEstado.OK Then

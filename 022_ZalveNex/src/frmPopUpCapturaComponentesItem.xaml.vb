@@ -83,7 +83,7 @@ Public Class frmPopUpCapturaComponentesItem
             Return
         End If
         ' The product data must belong to the chosen product before stock is checked.
-        If CStr(ProductoAgregar.Codigo) <> CStr(txbProducto.ValordelControl) Then
+        If ProductoAgregar.Codigo <> txbProducto.ValordelControl Then
             Dim Resultado = ApiFacturacion.GetDatosProducto(txbProducto.ValordelControl)
             If Resultado.Item1.Resultado <> ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("No se pudieron consultar los datos del producto", "Producto", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Information)
