@@ -231,9 +231,7 @@ Public Class frmCotizacionRegistro
         Dim terceroSeleccionado As BelneLio.ClientesEstabConsulta = Me.txbTercero.ItemSeleccionado
         If Not IsNothing(terceroSeleccionado) Then
 
-            Dim ter As BelneLio.Cliente = BelneLio.ApiGeneral.GetTercero(terceroSeleccionado.Identificacion).Item2(0)
-
-            Return ter
+            Return BelneLio.ApiGeneral.GetTercero(terceroSeleccionado.Identificacion).Item2(0)
         Else
             Return Nothing
         End If

@@ -518,8 +518,7 @@ Public Class frmMantenimientoDocumentos
         ' Four random bytes read as an unsigned value, reduced mod 899999 to 0..899998 and then
         ' shifted by 100000, so the code is always six digits, from 100000 to 999998. For example,
         ' a raw value of 1000000 gives 100001, and the code is 200001.
-        Dim codigo = 100000 + CInt(BitConverter.ToUInt32(bytesCodigo, 0) Mod 899999UI)
-        Return codigo
+        Return 100000 + CInt(BitConverter.ToUInt32(bytesCodigo, 0) Mod 899999UI)
     End Function
 
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)

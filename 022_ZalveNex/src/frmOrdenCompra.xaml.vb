@@ -517,8 +517,7 @@ Public Class frmOrdenCompra
         Dim clienteSeleccionado As Cliente = txbTercero.ItemSeleccionado
         If Not IsNothing(clienteSeleccionado) Then
             Dim clienteResp = BelneLio.ApiGeneral.GetTercero(clienteSeleccionado.Identificacion, Nothing, Nothing)
-            Dim clienteEncontrado As Cliente = clienteResp.Item2(0)
-            Return clienteEncontrado
+            Return clienteResp.Item2(0)
         Else
             Return Nothing
         End If

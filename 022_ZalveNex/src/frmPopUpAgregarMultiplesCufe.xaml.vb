@@ -163,8 +163,7 @@ Public Class frmPopUpAgregarMultiplesCufe
             End If
             ' SerializeXmlNode puts attributes under "@name" keys and an element's text beside its
             ' attributes under "#text"; the Return* paths depend on that shape.
-            Dim Objeto As JObject = JObject.Parse(JsonConvert.SerializeXmlNode(xmlDocument))
-            Return Objeto
+            Return JObject.Parse(JsonConvert.SerializeXmlNode(xmlDocument))
 
         Catch ex As Exception
             Return Nothing

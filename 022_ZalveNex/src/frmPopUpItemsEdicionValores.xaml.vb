@@ -118,8 +118,7 @@ Public Class frmPopUpItemsEdicionValores
             movimiento.PreciosConfig = preciosProducto.Item2
         End If
         Dim mensaje As String = ""
-        Dim valorImp As Decimal = HelpersFacturacion.CalcularValorImpuestos(total, movimiento, DatosPresentacion, incluyeIva, cantidad, True, mensaje, False, True, Nothing, Nothing, "VE")
-        Return valorImp
+        Return HelpersFacturacion.CalcularValorImpuestos(total, movimiento, DatosPresentacion, incluyeIva, cantidad, True, mensaje, False, True, Nothing, Nothing, "VE")
     End Function
 
 End Class

@@ -147,8 +147,7 @@ Partial Public Class frmPopUpListaPreciosProducto
         Dim mensaje = PeldenixMensaje.Mostrar("¿Esta seguro que desea eliminar el item seleccionado?", "Confirmacion", Windows.MessageBoxButton.YesNo, Windows.MessageBoxImage.Question)
         If (mensaje = Windows.MessageBoxResult.Yes) Then
             Dim Resultado = Await Task.Run(Function() As (ApiResponse, String)
-                                               Dim respuesta = ApiFacturacion.EliminarPrecioProducto(precioEliminar)
-                                               Return respuesta
+                                               Return ApiFacturacion.EliminarPrecioProducto(precioEliminar)
                                            End Function)
             If (Resultado.Item1.Resultado = ApiEstado.OK) Then
 

@@ -333,8 +333,7 @@ Public Class frmRemisionCrear
     ''' </summary>
     Private Function ValidaVendedor() As Short
         Dim opciones As List(Of Vendedor) = txbVendedor.ListaDatos
-        Dim resultado = PeldenixVentana.Mostrar(New frmPopUpValidarVendedor With {.listaVendedor = opciones}, "Validar Vendedor", Me, 180, 450, False, False, 0, SizeToContent.Manual)
-        Return resultado
+        Return PeldenixVentana.Mostrar(New frmPopUpValidarVendedor With {.listaVendedor = opciones}, "Validar Vendedor", Me, 180, 450, False, False, 0, SizeToContent.Manual)
     End Function
 
     ''' <summary>
