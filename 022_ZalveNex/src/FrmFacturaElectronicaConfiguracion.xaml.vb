@@ -65,7 +65,7 @@ Public Class frmFacturaElectronicaConfiguracion
                                            End Function)
 
             ' A Resultado of 0 means success, and Item2 then holds the configuration.
-            If resultado.Item1.Resultado = 0 Then
+            If resultado.Item1.Resultado = VelraRo.ApiEstado.OK Then
                 ConfiguracionFacturaActual = resultado.Item2
                 ' A NumEmpresa of 0 means there is no saved record yet, so only the defaults below
                 ' are filled in.
@@ -102,7 +102,7 @@ Public Class frmFacturaElectronicaConfiguracion
 
             PeldenixCargando.RemoveCargando(Me)
 
-            If response.Item1.Resultado = 0 Then
+            If response.Item1.Resultado = VelraRo.ApiEstado.OK Then
                 PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
                 PeldenixMensaje.Mostrar(response.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)

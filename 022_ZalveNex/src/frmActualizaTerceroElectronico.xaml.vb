@@ -69,7 +69,7 @@ Partial Public Class frmActualizaTerceroElectronico
 
             ' Resultado 0 means success. Any other value shows the response detail and leaves the
             ' screen open, keeping the edits.
-            If ReponseGestion.Resultado = 0 Then
+            If ReponseGestion.Resultado = ApiEstado.OK Then
                 ' While the reload runs, ListaTerceros is empty rather than holding the list from
                 ' before the save.
                 Dim listaAnterior = ApiGeneral.ListaTerceros

@@ -461,7 +461,7 @@ Public Class frmCategorias
     ''' </summary>
     Public Async Function CargarCategorias() As Task(Of Boolean)
         Dim ResultadoCateg = Await Task.Run(Function() ApiFacturacion.GetCategorias(Nothing, Nothing))
-        If ResultadoCateg.Item1.Resultado = 0 Then
+        If ResultadoCateg.Item1.Resultado = ApiEstado.OK Then
             ListadoCategorias = ResultadoCateg.Item2
             gridCategorias.Datos = ListadoCategorias
             gridCategorias.RefrescarDatos()
@@ -473,7 +473,7 @@ Public Class frmCategorias
 
     Public Async Function CargarListaCuentas() As Task(Of Boolean)
         Dim ResultadoCtas = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, Nothing, Nothing, True, True, 0, Nothing, Nothing, Nothing, Nothing, Nothing))
-        If ResultadoCtas.Item1.Resultado = 0 Then
+        If ResultadoCtas.Item1.Resultado = ApiEstado.OK Then
             ListaCuentas = ResultadoCtas.Item2
             ' Inventory fields only offer accounts whose code begins with "1" and return fields
             ' only those beginning with "4"; sales and cost fields offer the whole chart. An
@@ -510,7 +510,7 @@ Public Class frmCategorias
             ' Saving runs off the UI thread; a Resultado of 0 means success.
             Dim ResultadoCategoria = Await Task.Run(Function() ApiFacturacion.GuardarCategoria(CategSave))
             PeldenixCargando.RemoveCargando(Me)
-            If ResultadoCategoria.Item1.Resultado = 0 Then
+            If ResultadoCategoria.Item1.Resultado = ApiEstado.OK Then
                 ' On success the form is cleared, the list reloaded and ActualizaTotales raised
                 ' for other observers before the message is shown.
                 Limpiar()
@@ -532,7 +532,7 @@ Public Class frmCategorias
                 Dim CodigoEliminar = CategoriaActual.CodigoCategoria
                 Dim Resultado = Await Task.Run(Function() ApiFacturacion.EliminarCategoria(CodigoEliminar))
                 PeldenixCargando.RemoveCargando(Me)
-                If Resultado.Item1.Resultado = 0 Then
+                If Resultado.Item1.Resultado = ApiEstado.OK Then
                     Limpiar()
                     btnEliminar.IsEnabled = False
                     Await CargarCategorias()

@@ -36,7 +36,7 @@ Partial Public Class frmPopupDatosDocumento
                 ' If the account lookup fails, the error is shown and this new PlanDeCuentas is
                 ' used for the "R" check.
                 Dim cuentaRta As New PlanDeCuentas
-                If resplan.Item1.Resultado = 0 Then
+                If resplan.Item1.Resultado = ApiEstado.OK Then
                     cuentaRta = resplan.Item2
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar(resplan.Item1.DetalleTexto(), "Error Consultando la Cuenta")
@@ -51,7 +51,7 @@ Partial Public Class frmPopupDatosDocumento
                     HabilitarControlesTabOtrosCargos(cuentaRta)
                     ' The first withholding concept returned is preselected. An empty result or a
                     ' failed query leaves the tax type blank.
-                    If respuestaRet.Item1.Resultado = 0 Then
+                    If respuestaRet.Item1.Resultado = ApiEstado.OK Then
                         If respuestaRet.Item2.Count > 0 Then
                             txbTipoImp.ValordelControl = respuestaRet.Item2(0).Concepto
                         Else
@@ -106,7 +106,7 @@ Partial Public Class frmPopupDatosDocumento
                     ' If the account lookup fails, the error is shown and the discount controls
                     ' are left as they are.
                     Dim cuentaRta As New PlanDeCuentas
-                    If resplan.Item1.Resultado = 0 Then
+                    If resplan.Item1.Resultado = ApiEstado.OK Then
                         cuentaRta = resplan.Item2
                         'habilito destonactivo
                         HabilitarControlesTabDescuentos(cuentaRta)

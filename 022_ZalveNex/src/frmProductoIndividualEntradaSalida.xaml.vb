@@ -115,7 +115,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
             PeldenixCargando.RemoveCargando(Me)
             ' Any Resultado other than 0 is shown as an error. The grid, the list and the buttons
             ' then keep the previous search's values.
-            If resp.Resultado = 0 Then
+            If resp.Resultado = ApiEstado.OK Then
                 Me.ListaProductosIND = tsk.Result.Item2
 
 
@@ -229,7 +229,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
 
         Await tsk
         resp = tsk.Result.Item1
-        If resp.Resultado = 0 Then
+        If resp.Resultado = ApiEstado.OK Then
 
             Me.txbProducto.ListaDatos = tsk.Result.Item2
 

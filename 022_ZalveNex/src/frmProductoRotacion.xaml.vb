@@ -188,7 +188,7 @@ Public Class frmProductoRotacion
     ''' </summary>
     Private Async Function CargarOficinas() As Task(Of Boolean)
         Dim RespServidor = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, False))
-        If RespServidor.Item1.Resultado = 0 Then
+        If RespServidor.Item1.Resultado = ApiEstado.OK Then
             txbOficina.ListaDatos = RespServidor.Item2
         Else
             PeldenixMensaje.Mostrar(RespServidor.Item1.DetalleTexto(), "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -202,7 +202,7 @@ Public Class frmProductoRotacion
     ''' </summary>
     Private Async Function CargarBodegas() As Task(Of Boolean)
         Dim RespServidor = Await Task.Run(Function() ApiFacturacion.GetBodegas(0, 0, Nothing, Nothing))
-        If RespServidor.Item1.Resultado = 0 Then
+        If RespServidor.Item1.Resultado = ApiEstado.OK Then
             If RespServidor.Item2.Count > 0 Then
                 Dim ListBodOficina As List(Of Bodegas)
                 ListBodOficina = RespServidor.Item2.Where(Function(b) b.Oficina = Parametros.OficinaIngreso.Codigo).ToList
@@ -220,7 +220,7 @@ Public Class frmProductoRotacion
     ''' </summary>
     Private Async Function CargarProductos() As Task(Of Boolean)
         Dim RespServidor = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, Nothing, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
-        If RespServidor.Item1.Resultado = 0 Then
+        If RespServidor.Item1.Resultado = ApiEstado.OK Then
             If RespServidor.Item2.Count > 0 Then
                 txbProductoDesde.ListaDatos = RespServidor.Item2
                 txbProductoHasta.ListaDatos = RespServidor.Item2
@@ -235,7 +235,7 @@ Public Class frmProductoRotacion
 
     Private Async Function CargarCategorias() As Task(Of Boolean)
         Dim RespServidor = Await Task.Run(Function() ApiFacturacion.GetCategorias(Nothing, Nothing))
-        If RespServidor.Item1.Resultado = 0 Then
+        If RespServidor.Item1.Resultado = ApiEstado.OK Then
             If RespServidor.Item2.Count > 0 Then
                 txbCategoria.ListaDatos = RespServidor.Item2
             End If
@@ -247,7 +247,7 @@ Public Class frmProductoRotacion
 
     Private Async Function CargarMarcas() As Task(Of Boolean)
         Dim RespServidor = Await Task.Run(Function() ApiFacturacion.GetMarcas(Nothing, Nothing))
-        If RespServidor.Item1.Resultado = 0 Then
+        If RespServidor.Item1.Resultado = ApiEstado.OK Then
             If RespServidor.Item2.Count > 0 Then
                 txbMarca.ListaDatos = RespServidor.Item2
             End If
@@ -309,7 +309,7 @@ Public Class frmProductoRotacion
         Dim RespServidor = Await Task.Run(Function() ApiFacturacion.GetRotacionProductos(MesDesde, MesHasta, DesProduc, HasProduc, Categoria, Bodega, Marca))
         PeldenixCargando.RemoveCargando(Me)
 
-        If RespServidor.Item1.Resultado = 0 Then
+        If RespServidor.Item1.Resultado = ApiEstado.OK Then
             ' ListaProductoRotacion and the months are replaced on every successful search, and
             ' print works from them.
             MesDesdeBusqueda = txbMesDesde.SelectedItem

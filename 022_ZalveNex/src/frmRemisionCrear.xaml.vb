@@ -590,7 +590,7 @@ Public Class frmRemisionCrear
         resp = result.Item1
         listaBod = result.Item2
 
-        If resp.Resultado = 0 Then
+        If resp.Resultado = ApiEstado.OK Then
             pnlMovimiento.txbBodega.ListaDatos = listaBod
         Else
             PeldenixMensaje.Mostrar(resp.DetalleTexto, "Error consultando Bodegas", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -605,7 +605,7 @@ Public Class frmRemisionCrear
         Dim resultado = Await Task.Run(Function() ApiFacturacion.GetProductos(Nothing, True, Nothing, Nothing, 0, 0, 0, 0, Nothing, Nothing, Nothing))
         resp = resultado.Item1
         listaProds = resultado.Item2
-        If resp.Resultado = 0 Then
+        If resp.Resultado = ApiEstado.OK Then
             ' The item panel shares this list instance.
             ListaProductos = listaProds
             pnlMovimiento.ListaProductos = Me.ListaProductos
@@ -747,7 +747,7 @@ Public Class frmRemisionCrear
 
                 PeldenixCargando.RemoveCargando(Me)
 
-                If trans.Item1.Resultado = 0 Then
+                If trans.Item1.Resultado = ApiEstado.OK Then
                     ' The returned document replaces the current one only if it carries a
                     ' Secuencial. Imprimir runs before LimpiarFormulario because clearing replaces
                     ' RemisionActual with a new document whose Secuencial is 0.
@@ -850,7 +850,7 @@ Public Class frmRemisionCrear
                 If result = MessageBoxResult.Yes Then
                     Dim resApi = Await Task.Run(Function() ApiFacturacion.AnularRemision(RemisionActual))
 
-                    If resApi.Resultado = 0 Then
+                    If resApi.Resultado = ApiEstado.OK Then
                         PeldenixMensaje.Mostrar("Remision Anulada Correctamente",
                                              "OK",
                                              MessageBoxButton.OK,
@@ -885,7 +885,7 @@ Public Class frmRemisionCrear
         resAPi = Resultado.Item1
         contratos = Resultado.Item2
 
-        If resAPi.Resultado = 0 Then
+        If resAPi.Resultado = ApiEstado.OK Then
             If contratos.Count > 0 Then
                 txbContrato.ListaDatos = contratos
                 pnlContratosCliente.Visibility = Windows.Visibility.Visible

@@ -48,7 +48,7 @@ Partial Public Class frmSuscripcionClienteBuscar
 
         ' A Resultado of 0 is success; on any other value the grid keeps whatever rows it already
         ' showed.
-        If resSuscripciones.Item1.Resultado = 0 Then
+        If resSuscripciones.Item1.Resultado = VelraRo.ApiEstado.OK Then
             gridSuscripciones.Datos = resSuscripciones.Item2
         Else
             PeldenixMensaje.Mostrar(resSuscripciones.Item1.DetalleTexto, "Error consultando Suscripciones", MessageBoxButton.OK, MessageBoxImage.Error)
