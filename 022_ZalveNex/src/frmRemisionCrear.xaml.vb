@@ -743,16 +743,15 @@ Public Class frmRemisionCrear
                 PeldenixCargando.SetCargando(Me, "Guardando Remision...")
 
                 Dim resultado = Await Task.Run(Function() ApiFacturacion.GuardarRemision(RemisionActual))
-                Dim trans = resultado
 
                 PeldenixCargando.RemoveCargando(Me)
 
-                If trans.Item1.Resultado = ApiEstado.OK Then
+                If resultado.Item1.Resultado = ApiEstado.OK Then
                     ' The returned document replaces the current one only if it carries a
                     ' Secuencial. Imprimir runs before LimpiarFormulario because clearing replaces
                     ' RemisionActual with a new document whose Secuencial is 0.
-                    If trans.Item2.Secuencial > 0 Then
-                        RemisionActual = trans.Item2
+                    If resultado.Item2.Secuencial > 0 Then
+                        RemisionActual = resultado.Item2
                     End If
                     Imprimir()
                     LimpiarFormulario()
@@ -765,7 +764,7 @@ Public Class frmRemisionCrear
                     txbTercero.Enfocar()
                     PeldenixMensaje.Mostrar("Remision Guardada Correctamente", "OK", MessageBoxButton.OK, MessageBoxImage.Information)
                 Else
-                    PeldenixMensaje.Mostrar(trans.Item1.DetalleTexto, "Error al guardar Remision", MessageBoxButton.OK, MessageBoxImage.Error)
+                    PeldenixMensaje.Mostrar(resultado.Item1.DetalleTexto, "Error al guardar Remision", MessageBoxButton.OK, MessageBoxImage.Error)
                     pnlMovimiento.EnfocarControlProducto()
                 End If
             Else
