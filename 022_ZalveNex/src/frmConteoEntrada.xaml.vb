@@ -166,8 +166,7 @@ Public Class frmConteoEntrada
     ''' count already loaded is not refreshed.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        Dim tipo As TiposEventosObservables = tipoEvento
-        Select Case tipo
+        Select Case tipoEvento
             Case TiposEventosObservables.ActualizarConteos
                 Await CargarConteos()
         End Select

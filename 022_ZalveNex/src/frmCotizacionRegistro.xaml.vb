@@ -902,18 +902,17 @@ Public Class frmCotizacionRegistro
         If Not IsNothing(movimiento) Then
             If AlbeNor.PeldenixMensaje.Mostrar("¿Esta seguro que desea eliminar el item seleccionado?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
 
-                Dim movSel = movimiento
-                Dim itemSel As Integer = Me.DocumentoActual.Movimientos.IndexOf(movSel)
+                Dim itemSel As Integer = Me.DocumentoActual.Movimientos.IndexOf(movimiento)
 
                 'Si esta editando el item, limpiarlo
                 If Me.pnlMovimiento.MovimientoActual IsNot Nothing Then
-                    If Me.pnlMovimiento.MovimientoActual.Item = movSel.Item And Me.pnlMovimiento.MovimientoActual.Producto = movSel.Producto Then
+                    If Me.pnlMovimiento.MovimientoActual.Item = movimiento.Item And Me.pnlMovimiento.MovimientoActual.Producto = movimiento.Producto Then
                         Me.pnlMovimiento.EditandoMovimiento = False
                     End If
                 End If
                 ' The line is removed by its Item number, so item numbers must stay unique. The
                 ' loop below keeps them that way by renumbering 1..n.
-                Me.DocumentoActual.Movimientos.Remove(Me.DocumentoActual.Movimientos.First(Function(m) m.Item = movSel.Item))
+                Me.DocumentoActual.Movimientos.Remove(Me.DocumentoActual.Movimientos.First(Function(m) m.Item = movimiento.Item))
 
                 'Recalcular Items Movimientos
                 Dim NumItem As Integer = 1

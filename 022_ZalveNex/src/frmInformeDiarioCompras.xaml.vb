@@ -113,9 +113,7 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
     End Function
 
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        Dim EventoObservable = tipoEvento
-
-        Select Case EventoObservable
+        Select Case tipoEvento
             Case TiposEventosObservables.ActualizarOficinas
                 Await CargarOficinas()
             Case Else

@@ -104,11 +104,10 @@ Public Class frmPopUpAgregarMultiplesCufe
                 For Each linea As String In lineas
                     Dim cufeExcelLinea As String = linea.Trim()
                     ' Validar y agregar
-                    Dim cufeNuevo As String = cufeExcelLinea
                     ' The duplicate check is an exact, case-sensitive string comparison.
-                    If CufeValidator.EsCufeValido(cufeNuevo) AndAlso
-                        Not _cufes.Any(Function(x) x.Cufe = cufeNuevo) Then
-                        _cufes.Add(New CufeItem() With {.Cufe = cufeNuevo, .Estado = "PENDIENTE"})
+                    If CufeValidator.EsCufeValido(cufeExcelLinea) AndAlso
+                        Not _cufes.Any(Function(x) x.Cufe = cufeExcelLinea) Then
+                        _cufes.Add(New CufeItem() With {.Cufe = cufeExcelLinea, .Estado = "PENDIENTE"})
                     End If
                 Next
                 ' Actualizar la grilla (forma correcta para PeldenixGrilla)

@@ -269,8 +269,7 @@ Public Class frmPopUpCambioDatosDocumento
     End Function
 
     Private Async Function CargarComprobanteResDian(Codigo As Short) As Task(Of Boolean)
-        Dim Parametro As Short = Codigo
-        Dim res = Await Task.Run(Function() ApiContabilidad.GetComprobanteResDian(Parametro, False, 0))
+        Dim res = Await Task.Run(Function() ApiContabilidad.GetComprobanteResDian(Codigo, False, 0))
         If res.Item1.Resultado = ApiEstado.OK Then
             ComprobanteActual.ListaComprobanteResDian = res.Item2
         Else

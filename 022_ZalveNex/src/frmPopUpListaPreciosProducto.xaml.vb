@@ -168,13 +168,11 @@ Partial Public Class frmPopUpListaPreciosProducto
 
     Private Async Sub CargarListaPrecioHistorio(codigoProducto As String, lista As ListaPrecios)
 
-        Dim listaCargado As ListaPrecios = lista
-
         ' The title is set before the fetch, so it changes even when the fetch fails.
-        Me.gridHistoricoPrecios.Titulo = "Historico de Precios" & " Lista: " & listaCargado.NumeroLista & " " & listaCargado.Nombre
+        Me.gridHistoricoPrecios.Titulo = "Historico de Precios" & " Lista: " & lista.NumeroLista & " " & lista.Nombre
         PeldenixCargando.SetCargando(Me, "Cargando Historico Precios...")
         Dim listadoHistoricoPrecios = Await Task.Run(Function() As (ApiResponse, List(Of PrecioProducto))
-                                                         Return ApiFacturacion.GetListasPreciosProductos(listaCargado.NumeroLista, codigoProducto, 0, Nothing)
+                                                         Return ApiFacturacion.GetListasPreciosProductos(lista.NumeroLista, codigoProducto, 0, Nothing)
                                                      End Function)
         PeldenixCargando.RemoveCargando(Me)
         If listadoHistoricoPrecios.Item1.Resultado = ApiEstado.OK Then

@@ -617,8 +617,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
   ''' </summary>
   Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
 
-    Dim tipoEventoenviado = tipoEvento
-    Select Case tipoEventoenviado
+    Select Case tipoEvento
       Case TiposEventosObservables.ActualizarTablasCatalogo
         Await CargarCatalogos()
 

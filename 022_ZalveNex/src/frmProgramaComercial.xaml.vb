@@ -199,10 +199,9 @@ Public Class frmProgramaComercial
     ''' selected row does nothing.
     ''' </summary>
     Private Async Sub QuitarItem(producto As ProgramaComercial)
-        Dim Prod = producto
-        If Not IsNothing(Prod) Then
-            If PeldenixMensaje.Mostrar($"¿Esta seguro que desea eliminar el Programa {Prod.Secuencial} {Prod.DescPrograma} ?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
-                Dim RespDetal = Await Task.Run(Function() ApiFacturacion.EliminarPrograma(Prod.Secuencial))
+        If Not IsNothing(producto) Then
+            If PeldenixMensaje.Mostrar($"¿Esta seguro que desea eliminar el Programa {producto.Secuencial} {producto.DescPrograma} ?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
+                Dim RespDetal = Await Task.Run(Function() ApiFacturacion.EliminarPrograma(producto.Secuencial))
                 If RespDetal.Item1.Resultado = ApiEstado.OK Then
                     PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                     PeldenixCargando.SetCargando(Me, "Cargando Lista de Programas...")

@@ -625,7 +625,6 @@ Public Class frmRemisionCrear
 
         PeldenixCargando.RemoveCargando(Me)
 
-        Dim menu = comps
         Dim cols As New ListaColumnaGrilla
         cols.Add(New ColumnaGrilla() With
                  {
@@ -654,7 +653,7 @@ Public Class frmRemisionCrear
                  })
 
         Dim busqueda = New PeldenixBusqueda With {
-                                             .Datos = menu,
+                                             .Datos = comps,
                                              .Columnas = cols}
         Dim resultado = PeldenixVentana.Mostrar(busqueda,
                                              "Seleccione comprobante, Oficina: " & CStr(Parametros.OficinaIngreso.Codigo) & "-" & Parametros.OficinaIngreso.Nombre,

@@ -454,8 +454,7 @@ Public Class frmTrasladoConsultar
     ''' ignored.
     ''' </summary>
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
-        Dim TipoEventoA = tipoEvento
-        Select Case TipoEventoA
+        Select Case tipoEvento
             Case TiposEventosObservables.FrmTrasladosEspera
                 Await CargarTrasladosTipo()
             Case TiposEventosObservables.ActualizarOficinas
