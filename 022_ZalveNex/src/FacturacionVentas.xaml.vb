@@ -89,7 +89,7 @@ Partial Public Class frmFacturacionVentas
                         End If
                     End If
                     MostrarListaTipoFacturas()
-                ElseIf (TipoDoc = "VE" Or TipoDoc = "DV") And ResolucionActual.TipoFactura = "7" Then
+                ElseIf (TipoDoc = "VE" Or TipoDoc = "DV") And ResolucionActual.TipoFactura = FactElect_TipoRes.PosElectronica Then
                     MostrarListaTipoFacturas()
                 End If
             End If

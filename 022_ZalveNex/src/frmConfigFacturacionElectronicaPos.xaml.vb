@@ -43,7 +43,7 @@ Public Class frmConfigFacturacionElectronicaPos
     Private Sub CargarComprobantesOficina()
         If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
             Dim oficinaFac = CInt(txbOficina.ValordelControl)
-            Dim ListaComprbantesOficina = ListaComprobantes.Where(Function(r) r.Oficina = oficinaFac AndAlso r.ListaComprobanteResDian IsNot Nothing AndAlso r.ListaComprobanteResDian.Where(Function(res) (res.TipoFactura = 4 Or res.TipoFactura = 7) And res.Vigente).ToList.Count > 0).ToList
+            Dim ListaComprbantesOficina = ListaComprobantes.Where(Function(r) r.Oficina = oficinaFac AndAlso r.ListaComprobanteResDian IsNot Nothing AndAlso r.ListaComprobanteResDian.Where(Function(res) (res.TipoFactura = 4 Or res.TipoFactura = FactElect_TipoRes.PosElectronica) And res.Vigente).ToList.Count > 0).ToList
             txbTipo.ListaDatos = ListaComprbantesOficina
             BuscarPosElectronica(oficinaFac)
         Else

@@ -473,7 +473,7 @@ Public Class frmDocumentosPorAprobar
 
         ' Only these resolution types with a non-blank ClaveTecnica are sent. Any other document
         ' returns without contacting the server.
-        If Not IsNothing(objResolucion) AndAlso (objResolucion.TipoFactura = 4 Or objResolucion.TipoFactura = 6 Or objResolucion.TipoFactura = 7) Then
+        If Not IsNothing(objResolucion) AndAlso (objResolucion.TipoFactura = 4 Or objResolucion.TipoFactura = 6 Or objResolucion.TipoFactura = FactElect_TipoRes.PosElectronica) Then
             If Not String.IsNullOrWhiteSpace(objResolucion.ClaveTecnica) Then
                 esElectronica = True
             End If
