@@ -444,7 +444,7 @@ Public Class frmImportarDocumentosXML
                 ' MapearCodigosProductos shows the new movements.
                 gridProductosFactura.Datos = FacturaXML.Detalles
 
-                Dim Reusltado = Await GuardarDocumentoXml()
+                Dim resultado = Await GuardarDocumentoXml()
 
                 ' Stored supplier codes map as locked rows.
                 MapearCodigosProductos(listaActualProductoProv, False)

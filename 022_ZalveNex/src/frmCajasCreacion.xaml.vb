@@ -140,8 +140,8 @@ Public Class frmCajasCreacion
             If PeldenixMensaje.Mostrar("¿Está Seguro que desea eliminar la Caja?", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
                 PeldenixCargando.SetCargando(Me, "Eliminando...")
                 ' The delete is sent by CodCaja, not SecCaja.
-                Dim In1 As Int32 = CajaActual.CodCaja
-                Dim Resp As ApiResponse = ApiPos.EliminarCaja(In1)
+                Dim codigoCaja As Int32 = CajaActual.CodCaja
+                Dim Resp As ApiResponse = ApiPos.EliminarCaja(codigoCaja)
                 PeldenixCargando.RemoveCargando(Me)
                 If Resp.Resultado = ApiEstado.Ok Then
                     PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)

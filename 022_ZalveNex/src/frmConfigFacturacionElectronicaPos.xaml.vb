@@ -166,9 +166,9 @@ Public Class frmConfigFacturacionElectronicaPos
         If String.IsNullOrWhiteSpace(CStr(txbMensajeAlerta.ValordelControl)) Then conErrores = True : txbMensajeAlerta.TieneErrorControl = True
         If IsNothing(cbxEstado.ValordelControl) Then conErrores = True : cbxEstado.TieneErrorControl = True
         If conErrores Then Exit Sub
-        Dim PodEleconfig = GetPosConfigElectronica()
+        Dim configPosElectronica = GetPosConfigElectronica()
         PeldenixCargando.SetCargando(Me, "Guardando configuracion pos electronica...")
-        Dim data = Await Task.Run(Function() ApiPos.GuardarPosFacturaElectronica(PodEleconfig))
+        Dim data = Await Task.Run(Function() ApiPos.GuardarPosFacturaElectronica(configPosElectronica))
         ' The loading overlay is removed before the result is shown, so the message is not hidden
         ' behind it.
         PeldenixCargando.RemoveCargando(Me)

@@ -209,9 +209,9 @@ Public Class frmConvenioCrear
     ''' </summary>
     Private Sub gridListaDescuentos_SeleccionaItem(sender As Object, e As EventArgs)
         If Not IsNothing(gridListaDescuentos.Datos) Then
-            Dim object1 As Object = gridListaDescuentos.ItemSeleccionado
-            ConvenioActual = object1
-            SetConvenio(object1)
+            Dim convenioSeleccionado As Object = gridListaDescuentos.ItemSeleccionado
+            ConvenioActual = convenioSeleccionado
+            SetConvenio(convenioSeleccionado)
         End If
 
     End Sub

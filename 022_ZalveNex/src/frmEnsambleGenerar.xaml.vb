@@ -575,8 +575,8 @@ Public Class frmEnsambleGenerar
                 movimiento.CentroCostoOrigen = bodOrigen.Centrocosto
                 movimiento.CentroCostoDestino = bodDest.Centrocosto
             Else
-                Dim Errror = New ErrorObjeto With {.Codigo = movimiento.NumConversion, .Nombre = movimiento.NombreConversion, .Descripcion = "La bodega no existe"}
-                lstErrores.Add(Errror)
+                Dim errorBodega = New ErrorObjeto With {.Codigo = movimiento.NumConversion, .Nombre = movimiento.NombreConversion, .Descripcion = "La bodega no existe"}
+                lstErrores.Add(errorBodega)
             End If
 
             Dim accion = Task.Run(Function() ApiFacturacion.GetConversiones(CStr(movimiento.NumConversion), False, True))
@@ -591,8 +591,8 @@ Public Class frmEnsambleGenerar
 
                     movimiento.Conversion.ListaProductoEnsamble = respPro.Item2
                 Else
-                    Dim Errror = New ErrorObjeto With {.Codigo = movimiento.NumConversion, .Nombre = movimiento.NombreConversion, .Descripcion = "La conversion no existe"}
-                    lstErrores.Add(Errror)
+                    Dim errorConversion = New ErrorObjeto With {.Codigo = movimiento.NumConversion, .Nombre = movimiento.NombreConversion, .Descripcion = "La conversion no existe"}
+                    lstErrores.Add(errorConversion)
                 End If
             Else
                 'Error consultando Ensamble

@@ -216,17 +216,17 @@ Public Class frmPopUpAgregarMultiplesCufe
         Dim stRta As String = String.Empty
         Try
 
-            Dim tst = ObjetoJson.Item("Invoice").Item("cac:AccountingCustomerParty").Item("cac:Party").Item("cac:PartyTaxScheme").Item("cbc:CompanyID")
+            Dim nitCliente = ObjetoJson.Item("Invoice").Item("cac:AccountingCustomerParty").Item("cac:Party").Item("cac:PartyTaxScheme").Item("cbc:CompanyID")
 
-            If Not tst("#text") Is Nothing Then
+            If Not nitCliente("#text") Is Nothing Then
 
-                stRta = tst("#text").ToString()
-            ElseIf tst.HasValues = False Then
+                stRta = nitCliente("#text").ToString()
+            ElseIf nitCliente.HasValues = False Then
 
-                stRta = tst.ToString
+                stRta = nitCliente.ToString
 
             Else
-                stRta = tst.Value(Of String)()
+                stRta = nitCliente.Value(Of String)()
             End If
             ' Text with non-digit characters, such as a check-digit suffix, throws here and falls
             ' to the catch, giving 0.

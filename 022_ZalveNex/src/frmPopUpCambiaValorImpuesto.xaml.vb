@@ -51,11 +51,11 @@ Public Class frmPopUpCambiaValorImpuesto
         ' With no customer, both fields stay read-only as set in the XAML.
         If Tercero IsNot Nothing Then
 
-            Dim Cerrar1 As Boolean = If(Tercero.ResponsableIVA, copiaListaImpuesto.Any(Function(p) p.CodigoClaseImpuesto = 0), False)
-            If Cerrar1 Then txbValorImpuestoIva.SoloLectura = False
+            Dim editaIva As Boolean = If(Tercero.ResponsableIVA, copiaListaImpuesto.Any(Function(p) p.CodigoClaseImpuesto = 0), False)
+            If editaIva Then txbValorImpuestoIva.SoloLectura = False
 
-            Dim Cerrar2 As Boolean = If(Tercero.ResponsableImpoconsumo, copiaListaImpuesto.Any(Function(p) p.CodigoClaseImpuesto = 1), False)
-            If Cerrar2 Then txbValorImpuestoConsumo.SoloLectura = False
+            Dim editaImpoconsumo As Boolean = If(Tercero.ResponsableImpoconsumo, copiaListaImpuesto.Any(Function(p) p.CodigoClaseImpuesto = 1), False)
+            If editaImpoconsumo Then txbValorImpuestoConsumo.SoloLectura = False
 
             txbValorImpuestoIva.Enfocar()
 
@@ -77,9 +77,9 @@ Public Class frmPopUpCambiaValorImpuesto
     End Sub
 
     Private Sub btnAceptar_Click(sender As Object, e As RoutedEventArgs)
-        Dim Nuevotoatl As Decimal
-        Decimal.TryParse(txbValorTotal.ValordelControl, Nuevotoatl)
-        Dim Retorno = New With {.listaImp = copiaListaImpuesto, .totalNuevo = Nuevotoatl}
+        Dim nuevoTotal As Decimal
+        Decimal.TryParse(txbValorTotal.ValordelControl, nuevoTotal)
+        Dim Retorno = New With {.listaImp = copiaListaImpuesto, .totalNuevo = nuevoTotal}
         PeldenixVentana.Cerrar(Retorno, Me)
     End Sub
 End Class

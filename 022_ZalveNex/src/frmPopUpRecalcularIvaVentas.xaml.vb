@@ -281,14 +281,14 @@ Public Class frmPopUpRecalcularIvaVentas
     End Function
 
     Private Async Function CargarTipoIva() As Task(Of Boolean)
-        Dim Respues As (ApiResponse, List(Of IvaTipo)) = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, Nothing, Nothing))
+        Dim Respuesta As (ApiResponse, List(Of IvaTipo)) = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, Nothing, Nothing))
 
-        If Respues.Item1.Resultado = ApiEstado.OK Then
+        If Respuesta.Item1.Resultado = ApiEstado.OK Then
             ' ListaTipoIva stays empty if this call fails, which later leaves every other-tax
             ' amount unchanged.
-            ListaTipoIva = Respues.Item2
+            ListaTipoIva = Respuesta.Item2
         Else
-            PeldenixMensaje.Mostrar(Respues.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True

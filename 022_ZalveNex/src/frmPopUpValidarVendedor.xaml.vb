@@ -29,12 +29,12 @@ Public Class frmPopUpValidarVendedor
     Private Async Sub btnIngresoHuella_Click(sender As Object, e As RoutedEventArgs)
         Dim Huellas = Seguridad.Seguridad.GetHuellasVendedor()
         If Huellas.Item1.Resultado = ApiEstado.OK Then
-            Dim huahlleVendedor = Huellas.Item2
+            Dim huellasVendedor = Huellas.Item2
 
-            If huahlleVendedor.Count > 0 Then
+            If huellasVendedor.Count > 0 Then
                 Dim frmHuella As New frmHuella With {
                     .Modo = frmHuella.ModoFuncionamiento.ValidacionMultiple,
-                    .ListaHuellas = huahlleVendedor
+                    .ListaHuellas = huellasVendedor
                 }
 
                 Dim huellaValidada = PeldenixVentana.Mostrar(frmHuella, "Valida con Huella", Me)

@@ -81,9 +81,9 @@ Partial Public Class frmPopupDatosDocumento
     ''' totals.
     ''' </summary>
     Private Async Sub GridOtrosDesctos_SeleccionaItem(sender As Object, e As EventArgs) Handles gridOtrosDesctos.SeleccionaItem
-        Dim nosura As DocumentoOtros = DirectCast(gridOtrosDesctos.ItemSeleccionado, DocumentoOtros)
-        If IsNothing(nosura) = False Then
-            Dim pos As Integer = ListaOtrosDescuentos.IndexOf(nosura)
+        Dim descuentoSeleccionado As DocumentoOtros = DirectCast(gridOtrosDesctos.ItemSeleccionado, DocumentoOtros)
+        If IsNothing(descuentoSeleccionado) = False Then
+            Dim pos As Integer = ListaOtrosDescuentos.IndexOf(descuentoSeleccionado)
             ListaOtrosDescuentos.RemoveAt(pos)
             ' Nothing is assigned first so the grid rebinds, because the same list object is
             ' assigned again.
@@ -96,7 +96,7 @@ Partial Public Class frmPopupDatosDocumento
 
             ' The concept code is set before ItemSeleccionado is read on the next line, so that
             ' read reflects this row's concept.
-            txbConceptoDescuento.ValordelControl = nosura.Codigo
+            txbConceptoDescuento.ValordelControl = descuentoSeleccionado.Codigo
             Dim otrosdoc As CargoDeduccionesConcepto = DirectCast(txbConceptoDescuento.ItemSeleccionado, CargoDeduccionesConcepto)
             If IsNothing(otrosdoc) = False Then
                 If otrosdoc.Codigo > 0 Then
@@ -118,11 +118,11 @@ Partial Public Class frmPopupDatosDocumento
             End If
 
             ' The third party is restored with its establishment as the auxiliary value.
-            txbNombreTerceroDesctos.SetValorConAuxiliar(nosura.tercero, nosura.TerEstab)
-            txbConceptoRetencion.ValordelControl = nosura.SecuencialRetencion
-            txbBaseRetencion.ValordelControl = nosura.Base
-            dtpFechaVenceDescto.ValordelControl = nosura.FechaVence
-            txbValorDescto.ValordelControl = nosura.Valor
+            txbNombreTerceroDesctos.SetValorConAuxiliar(descuentoSeleccionado.tercero, descuentoSeleccionado.TerEstab)
+            txbConceptoRetencion.ValordelControl = descuentoSeleccionado.SecuencialRetencion
+            txbBaseRetencion.ValordelControl = descuentoSeleccionado.Base
+            dtpFechaVenceDescto.ValordelControl = descuentoSeleccionado.FechaVence
+            txbValorDescto.ValordelControl = descuentoSeleccionado.Valor
             txbValorDescto.Enfocar()
 
         End If

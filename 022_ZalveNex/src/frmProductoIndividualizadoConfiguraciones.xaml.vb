@@ -323,11 +323,11 @@ Public Class frmProductoIndividualizadoConfiguraciones
   ''' cache.
   ''' </summary>
   Private Sub gridConfiguraciones_EnfocaItem(sender As Object, e As EventArgs)
-    Dim confirgruacion As ProductoConfiguracionIND = gridConfiguraciones.ItemSeleccionado
-    If Not IsNothing(confirgruacion) Then
+    Dim configuracionSeleccionada As ProductoConfiguracionIND = gridConfiguraciones.ItemSeleccionado
+    If Not IsNothing(configuracionSeleccionada) Then
       LimpiarCampo()
       LimpiarConfiguracion()
-      CargarProductoCamposIND(confirgruacion.CodigoConfiguracion)
+      CargarProductoCamposIND(configuracionSeleccionada.CodigoConfiguracion)
     End If
 
   End Sub

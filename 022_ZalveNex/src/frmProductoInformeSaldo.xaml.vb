@@ -689,8 +689,8 @@ Public Class frmProductoInformeSaldo
         Next i
 
         Dim bandTotales As New GridControlBand With {.Header = "Totales Producto", .VisibleIndex = 2, .Fixed = FixedStyle.Right, .MaxWidth = 200, .MinWidth = 200, .HorizontalHeaderContentAlignment = HorizontalAlignment.Center}
-        Dim naranjito As Brush = New BrushConverter().ConvertFromString("#558b2f")
-        bandTotales.HeaderStyle = CrearHeaderStyleBand(naranjito)
+        Dim verdecito As Brush = New BrushConverter().ConvertFromString("#558b2f")
+        bandTotales.HeaderStyle = CrearHeaderStyleBand(verdecito)
         bandTotales.Columns.Add(New GridColumn With {.FieldName = "CantTotal", .VisibleIndex = 2, .HeaderToolTip = "Cantidad total del Producto", .HorizontalHeaderContentAlignment = HorizontalAlignment.Right, .Header = "Cantidad Total"})
         bandTotales.Columns.Add(New GridColumn With {.FieldName = "ValTotal", .VisibleIndex = 2, .HorizontalHeaderContentAlignment = HorizontalAlignment.Right, .HeaderToolTip = "Valor total del Producto", .Header = "Valor Total"})
 
