@@ -223,11 +223,11 @@ Partial Public Class frmCajerosCreacion
 #Region "Metodos Para Cargar"
     Public Async Function CargarListaVendedores() As Task(Of Boolean)
         ' The API call runs on a worker thread, and the control is updated after the Await.
-        Dim CargarVendedotes = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, True, 0, 0, 0, False))
-        If CargarVendedotes.Item1.Resultado = ApiEstado.OK Then
-            txbVendedor.ListaDatos = CargarVendedotes.Item2
+        Dim CargarVendedores = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, True, 0, 0, 0, False))
+        If CargarVendedores.Item1.Resultado = ApiEstado.OK Then
+            txbVendedor.ListaDatos = CargarVendedores.Item2
         Else
-            AlbeNor.PeldenixMensaje.Mostrar(CargarVendedotes.Item1.DetalleTexto(), "Error consultando vendedores", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(CargarVendedores.Item1.DetalleTexto(), "Error consultando vendedores", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
         Return True
     End Function
