@@ -272,7 +272,7 @@ Partial Public Class ApiContabilidad
             Dim tablasTodas As IList(Of BdLocalTablas) = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
             ' The sync date is kept in the row with id 1 of "Tablas". With no such row, FechaBusca
             ' stays an empty string.
-            tablasbd = If(tablasTodas.Count > 0, tablasTodas.FirstOrDefault(Function(x) x.id = 1), Nothing)
+            tablasbd = If(tablasTodas.Count > 0, tablasTodas.FirstOrDefault(Function(x) x.id = BelneLio.ApiGeneral.TablasSincroniza.Cuentas), Nothing)
             If Not IsNothing(tablasbd) Then
                 ' In .NET custom formats "/" and ":" are culture separators, so the text sent
                 ' depends on the current culture. An example is 05/03/2024 14:07:09 when the
@@ -295,7 +295,7 @@ Partial Public Class ApiContabilidad
                 LaListaTablas = DatabaseSesion.DatabaseActual.TraerListadeTabla(Of PlanDeCuentas)("DatosCuentas")
                 ' The stored date is the service's FechaActualiza, not the local clock, so the
                 ' next call asks from the service's own time.
-                tablasbd = New BdLocalTablas With {.id = 1, .FechaUltSincronizacion = encriptados.FechaActualiza, .NombreTabla = "DatosCuentas"}
+                tablasbd = New BdLocalTablas With {.id = BelneLio.ApiGeneral.TablasSincroniza.Cuentas, .FechaUltSincronizacion = encriptados.FechaActualiza, .NombreTabla = "DatosCuentas"}
                 DatabaseSesion.DatabaseActual.GuardaTipo_InsertaOactualiza(tablasbd, "Tablas")
             End If
         Catch ex As Exception

@@ -114,7 +114,7 @@ Partial Public Class ApiFacturacion
             productos = PeldenixOffline.DatabaseSesion.DatabaseActual.TraerListadeTabla(Of Producto)("DatosProducto")
 
             Dim listatBL = PeldenixOffline.DatabaseSesion.DatabaseActual.TraerListadeTabla(Of BdLocalTablas)("Tablas")
-            Dim tBLocal = If(listatBL.Count > 0, listatBL.FirstOrDefault(Function(x) x.id = 2), Nothing)
+            Dim tBLocal = If(listatBL.Count > 0, listatBL.FirstOrDefault(Function(x) x.id = BelneLio.ApiGeneral.TablasSincroniza.Productos), Nothing)
 
             Dim param = New With {.FechaBusca = ""}
             If Not IsNothing(tBLocal) Then
@@ -138,7 +138,7 @@ Partial Public Class ApiFacturacion
                     PeldenixOffline.DatabaseSesion.DatabaseActual.GuardarLista_InsertaOactualiza(productosNuevos, "DatosProducto")
                     productos = PeldenixOffline.DatabaseSesion.DatabaseActual.TraerListadeTabla(Of Producto)("DatosProducto")
 
-                    tBLocal = New BdLocalTablas With {.id = 2, .FechaUltSincronizacion = resulSincroniza.FechaActualiza, .NombreTabla = "DatosProducto"}
+                    tBLocal = New BdLocalTablas With {.id = BelneLio.ApiGeneral.TablasSincroniza.Productos, .FechaUltSincronizacion = resulSincroniza.FechaActualiza, .NombreTabla = "DatosProducto"}
 
                     PeldenixOffline.DatabaseSesion.DatabaseActual.GuardaTipo_InsertaOactualiza(tBLocal, "Tablas")
                 Catch ex As Exception

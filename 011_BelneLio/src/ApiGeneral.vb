@@ -123,9 +123,8 @@ Public Class ApiGeneral
     End Property
 #Region "OFICINAS"
     ''' <summary>
-    ''' Terceros (0) and TercerosEstab (3) equal the row ids that GetTercerosFecha and
-    ''' GetTercerosConEstabBD write into the "Tablas" store. The other sync methods use literal ids
-    ''' that are not listed here.
+    ''' The row ids that the syncs write into the "Tablas" store: Terceros (GetTercerosFecha),
+    ''' Cuentas (the chart of accounts), Productos and TercerosEstab (GetTercerosConEstabBD).
     ''' </summary>
     Public Enum TablasSincroniza
         Terceros = 0
