@@ -48,7 +48,7 @@ Public Class Seguridad
         ' this method never returns Nothing as its first item. The detail text is fixed and always
         ' names an unparsable host name.
         If Not IsNothing(ResApi) Then
-            If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+            If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
                 ResParametros = JsonConvert.DeserializeObject(Of ResponseParametros)(ResApi.ObjetoRes.ToString)
             End If
         Else
@@ -100,7 +100,7 @@ Public Class Seguridad
         ' Api.Token is assigned only here and only when Resultado is 0, so a failed sign-in leaves
         ' whatever token was already set. The other methods in this class pass Nothing as the
         ' authorization argument instead of credentials.
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             ResToken = JsonConvert.DeserializeObject(Of ResponseToken)(ResApi.ObjetoRes.ToString)
             'asignar el token a la variable global token
             Api.Token = ResToken.Token
@@ -121,7 +121,7 @@ Public Class Seguridad
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarios", req, Nothing, False)
         Dim ReqUsuario As New List(Of Usuario)
 
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             ReqUsuario = JsonConvert.DeserializeObject(Of List(Of Usuario))(ResApi.ObjetoRes.ToString)
             ' Callers always get a list, never Nothing. Failure, a missing ObjetoRes and an empty
             ' result all give an empty list.
@@ -138,7 +138,7 @@ Public Class Seguridad
     Public Shared Function GetUsuarioFlujo() As (ApiResponse, Usuario)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarioFlujo", "{}", Nothing, False)
         Dim RequestUsuario As New Usuario
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             RequestUsuario = JsonConvert.DeserializeObject(Of Usuario)(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestUsuario)
@@ -154,7 +154,7 @@ Public Class Seguridad
         ' Success gives a fixed Spanish message, while failure passes on the server's
         ' DetalleTexto.
         Dim MsgOut$ = ""
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             MsgOut = "Usuario eliminado correctamente"
         Else
             MsgOut = ResApi.DetalleTexto
@@ -166,7 +166,7 @@ Public Class Seguridad
         Dim req = New With {.NumUsuario = codUsuario}
         Dim Resapi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetCantidadRolesPorUsuario", req, Nothing, False)
         Dim Cant As Integer = 0
-        If Resapi.Resultado = 0 Then
+        If Resapi.Resultado = ApiEstado.OK Then
             ' CInt converts whatever ObjetoRes holds. Nothing reads as 0, and a value that is not
             ' numeric raises an InvalidCastException. The endpoint called counts roles per user.
             Cant = CInt(Resapi.ObjetoRes)
@@ -178,7 +178,7 @@ Public Class Seguridad
         Dim req = New With {.NumeroRol = codRol}
         Dim Resapi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetCantidadUsuariosPorRol", req, Nothing, False)
         Dim Cant As Integer = 0
-        If Resapi.Resultado = 0 Then
+        If Resapi.Resultado = ApiEstado.OK Then
             ' CInt converts whatever ObjetoRes holds. Nothing reads as 0, and a value that is not
             ' numeric raises an InvalidCastException.
             Cant = CInt(Resapi.ObjetoRes)
@@ -199,7 +199,7 @@ Public Class Seguridad
         Dim ReqRol As New List(Of Rol)
         ' This follows the same rule as GetUsuarios: an empty list on failure, a missing ObjetoRes
         ' or an empty result.
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             ReqRol = JsonConvert.DeserializeObject(Of List(Of Rol))(ResApi.ObjetoRes.ToString)
             If ReqRol.Count > 0 Then
                 Return (ResApi, ReqRol)
@@ -214,7 +214,7 @@ Public Class Seguridad
     Public Shared Function GuardarRol(Rol As Rol) As (ApiResponse, Rol)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetRol", Rol, Nothing, False)
         Dim Res As New Rol
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             Dim LstRoles As List(Of Rol) = JsonConvert.DeserializeObject(Of List(Of Rol))(ResApi.ObjetoRes.ToString)
             ' On success an empty list gives Nothing, while a failed call gives a blank new Rol.
             ' Check ResApi.Resultado before using the returned Rol, and expect Nothing even when
@@ -232,7 +232,7 @@ Public Class Seguridad
     Public Shared Function GuardarUsuarioRol(RolUsuario As UsuarioRol) As (ApiResponse, UsuarioRol)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetUsuarioRol", RolUsuario, Nothing, False)
         Dim Res As New UsuarioRol
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             Dim LstRoles As List(Of UsuarioRol) = JsonConvert.DeserializeObject(Of List(Of UsuarioRol))(ResApi.ObjetoRes.ToString)
             ' This follows the same rule as GuardarRol: Nothing on an empty success, a blank
             ' object on failure.
@@ -249,7 +249,7 @@ Public Class Seguridad
         Dim req = New With {.NumeroRol = codRol}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/EliminarRol", req, Nothing, False)
         Dim MsgOut$ = ""
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             MsgOut = "Rol eliminado correctamente"
         Else
             MsgOut = ResApi.DetalleTexto
@@ -264,7 +264,7 @@ Public Class Seguridad
         Dim req = New With {.NumeroEmpresa = codEmpresa, .SoloVigente = vigente, .TodoEmpresaClientePeldenix = TodoEmpresaClientePeldenix}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetEmpresas", req, Nothing, False)
         Dim RequestEmpresa As New List(Of Empresa)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             RequestEmpresa = JsonConvert.DeserializeObject(Of List(Of Empresa))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestEmpresa)
@@ -275,7 +275,7 @@ Public Class Seguridad
         Dim req = New With {.NumEmpresa = codEmpresa, .GuidEmpresa = guidEmpresa}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetOficinasPorEmpresa", req, Nothing, False)
         Dim RequestOficinas As New List(Of Oficina)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestOficina As List(Of Oficina) = JsonConvert.DeserializeObject(Of List(Of Oficina))(ResApi.ObjetoRes.ToString)
             If RequestOficina.Count > 0 Then
                 RequestOficinas = RequestOficina
@@ -288,7 +288,7 @@ Public Class Seguridad
         Dim req = New With {.NumUsuario = codUsuario}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarioRolPorUsuario", req, Nothing, False)
         Dim RequestUsuarioRoles As New List(Of UsuarioRolConsulta)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestUsuarioRol As List(Of UsuarioRolConsulta) = JsonConvert.DeserializeObject(Of List(Of UsuarioRolConsulta))(ResApi.ObjetoRes.ToString)
             If RequestUsuarioRol.Count > 0 Then
                 RequestUsuarioRoles = RequestUsuarioRol
@@ -305,7 +305,7 @@ Public Class Seguridad
         Dim req = New With {.CodigoUsuarioRol = CodigoUsuarioRol, .CodigoUsuario = codigoUsuario, .CodigoRol = codigoRol, .CodigoEmpresa = codigoEmpresa, .CodigoOficina = codigoOficina, .Vigente = ""}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarioRol", req, Nothing, False)
         Dim RequestUsuarioRoles As New List(Of UsuarioRol)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestUsuarioRol As List(Of UsuarioRol) = JsonConvert.DeserializeObject(Of List(Of UsuarioRol))(ResApi.ObjetoRes.ToString)
             If RequestUsuarioRol.Count > 0 Then
                 RequestUsuarioRoles = RequestUsuarioRol
@@ -323,7 +323,7 @@ Public Class Seguridad
         If IsNothing(ResApi) Then
             ResApi = ApiResponse.CreateErrorResponse("No fue posible comunicarse con el servidor")
         End If
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             MsgOut = "Usuario rol eliminado correctamente"
         Else
             MsgOut = ResApi.DetalleTexto
@@ -336,7 +336,7 @@ Public Class Seguridad
 
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetProducto", req, Nothing, False)
         Dim RequestProductoSoftwares As New List(Of ProductoSoftware)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestProductoSoftware As List(Of ProductoSoftware) = JsonConvert.DeserializeObject(Of List(Of ProductoSoftware))(ResApi.ObjetoRes.ToString)
             If RequestProductoSoftware.Count > 0 Then
                 RequestProductoSoftwares = RequestProductoSoftware
@@ -351,7 +351,7 @@ Public Class Seguridad
         Dim req = New With {.NumeroRol = codRol, .NumTransaccion = numeroTransaccion}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetRolTransaccion", req, Nothing, False)
         Dim RequestRolTransaccion As New List(Of RolTransaccion)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RolTransacciones As List(Of RolTransaccion) = JsonConvert.DeserializeObject(Of List(Of RolTransaccion))(ResApi.ObjetoRes.ToString)
             If RolTransacciones.Count > 0 Then
                 RequestRolTransaccion = RolTransacciones
@@ -363,7 +363,7 @@ Public Class Seguridad
     Public Shared Function GuardarRolTransaccion(rolTransaccion As RolTransaccion) As (ApiResponse, RolTransaccion)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetRolTransaccion", rolTransaccion, Nothing, False)
         Dim ResRolTransaccion As New RolTransaccion
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim rolTransacciones As List(Of RolTransaccion) = JsonConvert.DeserializeObject(Of List(Of RolTransaccion))(ResApi.ObjetoRes.ToString)
             ' This follows the same rule as GuardarRol: Nothing on an empty success, a blank
             ' object on failure.
@@ -381,7 +381,7 @@ Public Class Seguridad
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/EliminarRolTransaccion", rolTransacciones, Nothing, False)
         Dim Mensaje$
 
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Mensaje = "Transaccion del rol eliminado correctamente"
         Else
             Mensaje = ResApi.DetalleTexto
@@ -394,7 +394,7 @@ Public Class Seguridad
         Dim req = New With {.NumProducto = numeroProducto, .NumTransaccion = numeroTransaccion}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetTransaccion", req, Nothing, False)
         Dim RequestTransacciones As New List(Of Transaccion)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             Dim RequestTransaccion As List(Of Transaccion) = JsonConvert.DeserializeObject(Of List(Of Transaccion))(ResApi.ObjetoRes.ToString)
             If RequestTransaccion.Count > 0 Then
                 RequestTransacciones = RequestTransaccion
@@ -415,7 +415,7 @@ Public Class Seguridad
             Api.TimeoutSegundos = 0
         End Try
         Dim RequestRolTransaccion As New List(Of RolTransaccion)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             RequestRolTransaccion = JsonConvert.DeserializeObject(Of List(Of RolTransaccion))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestRolTransaccion)
@@ -431,7 +431,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestPlanes As New List(Of Plan)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestPlan As List(Of Plan) = JsonConvert.DeserializeObject(Of List(Of Plan))(ResApi.ObjetoRes.ToString)
             If RequestPlan.Count > 0 Then
                 RequestPlanes = RequestPlan
@@ -446,7 +446,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestPlanes As New List(Of Plan)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestPlan As List(Of Plan) = JsonConvert.DeserializeObject(Of List(Of Plan))(ResApi.ObjetoRes.ToString)
             If RequestPlan.Count > 0 Then
                 RequestPlanes = RequestPlan
@@ -461,7 +461,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim ResPlan As New Plan
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestPlan As List(Of Plan) = JsonConvert.DeserializeObject(Of List(Of Plan))(ResApi.ObjetoRes.ToString)
             ' This follows the same rule as GuardarRol: Nothing on an empty success, a blank
             ' object on failure.
@@ -484,7 +484,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestCuentas As New List(Of Cuenta)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             RequestCuentas = JsonConvert.DeserializeObject(Of List(Of Cuenta))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestCuentas)
@@ -502,7 +502,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim ResCuenta As New Cuenta
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestCuenta As List(Of Cuenta) = JsonConvert.DeserializeObject(Of List(Of Cuenta))(ResApi.ObjetoRes.ToString)
             ' This follows the same rule as GuardarRol: Nothing on an empty success, a blank
             ' object on failure.
@@ -524,7 +524,7 @@ Public Class Seguridad
     Public Shared Function GuardarEmpresa(empresaActual As Empresa) As (ApiResponse, Empresa)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/SetEmpresa", empresaActual, Nothing, False)
         Dim Res As New Empresa
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             Dim RequestEmpresa As List(Of Empresa) = JsonConvert.DeserializeObject(Of List(Of Empresa))(ResApi.ObjetoRes.ToString)
             ' This follows the same rule as GuardarRol: Nothing on an empty success, a blank
             ' object on failure.
@@ -548,7 +548,7 @@ Public Class Seguridad
         Dim Response As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetHuellaTercero", Request, Nothing, False)
         ' This stays Nothing when the call fails or the stored fingerprint is blank.
         Dim HuellaOut$ = Nothing
-        If Response.Resultado = 0 Then
+        If Response.Resultado = ApiEstado.OK Then
             ' This is the template for DeserializeAnonymousType. Only HuellaB64 is read from the
             ' result and other fields are ignored; the "" value only fixes the property type.
             Dim RequestHuella = New With {.HuellaB64 = ""}
@@ -574,7 +574,7 @@ Public Class Seguridad
     Public Shared Function GetHuellasVendedor() As (ApiResponse, List(Of Huella))
         Dim Response As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetHuellasVendedor", "{}", Nothing, False)
         Dim RequestHuellas As New List(Of Huella)
-        If Response.Resultado = 0 Then
+        If Response.Resultado = ApiEstado.OK Then
             RequestHuellas = JsonConvert.DeserializeObject(Of List(Of Huella))(Response.ObjetoRes.ToString)
         End If
         Return (Response, RequestHuellas)
@@ -587,7 +587,7 @@ Public Class Seguridad
         Dim b64Credenciales As String = Convert.ToBase64String(System.Text.ASCIIEncoding.ASCII.GetBytes(Credenciales))
         Dim Response As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetHuellasUsuarios", "{}", "Basic " + b64Credenciales, False)
         Dim RequestHuellas As New List(Of Huella)
-        If Response.Resultado = 0 Then
+        If Response.Resultado = ApiEstado.OK Then
             RequestHuellas = JsonConvert.DeserializeObject(Of List(Of Huella))(Response.ObjetoRes.ToString)
         End If
         Return (Response, RequestHuellas)
@@ -597,7 +597,7 @@ Public Class Seguridad
         Dim request = New With {.CodigoEmpresa = codEmpresa}
         Dim Response As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetParametrosGeneralesPorEmpresa", request, Nothing, False)
         Dim requestParametro As New EmpresaParametrosGeneral
-        If Response.Resultado = 0 Then
+        If Response.Resultado = ApiEstado.OK Then
             ' Nothing comes back only from a successful call without ObjetoRes. A failed call
             ' returns a blank EmpresaParametrosGeneral instead.
             If Not IsNothing(Response.ObjetoRes) Then
@@ -621,7 +621,7 @@ Public Class Seguridad
         Dim Req = New With {.ContraseñaAnterior = contraseñaOld, .CodigoUsuario = CodUsuario, .ContraseñaNueva = ContraseñaNew, .ContraseñaNueva2 = ContraseñaConfirma}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/CambiarContraseñaUsuario", Req, Nothing, False)
         Dim text As String = ""
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             text = "Constraseña cambiada correctamente"
         Else
             text = ResApi.DetalleTexto
@@ -635,7 +635,7 @@ Public Class Seguridad
         Dim req = New With {.CodigoPlan = codPlan}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/EliminarPlan", req, Nothing, False)
         Dim MsgOut$ = ""
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             MsgOut = "Plan eliminado correctamente"
         Else
             MsgOut = ResApi.DetalleTexto
@@ -649,7 +649,7 @@ Public Class Seguridad
         Dim req = New With {.SecAdjuto = codigo, .Empresa = numEmpresa}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetAdjuntosEmpresa", req, Nothing, False)
         Dim RequestAdjuntos As New List(Of AdjuntosEmpresa)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             RequestAdjuntos = JsonConvert.DeserializeObject(Of List(Of AdjuntosEmpresa))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestAdjuntos)
@@ -663,7 +663,7 @@ Public Class Seguridad
         Dim req = New With {.Codigo = Codigo}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetEmpresaPorCodigo", req, Nothing, False)
         Dim requestEmpresa As New Empresa
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             ' Nothing comes back only from a successful call without ObjetoRes. A failed call
             ' returns a blank Empresa instead.
             If Not IsNothing(ResApi.ObjetoRes) Then
@@ -679,7 +679,7 @@ Public Class Seguridad
         Dim req = New With {.SecuencialAdjunto = secuencialAdjunto}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/EliminarAdjuntoEmpresa", req, Nothing, False)
         Dim text As String
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             text = ResApi.DetalleTexto
         Else
             text = ResApi.DetalleTexto
@@ -721,7 +721,7 @@ Public Class Seguridad
         Dim req = New With {.CodMunicipio = codigoMunicipio}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetCodigoPostalPorMunicipio", req, Nothing, False)
         Dim CodigoPostal As String = ""
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             ' The postal code is the plain ToString of ObjetoRes and is not parsed as JSON. A
             ' failed call leaves an empty string.
             CodigoPostal = ResApi.ObjetoRes.ToString
@@ -778,7 +778,7 @@ Public Class Seguridad
         Dim req = New With {.Empresa = Empresa}
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetCantidadUsuarioPorEmpresa", req, Nothing, False)
         Dim ReqUsuariosAsignados = 0
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             If Not IsNothing(ResApi.ObjetoRes) Then
                 ' A failed call or a missing ObjetoRes gives 0, the same as a real count of zero.
                 ReqUsuariosAsignados = JsonConvert.DeserializeObject(Of Integer)(ResApi.ObjetoRes.ToString)
@@ -808,7 +808,7 @@ Public Class Seguridad
 
         Dim lst As New List(Of BelveRo.SesionxUsuario)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuariosConectosPorEmpresa", "{}", Nothing, False)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of BelveRo.SesionxUsuario))(ResApi.ObjetoRes.ToString)
         End If
 
@@ -820,7 +820,7 @@ Public Class Seguridad
         Dim ReqTransaccion = New With {.NumeroTransaccion = numTrasaccion}
         Dim lst As New List(Of BelveRo.SesionxUsuario)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuariosConectadosPorTransaccion", ReqTransaccion, Nothing, False)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of BelveRo.SesionxUsuario))(ResApi.ObjetoRes.ToString)
         End If
 
@@ -832,7 +832,7 @@ Public Class Seguridad
         Dim ReqTransaccion = New With {.NumeroTransaccion = numTrasaccion}
         Dim lst As New List(Of Rol)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetRolesPorTransaccion", ReqTransaccion, Nothing, False)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             lst = JsonConvert.DeserializeObject(Of List(Of Rol))(ResApi.ObjetoRes.ToString)
         End If
 
@@ -848,7 +848,7 @@ Public Class Seguridad
         Dim resApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/VerificarConexionPeldenixController", "{}", Nothing, False)
         ' resOk stays False when the call fails or returns no object, so False covers both a
         ' negative answer and a failed request.
-        If resApi.Resultado = 0 AndAlso resApi.ObjetoRes IsNot Nothing Then
+        If resApi.Resultado = ApiEstado.OK AndAlso resApi.ObjetoRes IsNot Nothing Then
             resOk = JsonConvert.DeserializeObject(Of Boolean)(resApi.ObjetoRes.ToString)
         End If
         Return (resApi, resOk)
@@ -859,7 +859,7 @@ Public Class Seguridad
         Dim req = New With {.NumEmpresa = NumEmpresa, .NumOficina = NumOficina, .NumRol = NumRol, .Usuario = Usuario}
         Dim lst As New List(Of UsuarioRolClienteEmpresa)
         Dim ResApi As ApiResponse = Api.ApiPOST("/Seguridad/ApiSeguridad.asmx/GetUsuarioRolClienteEmpresa", req, Nothing, False)
-        If ResApi.Resultado = 0 Then
+        If ResApi.Resultado = ApiEstado.OK Then
             ' lst stays empty when the call fails or ObjetoRes is missing.
             If Not IsNothing(ResApi.ObjetoRes) Then
                 lst = JsonConvert.DeserializeObject(Of List(Of UsuarioRolClienteEmpresa))(ResApi.ObjetoRes.ToString)
@@ -922,7 +922,7 @@ Public Class Seguridad
         Dim RequestTiposF As New List(Of FuenteTipoEP)
         ' A failed call or a missing ObjetoRes leaves an empty list. The same holds for the other
         ' catalogue methods below.
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestTiposF = JsonConvert.DeserializeObject(Of List(Of FuenteTipoEP))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestTiposF)
@@ -934,7 +934,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestFuentesF As New List(Of FuentesF)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestFuentesF = JsonConvert.DeserializeObject(Of List(Of FuentesF))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestFuentesF)
@@ -946,7 +946,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestFuentesF As New List(Of FuentesF)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestFuentesF = JsonConvert.DeserializeObject(Of List(Of FuentesF))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestFuentesF)
@@ -958,7 +958,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestRP As New List(Of ResPto)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestRP = JsonConvert.DeserializeObject(Of List(Of ResPto))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestRP)
@@ -970,7 +970,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestTPto As New List(Of TipoPTO)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestTPto = JsonConvert.DeserializeObject(Of List(Of TipoPTO))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestTPto)
@@ -982,7 +982,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestTPto As New List(Of TipoCatPT)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestTPto = JsonConvert.DeserializeObject(Of List(Of TipoCatPT))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestTPto)
@@ -994,7 +994,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestSP As New List(Of SectorPresupuestal)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestSP = JsonConvert.DeserializeObject(Of List(Of SectorPresupuestal))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestSP)
@@ -1006,7 +1006,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestSP As New List(Of SeccionPresupuestal)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestSP = JsonConvert.DeserializeObject(Of List(Of SeccionPresupuestal))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestSP)
@@ -1018,7 +1018,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestSF As New List(Of SituacionFondos)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestSF = JsonConvert.DeserializeObject(Of List(Of SituacionFondos))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestSF)
@@ -1030,7 +1030,7 @@ Public Class Seguridad
 
         'analizamos la respuesta
         Dim RequestSP As New List(Of SeccionPresupuestalImportar)
-        If ResApi.Resultado = 0 AndAlso Not IsNothing(ResApi.ObjetoRes) Then
+        If ResApi.Resultado = ApiEstado.OK AndAlso Not IsNothing(ResApi.ObjetoRes) Then
             RequestSP = JsonConvert.DeserializeObject(Of List(Of SeccionPresupuestalImportar))(ResApi.ObjetoRes.ToString)
         End If
         Return (ResApi, RequestSP)
