@@ -103,13 +103,13 @@ Public Class PeldenixMenu
 
         ' A relative path resolves against the current directory.
         Dim ensamblado As Assembly = Assembly.LoadFile(Path.GetFullPath(NombreCompilado))
-        Dim Modulos As Type() = ensamblado.GetExportedTypes()
+        Dim tiposExportados As Type() = ensamblado.GetExportedTypes()
 
-        For Each Module1 As Type In Modulos
+        For Each tipoExportado As Type In tiposExportados
             ' First exported type whose name matches Formulario exactly, case included; it needs a
             ' public parameterless constructor and must be a UserControl.
-            If (Module1.Name = menu.Formulario) Then
-                Return Activator.CreateInstance(Module1)
+            If (tipoExportado.Name = menu.Formulario) Then
+                Return Activator.CreateInstance(tipoExportado)
             End If
         Next
 
