@@ -1,17 +1,19 @@
 ' Enumerations the controls of this library use and that were declared nowhere. Each one has the
 ' members that its consumer's own code handles (named beside it); callers use these members.
 
-''' <summary>Kind of data of a PeldenixGrilla column (ColumnaGrilla.TipoDato picks the editor and the mask).</summary>
+''' <summary>Kind of data of a PeldenixGrilla column (ColumnaGrilla.TipoDato picks the editor and the mask).
+''' The order follows the screens that give the kind as a number: 0 text, 1 number, 2 money, 3 check box,
+''' 4 date, 7 quantity (022 frmBuscarDocumentoAuxiliar, frmPerfilImpuesto, frmPopUpItemsSeleccionar).</summary>
 Public Enum TipoDatoGrilla
     Texto
     Numero
-    Booleano
     Moneda
-    Moneda4Decimales
+    Booleano
     Fecha
     FechaHora
-    Imagen
+    Moneda4Decimales
     DecimalCondicionado
+    Imagen
     Boton
     ''' <summary>A whole number: typed without decimals, shown as Numero.</summary>
     Entero
