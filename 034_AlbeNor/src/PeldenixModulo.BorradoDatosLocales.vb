@@ -51,7 +51,7 @@ Partial Public Class PeldenixModulo
         Dim IdAuditoria As Integer = 25
         Dim ResRegistrosAuditoria As BdLocalTablas
         Dim DatosConsultas As DatosSincroniza = Nothing
-        Dim FiltroDatosLista = New q(Of String)("")
+        Dim FiltroDatosLista = New RequestSincronizacion(Of String)("")
 
         Try
             ResRegistrosAuditoria = DatabaseSesion.DatabaseActual.TraerObjetoTablaPorCondicion(Of BdLocalTablas)(Function(x) x.id = IdAuditoria, "Tablas")
@@ -146,7 +146,7 @@ End Class
 ''' Request of a sync query sent to the server: the date from which changes are wanted (FechaBusca)
 ''' and the filter given when it is created.
 ''' </summary>
-Public Class q(Of T)
+Public Class RequestSincronizacion(Of T)
     Public Sub New(filtro As T)
         Me.Filtro = filtro
     End Sub
