@@ -50,11 +50,11 @@ Public Class frmCuentaAsignaAuxiliar
         Cuenta.CodTipoPT = CuentaPadre.CodTipoPT
         Cuenta.CodTipoCatPT = CuentaPadre.CodTipoCatPT
 
-        Dim TxtCodigo As String = $"{txbCuentaPadre.ValordelControl}.{txbCuentaAuxiliar.ValordelControl}"
+        Dim codigoCompleto As String = $"{txbCuentaPadre.ValordelControl}.{txbCuentaAuxiliar.ValordelControl}"
 
         ' When renaming, code, level, type and auxiliary flag come from CuentaPadre and only the
         ' name changes; when creating, the level is the parent's plus one and the type is "C".
-        Cuenta.CodCtaPto = If(CreaAuxiliar, TxtCodigo, CuentaPadre.CodCtaPto)
+        Cuenta.CodCtaPto = If(CreaAuxiliar, codigoCompleto, CuentaPadre.CodCtaPto)
         Cuenta.NivelCtaPto = If(CreaAuxiliar, CuentaPadre.NivelCtaPto + 1, CuentaPadre.NivelCtaPto)
         Cuenta.TipoCtaPto = If(CreaAuxiliar, "C", CuentaPadre.TipoCtaPto)
         Cuenta.NomCtaPto = txbNombre.ValordelControl

@@ -65,13 +65,13 @@ Partial Public Class frmPopUpAsignarValorArea
 
 
     Private Sub AgregarTotalesGrid()
-        Dim Filestring As New List(Of GridSummaryItem)
+        Dim sumasTotales As New List(Of GridSummaryItem)
 
         ' One summary item serves both grids: sum of Valor shown as currency with two decimals.
-        Filestring.Add(New GridSummaryItem With {.FieldName = "Valor", .SummaryType = DevExpress.Data.SummaryItemType.Sum, .DisplayFormat = "{0:c2}", .ShowInColumn = "Valor"})
+        sumasTotales.Add(New GridSummaryItem With {.FieldName = "Valor", .SummaryType = DevExpress.Data.SummaryItemType.Sum, .DisplayFormat = "{0:c2}", .ShowInColumn = "Valor"})
 
-        GridAreas.AgregarSumasTotalesAgrid(Filestring)
-        GridFuente.AgregarSumasTotalesAgrid(Filestring)
+        GridAreas.AgregarSumasTotalesAgrid(sumasTotales)
+        GridFuente.AgregarSumasTotalesAgrid(sumasTotales)
     End Sub
 
     Private Sub CargarValoresEnGrid()
