@@ -446,7 +446,7 @@ Public Class frmModificacionesPresupuestales
 
     Private Shared Sub MostrarCampo(campo As UIElement, columna As ColumnDefinition, visible As Boolean)
 
-        campo.Visibility = CType(If(visible, Windows.Visibility.Visible, Windows.Visibility.Collapsed), Windows.Visibility)
+        campo.Visibility = If(visible, Windows.Visibility.Visible, Windows.Visibility.Collapsed)
         ' Collapsing the element alone would leave an empty star column. A zero width lets the
         ' remaining columns share the row.
         columna.Width = If(visible, New GridLength(1, GridUnitType.Star), New GridLength(0))
