@@ -33,7 +33,7 @@ Public Class frmInformacionBaseDatos
     End Sub
 
     Private Sub BtnSalir_Click(sender As Object, e As RoutedEventArgs)
-        PeldenixVentana.Cerrar(Nothing, CType(Me, Object))
+        PeldenixVentana.Cerrar(Nothing, Me)
     End Sub
 
     Private Sub GridBaseDatos_SeleccionaItem(sender As Object, e As EventArgs)

@@ -152,7 +152,7 @@ Partial Public Class frmPrincipal
                 documentoAuditoria.IsActive = True
                 ' This is a late-bound call, so if the panel content has no MostrarPendientes
                 ' method it throws at run time and the Catch below shows the message.
-                CallByName(DirectCast(documentoAuditoria.Content, Object), "MostrarPendientes", CallType.Method, ModoAvisoAuditoria)
+                CallByName(documentoAuditoria.Content, "MostrarPendientes", CallType.Method, ModoAvisoAuditoria)
                 Return
             End If
 
