@@ -646,7 +646,7 @@ Public Class frmImportarAsistente
                             Select Case ListaActiva.FormatoEnExcel
                                 Case AlbeNor.FormatoColumna.Numero
                                     Try
-                                        Dim TempEntero As Decimal = Decimal.Parse(ValorColumna)
+                                        Dim TempDecimal As Decimal = Decimal.Parse(ValorColumna)
                                     Catch ex As Exception
                                         row.Item("ErrorValidacion") += String.Format("El dato '{0}' de la columna '{1}': {2} El Formato correcto es Número.{3} ", ValorColumna, ListaActiva.Titulo, ex.Message, vbNewLine)
                                     End Try

@@ -58,9 +58,9 @@ Public Class frmPopUpDetalleCierre
 
     Private Sub MostrarInformacion()
         ' This decides whether the header reads OK or ERROR.
-        Dim txb = IIf(DetalleSeleccionado.Exitoso, "OK", "ERROR")
+        Dim estado = IIf(DetalleSeleccionado.Exitoso, "OK", "ERROR")
         txbFecha.Text = $"Fecha Detalle : {DetalleSeleccionado.Fecha}"
-        txbNomTablaEstado.Text = $"TABLA {DetalleSeleccionado.NombreTabla} - ESTADO {txb}"
+        txbNomTablaEstado.Text = $"TABLA {DetalleSeleccionado.NombreTabla} - ESTADO {estado}"
         TxbComando.ValordelControl = DetalleSeleccionado.Comando
         TxbRespuesta.ValordelControl = DetalleSeleccionado.Respuesta
         pnlDetalles.Visibility = Visibility.Collapsed

@@ -96,8 +96,8 @@ Public Class ReportHelper
         ' nothing reads it.
         Dim anchoAutoAncho = sobranteParaAutoAncho / cantAutoAncho
 
-        ' xx is an Integer, so each addition rounds the running left offset to a whole unit.
-        Dim xx As Integer = 0
+        ' posicionIzquierda is an Integer, so each addition rounds the running left offset to a whole unit.
+        Dim posicionIzquierda As Integer = 0
         For Each col As ColumnaGrilla In cols
             Dim xrtbTitulo As New XRLabel
             Dim anchoControl As Decimal = col.AnchoOptimo
@@ -109,7 +109,7 @@ Public Class ReportHelper
             anchoControl += diferenciaAncho
 
             xrtbTitulo.Text = col.Titulo
-            xrtbTitulo.LeftF = xx
+            xrtbTitulo.LeftF = posicionIzquierda
             xrtbTitulo.WidthF = anchoControl
             xrtbTitulo.Font = New Font("Arial", 9, System.Drawing.FontStyle.Bold, GraphicsUnit.Point)
             xrtbTitulo.CanShrink = True
@@ -118,7 +118,7 @@ Public Class ReportHelper
 
 
             Dim xrTextDato As New XRLabel
-            xrTextDato.LeftF = xx
+            xrTextDato.LeftF = posicionIzquierda
             xrTextDato.WidthF = anchoControl
             ' col.Dato names the data member whose value fills this label on each row.
             xrTextDato.DataBindings.Add("Text", rptPeldenix.DataSource, col.Dato)
@@ -170,7 +170,7 @@ Public Class ReportHelper
 
             rptPeldenix.PageHeader.Controls.Add(xrtbTitulo)
             rptPeldenix.Detail.Controls.Add(xrTextDato)
-            xx += anchoControl
+            posicionIzquierda += anchoControl
         Next
 
         ' Data source priority: the caller's datos, then the grid's filtered and sorted data, then
