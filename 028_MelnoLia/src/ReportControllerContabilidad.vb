@@ -829,18 +829,18 @@ Public Class ReportControllerContabilidad
 
         ' se usa en el grupo
         Dim reportByCuenta As Boolean = String.Equals(agruparPor, "Cuenta", StringComparison.OrdinalIgnoreCase)
-        Dim tituloGrupo18 As String = If(reportByCuenta, "Cuenta", "Tercero")
-        Dim campoNombreCuenta18 As String = If(reportByCuenta, "NomCuenta", "NombreTer")
+        Dim campoGrupoExterno As String = If(reportByCuenta, "Cuenta", "Tercero")
+        Dim campoNombreGrupoExterno As String = If(reportByCuenta, "NomCuenta", "NombreTer")
 
-        Dim tituloGrupo19 As String = If(reportByCuenta, "Tercero", "Cuenta")
-        Dim campoNombreCuenta19 As String = If(reportByCuenta, "NombreTer", "NomCuenta")
+        Dim campoGrupoInterno As String = If(reportByCuenta, "Tercero", "Cuenta")
+        Dim campoNombreGrupoInterno As String = If(reportByCuenta, "NombreTer", "NomCuenta")
 
         ' The two group bands keep their names, but their fields are swapped. GrpTercero is
-        ' always the outer group and gets whichever field tituloGrupo18 names.
+        ' always the outer group and gets whichever field campoGrupoExterno names.
         reporte.GrpTercero.GroupFields.Clear()
-        reporte.GrpTercero.GroupFields.Add(New DevExpress.XtraReports.UI.GroupField(tituloGrupo18, DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending))
+        reporte.GrpTercero.GroupFields.Add(New DevExpress.XtraReports.UI.GroupField(campoGrupoExterno, DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending))
         reporte.GrpCuenta.GroupFields.Clear()
-        reporte.GrpCuenta.GroupFields.Add(New DevExpress.XtraReports.UI.GroupField(tituloGrupo19, DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending))
+        reporte.GrpCuenta.GroupFields.Add(New DevExpress.XtraReports.UI.GroupField(campoGrupoInterno, DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending))
 
         If reportByCuenta Then
 
@@ -910,7 +910,7 @@ Public Class ReportControllerContabilidad
 
         AddHandler reporte.GrpTercero.BeforePrint,
             Sub(s As Object, e As System.ComponentModel.CancelEventArgs)
-                Dim headerTercero = obtenerHeader(tituloGrupo18, campoNombreCuenta18)
+                Dim headerTercero = obtenerHeader(campoGrupoExterno, campoNombreGrupoExterno)
                 ' When the header is empty or repeats the previous one, the bookmark is
                 ' cleared rather than left as it was. Otherwise the label would keep the old
                 ' text and show up again in the bookmark tree.
@@ -929,7 +929,7 @@ Public Class ReportControllerContabilidad
 
         AddHandler reporte.GrpCuenta.BeforePrint,
             Sub(s As Object, e As System.ComponentModel.CancelEventArgs)
-                Dim headerCuenta = obtenerHeader(tituloGrupo19, campoNombreCuenta19)
+                Dim headerCuenta = obtenerHeader(campoGrupoInterno, campoNombreGrupoInterno)
                 ' Same rule as the outer group: an empty or repeated inner header gets no
                 ' bookmark.
                 If String.IsNullOrEmpty(headerCuenta) OrElse String.Equals(headerCuenta, ultimoHeaderCuenta, StringComparison.Ordinal) Then
