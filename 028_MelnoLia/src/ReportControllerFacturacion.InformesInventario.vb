@@ -24,14 +24,14 @@ Partial Public Class ReportControllerFacturacion
             report.GroupHeaderMarca.GroupFields.Clear()
             report.GroupHeaderCategoria.GroupFields.Clear()
             If agrupaOficina Then
-                Dim GFOficina2 As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Oficina", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
-                report.GroupHeaderOficina.GroupFields.Add(GFOficina2)
+                Dim GFOficina As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Oficina", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
+                report.GroupHeaderOficina.GroupFields.Add(GFOficina)
                 report.GroupHeaderOficina.Visible = True
                 report.GroupFooterOficina.Visible = True
             End If
             If agrupaBodega Then
-                Dim GFBodega2 As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Bodega", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
-                report.GroupHeaderBodega.GroupFields.Add(GFBodega2)
+                Dim GFBodega As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Bodega", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
+                report.GroupHeaderBodega.GroupFields.Add(GFBodega)
                 report.GroupHeaderBodega.Visible = True
                 report.GroupFooterBodega.Visible = True
             End If
@@ -77,14 +77,14 @@ Partial Public Class ReportControllerFacturacion
             report.GroupHeaderMarca.GroupFields.Clear()
             report.GroupHeaderCategoria.GroupFields.Clear()
             If agrupaOficina Then
-                Dim GFOficina2 As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Oficina", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
-                report.GroupHeaderOficina.GroupFields.Add(GFOficina2)
+                Dim GFOficina As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Oficina", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
+                report.GroupHeaderOficina.GroupFields.Add(GFOficina)
                 report.GroupHeaderOficina.Visible = True
                 report.GroupFooterOficina.Visible = True
             End If
             If agrupaBodega Then
-                Dim GFBodega2 As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Bodega", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
-                report.GroupHeaderBodega.GroupFields.Add(GFBodega2)
+                Dim GFBodega As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Bodega", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
+                report.GroupHeaderBodega.GroupFields.Add(GFBodega)
                 report.GroupHeaderBodega.Visible = True
                 report.GroupFooterBodega.Visible = True
             End If
@@ -273,8 +273,8 @@ Partial Public Class ReportControllerFacturacion
         End If
 
         If IncluyeAgrupacionOficina Then
-            Dim GFOficina2 As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Oficina", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
-            report.GroupHeaderBandOficina.GroupFields.Add(GFOficina2)
+            Dim GFOficina As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField("Oficina", DevExpress.XtraReports.UI.XRColumnSortOrder.Ascending)
+            report.GroupHeaderBandOficina.GroupFields.Add(GFOficina)
             report.GroupHeaderBandOficina.Visible = True
             report.GroupFooterBandOficina.Visible = True
         End If
