@@ -97,35 +97,35 @@ Public Class frmConsultaModificacionesPresupuestales
 
     Private Sub AbrirDocumentoSeleccionado()
 
-        Dim appr = TryCast(grillaDocumentos.ItemSeleccionado, DocumentoPresupuesto)
-        If appr Is Nothing Then
+        Dim documento = TryCast(grillaDocumentos.ItemSeleccionado, DocumentoPresupuesto)
+        If documento Is Nothing Then
             PeldenixMensaje.Mostrar("Seleccione el documento que desea abrir.", "Sin Documento Seleccionado", MessageBoxButton.OK, MessageBoxImage.Information)
             Exit Sub
         End If
 
         ' The type decides which form opens and the tab title. If the types failed to load, every
         ' document ends here with the error message.
-        Dim tipoDoc = ListaTipoDocumentos.FirstOrDefault(Function(t) t.IDTipoDoc = appr.IDSysTipo)
+        Dim tipoDoc = ListaTipoDocumentos.FirstOrDefault(Function(t) t.IDTipoDoc = documento.IDSysTipo)
         If tipoDoc Is Nothing Then
-            PeldenixMensaje.Mostrar($"El tipo de documento {appr.IDSysTipo} no está parametrizado, así que el documento no se puede abrir.", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar($"El tipo de documento {documento.IDSysTipo} no está parametrizado, así que el documento no se puede abrir.", "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Sub
         End If
 
-        Dim titulotab = $"{tipoDoc.NombreTipoMov} No. {appr.NumeroDocumentoVigencia}"
+        Dim titulotab = $"{tipoDoc.NombreTipoMov} No. {documento.NumeroDocumentoVigencia}"
         Dim frm As UserControl
         Dim formuuid As String
         ' Only the code "TR", in any letter case, opens the transfer form. Every other code opens
         ' the modifications form.
         If String.Equals(tipoDoc.CodigoTipoMov, CodigoTrasladoPresupuestal, StringComparison.OrdinalIgnoreCase) Then
             formuuid = NameOf(frmTrasladoPresupuestal)
-            frm = New frmTrasladoPresupuestal With {.DocumentoACargar = appr}
+            frm = New frmTrasladoPresupuestal With {.DocumentoACargar = documento}
         Else
             formuuid = NameOf(frmModificacionesPresupuestales)
-            frm = New frmModificacionesPresupuestales With {.DocumentoACargar = appr}
+            frm = New frmModificacionesPresupuestales With {.DocumentoACargar = documento}
         End If
 
         'Hack para que abra en tab de acuerdo al codigo de uuid del formulario
-        Dim sMenu As New PeldenixMenu With {.Formulario = formuuid, .Titulo = titulotab, .Parametro = tipoDoc.CodigoTipoMov, .CodInstanciaActual = appr.IdDocumento.ToString, .Base64Icon = IconoModificaDocumento}
+        Dim sMenu As New PeldenixMenu With {.Formulario = formuuid, .Titulo = titulotab, .Parametro = tipoDoc.CodigoTipoMov, .CodInstanciaActual = documento.IdDocumento.ToString, .Base64Icon = IconoModificaDocumento}
 
         ' The tab icon is resized to 20x20. The menu entry carries the form name, the type code
         ' and the document id.

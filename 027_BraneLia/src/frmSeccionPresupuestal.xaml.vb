@@ -61,26 +61,26 @@ Public Class frmSeccionPresupuestal
 #End Region
 
     Private Sub BtnAgregarLista_Click(sender As Object, e As System.Windows.RoutedEventArgs)
-        Dim removedor As List(Of SeccionPresupuestal)
-        removedor = Me.gridSeccionPresupuestal.Datos
+        Dim secciones As List(Of SeccionPresupuestal)
+        secciones = Me.gridSeccionPresupuestal.Datos
 
         ' This checks the enabled rows. If no row is enabled, a warning is shown and the dialog
         ' stays open.
-        If Not IsNothing(removedor) AndAlso Not removedor.Any(Function(s) s.Habilitado) Then
+        If Not IsNothing(secciones) AndAlso Not secciones.Any(Function(s) s.Habilitado) Then
             PeldenixMensaje.Mostrar("No se ha seleccionado ningun item de la lista", "Mensaje", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
         Else
 
             'Filtramos los campos
-            removedor = removedor.Where(Function(s) s.Habilitado).ToList()
+            secciones = secciones.Where(Function(s) s.Habilitado).ToList()
             ' ToList copies references, so the blank descriptions are overwritten on the section
             ' objects themselves.
-            For Each seccion In removedor
+            For Each seccion In secciones
                 If String.IsNullOrWhiteSpace(seccion.DescripcionSeccion) Then
                     seccion.DescripcionSeccion = seccion.Descripcion
                 End If
             Next
 
-            PeldenixVentana.Cerrar(removedor, Me)
+            PeldenixVentana.Cerrar(secciones, Me)
         End If
     End Sub
 

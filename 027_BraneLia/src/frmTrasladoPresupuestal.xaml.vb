@@ -564,10 +564,10 @@ Public Class frmTrasladoPresupuestal
         End If
 
         'No repetir la misma fila de origen/destino/fuente
-        Dim vTemp As New ParTraslado With {.CtaPtoOrigen = vCuentaOrigen.CodCtaPto, .AreaOrigen = vAreaOrigen.Id, .CtaPtoDestino = vCuentaDestino.CodCtaPto, .AreaDestino = vAreaDestino.Id, .FuentePto = txbFuente.ValordelControl}
+        Dim vParDigitado As New ParTraslado With {.CtaPtoOrigen = vCuentaOrigen.CodCtaPto, .AreaOrigen = vAreaOrigen.Id, .CtaPtoDestino = vCuentaDestino.CodCtaPto, .AreaDestino = vAreaDestino.Id, .FuentePto = txbFuente.ValordelControl}
         ' The edited line is excluded so it does not collide with itself. The probe carries no
         ' Valor, so lines are told apart by origin, destination and source only.
-        Dim vDuplicado = ListaPares.FirstOrDefault(Function(p) Not p.Equals(ParActual) AndAlso p.MismaPareja(vTemp))
+        Dim vDuplicado = ListaPares.FirstOrDefault(Function(p) Not p.Equals(ParActual) AndAlso p.MismaPareja(vParDigitado))
         If Not vDuplicado Is Nothing Then
             txbRubroDestino.TieneErrorControl = True
             vFaltantes.Add($"Ya está la línea {vDuplicado.Par} con el mismo origen, destino y fuente")
