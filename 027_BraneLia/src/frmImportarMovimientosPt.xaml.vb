@@ -104,14 +104,14 @@ Public Class frmImportarMovimientosPt
     End Sub
 
     Private Sub SeleccionarArchivo()
-        Dim msg As New frmImportarAsistente With {
+        Dim frmImportar As New frmImportarAsistente With {
             .NombreTipoObjeto = "Movimientos Presupuestales",
             .PermiteOrdenarColumnas = True,
             .PermiteAgrupamiento = True
         }
         ' The handler is attached before the dialog is shown, so confirming the import runs the
         ' validation below.
-        AddHandler msg.ConfirmaImportacion, AddressOf FrmImportar_ConfirmaImportacion
+        AddHandler frmImportar.ConfirmaImportacion, AddressOf FrmImportar_ConfirmaImportacion
         Dim col As New ListaColumnaGrilla
         ' The account, source and area columns are required in the file. The two value columns are
         ' optional.
@@ -128,8 +128,8 @@ Public Class frmImportarMovimientosPt
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
         col.Add(New ColumnaGrilla With {.Dato = "ValorC", .Titulo = "ValorC", .TipoDato = TipoDatoGrilla.Moneda,
             .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right, .Ancho = 120})
-        msg.ListaColumnas = col
-        PeldenixVentana.Mostrar(msg, "Importar Movimientos Presupuestales", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
+        frmImportar.ListaColumnas = col
+        PeldenixVentana.Mostrar(frmImportar, "Importar Movimientos Presupuestales", Me, 0, 0, False, False, 0, SizeToContent.Manual, 0D, 0D, 0D)
     End Sub
 
     Private Sub FrmImportar_ConfirmaImportacion(sender As Object, e As ImportacionEventArgs)
