@@ -112,37 +112,37 @@ Partial Public Class frmTerceroReg
         ' and form 1 the legal-person ones, and the two forms number their location fields
         ' differently (8/9/10 on form 1). A missing entry or a blank value falls back to the fixed
         ' codes below, and the municipality fields fall back to empty.
-        Dim a As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 0 And v.Formulario = 0)  'General Tipo de identificacion
-        Dim b As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 7 And v.Formulario = 0)  'General Pais de expedición
-        Dim c As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 8 And v.Formulario = 0)  'General Departamento expedición
-        Dim d As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 9 And v.Formulario = 0)  'General Ciudad expedición
-        Dim e As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 11 And v.Formulario = 0) 'General Pais nacimiento
-        Dim f As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 12 And v.Formulario = 0) 'General Departamento nacimiento
-        Dim g As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 13 And v.Formulario = 0) 'General Ciudad Nacimiento
-        Dim i As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 17 And v.Formulario = 0) 'General Pais Residencia
-        Dim m As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 18 And v.Formulario = 0) 'General Departamento Residencia
-        Dim n As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 19 And v.Formulario = 0) 'General Ciudad Residencia 
+        Dim predTipoIdentificacion As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 0 And v.Formulario = 0)  'General Tipo de identificacion
+        Dim predPaisExpDocumento As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 7 And v.Formulario = 0)  'General Pais de expedición
+        Dim predDepartamento As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 8 And v.Formulario = 0)  'General Departamento expedición
+        Dim predMunicipio As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 9 And v.Formulario = 0)  'General Ciudad expedición
+        Dim predPaisNacimiento As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 11 And v.Formulario = 0) 'General Pais nacimiento
+        Dim predDepNacimiento As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 12 And v.Formulario = 0) 'General Departamento nacimiento
+        Dim predMunNacimiento As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 13 And v.Formulario = 0) 'General Ciudad Nacimiento
+        Dim predPaisResidencia As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 17 And v.Formulario = 0) 'General Pais Residencia
+        Dim predDepResidencia As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 18 And v.Formulario = 0) 'General Departamento Residencia
+        Dim predMunResidencia As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 19 And v.Formulario = 0) 'General Ciudad Residencia 
 
-        Dim o As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 8 And v.Formulario = 1)
-        Dim p As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 9 And v.Formulario = 1)
-        Dim r As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 10 And v.Formulario = 1)
+        Dim predPaisJuridica As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 8 And v.Formulario = 1)
+        Dim predDepJuridica As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 9 And v.Formulario = 1)
+        Dim predMunJuridica As ValoresPredeterminados = ListaValoresPredeterminados.Find(Function(v) v.CampoInd = 10 And v.Formulario = 1)
 
         'Persona Natural 
-        txbTipoIdentificacion.ValordelControl = If(IsNothing(a) OrElse String.IsNullOrWhiteSpace(a.Valor), Nothing, a.Valor)
-        txbPaisExpDocumento.ValordelControl = If(IsNothing(b) OrElse String.IsNullOrWhiteSpace(b.Valor), 169, b.Valor)
-        txbDepartamento.ValordelControl = If(IsNothing(c) OrElse String.IsNullOrWhiteSpace(c.Valor), 18, c.Valor)
-        txbMunicipio.ValordelControl = If(IsNothing(d) OrElse String.IsNullOrWhiteSpace(d.Valor), Nothing, d.Valor)
-        txbPaisNacimiento.ValordelControl = If(IsNothing(e) OrElse String.IsNullOrWhiteSpace(e.Valor), 169, e.Valor)
-        txbDepNacimiento.ValordelControl = If(IsNothing(f) OrElse String.IsNullOrWhiteSpace(f.Valor), 18, f.Valor)
-        txbMunNacimiento.ValordelControl = If(IsNothing(g) OrElse String.IsNullOrWhiteSpace(g.Valor), Nothing, g.Valor)
-        txbPaisResidencia.ValordelControl = If(IsNothing(i) OrElse String.IsNullOrWhiteSpace(i.Valor), 169, i.Valor)
-        txbDepResidencia.ValordelControl = If(IsNothing(m) OrElse String.IsNullOrWhiteSpace(m.Valor), 18, m.Valor)
-        txbMunResidencia.ValordelControl = If(IsNothing(n) OrElse String.IsNullOrWhiteSpace(n.Valor), Nothing, n.Valor)
+        txbTipoIdentificacion.ValordelControl = If(IsNothing(predTipoIdentificacion) OrElse String.IsNullOrWhiteSpace(predTipoIdentificacion.Valor), Nothing, predTipoIdentificacion.Valor)
+        txbPaisExpDocumento.ValordelControl = If(IsNothing(predPaisExpDocumento) OrElse String.IsNullOrWhiteSpace(predPaisExpDocumento.Valor), 169, predPaisExpDocumento.Valor)
+        txbDepartamento.ValordelControl = If(IsNothing(predDepartamento) OrElse String.IsNullOrWhiteSpace(predDepartamento.Valor), 18, predDepartamento.Valor)
+        txbMunicipio.ValordelControl = If(IsNothing(predMunicipio) OrElse String.IsNullOrWhiteSpace(predMunicipio.Valor), Nothing, predMunicipio.Valor)
+        txbPaisNacimiento.ValordelControl = If(IsNothing(predPaisNacimiento) OrElse String.IsNullOrWhiteSpace(predPaisNacimiento.Valor), 169, predPaisNacimiento.Valor)
+        txbDepNacimiento.ValordelControl = If(IsNothing(predDepNacimiento) OrElse String.IsNullOrWhiteSpace(predDepNacimiento.Valor), 18, predDepNacimiento.Valor)
+        txbMunNacimiento.ValordelControl = If(IsNothing(predMunNacimiento) OrElse String.IsNullOrWhiteSpace(predMunNacimiento.Valor), Nothing, predMunNacimiento.Valor)
+        txbPaisResidencia.ValordelControl = If(IsNothing(predPaisResidencia) OrElse String.IsNullOrWhiteSpace(predPaisResidencia.Valor), 169, predPaisResidencia.Valor)
+        txbDepResidencia.ValordelControl = If(IsNothing(predDepResidencia) OrElse String.IsNullOrWhiteSpace(predDepResidencia.Valor), 18, predDepResidencia.Valor)
+        txbMunResidencia.ValordelControl = If(IsNothing(predMunResidencia) OrElse String.IsNullOrWhiteSpace(predMunResidencia.Valor), Nothing, predMunResidencia.Valor)
 
         'Persona Juridica
-        txbPaisJuridica.ValordelControl = If(IsNothing(o) OrElse String.IsNullOrWhiteSpace(o.Valor), 169, o.Valor)
-        txbDepJuridica.ValordelControl = If(IsNothing(p) OrElse String.IsNullOrWhiteSpace(p.Valor), 18, p.Valor)
-        txbMunJuridica.ValordelControl = If(IsNothing(r) OrElse String.IsNullOrWhiteSpace(r.Valor), Nothing, r.Valor)
+        txbPaisJuridica.ValordelControl = If(IsNothing(predPaisJuridica) OrElse String.IsNullOrWhiteSpace(predPaisJuridica.Valor), 169, predPaisJuridica.Valor)
+        txbDepJuridica.ValordelControl = If(IsNothing(predDepJuridica) OrElse String.IsNullOrWhiteSpace(predDepJuridica.Valor), 18, predDepJuridica.Valor)
+        txbMunJuridica.ValordelControl = If(IsNothing(predMunJuridica) OrElse String.IsNullOrWhiteSpace(predMunJuridica.Valor), Nothing, predMunJuridica.Valor)
 
         'Datos del proveedor
         txbClasificacion.ValordelControl = 3
