@@ -39,20 +39,20 @@ Public Class frmBuscarDocumentoAuxiliar
 
         'Agrega las columnas que se desean mostrar en la grilla
         Dim Columnas As ListaColumnaGrilla = New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Secuencial", .Titulo = "Secuencial", .TipoDato = 1, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Items", .Titulo = "Items", .TipoDato = 1, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Num Orden", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = 4, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Cliente", .TipoDato = 1, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Cliente", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor Total", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Anulado", .Titulo = "Anulado", .TipoDato = 3, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Secuencial", .Titulo = "Secuencial", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Items", .Titulo = "Items", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .Visible = False})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Num Orden", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Cliente", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Cliente", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Anulado", .Titulo = "Anulado", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
         'Columnas adicionales para clientes
         If EsCliente = 1 Then
             ' These columns apply only when EsCliente is 1.
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Facturado", .Titulo = "Fact", .TipoDato = 3, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Vendedor", .Titulo = "Vendedor", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Facturado", .Titulo = "Fact", .TipoDato = TipoDatoGrilla.Booleano, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Vendedor", .Titulo = "Vendedor", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         End If
 
         gridDocumentos.Columnas = Columnas
@@ -63,13 +63,13 @@ Public Class frmBuscarDocumentoAuxiliar
 
         'Agrega las columnas que se desean mostrar en la grilla
         Dim Columnas As ListaColumnaGrilla = New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = 4, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "TerceroEstablecimiento", .Titulo = "Establecimiento", .TipoDato = 1, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = 1, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NumContrato", .Titulo = "Contrato", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Documento", .Titulo = "Documento", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "TerceroEstablecimiento", .Titulo = "Establecimiento", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Tercero", .Titulo = "Tercero", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NumContrato", .Titulo = "Contrato", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Total", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridDocumentos.Columnas = Columnas
         gridDocumentos.grid.SortBy("Documento")
@@ -79,12 +79,12 @@ Public Class frmBuscarDocumentoAuxiliar
 
         'Agrega las columnas que se desean mostrar en la grilla
         Dim Columnas As ListaColumnaGrilla = New ListaColumnaGrilla
-        Columnas.Add(New ColumnaGrilla With {.Dato = "TipoComp", .Titulo = "Comp", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "SecComp", .Titulo = "Num", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Cliente", .Titulo = "Nit Cliente", .TipoDato = 1, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "NombreCliente", .Titulo = "Nombre", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = 4, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "TipoComp", .Titulo = "Comp", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "SecComp", .Titulo = "Num", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Cliente", .Titulo = "Nit Cliente", .TipoDato = TipoDatoGrilla.Numero, .FormatoDato = "N0", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "NombreCliente", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "Fecha", .Titulo = "Fecha", .TipoDato = TipoDatoGrilla.Fecha, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        Columnas.Add(New ColumnaGrilla With {.Dato = "ValorTotal", .Titulo = "Valor Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
 
         gridDocumentos.Columnas = Columnas
         gridDocumentos.grid.SortBy("Fecha")

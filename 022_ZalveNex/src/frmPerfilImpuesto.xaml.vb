@@ -31,19 +31,19 @@ Public Class frmPerfilImpuesto
 
    Private Sub CargarGrillaPerfilImpuesto()
       Dim Columnas As New ListaColumnaGrilla
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .Alineacion = HorizontalAlignment.Center})
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .AutoAncho = True})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
       gridPerfilImpuesto.Columnas = Columnas
    End Sub
 
    Private Sub CargarGrillaPerfilImpuestoConfig()
       Dim Columnas As New ListaColumnaGrilla
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Secuencia", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .Alineacion = HorizontalAlignment.Center})
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ClaseNombre", .Titulo = "Clase Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0})
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CodigoTipoImpuesto", .Titulo = "Tipo Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0})
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NombreImpuesto", .Titulo = "Nombre Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .AutoAncho = True})
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porcentaje", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .TipoDato = 0})
-      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "TipoProductoNombre", .Titulo = "Tipo Producto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Secuencia", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "ClaseNombre", .Titulo = "Clase Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "CodigoTipoImpuesto", .Titulo = "Tipo Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "NombreImpuesto", .Titulo = "Nombre Impuesto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "Porcentaje", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+      Columnas.Add(New AlbeNor.ColumnaGrilla With {.Dato = "TipoProductoNombre", .Titulo = "Tipo Producto", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
       gridPerfilImpConfig.Columnas = Columnas
    End Sub
 
@@ -109,9 +109,9 @@ Public Class frmPerfilImpuesto
 
 
             Dim Columnas As New ListaColumnaGrilla
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .TipoDato = 0})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "NombreConcepto", .Titulo = "Descripción", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .AutoAncho = True})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "% Ret.", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Codigo", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "NombreConcepto", .Titulo = "Descripción", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "Porcentaje", .Titulo = "% Ret.", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
             txbTipoImpuesto.ColumnasBusqueda = Columnas
 
             txbTipoImpuesto.PropiedadValor = "Codigo"
@@ -125,12 +125,12 @@ Public Class frmPerfilImpuesto
 
          ElseIf clase = "I" Then
             Dim Columnas As New ListaColumnaGrilla
-            Columnas.Add(New ColumnaGrilla With {.Dato = "CodIva", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .TipoDato = 0})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "NomIva", .Titulo = "Nombre Iva", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .AutoAncho = True})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "PorceVentas", .Titulo = "Porc. Venta", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .Alineacion = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "PorceIva", .Titulo = "Porc. Compra", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .Alineacion = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "ClaseImp", .Titulo = "Clase Imp.", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .Alineacion = HorizontalAlignment.Center})
-            Columnas.Add(New ColumnaGrilla With {.Dato = "ClaseDIAN", .Titulo = "Clase DIAN", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = 0, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "CodIva", .Titulo = "Codigo", .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "NomIva", .Titulo = "Nombre Iva", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "PorceVentas", .Titulo = "Porc. Venta", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "PorceIva", .Titulo = "Porc. Compra", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "ClaseImp", .Titulo = "Clase Imp.", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
+            Columnas.Add(New ColumnaGrilla With {.Dato = "ClaseDIAN", .Titulo = "Clase DIAN", .AlineacionHeader = HorizontalAlignment.Center, .TipoDato = TipoDatoGrilla.Texto, .Alineacion = HorizontalAlignment.Center})
             txbTipoImpuesto.ColumnasBusqueda = Columnas
 
             txbTipoImpuesto.PropiedadValor = "CodIva"

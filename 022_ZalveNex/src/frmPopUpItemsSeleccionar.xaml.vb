@@ -25,31 +25,31 @@ Public Class frmPopUpItemsSeleccionar
         Dim Listca As ListaColumnaGrilla
 
         Dim DefinicionColumnas As New ListaColumnaGrilla
-        DefinicionColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = 1, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        DefinicionColumnas.Add(New ColumnaGrilla With {.Dato = "Item", .Titulo = "Item", .TipoDato = TipoDatoGrilla.Numero, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
 
-        DefinicionColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bod", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-        DefinicionColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        DefinicionColumnas.Add(New ColumnaGrilla With {.Dato = "Bodega", .Titulo = "Bod", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+        DefinicionColumnas.Add(New ColumnaGrilla With {.Dato = "Producto", .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
         ' Listca is the same list as DefinicionColumnas, not a copy. Every Add below changes the
         ' list that is later given to both grids.
         Listca = DefinicionColumnas
 
         ' Quotation lines use different property names, so they get their own column set.
         If TipoDocumento = "Cotizacion" Then
-            Listca.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-            Listca.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cant", .TipoDato = 7, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            Listca.Add(New ColumnaGrilla With {.Dato = "DescPresenta", .Titulo = "Presentacion", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            Listca.Add(New ColumnaGrilla With {.Dato = "ValorUnidad", .Titulo = "Valor", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            Listca.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Imp", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Listca.Add(New ColumnaGrilla With {.Dato = "Nombre", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+            Listca.Add(New ColumnaGrilla With {.Dato = "CantidadPresentacion", .Titulo = "Cant", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Listca.Add(New ColumnaGrilla With {.Dato = "DescPresenta", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Listca.Add(New ColumnaGrilla With {.Dato = "ValorUnidad", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Listca.Add(New ColumnaGrilla With {.Dato = "ValorIva", .Titulo = "Valor Imp", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         Else
-            Listca.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Nombre Producto", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
-            Listca.Add(New ColumnaGrilla With {.Dato = "CantPres", .Titulo = "Cant", .TipoDato = 7, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            Listca.Add(New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Presentacion", .TipoDato = 0, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
-            Listca.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-            Listca.Add(New ColumnaGrilla With {.Dato = "ValIva", .Titulo = "Valor Imp", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Listca.Add(New ColumnaGrilla With {.Dato = "Descripcion", .Titulo = "Nombre Producto", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .AutoAncho = True})
+            Listca.Add(New ColumnaGrilla With {.Dato = "CantPres", .Titulo = "Cant", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Listca.Add(New ColumnaGrilla With {.Dato = "Presenta", .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Texto, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center})
+            Listca.Add(New ColumnaGrilla With {.Dato = "Valor", .Titulo = "Valor", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+            Listca.Add(New ColumnaGrilla With {.Dato = "ValIva", .Titulo = "Valor Imp", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         End If
         ' The non-base value column appears only for supplier orders.
-        If TipoDocumento = "Orden" And EsCliente = 0 Then Listca.Add(New ColumnaGrilla With {.Dato = "VrNoBase", .Titulo = "Valor No Base", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
-        Listca.Add(New ColumnaGrilla With {.Dato = "ValorTotalFinal", .Titulo = "Total", .TipoDato = 2, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        If TipoDocumento = "Orden" And EsCliente = 0 Then Listca.Add(New ColumnaGrilla With {.Dato = "VrNoBase", .Titulo = "Valor No Base", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
+        Listca.Add(New ColumnaGrilla With {.Dato = "ValorTotalFinal", .Titulo = "Total", .TipoDato = TipoDatoGrilla.Moneda, .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Right})
         gridItemsCompra.Columnas = Listca
 
         If TipoDocumento = "Orden" And EsCliente = 0 Then
