@@ -101,8 +101,8 @@ Partial Public Class ctrlMovimientoItem
             MovimientoActual = CType(movimiento, MovimientoInventario)
         ElseIf TipoItem = TipoMovimientoItem.OrdenItem Then
             ' Orders of type "VE" are converted with "C", all others with "D".
-            Dim neu = IIf(TipoDoc = "VE", "C", "D")
-            MovimientoActual = CType(movimiento, OrdenDetalle).ToMovimientoInv(neu)
+            Dim tipoDC = IIf(TipoDoc = "VE", "C", "D")
+            MovimientoActual = CType(movimiento, OrdenDetalle).ToMovimientoInv(tipoDC)
         ElseIf TipoItem = TipoMovimientoItem.RemisionItem Then
             MovimientoActual = CType(movimiento, RemisionDetalle).ToMovimientoInv()
         ElseIf TipoItem = TipoMovimientoItem.CotizacionItem Then

@@ -44,9 +44,9 @@ Public Class frmAforoDatosPaquete
     End Sub
 
     Private Function GetDatosPaquete() As AforoDetalle
-        Dim sr = CType(cbxEmpaque.SelectedItem, BelneLio.Catalogo)
-        PaqueteActual.Empaque = CInt(sr.Codigo)
-        PaqueteActual.Presentacion = CultureInfo.CurrentCulture.TextInfo.ToTitleCase(sr.Valor)
+        Dim empaque = CType(cbxEmpaque.SelectedItem, BelneLio.Catalogo)
+        PaqueteActual.Empaque = CInt(empaque.Codigo)
+        PaqueteActual.Presentacion = CultureInfo.CurrentCulture.TextInfo.ToTitleCase(empaque.Valor)
         PaqueteActual.Descripcion = CStr(txbDescripcion.ValordelControl)
         PaqueteActual.Cantidad = CInt(txbCantidad.ValordelControl)
         PaqueteActual.Peso = CDec(txbPeso.ValordelControl)

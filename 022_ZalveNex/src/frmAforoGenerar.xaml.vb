@@ -158,13 +158,13 @@ Public Class frmAforoGenerar
     Private Sub CardPaquete_Click(sender As Object, e As RoutedEventArgs)
         Dim Paquete = CType(e.OriginalSource.DataContext, AforoDetalle)
         ' The dialog is opened larger when the package already has products to list.
-        Dim h1 = IIf(Paquete.ListaProductos.Count > 0, 500, 100)
-        Dim h2 = IIf(Paquete.ListaProductos.Count > 0, 800, 500)
+        Dim alto = IIf(Paquete.ListaProductos.Count > 0, 500, 100)
+        Dim ancho = IIf(Paquete.ListaProductos.Count > 0, 800, 500)
 
         Dim frm As New frmAforoDatosPaquete With {
             .PaqueteActual = Paquete
         }
-        Dim Resp = PeldenixVentana.Mostrar(frm, "Datos del Paquete", Me, h1, h2, False, False, 0, SizeToContent.Manual)
+        Dim Resp = PeldenixVentana.Mostrar(frm, "Datos del Paquete", Me, alto, ancho, False, False, 0, SizeToContent.Manual)
 
         If Not IsNothing(Resp) Then
             Paquete = CType(Resp, AforoDetalle)
@@ -423,16 +423,16 @@ Public Class frmAforoGenerar
     End Sub
 
     Private Async Function Guardar() As Task(Of Boolean)
-        Dim gen As Boolean
+        Dim hayError As Boolean
 
         ' A client is required. Without one, the error flag is shown and nothing is sent.
         If String.IsNullOrWhiteSpace(txbTercero.ValordelControl) Then
             txbTercero.TieneErrorControl = True
 
-            gen = True
+            hayError = True
         End If
 
-        If Not gen Then
+        If Not hayError Then
             ' A manifest without packages is rejected before any call to the service.
             If ListaPaquetes.Count > 0 Then
                 Dim Aforo = GetAforo()
