@@ -584,11 +584,11 @@ Public Class frmPopUpSerialesLotes
 
         ' Lots now in the available grid that were not there at load were taken off the movement
         ' ("D"). Lots newly in the selected grid are assigned to it ("C").
-        Dim Lote_DevC1 = ListaLotesEliminar.Except(listaLoteOriginal)
-        Dim Lote_DevD1 = ListaLotesAgregar.Except(listaLoteMovOriginal)
+        Dim lotesQuitados = ListaLotesEliminar.Except(listaLoteOriginal)
+        Dim lotesAsignados = ListaLotesAgregar.Except(listaLoteMovOriginal)
 
 
-        For Each lot As ProductoBodegaLote In Lote_DevC1
+        For Each lot As ProductoBodegaLote In lotesQuitados
             Dim sc As New LoteModificado
             sc.EntraSale = "D"
             sc.Lote = lot
@@ -597,7 +597,7 @@ Public Class frmPopUpSerialesLotes
             ListaSerialesEntraSale.Add(sc)
         Next
 
-        For Each lot As ProductoBodegaLote In Lote_DevD1
+        For Each lot As ProductoBodegaLote In lotesAsignados
             Dim sc As New LoteModificado
             sc.EntraSale = "C"
             sc.Lote = lot
