@@ -25,7 +25,7 @@ Partial Public Class ctrlMovimientoItem
 
             ' Only tax classes 2 and 3 are copied back. Percentage taxes store their factor and
             ' fixed-amount taxes store their value.
-            For Each item In impuestos.Where(Function(x) x.CodigoClaseImpuesto = 2 Or x.CodigoClaseImpuesto = 3)
+            For Each item In impuestos.Where(Function(x) x.CodigoClaseImpuesto = 2 Or x.CodigoClaseImpuesto = EnumClaseImpuesto.Retencion)
                 Dim ConfigImpProd As New ProductoImpuestosConfig
                 ConfigImpProd.CodProducto = MovimientoActual.DatosProducto.Codigo
                 ConfigImpProd.CodTipoIva = item.CodigoImpuesto
