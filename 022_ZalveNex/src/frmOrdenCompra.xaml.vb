@@ -505,7 +505,7 @@ Public Class frmOrdenCompra
     Private Sub txbTercero_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)
         If Not IsNothing(txbTercero.ItemSeleccionado) Then
             pnlMovimiento.Tercero = GetTerceroSeleccionado()
-            Dim dadt = txbTercero.ValordelControl
+            Dim codigoTercero = txbTercero.ValordelControl
         End If
     End Sub
 

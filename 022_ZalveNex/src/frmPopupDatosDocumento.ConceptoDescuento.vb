@@ -44,8 +44,8 @@ Partial Public Class frmPopupDatosDocumento
 
                     ' CO and DC documents match concepts whose Aplica is 0; every other type
                     ' matches 1.
-                    Dim PontenciaTipoFactura As Integer = If(DocumentoActual.TipoDocumento = "CO" OrElse DocumentoActual.TipoDocumento = "DC", 0, 1)
-                    txbConceptoRetencion.ListaDatos = ListaRetencionConceptos.Where(Function(a) a.CuentaContable = Concepto.Cuenta And a.Aplica = PontenciaTipoFactura).ToList
+                    Dim codigoAplica As Integer = If(DocumentoActual.TipoDocumento = "CO" OrElse DocumentoActual.TipoDocumento = "DC", 0, 1)
+                    txbConceptoRetencion.ListaDatos = ListaRetencionConceptos.Where(Function(a) a.CuentaContable = Concepto.Cuenta And a.Aplica = codigoAplica).ToList
                     txbBaseRetencion.ValordelControl = DocumentoActual.Valor
                     HabilitarControlesTabDescuentos(cta)
 
