@@ -347,24 +347,24 @@ Public Class frmInformeDiarioCompras : Inherits System.Windows.Controls.UserCont
             Dim ConsultaFormasPago = Await Task.Run(Function() ApiFacturacion.GetResumenFormaPago(FechaInicial, FechaFinal, "CO", Oficina.Codigo, 0, Nothing, False, Nothing))
             Dim ConsultaConsecutivosDocumentoPorTipo = Await Task.Run(Function() ApiFacturacion.GetConsecutivosDocumentoPorTipo(FechaInicial, FechaFinal, "CO", Oficina.Codigo, 0, Nothing))
             Dim ConsultaResumenVentasPorPC = Await Task.Run(Function() ApiFacturacion.GetResumenVentasPorPC(FechaInicial, FechaFinal, "CO", Oficina.Codigo, 0, Nothing))
-            Dim ConsultaResumenDiarioVentas = Await Task.Run(Function() ApiFacturacion.GetResumenDiarioCompras(FechaInicial, FechaFinal, Oficina.Codigo))
+            Dim ConsultaResumenDiarioCompras = Await Task.Run(Function() ApiFacturacion.GetResumenDiarioCompras(FechaInicial, FechaFinal, Oficina.Codigo))
             PeldenixCargando.RemoveCargando(Me)
 
             If ConsultaFormasPago.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaFormasPago.Item1.DetalleTexto, "Error cargando Formas de Pago", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
             If ConsultaConsecutivosDocumentoPorTipo.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaConsecutivosDocumentoPorTipo.Item1.DetalleTexto, "Error cargando Consecutivos", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
             If ConsultaResumenVentasPorPC.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaResumenVentasPorPC.Item1.DetalleTexto, "Error cargando Resumen por PC", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
-            If ConsultaResumenDiarioVentas.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaResumenDiarioVentas.Item1.DetalleTexto, "Error cargando Resumen Diario", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
+            If ConsultaResumenDiarioCompras.Item1.Resultado <> ApiEstado.OK Then PeldenixMensaje.Mostrar(ConsultaResumenDiarioCompras.Item1.DetalleTexto, "Error cargando Resumen Diario", System.Windows.MessageBoxButton.OK, MessageBoxImage.Error) : Return
 
             ' Only the data part of each result is passed on to the report.
             Dim ObjFormasPago = ConsultaFormasPago.Item2
             Dim ObjConsecutivosObjs = ConsultaConsecutivosDocumentoPorTipo.Item2
             Dim ObjResumenVentas = ConsultaResumenVentasPorPC.Item2
-            Dim ObjResumenDiarioVentas = ConsultaResumenDiarioVentas.Item2
+            Dim ObjResumenDiarioCompras = ConsultaResumenDiarioCompras.Item2
 
             ' A second overlay covers the report build, which runs off the UI thread. The preview
             ' is then opened on the UI thread.
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión de los movimientos...")
-            Dim rptResumen = Await Task.Run(Function() ReportControllerFacturacion.GetRptInformeDiarioCompras(Parametros.GetReportSesion, Me.InformeDiarioCompras, FechaInicial, FechaFinal, Oficina.Nombre, ObjFormasPago, ObjResumenVentas, ObjConsecutivosObjs, ObjResumenDiarioVentas))
+            Dim rptResumen = Await Task.Run(Function() ReportControllerFacturacion.GetRptInformeDiarioCompras(Parametros.GetReportSesion, Me.InformeDiarioCompras, FechaInicial, FechaFinal, Oficina.Nombre, ObjFormasPago, ObjResumenVentas, ObjConsecutivosObjs, ObjResumenDiarioCompras))
             PeldenixCargando.RemoveCargando(Me)
             PeldenixRptVisualizar.PrevisualizarReporte(rptResumen, Nothing, True)
         End If
