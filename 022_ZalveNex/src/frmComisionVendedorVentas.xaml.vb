@@ -212,15 +212,15 @@ Public Class frmComisionVendedorVentas
     End Function
 
     Private Async Function CargarVendedores() As Task(Of Boolean)
-        Dim resRen = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, Nothing, 0, 0, 0, False))
-        If resRen.Item1.Resultado = ApiEstado.OK Then
+        Dim resVend = Await Task.Run(Function() ApiFacturacion.GetVendedores(0, Nothing, 0, 0, 0, False))
+        If resVend.Item1.Resultado = ApiEstado.OK Then
             ' Replacing this list also changes the defaults that Enter fills into the vendor
             ' fields.
-            ListaVendedores = resRen.Item2
+            ListaVendedores = resVend.Item2
             Me.txbVendedorDesde.ListaDatos = ListaVendedores
             Me.txbVendedorHasta.ListaDatos = ListaVendedores
         Else
-            PeldenixMensaje.Mostrar(resRen.Item1.DetalleTexto,
+            PeldenixMensaje.Mostrar(resVend.Item1.DetalleTexto,
                                  "Error Cargando Vendedores",
                                  MessageBoxButton.OK, MessageBoxImage.Error)
         End If

@@ -437,8 +437,8 @@ Partial Public Class frmFacturacionVentas
             Dim decValorADevolver = DocumentoActual.ValorTotal
 
             'info de las devoluciones hechas
-            Dim v = ApiFacturacion.GetDocConDevolucion(DocumentoDevolver.Secuencial)
-            ListaDocDevueltos = v.Item2
+            Dim devolucionesAnteriores = ApiFacturacion.GetDocConDevolucion(DocumentoDevolver.Secuencial)
+            ListaDocDevueltos = devolucionesAnteriores.Item2
 
             'validar la cantidad de devoluciones anteriores que se han hecho de este doc
             If ListaDocDevueltos.Count > 0 Then
@@ -449,7 +449,7 @@ Partial Public Class frmFacturacionVentas
                 ' Example: a document total of 1,000,000 with active returns of 300,000 leaves
                 ' 700,000. A return of 700,000 passes, and one of 700,001 disables saving.
                 decValorPosible -= VlrDocDevueltos
-                strInfoTexto &= "Se han devuelto $" & VlrDocDevueltos.ToString("#,##0.00") & " en " & CStr(v.Item2.Count) & " Devoluciones Anteriores. " & vbNewLine
+                strInfoTexto &= "Se han devuelto $" & VlrDocDevueltos.ToString("#,##0.00") & " en " & CStr(devolucionesAnteriores.Item2.Count) & " Devoluciones Anteriores. " & vbNewLine
             End If
 
             'validacion

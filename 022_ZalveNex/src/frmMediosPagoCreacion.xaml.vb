@@ -149,10 +149,10 @@ Public Class frmMediosPagoCreacion
     End Sub
 
     Private Sub cbxReferencia_ComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        Dim v As Boolean = False
-        Boolean.TryParse(cbxReferencia.ValordelControl, v)
+        Dim pideReferencia As Boolean = False
+        Boolean.TryParse(cbxReferencia.ValordelControl, pideReferencia)
         ' The reference grid is editable only while the method asks for a reference.
-        If v Then
+        If pideReferencia Then
             gridMediosPagoRef.IsEnabled = True
         Else
             gridMediosPagoRef.IsEnabled = False
