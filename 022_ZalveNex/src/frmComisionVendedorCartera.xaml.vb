@@ -287,7 +287,7 @@ Public Class frmComisionVendedorCartera
         Dim mostrarSinCobrador As Boolean
         Dim clientes As Boolean
         Dim facturas As Boolean
-        Dim error1 As Boolean = False
+        Dim hayError As Boolean = False
 
         oficina = 0
         codVendedorD = 0
@@ -295,28 +295,28 @@ Public Class frmComisionVendedorCartera
         configuracion = 0
 
         If String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbOficina.TieneErrorControl = True
         Else
             oficina = txbOficina.ValordelControl
         End If
 
         If String.IsNullOrWhiteSpace(txbCobradorDesde.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbCobradorDesde.TieneErrorControl = True
         Else
             codVendedorD = txbCobradorDesde.ValordelControl
         End If
 
         If String.IsNullOrWhiteSpace(txbCobradorHasta.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbCobradorHasta.TieneErrorControl = True
         Else
             codVendedorH = txbCobradorHasta.ValordelControl
         End If
 
         If String.IsNullOrWhiteSpace(txbConfiguracion.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbConfiguracion.TieneErrorControl = True
         Else
             ' CInt throws if the configuration value is not numeric.
@@ -333,7 +333,7 @@ Public Class frmComisionVendedorCartera
 
         ' The query runs only when office, both collectors and configuration all have values. Each
         ' empty one is marked with an error, and the dates are passed without validation.
-        If Not error1 Then
+        If Not hayError Then
             PeldenixCargando.SetCargando(Me, "Consultando...")
             ' The filter values are copied into locals first because the lambda runs on a worker
             ' thread, and WPF controls may only be read on the thread that owns them.
@@ -373,7 +373,7 @@ Public Class frmComisionVendedorCartera
         Dim codVendedorD As Integer
         Dim codVendedorH As Integer
         Dim configuracion As Integer
-        Dim error1 As Boolean = False
+        Dim hayError As Boolean = False
 
         oficina = 0
         codVendedorD = 0
@@ -387,28 +387,28 @@ Public Class frmComisionVendedorCartera
         Dim fechaH = txbFechaHasta.ValordelControl
 
         If String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbOficina.TieneErrorControl = True
         Else
             oficina = txbOficina.ValordelControl
         End If
 
         If String.IsNullOrWhiteSpace(txbCobradorDesde.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbCobradorDesde.TieneErrorControl = True
         Else
             codVendedorD = txbCobradorDesde.ValordelControl
         End If
 
         If String.IsNullOrWhiteSpace(txbCobradorHasta.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbCobradorHasta.TieneErrorControl = True
         Else
             codVendedorH = txbCobradorHasta.ValordelControl
         End If
 
         If String.IsNullOrWhiteSpace(txbConfiguracion.ValordelControl) Then
-            error1 = True
+            hayError = True
             txbConfiguracion.TieneErrorControl = True
         Else
             configuracion = CInt(txbConfiguracion.ValordelControl)
@@ -432,7 +432,7 @@ Public Class frmComisionVendedorCartera
             parametrosReporte += "Utilizar vendedor de la factura como cobrador,"
         End If
 
-        If error1 Then
+        If hayError Then
             Exit Sub
         End If
 

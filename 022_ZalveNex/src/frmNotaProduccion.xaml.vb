@@ -417,29 +417,29 @@ Partial Public Class frmNotaProduccion
     ''' </summary>
     Private Sub btnAgregarProducto_Click(sender As Object, e As RoutedEventArgs)
         Dim producto = CType(txbProducto.ItemSeleccionado, Producto)
-        Dim error1 As Boolean = False
+        Dim hayError As Boolean = False
 
         If String.IsNullOrWhiteSpace(txbBodegaDestino.ValordelControl) Then
             txbBodegaDestino.TieneErrorControl = True
-            error1 = True
+            hayError = True
         End If
 
         If IsNothing(producto) Then
             txbProducto.TieneErrorControl = True
-            error1 = True
+            hayError = True
         End If
 
         If txbCostoProducto.ValordelControl = 0 Then
             txbCostoProducto.TieneErrorControl = True
-            error1 = True
+            hayError = True
         End If
 
         If IsNothing(cbxPresentacion.ValordelControl) Then
             cbxPresentacion.TieneErrorControl = True
-            error1 = True
+            hayError = True
         End If
 
-        If error1 = False Then
+        If hayError = False Then
             ' A generated product code may appear only once, unless the current row is being
             ' edited.
             If Not DocumentoActual.Movimientos.Exists(Function(m) m.DC = "D" And m.Producto = producto.Codigo) _
