@@ -2,8 +2,8 @@
 ' members that its consumer's own code handles (named beside it); callers use these members.
 
 ''' <summary>Kind of data of a PeldenixGrilla column (ColumnaGrilla.TipoDato picks the editor and the mask).
-''' The order follows the screens that give the kind as a number: 0 text, 1 number, 2 money, 3 check box,
-''' 4 date, 7 quantity (022 frmBuscarDocumentoAuxiliar, frmPerfilImpuesto, frmPopUpItemsSeleccionar).</summary>
+''' The order is the one in which 022 frmBuscarDocumentoAuxiliar, frmPerfilImpuesto and frmPopUpItemsSeleccionar
+''' first gave their columns' kinds as numbers: 0 text, 1 number, 2 money, 3 check box, 4 date, 7 quantity.</summary>
 Public Enum TipoDatoGrilla
     Texto
     Numero
