@@ -125,8 +125,8 @@ Public Class frmProgramaComercial
     End Sub
 
     Private Sub QuitarItem_ItemClick(sender As Object, e As ItemClickEventArgs)
-        Dim producto As ProgramaComercial = gridProgramasComerciales.ItemSeleccionado
-        QuitarItem(producto)
+        Dim programa As ProgramaComercial = gridProgramasComerciales.ItemSeleccionado
+        QuitarItem(programa)
     End Sub
 
     Private Sub SetPrograma(programa As ProgramaComercial)
@@ -198,10 +198,10 @@ Public Class frmProgramaComercial
     ''' Deletes by Secuencial only, and only after the user answers Yes. A click with no
     ''' selected row does nothing.
     ''' </summary>
-    Private Async Sub QuitarItem(producto As ProgramaComercial)
-        If Not IsNothing(producto) Then
-            If PeldenixMensaje.Mostrar($"¿Esta seguro que desea eliminar el Programa {producto.Secuencial} {producto.DescPrograma} ?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
-                Dim RespDetal = Await Task.Run(Function() ApiFacturacion.EliminarPrograma(producto.Secuencial))
+    Private Async Sub QuitarItem(programa As ProgramaComercial)
+        If Not IsNothing(programa) Then
+            If PeldenixMensaje.Mostrar($"¿Esta seguro que desea eliminar el Programa {programa.Secuencial} {programa.DescPrograma} ?", "Confirmacion", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
+                Dim RespDetal = Await Task.Run(Function() ApiFacturacion.EliminarPrograma(programa.Secuencial))
                 If RespDetal.Item1.Resultado = ApiEstado.OK Then
                     PeldenixMensaje.Mostrar("Datos Eliminados Correctamente", "Eliminado", MessageBoxButton.OK, MessageBoxImage.Information)
                     PeldenixCargando.SetCargando(Me, "Cargando Lista de Programas...")
