@@ -144,14 +144,14 @@ Public Class frmProductoPromocionesBuscar
     ''' empty result keeps whatever list the box already had.
     ''' </summary>
     Public Async Function CargarListaPromociones() As Task(Of Boolean)
-        Dim validar = Await Task.Run(Function() ApiFacturacion.GetListaPromociones(0, False))
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetListaPromociones(0, False))
 
-        If (validar.Item1.Resultado = ApiEstado.OK) Then
-            If (validar.Item2.Count > 0) Then
-                Me.txbPromocionProductos.ListaDatos = validar.Item2
+        If (respuesta.Item1.Resultado = ApiEstado.OK) Then
+            If (respuesta.Item2.Count > 0) Then
+                Me.txbPromocionProductos.ListaDatos = respuesta.Item2
             End If
         Else
-            PeldenixMensaje.Mostrar(validar.Item1.DetalleTexto, "Error Cargando la lista de Promociones", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Cargando la lista de Promociones", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -170,11 +170,11 @@ Public Class frmProductoPromocionesBuscar
         Dim Promocion As String = Me.txbPromocionProductos.ValordelControl
 
         PeldenixCargando.SetCargando(Me, "Cargando Listado de Precios...")
-        Dim validar = Await Task.Run(Function() ApiFacturacion.GetInformeVentasPromociones(FechaDesde, FechaHasta, ListaPrecios, Promocion))
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetInformeVentasPromociones(FechaDesde, FechaHasta, ListaPrecios, Promocion))
         PeldenixCargando.RemoveCargando(Me)
         ' If the result is not OK, the error is shown and the grid and totals are cleared.
-        If (validar.Item1.Resultado = ApiEstado.OK) Then
-            Me.listaVentas = validar.Item2
+        If (respuesta.Item1.Resultado = ApiEstado.OK) Then
+            Me.listaVentas = respuesta.Item2
             Me.FechaDesdeBusqueda = FechaDesde
             Me.FechaHastaBusqueda = FechaHasta
             Me.ListaPreciosBusqueda = Me.txbListaPrecios.ItemSeleccionado
@@ -201,7 +201,7 @@ Public Class frmProductoPromocionesBuscar
             Me.lbValorSinIVA.Text = "$ 0.00"
             Me.lbValorIVA.Text = "$ 0.00"
             Me.lbValorTotal.Text = "$ 0.00"
-            PeldenixMensaje.Mostrar(validar.Item1.DetalleTexto, "Error Consultando Ventas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Consultando Ventas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
 
@@ -284,14 +284,14 @@ Public Class frmProductoPromocionesBuscar
 #Region "Buscar ListaPrecios"
 
     Private Async Function CargarListaPrecios() As Task(Of Boolean)
-        Dim validar = Await Task.Run(Function() ApiFacturacion.GetListaPrecios(0, True, Nothing, 0, Nothing))
+        Dim respuesta = Await Task.Run(Function() ApiFacturacion.GetListaPrecios(0, True, Nothing, 0, Nothing))
 
-        If (validar.Item1.Resultado = ApiEstado.OK) Then
-            If (validar.Item2.Count > 0) Then
-                Me.txbListaPrecios.ListaDatos = validar.Item2
+        If (respuesta.Item1.Resultado = ApiEstado.OK) Then
+            If (respuesta.Item2.Count > 0) Then
+                Me.txbListaPrecios.ListaDatos = respuesta.Item2
             End If
         Else
-            PeldenixMensaje.Mostrar(validar.Item1.DetalleTexto, "Error Consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Consultando Productos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
