@@ -124,8 +124,8 @@ Partial Public Class frmProductoPromocionesCrear
     ''' field fail. Any value in the Int32 range is accepted here, including negatives.
     ''' </summary>
     Private Sub txbDescuento_SaleControl(sender As Object, e As EventArgs)
-        Dim Numdos As Integer
-        Dim isNumber = Integer.TryParse(txbDescuento.ValordelControl, Numdos)
+        Dim descuento As Integer
+        Dim isNumber = Integer.TryParse(txbDescuento.ValordelControl, descuento)
         If Not isNumber Then
             txbDescuento.ErrorControl("Este campo solo acepta números")
             ' A rejected entry is replaced with 0, so the field never keeps text that cannot be

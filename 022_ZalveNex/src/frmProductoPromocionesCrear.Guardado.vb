@@ -63,19 +63,19 @@ Partial Public Class frmProductoPromocionesCrear
     Private Async Sub BtnAgregarProdPromo_Click(sender As Object, e As RoutedEventArgs)
         ' Collects every failed check before returning, so all invalid fields get flagged at once
         ' rather than only the first.
-        Dim comprobador = False
+        Dim hayErrores = False
 
         ' TipoMenu switches the screen between tax-type configuration and promotions.
         If TipoMenu = "impuesto" Then
             If String.IsNullOrWhiteSpace(txbImpuestoAplica.ValordelControl) Then
                 txbImpuestoAplica.TieneErrorControl = True
-                comprobador = True
+                hayErrores = True
             End If
             If Me.ListaSeleccionados.Count = 0 Then
                 PeldenixMensaje.Mostrar("Debe seleccionar los items que va a Agregar", "Error", MessageBoxButton.OK, MessageBoxImage.Stop)
-                comprobador = True
+                hayErrores = True
             End If
-            If comprobador Then Return
+            If hayErrores Then Return
 
             PeldenixCargando.SetCargando(Me, "Guardando Configuraciones...")
             Await AgregarConfiguraciones()
@@ -83,31 +83,31 @@ Partial Public Class frmProductoPromocionesCrear
         Else
             If IsNothing(gridListaPromocion.ItemSeleccionado) Then
                 PeldenixMensaje.Mostrar("Debe seleccionar la Promoción", "Error", MessageBoxButton.OK, MessageBoxImage.Stop)
-                comprobador = True
+                hayErrores = True
             End If
 
             ' Both "P" and "S" are validated against txbSubProducto.
             If cbxTipo.ValordelControl = "P" And String.IsNullOrWhiteSpace(txbSubProducto.ValordelControl) Then
                 txbSubProducto.TieneErrorControl = True
-                comprobador = True
+                hayErrores = True
             ElseIf cbxTipo.ValordelControl = "S" And String.IsNullOrWhiteSpace(txbSubProducto.ValordelControl) Then
                 txbSubProducto.TieneErrorControl = True
-                comprobador = True
+                hayErrores = True
             ElseIf cbxTipo.ValordelControl = "C" And String.IsNullOrWhiteSpace(txbSubCategoria.ValordelControl) Then
                 txbSubCategoria.TieneErrorControl = True
-                comprobador = True
+                hayErrores = True
             ElseIf cbxTipo.ValordelControl = "M" And String.IsNullOrWhiteSpace(txbSubMarca.ValordelControl) Then
                 txbSubMarca.TieneErrorControl = True
-                comprobador = True
+                hayErrores = True
             End If
 
             ' Zero and negative discounts are rejected.
             If txbDescuento.ValordelControl <= 0 Then
                 txbDescuento.TieneErrorControl = True
-                comprobador = True
+                hayErrores = True
             End If
 
-            If comprobador Then Return
+            If hayErrores Then Return
 
             Await GuardarProducto()
         End If
