@@ -223,7 +223,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
   ''' Only queues a field in CamposMeterPredetermiandos and does not save it. The caller saves the
   ''' queue.
   ''' </summary>
-  Private Sub GetCamposParaCrearTransporte(ByVal NumItemConfiguracion As Short, ByVal NombreCampo As String, ByVal TipoDato As Short, ByVal Largo As Short,
+  Private Sub AgregarCampoPredeterminado(ByVal NumItemConfiguracion As Short, ByVal NombreCampo As String, ByVal TipoDato As Short, ByVal Largo As Short,
                                            ByVal UsaCatalogo As Boolean, ByVal Unico As Boolean, ByVal NomTablaCatalago As String,
                                            ByVal Imprime As Boolean, ByVal Derecha As Boolean
                                            )
@@ -427,17 +427,17 @@ Public Class frmProductoIndividualizadoConfiguraciones
                 If Not UnidMedidaMT Is Nothing AndAlso Not String.IsNullOrEmpty(UnidMedidaMT.Codigo) Then
                   ' The catalog field follows the same rules the form enforces: data type 0 and
                   ' not unique.
-                  GetCamposParaCrearTransporte(apiTupla.Item2.CodigoConfiguracion, "Unidad De Medida", 0, 0, True, False, CStr(UnidMedidaMT.Codigo), False, False)
-                  GetCamposParaCrearTransporte(apiTupla.Item2.CodigoConfiguracion, "Numero Consignacion del Despacho", 1, 0, False, False, "", False, False)
-                  GetCamposParaCrearTransporte(apiTupla.Item2.CodigoConfiguracion, "Numero Consignacion Interno", 0, 0, False, False, "", False, False)
-                  GetCamposParaCrearTransporte(apiTupla.Item2.CodigoConfiguracion, "Valor total Consignacion", 0, 0, False, False, "", False, False)
-                  GetCamposParaCrearTransporte(apiTupla.Item2.CodigoConfiguracion, "Cantidad Mercancia Transportada", 1, 0, False, False, "", False, False)
+                  AgregarCampoPredeterminado(apiTupla.Item2.CodigoConfiguracion, "Unidad De Medida", 0, 0, True, False, CStr(UnidMedidaMT.Codigo), False, False)
+                  AgregarCampoPredeterminado(apiTupla.Item2.CodigoConfiguracion, "Numero Consignacion del Despacho", 1, 0, False, False, "", False, False)
+                  AgregarCampoPredeterminado(apiTupla.Item2.CodigoConfiguracion, "Numero Consignacion Interno", 0, 0, False, False, "", False, False)
+                  AgregarCampoPredeterminado(apiTupla.Item2.CodigoConfiguracion, "Valor total Consignacion", 0, 0, False, False, "", False, False)
+                  AgregarCampoPredeterminado(apiTupla.Item2.CodigoConfiguracion, "Cantidad Mercancia Transportada", 1, 0, False, False, "", False, False)
 
                   ' Fields are saved one by one in queue order. An exception on one is caught,
                   ' so the rest are still attempted.
-                  For Each camposive As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
+                  For Each campoPredeterminado As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
                     Try
-                      Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(camposive))
+                      Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(campoPredeterminado))
                       ResultadoCampos = ApiTuplaCampo.Item1.Resultado = ApiEstado.OK
                     Catch ex As Exception
                       PeldenixMensaje.Mostrar(ex.Message, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -452,12 +452,12 @@ Public Class frmProductoIndividualizadoConfiguraciones
                   PeldenixMensaje.Mostrar("Los datos no se pudieron cargar correctamente, no existe la tabla", "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
                 End If
               Case "4"
-                GetCamposParaCrearTransporte(apiTupla.Item2.CodigoConfiguracion, "Numero Cedula Del Agente", 1, 0, False, False, "", False, False)
-                GetCamposParaCrearTransporte(apiTupla.Item2.CodigoConfiguracion, "Dv del Agente", 1, 0, False, False, "", False, False)
+                AgregarCampoPredeterminado(apiTupla.Item2.CodigoConfiguracion, "Numero Cedula Del Agente", 1, 0, False, False, "", False, False)
+                AgregarCampoPredeterminado(apiTupla.Item2.CodigoConfiguracion, "Dv del Agente", 1, 0, False, False, "", False, False)
 
-                For Each camposive As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
+                For Each campoPredeterminado As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
                   Try
-                    Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(camposive))
+                    Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(campoPredeterminado))
                     If ApiTuplaCampo.Item1.Resultado = ApiEstado.OK Then
                       ResultadoCampos = True
                     Else
