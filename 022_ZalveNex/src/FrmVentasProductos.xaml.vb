@@ -362,10 +362,10 @@ Public Class frmVentasProductos
     ''' Metodo asyncronico que permite cargar las ventas
     ''' </summary>
     Private Async Sub Buscar()
-        Dim error1 As Boolean
+        Dim hayError As Boolean
         Dim oficina = CInt(txbOficina.ValordelControl)
-        Dim TipoOrdenacion = txbProductoDesde.ValordelControl
-        Dim TipoOrdenacionH = txbProductoHasta.ValordelControl
+        Dim productoDesde = txbProductoDesde.ValordelControl
+        Dim productoHasta = txbProductoHasta.ValordelControl
         Dim Acumuladas As Boolean? = chbVentasAcumuladas.IsChecked
         Dim VentasVendedor As Boolean? = chbTotalesVendedor.IsChecked
         Dim IncluyeDevolucion As Boolean? = chbIncluyeDevolucionVentas.IsChecked
@@ -380,13 +380,13 @@ Public Class frmVentasProductos
         ''los meses son obligatorios
         If IsNothing(cbxMesDesde.ValordelControl) Then
             cbxMesDesde.TieneErrorControl = True
-            error1 = True
+            hayError = True
         Else
             mesDesde = cbxMesDesde.ValordelControl
         End If
         If IsNothing(cbxMesHasta.ValordelControl) Then
             cbxMesHasta.TieneErrorControl = True
-            error1 = True
+            hayError = True
         Else
             mesHasta = cbxMesHasta.ValordelControl
         End If
@@ -400,12 +400,12 @@ Public Class frmVentasProductos
             Marca = txbMarca.ValordelControl
         End If
 
-        If error1 Then
+        If hayError Then
             Exit Sub
         End If
         PeldenixCargando.SetCargando(Me, "Cargando Ventas de Productos...")
 
-        Dim tplReslVentasCargar = Await Task.Run(Function() ApiFacturacion.GetVentasProductos(TipoMenu, mesDesde, mesHasta, oficina, Acumuladas, VentasVendedor, TipoOrdenacion, TipoOrdenacionH, categoriaDesde, categoriaHasta, Marca, IncluyeDevolucion, IncluyeVentasFacturas))
+        Dim tplReslVentasCargar = Await Task.Run(Function() ApiFacturacion.GetVentasProductos(TipoMenu, mesDesde, mesHasta, oficina, Acumuladas, VentasVendedor, productoDesde, productoHasta, categoriaDesde, categoriaHasta, Marca, IncluyeDevolucion, IncluyeVentasFacturas))
         PeldenixCargando.RemoveCargando(Me)
 
         If tplReslVentasCargar.Item1.Resultado = ApiEstado.OK Then
