@@ -144,7 +144,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
     Private Async Sub BtnImprimir_Click(sender As Object, e As Windows.RoutedEventArgs)
         Dim fechaIni = Me.txbFechaDesde.ValordelControl
         Dim fechaFin = Me.txbFechaHasta.ValordelControl
-        Dim tercero = Me.txbProducto.ValordelControl
+        Dim producto = Me.txbProducto.ValordelControl
         Dim Estado As String = ""
         Dim Tipodoc As String = ""
         ' Tipodoc labels the report with the date kind chosen in the Fecha de group.
@@ -172,7 +172,7 @@ Partial Public Class frmProductoIndividualizadoEntradaSalida
         ' The report prints ListaProductosIND as loaded by the last search. The dates, product and
         ' states read above come from the controls as they are now and are passed only as
         ' parameters.
-        Dim report As Task(Of DevExpress.XtraReports.UI.XtraReport) = Task(Of DevExpress.XtraReports.UI.XtraReport).Run(Function() ReportControllerFacturacion.GetRptEntradaSalidaProductoIndividualizado(ListaProductosIND, fechaIni, fechaFin, tercero, Estado, Tipodoc, Parametros.GetReportSesion))
+        Dim report As Task(Of DevExpress.XtraReports.UI.XtraReport) = Task(Of DevExpress.XtraReports.UI.XtraReport).Run(Function() ReportControllerFacturacion.GetRptEntradaSalidaProductoIndividualizado(ListaProductosIND, fechaIni, fechaFin, producto, Estado, Tipodoc, Parametros.GetReportSesion))
         Await report
         Dim r = report.Result
         PeldenixCargando.RemoveCargando(Me)
