@@ -172,7 +172,7 @@ Public Class frmProductoImprimirStickers
         End If
     End Sub
 
-    Private Sub ImprimirEnZebra1(RcsEtq As List(Of InformeProductosCambianPrecio))
+    Private Sub ImprimirEnZebraHorizontal(RcsEtq As List(Of InformeProductosCambianPrecio))
         ' Any runtime error jumps to the handler, which reports Err.Description and closes file 1,
         ' so no exception reaches the click handler.
         On Error GoTo Err_ImprimirZebra
@@ -234,7 +234,7 @@ Err_ImprimirZebra:
         FileClose(1)
     End Sub
 
-    Private Sub ImprimirEnZebra2(RcsEtq As List(Of InformeProductosCambianPrecio))
+    Private Sub ImprimirEnZebraVertical(RcsEtq As List(Of InformeProductosCambianPrecio))
         On Error GoTo Err_ImprimirZebra
         Dim Puerto As String
         Puerto = RegistroWindows.Inventario.PuertoImpEtiquetas
@@ -502,9 +502,9 @@ Err_ImprimirZebra:
             Dim listaImprimir As List(Of InformeProductosCambianPrecio) = gridListaProductos.GetDatosFiltrados(Of InformeProductosCambianPrecio)()
             If Not String.IsNullOrWhiteSpace(cbxOrientacionPapel.ValordelControl) Then
                 If cbxOrientacionPapel.ValordelControl = "Horizontal" Then
-                    ImprimirEnZebra1(listaImprimir)
+                    ImprimirEnZebraHorizontal(listaImprimir)
                 Else
-                    ImprimirEnZebra2(listaImprimir)
+                    ImprimirEnZebraVertical(listaImprimir)
                 End If
             Else
                 PeldenixMensaje.Mostrar("Debe seleccionar una orientación de papel antes de imprimir.", "Error")
