@@ -485,9 +485,9 @@ Err_ImprimirZebra:
 
     Private Sub pnlProductoPrecio_Loaded(sender As Object, e As RoutedEventArgs)
         pnlProductoPrecio.txbTotal.Visibility = Visibility.Collapsed
-        AddHandler pnlProductoPrecio.txbCantidad.PresionaTecla, AddressOf txbPrecioUnitario
+        AddHandler pnlProductoPrecio.txbCantidad.PresionaTecla, AddressOf TxbCantidad_PresionaTecla
     End Sub
-    Private Sub txbPrecioUnitario(sender As Object, e As KeyEventArgs)
+    Private Sub TxbCantidad_PresionaTecla(sender As Object, e As KeyEventArgs)
         If e.Key = Key.Enter Then
             Helpers.EnfocarControlAsync(btnAgregarProducto)
         End If
