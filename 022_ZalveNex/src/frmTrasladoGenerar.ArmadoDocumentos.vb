@@ -15,7 +15,7 @@ Partial Public Class frmTrasladoGenerar
 #Region "Crear Documento"
     ''' <summary>
     ''' Updates DocumentoActualOrigen in place and returns that same instance. Its Movimientos may
-    ''' also hold "D" lines (see GetMovimientos), so every total here counts only the "C" lines. A
+    ''' also hold "D" lines (see ArmarMovimientosDestino), so every total here counts only the "C" lines. A
     ''' warehouse and a voucher must be selected, because bodegaOrigen and documento are
     ''' dereferenced without a check.
     ''' </summary>
@@ -91,7 +91,7 @@ Partial Public Class frmTrasladoGenerar
     ''' Rebuilds every "D" line from the current "C" lines. Removing the old "D" lines first lets
     ''' repeated calls avoid duplicating them.
     ''' </summary>
-    Private Sub GetMovimientos()
+    Private Sub ArmarMovimientosDestino()
         Dim oficOrigen = CType(txbOficinaOrigen.ItemSeleccionado, Oficina)
         Dim oficDestino = CType(txbOficinaDestino.ItemSeleccionado, Oficina)
         DocumentoActualOrigen.Movimientos.RemoveAll(Function(m) m.DC = "D")

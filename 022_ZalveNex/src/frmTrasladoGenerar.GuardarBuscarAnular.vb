@@ -34,7 +34,7 @@ Partial Public Class frmTrasladoGenerar
                 ' A destination document is built only when the destination office differs from
                 ' the login office; for the same office, Nothing is sent as the destination.
                 DocumentoActualDestino = CType(IIf(Parametros.OficinaIngreso.Codigo = ofiDestino.Codigo, Nothing, GetDocumentoDestino()), DocumentoInventario)
-                GetMovimientos()
+                ArmarMovimientosDestino()
 
                 Dim respuestaUsuarioGuardar = PeldenixMensaje.Mostrar("¿Desea guardar el traslado de Inventario?", "Confirmacion", MessageBoxButton.OKCancel, MessageBoxImage.Question)
                 If respuestaUsuarioGuardar = MessageBoxResult.OK Then
