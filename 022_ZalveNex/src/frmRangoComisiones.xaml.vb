@@ -488,37 +488,37 @@ Public Class frmRangoComisiones
     End Sub
 
     Private Async Sub AgregarDefinicionComisionVentas()
-        ' guarda becomes True when any required field is blank. Every blank field is flagged
+        ' hayErrores becomes True when any required field is blank. Every blank field is flagged
         ' before the method exits, not just the first one.
-        Dim guarda As Boolean = False
+        Dim hayErrores As Boolean = False
         Select Case cbxTipo.ValordelControl
             Case "P", "S"
                 If String.IsNullOrWhiteSpace(txbProducto.ValordelControl) Then
-                    guarda = True
+                    hayErrores = True
                     txbProducto.TieneErrorControl = True
                 End If
             Case "C"
                 If String.IsNullOrWhiteSpace(txbCategoria.ValordelControl) Then
-                    guarda = True
+                    hayErrores = True
                     txbCategoria.TieneErrorControl = True
                 End If
             Case "M"
                 If String.IsNullOrWhiteSpace(txbMarca.ValordelControl) Then
-                    guarda = True
+                    hayErrores = True
                     txbMarca.TieneErrorControl = True
                 End If
         End Select
 
         If String.IsNullOrWhiteSpace(txbBase.ValordelControl) Then
-            guarda = True
+            hayErrores = True
             txbBase.TieneErrorControl = True
         End If
         If String.IsNullOrWhiteSpace(txbComision.ValordelControl) Then
-            guarda = True
+            hayErrores = True
             txbComision.TieneErrorControl = True
         End If
 
-        If guarda Then
+        If hayErrores Then
             Exit Sub
         End If
 
@@ -541,31 +541,31 @@ Public Class frmRangoComisiones
     End Sub
 
     Private Async Sub AgregarDefinicionComision()
-        Dim guarda As Boolean = False
+        Dim hayErrores As Boolean = False
 
         If String.IsNullOrWhiteSpace(txbCodigoDefinicion.ValordelControl) Then
-            guarda = True
+            hayErrores = True
             txbCodigoDefinicion.TieneErrorControl = True
         End If
         If String.IsNullOrWhiteSpace(txbDescripcion.ValordelControl) Then
-            guarda = True
+            hayErrores = True
             txbDescripcion.TieneErrorControl = True
         End If
         If String.IsNullOrWhiteSpace(txbDiasDesde.ValordelControl) Then
-            guarda = True
+            hayErrores = True
             txbDiasDesde.TieneErrorControl = True
         End If
         If String.IsNullOrWhiteSpace(txbDiasHasta.ValordelControl) Then
-            guarda = True
+            hayErrores = True
             txbDiasHasta.TieneErrorControl = True
         End If
         If String.IsNullOrWhiteSpace(txbPorcentaje.ValordelControl) Then
-            guarda = True
+            hayErrores = True
             txbPorcentaje.TieneErrorControl = True
         End If
 
 
-        If guarda Then
+        If hayErrores Then
             Exit Sub
         End If
 
