@@ -260,7 +260,7 @@ Public Class frmProductoRotacion
     ''' <summary>
     ''' Validates the filters and then queries rotation. Every check runs before the early return,
     ''' so all invalid controls are marked in one pass. The search stops whenever a check has set
-    ''' sinError to True.
+    ''' hayError to True.
     ''' </summary>
     Private Async Function VerificarBuscar() As Task(Of Boolean)
         Dim MesDesde As Integer = 0
@@ -270,7 +270,7 @@ Public Class frmProductoRotacion
         Dim Categoria As Integer = 0
         Dim Bodega As Integer = 0
         Dim Marca As Integer = 0
-        Dim sinError As Boolean = False
+        Dim hayError As Boolean = False
 
         ' An empty or non-numeric value leaves the target at 0, so an unset category, warehouse or
         ' brand is sent as 0.
@@ -284,24 +284,24 @@ Public Class frmProductoRotacion
         HasProduc = txbProductoHasta.ValordelControl
 
         If txbMesDesde.ValordelControl = 0 Then
-            sinError = True
+            hayError = True
             txbMesDesde.TieneErrorControl = True
         End If
 
         If txbMesHasta.ValordelControl = 0 Then
-            sinError = True
+            hayError = True
             txbMesHasta.TieneErrorControl = True
         End If
 
         ' A start product needs an end product. An end product on its own passes this check.
         If Not String.IsNullOrWhiteSpace(txbProductoDesde.ValordelControl) Then
             If String.IsNullOrWhiteSpace(txbProductoHasta.ValordelControl) Then
-                sinError = True
+                hayError = True
                 txbProductoDesde.TieneErrorControl = True
             End If
         End If
 
-        If sinError Then
+        If hayError Then
             Return True
         End If
 
