@@ -344,8 +344,7 @@ Partial Public Class frmProductoGenerarCodigosBarras
 
         ' Only the first 1000 filtered rows are sent to the label report.
         If Productos.Count > 1000 Then
-            Dim ListaProductos1000 = Productos.Take(1000).ToList
-            Productos = ListaProductos1000
+            Productos = Productos.Take(1000).ToList
 
         End If
 
