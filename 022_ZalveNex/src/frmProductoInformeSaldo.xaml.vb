@@ -767,11 +767,9 @@ Public Class frmProductoInformeSaldo
                     table.Columns.Add(temp)
                 Next
                 temp = New DataColumn With {.ColumnName = "CantTotal", .DataType = GetType(System.Decimal), .DefaultValue = 0}
-                dataColumn = temp
-                table.Columns.Add(dataColumn)
+                table.Columns.Add(temp)
                 temp = New DataColumn With {.ColumnName = "ValTotal", .DataType = GetType(System.Decimal), .DefaultValue = 0}
-                dataColumn = temp
-                table.Columns.Add(dataColumn)
+                table.Columns.Add(temp)
 
                 CrearBandasEnGrid(table)
 
