@@ -106,7 +106,7 @@ Public Class frmServicioIndividualizado
         _resp.CodigoConfiguracion = CInt(Producto.CodConfigIND)
         _resp.ListaDatos = New List(Of IndividualizadoCampoDato)
         Dim TieneError As Boolean = False
-        Dim pt = Nothing
+        Dim primerControlVacio = Nothing
         For Each ct In pnlControles.Children
             Dim _camp As ProductoConfiguracionINDCampos = ct.Tag
             Dim _val = ct.ValordelControl
@@ -118,13 +118,13 @@ Public Class frmServicioIndividualizado
             Else
                 ' Keeps the first blank control in panel order so focus lands on the topmost
                 ' missing field.
-                If IsNothing(pt) Then pt = ct
+                If IsNothing(primerControlVacio) Then primerControlVacio = ct
                 ct.TieneErrorControl = True
                 TieneError = True
             End If
         Next
         If TieneError Then
-            pt.Enfocar()
+            primerControlVacio.Enfocar()
             ' Nothing keeps the dialog open; only a complete set is returned.
             Return Nothing
         End If
