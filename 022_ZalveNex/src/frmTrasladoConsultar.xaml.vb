@@ -185,7 +185,7 @@ Public Class frmTrasladoConsultar
         If Resp.Item1.Resultado = ApiEstado.OK Then
             ' Only transfer types with Clase 2 are offered. If the call fails, the previous list
             ' and search-box data stay.
-            ListaTiposTraslados = Resp.Item2.Where(Function(a) a.Clase = 2).ToList
+            ListaTiposTraslados = Resp.Item2.Where(Function(a) a.Clase = TrasladoClase.Traslados).ToList
             Me.txbTipoTraslado.ListaDatos = ListaTiposTraslados
         End If
         Return True
