@@ -171,12 +171,12 @@ Public Class frmProductoIndividualizadoInforme
                 .TipoDocumento = ""
             }
 
-            Dim frmtope As New frmConsultaMovimientosVentas With {
+            Dim frmConsultaMovimiento As New frmConsultaMovimientosVentas With {
                     .OpcionesConsulta = opciones,
                     .DevolverSeleccionado = False
                 }
 
-            PeldenixVentana.Mostrar(frmtope, "Consulta Movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual)
+            PeldenixVentana.Mostrar(frmConsultaMovimiento, "Consulta Movimientos", Me, 0, 0, False, False, 0, SizeToContent.Manual)
 
         End If
 
