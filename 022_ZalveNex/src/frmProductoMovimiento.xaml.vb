@@ -660,11 +660,11 @@ Public Class frmProductoMovimiento
     ''' </summary>
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs)
         If cargoForm Then Exit Sub
-        Dim tagProducto = Helpers.GetTagPeldenixMenu(Me)
+        Dim tagMenu = Helpers.GetTagPeldenixMenu(Me)
         ' consultaTalla must be known before CrearGrillaProductos runs, because it decides whether
         ' the Talla column is added. It also decides whether the size filter or the grouping
         ' radios and quantity checkbox are shown.
-        consultaTalla = IIf(tagProducto.Parametro = "TALLA", True, False)
+        consultaTalla = IIf(tagMenu.Parametro = "TALLA", True, False)
 
         CargarImagenesFormulario()
         CrearGrillaProductos()
