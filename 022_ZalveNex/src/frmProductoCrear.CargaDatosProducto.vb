@@ -107,8 +107,8 @@ Partial Public Class frmProductoCrear
         Mov = False
         If ResObtenerSaldos.Item1.Resultado = ApiEstado.OK Then
             If ResObtenerSaldos.Item2.Count > 0 Then
-                Dim iP = ResObtenerSaldos.Item2.First
-                Mov = CBool(IIf(iP.CantidadMovimientos > 0, True, False))
+                Dim saldo = ResObtenerSaldos.Item2.First
+                Mov = CBool(IIf(saldo.CantidadMovimientos > 0, True, False))
 
             End If
         Else
