@@ -93,9 +93,8 @@ ProcesarDatos:
                 End If
             End If
         Else
-            Dim codigoAbuscar As String = codigoProductoinicial
             Dim lstProductoscodigos As List(Of Producto) = (From pro As Producto In ApiFacturacion.ListaProductos
-                                                            Where pro.Codigo.Contains(codigoAbuscar)).ToList
+                                                            Where pro.Codigo.Contains(codigoProductoinicial)).ToList
             If lstProductoscodigos.Count > 0 Then
                 Dim objProducto As Producto = lstProductoscodigos.FirstOrDefault
                 txbProducto.ValordelControl = objProducto.Codigo
