@@ -17,12 +17,12 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
     End Function
 
     Private Sub txbOficinaOrigen_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)
-        Dim oficinaCodigo As Oficina = txbOficinaOrigen.ItemSeleccionado
-        If Not IsNothing(oficinaCodigo) Then
-            Dim bodegas = FiltrarBodegas(oficinaCodigo.Codigo)
+        Dim oficinaSeleccionada As Oficina = txbOficinaOrigen.ItemSeleccionado
+        If Not IsNothing(oficinaSeleccionada) Then
+            Dim bodegas = FiltrarBodegas(oficinaSeleccionada.Codigo)
             ' When the office has no warehouses, the list is left empty.
             txbBodegaOrigen.ListaDatos = bodegas
-            Dim comprobantes = ListaComprobantes.Where(Function(c) c.Oficina = oficinaCodigo.Codigo).ToList()
+            Dim comprobantes = ListaComprobantes.Where(Function(c) c.Oficina = oficinaSeleccionada.Codigo).ToList()
             txbDocumentoOrigen.ListaDatos = comprobantes
         End If
     End Sub
@@ -33,13 +33,13 @@ Partial Public Class frmTrasladoGenerar : Inherits UserControl : Implements IObs
         ' before the new lists are loaded.
         txbBodegaDestino.ValordelControl = Nothing
         txbDocumentoDestino.ValordelControl = Nothing
-        Dim oficinaCodigo As Oficina = txbOficinaDestino.ItemSeleccionado
-        If Not IsNothing(oficinaCodigo) Then
+        Dim oficinaSeleccionada As Oficina = txbOficinaDestino.ItemSeleccionado
+        If Not IsNothing(oficinaSeleccionada) Then
             txbBodegaDestino.IsEnabled = True
             txbDocumentoDestino.IsEnabled = True
-            Dim bodegas = FiltrarBodegas(oficinaCodigo.Codigo)
+            Dim bodegas = FiltrarBodegas(oficinaSeleccionada.Codigo)
             txbBodegaDestino.ListaDatos = bodegas
-            Dim comprobantes = ListaComprobantes.Where(Function(c) c.Oficina = oficinaCodigo.Codigo).ToList()
+            Dim comprobantes = ListaComprobantes.Where(Function(c) c.Oficina = oficinaSeleccionada.Codigo).ToList()
             txbDocumentoDestino.ListaDatos = comprobantes
         Else
             txbBodegaDestino.IsEnabled = False
