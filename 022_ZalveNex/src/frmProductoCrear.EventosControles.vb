@@ -83,13 +83,13 @@ Partial Public Class frmProductoCrear
     Private Sub BtnCodigoBarras_Click(sender As Object, e As RoutedEventArgs)
         If (Not IsNothing(ProductoActual)) Then
             If ProductoActual.Presentaciones.Count > 0 Then
-                Dim codBarras = New frmPopUpCodigosBarras() With {.CodigoProducto = txbProducto.ValordelControl, .NombreProducto = txbNombreProducto.ValordelControl, .ListadoPresentacion = ProductoActual.Presentaciones, .ListaProductoCodBarras = ListadoCodigosBarras}
+                Dim frmCodBarras = New frmPopUpCodigosBarras() With {.CodigoProducto = txbProducto.ValordelControl, .NombreProducto = txbNombreProducto.ValordelControl, .ListadoPresentacion = ProductoActual.Presentaciones, .ListaProductoCodBarras = ListadoCodigosBarras}
 
-                PeldenixVentana.Mostrar(codBarras, "Registrar Códigos de Barras para las Presentaciones",
+                PeldenixVentana.Mostrar(frmCodBarras, "Registrar Códigos de Barras para las Presentaciones",
                                  Me, 0, 0, False, False, 0, System.Windows.SizeToContent.Manual)
                 ' Reads the pop-up's list back after Mostrar returns, so barcode changes made
                 ' there stay with this product until it is saved.
-                ListadoCodigosBarras = codBarras.ListaProductoCodBarras
+                ListadoCodigosBarras = frmCodBarras.ListaProductoCodBarras
             End If
         End If
     End Sub
