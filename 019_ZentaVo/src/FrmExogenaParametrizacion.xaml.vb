@@ -150,7 +150,7 @@ Public Class frmExogenaParametrizacion
     End Sub
 
     Private Sub CbxComprobantes_SelectedIndexChanged(sender As Object, e As RoutedEventArgs)
-        Dim nep = cbxComprobantes.SelectedItemValue
+        Dim codigoComprobante = cbxComprobantes.SelectedItemValue
     End Sub
 
     Private Sub RbnSaldoCuenta_Checked(sender As Object, e As RoutedEventArgs)

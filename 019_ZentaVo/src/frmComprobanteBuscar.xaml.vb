@@ -256,9 +256,9 @@ Public Class frmComprobanteBuscar
         Else
             ' Audit mode searches the vouchers changed by the user chosen in CbxUsuariosAud.
             ' Normal mode uses GetDocumentosBusqueda instead.
-            Dim Usuarioss As DocumentoContabilidadANT
-            Usuarioss = CbxUsuariosAud.SelectedItem
-            Dim lista = Await Task.Run(Function() ApiContabilidad.GetDocumentosANT(Usuarioss.UsuarioMod, oficina, fechaI, fechaF, codPlanCta, codigoCC, codTercero, detalle))
+            Dim usuarioAuditado As DocumentoContabilidadANT
+            usuarioAuditado = CbxUsuariosAud.SelectedItem
+            Dim lista = Await Task.Run(Function() ApiContabilidad.GetDocumentosANT(usuarioAuditado.UsuarioMod, oficina, fechaI, fechaF, codPlanCta, codigoCC, codTercero, detalle))
 
             If lista.Item1.Resultado = ApiEstado.OK Then
                 ListaDocumentos = lista.Item2

@@ -321,12 +321,12 @@ Public Class frmComprobanteDefinicionDian
                 ListaResoluciones.Remove(ResolucionActual)
             End If
 
-            Dim _add = ListaResoluciones.Where(Function(a) a.Resolucion = _resolucion.Resolucion).ToList
+            Dim resolucionesIguales = ListaResoluciones.Where(Function(a) a.Resolucion = _resolucion.Resolucion).ToList
             ' Counted after the edited record was removed, so its previous Vigente value is not
             ' included.
             Dim _activas = ListaResoluciones.Where(Function(a) a.Vigente = True).ToList.Count
 
-            If _add.Count <= 0 Then
+            If resolucionesIguales.Count <= 0 Then
                 ' Only one resolution stays current. Saving one as current clears Vigente on every
                 ' other record.
                 For Each item In ListaResoluciones

@@ -49,12 +49,12 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
 
         ' Always returns True; on error the message is shown and the previous voucher list is
         ' kept.
-        Dim req = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, 0, True, 0, False, False))
+        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetComprobante(Nothing, 0, 0, True, 0, False, False))
 
-        If req.Item1.Resultado = ApiEstado.OK Then
-            ListaComprobantes = req.Item2
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
+            ListaComprobantes = respuesta.Item2
         Else
-            PeldenixMensaje.Mostrar(req.Item1.DetalleTexto, "Error consultando comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando comprobantes", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -155,15 +155,15 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
     Public Async Function CargarComprobanteProceso() As Task(Of Boolean)
 
         ' Loads every "CO" assignment; the empty and zero arguments apply no further filter.
-        Dim req = Await Task.Run(Function() ApiGeneral.GetComprobantesProceso("CO", "", 0, "", 0))
+        Dim respuesta = Await Task.Run(Function() ApiGeneral.GetComprobantesProceso("CO", "", 0, "", 0))
 
-        If req.Item1.Resultado = ApiEstado.OK Then
-            listaComprobanteProceso = req.Item2
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
+            listaComprobanteProceso = respuesta.Item2
 
             gridComprobantesAsignados.Datos = listaComprobanteProceso
 
         Else
-            PeldenixMensaje.Mostrar(req.Item1.DetalleTexto, "Error consultando comprobante procesos", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando comprobante procesos", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -172,12 +172,12 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
 
     Public Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim req = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0L, False))
 
-        If req.Item1.Resultado = ApiEstado.OK Then
-            txbOficina.ListaDatos = req.Item2
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
+            txbOficina.ListaDatos = respuesta.Item2
         Else
-            PeldenixMensaje.Mostrar(req.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
@@ -198,18 +198,18 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
         Dim comprobanteGuardar = GetDefinicionComprobante()
 
         PeldenixCargando.SetCargando(Me, "Guardando...")
-        Dim req = Await Task.Run(Function() ApiGeneral.GuardarComprobanteProceso(comprobanteGuardar))
+        Dim respuesta = Await Task.Run(Function() ApiGeneral.GuardarComprobanteProceso(comprobanteGuardar))
 
         PeldenixCargando.RemoveCargando(Me)
 
-        If req.Item1.Resultado = ApiEstado.OK Then
+        If respuesta.Item1.Resultado = ApiEstado.OK Then
             ' Clearing first gives a fresh instance, so a later save does not write into the
             ' object that was just saved.
             Limpiar()
             Await CargarComprobanteProceso()
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
-            PeldenixMensaje.Mostrar(req.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
     End Sub
@@ -223,15 +223,15 @@ Partial Public Class frmComprobanteDefinicionModulos : Inherits UserControl : Im
                 If PeldenixMensaje.Mostrar("Esta Seguro que desea eliminar el Proceso", "", MessageBoxButton.YesNo) = MessageBoxResult.Yes Then
 
                     PeldenixCargando.SetCargando(Me, "Guardando Datos...")
-                    Dim req = ApiGeneral.EliminarComprobanteProceso(DefinicionComprobanteActual.AP, DefinicionComprobanteActual.Proceso, DefinicionComprobanteActual.Oficina)
+                    Dim respuesta = ApiGeneral.EliminarComprobanteProceso(DefinicionComprobanteActual.AP, DefinicionComprobanteActual.Proceso, DefinicionComprobanteActual.Oficina)
                     PeldenixCargando.RemoveCargando(Me)
 
-                    If req.Item1.Resultado = ApiEstado.OK Then
+                    If respuesta.Item1.Resultado = ApiEstado.OK Then
                         Limpiar()
                         btnEliminar.IsEnabled = False
                         Await CargarComprobanteProceso()
                     Else
-                        PeldenixMensaje.Mostrar(req.Item1.DetalleTexto, "Error")
+                        PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error")
                         Limpiar()
                         btnEliminar.IsEnabled = False
                     End If

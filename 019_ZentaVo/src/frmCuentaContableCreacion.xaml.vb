@@ -357,19 +357,19 @@ Public Class frmCuentaContableCreacion
     ''' one-character code counts as top level. Only ListadoCuentas in memory is checked.
     ''' </summary>
     Private Function TieneNivelSuperior(CuentaGuarda As PlanDeCuentas) As Boolean
-        Dim fel As String = ""
+        Dim codigoPadre As String = ""
         Dim ExisteNivel As Boolean
         If CuentaGuarda.Codigo.Length > 2 Then
-            fel = Strings.Left(CuentaGuarda.Codigo, CuentaGuarda.Codigo.Length - 2)
-            Dim CuentasHijas = ListadoCuentas.Where(Function(c) c.Codigo = fel).ToList
+            codigoPadre = Strings.Left(CuentaGuarda.Codigo, CuentaGuarda.Codigo.Length - 2)
+            Dim CuentasHijas = ListadoCuentas.Where(Function(c) c.Codigo = codigoPadre).ToList
             If CuentasHijas.Count > 0 Then
                 ExisteNivel = True
             Else
                 ExisteNivel = False
             End If
         ElseIf CuentaGuarda.Codigo.Length = 2 Then
-            fel = Strings.Left(CuentaGuarda.Codigo, 1)
-            Dim CuentasHijas = ListadoCuentas.Where(Function(c) c.Codigo = fel).ToList
+            codigoPadre = Strings.Left(CuentaGuarda.Codigo, 1)
+            Dim CuentasHijas = ListadoCuentas.Where(Function(c) c.Codigo = codigoPadre).ToList
             If CuentasHijas.Count > 0 Then
                 ExisteNivel = True
             Else
@@ -1237,16 +1237,16 @@ Public Class frmCuentaContableCreacion
                 CtasExistentes.RemoveAt(CtasExistentes.Count - 1)
             End If
 
-            For Each aa In CtasExistentes
+            For Each cuentaExistente In CtasExistentes
 
-                CuentaActual.Codigo = aa.CodCuenta
-                CuentaActual.NombreCuenta = aa.NomCuenta.ToUpper
+                CuentaActual.Codigo = cuentaExistente.CodCuenta
+                CuentaActual.NombreCuenta = cuentaExistente.NomCuenta.ToUpper
                 CuentaActual.Estado = "V"
                 CuentaActual.TerCuenta = "N"
                 CuentaActual.NaturalezaCuenta = True
                 CuentaActual.Detalla = "N"
 
-                Dim respy As ApiResponse = Await Task.Run(Function() ApiContabilidad.GuardarCuentaContable(CuentaActual))
+                Dim respuestaGuardado As ApiResponse = Await Task.Run(Function() ApiContabilidad.GuardarCuentaContable(CuentaActual))
 
             Next
 

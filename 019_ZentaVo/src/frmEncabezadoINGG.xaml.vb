@@ -109,9 +109,9 @@ Partial Public Class frmComprobanteIngreso
             Dim cpt = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizadoTipo(0, cuenta.CodPlan))
             ' Only the first grouping returned is used for the label and the list.
             If cpt.Item1.Resultado = ApiEstado.OK AndAlso cpt.Item2.Count > 0 Then
-                Dim _agr = cpt.Item2.First
-                txbControlP.TextoLabel = _agr.NomDatoSolicitado & ":"
-                Dim cp = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizado(0, cuenta.CodPlan, _agr.CodAgrupacion))
+                Dim agrupacion = cpt.Item2.First
+                txbControlP.TextoLabel = agrupacion.NomDatoSolicitado & ":"
+                Dim cp = Await Task.Run(Function() ApiContabilidad.GetControlPersonalizado(0, cuenta.CodPlan, agrupacion.CodAgrupacion))
                 If cp.Item1.Resultado = ApiEstado.OK Then
                     txbControlP.ListaDatos = cp.Item2
                 End If
@@ -155,12 +155,12 @@ Partial Public Class frmComprobanteIngreso
                                New ColumnaGrilla() With {.Dato = "NomIva", .Titulo = "Descripcion", .TipoDato = 0, .AutoAncho = True,
                                                                    .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}}, Nothing)
             txbConcepto.ColumnasBusqueda = ColIva
-            Dim _iv = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, True))
-            If _iv.Item1.Resultado = ApiEstado.OK Then
+            Dim respuestaIva = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, True))
+            If respuestaIva.Item1.Resultado = ApiEstado.OK Then
                 Dim IvasCuenta As List(Of IvaTipo)
                 ' Only VAT types whose TipoLinea equals the account's TerCuenta, "I" or "C", are
                 ' offered.
-                IvasCuenta = (From _a In _iv.Item2 Where _a.TipoLinea = cuenta.TerCuenta).ToList
+                IvasCuenta = (From _a In respuestaIva.Item2 Where _a.TipoLinea = cuenta.TerCuenta).ToList
                 txbConcepto.ListaDatos = IvasCuenta
             End If
             txbConcepto.IsEnabled = True

@@ -112,14 +112,14 @@ Public Class frmExogenaProcesaInformacion
         ' Both lists must be filled by CargarColumnas and CargarConfiguracionFormato first. If
         ' either load failed, the list is Nothing and no columns are built.
         If listaColumnas IsNot Nothing AndAlso listaConfiguracion IsNot Nothing AndAlso listaColumnas.Count > 0 AndAlso listaConfiguracion.Count > 0 Then
-            Dim valu = Await Task.Run(Function() BelneLio.ApiGeneral.GetColumnasSegunExogenaColumnas(listaColumnas, False, listaConfiguracion))
-            If valu.Item1.Resultado = ApiEstado.OK Then
+            Dim respuestaColumnas = Await Task.Run(Function() BelneLio.ApiGeneral.GetColumnasSegunExogenaColumnas(listaColumnas, False, listaConfiguracion))
+            If respuestaColumnas.Item1.Resultado = ApiEstado.OK Then
                 ' This local shadows the field of the same name. The field keeps the raw format
                 ' columns that CargarInformacion later sends to the API.
-                Dim listaColumnas As List(Of ListaNombreColumnas) = valu.Item2
+                Dim listaColumnas As List(Of ListaNombreColumnas) = respuestaColumnas.Item2
                 CrearColumnasDinamicas(listaColumnas)
             Else
-                PeldenixMensaje.Mostrar(valu.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                PeldenixMensaje.Mostrar(respuestaColumnas.Item1.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         End If
         Return True

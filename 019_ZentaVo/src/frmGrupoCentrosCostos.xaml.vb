@@ -42,9 +42,9 @@ Public Class frmGrupoCentrosCostos
     ''' current object and the other fields as they are.
     ''' </summary>
     Private Sub TxbCodigoGrupoCentroCosto_SaleControl(sender As Object, e As EventArgs)
-        Dim ifs = txbCodigoGrupoCentroCosto.ValordelControl
-        If Not IsNothing(ifs) Then
-            Dim codGrupo As List(Of CentroCostoGrupo) = listaGrupoCentroCosto.Where(Function(a) a.Codigo = ifs).ToList
+        Dim codigoGrupo = txbCodigoGrupoCentroCosto.ValordelControl
+        If Not IsNothing(codigoGrupo) Then
+            Dim codGrupo As List(Of CentroCostoGrupo) = listaGrupoCentroCosto.Where(Function(a) a.Codigo = codigoGrupo).ToList
             If codGrupo.Count > 0 Then
                 GrupoCentroCostoActual = codGrupo(0)
                 SetGrupoCentroCosto(GrupoCentroCostoActual)
@@ -205,7 +205,7 @@ Public Class frmGrupoCentrosCostos
 
     Private Async Sub BtnAgregarCentroCosto_Click(sender As Object, e As RoutedEventArgs)
         Dim itemCodiGrupo = gridGrupoCentroCosto.ItemSeleccionado
-        Dim ifss = txbCentroCostos.ItemSeleccionado
+        Dim centroCostoSeleccionado = txbCentroCostos.ItemSeleccionado
         Dim rta As (VelraRo.ApiResponse, DataTable)
         Dim centrCosto As New CentrocoGrupoAsociado
         Dim grupCentroCosto As CentroCostoGrupo
@@ -214,8 +214,8 @@ Public Class frmGrupoCentrosCostos
             grupCentroCosto = CType(itemCodiGrupo, CentroCostoGrupo)
             centrCosto.CodigoGrupoCc = (grupCentroCosto.Codigo)
         End If
-        If Not IsNothing(ifss) Then
-            CentrosCostos = CType(ifss, CentroCosto)
+        If Not IsNothing(centroCostoSeleccionado) Then
+            CentrosCostos = CType(centroCostoSeleccionado, CentroCosto)
             centrCosto.CentroCosto = (CentrosCostos.Codigo)
         End If
 

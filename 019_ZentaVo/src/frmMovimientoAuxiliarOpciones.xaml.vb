@@ -169,19 +169,19 @@ Public Class OpcionesConsultaAuxiliares
 
     ReadOnly Property NombreDescriptivo As String
         Get
-            Dim valo As String = ""
+            Dim descripcion As String = ""
             ' CuentaActual must not be Nothing.
-            If Not String.IsNullOrWhiteSpace(CuentaActual.Codigo) Then valo &= " cuenta '" & CuentaActual.Codigo & "'" Else valo &= " todas las cuentas "
-            If FechaDesde.Year > 1991 Then valo &= " desde '" & FechaDesde.ToString("dd/MM/yyyy") & "'"
-            If FechaHasta.Year > 1991 Then valo &= " hasta '" & FechaHasta.ToString("dd/MM/yyyy") & "'"
-            If Oficina > 0 Then valo &= " oficina '" & Oficina & "'"
-            If Tercero > 0 Then valo &= " tercero '" & Tercero & "'"
-            If CentroCosto > 0 Then valo &= " C.C. '" & CentroCosto & "'"
-            If Not String.IsNullOrWhiteSpace(Documento) Then valo &= " Doc. '" & Documento & "'"
-            If DocCuota > 0 Then valo &= " cuota '" & DocCuota & "'"
-            If ConceptoRetencion > 0 Then valo &= " Concepto Ret. '" & ConceptoRetencion & "'"
+            If Not String.IsNullOrWhiteSpace(CuentaActual.Codigo) Then descripcion &= " cuenta '" & CuentaActual.Codigo & "'" Else descripcion &= " todas las cuentas "
+            If FechaDesde.Year > 1991 Then descripcion &= " desde '" & FechaDesde.ToString("dd/MM/yyyy") & "'"
+            If FechaHasta.Year > 1991 Then descripcion &= " hasta '" & FechaHasta.ToString("dd/MM/yyyy") & "'"
+            If Oficina > 0 Then descripcion &= " oficina '" & Oficina & "'"
+            If Tercero > 0 Then descripcion &= " tercero '" & Tercero & "'"
+            If CentroCosto > 0 Then descripcion &= " C.C. '" & CentroCosto & "'"
+            If Not String.IsNullOrWhiteSpace(Documento) Then descripcion &= " Doc. '" & Documento & "'"
+            If DocCuota > 0 Then descripcion &= " cuota '" & DocCuota & "'"
+            If ConceptoRetencion > 0 Then descripcion &= " Concepto Ret. '" & ConceptoRetencion & "'"
 
-            Return valo
+            Return descripcion
         End Get
     End Property
 End Class

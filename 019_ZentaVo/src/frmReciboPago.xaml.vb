@@ -222,11 +222,11 @@ Public Class frmReciboPago : Implements IObserver
         If ValidarDocumento() = True Then
             Dim tercero As ClientesEstabConsulta = txbTercero.ItemSeleccionado
             Dim oficina = txbOficina.ValordelControl
-            Dim abc As Object = PeldenixVentana.Mostrar(New frmCuentaCPAbono() With {.TipoCP = Detalla, .Tercero = tercero.Identificacion, .Establecimiento = tercero.Establecimiento, .Oficina = oficina,
+            Dim resultadoAbonos As Object = PeldenixVentana.Mostrar(New frmCuentaCPAbono() With {.TipoCP = Detalla, .Tercero = tercero.Identificacion, .Establecimiento = tercero.Establecimiento, .Oficina = oficina,
                                                                                   .CambiarTercero = ComprobanteActual.CambiaTercero},
                                                       "Abonos a Cuentas por " & IIf(Detalla = "C", "COBRAR", "PAGAR"), Me, 0, 0, False, False, 0, SizeToContent.Manual)
-            If Not IsNothing(abc) Then 'If abc Is ListaAbonos return a List(Of CuentasCP) else return Nothing
-                Dim ListaAbonos As List(Of CuentasCP) = abc
+            If Not IsNothing(resultadoAbonos) Then 'If resultadoAbonos Is ListaAbonos return a List(Of CuentasCP) else return Nothing
+                Dim ListaAbonos As List(Of CuentasCP) = resultadoAbonos
                 Dim abono As Movimiento
                 ' Only items with a positive payment become lines. Each line takes the next item
                 ' number in turn.
