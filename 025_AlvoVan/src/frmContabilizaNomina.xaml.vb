@@ -105,8 +105,8 @@ Public Class frmContabilizaNomina
         If Not String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
             ' The text is converted implicitly, so a non-numeric office value throws
             ' InvalidCastException instead of filtering.
-            Dim xm As Integer = txbOficina.ValordelControl
-            txbComprobante.ListaDatos = listaComprobantes.Where(Function(c) c.Oficina = xm).ToList
+            Dim codigoOficina As Integer = txbOficina.ValordelControl
+            txbComprobante.ListaDatos = listaComprobantes.Where(Function(c) c.Oficina = codigoOficina).ToList
         End If
     End Sub
     Private Sub TxbOficina_CambioValor(sender As Object, e As DevExpress.Xpf.Editors.EditValueChangedEventArgs)
