@@ -130,9 +130,9 @@ Partial Public Class frmComprobanteIngreso
         If cuenta.TerCuenta = "R" Then
             Dim ColConcepto = If(True,
                              New ListaColumnaGrilla From {
-                                   New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = 0,
+                                   New ColumnaGrilla() With {.Dato = "Codigo", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto,
                                                         .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-                                 New ColumnaGrilla() With {.Dato = "NombreConcepto", .Titulo = "Descripcion", .TipoDato = 0, .AutoAncho = True,
+                                 New ColumnaGrilla() With {.Dato = "NombreConcepto", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True,
                                                                    .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}}, Nothing)
             txbConcepto.ColumnasBusqueda = ColConcepto
             ' Only withholding concepts of type "IR" are listed.
@@ -150,9 +150,9 @@ Partial Public Class frmComprobanteIngreso
 
             Dim ColIva = If(True,
                              New ListaColumnaGrilla From {
-                                 New ColumnaGrilla() With {.Dato = "CodIva", .Titulo = "Codigo", .TipoDato = 0,
+                                 New ColumnaGrilla() With {.Dato = "CodIva", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto,
                                                            .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Center},
-                               New ColumnaGrilla() With {.Dato = "NomIva", .Titulo = "Descripcion", .TipoDato = 0, .AutoAncho = True,
+                               New ColumnaGrilla() With {.Dato = "NomIva", .Titulo = "Descripcion", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True,
                                                                    .AlineacionHeader = HorizontalAlignment.Center, .Alineacion = HorizontalAlignment.Left}}, Nothing)
             txbConcepto.ColumnasBusqueda = ColIva
             Dim respuestaIva = Await Task.Run(Function() ApiFacturacion.GetIvaTipo(0, True))
