@@ -172,7 +172,7 @@ Public Class frmBalanceGeneral
             Dim Cuenta As BalanceGeneral = sender.tag
             ' The note month is read from the field now, which may differ from the month last
             ' queried.
-            Dim frm As New frmPopUpConsultaNotaEstadoFinanciero With {.Estado = 1, .Cuenta = Cuenta.CodCta, .NomCuenta = Cuenta.NomCta, .MesNota = cbxMesCorte.ValordelControl, .EstadoFinanciero = TipoEstadoFinanciero.BalanceGeneral}
+            Dim frm As New frmPopUpConsultaNotaEstadoFinanciero With {.Estado = TipoEstadoFinanciero.BalanceGeneral, .Cuenta = Cuenta.CodCta, .NomCuenta = Cuenta.NomCta, .MesNota = cbxMesCorte.ValordelControl, .EstadoFinanciero = TipoEstadoFinanciero.BalanceGeneral}
             PeldenixVentana.Mostrar(frm, "Notas de un Estado Financiero", Me, 450, 650, False, False, 0, Windows.SizeToContent.Manual)
         End If
 
@@ -274,7 +274,7 @@ Public Class frmBalanceGeneral
                 Dim codigosCtas = ObtenerCodigosCuentas()
 
                 PeldenixCargando.SetCargando(Me, "Cargando Notas a los Estados Financieros...")
-                Dim t = Await Task.Run(Function() GetNotasEstadosFinancieros(codigosCtas, bal.Mes, 1))
+                Dim t = Await Task.Run(Function() GetNotasEstadosFinancieros(codigosCtas, bal.Mes, TipoEstadoFinanciero.BalanceGeneral))
                 PeldenixCargando.RemoveCargando(Me)
                 If t.Item1.Resultado = ApiEstado.OK Then
                     listaNotas = t.Item2

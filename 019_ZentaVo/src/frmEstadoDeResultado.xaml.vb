@@ -213,7 +213,7 @@ Public Class frmEstadoDeResultado
             ' The button's Tag is bound to RowData.Row, so it carries the EstadoResultados row
             ' that was clicked.
             Dim cuenta As EstadoResultados = sender.tag
-            Dim frmNotas As New frmPopUpConsultaNotaEstadoFinanciero With {.Estado = 2, .Cuenta = cuenta.CodCta, .NomCuenta = cuenta.NomCta, .EstadoFinanciero = TipoEstadoFinanciero.EstadosResultado}
+            Dim frmNotas As New frmPopUpConsultaNotaEstadoFinanciero With {.Estado = TipoEstadoFinanciero.EstadosResultado, .Cuenta = cuenta.CodCta, .NomCuenta = cuenta.NomCta, .EstadoFinanciero = TipoEstadoFinanciero.EstadosResultado}
             PeldenixVentana.Mostrar(frmNotas, "Notas de un Estado Financiero", Me, 450, 650, False, False, 0, SizeToContent.Manual)
         End If
     End Sub
@@ -331,7 +331,7 @@ Public Class frmEstadoDeResultado
 
                 ' Notes are requested only up to mesHasta. If this call fails, ConsultaEnBlanco is
                 ' set and no report is produced.
-                Dim resultadoNotas As (apiResponse As ApiResponse, dataResponse As List(Of NotasEstadosFinancieros)) = Await Task.Run(Function() ApiContabilidad.GetNotasEstadosFinancieros(codigosCuentas, mesHasta, 2))
+                Dim resultadoNotas As (apiResponse As ApiResponse, dataResponse As List(Of NotasEstadosFinancieros)) = Await Task.Run(Function() ApiContabilidad.GetNotasEstadosFinancieros(codigosCuentas, mesHasta, TipoEstadoFinanciero.EstadosResultado))
 
                 PeldenixCargando.RemoveCargando(Me)
 

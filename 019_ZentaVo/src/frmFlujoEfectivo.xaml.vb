@@ -150,10 +150,10 @@ Public Class frmFlujoEfectivo : Implements IObserver
             ' The button's Tag is bound to RowData.Row, so it carries the FlujoEfectivo item for
             ' the clicked row.
             Dim item As FlujoEfectivo = sender.tag
-            ' Uses the same 5 that printing passes to GetNotasEstadosFinancieros, so this popup
+            ' Uses the same EstadoFlujoEfectivo that printing passes to GetNotasEstadosFinancieros, so this popup
             ' and the printed notes refer to the same statement.
             Dim frmNotas As New frmPopUpConsultaNotaEstadoFinanciero() With {
-                .Estado = 5, .Cuenta = item.Mov_Cuenta, .NomCuenta = item.NomCuenta, .EstadoFinanciero = 5
+                .Estado = TipoEstadoFinanciero.EstadoFlujoEfectivo, .Cuenta = item.Mov_Cuenta, .NomCuenta = item.NomCuenta, .EstadoFinanciero = TipoEstadoFinanciero.EstadoFlujoEfectivo
             }
             PeldenixVentana.Mostrar(frmNotas, "Notas de un Estado Financiero", Me, 450, 650, False, False, 0, SizeToContent.Manual)
         End If
@@ -235,7 +235,7 @@ Public Class frmFlujoEfectivo : Implements IObserver
             Dim cuentas As String = ObtenerCodigosCuentas()
 
             PeldenixCargando.SetCargando(Me, "Cargando Notas a los Estados Financieros...")
-            Res1 = Await Task.Run(Function() ApiContabilidad.GetNotasEstadosFinancieros(cuentas, CInt(codOficinaHasta.Codigo), 5))
+            Res1 = Await Task.Run(Function() ApiContabilidad.GetNotasEstadosFinancieros(cuentas, CInt(codOficinaHasta.Codigo), TipoEstadoFinanciero.EstadoFlujoEfectivo))
             PeldenixCargando.RemoveCargando(Me)
             ' If the notes call fails, the report is still printed with an empty notes list and no
             ' message is shown.
