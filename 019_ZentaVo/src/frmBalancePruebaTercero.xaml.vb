@@ -366,17 +366,17 @@ Public Class frmBalancePruebaTercero : Implements IObserver
         Dim error1 As Boolean
 
         If True Then
-            Dim listaCuentasc1 As String = ""
-            Dim listaCuentasc2 As String = ""
+            Dim cuentaDesde As String = ""
+            Dim cuentaHasta As String = ""
             Dim mesDesde As Integer = 0
             Dim mesHasta As Integer = 0
             Dim nitDesde As Long = 0
             Dim nitHasta As Long = 0
             Dim oficina As Integer = 0
-            Dim centro As Integer = 6
+            Dim nivel As Integer = 6
 
-            listaCuentasc1 = txbCtaDesde.ValordelControl
-            listaCuentasc2 = txbCtaHasta.ValordelControl
+            cuentaDesde = txbCtaDesde.ValordelControl
+            cuentaHasta = txbCtaHasta.ValordelControl
             Integer.TryParse(cbxMesDesde.ValordelControl, mesDesde)
             Integer.TryParse(cbxMesHasta.ValordelControl, mesHasta)
             Long.TryParse(txbNitDesde.ValordelControl, nitDesde)
@@ -386,12 +386,12 @@ Public Class frmBalancePruebaTercero : Implements IObserver
             ' Every check runs before returning, so all invalid fields are marked at once. A
             ' third-party value that is blank or not numeric parses to 0 and counts as missing, so
             ' the third-party range is required. A month of 0 means its value did not parse.
-            If String.IsNullOrWhiteSpace(listaCuentasc1) Then
+            If String.IsNullOrWhiteSpace(cuentaDesde) Then
                 txbCtaDesde.TieneErrorControl = True
                 error1 = True
             End If
 
-            If String.IsNullOrWhiteSpace(listaCuentasc2) Then
+            If String.IsNullOrWhiteSpace(cuentaHasta) Then
                 txbCtaHasta.TieneErrorControl = True
                 error1 = True
             End If
@@ -422,11 +422,11 @@ Public Class frmBalancePruebaTercero : Implements IObserver
             End If
 
             ' The standard balance gives the account rows. The third-party balance gives the
-            ' detail rows that are attached to them below. Centro is passed only to the standard
+            ' detail rows that are attached to them below. The level is passed only to the standard
             ' call.
-            Dim resp As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaStandar(listaCuentasc1, listaCuentasc2, mesDesde, mesHasta, centro, oficina))
+            Dim resp As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaStandar(cuentaDesde, cuentaHasta, mesDesde, mesHasta, nivel, oficina))
 
-            Dim respt As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaPorTercero(listaCuentasc1, listaCuentasc2, mesDesde, mesHasta, nitDesde, nitHasta, oficina))
+            Dim respt As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaPorTercero(cuentaDesde, cuentaHasta, mesDesde, mesHasta, nitDesde, nitHasta, oficina))
             listaBalancePruebaTercero = respt.Item2
             ' Each account row receives its own third-party rows. The count of those rows is
             ' stored in Tercero, which is the column titled "N Tercero". The master-detail handler
@@ -454,29 +454,29 @@ Public Class frmBalancePruebaTercero : Implements IObserver
         Dim error1 As Boolean
 
         If True Then
-            Dim listaCuentasc1 As String = ""
-            Dim listaCuentasc2 As String = ""
+            Dim cuentaDesde As String = ""
+            Dim cuentaHasta As String = ""
             Dim mesDesde As Integer = 0
             Dim mesHasta As Integer = 0
             Dim nitDesde As Long = 0
             Dim nitHasta As Long = 0
             Dim oficina As Integer = 0
-            Dim centro As Integer = 6
+            Dim nivel As Integer = 6
 
-            listaCuentasc1 = txbCtaDesde.ValordelControl
-            listaCuentasc2 = txbCtaHasta.ValordelControl
+            cuentaDesde = txbCtaDesde.ValordelControl
+            cuentaHasta = txbCtaHasta.ValordelControl
             Integer.TryParse(cbxMesDesde.ValordelControl, mesDesde)
             Integer.TryParse(cbxMesHasta.ValordelControl, mesHasta)
             Long.TryParse(txbNitDesde.ValordelControl, nitDesde)
             Long.TryParse(txbNitHasta.ValordelControl, nitHasta)
             Integer.TryParse(txbOficina.ValordelControl, oficina)
 
-            If String.IsNullOrWhiteSpace(listaCuentasc1) Then
+            If String.IsNullOrWhiteSpace(cuentaDesde) Then
                 txbCtaDesde.TieneErrorControl = True
                 error1 = True
             End If
 
-            If String.IsNullOrWhiteSpace(listaCuentasc2) Then
+            If String.IsNullOrWhiteSpace(cuentaHasta) Then
                 txbCtaHasta.TieneErrorControl = True
                 error1 = True
             End If
@@ -508,9 +508,9 @@ Public Class frmBalancePruebaTercero : Implements IObserver
             ' The print path queries both balances again itself, so the report follows the current
             ' filters even if the grid shows an older result.
             PeldenixCargando.SetCargando(Me, "Consultando Balance Prueba")
-            Dim resp As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaStandar(listaCuentasc1, listaCuentasc2, mesDesde, mesHasta, centro, oficina))
+            Dim resp As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaStandar(cuentaDesde, cuentaHasta, mesDesde, mesHasta, nivel, oficina))
             PeldenixCargando.SetText("Consultando Balance Terceros", Me)
-            Dim respt As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaPorTercero(listaCuentasc1, listaCuentasc2, mesDesde, mesHasta, nitDesde, nitHasta, oficina))
+            Dim respt As (ApiResponse, List(Of BalancesPrueba)) = Await Task.Run(Function() ApiContabilidad.GetBalancePruebaPorTercero(cuentaDesde, cuentaHasta, mesDesde, mesHasta, nitDesde, nitHasta, oficina))
             ' The overlay is removed before either status is checked, so it is already down when
             ' an error message appears.
             PeldenixCargando.RemoveCargando(Me)
