@@ -320,7 +320,7 @@ Public Class frmBalancePruebaCentroCostos
         ' outcome.
         btnConsultar.IsEnabled = False
 
-        Dim MovGenera As Object = cbxNivel.SelectedValue
+        Dim nivel As Object = cbxNivel.SelectedValue
 
         param.Oficina = txbOficina.ValordelControl
 
