@@ -620,10 +620,10 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
     Public Async Function CargarCentrosdeCosto() As Task(Of Boolean)
 
-        Dim mensaje = Await Task.Run(Function() ApiContabilidad.GetCentroCosto(0, Nothing))
+        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetCentroCosto(0, Nothing))
 
-        If mensaje.Item1.Resultado = ApiEstado.Ok Then
-            ListaCentrosdeCosto = mensaje.Item2
+        If respuesta.Item1.Resultado = ApiEstado.Ok Then
+            ListaCentrosdeCosto = respuesta.Item2
 
             ' On an empty result the field lists are left as they were, while ListaCentrosdeCosto
             ' becomes empty, so the blank-limit filling stops but the lookup still shows the old
@@ -634,7 +634,7 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
             End If
         Else
-            PeldenixMensaje.Mostrar(mensaje.Item1.DetalleTexto, "Error cargando centros de costo", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error cargando centros de costo", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
         ' This always returns True. A failed call is reported only through the message box, and
         ' the previous list is kept.
@@ -643,31 +643,31 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
     Public Async Function CargarGruposCentrosdeCosto() As Task(Of Boolean)
 
-        Dim mensaje = Await Task.Run(Function() ApiContabilidad.GetCentroCostoGrupo(0, False, False))
+        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetCentroCostoGrupo(0, False, False))
 
-        If mensaje.Item1.Resultado = ApiEstado.Ok Then
+        If respuesta.Item1.Resultado = ApiEstado.Ok Then
 
             ' Unlike the other loaders, this checks for a null result rather than an empty one, so
             ' an empty result still replaces the field lists.
-            If Not IsNothing(mensaje.Item2) Then
-                listaGruposCentroCosto = mensaje.Item2
+            If Not IsNothing(respuesta.Item2) Then
+                listaGruposCentroCosto = respuesta.Item2
 
                 txbGrupoDesde.ListaDatos = listaGruposCentroCosto
                 txbGrupoHasta.ListaDatos = listaGruposCentroCosto
 
             End If
         Else
-            PeldenixMensaje.Mostrar(mensaje.Item1.DetalleTexto, "Error cargando Grupos de centros de costo", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error cargando Grupos de centros de costo", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
         Return True
     End Function
 
     Public Async Function CargarTerceros() As Task(Of Boolean)
 
-        Dim mensaje = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
+        Dim respuesta = Await Task.Run(Function() ApiGeneral.GetTercero(0, Nothing, Nothing))
 
-        If mensaje.Item1.Resultado = ApiEstado.Ok Then
-            ListaTerceros = mensaje.Item2
+        If respuesta.Item1.Resultado = ApiEstado.Ok Then
+            ListaTerceros = respuesta.Item2
 
             If ListaTerceros.Count > 0 Then
                 txbNitDesde.ListaDatos = ListaTerceros
@@ -676,20 +676,20 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
 
         Else
-            PeldenixMensaje.Mostrar(mensaje.Item1.DetalleTexto, "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando Terceros", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
         Return True
     End Function
 
     Private Async Function CargarOficinas() As Task(Of Boolean)
 
-        Dim mensaje = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetOficinas(0, True, 0, True))
 
 
-        If mensaje.Item1.Resultado = ApiEstado.Ok Then
-            txbOficina.ListaDatos = mensaje.Item2
+        If respuesta.Item1.Resultado = ApiEstado.Ok Then
+            txbOficina.ListaDatos = respuesta.Item2
         Else
-            PeldenixMensaje.Mostrar(mensaje.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error cargando Oficinas", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
 
         Return True
@@ -720,17 +720,17 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
             TipoConsulta = CaracteristicasCuentas.DeManejoCentroCOSTOS
         End If
 
-        Dim mensaje = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, tipoCuenta, Nothing, True, True, 0, Nothing, cuentaActiva, Nothing, Nothing, soloCuentasNiff))
+        Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetPlanDeCuentas(Nothing, Nothing, tipoCuenta, Nothing, True, True, 0, Nothing, cuentaActiva, Nothing, Nothing, soloCuentasNiff))
 
         ' TipoConsulta is set above even when the call fails, and BtnConsultar sends it to
         ' GetSaldosAuxiliares, so this method must have run for the current mode before any query.
-        If mensaje.Item1.Resultado = ApiEstado.Ok Then
-            ListaCuentas = mensaje.Item2
+        If respuesta.Item1.Resultado = ApiEstado.Ok Then
+            ListaCuentas = respuesta.Item2
 
             txbCuentaDesde.ListaDatos = ListaCuentas
             txbCuentaHasta.ListaDatos = ListaCuentas
         Else
-            PeldenixMensaje.Mostrar(mensaje.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Hand)
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error consultando plan de cuentas", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
 
         Return True
@@ -812,7 +812,7 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
                 If cuentasValidas Then
                     PeldenixCargando.SetCargando(Me, "Consultando...")
-                    Dim mensaje = Await Task.Run(Function() ApiContabilidad.GetSaldosAuxiliares(fechaInicial, fechaFinal,
+                    Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetSaldosAuxiliares(fechaInicial, fechaFinal,
                                                                                             cuentaDesde,
                                                                                             cuentaHasta,
                                                                                             OficinaActual, True, CCdesde, CChasta, TipoConsulta,
@@ -821,9 +821,9 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
                     ' message is not shown underneath it.
                     PeldenixCargando.RemoveCargando(Me)
 
-                    If mensaje.Item1.Resultado = ApiEstado.Ok Then
+                    If respuesta.Item1.Resultado = ApiEstado.Ok Then
 
-                        listaSaldosAuxiliares = mensaje.Item2
+                        listaSaldosAuxiliares = respuesta.Item2
                         grillaCuentas.Datos = listaSaldosAuxiliares
 
                         ' Print and export are enabled only when at least one account has
@@ -839,7 +839,7 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
 
                         PeldenixCargando.RemoveCargando(Me)
                     Else
-                        PeldenixMensaje.Mostrar(mensaje.Item1.DetalleTexto, "Error Consultando Saldos", MessageBoxButton.OK, MessageBoxImage.Hand)
+                        PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Consultando Saldos", MessageBoxButton.OK, MessageBoxImage.Hand)
                     End If
                     btnConsultar.Focus()
                 Else
@@ -872,19 +872,19 @@ Public Class frmCuentasMovimientosConsulta : Implements IObserver
             ' shown.
             If mov.Item > 0 Then
                 PeldenixCargando.SetCargando(Me, "Consultando...")
-                Dim mensaje = Await Task.Run(Function() ApiContabilidad.GetDocumento(numeroDocumento, True, 0, Nothing, 0, Nothing))
+                Dim respuesta = Await Task.Run(Function() ApiContabilidad.GetDocumento(numeroDocumento, True, 0, Nothing, 0, Nothing))
                 PeldenixCargando.RemoveCargando(Me)
 
-                If mensaje.Item1.Resultado = ApiEstado.Ok Then
-                    If mensaje.Item2.Count > 0 Then
-                        Dim Documento = mensaje.Item2(0)
+                If respuesta.Item1.Resultado = ApiEstado.Ok Then
+                    If respuesta.Item2.Count > 0 Then
+                        Dim Documento = respuesta.Item2(0)
                         Dim frmMovimiento As New frmMovimientoDocumento
                         frmMovimiento.DocumentoActual = Documento
                         frmMovimiento.MovimientoSeleccionado = mov.Item
                         PeldenixVentana.Mostrar(frmMovimiento, "Movimientos del Documento: " & Documento.DocumentoNombre, Me, 500, 800, False, False, 0, SizeToContent.Manual)
                     End If
                 Else
-                    PeldenixMensaje.Mostrar(mensaje.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Hand)
+                    PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Hand)
                 End If
             End If
         End If
