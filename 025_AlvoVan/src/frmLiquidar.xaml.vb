@@ -316,63 +316,63 @@ Public Class frmLiquidar
     End Function
 
     Private Sub BtnHoraExtra_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
         ' Novelty forms need an existing liquidation. Without one, this button does nothing.
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmHorasExtraRegistro With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
+        Dim Formulario As New frmHorasExtraRegistro With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado}
         PeldenixVentana.Mostrar(Formulario, "Registrar Horas Extra", Me)
     End Sub
 
     Private Sub BtnVacaciones_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmVacacionesRegistro With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
+        Dim Formulario As New frmVacacionesRegistro With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado}
         PeldenixVentana.Mostrar(Formulario, "Registrar Vacaciones", Me)
     End Sub
 
     Private Sub BtnCesantias_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmCesantiasRegistro With {.EmpleadoActual = EmpleadoID}
+        Dim Formulario As New frmCesantiasRegistro With {.EmpleadoActual = empleadoSeleccionado}
         PeldenixVentana.Mostrar(Formulario, "Registrar Cesantías", Me)
     End Sub
 
     Private Sub BtnPrima_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmPrimasRegistrar With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
+        Dim Formulario As New frmPrimasRegistrar With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado}
         PeldenixVentana.Mostrar(Formulario, "Registrar Prima", Me)
     End Sub
 
     Private Sub BtnIncapacidad_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmIncapacidadRegistrar With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
+        Dim Formulario As New frmIncapacidadRegistrar With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado}
         PeldenixVentana.Mostrar(Formulario, "Registrar Incapac", Me)
     End Sub
 
@@ -385,26 +385,26 @@ Public Class frmLiquidar
     End Sub
 
     Private Sub BtnAnticipos_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmDeducciones With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID, .Tipo = "ANTICIPO"}
+        Dim Formulario As New frmDeducciones With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado, .Tipo = "ANTICIPO"}
         PeldenixVentana.Mostrar(Formulario, "Anticipos", Me)
     End Sub
 
     Private Sub BtnLibranzas_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmDeducciones With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID, .Tipo = "LIBRANZA"}
+        Dim Formulario As New frmDeducciones With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado, .Tipo = "LIBRANZA"}
         PeldenixVentana.Mostrar(Formulario, "Libranzas", Me)
     End Sub
 
@@ -480,13 +480,13 @@ Public Class frmLiquidar
     End Sub
 
     Private Sub BtnBonificacion_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
         ' Unlike the other novelty buttons, this one tells the user to pre-settle the employee
         ' first.
-        If Not IsNothing(EmpleadoID.LiquidacionActual) Then
-            Dim Formulario As New frmNominaBonificacion With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
+        If Not IsNothing(empleadoSeleccionado.LiquidacionActual) Then
+            Dim Formulario As New frmNominaBonificacion With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado}
             PeldenixVentana.Mostrar(Formulario, "Bonificacion", Me)
         Else
             PeldenixMensaje.Mostrar("Para registrar esta novedad debe de preliquidar el empleado.")
@@ -494,11 +494,11 @@ Public Class frmLiquidar
     End Sub
 
     Private Sub BtnOtrosConceptos_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If Not IsNothing(EmpleadoID.LiquidacionActual) Then
-            Dim Formulario As New frmAsignarConceptos With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
+        If Not IsNothing(empleadoSeleccionado.LiquidacionActual) Then
+            Dim Formulario As New frmAsignarConceptos With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado}
             PeldenixVentana.Mostrar(Formulario, "Otros Conceptos", Me)
         Else
             PeldenixMensaje.Mostrar("Para registrar esta novedad debe de preliquidar el empleado.")
@@ -530,14 +530,14 @@ Public Class frmLiquidar
     End Sub
 
     Private Sub BtnLicencia_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If IsNothing(EmpleadoID.LiquidacionActual) Then
+        If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             Exit Sub
         End If
 
-        Dim Formulario As New frmLicenciasRegistro With {.EmpleadoActual = EmpleadoID, .PeriodoActual = PeriodoID}
+        Dim Formulario As New frmLicenciasRegistro With {.EmpleadoActual = empleadoSeleccionado, .PeriodoActual = periodoSeleccionado}
         PeldenixVentana.Mostrar(Formulario, "Registrar Licencia", Me)
     End Sub
 
@@ -752,17 +752,17 @@ Public Class frmLiquidar
     ''' </summary>
     Private Async Sub BtnLiquidacion_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
 
         Try
-            If IsNothing(EmpleadoID.LiquidacionActual) Then
+            If IsNothing(empleadoSeleccionado.LiquidacionActual) Then
                 Dim Liquidacion As New NominaLiquidacion
                 Liquidacion.Periodo = PeriodoActual.Id
-                Liquidacion.Empleado = EmpleadoID.Identificacion
-                Liquidacion.FechaIngreso = EmpleadoID.FechaContrato
+                Liquidacion.Empleado = empleadoSeleccionado.Identificacion
+                Liquidacion.FechaIngreso = empleadoSeleccionado.FechaContrato
                 Await GenerarLiquidacion(Liquidacion)
             Else
-                Await CalcularNomina(EmpleadoID.LiquidacionActual, False)
+                Await CalcularNomina(empleadoSeleccionado.LiquidacionActual, False)
             End If
         Catch ex As Exception
             PeldenixMensaje.Mostrar(ex.Message, "Error Liquidando Empleado", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -808,11 +808,11 @@ Public Class frmLiquidar
         Return resultadoLiquidacion
     End Function
     Private Async Sub BtnEnviarNomina_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If Not IsNothing(EmpleadoID.LiquidacionActual) Then
-            If EmpleadoID.LiquidacionActual.EstadoDian = "ENVIADA" Then
+        If Not IsNothing(empleadoSeleccionado.LiquidacionActual) Then
+            If empleadoSeleccionado.LiquidacionActual.EstadoDian = "ENVIADA" Then
                 PeldenixMensaje.Mostrar("La nomina ya fue enviada anteriormente", "Mensaje Samit")
                 Exit Sub
             End If
@@ -822,10 +822,10 @@ Public Class frmLiquidar
                 ' The liquidation is recalculated before sending so the electronic document
                 ' reflects the latest novelties. CalcularNomina reports its own errors and reloads
                 ' the grid.
-                Await CalcularNomina(EmpleadoID.LiquidacionActual, False)
+                Await CalcularNomina(empleadoSeleccionado.LiquidacionActual, False)
 
                 ' Hago llamado a la API
-                Dim ResultadoAPI As ApiResponse = Await EnviarNominaElectronica(EmpleadoID.LiquidacionActual)
+                Dim ResultadoAPI As ApiResponse = Await EnviarNominaElectronica(empleadoSeleccionado.LiquidacionActual)
 
                 If ResultadoAPI.Resultado = ApiEstado.OK Then
                     PeldenixNotificacion.Mostrar("Nomina Enviada Correctamente", "Notificacion de SAMIT")
@@ -834,7 +834,7 @@ Public Class frmLiquidar
                     PeldenixMensaje.Mostrar(ResultadoAPI.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     ' The API response object is saved to disk so the rejected document can be
                     ' inspected later.
-                    CrearErrorNominaTxt(EmpleadoID, ResultadoAPI.ObjetoRes)
+                    CrearErrorNominaTxt(empleadoSeleccionado, ResultadoAPI.ObjetoRes)
                 End If
 
             End If
@@ -844,15 +844,15 @@ Public Class frmLiquidar
     End Sub
 
     Private Async Sub BtnEliminarNomina_Click(sender As Object, e As RoutedEventArgs)
-        Dim EmpleadoID As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
-        Dim PeriodoID As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
+        Dim empleadoSeleccionado As NominaEmpleado = CType(CType(sender, Button).Tag, NominaEmpleado)
+        Dim periodoSeleccionado As NominaPeriodo = CType(txbPeriodo.SelectedItem, NominaPeriodo)
 
-        If Not IsNothing(EmpleadoID.LiquidacionActual) Then
+        If Not IsNothing(empleadoSeleccionado.LiquidacionActual) Then
             ' Electronic deletion is offered only for payroll in the ENVIADA state. Any other
             ' state just shows a message.
-            If EmpleadoID.LiquidacionActual.EstadoDian = "ENVIADA" Then
+            If empleadoSeleccionado.LiquidacionActual.EstadoDian = "ENVIADA" Then
                 ' Hago llamado a la API
-                Dim ResultadoAPI As ApiResponse = Await EliminarNominaEnviada(EmpleadoID.LiquidacionActual)
+                Dim ResultadoAPI As ApiResponse = Await EliminarNominaEnviada(empleadoSeleccionado.LiquidacionActual)
 
                 If ResultadoAPI.Resultado = ApiEstado.OK Then
                     PeldenixNotificacion.Mostrar("Nomina Eliminada Correctamente", "Notificacion de SAMIT")
@@ -978,10 +978,10 @@ Public Class frmLiquidar
     End Function
 
     Public Async Function CargarOficinas() As Task(Of Boolean)
-        Dim resultado As (Resultado As ApiResponse, ListaBalances As List(Of Oficina)) = Await Task.Run(Function() ApiGeneral.GetOficinas(0, True, 0, True))
+        Dim resultado As (Resultado As ApiResponse, ListaOficinas As List(Of Oficina)) = Await Task.Run(Function() ApiGeneral.GetOficinas(0, True, 0, True))
 
         If resultado.Resultado.Resultado = ApiEstado.OK Then
-            txbOficina.ListaDatos = resultado.ListaBalances
+            txbOficina.ListaDatos = resultado.ListaOficinas
         Else
             PeldenixMensaje.Mostrar(resultado.Resultado.DetalleTexto, "Error Consultando Oficinas", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
