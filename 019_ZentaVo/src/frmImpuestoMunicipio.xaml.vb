@@ -97,7 +97,7 @@ Class frmImpuestoMunicipio
                 AlbeNor.PeldenixCargando.SetCargando(frmImport, "Importando listado de Impuestos por Municipio")
                 ' The whole list goes as one JSON payload in a single call. The second tuple item
                 ' carries the rows sent back, used on failure.
-                Dim resp As (ApiResponse As VelraRo.ApiResponse, listaCostoDistribucion As List(Of ElreNor.ImpuestoMunicipio)) = Await Task.Run(Function() ElreNor.ApiContabilidad.ImportarImpuestosMunicipio(Newtonsoft.Json.JsonConvert.SerializeObject(lstImporta)))
+                Dim resp As (ApiResponse As VelraRo.ApiResponse, listaImpuestoMunicipio As List(Of ElreNor.ImpuestoMunicipio)) = Await Task.Run(Function() ElreNor.ApiContabilidad.ImportarImpuestosMunicipio(Newtonsoft.Json.JsonConvert.SerializeObject(lstImporta)))
                 ' The overlay is removed before any message box so that it does not cover the
                 ' message.
                 AlbeNor.PeldenixCargando.RemoveCargando(frmImport)
@@ -123,7 +123,7 @@ Class frmImpuestoMunicipio
                         AlbeNor.PeldenixMensaje.Mostrar(resp.ApiResponse.DetalleTexto(), "ERROR", MessageBoxButton.OK, MessageBoxImage.Error)
                         ' The wizard stays open with the rows the server returned, including
                         ' MensajeError. The user can then correct them and import again.
-                        frmImport.ActualizarDatosGrilla(VelraRo.TableToClass.ToDataTable(Of ElreNor.ImpuestoMunicipio)(resp.listaCostoDistribucion))
+                        frmImport.ActualizarDatosGrilla(VelraRo.TableToClass.ToDataTable(Of ElreNor.ImpuestoMunicipio)(resp.listaImpuestoMunicipio))
                     End If
                 Else
                     AlbeNor.PeldenixMensaje.Mostrar("La lista de Impuestos no contiene ningun elemento", "ERROR", MessageBoxButton.OK, MessageBoxImage.Information)
