@@ -121,12 +121,12 @@ Partial Public Class frmComprobanteDefinicionFacturacion
     Private Async Function CargarFormasPago() As Task(Of Boolean)
 
         ' The API call runs off the UI thread; the control is updated after Await returns.
-        Dim dtData = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetFormaPago(0, Nothing, Nothing, Nothing, 0))
+        Dim respuesta = Await Task.Run(Function() ZalvaBex.ApiFacturacion.GetFormaPago(0, Nothing, Nothing, Nothing, 0))
 
-        If dtData.Item1.Resultado = VelraRo.ApiEstado.OK Then
-            Me.txbFormaPagoPredefinida.ListaDatos = dtData.Item2
+        If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
+            Me.txbFormaPagoPredefinida.ListaDatos = respuesta.Item2
         Else
-            AlbeNor.PeldenixMensaje.Mostrar(dtData.Item1.DetalleTexto(), "Error consultando las formas de pago", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error consultando las formas de pago", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         ' Returns True even after an error, which is only shown to the user, so loading continues.
@@ -136,14 +136,14 @@ Partial Public Class frmComprobanteDefinicionFacturacion
 
     Private Async Function CargarTerceros() As Task(Of Boolean)
 
-        Dim dtData = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero(0L, Nothing, Nothing))
+        Dim respuesta = Await Task.Run(Function() BelneLio.ApiGeneral.GetTercero(0L, Nothing, Nothing))
 
-        Dim dtClientes As List(Of BelneLio.Cliente)
-        If dtData.Item1.Resultado = VelraRo.ApiEstado.OK Then
-            dtClientes = dtData.Item2
-            Me.txbClientePredefinido.ListaDatos = dtClientes
+        Dim clientes As List(Of BelneLio.Cliente)
+        If respuesta.Item1.Resultado = VelraRo.ApiEstado.OK Then
+            clientes = respuesta.Item2
+            Me.txbClientePredefinido.ListaDatos = clientes
         Else
-            AlbeNor.PeldenixMensaje.Mostrar(dtData.Item1.DetalleTexto(), "Error consultando los terceros", MessageBoxButton.OK, MessageBoxImage.Error)
+            AlbeNor.PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error consultando los terceros", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
 
         Return True
