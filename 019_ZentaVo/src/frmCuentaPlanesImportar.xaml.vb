@@ -29,12 +29,12 @@ Public Class frmCuentaPlanesImportar
     End Sub
 
     Private Sub CrearGrillaPlanesExistentes()
-        Dim List As New ListaColumnaGrilla
-        List.Add(New ColumnaGrilla With {.Dato = "CodPlan", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 40})
-        List.Add(New ColumnaGrilla With {.Dato = "NombrePlan", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 200})
-        List.Add(New ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
-        List.Add(New ColumnaGrilla With {.Dato = "CantCuentas", .Titulo = "Cuentas", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 100})
-        grillaPlanesExistentes.Columnas = List
+        Dim columnas As New ListaColumnaGrilla
+        columnas.Add(New ColumnaGrilla With {.Dato = "CodPlan", .Titulo = "Codigo", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 40})
+        columnas.Add(New ColumnaGrilla With {.Dato = "NombrePlan", .Titulo = "Nombre", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 200})
+        columnas.Add(New ColumnaGrilla With {.Dato = "Comentario", .Titulo = "Comentario", .TipoDato = TipoDatoGrilla.Texto, .AutoAncho = True})
+        columnas.Add(New ColumnaGrilla With {.Dato = "CantCuentas", .Titulo = "Cuentas", .TipoDato = TipoDatoGrilla.Texto, .Ancho = 100})
+        grillaPlanesExistentes.Columnas = columnas
     End Sub
 
     Private Sub btnImportar_Click(sender As Object, e As RoutedEventArgs)
@@ -62,7 +62,7 @@ Public Class frmCuentaPlanesImportar
     ''' become two Cuenta objects with PlanContable = 3.
     ''' </summary>
     Private Function ConvertirCuenta(ListaImport As List(Of PlanDeCuentas), PlanSelec As Int32) As List(Of Cuenta)
-        Dim List As New List(Of Cuenta)
+        Dim cuentas As New List(Of Cuenta)
         Dim Cuen As Cuenta
         For Each Element As PlanDeCuentas In ListaImport
             Cuen = New Cuenta With {
@@ -70,9 +70,9 @@ Public Class frmCuentaPlanesImportar
                 .CodCuenta = Element.Codigo,
                 .NomCuenta = Element.NombreCuenta
             }
-            List.Add(Cuen)
+            cuentas.Add(Cuen)
         Next
-        Return List
+        Return cuentas
     End Function
 
     Private Sub grillaPlanesExistentes_SeleccionaItem(sender As Object, e As EventArgs)
