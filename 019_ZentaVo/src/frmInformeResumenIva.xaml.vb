@@ -23,7 +23,7 @@ Public Class frmInformeResumenIva
     ''' leap year ends on day 29.
     ''' </summary>
     Private ReadOnly fechaHasta As Date = New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, 1).AddMonths(1).AddDays(-1)
-    Private listaSaldosAuxiliares As New List(Of InformeResumenIva)
+    Private listaResumenIva As New List(Of InformeResumenIva)
     Private cargoForm As Boolean
     Private ListaCuentas As New List(Of PlanDeCuentas)
     Private estaConsultando As Boolean = False
@@ -168,13 +168,13 @@ Public Class frmInformeResumenIva
 
                 If Rsp.Item1.Resultado = ApiEstado.OK Then
                     ' Kept for printing; an empty result keeps printing disabled.
-                    listaSaldosAuxiliares = Rsp.Item2
+                    listaResumenIva = Rsp.Item2
                     cuentaDesdeConsulta = CuentaDesde
                     cuentaHastaConsulta = CuentaHasta
                     fechaDesdeConsulta = FechaInicial
                     fechaHastaConsulta = FechaFinal
-                    If listaSaldosAuxiliares.Count > 0 Then
-                        grillaCuentas.Datos = listaSaldosAuxiliares
+                    If listaResumenIva.Count > 0 Then
+                        grillaCuentas.Datos = listaResumenIva
                         btnImprimir.IsEnabled = True
                     Else
                         btnImprimir.IsEnabled = False
@@ -200,7 +200,7 @@ Public Class frmInformeResumenIva
 
     Private Async Sub BtnImprimir_Click(sender As Object, e As RoutedEventArgs)
         ' The data and the header values both come from the last successful query.
-        If listaSaldosAuxiliares.Count > 0 Then
+        If listaResumenIva.Count > 0 Then
             Dim CuentaDesde = cuentaDesdeConsulta
             Dim CuentaHasta = cuentaHastaConsulta
             ' CDate throws if either queried date was empty or held a value that is not a date.
@@ -209,7 +209,7 @@ Public Class frmInformeResumenIva
 
 
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión...")
-            Dim rpt = Await Task.Run(Function() ReportControllerContabilidad.GetRptInformeResumenIva(listaSaldosAuxiliares, CuentaDesde, CuentaHasta, FechaInicial, FechaFinal, Parametros.GetReportSesion))
+            Dim rpt = Await Task.Run(Function() ReportControllerContabilidad.GetRptInformeResumenIva(listaResumenIva, CuentaDesde, CuentaHasta, FechaInicial, FechaFinal, Parametros.GetReportSesion))
             PeldenixCargando.RemoveCargando(Me)
             PeldenixRptVisualizar.PrevisualizarReporte(rpt, Nothing, True)
         End If

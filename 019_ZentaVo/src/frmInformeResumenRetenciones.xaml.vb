@@ -20,7 +20,7 @@ Partial Public Class frmInformeResumenRetenciones
     Private ReadOnly fechaDesde As New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, 1)
     Private ReadOnly fechaHasta As Date = (New Date(Parametros.FechaTrabajo.Year, Parametros.FechaTrabajo.Month, 1)).AddMonths(1).AddDays(-1)
 
-    Private listaSaldosAuxiliares As List(Of InformeResumenRetenciones) = New List(Of InformeResumenRetenciones)
+    Private listaResumenRetenciones As List(Of InformeResumenRetenciones) = New List(Of InformeResumenRetenciones)
     Private cargoForm As Boolean
     Private ListaCuentas As New List(Of PlanDeCuentas)
     Private estaConsultando As Boolean = False
@@ -180,28 +180,28 @@ Partial Public Class frmInformeResumenRetenciones
                 If listo Then
 
                     PeldenixCargando.SetCargando(Me, "Consultando...")
-                    Dim ConsultSaldoAux = Await Task.Run(Function() ApiContabilidad.GetInformeResumenRetencion(fdesde, fhasta, desde, hasta, oficina))
+                    Dim respuestaResumen = Await Task.Run(Function() ApiContabilidad.GetInformeResumenRetencion(fdesde, fhasta, desde, hasta, oficina))
                     ' The overlay is removed before the result is checked so an error message is
                     ' not shown under it.
                     PeldenixCargando.RemoveCargando(Me)
 
-                    If ConsultSaldoAux.Item1.Resultado = ApiEstado.OK Then
+                    If respuestaResumen.Item1.Resultado = ApiEstado.OK Then
                         ' The list is stored even when empty, because printing reads this list and
                         ' not the grid.
-                        Me.listaSaldosAuxiliares = ConsultSaldoAux.Item2
+                        Me.listaResumenRetenciones = respuestaResumen.Item2
                         Me.desdeConsulta = desde
                         Me.hastaConsulta = hasta
                         Me.fdesdeConsulta = fdesde
                         Me.fhastaConsulta = fhasta
-                        If Me.listaSaldosAuxiliares.Count > 0 Then
-                            Me.grillaCuentas.Datos = Me.listaSaldosAuxiliares
+                        If Me.listaResumenRetenciones.Count > 0 Then
+                            Me.grillaCuentas.Datos = Me.listaResumenRetenciones
                             Me.btnImprimir.IsEnabled = True
                         Else
                             Me.btnImprimir.IsEnabled = False
                         End If
                         PeldenixCargando.RemoveCargando(Me)
                     Else
-                        PeldenixMensaje.Mostrar(ConsultSaldoAux.Item1.DetalleTexto, "Error Consultando Saldos", MessageBoxButton.OK, MessageBoxImage.Error)
+                        PeldenixMensaje.Mostrar(respuestaResumen.Item1.DetalleTexto, "Error Consultando Saldos", MessageBoxButton.OK, MessageBoxImage.Error)
                     End If
                     Me.btnConsultar.Focus()
 
@@ -216,7 +216,7 @@ Partial Public Class frmInformeResumenRetenciones
     End Sub
 
     Private Async Sub BtnImprimir_Click(sender As Object, e As RoutedEventArgs)
-        If Me.listaSaldosAuxiliares.Count > 0 Then
+        If Me.listaResumenRetenciones.Count > 0 Then
 
 
             ' The header values are those of the last successful query, like the list. The
@@ -228,7 +228,7 @@ Partial Public Class frmInformeResumenRetenciones
             Dim fHasta As String = CDate(Me.fhastaConsulta).ToShortDateString
 
             PeldenixCargando.SetCargando(Me, "Preparando La Impresión...")
-            Dim reporte = Await Task.Run(Function() ReportControllerContabilidad.GetRptInformeResumenRetencion(Me.listaSaldosAuxiliares, desdeCuenta, hastaCuenta, fDesde, fHasta, Parametros.GetReportSesion()))
+            Dim reporte = Await Task.Run(Function() ReportControllerContabilidad.GetRptInformeResumenRetencion(Me.listaResumenRetenciones, desdeCuenta, hastaCuenta, fDesde, fHasta, Parametros.GetReportSesion()))
             PeldenixCargando.RemoveCargando(Me)
             PeldenixRptVisualizar.PrevisualizarReporte(reporte, Nothing, True)
         End If
