@@ -44,9 +44,9 @@ Public Class frmGrupoCentrosCostos
     Private Sub TxbCodigoGrupoCentroCosto_SaleControl(sender As Object, e As EventArgs)
         Dim codigoGrupo = txbCodigoGrupoCentroCosto.ValordelControl
         If Not IsNothing(codigoGrupo) Then
-            Dim codGrupo As List(Of CentroCostoGrupo) = listaGrupoCentroCosto.Where(Function(a) a.Codigo = codigoGrupo).ToList
-            If codGrupo.Count > 0 Then
-                GrupoCentroCostoActual = codGrupo(0)
+            Dim gruposEncontrados As List(Of CentroCostoGrupo) = listaGrupoCentroCosto.Where(Function(a) a.Codigo = codigoGrupo).ToList
+            If gruposEncontrados.Count > 0 Then
+                GrupoCentroCostoActual = gruposEncontrados(0)
                 SetGrupoCentroCosto(GrupoCentroCostoActual)
             End If
         End If
