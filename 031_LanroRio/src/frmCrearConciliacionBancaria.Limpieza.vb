@@ -86,34 +86,34 @@ Partial Public Class frmCrearConciliacionBancaria
     End Sub
 
     Public Function BuscarConciliacionesCombinadas() As List(Of ConciliacionCombinadaResult)
-        ' The names are crossed: the loop walks ListaNoConciliadasCuentas (ledger entries) and
+        ' The loop walks ListaNoConciliadasCuentas (ledger entries) and
         ' searches ListaNoConciliadasBancos (bank lines) for combinations.
-        Dim cuentasNoConciliadas As List(Of ListaConciliacionBancaria) = ListaNoConciliadasBancos
-        Dim bancoNoConciliadas As List(Of ListaConciliacionBancaria) = ListaNoConciliadasCuentas
+        Dim bancosNoConciliados As List(Of ListaConciliacionBancaria) = ListaNoConciliadasBancos
+        Dim cuentasNoConciliadas As List(Of ListaConciliacionBancaria) = ListaNoConciliadasCuentas
         Dim apnTolerancia As Decimal = 0.0D
         Dim MaxNumerosCombinaciones As Integer = 2
         Dim CociliacinesCombiandas As New List(Of ConciliacionCombinadaResult)
         Dim Combinada As New ConciliacionCombinada
-        For Each Banco In bancoNoConciliadas
+        For Each movimientoCuenta In cuentasNoConciliadas
             ' ListaNoConciliadasBancos is read again on each pass because btnConciliar_Click runs
             ' between passes.
-            cuentasNoConciliadas = ListaNoConciliadasBancos
-            Dim grupos As List(Of List(Of ListaConciliacionBancaria)) = Combinada.EncontrarCombinaciones(cuentasNoConciliadas, Banco, apnTolerancia, MaxNumerosCombinaciones)
+            bancosNoConciliados = ListaNoConciliadasBancos
+            Dim grupos As List(Of List(Of ListaConciliacionBancaria)) = Combinada.EncontrarCombinaciones(bancosNoConciliados, movimientoCuenta, apnTolerancia, MaxNumerosCombinaciones)
             For Each grupo In grupos
                 ' A group of one or no lines ends the search for this ledger entry, so only
                 ' combinations of two or more bank lines are paired here.
                 If grupo.Count <= 1 Then
                     Exit For
                 End If
-                CociliacinesCombiandas.Add(New ConciliacionCombinadaResult With {.MovimientoContable = Banco, .MovimientosBancarios = grupo, .DiferenciaMonto = Math.Abs(grupo.Sum(Function(m) m.ValorEntra) - Banco.ValorEntra)})
+                CociliacinesCombiandas.Add(New ConciliacionCombinadaResult With {.MovimientoContable = movimientoCuenta, .MovimientosBancarios = grupo, .DiferenciaMonto = Math.Abs(grupo.Sum(Function(m) m.ValorEntra) - movimientoCuenta.ValorEntra)})
                 ' The row is matched on both internal codes together, not on either code alone.
-                Dim entidadConciliadaBanco = bancoNoConciliadas.FirstOrDefault(Function(m) m.CodigoInternoAuxiliar = Banco.CodigoInternoAuxiliar And m.CodigoInternobanco = Banco.CodigoInternobanco)
-                entidadConciliadaBanco.Seleccionado = True
+                Dim entidadConciliadaCuenta = cuentasNoConciliadas.FirstOrDefault(Function(m) m.CodigoInternoAuxiliar = movimientoCuenta.CodigoInternoAuxiliar And m.CodigoInternobanco = movimientoCuenta.CodigoInternobanco)
+                entidadConciliadaCuenta.Seleccionado = True
                 ' The ledger entry and every line of its group share the current _NumConcilia,
                 ' which marks them as one pairing.
-                entidadConciliadaBanco.NumeroConciliacion = _NumConcilia
+                entidadConciliadaCuenta.NumeroConciliacion = _NumConcilia
                 For Each fila In grupo
-                    Dim entidadConciliada = cuentasNoConciliadas.First(Function(m) m.CodigoInternoAuxiliar = fila.CodigoInternoAuxiliar And m.CodigoInternobanco = fila.CodigoInternobanco)
+                    Dim entidadConciliada = bancosNoConciliados.First(Function(m) m.CodigoInternoAuxiliar = fila.CodigoInternoAuxiliar And m.CodigoInternobanco = fila.CodigoInternobanco)
                     entidadConciliada.Seleccionado = True
                     entidadConciliada.NumeroConciliacion = _NumConcilia
                 Next
