@@ -823,9 +823,9 @@ Public Class frmCalculaActivoFijo
         Dim boolResProceso As Boolean = False
         Dim ProcesoSeg As Integer = 0
         If listaProcesos.Count > 0 Then
-            ' The base sequence is the first non-zero SecProc in the order the API returned the
-            ' processes. The new run is numbered one above it.
-            ProcesoSeg = listaProcesos.Where(Function(proceso) proceso.SecProc <> 0).Select(Function(proceso) proceso.SecProc).First
+            ' The base sequence is the highest non-zero SecProc of the month, whatever order the API
+            ' returned the processes in. The new run is numbered one above it.
+            ProcesoSeg = listaProcesos.Where(Function(proceso) proceso.SecProc <> 0).Select(Function(proceso) proceso.SecProc).Max
         End If
 
         Dim ProcesoGuardar = GetProceso(ProcesoSeg)
