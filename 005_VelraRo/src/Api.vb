@@ -58,7 +58,7 @@ Public NotInheritable Class Api
     End Property
 
     ''' <summary>
-    ''' Server base without the scheme (host[:port][/path]), for ws:// addresses.
+    ''' Server base without the scheme (host[:port][/path]), for ws:// and wss:// addresses.
     ''' </summary>
     Public Shared ReadOnly Property UrlServidor As String
         Get

@@ -23,7 +23,7 @@ Public Class SocketSolicitaTransaccion
     Public Shared Property UsuarioIngresa As String
 
     Public Shared Function IniciarConexion() As Boolean
-        Dim Consulta = ConnectWebSocketAsync($"ws://{Api.UrlServidor}/Seguridad/SocketController.ashx")
+        Dim Consulta = ConnectWebSocketAsync($"{If(Api.HttpUrlServidor.StartsWith("https://", StringComparison.OrdinalIgnoreCase), "wss", "ws")}://{Api.UrlServidor}/Seguridad/SocketController.ashx")
         ' ConnectWebSocketAsync catches every exception, so Wait returns normally and the result
         ' is True only when the socket ended up open.
         Consulta.Wait()

@@ -160,4 +160,17 @@ Public Class ApiTests
         Seguridad.Seguridad.GetProducto(5)
         Assert.Equal(5, CInt(JObject.Parse(srv.UltimaPeticion(Seg & "GetProducto").Cuerpo)("NumeroProducto")))
     End Sub
+
+    <Fact> ' an https server gets the authorisation socket over TLS (wss), not a plain ws:// upgrade
+    Public Sub SocketSolicitaTransaccion_ServidorHttpsUsaWss()
+        Dim oyente As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oyente.Start()
+        Api.InicializarApi("https://127.0.0.1:" & CType(oyente.LocalEndpoint, Net.IPEndPoint).Port)
+        Dim conexion = Task.Run(Function() SocketSolicitaTransaccion.IniciarConexion())
+        Using cliente = oyente.AcceptTcpClient()
+            Assert.Equal(&H16, cliente.GetStream().ReadByte()) ' TLS handshake record; ws:// would send "GET"
+        End Using
+        Assert.False(conexion.Result)
+        oyente.Stop()
+    End Sub
 End Class
