@@ -351,9 +351,9 @@ Partial Public Class ApiFacturacion
             End If
             If parametro.ControlOficinas.HasValue Then
                 If parametro.ControlOficinas Then
-                    listalisp = listalisp.Where(Function(l) l.Estado = "1").ToList
+                    listalisp = listalisp.Where(Function(l) l.ControlOficina = 1).ToList
                 Else
-                    listalisp = listalisp.Where(Function(l) l.Estado = "0").ToList
+                    listalisp = listalisp.Where(Function(l) l.ControlOficina = 0).ToList
                 End If
             End If
             ' Zero means every office; otherwise the office must be listed in the comma-separated
@@ -363,9 +363,9 @@ Partial Public Class ApiFacturacion
             End If
             If parametro.TipoLista.HasValue Then
                 If parametro.TipoLista Then
-                    listalisp = listalisp.Where(Function(l) l.Estado = "0").ToList
+                    listalisp = listalisp.Where(Function(l) l.TipoLista = "0").ToList
                 Else
-                    listalisp = listalisp.Where(Function(l) l.Estado = "1").ToList
+                    listalisp = listalisp.Where(Function(l) l.TipoLista = "1").ToList
                 End If
             End If
         Catch ex As Exception

@@ -32,6 +32,7 @@ Public Class ApiFacturacionTests
         ApiFacturacion.ListaVendedores = New List(Of Vendedor)
         ApiFacturacion.ListaFormasPago = New List(Of FormaPago)
         ApiFacturacion.ListaPromociones = New List(Of PrecioPromocion)
+        ApiFacturacion.ListaListaPrecios = New List(Of ListaPrecios)
     End Sub
 
     Private Shared Function Cuerpo(ruta As String) As JObject
@@ -185,6 +186,17 @@ Public Class ApiFacturacionTests
         Assert.Equal(2S, ApiFacturacion.GetVendedores(Identificacion:=78).Item2.Single.CodVendedor)
         ApiFacturacion.ListaFormasPago = New List(Of FormaPago) From {New FormaPago With {.Codigo = 1, .OficinasAsignadas = "1,2"}, New FormaPago With {.Codigo = 2, .OficinasAsignadas = "12"}}
         Assert.Equal(1S, ApiFacturacion.GetFormaPago(oficina:=2).Item2.Single.Codigo)
+    End Sub
+
+    <Fact>
+    Public Sub ListasDePreciosPorControlDeOficinaYTipo()
+        ' Office control is the ControlOficina flag and the fixed-value lists are TipoLista "0".
+        ApiFacturacion.ListaListaPrecios = New List(Of ListaPrecios) From {
+            New ListaPrecios With {.NumeroLista = 1, .Estado = "A", .ControlOficina = 1, .TipoLista = "1"},
+            New ListaPrecios With {.NumeroLista = 2, .Estado = "A", .ControlOficina = 0, .TipoLista = "0"}}
+        Assert.Equal(1, ApiFacturacion.GetListaPrecios(0, True, True).Item2.Single.NumeroLista)
+        Assert.Equal(2, ApiFacturacion.GetListaPrecios(0, True, False).Item2.Single.NumeroLista)
+        Assert.Equal(2, ApiFacturacion.GetListaPrecios(0, True, Nothing, 0, True).Item2.Single.NumeroLista)
     End Sub
 
     <Fact>
