@@ -405,7 +405,7 @@ Public Class FacturaElectronicaDianXml
 
                     If taxSubtotalNodes IsNot Nothing Then
                         For Each subtotalNode As XmlNode In taxSubtotalNodes
-                            ' One entry is made per TaxSubtotal. Codes "04" to "07" are flagged as
+                            ' One entry is made per TaxSubtotal. Codes "05" to "07" are flagged as
                             ' retention, and any other code, empty included, is not.
                             Dim impuesto As New ImpuestoDiamXml()
 
@@ -417,7 +417,6 @@ Public Class FacturaElectronicaDianXml
 
                             ' Determinar si es retención
                             impuesto.EsRetencion = (
-                                impuesto.CodigoImpuesto = "04" OrElse
                                 impuesto.CodigoImpuesto = "05" OrElse
                                 impuesto.CodigoImpuesto = "06" OrElse
                                 impuesto.CodigoImpuesto = "07"
@@ -510,7 +509,6 @@ Public Class FacturaElectronicaDianXml
 
                     ' Determinar si es retención
                     impuesto.EsRetencion = (
-                        impuesto.CodigoImpuesto = "04" OrElse
                         impuesto.CodigoImpuesto = "05" OrElse
                         impuesto.CodigoImpuesto = "06" OrElse
                         impuesto.CodigoImpuesto = "07"

@@ -262,6 +262,20 @@ Public Class ApiFacturacionTests
     End Sub
 
     <Fact>
+    Public Sub ImpuestoAlConsumoNoEsRetencion()
+        ' DIAN code 04 is the national consumption tax (INC); only 05 to 07 are withholdings.
+        Dim xml = "<Invoice xmlns:cbc='urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2' xmlns:cac='urn:oasis:names:specification:ubl:schema:xsd:CommonAggregateComponents-2'>" &
+            "<cbc:ID>FE-10</cbc:ID><cbc:IssueDate>2024-05-01</cbc:IssueDate><cac:TaxTotal><cac:TaxSubtotal><cbc:TaxAmount>8.00</cbc:TaxAmount><cac:TaxCategory><cac:TaxScheme><cbc:ID>04</cbc:ID></cac:TaxScheme></cac:TaxCategory></cac:TaxSubtotal>" &
+            "<cac:TaxSubtotal><cbc:TaxAmount>2.50</cbc:TaxAmount><cac:TaxCategory><cac:TaxScheme><cbc:ID>06</cbc:ID></cac:TaxScheme></cac:TaxCategory></cac:TaxSubtotal></cac:TaxTotal>" &
+            "<cac:InvoiceLine><cbc:ID>1</cbc:ID><cbc:InvoicedQuantity>1</cbc:InvoicedQuantity><cbc:LineExtensionAmount>100.00</cbc:LineExtensionAmount>" &
+            "<cac:TaxTotal><cac:TaxSubtotal><cbc:TaxAmount>8.00</cbc:TaxAmount><cac:TaxCategory><cac:TaxScheme><cbc:ID>04</cbc:ID></cac:TaxScheme></cac:TaxCategory></cac:TaxSubtotal></cac:TaxTotal></cac:InvoiceLine></Invoice>"
+        Dim fe As New FacturaElectronicaDianXml
+        Assert.True(fe.CargarDesdeXML(xml))
+        Assert.Equal({False, True}, fe.Encabezado.Impuestos.Select(Function(i) i.EsRetencion))
+        Assert.False(fe.Detalles.Single.Impuestos.Single.EsRetencion)
+    End Sub
+
+    <Fact>
     Public Sub InformesDeVentas()
         Srv.FijarRespuestaOk(GetF & "GetInformeVentas", {New With {.Oficina = 1}})
         Assert.Single(ApiFacturacion.GetInformeVentas(New Date(2024, 5, 1), New Date(2024, 5, 31), 1).listado)
