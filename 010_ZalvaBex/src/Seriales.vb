@@ -16,9 +16,9 @@ Public Class Seriales
     Public Property Costo As Decimal
     Public Property FechaEntra As DateTime
     Public Property DocSale As String
-    Public Property ItemSale As Integer
+    Public Property ItemSale As Integer?
     ''' <summary>
-    ''' Only FechaSale is nullable, while FechaEntra and FechaVence always hold a value.
+    ''' Of the dates only FechaSale is nullable, while FechaEntra and FechaVence always hold a value.
     ''' </summary>
     Public Property FechaSale As DateTime?
     Public Property FechaVence As DateTime

@@ -295,6 +295,15 @@ Public Class ApiFacturacionTests
         Assert.Equal(8, CInt(Cuerpo(GetI & "GetAforos")("Transportadora")))
     End Sub
 
+    <Fact>
+    Public Sub SerialSinVenderSeLee()
+        ' A serial not sold yet comes with DocSale, ItemSale and FechaSale null.
+        Srv.FijarRespuestaOk(GetI & "GetConsultaSerialesPorProducto", {New With {.Producto = "6713", .Serial = "ASD555", .Bodega = "1100", .ItemEntra = 1, .DocSale = CStr(Nothing), .ItemSale = CType(Nothing, Integer?), .FechaSale = CType(Nothing, Date?)}})
+        Dim serial = ApiFacturacion.GetConsultaSerialesPorProducto(CodProducto:="6713").Item2.Single
+        Assert.Equal("6713-ASD555-1100", serial.Id)
+        Assert.Null(serial.ItemSale)
+    End Sub
+
     Private Shared Function Comprimido(datos As DatosSincroniza) As String
         Using salida As New MemoryStream
             Using gzip As New GZipStream(salida, CompressionMode.Compress)
