@@ -325,10 +325,12 @@ Public Class frmDespachoConsultar
 		If PeldenixMensaje.Mostrar("¿Está seguro que desea Anular el despacho seleccionado?", "Información", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
 
 			' The grid row is only a query result, so the full Despacho record is fetched by id
-			' and saved with the void fields set. If the fetch returns no record, nothing is saved
-			' and no message is shown.
+			' and saved with the void fields set. A failed fetch shows its error; if the fetch
+			' returns no record, nothing is saved and no message is shown.
 			Dim Respuesta = Await Task.Run(Function() ApiDespacho.GetDespachos(Nothing, DespachoSelect.despachoid))
-			If Respuesta.Item2.Count > 0 Then
+			If Respuesta.Item1.Resultado <> ApiEstado.OK Then
+				PeldenixMensaje.Mostrar(Respuesta.Item1.DetalleTexto, "Error Anulando despacho ", MessageBoxButton.OK, MessageBoxImage.Error)
+			ElseIf Respuesta.Item2.Count > 0 Then
 				Dim Despacho As Despacho = Respuesta.Item2.First
 				Despacho.Anulado = True
 				Despacho.FechaAnula = Date.Now
