@@ -189,16 +189,17 @@ Public Class frmDespachoGenerar
     End Sub
 
     ''' <summary>
-    ''' Opens only when a product is chosen and a row is selected in GridItems. The pending quantity
-    ''' shown is taken from that GridItems row. A Nothing result means the dialog was cancelled, and
-    ''' clearing product and quantity then makes the Add button refuse.
+    ''' Opens only when a product is chosen and a row is selected in GridItems, or in GridProductos
+    ''' while a dispatch row is being edited. The pending quantity shown is taken from that row. A
+    ''' Nothing result means the dialog was cancelled, and clearing product and quantity then makes
+    ''' the Add button refuse.
     ''' </summary>
     Private Sub CambiaCantidad()
         If Not IsNothing(txbInfoProducto.ItemSeleccionado) Then
-            If Not IsNothing(GridItems.ItemSeleccionado) Then
+            If Not IsNothing(If(estaEditando, GridProductos, GridItems).ItemSeleccionado) Then
                 Dim _Producto As Producto = txbInfoProducto.ItemSeleccionado
                 Dim _cantidad As Double = txbCantidad.ValordelControl
-                Dim prod As ProductoConsultarFacturas = GridItems.ItemSeleccionado
+                Dim prod As ProductoConsultarFacturas = If(estaEditando, GridProductos, GridItems).ItemSeleccionado
                 Dim _Result = PeldenixVentana.Mostrar(New frmDespachoCantidad With {.Producto = _Producto.Nombre, .CantidadPendiente = prod.cantdis, .CantidadDigitada = _cantidad}, "Digite la Cantidad a Despachar ", Me, 140, 500, False, False, 0, SizeToContent.Manual)
                 If Not _Result Is Nothing Then
                     txbCantidad.ValordelControl = _Result
@@ -217,13 +218,15 @@ Public Class frmDespachoGenerar
 
     Private Sub BtnAddProducto_Click(sender As Object, e As RoutedEventArgs)
         Dim cantidad = txbCantidad.ValordelControl
-        Dim Prod As ProductoConsultarFacturas = GridItems.ItemSeleccionado
-        ' All three values are required. On success the product and quantity are cleared so the
-        ' next pick starts empty.
+        ' While a dispatch row is being edited, the quantity belongs to the GridProductos row.
+        Dim Prod As ProductoConsultarFacturas = If(estaEditando, GridProductos, GridItems).ItemSeleccionado
+        ' All three values are required. On success the product and quantity are cleared and the
+        ' edit ends, so the next pick starts empty.
         If Not IsNothing(Prod) And Not IsNothing(cantidad) And Not IsNothing(txbInfoProducto.ValordelControl) Then
             IngresarProd(Prod, cantidad)
             txbInfoProducto.ValordelControl = Nothing
             txbCantidad.ValordelControl = Nothing
+            estaEditando = False
         Else
             PeldenixMensaje.Mostrar("Necesita Seleccionar un Item.", "Informacion", MessageBoxButton.OK, MessageBoxImage.Information)
         End If
