@@ -168,9 +168,9 @@ Public Class frmDespachoConsultar
 	Private Sub txbCliente_SaleControl(sender As Object, e As EventArgs)
 		If IsNothing(txbCliente.ItemSeleccionado) Then Return
 		' Choosing a customer narrows the invoice lookup to that customer's invoices. If no
-		' invoices are loaded, the invoice list is left as it was.
+		' invoices are loaded (or the invoice load failed), the invoice list is left as it was.
 		Dim codigoCliente As Long = CType(txbCliente.ValordelControl, Long)
-		If ListaFacturas.Count > 0 Then
+		If Not IsNothing(ListaFacturas) AndAlso ListaFacturas.Count > 0 Then
 			txbDocumento.ListaDatos = (From f In ListaFacturas Where f.Tercero = codigoCliente).ToList
 		End If
 	End Sub
