@@ -108,7 +108,8 @@ Public Class frmImportarDocumentosXML
     End Function
 
     Private Function ValidaProveedorExiste(nitProv As String) As Boolean
-        Return ListaTerceros.Exists(Function(t) t.Identificacion = nitProv)
+        Dim nit As Long
+        Return Long.TryParse(nitProv, nit) AndAlso ListaTerceros.Exists(Function(t) t.Identificacion = nit)
     End Function
     ''' <summary>
     ''' Returns the full path of the last .xml entry extracted into the temp folder. Returns "" when
