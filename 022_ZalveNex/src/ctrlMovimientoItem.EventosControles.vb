@@ -348,6 +348,7 @@ Partial Public Class ctrlMovimientoItem
                 TooltipProducto.Settings = New DevExpress.Xpf.Editors.Flyout.FlyoutSettings With {.ShowIndicator = True}
                 TooltipProducto.PlacementTarget = txbProducto
                 TooltipProducto.HorizontalOffset = 2
+                TooltipProducto.IsOpen = True
             End If
         End If
     End Sub
