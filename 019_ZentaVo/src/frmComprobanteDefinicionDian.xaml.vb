@@ -312,6 +312,11 @@ Public Class frmComprobanteDefinicionDian
         ' check set it.
         If Not _validado Then
 
+            ' The number before the edit and the record's place in the list, so a refused save
+            ' can put the record back as it was listed.
+            Dim _numeroAnterior = ResolucionActual.Resolucion
+            Dim _posicion = ListaResoluciones.IndexOf(ResolucionActual)
+
             Dim _resolucion = GetResolucion()
 
             ' Removes the record being edited so it does not count as its own duplicate in the
@@ -358,6 +363,11 @@ Public Class frmComprobanteDefinicionDian
                 Limpiar()
             Else
                 PeldenixMensaje.Mostrar($"El numero de resolucion {_resolucion.Resolucion} ya se encuentra registrado", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                ' An edited record taken out above goes back in its place with its own number.
+                If _posicion >= 0 Then
+                    _resolucion.Resolucion = _numeroAnterior
+                    ListaResoluciones.Insert(_posicion, _resolucion)
+                End If
             End If
 
         End If
