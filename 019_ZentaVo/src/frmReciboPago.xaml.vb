@@ -362,8 +362,10 @@ Public Class frmReciboPago : Implements IObserver
 
     Sub LimpiarMovimientos()
         On Error Resume Next
-        ' Replaces the list with a new instance instead of clearing it.
+        ' Replaces the list with a new instance instead of clearing it. A balancing line added
+        ' by an earlier save goes with the old list, so its flag is reset too.
         DocumentoActual.Movimientos = New List(Of Movimiento)
+        seAgregoContraParte = False
         gridMovimientos.Datos = DocumentoActual.Movimientos
     End Sub
 
