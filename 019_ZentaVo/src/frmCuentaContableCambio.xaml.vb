@@ -386,9 +386,11 @@ Pasara la Cuenta a ser de Naturaleza 'Crédito'"
                     mensaje &= "Debe confirmar el cambio antes de continuar"
                 End If
 
-            ' No check runs for this case on the client. Confirma is sent as it stands, checked or
-            ' not.
             Case TipoCambioCuenta.SeQuitanAuxiliares
+
+                If DatosCambio.Confirma = False Then
+                    mensaje &= "Debe confirmar el cambio antes de continuar"
+                End If
 
             Case TipoCambioCuenta.SeMarcaParaManejoDeIVA
 
