@@ -48,11 +48,12 @@ Partial Public Class frmComprobanteIngreso
     End Sub
 
     ''' <summary>
-    ''' The table is assigned only when the service answers ok and returns rows. An ok answer with
-    ''' no rows clears it (ConsultaSaldoRojo); an error keeps whatever it held before.
+    ''' The table is assigned only when the service answers ok and returns rows. An answer with
+    ''' no rows, or an error, clears it, so an earlier entry's balances are never read again.
     ''' </summary>
     Private Async Function ConsultaSaldosRojos(mov As Movimiento) As Task(Of Boolean)
         Dim respuesta = Await Task.Run(Function() Contabilidad.ConsultaSaldoRojo(mov))
+        TableSaldosRojos = Nothing
         If respuesta.Item1.Resultado = ApiEstado.ok Then
             If respuesta.Item2.Rows.Count > 0 Then
                 TableSaldosRojos = respuesta.Item2

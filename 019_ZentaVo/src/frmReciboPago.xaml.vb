@@ -1452,9 +1452,11 @@ Public Class frmReciboPago : Implements IObserver
 
     Private Async Function ConsultaSaldosRojos(mov As Movimiento) As Task(Of Boolean)
         ' The server evaluates the whole document together with the given item number to report
-        ' accounts that would end with a reversed balance.
+        ' accounts that would end with a reversed balance. No rows, or an error, leave no table,
+        ' so an earlier line's balances are never read again.
         Dim resultado = Await Task.Run(Function() ApiContabilidad.GetConsultaSaldosRojos(mov.Item, DocumentoActual))
 
+        TableSaldosRojos = Nothing
         If resultado.Item1.Resultado = ApiEstado.OK Then
             If resultado.Item2 Is Nothing Then
                 TableSaldosRojos = Nothing
