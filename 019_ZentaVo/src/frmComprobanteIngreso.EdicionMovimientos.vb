@@ -263,10 +263,11 @@ Partial Public Class frmComprobanteIngreso
         Return diferencia
     End Function
 
-    Private Sub CargaCopia()
+    Private Async Function CargaCopia() As Task
         Try
             txbTipo.ValordelControl = DocumentoActual.CompCodigoConTipo
-            System.Threading.Tasks.Task.Delay(2000)
+            ' Gives the voucher type's handler time to fill the number field read below.
+            Await System.Threading.Tasks.Task.Delay(2000)
             ' numeroDocActual must still hold the source number while the codes are replaced,
             ' because the old code is built from it. It takes the destination number only
             ' afterwards.
@@ -283,7 +284,7 @@ Partial Public Class frmComprobanteIngreso
         Catch ex As Exception
 
         End Try
-    End Sub
+    End Function
 
     Private Function ValidarDocumento() As Boolean
         Dim bOK As Boolean = True

@@ -23,7 +23,7 @@ Partial Public Class frmComprobanteIngreso
             txbNumero.IsEnabled = False
         Else
             If Not String.IsNullOrWhiteSpace(DocumentoActual.CompCodigoConTipo) And DocumentoActual.EsCopia Then
-                CargaCopia()
+                Await CargaCopia()
             End If
         End If
 
