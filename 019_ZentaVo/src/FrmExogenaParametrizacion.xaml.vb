@@ -127,7 +127,7 @@ Public Class frmExogenaParametrizacion
         txbCuentaHasta.ValordelControl = ConfiguracionActual.CuentaHasta
         chbNitUnico.IsChecked = ConfiguracionActual.UnSoloNit
         txbTercero.ValordelControl = ConfiguracionActual.NitUnico
-        cbxComprobantes.EditValue = IIf(Not String.IsNullOrWhiteSpace(ConfiguracionActual.Incluye), ConfiguracionActual.Incluye.Split(";"c), Nothing)
+        cbxComprobantes.EditValue = If(Not String.IsNullOrWhiteSpace(ConfiguracionActual.Incluye), ConfiguracionActual.Incluye.Split(";"c), Nothing)
         Select Case ConfiguracionActual.FormaCalculo
             Case 0
                 rbnSaldoCuenta.IsChecked = True
