@@ -255,10 +255,11 @@ Public Class frmComprobanteBuscar
             End If
         Else
             ' Audit mode searches the vouchers changed by the user chosen in CbxUsuariosAud.
-            ' Normal mode uses GetDocumentosBusqueda instead.
+            ' Normal mode uses GetDocumentosBusqueda instead. With no user chosen (the list not
+            ' loaded), no user is sent, as GetDocumentosANT's default.
             Dim usuarioAuditado As DocumentoContabilidadANT
             usuarioAuditado = CbxUsuariosAud.SelectedItem
-            Dim lista = Await Task.Run(Function() ApiContabilidad.GetDocumentosANT(usuarioAuditado.UsuarioMod, oficina, fechaI, fechaF, codPlanCta, codigoCC, codTercero, detalle))
+            Dim lista = Await Task.Run(Function() ApiContabilidad.GetDocumentosANT(usuarioAuditado?.UsuarioMod, oficina, fechaI, fechaF, codPlanCta, codigoCC, codTercero, detalle))
 
             If lista.Item1.Resultado = ApiEstado.OK Then
                 ListaDocumentos = lista.Item2
