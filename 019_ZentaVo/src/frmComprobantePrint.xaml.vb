@@ -286,6 +286,11 @@ Public Class frmComprobantePrint
                 End If
             End If
             lstTamañosPapel.SelectedIndex = Me.TamañoPapel
+        Else
+            ' Without a voucher there is nothing to print, preview or email.
+            btnImprimir.IsEnabled = False
+            btnVistaPrevia.IsEnabled = False
+            btnEmail.IsEnabled = False
         End If
 
         ' Shows the preset copy count, 1 unless the caller changed it.
