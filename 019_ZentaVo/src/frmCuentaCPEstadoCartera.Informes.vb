@@ -256,7 +256,8 @@ Partial Public Class frmCuentaCPEstadoCartera
             Return True
         End If
 
-        ' The overlay is set only after validation has passed.
+        ' The overlay is set only after validation has passed. The reports below take the dates
+        ' read above on the UI thread, not the controls.
         PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
         Dim doc As DevExpress.XtraReports.UI.XtraReport
 
@@ -266,8 +267,8 @@ Partial Public Class frmCuentaCPEstadoCartera
 
                                      Return MelnoLia.ReportesDocumentos.CarteraVendedores(Tercero, informesSeparados, TipoCorte,
                                                                                                    NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
-                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                   PorVencer, EntreFechas, FechaDesde,
+                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
                                                                                                     agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
@@ -277,8 +278,8 @@ Partial Public Class frmCuentaCPEstadoCartera
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
                                      Return MelnoLia.ReportesDocumentos.CreaDocumentoCarteraMunicipios(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   TipoCorte, PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
-                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                   TipoCorte, PorVencer, EntreFechas, FechaDesde,
+                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
                                                                                                     agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
@@ -288,8 +289,8 @@ Partial Public Class frmCuentaCPEstadoCartera
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
                                      Return MelnoLia.ReportesDocumentos.CreaDocumentoCarteraMultiple(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   TipoCorte, PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
-                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                   TipoCorte, PorVencer, EntreFechas, FechaDesde,
+                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
                                                                                                     agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
