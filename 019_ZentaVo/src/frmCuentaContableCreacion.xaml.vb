@@ -1270,7 +1270,8 @@ Public Class frmCuentaContableCreacion
             If Not IsNothing(txbCodigo1.ValordelControl) And Not IsNothing(txbCodigo2.ValordelControl) Then
                 unCodigo = txbCodigo1.ValordelControl.ToString & txbCodigo2.ValordelControl.ToString
             Else
-                unCodigo = txbCodigo1.ValordelControl.ToString
+                ' CStr gives Nothing for an empty code field, which the blank check below skips.
+                unCodigo = CStr(txbCodigo1.ValordelControl)
             End If
 
             If Not String.IsNullOrWhiteSpace(unCodigo) Then
