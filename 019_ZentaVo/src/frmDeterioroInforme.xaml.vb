@@ -109,6 +109,7 @@ Public Class frmDeterioroInforme
                 PeldenixMensaje.Mostrar(Resultado.Item1.DetalleTexto, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
             End If
         Catch exc As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(exc.Message, "Error Consultando", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
         ' Focus returns to the office after success and after any error.
