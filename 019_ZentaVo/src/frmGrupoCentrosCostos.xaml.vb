@@ -183,10 +183,10 @@ Public Class frmGrupoCentrosCostos
         ' Runs only for a positive Codigo.
         If GrupoCentroCostoActual.Codigo > 0 Then
 
-            ' Deletion goes ahead only when listaCentroCosto is Nothing, meaning the last member
-            ' query returned no table; any returned table, even one with no rows, shows the
-            ' "already has cost centres" message instead.
-            If IsNothing(listaCentroCosto) Then
+            ' Deletion goes ahead only when listaCentroCosto holds no members, as Nothing or a
+            ' table with no rows; any member shows the "already has cost centres" message
+            ' instead.
+            If IsNothing(listaCentroCosto) OrElse listaCentroCosto.Rows.Count = 0 Then
                 PeldenixCargando.SetCargando(Me, "Eliminando Grupo de Centros de Costos...")
                 ' The API call runs on the UI thread between SetCargando and RemoveCargando.
                 Dim rta = ApiContabilidad.ElimiarGrupoCentroCosto(GrupoCentroCostoActual.Codigo)
