@@ -38,16 +38,17 @@ Public Class frmGrupoCentrosCostos
     End Sub
 
     ''' <summary>
-    ''' A code matching a loaded group brings that group into the form; an unknown code leaves the
-    ''' current object and the other fields as they are.
+    ''' A code matching a loaded group brings that group and its members into the form; an unknown
+    ''' code leaves the current object and the other fields as they are.
     ''' </summary>
-    Private Sub TxbCodigoGrupoCentroCosto_SaleControl(sender As Object, e As EventArgs)
+    Private Async Sub TxbCodigoGrupoCentroCosto_SaleControl(sender As Object, e As EventArgs)
         Dim codigoGrupo = txbCodigoGrupoCentroCosto.ValordelControl
         If Not IsNothing(codigoGrupo) Then
             Dim gruposEncontrados As List(Of CentroCostoGrupo) = listaGrupoCentroCosto.Where(Function(a) a.Codigo = codigoGrupo).ToList
             If gruposEncontrados.Count > 0 Then
                 GrupoCentroCostoActual = gruposEncontrados(0)
                 SetGrupoCentroCosto(GrupoCentroCostoActual)
+                Await CargarCentroCostoDelGrupo(GrupoCentroCostoActual.Codigo)
             End If
         End If
     End Sub
