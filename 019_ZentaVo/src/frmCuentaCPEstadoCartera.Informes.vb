@@ -256,8 +256,7 @@ Partial Public Class frmCuentaCPEstadoCartera
             Return True
         End If
 
-        ' The overlay is set only after validation has passed. The reports below take the dates
-        ' read above on the UI thread, not the controls.
+        ' The overlay is set only after validation has passed.
         PeldenixCargando.SetCargando(Me, "Cargando Reporte...")
         Dim doc As DevExpress.XtraReports.UI.XtraReport
 
@@ -267,8 +266,8 @@ Partial Public Class frmCuentaCPEstadoCartera
 
                                      Return MelnoLia.ReportesDocumentos.CarteraVendedores(Tercero, informesSeparados, TipoCorte,
                                                                                                    NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   PorVencer, EntreFechas, FechaDesde,
-                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                   PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
+                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
                                                                                                     agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
@@ -278,8 +277,8 @@ Partial Public Class frmCuentaCPEstadoCartera
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
                                      Return MelnoLia.ReportesDocumentos.CreaDocumentoCarteraMunicipios(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   TipoCorte, PorVencer, EntreFechas, FechaDesde,
-                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                   TipoCorte, PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
+                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
                                                                                                     agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
@@ -289,8 +288,8 @@ Partial Public Class frmCuentaCPEstadoCartera
             doc = Await Task.Run(Function() As DevExpress.XtraReports.UI.XtraReport
 
                                      Return MelnoLia.ReportesDocumentos.CreaDocumentoCarteraMultiple(NitDesde, NitHasta, CuentaDesde, CuentaHasta, oficinaNula, Todos, Vencidas,
-                                                                                                   TipoCorte, PorVencer, EntreFechas, FechaDesde,
-                                                                                                   FechaHasta, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
+                                                                                                   TipoCorte, PorVencer, EntreFechas, txbFechaDesde.ValordelControl,
+                                                                                                   txbFechaHasta.ValordelControl, ConDireccion, mostrarCuotasYEst, ConObservaciones, conEstadoCuenta,
                                                                                                     agruparPor, ListaSaldos, Parametros.GetReportSesion())
 
                                  End Function)
