@@ -360,7 +360,7 @@ Partial Public Class frmCajerosCreacion
     Public Async Sub UpdateFromObservable(tipoEvento As TiposEventosObservables) Implements IObserver.UpdateFromObservable
         Select Case tipoEvento
             Case TiposEventosObservables.ActualizarCajeros
-                Await CargarListaVendedores()
+                Await CargarListaCajeros()
                 Exit Select
             Case TiposEventosObservables.ActualizarUsuarios
                 Await CargarListaUsuario()
