@@ -114,9 +114,9 @@ Public Class frmConteoEntrada
         ' Recomputes the row cost from the typed quantity before saving, e.g. 12 units at a unit
         ' cost of 3.50 give 42.00.
         ConteoDatos.CostoConteoFisico = ConteoDatos.ConteoFisico * ConteoDatos.CostoUnitario
-        ' Overwrites this row's Ubicacion with the name of the signed-in user, so the "Ubicacion
-        ' General" column shows that name once a count is entered.
-        ConteoDatos.Ubicacion = Parametros.UsuarioIngreso.Nombre
+        ' Records the signed-in user as the one who entered the count; the row's locations stay
+        ' as they are.
+        ConteoDatos.Usuario = Parametros.UsuarioIngreso.Nombre
         ' Each edited row is saved as soon as the edit is committed. The totals are recalculated
         ' only after the save succeeds.
         Dim ResultadoGuardar = Await Task.Run(Function() ApiFacturacion.GuardarConteoDatos(ConteoDatos))
