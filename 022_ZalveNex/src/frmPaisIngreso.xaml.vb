@@ -200,8 +200,9 @@ Public Class frmPaisIngreso
     Private Async Sub GridPaises_EnfocaItem(sender As Object, e As EventArgs)
         If Not IsNothing(gridPaises.ItemSeleccionado) Then
             PaisActual = CType(gridPaises.ItemSeleccionado, Pais)
-            ' Both edit areas are cleared so values from the previous country are not saved under
-            ' the new one.
+            ' Both edit areas are cleared, and the current department dropped, so values from the
+            ' previous country are not saved under the new one.
+            DepartamentoActual = New Departamentos
             LimpiarDepartamento()
             LimpiarMunicipio()
             Await CargarDepartamentos()
