@@ -345,8 +345,9 @@ Public Class frmPopUpCambioDatosDocumento
 
             ' If the list is empty, ResolucionActual keeps any earlier value.
             If ComprobanteActual.ListaComprobanteResDian.Count > 0 Then
-                ' Uses the first resolution marked Vigente.
-                ResolucionActual = ComprobanteActual.ListaComprobanteResDian.First(Function(r) r.Vigente)
+                ' Uses the first resolution marked Vigente, or Nothing when none is, which
+                ' ValidaResolucionNueva reports.
+                ResolucionActual = ComprobanteActual.ListaComprobanteResDian.FirstOrDefault(Function(r) r.Vigente)
             End If
 
             If Not IsNothing(ResolucionActual) Then
