@@ -438,7 +438,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
                   For Each campoPredeterminado As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
                     Try
                       Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(campoPredeterminado))
-                      ResultadoCampos = ApiTuplaCampo.Item1.Resultado = ApiEstado.OK
+                      ResultadoCampos = ResultadoCampos AndAlso ApiTuplaCampo.Item1.Resultado = ApiEstado.OK
                     Catch ex As Exception
                       PeldenixMensaje.Mostrar(ex.Message, "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Error)
                       ResultadoCampos = False
@@ -458,9 +458,7 @@ Public Class frmProductoIndividualizadoConfiguraciones
                 For Each campoPredeterminado As ProductoConfiguracionINDCampos In CamposMeterPredetermiandos
                   Try
                     Dim ApiTuplaCampo = Await Task.Run(Function() GuardarProductoCampoIND(campoPredeterminado))
-                    If ApiTuplaCampo.Item1.Resultado = ApiEstado.OK Then
-                      ResultadoCampos = True
-                    Else
+                    If ApiTuplaCampo.Item1.Resultado <> ApiEstado.OK Then
                       ResultadoCampos = False
                     End If
                   Catch ex As Exception
