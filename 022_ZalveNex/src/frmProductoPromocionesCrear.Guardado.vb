@@ -75,6 +75,10 @@ Partial Public Class frmProductoPromocionesCrear
                 PeldenixMensaje.Mostrar("Debe seleccionar los items que va a Agregar", "Error", MessageBoxButton.OK, MessageBoxImage.Stop)
                 hayErrores = True
             End If
+            If IsNothing(gridListaPromocion.ItemSeleccionado) Then
+                PeldenixMensaje.Mostrar("Debe seleccionar el Tipo de Iva", "Error", MessageBoxButton.OK, MessageBoxImage.Stop)
+                hayErrores = True
+            End If
             If hayErrores Then Return
 
             PeldenixCargando.SetCargando(Me, "Guardando Configuraciones...")
