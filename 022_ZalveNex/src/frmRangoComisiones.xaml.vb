@@ -285,7 +285,10 @@ Public Class frmRangoComisiones
                     txbDiasHasta.ValordelControl = config.DiasHasta
                     txbPorcentaje.ValordelControl = config.PorcentajeComision
                 Else
+                    ' A new code clears the rest of the definition but stays in its box to be saved.
+                    Dim codigoNuevo = txbCodigoDefinicion.ValordelControl
                     LimpiarDefinicion()
+                    txbCodigoDefinicion.ValordelControl = codigoNuevo
                 End If
             End If
         End If
