@@ -68,14 +68,16 @@ Public Class frmZonasVentas
     End Function
 
     Private Sub SetZonas(Zona As ZalvaBex.ZonaVentas)
-        ' ZonaActual must be assigned before the country is set. Setting txbPais fires
-        ' TxbPais_CambioValor, which restores ZonaActual.Departamento. That change fires
-        ' TxbDepartamento_CambioValor, which restores ZonaActual.Municipio. So department and
-        ' municipality are filled by that chain, not here.
+        ' ZonaActual must be assigned before the country is set. TxbPais_CambioValor restores
+        ' ZonaActual.Departamento and TxbDepartamento_CambioValor restores ZonaActual.Municipio.
+        ' A country or department equal to the one shown fires no change event, so both are
+        ' also run here.
         ZonaActual = Zona
         txbNumero.ValordelControl = ZonaActual.Codigo
         txbNombre.ValordelControl = ZonaActual.Nombre
         txbPais.ValordelControl = ZonaActual.Pais
+        TxbPais_CambioValor(Nothing, Nothing)
+        TxbDepartamento_CambioValor(Nothing, Nothing)
         txbComentario.ValordelControl = ZonaActual.Comentario
         cbxEstado.ValordelControl = ZonaActual.Estado
     End Sub
