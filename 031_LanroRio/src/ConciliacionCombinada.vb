@@ -242,7 +242,7 @@ Public Class ConciliacionCombinada
     ''' The work grows as 2^Count: 20 movements give about a million subsets.
     ''' </summary>
     Function EncontrarCombinacionesQueSuman(ByVal lista As List(Of PeldenixApiConciliacionBancaria.ListaConciliacionBancaria),
-                                    ByVal valorObjetivo As Integer, Optional ByVal EsEntrada As Boolean = True) As List(Of List(Of PeldenixApiConciliacionBancaria.ListaConciliacionBancaria))
+                                    ByVal valorObjetivo As Decimal, Optional ByVal EsEntrada As Boolean = True) As List(Of List(Of PeldenixApiConciliacionBancaria.ListaConciliacionBancaria))
 
         Dim combinacionesValidas As New List(Of List(Of PeldenixApiConciliacionBancaria.ListaConciliacionBancaria))()
 

@@ -36,4 +36,12 @@ Public Class ConciliacionCombinadaTests
         Assert.Empty(New ConciliacionCombinada().EncontrarCombinaciones(otro, Mov(99, 0, 100, 0)))
         Assert.DoesNotContain(otro, Function(m) m.Seleccionado)
     End Sub
+
+    <Fact>
+    Public Sub QueSuman_ConCentavosTomaElValorExacto()
+        ' 10.25 + 20.50 = 30.75; rounded to 31, the target matched no pair at all.
+        Dim lista = New List(Of ListaConciliacionBancaria) From {Mov(1, 10.25D, 0, 0), Mov(2, 20.5D, 0, 0), Mov(3, 0.5D, 0, 0)}
+        Dim r = New ConciliacionCombinada().EncontrarCombinacionesQueSuman(lista, 30.75D)
+        Assert.Equal({1, 2}, r.Single().Select(Function(m) m.SecuencialIngreso))
+    End Sub
 End Class
