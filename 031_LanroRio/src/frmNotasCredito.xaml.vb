@@ -641,8 +641,8 @@ Public Class frmNotasCredito
                 .UnidadID = 1,
                 .Tercero = DocTesoreria.Tercero,
                 .SituacionFondos = "SSF",
-                .FechaDoc = New Date(2026, 4, 30),
-                .FechaVence = New Date(2026, 4, 30),
+                .FechaDoc = Now,
+                .FechaVence = Now,
                 .Detalle = DocTesoreria.Observaciones,
                 .Comentario = "Documento generado desde Nota Credito",
                 .Movimientos = New List(Of MovimientoPresupuesto)
