@@ -195,10 +195,10 @@ Public Class frmLiberacionCompromiso
 
     Private Async Sub AnularCompromisoPresupuestal()
         CompromisoSeleccionado = GridCompromisos.ItemSeleccionado
-        GetRequestLiberacion()
 
         ' With no commitment selected, no confirmation is shown and nothing is sent.
         If IsNothing(CompromisoSeleccionado) Then Return
+        GetRequestLiberacion()
 
         Dim MensajeConfirm As String =
         "Se liberará el compromiso " & CompromisoSeleccionado.Compromiso &
