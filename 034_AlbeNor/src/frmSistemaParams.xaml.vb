@@ -65,11 +65,12 @@ Public Class frmSistemaParams
 
         PeldenixCargando.RemoveCargando(Me)
         If resultado.Resultado = ApiEstado.Ok Then
-            ' Reloads the shared company so the rest of the program sees the saved flags.
+            ' Reloads the shared company so the rest of the program sees the saved flags; a
+            ' failed reload, or one that returns no company, keeps the company as it was.
             Dim empresaResultado = Await Task.Run(Function()
                                                       Return Seguridad.Seguridad.GetEmpresaPorCodigo(Parametros.EmpresaIngreso.Codigo)
                                                   End Function)
-            Parametros.EmpresaIngreso = empresaResultado.Item2
+            If empresaResultado.Item1.Resultado = ApiEstado.Ok AndAlso Not IsNothing(empresaResultado.Item2) Then Parametros.EmpresaIngreso = empresaResultado.Item2
             PeldenixMensaje.Mostrar("Datos guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
         Else
             PeldenixMensaje.Mostrar(resultado.DetalleTexto(), "Error")
