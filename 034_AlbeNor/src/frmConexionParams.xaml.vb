@@ -295,6 +295,7 @@ Public Class frmConexionParams
                 If resultado.Item1.DetalleTexto.ToUpper().Contains("FALTA DE PAGO") Then btnVerCartera.Visibility = Visibility.Visible
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             MessageBox.Show(ex.Message)
         End Try
         btnConectar.IsEnabled = True
