@@ -183,8 +183,8 @@ Partial Public Class frmPrincipal
         VentanaActual.Background = Brushes.Transparent
 
         ' Agrega los eventos cuando se activa la ventana
-        AddHandler VentanaActual.LostFocus, AddressOf PantallaPrincipal_Deactivated
-        AddHandler VentanaActual.GotFocus, AddressOf PantallaPrincipal_Activated
+        AddHandler VentanaActual.Deactivated, AddressOf PantallaPrincipal_Deactivated
+        AddHandler VentanaActual.Activated, AddressOf PantallaPrincipal_Activated
 
         'Set Culture por Defecto
         VelraRo.Helper.SetCulture()
