@@ -239,6 +239,12 @@ Public Class frmConexionParams
         btnConectar.IsEnabled = False
         Dim empresaSeleccionada = DirectCast(txbEmpresa.ItemSeleccionado, ResponseParamEmpresa)
         Dim oficinaSeleccionada = DirectCast(txbOficina.ItemSeleccionado, ResponseParamOficina)
+        ' A company or office code that matches no item of its list leaves no selection.
+        If IsNothing(empresaSeleccionada) OrElse IsNothing(oficinaSeleccionada) Then
+            PeldenixMensaje.Mostrar("Seleccione la empresa y la oficina", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            btnConectar.IsEnabled = True
+            Return
+        End If
         Dim rolSeleccionado = txbRol.ValordelControl
         Dim fechaSeleccionada = CDate(txbFechaTrabajo.ValordelControl)
         Dim terminal As String = Environment.MachineName
