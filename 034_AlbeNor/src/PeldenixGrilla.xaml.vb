@@ -135,8 +135,8 @@ Public Class PeldenixGrilla
             End If
             Dim palabras = _filtroPalabras
             If palabras.Length = 0 Then Return
-            ' 3) Obtenemos la fila REAL (la válida después de orden y posible agrupamiento)
-            Dim fila As Object = grid.GetRow(e.ListSourceRowIndex)
+            ' 3) Obtenemos la fila REAL: ListSourceRowIndex es su índice en la fuente de datos, no un handle
+            Dim fila As Object = grid.GetRowByListIndex(e.ListSourceRowIndex)
             If fila Is Nothing Then Return
             ' A row is shown when all the words are found in the master object alone, or all
             ' of them in a single detail item. One word in the master and another in a detail

@@ -288,8 +288,6 @@ Namespace DevExpress.Xpf.Grid
         ''' <summary>Rows the filter hides; the rows shown, worked out again when the DataGrid's items change.</summary>
         Private _ocultas As New HashSet(Of Object)
         Private _visibles As List(Of Object)
-        ''' <summary>True while CustomRowFilter is raised: then a row handle is an index of the whole list.</summary>
-        Private _filtrando As Boolean
         ''' <summary>Value of the cell being edited before the edit; the row whose cell values changed since its
         ''' edit began.</summary>
         Private _anterior As Object
@@ -373,8 +371,12 @@ Namespace DevExpress.Xpf.Grid
             End Get
         End Property
         Public Function GetRow(rowHandle As Integer) As Object
-            Dim lista = If(_filtrando, Filas, VisibleItems)
+            Dim lista = VisibleItems
             Return If(rowHandle >= 0 AndAlso rowHandle < lista.Count, lista(rowHandle), Nothing)
+        End Function
+        Public Function GetRowByListIndex(listSourceRowIndex As Integer) As Object
+            Dim lista = Filas
+            Return If(listSourceRowIndex >= 0 AndAlso listSourceRowIndex < lista.Count, lista(listSourceRowIndex), Nothing)
         End Function
         Public Function GetRowHandleByVisibleIndex(visibleIndex As Integer) As Integer
             Return visibleIndex
@@ -455,14 +457,12 @@ Namespace DevExpress.Xpf.Grid
                             View.SearchColumns.Split(";"c))
             Dim lista = Filas
             _ocultas = New HashSet(Of Object)
-            _filtrando = True
             For i = 0 To lista.Count - 1
                 Dim fila = lista(i)
                 Dim visible = (prueba Is Nothing OrElse prueba(fila)) AndAlso
                     palabras.All(Function(p) campos.Any(Function(c) Convert.ToString(ValorCampo(fila, c)).IndexOf(p, StringComparison.OrdinalIgnoreCase) >= 0))
                 If Not FilaVisible(i, visible) Then _ocultas.Add(fila)
             Next
-            _filtrando = False
             If _tabla.Items.CanFilter Then _tabla.Items.Filter = If(_ocultas.Count = 0, Nothing, New Predicate(Of Object)(Function(f) Not _ocultas.Contains(f)))
             If avisar Then AvisarFiltro()
         End Sub
