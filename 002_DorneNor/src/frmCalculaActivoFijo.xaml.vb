@@ -376,7 +376,8 @@ Public Class frmCalculaActivoFijo
                     VidaUtilCalculo = 1 '//ya finalizo la vida Util, terminar la diferencia en el último mes
                     VidaUtilCalculoenMeses = 1
                 Else
-                    VidaUtilCalculoenMeses = VidaUtilCalculo - MesesTranscurrido
+                    ' Elapsed months equal to the life leave none; the rest goes in this month.
+                    VidaUtilCalculoenMeses = Math.Max(VidaUtilCalculo - MesesTranscurrido, 1)
                 End If
 
                 If VidaUtilCalculo = 1 Then
