@@ -150,7 +150,7 @@ Partial Public Class frmCrearConciliacionBancaria
             sw.Flush()
             sw.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Private Sub EliminarArchivoJson()
