@@ -605,7 +605,7 @@ Public Class frmDespachoGenerar
                 End If
             End If
         Catch ex As Exception
-
+            PeldenixCargando.RemoveCargando(Me)
         End Try
         Return True
     End Function
