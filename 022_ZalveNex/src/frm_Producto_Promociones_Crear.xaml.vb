@@ -113,7 +113,8 @@ Partial Public Class frmProductoPromocionesCrear
             ' refilter promotions.
             Me.LimpiarPromocion()
             VelraRo.Observable.Notify(VelraRo.TiposEventosObservables.ActualizarPromociones)
-
+        Else
+            PeldenixMensaje.Mostrar(resultado.Resultado.DetalleTexto(), "Error", Windows.MessageBoxButton.OK, MessageBoxImage.Stop)
         End If
 
     End Sub
@@ -137,6 +138,8 @@ Partial Public Class frmProductoPromocionesCrear
             Await Me.CargarTipoIvaCondicionado()
             PeldenixCargando.RemoveCargando(Me)
             Me.LimpiarTipoIva()
+        Else
+            PeldenixMensaje.Mostrar(resultado.Resultado.DetalleTexto(), "Error", Windows.MessageBoxButton.OK, MessageBoxImage.Stop)
         End If
     End Sub
 
