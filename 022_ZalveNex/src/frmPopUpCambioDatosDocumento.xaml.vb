@@ -343,11 +343,14 @@ Public Class frmPopUpCambioDatosDocumento
                 Await CargarComprobanteResDian(ComprobanteActual.Codigo)
             End If
 
-            ' If the list is empty, ResolucionActual keeps any earlier value.
+            ' If the list is empty, ResolucionActual is cleared, so a resolution of a voucher
+            ' picked in an earlier attempt is not applied; ValidaResolucionNueva reports it.
             If ComprobanteActual.ListaComprobanteResDian.Count > 0 Then
                 ' Uses the first resolution marked Vigente, or Nothing when none is, which
                 ' ValidaResolucionNueva reports.
                 ResolucionActual = ComprobanteActual.ListaComprobanteResDian.FirstOrDefault(Function(r) r.Vigente)
+            Else
+                ResolucionActual = Nothing
             End If
 
             If Not IsNothing(ResolucionActual) Then
