@@ -156,9 +156,9 @@ Public Class frmPopUpProductoActualizaDatos
             PeldenixCargando.RemoveCargando(Me)
             'si la API responde con ERROR muestro el mensaje, de lo contrario obtengo los datos y los muestro en la grilla
             If Respuesta.Item1.Resultado = ApiEstado.ERROR Then
-                ' On error the message is shown and the window closes with True.
+                ' On error the message is shown and the window stays open with the imported rows,
+                ' so they can be corrected and sent again.
                 PeldenixMensaje.Mostrar(Respuesta.Item2, "Respuesta", MessageBoxButton.OK)
-                PeldenixVentana.Cerrar(True, Me)
             Else
                 ' On success the response body is a JSON array of products. It replaces the grid
                 ' rows so each product's ErrorValidacion appears in the Mensaje column, and the
