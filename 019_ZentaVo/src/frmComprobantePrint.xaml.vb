@@ -52,13 +52,13 @@ Public Class frmComprobantePrint
     End Sub
 
     ''' <summary>
-    ''' Copies the current choices into the output properties; a printer and a paper size must be
-    ''' selected first.
+    ''' Copies the current choices into the output properties; a paper size must be selected
+    ''' first. With no printer selected (none installed or listing failed) NombreImpresora is kept.
     ''' </summary>
     Private Sub AsignarVariables()
 
         Dim impresora As ImpresoraSistema = lstImpresoras.SelectedItem
-        NombreImpresora = impresora.Nombre
+        If Not IsNothing(impresora) Then NombreImpresora = impresora.Nombre
 
         Dim tamañoPap As TipoPapel = lstTamañosPapel.SelectedItem
         ' Matches the names added in UserControl_Loaded; any other name falls back to Carta.
