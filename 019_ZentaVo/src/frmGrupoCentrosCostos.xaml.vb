@@ -211,6 +211,12 @@ Public Class frmGrupoCentrosCostos
         Dim centrCosto As New CentrocoGrupoAsociado
         Dim grupCentroCosto As CentroCostoGrupo
         Dim CentrosCostos As CentroCosto
+        ' Both a highlighted group and a chosen cost centre are needed; otherwise nothing is sent.
+        If IsNothing(itemCodiGrupo) Then Exit Sub
+        If IsNothing(centroCostoSeleccionado) Then
+            AlbeNor.PeldenixMensaje.Mostrar("Debe Seleccionar un centro de costos", "Error")
+            Exit Sub
+        End If
         If Not IsNothing(itemCodiGrupo) Then
             grupCentroCosto = CType(itemCodiGrupo, CentroCostoGrupo)
             centrCosto.CodigoGrupoCc = (grupCentroCosto.Codigo)
