@@ -346,6 +346,8 @@ Public Class frmReciboPago : Implements IObserver
     ''' </summary>
     Private Sub LimpiarFormularioMovimientos()
         MovimientoActual = New Movimiento
+        ' The picked receivable or payable belongs to the finished line only.
+        CuentaCPActual = Nothing
 
         txbCuentaContableMovimiento.ValordelControl = ""
         txbDocumento.ValordelControl = ""
