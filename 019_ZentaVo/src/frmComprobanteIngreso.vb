@@ -118,7 +118,7 @@ Partial Public Class frmComprobanteIngreso
                         MovimientoActual.TerceroEstablecimientoNombre = terceroSeleccionado.TerceroEstablecimientoNombre
                     Else
                         ' With no third party selected, the line is keyed under third party 0 and
-                        ' establishment 0. That pair is what the edit lookup matches on.
+                        ' establishment 0.
                         MovimientoActual.Tercero = 0
                         MovimientoActual.TerceroEstablecimiento = 0
                     End If
@@ -198,12 +198,12 @@ Partial Public Class frmComprobanteIngreso
                     End If
 
                     If EditandoMovimiento = True Then
-                        ' The line being edited is found by third party, establishment and
-                        ' account, not by item. The first line matching all three is the one
-                        ' replaced; if none matches, the edited line is appended as a new one.
+                        ' The line being edited is the list's own item (EditarMovimiento), so it
+                        ' is found by reference, not by third party or account, which other lines
+                        ' may share; if it is no longer listed, it is appended as a new one.
                         Dim MovimientoEditar = DocumentoActual.Movimientos _
                                         .FirstOrDefault(Function(MovEnLista)
-                                                            Return (MovEnLista.Tercero = MovimientoActual.Tercero) And (MovEnLista.TerceroEstablecimiento = MovimientoActual.TerceroEstablecimiento) And (MovEnLista.Cuenta = MovimientoActual.Cuenta)
+                                                            Return MovEnLista Is MovimientoActual
                                                         End Function)
                         If DocumentoActual.Movimientos.Count > 0 Then
 
