@@ -68,6 +68,7 @@ Public Class frmTrasladosTipo
                 End If
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "Mensaje de PELDENIX")
         End Try
     End Sub
@@ -92,6 +93,7 @@ Public Class frmTrasladosTipo
                 End If
             End If
         Catch ex As Exception
+            PeldenixCargando.RemoveCargando(Me)
             PeldenixMensaje.Mostrar(ex.Message, "Mensaje de PELDENIX")
         End Try
     End Sub
@@ -212,7 +214,7 @@ Public Class frmTrasladosTipo
             Await CargarTraslados()
             PeldenixCargando.RemoveCargando(Me)
         Catch ex As Exception
-
+            PeldenixCargando.RemoveCargando(Me)
         End Try
     End Sub
 #End Region
