@@ -146,10 +146,11 @@ Public Class frmTrasladosTipo
             TrasladoTipoActual.Estado = cbxEstado.SelectedValue
             TrasladoTipoActual.Confirma = chxRequiereConfirma.IsChecked.Value
         Catch ex As Exception
-
+            PeldenixMensaje.Mostrar(ex.Message, "Mensaje de PELDENIX")
+            Return Nothing
         End Try
-        ' This always returns the instance, even if reading a control throws partway. Properties
-        ' set before the failure hold the new values, and later ones keep their previous values.
+        ' If reading a control throws partway (a type code above 255, say), the error is shown and
+        ' Nothing comes back, so a half-filled instance is never saved.
         Return TrasladoTipoActual
     End Function
 #End Region
