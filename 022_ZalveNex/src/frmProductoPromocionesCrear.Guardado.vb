@@ -30,8 +30,10 @@ Partial Public Class frmProductoPromocionesCrear
             ' does not affect the reload.
             Await CargarProductosPorPromocion(ProductoItem.CodPromocion)
             LimpiarProductoPromo()
+        Else
+            PeldenixMensaje.Mostrar(respuesta.Item1.DetalleTexto(), "Error", MessageBoxButton.OK, MessageBoxImage.Stop)
         End If
-        ' Returns True whether or not the save succeeded. On a non-OK response no message is
+        ' Returns True whether or not the save succeeded. On a non-OK response the error is
         ' shown and the inputs keep their values.
         Return True
     End Function
