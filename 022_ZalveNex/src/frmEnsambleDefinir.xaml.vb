@@ -122,7 +122,8 @@ Partial Public Class frmEnsambleDefinir
 				Await CargarConversiones()
 				LimpiarFormulario()
 				Observable.Notify(TiposEventosObservables.ActualizarConversiones)
-
+			Else
+				PeldenixMensaje.Mostrar(Result.estadoApi.DetalleTexto, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
 			End If
 		End If
 
