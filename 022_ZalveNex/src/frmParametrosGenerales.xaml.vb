@@ -223,6 +223,11 @@ ManejoError:
     End Function
 
     Private Async Sub BtnGuardar_Click(sender As Object, e As RoutedEventArgs)
+        ' Without loaded parameters there is no object to write the form into, so nothing is sent.
+        If IsNothing(ParametrosGenerales) Then
+            PeldenixMensaje.Mostrar("No se cargaron los parámetros generales; no se puede guardar.", "Error al guardar", MessageBoxButton.OK, MessageBoxImage.Hand)
+            Exit Sub
+        End If
         ' The form is read before the loading overlay is shown.
         Dim ParametrosGuardar As ParametrosGeneralesInv = GetParametrosGenerales()
         PeldenixCargando.SetCargando(Me, "Guardando...")
