@@ -192,11 +192,14 @@ Partial Public Class frmPopUpListaPreciosProducto
         ' what gets sent.
         Integer.TryParse(txbListaPrecioPredeterminada.ValordelControl, ListaPredeterminada)
         ' The default list is updated on every save, even when no list has a new value. This call
-        ' runs before the price rows are gathered, and its result does not stop the rest of the
-        ' save.
+        ' runs before the price rows are gathered; a failure is shown, and it does not stop the
+        ' rest of the save.
         Dim resultadoActualizaLista = Await Task.Run(Function() As (ApiResponse, String)
                                                          Return ApiFacturacion.ActualizarListaPrecioPresentacion(ListaPredeterminada, Producto.Codigo, PresentacionSeleccionada.CodigoPresentacion)
                                                      End Function)
+        If resultadoActualizaLista.Item1.Resultado <> ApiEstado.OK Then
+            PeldenixMensaje.Mostrar(resultadoActualizaLista.Item1.DetalleTexto, "Error al guardar", Windows.MessageBoxButton.OK, Windows.MessageBoxImage.Error)
+        End If
 
 
         For Each lista As ListaPrecios In gridListaPrecios.Datos
@@ -222,7 +225,7 @@ Partial Public Class frmPopUpListaPreciosProducto
         Next
 
 
-        ' When no list has a value there is no request and no message. Only the default-list
+        ' When no list has a value there is no request and no further message. Only the default-list
         ' update above has taken place.
         If nuevosPreciosFijos.Count > 0 Then
 
