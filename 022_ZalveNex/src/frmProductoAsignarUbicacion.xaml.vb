@@ -231,6 +231,8 @@ Public Class frmProductoAsignarUbicacion
         If ResApi.Resultado = ApiEstado.OK Then
             Await CargarUbicacionProductoSeleccionado(ProductoSel)
             gridProductoInventario.RefrescarDatos()
+        Else
+            PeldenixMensaje.Mostrar(DetApi, "Error Guardando Ubicacion del Producto", MessageBoxButton.OK, MessageBoxImage.Hand)
         End If
     End Sub
     ''' <summary>
