@@ -323,6 +323,9 @@ Public Class frmProductoAsignarUbicacion
                 ' The first warehouse is preselected so the caller can immediately load its
                 ' locations.
                 txbBodega.ValordelControl = Datos.First.Codigo
+            Else
+                ' An office with no warehouses clears the previous office's list and selection.
+                txbBodega.ListaDatos = Nothing
             End If
         Else
             PeldenixMensaje.Mostrar(ResApi.DetalleTexto, "Error Consultando Bodegas de la Oficina", MessageBoxButton.OK, MessageBoxImage.Hand)
