@@ -928,6 +928,7 @@ Public Class frmCalculaActivoFijo
                 DocumentoActual.Comentario = Descripcion
                 DocumentoActual.ModoNIIF = 2
                 DocumentoActual.Movimientos = New List(Of Movimiento)
+                DocumentoActual.Valor = 0
 
                 ' Only the freshly calculated list is posted, and only the assets whose FormaPV
                 ' matches the open tab. opcion is the tab Tag text and is compared as a number.
