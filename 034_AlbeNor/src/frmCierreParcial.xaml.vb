@@ -516,7 +516,7 @@ Public Class frmCierreParcial
                         IniciarActualizacionEstados()
                         ' NitCierre, CuentaUtilidad and CuentaPerdidaUtilidad were all checked for
                         ' Nothing above, so dereferencing them here is covered.
-                        resultadoApi = Await Task.Run(Function() ApiGeneral.EjecutarCierrePrueba(RegistroCierreActual, CBool(SacarTercerosRelevantes), False, False, True, True, True, True, True, NitCierre.Identificacion, OficinasCierre, CentroCosto, CuentaUtilidad.Codigo, CuentaPerdidaUtilidad.Codigo))
+                        resultadoApi = Await Task.Run(Function() ApiGeneral.EjecutarCierrePrueba(RegistroCierreActual, CBool(SacarTercerosRelevantes), OficinasCerradas, DifInventariada, True, True, True, True, True, NitCierre.Identificacion, OficinasCierre, CentroCosto, CuentaUtilidad.Codigo, CuentaPerdidaUtilidad.Codigo))
 
                         DetenerActualizacionEstados()
                     End If
