@@ -245,6 +245,12 @@ Public Class frmConexionParams
             btnConectar.IsEnabled = True
             Return
         End If
+        ' An emptied or unreadable working date cannot be converted by CDate.
+        If Not IsDate(txbFechaTrabajo.ValordelControl) Then
+            PeldenixMensaje.Mostrar("Digite una fecha de trabajo válida", "Validación", MessageBoxButton.OK, MessageBoxImage.Warning)
+            btnConectar.IsEnabled = True
+            Return
+        End If
         Dim rolSeleccionado = txbRol.ValordelControl
         Dim fechaSeleccionada = CDate(txbFechaTrabajo.ValordelControl)
         Dim terminal As String = Environment.MachineName
