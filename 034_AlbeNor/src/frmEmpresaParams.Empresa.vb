@@ -24,9 +24,9 @@ Partial Public Class frmEmpresaParams
         If chxPersonaNatural.IsChecked Then EmpresaActual.TipoPersona = "N"
         If chxPersonaJuridica.IsChecked Then EmpresaActual.TipoPersona = "J"
         Try
-            ' If EditValue is Nothing, GetType throws. The empty Catch also swallows conversion
-            ' failures, and in both cases Logo keeps its previous value.
-            If imgEmpresa.EditValue.GetType = GetType(Byte()) Then
+            ' A cleared image (EditValue Nothing) saves no logo. The empty Catch swallows
+            ' conversion failures, and then Logo keeps its previous value.
+            If imgEmpresa.EditValue Is Nothing OrElse imgEmpresa.EditValue.GetType = GetType(Byte()) Then
                 EmpresaActual.Logo = imgEmpresa.EditValue
             Else
                 EmpresaActual.Logo = Helpers.toByteArray(imgEmpresa.EditValue)

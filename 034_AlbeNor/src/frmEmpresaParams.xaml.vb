@@ -231,9 +231,9 @@ Partial Public Class frmEmpresaParams
         Try
 
             ' EditValue holds a Byte() when an image was loaded as raw bytes, or the BitmapImage
-            ' that SetOficina assigns; both are stored as bytes. With no image, GetType throws and
-            ' LogoOficina is left unchanged.
-            If imgOficina.EditValue.GetType Is GetType(Byte()) Then
+            ' that SetOficina assigns; both are stored as bytes. With no image, LogoOficina is
+            ' stored as Nothing.
+            If imgOficina.EditValue Is Nothing OrElse imgOficina.EditValue.GetType Is GetType(Byte()) Then
                 OficinaActual.LogoOficina = CType(imgOficina.EditValue, Byte())
             Else
                 OficinaActual.LogoOficina = Helpers.toByteArray(CType(imgOficina.EditValue, BitmapImage))
