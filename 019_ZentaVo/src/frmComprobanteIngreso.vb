@@ -104,6 +104,9 @@ Partial Public Class frmComprobanteIngreso
 
                 Try
 
+                    ' A line being edited is the list's own item and is written over below; this
+                    ' copy puts it back if the red-balance check rejects the edit.
+                    Dim MovimientoOriginal As Movimiento = If(EditandoMovimiento AndAlso DocumentoActual.Movimientos.Contains(MovimientoActual), Helpers.ToCopy(MovimientoActual), Nothing)
                     Dim CuentaAsociada As PlanDeCuentas = txbCuenta.ItemSeleccionado
                     MovimientoActual.Item = txbItem.ValordelControl
                     MovimientoActual.Cuenta = CuentaAsociada.Codigo
@@ -226,7 +229,8 @@ Partial Public Class frmComprobanteIngreso
 
                     Dim ProcederAProcesarMovimiento As Boolean = True
                     ' The line is in the document's list before this check runs. If the check
-                    ' rejects it, it is removed again further down.
+                    ' rejects it, a new line is removed again further down and an edited one is
+                    ' put back as it was.
                     Await ConsultaSaldosRojos(MovimientoActual)
                     If IsNothing(TableSaldosRojos) = False Then
                         ' An account with PermiteSaldoCNat off blocks a balance against its nature
@@ -266,10 +270,18 @@ Partial Public Class frmComprobanteIngreso
                         LimpiarFormularioMovimientos()
                         txbCuenta.Enfocar()
                     Else
-                        ' A rejected line was already added to the list above, so it is taken back
-                        ' out here. The document then keeps none of this entry, and focus goes
-                        ' back to the value for correction.
-                        DocumentoActual.Movimientos.Remove(MovimientoActual)
+                        ' A rejected new line was already added to the list above, so it is taken
+                        ' back out here. A rejected edit puts the line back as it was and stays
+                        ' the line being edited. Focus goes back to the value for correction.
+                        If IsNothing(MovimientoOriginal) Then
+                            DocumentoActual.Movimientos.Remove(MovimientoActual)
+                        Else
+                            DocumentoActual.Movimientos(DocumentoActual.Movimientos.IndexOf(MovimientoActual)) = MovimientoOriginal
+                            MovimientoActual = MovimientoOriginal
+                            EditandoMovimiento = True
+                            gridMovimientos.Datos = Nothing
+                            gridMovimientos.Datos = DocumentoActual.Movimientos
+                        End If
                         txbValor.Enfocar()
                     End If
 
