@@ -101,6 +101,19 @@ Public Class frmComprobantePrint
         MenuImprimir(ImprimirAccion.Impresora)
     End Sub
 
+    Private Sub PrintingSystem_StartPrint(sender As Object, e As DevExpress.XtraPrinting.PrintDocumentEventArgs)
+        ' Zero or negative keeps the default tray. Otherwise the first tray whose RawKind matches
+        ' the chosen one is used, and if none matches the default stays.
+        If paperSourceCode > 0 Then
+            For i = 0 To e.PrintDocument.PrinterSettings.PaperSources.Count - 1
+                If e.PrintDocument.PrinterSettings.PaperSources.Item(i).RawKind = paperSourceCode Then
+                    e.PrintDocument.DefaultPageSettings.PaperSource = e.PrintDocument.PrinterSettings.PaperSources(i)
+                    Exit For
+                End If
+            Next
+        End If
+    End Sub
+
     Private Sub MenuImprimir(accion As ImprimirAccion)
         AsignarVariables()
         Dim documento = DocumentoActual
@@ -132,6 +145,7 @@ Public Class frmComprobantePrint
         End If
 
         paperSourceCode = BandejaNumero
+        AddHandler rtp.PrintingSystem.StartPrint, AddressOf PrintingSystem_StartPrint
         rtp.CreateDocument()
 
         Select Case accion
