@@ -784,7 +784,7 @@ Public Class frmLiquidar
         Else
             PeldenixMensaje.Mostrar(resultadoCalculo.DetalleTexto, "Error Calculando la Liquidacion", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
-        Return True
+        Return resultadoCalculo.Resultado = ApiEstado.OK
     End Function
 
     ''' <summary>
@@ -821,8 +821,8 @@ Public Class frmLiquidar
 
                 ' The liquidation is recalculated before sending so the electronic document
                 ' reflects the latest novelties. CalcularNomina reports its own errors and reloads
-                ' the grid.
-                Await CalcularNomina(empleadoSeleccionado.LiquidacionActual, False)
+                ' the grid; when the recalculation fails nothing is sent.
+                If Not Await CalcularNomina(empleadoSeleccionado.LiquidacionActual, False) Then Exit Sub
 
                 ' Hago llamado a la API
                 Dim ResultadoAPI As ApiResponse = Await EnviarNominaElectronica(empleadoSeleccionado.LiquidacionActual)
@@ -882,7 +882,10 @@ Public Class frmLiquidar
                     For Each Empleado As NominaEmpleado In ListaPendientes
                         ' Hago llamado a la API
                         If Not IsNothing(Empleado.LiquidacionActual) AndAlso Empleado.LiquidacionActual.EstadoDian <> "ENVIADA" Then
-                            Await CalcularNomina(Empleado.LiquidacionActual, False)
+                            If Not Await CalcularNomina(Empleado.LiquidacionActual, False) Then
+                                Lista.Add($"Error liquidacion Empleado {Empleado.Identificacion}: no se pudo recalcular, no se envio")
+                                Continue For
+                            End If
                             Dim ResultadoAPI As ApiResponse = Await EnviarNominaElectronica(Empleado.LiquidacionActual)
 
                             If ResultadoAPI.Resultado <> ApiEstado.OK Then
