@@ -1343,12 +1343,12 @@ Public Class ReportControllerContabilidad
         Dim TotalSF As Decimal = listaBalances.Where(Function(d) d.Nivel = 1).Sum(Function(d) d.SF)
 
         reporte.DataSource = listaBalances
-        reporte.CreateDocument()
 
         reporte.ToTalSA.Text = TotalSA.ToString("n2")
         reporte.TotalSF.Text = TotalSF.ToString("n2")
         reporte.TotalDB.Text = ToTalDB.ToString("n2")
         reporte.TotalCR.Text = TotalCR.ToString("n2")
+        reporte.CreateDocument()
 
         Return reporte
 
