@@ -405,9 +405,11 @@ Partial Public Class frmFlujos
             If resp.Resultado = ApiEstado.Ok Then
                 Await CargarFlujos()
                 PeldenixNotificacion.Mostrar("Nueva versión del flujo creada correctamente", "Flujos", 3, Nothing, System.Windows.Media.Brushes.Green)
-                ' After the reload, the form switches to edit mode using whatever row gridFlujo
-                ' has selected. SetFlujo takes that row's Id for the next save.
-                SetFlujoActual = gridFlujo.ItemSeleccionado
+                ' After the reload, the form switches to edit mode on the new draft: the BORRADOR
+                ' row whose previous definition is the flow the version was made from. SetFlujo
+                ' takes that row's Id for the next save. Without it the form stays as it is.
+                SetFlujoActual = listaFlujos.FirstOrDefault(Function(f) f.Codigo = "BORRADOR" AndAlso f.IdDefinicionAnterior = FlujoActual.Id)
+                If SetFlujoActual Is Nothing Then Return
                 SetFlujo(SetFlujoActual)
                 txtNombreFlujo.Enfocar()
                 btnAgregarFlujo.Visibility = Windows.Visibility.Collapsed
