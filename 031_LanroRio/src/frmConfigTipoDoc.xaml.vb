@@ -508,9 +508,9 @@ Public Class frmConfigTipoDoc
 
     Private Async Sub btnEliminar_Click(sender As Object, e As RoutedEventArgs)
 
-        ' A filled office is taken as the sign that a configuration is selected. The record
-        ' deleted is ConfigTipoDocActual.
-        If txbOficina.ValordelControl Is Nothing OrElse String.IsNullOrWhiteSpace(txbOficina.ValordelControl) Then
+        ' An Id in ConfigTipoDocActual is the sign that a configuration is selected; an office
+        ' typed or preselected after Limpiar is not. The record deleted is ConfigTipoDocActual.
+        If ConfigTipoDocActual.IdConfigTipoDoc Is Nothing Then
             PeldenixNotificacion.Mostrar("Debe de seleccionar una configuracion para poder eliminarla.", "Tesoreria")
             Return
         End If
