@@ -71,6 +71,9 @@ Partial Public Class frmCrearConciliacionBancaria
 
         Dim DataSave As New ConciliacionDatos
         DataSave.JsonConcilia = conciliaActual
+        ' The audit list read when the reconciliation was reopened is sent back with it ("[]" for
+        ' a new one), so a reload by search finds the trail instead of no JSON.
+        DataSave.JsonAuditoria = JsonConvert.SerializeObject(AuditoriaConciliacion)
         ConciliacionActual.DatosConciliacion = DataSave
 
         PeldenixCargando.SetCargando(Me, "Guardando Conciliacion Bancaria...")
