@@ -187,7 +187,9 @@ Partial Public Class frmCrearConciliacionBancaria
 
             HabilitarBotones()
         Catch ex As Exception
-
+            ' UserControl_Loaded ran Limpiar first, so the screen is reset; the user is told the draft
+            ' could not be read.
+            PeldenixMensaje.Mostrar(ex.Message, "Error leyendo la conciliación guardada en disco", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
     End Sub
