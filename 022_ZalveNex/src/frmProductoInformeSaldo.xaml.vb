@@ -380,9 +380,9 @@ Public Class frmProductoInformeSaldo
         End If
 
         ' An empty range means all products, from the first to the last code in ListaProductos in
-        ' the order the API returned them. This needs ListaProductos to hold at least one item.
-        If String.IsNullOrWhiteSpace(productoDesde) Then productoDesde = ListaProductos(0).Codigo
-        If String.IsNullOrWhiteSpace(productoHasta) Then productoHasta = ListaProductos(ListaProductos.Count - 1).Codigo
+        ' the order the API returned them. With no products loaded the empty end is sent as is.
+        If String.IsNullOrWhiteSpace(productoDesde) AndAlso ListaProductos.Count > 0 Then productoDesde = ListaProductos(0).Codigo
+        If String.IsNullOrWhiteSpace(productoHasta) AndAlso ListaProductos.Count > 0 Then productoHasta = ListaProductos(ListaProductos.Count - 1).Codigo
 
         If Not hayError Then
             Dim porTalla As Boolean = False
