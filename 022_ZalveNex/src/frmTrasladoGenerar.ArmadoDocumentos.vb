@@ -227,7 +227,7 @@ Partial Public Class frmTrasladoGenerar
                     frmImportar.ListaColumnas = New ListaColumnaGrilla From
                                 {
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoProducto), .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.Numero, .AutoAncho = True}},
-                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoPresentacion), .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Booleano, .Alineacion = HorizontalAlignment.Center}},
+                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoPresentacion), .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center}},
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.Cantidad), .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Center}},
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.ValorTotal), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right}},
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.ErrorValidacion), .Titulo = "Error", .TipoDato = TipoDatoGrilla.Texto, .VisibleExporta = False, .CongelarColumna = DevExpress.Xpf.Grid.FixedStyle.Right, .Ancho = 300}}
