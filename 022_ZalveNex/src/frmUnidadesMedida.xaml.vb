@@ -54,7 +54,7 @@ Public Class frmUnidadesMedida
         UnidadMedidaActual = New ZalvaBex.UnidadMedida
         txbNombre.ValordelControl = Nothing
         txbSigla.ValordelControl = Nothing
-        cbxEstado.ValordelControl = "A"
+        cbxEstado.ValordelControl = "V"
     End Sub
 
     Private Sub BtnLimpiar_Click(sender As Object, e As RoutedEventArgs)
