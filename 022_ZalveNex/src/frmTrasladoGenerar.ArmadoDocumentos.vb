@@ -226,7 +226,7 @@ Partial Public Class frmTrasladoGenerar
                     AddHandler frmImportar.ConfirmaImportacion, AddressOf FrmImportar_ConfirmaImportacion
                     frmImportar.ListaColumnas = New ListaColumnaGrilla From
                                 {
-                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoProducto), .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.Numero, .AutoAncho = True}},
+                                {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoProducto), .Titulo = "Producto", .TipoDato = TipoDatoGrilla.Texto, .FormatoEnExcel = FormatoColumna.Texto, .AutoAncho = True}},
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.CodigoPresentacion), .Titulo = "Presentacion", .TipoDato = TipoDatoGrilla.Numero, .Alineacion = HorizontalAlignment.Center}},
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.Cantidad), .Titulo = "Cantidad", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Center}},
                                 {New ColumnaGrilla With {.Dato = NameOf(DatosGenerarMovimiento.ValorTotal), .Titulo = "Valor", .TipoDato = TipoDatoGrilla.DecimalCondicionado, .Alineacion = HorizontalAlignment.Right}},
