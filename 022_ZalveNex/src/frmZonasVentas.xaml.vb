@@ -53,10 +53,11 @@ Public Class frmZonasVentas
     End Sub
 
     ''' <summary>
-    ''' This writes into ZonaActual itself and returns that same instance. After a grid selection,
-    ''' that instance is the item held by ListaZonas and the grid.
+    ''' This fills a new ZonaVentas, keeps it as ZonaActual and returns it, so the item held by
+    ''' ListaZonas and the grid keeps its saved values until a save succeeds and the list reloads.
     ''' </summary>
     Private Function GetZona() As ZalvaBex.ZonaVentas
+        ZonaActual = New ZalvaBex.ZonaVentas
         ZonaActual.Codigo = txbNumero.ValordelControl
         ZonaActual.Nombre = txbNombre.ValordelControl
         ZonaActual.Pais = txbPais.ValordelControl
