@@ -246,7 +246,12 @@ Partial Public Class frmCajerosCreacion
     Private Async Sub BtnAgregarCajero_Click(sender As Object, e As RoutedEventArgs)
         Dim Validar As Boolean = False
         ' Every missing field is flagged before stopping, so all errors show at once. The code
-        ' field is not checked here; GenerarSecuencial fills it when empty.
+        ' must fit a Short, or GetCajero would keep the selected cashier's code and the save would
+        ' overwrite that cashier; GenerarSecuencial fills it when empty.
+        If Not Short.TryParse(CStr(txbCodCajero.ValordelControl), Nothing) Then
+            Validar = True
+            txbCodCajero.TieneErrorControl = True
+        End If
         If String.IsNullOrWhiteSpace(txbUsuarioSistema.ValordelControl) Then
             Validar = True
             txbUsuarioSistema.TieneErrorControl = True
