@@ -43,13 +43,16 @@ Partial Public Class frmProductoPromocionesCrear
         ' Expects a selected row; in impuesto mode the grid's selection is a TipoIvaCondicionado.
         Dim tipoIva = CType(gridListaPromocion.ItemSeleccionado, TipoIvaCondicionado)
 
+        Dim errores As New List(Of String)
         'Utilizamos Items seleccionados
         For Each item In ListaSeleccionados
             ' One request per selected item, each awaited in turn, so the saves run one after
-            ' another. Each response is discarded.
+            ' another. The error text of each rejected save is kept and shown after the loop.
             Dim configuracion = GetConfiguracionTipoIva(item, tipoIva.Secuencial)
             Dim respuesta = Await Task.Run(Function() ApiFacturacion.GuardarTipoIvaCondicionadoConfiguracion(configuracion))
+            If respuesta.Item1.Resultado <> ApiEstado.OK Then errores.Add(respuesta.Item1.DetalleTexto())
         Next
+        If errores.Count > 0 Then PeldenixMensaje.Mostrar(String.Join(Environment.NewLine, errores), "Error", MessageBoxButton.OK, MessageBoxImage.Stop)
 
         ' Reloads all configurations first, then narrows the list to the selected tax type.
         Await CargarTipoIvaConfiguraciones()
