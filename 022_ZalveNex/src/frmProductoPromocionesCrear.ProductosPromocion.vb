@@ -118,6 +118,7 @@ Partial Public Class frmProductoPromocionesCrear
         Dim promoSeleccionadaImportar As PrecioPromocion = gridListaPromocion.ItemSeleccionado
 
         Dim mensajeError = ""
+        Dim huboError = False
         PeldenixCargando.SetCargando(FromImportar, "Importando listado de Productos")
         Dim resp = Await Task.Run(Function() ApiFacturacion.SetImportarProductosPromocion(promoSeleccionadaImportar.Secuencial, datosImportados))
         PeldenixCargando.RemoveCargando(FromImportar)
@@ -134,15 +135,16 @@ Partial Public Class frmProductoPromocionesCrear
                     Dim item = resp.Item2(i)
                     Dim resultado = Await Task.Run(Function() ApiFacturacion.GuardarPrecioPromoConfig(item))
                     ' Only ERROR is recorded. Each one overwrites the last, so only
-                    ' the final message is shown.
+                    ' the final message is shown; a failure without Detalle still counts.
                     If resultado.Item1.Resultado = ApiEstado.ERROR Then
+                        huboError = True
                         mensajeError = resultado.Item1.DetalleTexto
                     End If
 
                 Next
             End If
             PeldenixCargando.RemoveCargando(Me)
-            If String.IsNullOrWhiteSpace(mensajeError) Then
+            If Not huboError Then
                 Await CargarProductosPorPromocion(promoSeleccionadaImportar.Secuencial)
                 PeldenixMensaje.Mostrar("Productos Importados y guardados Correctamente", "Guardado correcto", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
